@@ -1,0 +1,311 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class AC_FrmNewExpenseCenter
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(AC_FrmNewExpenseCenter))
+        Me.PanelBackground = New DevComponents.DotNetBar.PanelEx()
+        Me.txtFullRowCode = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.lblRowNameStar = New DevComponents.DotNetBar.LabelX()
+        Me.lblRowCodeStar = New DevComponents.DotNetBar.LabelX()
+        Me.lblucfAC_ExpenseCenterStar = New DevComponents.DotNetBar.LabelX()
+        Me.ucfAC_ExpenseCenter = New MelriRia.ucFKSelector()
+        Me.lblRowName = New DevComponents.DotNetBar.LabelX()
+        Me.txtRowCode = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.lblRowCode = New DevComponents.DotNetBar.LabelX()
+        Me.chkIsActive = New DevComponents.DotNetBar.Controls.CheckBoxX()
+        Me.btnSaveAndClose = New DevComponents.DotNetBar.ButtonX()
+        Me.btnExit = New DevComponents.DotNetBar.ButtonX()
+        Me.btnSaveAndNew = New DevComponents.DotNetBar.ButtonX()
+        Me.txtRowDesc = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtRowName = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.lblRowDesc = New DevComponents.DotNetBar.LabelX()
+        Me.lblucfAC_ExpenseCenter = New DevComponents.DotNetBar.LabelX()
+        Me.PanelBackground.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'PanelBackground
+        '
+        Me.PanelBackground.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelBackground.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelBackground.Controls.Add(Me.txtFullRowCode)
+        Me.PanelBackground.Controls.Add(Me.lblRowNameStar)
+        Me.PanelBackground.Controls.Add(Me.lblRowCodeStar)
+        Me.PanelBackground.Controls.Add(Me.lblucfAC_ExpenseCenterStar)
+        Me.PanelBackground.Controls.Add(Me.ucfAC_ExpenseCenter)
+        Me.PanelBackground.Controls.Add(Me.lblRowName)
+        Me.PanelBackground.Controls.Add(Me.txtRowCode)
+        Me.PanelBackground.Controls.Add(Me.lblRowCode)
+        Me.PanelBackground.Controls.Add(Me.chkIsActive)
+        Me.PanelBackground.Controls.Add(Me.btnSaveAndClose)
+        Me.PanelBackground.Controls.Add(Me.btnExit)
+        Me.PanelBackground.Controls.Add(Me.btnSaveAndNew)
+        Me.PanelBackground.Controls.Add(Me.txtRowDesc)
+        Me.PanelBackground.Controls.Add(Me.txtRowName)
+        Me.PanelBackground.Controls.Add(Me.lblRowDesc)
+        Me.PanelBackground.Controls.Add(Me.lblucfAC_ExpenseCenter)
+        Me.PanelBackground.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelBackground.Location = New System.Drawing.Point(0, 0)
+        Me.PanelBackground.Name = "PanelBackground"
+        Me.PanelBackground.Size = New System.Drawing.Size(552, 164)
+        Me.PanelBackground.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelBackground.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelBackground.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelBackground.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelBackground.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelBackground.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelBackground.Style.GradientAngle = 90
+        Me.PanelBackground.TabIndex = 0
+        '
+        'txtFullRowCode
+        '
+        Me.txtFullRowCode.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtFullRowCode.BackColor = System.Drawing.SystemColors.Info
+        Me.txtFullRowCode.Border.Class = "TextBoxBorder"
+        Me.txtFullRowCode.FocusHighlightEnabled = True
+        Me.txtFullRowCode.Location = New System.Drawing.Point(72, 40)
+        Me.txtFullRowCode.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtFullRowCode.Name = "txtFullRowCode"
+        Me.txtFullRowCode.ReadOnly = True
+        Me.txtFullRowCode.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.txtFullRowCode.Size = New System.Drawing.Size(236, 23)
+        Me.txtFullRowCode.TabIndex = 18
+        Me.txtFullRowCode.TabStop = False
+        Me.txtFullRowCode.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'lblRowNameStar
+        '
+        Me.lblRowNameStar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblRowNameStar.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.lblRowNameStar.ForeColor = System.Drawing.Color.Maroon
+        Me.lblRowNameStar.Location = New System.Drawing.Point(398, 71)
+        Me.lblRowNameStar.Name = "lblRowNameStar"
+        Me.lblRowNameStar.Size = New System.Drawing.Size(10, 23)
+        Me.lblRowNameStar.TabIndex = 17
+        Me.lblRowNameStar.Text = "*"
+        '
+        'lblRowCodeStar
+        '
+        Me.lblRowCodeStar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblRowCodeStar.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.lblRowCodeStar.ForeColor = System.Drawing.Color.Maroon
+        Me.lblRowCodeStar.Location = New System.Drawing.Point(398, 40)
+        Me.lblRowCodeStar.Name = "lblRowCodeStar"
+        Me.lblRowCodeStar.Size = New System.Drawing.Size(10, 23)
+        Me.lblRowCodeStar.TabIndex = 16
+        Me.lblRowCodeStar.Text = "*"
+        '
+        'lblucfAC_ExpenseCenterStar
+        '
+        Me.lblucfAC_ExpenseCenterStar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblucfAC_ExpenseCenterStar.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.lblucfAC_ExpenseCenterStar.ForeColor = System.Drawing.Color.Maroon
+        Me.lblucfAC_ExpenseCenterStar.Location = New System.Drawing.Point(398, 12)
+        Me.lblucfAC_ExpenseCenterStar.Name = "lblucfAC_ExpenseCenterStar"
+        Me.lblucfAC_ExpenseCenterStar.Size = New System.Drawing.Size(10, 23)
+        Me.lblucfAC_ExpenseCenterStar.TabIndex = 15
+        Me.lblucfAC_ExpenseCenterStar.Text = "*"
+        '
+        'ucfAC_ExpenseCenter
+        '
+        Me.ucfAC_ExpenseCenter.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfAC_ExpenseCenter.BackColor = System.Drawing.Color.Transparent
+        Me.ucfAC_ExpenseCenter.ButtonEnabled = True
+        Me.ucfAC_ExpenseCenter.ConnectionString = ""
+        Me.ucfAC_ExpenseCenter.CurrentLanguage = MelriRia.Enums.Language.Farsi
+        Me.ucfAC_ExpenseCenter.FieldCode = "RowCode"
+        Me.ucfAC_ExpenseCenter.FieldCodeCaption = "کد مرکز هزینه"
+        Me.ucfAC_ExpenseCenter.FieldDesc = "RowName"
+        Me.ucfAC_ExpenseCenter.FieldDescCaption = "نام مرکز هزینه"
+        Me.ucfAC_ExpenseCenter.FieldId = "RowID"
+        Me.ucfAC_ExpenseCenter.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfAC_ExpenseCenter.ID = -1.0R
+        Me.ucfAC_ExpenseCenter.Location = New System.Drawing.Point(10, 12)
+        Me.ucfAC_ExpenseCenter.LostFocusAfterSelect = True
+        Me.ucfAC_ExpenseCenter.Name = "ucfAC_ExpenseCenter"
+        Me.ucfAC_ExpenseCenter.OrderByField = "RowCodeSort"
+        Me.ucfAC_ExpenseCenter.OrderByMode = MelriRia.ucFKSelector.OrderByClause.ASC
+        Me.ucfAC_ExpenseCenter.ReturnCode = ""
+        Me.ucfAC_ExpenseCenter.ReturnDesc = ""
+        Me.ucfAC_ExpenseCenter.ReturnId = -1.0R
+        Me.ucfAC_ExpenseCenter.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfAC_ExpenseCenter.Size = New System.Drawing.Size(382, 21)
+        Me.ucfAC_ExpenseCenter.TabIndex = 0
+        Me.ucfAC_ExpenseCenter.TableName = "AC_ExpenseCenter"
+        Me.ucfAC_ExpenseCenter.TabStop = False
+        Me.ucfAC_ExpenseCenter.TextCode = Nothing
+        Me.ucfAC_ExpenseCenter.txtCodeEnabled = True
+        Me.ucfAC_ExpenseCenter.WhereClause = ""
+        '
+        'lblRowName
+        '
+        Me.lblRowName.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblRowName.Location = New System.Drawing.Point(414, 71)
+        Me.lblRowName.Name = "lblRowName"
+        Me.lblRowName.Size = New System.Drawing.Size(130, 23)
+        Me.lblRowName.TabIndex = 12
+        Me.lblRowName.Text = "نام مرکز هزینه"
+        '
+        'txtRowCode
+        '
+        Me.txtRowCode.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtRowCode.Border.Class = "TextBoxBorder"
+        Me.txtRowCode.FocusHighlightEnabled = True
+        Me.txtRowCode.Location = New System.Drawing.Point(310, 40)
+        Me.txtRowCode.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtRowCode.Name = "txtRowCode"
+        Me.txtRowCode.Size = New System.Drawing.Size(82, 23)
+        Me.txtRowCode.TabIndex = 1
+        '
+        'lblRowCode
+        '
+        Me.lblRowCode.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblRowCode.Location = New System.Drawing.Point(413, 40)
+        Me.lblRowCode.Name = "lblRowCode"
+        Me.lblRowCode.Size = New System.Drawing.Size(130, 23)
+        Me.lblRowCode.TabIndex = 9
+        Me.lblRowCode.Text = "کد مرکز هزینه"
+        '
+        'chkIsActive
+        '
+        Me.chkIsActive.Location = New System.Drawing.Point(10, 40)
+        Me.chkIsActive.Name = "chkIsActive"
+        Me.chkIsActive.Size = New System.Drawing.Size(59, 23)
+        Me.chkIsActive.TabIndex = 4
+        Me.chkIsActive.TabStop = False
+        Me.chkIsActive.Text = "فعال"
+        '
+        'btnSaveAndClose
+        '
+        Me.btnSaveAndClose.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSaveAndClose.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSaveAndClose.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnSaveAndClose.Image = My.Resources.Resources.disk_blue
+        Me.btnSaveAndClose.Location = New System.Drawing.Point(154, 132)
+        Me.btnSaveAndClose.Name = "btnSaveAndClose"
+        Me.btnSaveAndClose.Size = New System.Drawing.Size(116, 23)
+        Me.btnSaveAndClose.TabIndex = 6
+        Me.btnSaveAndClose.Text = "ثبت و خروج"
+        Me.btnSaveAndClose.Tooltip = "F3"
+        '
+        'btnExit
+        '
+        Me.btnExit.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnExit.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnExit.Image = My.Resources.Resources.arrow_left_blue
+        Me.btnExit.Location = New System.Drawing.Point(32, 132)
+        Me.btnExit.Name = "btnExit"
+        Me.btnExit.Size = New System.Drawing.Size(116, 23)
+        Me.btnExit.TabIndex = 7
+        Me.btnExit.Text = "خروج"
+        Me.btnExit.Tooltip = "Esc"
+        '
+        'btnSaveAndNew
+        '
+        Me.btnSaveAndNew.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSaveAndNew.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSaveAndNew.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnSaveAndNew.Image = My.Resources.Resources.disk_blue
+        Me.btnSaveAndNew.Location = New System.Drawing.Point(276, 132)
+        Me.btnSaveAndNew.Name = "btnSaveAndNew"
+        Me.btnSaveAndNew.Size = New System.Drawing.Size(116, 23)
+        Me.btnSaveAndNew.TabIndex = 5
+        Me.btnSaveAndNew.Text = "ثبت و جدید"
+        Me.btnSaveAndNew.Tooltip = "F2"
+        '
+        'txtRowDesc
+        '
+        Me.txtRowDesc.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtRowDesc.Border.Class = "TextBoxBorder"
+        Me.txtRowDesc.FocusHighlightEnabled = True
+        Me.txtRowDesc.Location = New System.Drawing.Point(10, 102)
+        Me.txtRowDesc.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtRowDesc.Name = "txtRowDesc"
+        Me.txtRowDesc.Size = New System.Drawing.Size(382, 23)
+        Me.txtRowDesc.TabIndex = 3
+        '
+        'txtRowName
+        '
+        Me.txtRowName.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtRowName.Border.Class = "TextBoxBorder"
+        Me.txtRowName.FocusHighlightEnabled = True
+        Me.txtRowName.Location = New System.Drawing.Point(187, 71)
+        Me.txtRowName.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtRowName.Name = "txtRowName"
+        Me.txtRowName.Size = New System.Drawing.Size(205, 23)
+        Me.txtRowName.TabIndex = 2
+        '
+        'lblRowDesc
+        '
+        Me.lblRowDesc.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblRowDesc.Location = New System.Drawing.Point(414, 102)
+        Me.lblRowDesc.Name = "lblRowDesc"
+        Me.lblRowDesc.Size = New System.Drawing.Size(130, 23)
+        Me.lblRowDesc.TabIndex = 1
+        Me.lblRowDesc.Text = "توضیحات"
+        '
+        'lblucfAC_ExpenseCenter
+        '
+        Me.lblucfAC_ExpenseCenter.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblucfAC_ExpenseCenter.Location = New System.Drawing.Point(414, 12)
+        Me.lblucfAC_ExpenseCenter.Name = "lblucfAC_ExpenseCenter"
+        Me.lblucfAC_ExpenseCenter.Size = New System.Drawing.Size(130, 21)
+        Me.lblucfAC_ExpenseCenter.TabIndex = 0
+        Me.lblucfAC_ExpenseCenter.Text = "مرکز هزینه اصلی"
+        '
+        'AC_FrmNewExpenseCenter
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 16.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(552, 164)
+        Me.Controls.Add(Me.PanelBackground)
+        Me.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.Name = "AC_FrmNewExpenseCenter"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Text = "مرکز هزینه"
+        Me.PanelBackground.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents PanelBackground As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents lblRowDesc As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lblucfAC_ExpenseCenter As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtRowDesc As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtRowName As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents btnSaveAndClose As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnExit As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnSaveAndNew As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents chkIsActive As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents lblRowCode As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lblRowName As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtRowCode As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents ucfAC_ExpenseCenter As MelriRia.ucFKSelector
+    Friend WithEvents lblRowNameStar As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lblRowCodeStar As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lblucfAC_ExpenseCenterStar As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtFullRowCode As DevComponents.DotNetBar.Controls.TextBoxX
+End Class

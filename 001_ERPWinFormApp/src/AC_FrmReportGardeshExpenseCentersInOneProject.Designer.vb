@@ -1,0 +1,559 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class AC_FrmReportGardeshExpenseCentersInOneProject
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(AC_FrmReportGardeshExpenseCentersInOneProject))
+        Dim GridEX1_DesignTimeLayout As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout()
+        Me.PanelBackGround = New DevComponents.DotNetBar.PanelEx()
+        Me.AC_ucProjectLastLevelSearch1 = New ERP_WinFormApp.AC_ucProjectLastLevelSearch()
+        Me.txtSearch = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtFullRowCode = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtFullRowName = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.Bar1 = New DevComponents.DotNetBar.Bar()
+        Me.btnShowDaftarRozname = New DevComponents.DotNetBar.ButtonItem()
+        Me.PanelFilter = New DevComponents.DotNetBar.PanelEx()
+        Me.AC_ucDocNumberAccounting1 = New ERP_WinFormApp.AC_ucDocNumberAccounting()
+        Me.txtDocNo1 = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtDocNo2 = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.lblDocNo2 = New DevComponents.DotNetBar.LabelX()
+        Me.lblDocNo1 = New DevComponents.DotNetBar.LabelX()
+        Me.chkFilter_FDateOrDocNo = New DevComponents.DotNetBar.Controls.CheckBoxX()
+        Me.PanelEx2 = New DevComponents.DotNetBar.PanelEx()
+        Me.optFDate = New DevComponents.DotNetBar.Controls.CheckBoxX()
+        Me.optDocNo = New DevComponents.DotNetBar.Controls.CheckBoxX()
+        Me.LabelX1 = New DevComponents.DotNetBar.LabelX()
+        Me.AC_ucFarsiDateAccounting1 = New ERP_WinFormApp.AC_ucFarsiDateAccounting()
+        Me.UcFarsiDate1 = New MelriRia.ucFarsiDate()
+        Me.UcFarsiDate2 = New MelriRia.ucFarsiDate()
+        Me.lblFDate2 = New DevComponents.DotNetBar.LabelX()
+        Me.lblFDate1 = New DevComponents.DotNetBar.LabelX()
+        Me.ucWhere2 = New MelriRia.ucWhereBuilder2()
+        Me.GridEX1 = New Janus.Windows.GridEX.GridEX()
+        Me.ucWhere1 = New MelriRia.ucWhereBuilder()
+        Me.UcGridToolBar1 = New MelriRia.ucGridToolBar()
+        Me.PanelBackGround.SuspendLayout()
+        CType(Me.Bar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.PanelFilter.SuspendLayout()
+        Me.PanelEx2.SuspendLayout()
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'PanelBackGround
+        '
+        Me.PanelBackGround.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelBackGround.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelBackGround.Controls.Add(Me.AC_ucProjectLastLevelSearch1)
+        Me.PanelBackGround.Controls.Add(Me.Bar1)
+        Me.PanelBackGround.Controls.Add(Me.PanelFilter)
+        Me.PanelBackGround.Controls.Add(Me.ucWhere2)
+        Me.PanelBackGround.Controls.Add(Me.ucWhere1)
+        Me.PanelBackGround.Controls.Add(Me.UcGridToolBar1)
+        Me.PanelBackGround.Controls.Add(Me.GridEX1)
+        Me.PanelBackGround.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelBackGround.Location = New System.Drawing.Point(0, 0)
+        Me.PanelBackGround.Name = "PanelBackGround"
+        Me.PanelBackGround.Size = New System.Drawing.Size(784, 564)
+        '
+        '
+        '
+        Me.PanelBackGround.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelBackGround.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelBackGround.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelBackGround.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelBackGround.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelBackGround.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelBackGround.Style.GradientAngle = 90
+        Me.PanelBackGround.TabIndex = 0
+        '
+        'AC_ucProjectLastLevelSearch1
+        '
+        Me.AC_ucProjectLastLevelSearch1.AC_Project_ID = -1
+        Me.AC_ucProjectLastLevelSearch1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.AC_ucProjectLastLevelSearch1.BackColor = System.Drawing.Color.Transparent
+        Me.AC_ucProjectLastLevelSearch1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.AC_ucProjectLastLevelSearch1.FullRowCode = ""
+        Me.AC_ucProjectLastLevelSearch1.FullRowName = ""
+        Me.AC_ucProjectLastLevelSearch1.IsActive = ERP_Common.Enums.IsActive.All
+        Me.AC_ucProjectLastLevelSearch1.Location = New System.Drawing.Point(140, 148)
+        Me.AC_ucProjectLastLevelSearch1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.AC_ucProjectLastLevelSearch1.Name = "AC_ucProjectLastLevelSearch1"
+        Me.AC_ucProjectLastLevelSearch1.OnlyShowLastNodes = False
+        Me.AC_ucProjectLastLevelSearch1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.AC_ucProjectLastLevelSearch1.Size = New System.Drawing.Size(511, 210)
+        Me.AC_ucProjectLastLevelSearch1.TabIndex = 20
+        Me.AC_ucProjectLastLevelSearch1.TabStop = False
+        Me.AC_ucProjectLastLevelSearch1.TextBoxSearch = Me.txtSearch
+        Me.AC_ucProjectLastLevelSearch1.TextFullRowCode = Me.txtFullRowCode
+        Me.AC_ucProjectLastLevelSearch1.TextFullRowName = Me.txtFullRowName
+        Me.AC_ucProjectLastLevelSearch1.Visible = False
+        '
+        'txtSearch
+        '
+        Me.txtSearch.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtSearch.BackColor = System.Drawing.SystemColors.Window
+        '
+        '
+        '
+        Me.txtSearch.Border.Class = "TextBoxBorder"
+        Me.txtSearch.FocusHighlightEnabled = True
+        Me.txtSearch.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.txtSearch.Location = New System.Drawing.Point(486, 57)
+        Me.txtSearch.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtSearch.Name = "txtSearch"
+        Me.txtSearch.Size = New System.Drawing.Size(162, 21)
+        Me.txtSearch.TabIndex = 10
+        Me.txtSearch.WatermarkColor = System.Drawing.Color.LightGray
+        Me.txtSearch.WatermarkFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Italic, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.txtSearch.WatermarkText = "جستجوی کد یا نام پروژه"
+        '
+        'txtFullRowCode
+        '
+        Me.txtFullRowCode.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtFullRowCode.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtFullRowCode.Border.Class = "TextBoxBorder"
+        Me.txtFullRowCode.FocusHighlightEnabled = True
+        Me.txtFullRowCode.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.txtFullRowCode.Location = New System.Drawing.Point(324, 57)
+        Me.txtFullRowCode.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtFullRowCode.Name = "txtFullRowCode"
+        Me.txtFullRowCode.ReadOnly = True
+        Me.txtFullRowCode.Size = New System.Drawing.Size(161, 21)
+        Me.txtFullRowCode.TabIndex = 11
+        Me.txtFullRowCode.TabStop = False
+        '
+        'txtFullRowName
+        '
+        Me.txtFullRowName.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtFullRowName.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtFullRowName.Border.Class = "TextBoxBorder"
+        Me.txtFullRowName.FocusHighlightEnabled = True
+        Me.txtFullRowName.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.txtFullRowName.Location = New System.Drawing.Point(20, 57)
+        Me.txtFullRowName.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtFullRowName.Name = "txtFullRowName"
+        Me.txtFullRowName.ReadOnly = True
+        Me.txtFullRowName.Size = New System.Drawing.Size(303, 21)
+        Me.txtFullRowName.TabIndex = 12
+        Me.txtFullRowName.TabStop = False
+        '
+        'Bar1
+        '
+        Me.Bar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Bar1.DockSide = DevComponents.DotNetBar.eDockSide.Document
+        Me.Bar1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Bar1.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btnShowDaftarRozname})
+        Me.Bar1.Location = New System.Drawing.Point(0, 33)
+        Me.Bar1.Name = "Bar1"
+        Me.Bar1.Size = New System.Drawing.Size(784, 33)
+        Me.Bar1.Stretch = True
+        Me.Bar1.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.Bar1.TabIndex = 19
+        Me.Bar1.TabStop = False
+        Me.Bar1.Text = "Bar1"
+        '
+        'btnShowDaftarRozname
+        '
+        Me.btnShowDaftarRozname.Image = Global.ERP_WinFormApp.My.Resources.Resources.address_book3
+        Me.btnShowDaftarRozname.ImageListSizeSelection = CType(-1, DevComponents.DotNetBar.eButtonImageListSelection)
+        Me.btnShowDaftarRozname.ImagePaddingHorizontal = 8
+        Me.btnShowDaftarRozname.Name = "btnShowDaftarRozname"
+        Me.btnShowDaftarRozname.Text = "دفتر روزنامه پروژه انتخاب شده"
+        Me.btnShowDaftarRozname.Tooltip = "دفتر روزنامه پروژه انتخاب شده"
+        '
+        'PanelFilter
+        '
+        Me.PanelFilter.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.PanelFilter.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelFilter.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelFilter.Controls.Add(Me.AC_ucDocNumberAccounting1)
+        Me.PanelFilter.Controls.Add(Me.txtDocNo2)
+        Me.PanelFilter.Controls.Add(Me.txtDocNo1)
+        Me.PanelFilter.Controls.Add(Me.lblDocNo2)
+        Me.PanelFilter.Controls.Add(Me.lblDocNo1)
+        Me.PanelFilter.Controls.Add(Me.chkFilter_FDateOrDocNo)
+        Me.PanelFilter.Controls.Add(Me.PanelEx2)
+        Me.PanelFilter.Controls.Add(Me.LabelX1)
+        Me.PanelFilter.Controls.Add(Me.txtFullRowName)
+        Me.PanelFilter.Controls.Add(Me.txtFullRowCode)
+        Me.PanelFilter.Controls.Add(Me.txtSearch)
+        Me.PanelFilter.Controls.Add(Me.AC_ucFarsiDateAccounting1)
+        Me.PanelFilter.Controls.Add(Me.UcFarsiDate2)
+        Me.PanelFilter.Controls.Add(Me.lblFDate2)
+        Me.PanelFilter.Controls.Add(Me.lblFDate1)
+        Me.PanelFilter.Controls.Add(Me.UcFarsiDate1)
+        Me.PanelFilter.Location = New System.Drawing.Point(3, 68)
+        Me.PanelFilter.Name = "PanelFilter"
+        Me.PanelFilter.Size = New System.Drawing.Size(778, 81)
+        '
+        '
+        '
+        Me.PanelFilter.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelFilter.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelFilter.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelFilter.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelFilter.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelFilter.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelFilter.Style.GradientAngle = 90
+        Me.PanelFilter.TabIndex = 0
+        '
+        'AC_ucDocNumberAccounting1
+        '
+        Me.AC_ucDocNumberAccounting1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.AC_ucDocNumberAccounting1.BackColor = System.Drawing.Color.Transparent
+        Me.AC_ucDocNumberAccounting1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.AC_ucDocNumberAccounting1.Location = New System.Drawing.Point(561, 31)
+        Me.AC_ucDocNumberAccounting1.Name = "AC_ucDocNumberAccounting1"
+        Me.AC_ucDocNumberAccounting1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.AC_ucDocNumberAccounting1.Size = New System.Drawing.Size(87, 23)
+        Me.AC_ucDocNumberAccounting1.TabIndex = 53
+        Me.AC_ucDocNumberAccounting1.txtDocNumber1 = Me.txtDocNo1
+        Me.AC_ucDocNumberAccounting1.txtDocNumber2 = Me.txtDocNo2
+        '
+        'txtDocNo1
+        '
+        Me.txtDocNo1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        '
+        '
+        '
+        Me.txtDocNo1.Border.Class = "TextBoxBorder"
+        Me.txtDocNo1.FocusHighlightEnabled = True
+        Me.txtDocNo1.Location = New System.Drawing.Point(413, 31)
+        Me.txtDocNo1.Name = "txtDocNo1"
+        Me.txtDocNo1.Size = New System.Drawing.Size(92, 21)
+        Me.txtDocNo1.TabIndex = 50
+        '
+        'txtDocNo2
+        '
+        Me.txtDocNo2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        '
+        '
+        '
+        Me.txtDocNo2.Border.Class = "TextBoxBorder"
+        Me.txtDocNo2.FocusHighlightEnabled = True
+        Me.txtDocNo2.Location = New System.Drawing.Point(265, 31)
+        Me.txtDocNo2.Name = "txtDocNo2"
+        Me.txtDocNo2.Size = New System.Drawing.Size(92, 21)
+        Me.txtDocNo2.TabIndex = 52
+        '
+        'lblDocNo2
+        '
+        Me.lblDocNo2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblDocNo2.Location = New System.Drawing.Point(363, 31)
+        Me.lblDocNo2.Name = "lblDocNo2"
+        Me.lblDocNo2.Size = New System.Drawing.Size(44, 21)
+        Me.lblDocNo2.TabIndex = 51
+        Me.lblDocNo2.Text = "تا شماره"
+        '
+        'lblDocNo1
+        '
+        Me.lblDocNo1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblDocNo1.Location = New System.Drawing.Point(511, 31)
+        Me.lblDocNo1.Name = "lblDocNo1"
+        Me.lblDocNo1.Size = New System.Drawing.Size(44, 21)
+        Me.lblDocNo1.TabIndex = 49
+        Me.lblDocNo1.Text = "از شماره"
+        '
+        'chkFilter_FDateOrDocNo
+        '
+        Me.chkFilter_FDateOrDocNo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.chkFilter_FDateOrDocNo.Location = New System.Drawing.Point(729, 4)
+        Me.chkFilter_FDateOrDocNo.Name = "chkFilter_FDateOrDocNo"
+        Me.chkFilter_FDateOrDocNo.Size = New System.Drawing.Size(46, 23)
+        Me.chkFilter_FDateOrDocNo.TabIndex = 32
+        Me.chkFilter_FDateOrDocNo.Text = "فیلتر"
+        '
+        'PanelEx2
+        '
+        Me.PanelEx2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.PanelEx2.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelEx2.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelEx2.Controls.Add(Me.optFDate)
+        Me.PanelEx2.Controls.Add(Me.optDocNo)
+        Me.PanelEx2.Location = New System.Drawing.Point(654, 4)
+        Me.PanelEx2.Name = "PanelEx2"
+        Me.PanelEx2.Size = New System.Drawing.Size(70, 50)
+        '
+        '
+        '
+        Me.PanelEx2.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelEx2.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelEx2.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelEx2.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelEx2.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelEx2.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelEx2.Style.GradientAngle = 90
+        Me.PanelEx2.TabIndex = 31
+        '
+        'optFDate
+        '
+        Me.optFDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.optFDate.CheckBoxStyle = DevComponents.DotNetBar.eCheckBoxStyle.RadioButton
+        Me.optFDate.Checked = True
+        Me.optFDate.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.optFDate.CheckValue = "Y"
+        Me.optFDate.Location = New System.Drawing.Point(8, 4)
+        Me.optFDate.Name = "optFDate"
+        Me.optFDate.Size = New System.Drawing.Size(59, 21)
+        Me.optFDate.TabIndex = 0
+        Me.optFDate.TabStop = False
+        Me.optFDate.Text = "تاریخ"
+        '
+        'optDocNo
+        '
+        Me.optDocNo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.optDocNo.CheckBoxStyle = DevComponents.DotNetBar.eCheckBoxStyle.RadioButton
+        Me.optDocNo.Location = New System.Drawing.Point(8, 27)
+        Me.optDocNo.Name = "optDocNo"
+        Me.optDocNo.Size = New System.Drawing.Size(59, 21)
+        Me.optDocNo.TabIndex = 1
+        Me.optDocNo.TabStop = False
+        Me.optDocNo.Text = "شماره"
+        '
+        'LabelX1
+        '
+        Me.LabelX1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX1.Location = New System.Drawing.Point(654, 57)
+        Me.LabelX1.Name = "LabelX1"
+        Me.LabelX1.Size = New System.Drawing.Size(44, 21)
+        Me.LabelX1.TabIndex = 13
+        Me.LabelX1.Text = "پروژه"
+        '
+        'AC_ucFarsiDateAccounting1
+        '
+        Me.AC_ucFarsiDateAccounting1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.AC_ucFarsiDateAccounting1.BackColor = System.Drawing.Color.Transparent
+        Me.AC_ucFarsiDateAccounting1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.AC_ucFarsiDateAccounting1.Location = New System.Drawing.Point(561, 4)
+        Me.AC_ucFarsiDateAccounting1.Name = "AC_ucFarsiDateAccounting1"
+        Me.AC_ucFarsiDateAccounting1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.AC_ucFarsiDateAccounting1.Size = New System.Drawing.Size(87, 21)
+        Me.AC_ucFarsiDateAccounting1.TabIndex = 9
+        Me.AC_ucFarsiDateAccounting1.ucFarsiDate1 = Me.UcFarsiDate1
+        Me.AC_ucFarsiDateAccounting1.ucFarsiDate2 = Me.UcFarsiDate2
+        '
+        'UcFarsiDate1
+        '
+        Me.UcFarsiDate1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UcFarsiDate1.BackColor = System.Drawing.Color.Transparent
+        Me.UcFarsiDate1.ButtonEnabled = True
+        Me.UcFarsiDate1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcFarsiDate1.Location = New System.Drawing.Point(412, 4)
+        Me.UcFarsiDate1.LostFocusAfterSelect = False
+        Me.UcFarsiDate1.Name = "UcFarsiDate1"
+        Me.UcFarsiDate1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcFarsiDate1.Size = New System.Drawing.Size(92, 21)
+        Me.UcFarsiDate1.TabIndex = 2
+        Me.UcFarsiDate1.Value = "    /  /"
+        '
+        'UcFarsiDate2
+        '
+        Me.UcFarsiDate2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UcFarsiDate2.BackColor = System.Drawing.Color.Transparent
+        Me.UcFarsiDate2.ButtonEnabled = True
+        Me.UcFarsiDate2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcFarsiDate2.Location = New System.Drawing.Point(264, 4)
+        Me.UcFarsiDate2.LostFocusAfterSelect = False
+        Me.UcFarsiDate2.Name = "UcFarsiDate2"
+        Me.UcFarsiDate2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcFarsiDate2.Size = New System.Drawing.Size(92, 21)
+        Me.UcFarsiDate2.TabIndex = 4
+        Me.UcFarsiDate2.Value = "    /  /"
+        '
+        'lblFDate2
+        '
+        Me.lblFDate2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblFDate2.Location = New System.Drawing.Point(362, 4)
+        Me.lblFDate2.Name = "lblFDate2"
+        Me.lblFDate2.Size = New System.Drawing.Size(44, 21)
+        Me.lblFDate2.TabIndex = 3
+        Me.lblFDate2.Text = "تا تاریخ"
+        '
+        'lblFDate1
+        '
+        Me.lblFDate1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblFDate1.Location = New System.Drawing.Point(510, 4)
+        Me.lblFDate1.Name = "lblFDate1"
+        Me.lblFDate1.Size = New System.Drawing.Size(44, 21)
+        Me.lblFDate1.TabIndex = 1
+        Me.lblFDate1.Text = "از تاریخ"
+        '
+        'ucWhere2
+        '
+        Me.ucWhere2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucWhere2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucWhere2.GridEX_Source = Me.GridEX1
+        Me.ucWhere2.Location = New System.Drawing.Point(120, 151)
+        Me.ucWhere2.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucWhere2.Name = "ucWhere2"
+        Me.ucWhere2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucWhere2.Size = New System.Drawing.Size(661, 228)
+        Me.ucWhere2.TabIndex = 14
+        Me.ucWhere2.Visible = False
+        '
+        'GridEX1
+        '
+        Me.GridEX1.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.[False]
+        Me.GridEX1.AllowRemoveColumns = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GridEX1.BuiltInTextsData = resources.GetString("GridEX1.BuiltInTextsData")
+        Me.GridEX1.CellToolTip = Janus.Windows.GridEX.CellToolTip.Ex
+        GridEX1_DesignTimeLayout.LayoutString = resources.GetString("GridEX1_DesignTimeLayout.LayoutString")
+        Me.GridEX1.DesignTimeLayout = GridEX1_DesignTimeLayout
+        Me.GridEX1.Font = New System.Drawing.Font("Tahoma", 8.25!)
+        Me.GridEX1.GridLineStyle = Janus.Windows.GridEX.GridLineStyle.Solid
+        Me.GridEX1.GroupByBoxVisible = False
+        Me.GridEX1.GroupMode = Janus.Windows.GridEX.GroupMode.Collapsed
+        Me.GridEX1.GroupTotals = Janus.Windows.GridEX.GroupTotals.Always
+        Me.GridEX1.HideSelection = Janus.Windows.GridEX.HideSelection.Highlight
+        Me.GridEX1.Location = New System.Drawing.Point(3, 179)
+        Me.GridEX1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.GridEX1.Name = "GridEX1"
+        Me.GridEX1.RecordNavigator = True
+        Me.GridEX1.RowHeaderContent = Janus.Windows.GridEX.RowHeaderContent.CurrentPosition
+        Me.GridEX1.RowHeaders = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.Size = New System.Drawing.Size(778, 380)
+        Me.GridEX1.TabIndex = 1
+        Me.GridEX1.TabKeyBehavior = Janus.Windows.GridEX.TabKeyBehavior.NextCell
+        Me.GridEX1.TotalRow = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.TotalRowFormatStyle.BackColor = System.Drawing.SystemColors.Info
+        Me.GridEX1.TotalRowFormatStyle.FontBold = Janus.Windows.GridEX.TriState.True
+        Me.GridEX1.TotalRowPosition = Janus.Windows.GridEX.TotalRowPosition.BottomFixed
+        Me.GridEX1.VisualStyle = Janus.Windows.GridEX.VisualStyle.Office2007
+        '
+        'ucWhere1
+        '
+        Me.ucWhere1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucWhere1.BackColor = System.Drawing.Color.Transparent
+        Me.ucWhere1.btnSearch_Enabled = True
+        Me.ucWhere1.DefaultSearchField = ""
+        Me.ucWhere1.FieldNamesCommaSeprated = ""
+        Me.ucWhere1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucWhere1.GridEX_Source = Me.GridEX1
+        Me.ucWhere1.Location = New System.Drawing.Point(261, 151)
+        Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucWhere1.Name = "ucWhere1"
+        Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.AllField
+        Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
+        Me.ucWhere1.TabIndex = 13
+        '
+        'UcGridToolBar1
+        '
+        Me.UcGridToolBar1.BackColor = System.Drawing.Color.Transparent
+        Me.UcGridToolBar1.btnChart_Visible = True
+        Me.UcGridToolBar1.btnChartImage = CType(resources.GetObject("UcGridToolBar1.btnChartImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnDelete_Visible = False
+        Me.UcGridToolBar1.btnDeleteImage = CType(resources.GetObject("UcGridToolBar1.btnDeleteImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnEdit_Visible = False
+        Me.UcGridToolBar1.btnEditImage = CType(resources.GetObject("UcGridToolBar1.btnEditImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnExit_Visible = True
+        Me.UcGridToolBar1.btnExitImage = CType(resources.GetObject("UcGridToolBar1.btnExitImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnFastReports_Visible = True
+        Me.UcGridToolBar1.btnFastReportsImage = CType(resources.GetObject("UcGridToolBar1.btnFastReportsImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnGridSettings_Visible = True
+        Me.UcGridToolBar1.btnGridSettingsImage = CType(resources.GetObject("UcGridToolBar1.btnGridSettingsImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnNew_Visible = False
+        Me.UcGridToolBar1.btnNewImage = CType(resources.GetObject("UcGridToolBar1.btnNewImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnPrintGrid_Visible = True
+        Me.UcGridToolBar1.btnPrintGridImage = CType(resources.GetObject("UcGridToolBar1.btnPrintGridImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnSaveXls_Visible = True
+        Me.UcGridToolBar1.btnSaveXLSImage = CType(resources.GetObject("UcGridToolBar1.btnSaveXLSImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnSearch_Visible = True
+        Me.UcGridToolBar1.btnSearchImage = CType(resources.GetObject("UcGridToolBar1.btnSearchImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnView_Visible = False
+        Me.UcGridToolBar1.btnViewImage = CType(resources.GetObject("UcGridToolBar1.btnViewImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.ConnectionString = Nothing
+        Me.UcGridToolBar1.DataTableChart = Nothing
+        Me.UcGridToolBar1.DataTableFastReport = Nothing
+        Me.UcGridToolBar1.DataTableFastReportParams = Nothing
+        Me.UcGridToolBar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.UcGridToolBar1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcGridToolBar1.Grid_EX = Me.GridEX1
+        Me.UcGridToolBar1.Location = New System.Drawing.Point(0, 0)
+        Me.UcGridToolBar1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.UcGridToolBar1.Name = "UcGridToolBar1"
+        Me.UcGridToolBar1.OwenerForm = Me
+        Me.UcGridToolBar1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcGridToolBar1.Size = New System.Drawing.Size(784, 33)
+        Me.UcGridToolBar1.TabIndex = 12
+        Me.UcGridToolBar1.UniqName = Nothing
+        Me.UcGridToolBar1.UniqNameReport = Nothing
+        '
+        'AC_FrmReportGardeshExpenseCentersInOneProject
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(784, 564)
+        Me.Controls.Add(Me.PanelBackGround)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Name = "AC_FrmReportGardeshExpenseCentersInOneProject"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Text = "گردش پروژه به تفکیک مراکز هزینه"
+        Me.PanelBackGround.ResumeLayout(False)
+        CType(Me.Bar1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.PanelFilter.ResumeLayout(False)
+        Me.PanelEx2.ResumeLayout(False)
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents PanelBackGround As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents GridEX1 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents ucWhere1 As MelriRia.ucWhereBuilder
+    Friend WithEvents UcGridToolBar1 As MelriRia.ucGridToolBar
+    Friend WithEvents ucWhere2 As MelriRia.ucWhereBuilder2
+    Friend WithEvents Bar1 As DevComponents.DotNetBar.Bar
+    Friend WithEvents btnShowDaftarRozname As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents PanelFilter As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents AC_ucFarsiDateAccounting1 As ERP_WinFormApp.AC_ucFarsiDateAccounting
+    Friend WithEvents UcFarsiDate1 As MelriRia.ucFarsiDate
+    Friend WithEvents UcFarsiDate2 As MelriRia.ucFarsiDate
+    Friend WithEvents lblFDate2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lblFDate1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtSearch As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtFullRowCode As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtFullRowName As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents AC_ucProjectLastLevelSearch1 As ERP_WinFormApp.AC_ucProjectLastLevelSearch
+    Friend WithEvents chkFilter_FDateOrDocNo As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents PanelEx2 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents optFDate As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents optDocNo As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents AC_ucDocNumberAccounting1 As ERP_WinFormApp.AC_ucDocNumberAccounting
+    Friend WithEvents txtDocNo1 As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtDocNo2 As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents lblDocNo2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lblDocNo1 As DevComponents.DotNetBar.LabelX
+End Class

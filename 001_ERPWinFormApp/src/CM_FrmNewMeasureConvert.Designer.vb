@@ -1,0 +1,313 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class CM_FrmNewMeasureConvert
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(CM_FrmNewMeasureConvert))
+        Me.PanelBackground = New DevComponents.DotNetBar.PanelEx
+        Me.LabelX8 = New DevComponents.DotNetBar.LabelX
+        Me.ucfCM_MeasureUnit_2 = New MelriRia.ucFKSelector2
+        Me.txtConvertValue = New DevComponents.DotNetBar.Controls.TextBoxX
+        Me.LabelX6 = New DevComponents.DotNetBar.LabelX
+        Me.ucfCM_MeasureUnit_1 = New MelriRia.ucFKSelector2
+        Me.LabelX4 = New DevComponents.DotNetBar.LabelX
+        Me.LabelX3 = New DevComponents.DotNetBar.LabelX
+        Me.ucfCM_MeasureGroup = New MelriRia.ucFKSelector2
+        Me.LabelX1 = New DevComponents.DotNetBar.LabelX
+        Me.LabelX5 = New DevComponents.DotNetBar.LabelX
+        Me.btnSaveAndClose = New DevComponents.DotNetBar.ButtonX
+        Me.btnExit = New DevComponents.DotNetBar.ButtonX
+        Me.btnSaveAndNew = New DevComponents.DotNetBar.ButtonX
+        Me.txtRowDesc = New DevComponents.DotNetBar.Controls.TextBoxX
+        Me.LabelX2 = New DevComponents.DotNetBar.LabelX
+        Me.PanelBackground.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'PanelBackground
+        '
+        Me.PanelBackground.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelBackground.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelBackground.Controls.Add(Me.LabelX8)
+        Me.PanelBackground.Controls.Add(Me.ucfCM_MeasureUnit_2)
+        Me.PanelBackground.Controls.Add(Me.txtConvertValue)
+        Me.PanelBackground.Controls.Add(Me.LabelX6)
+        Me.PanelBackground.Controls.Add(Me.ucfCM_MeasureUnit_1)
+        Me.PanelBackground.Controls.Add(Me.LabelX4)
+        Me.PanelBackground.Controls.Add(Me.LabelX3)
+        Me.PanelBackground.Controls.Add(Me.ucfCM_MeasureGroup)
+        Me.PanelBackground.Controls.Add(Me.LabelX1)
+        Me.PanelBackground.Controls.Add(Me.LabelX5)
+        Me.PanelBackground.Controls.Add(Me.btnSaveAndClose)
+        Me.PanelBackground.Controls.Add(Me.btnExit)
+        Me.PanelBackground.Controls.Add(Me.btnSaveAndNew)
+        Me.PanelBackground.Controls.Add(Me.txtRowDesc)
+        Me.PanelBackground.Controls.Add(Me.LabelX2)
+        Me.PanelBackground.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelBackground.Location = New System.Drawing.Point(0, 0)
+        Me.PanelBackground.Name = "PanelBackground"
+        Me.PanelBackground.Size = New System.Drawing.Size(476, 165)
+        Me.PanelBackground.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelBackground.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelBackground.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelBackground.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelBackground.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelBackground.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelBackground.Style.GradientAngle = 90
+        Me.PanelBackground.TabIndex = 0
+        '
+        'LabelX8
+        '
+        Me.LabelX8.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX8.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.LabelX8.ForeColor = System.Drawing.Color.Maroon
+        Me.LabelX8.Location = New System.Drawing.Point(342, 68)
+        Me.LabelX8.Name = "LabelX8"
+        Me.LabelX8.Size = New System.Drawing.Size(10, 23)
+        Me.LabelX8.TabIndex = 35
+        Me.LabelX8.Text = "*"
+        '
+        'ucfCM_MeasureUnit_2
+        '
+        Me.ucfCM_MeasureUnit_2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfCM_MeasureUnit_2.BackColor = System.Drawing.Color.Transparent
+        Me.ucfCM_MeasureUnit_2.ButtonEnabled = True
+        Me.ucfCM_MeasureUnit_2.ConnectionString = ""
+        Me.ucfCM_MeasureUnit_2.FieldDesc = "RowName"
+        Me.ucfCM_MeasureUnit_2.FieldDescCaption = "نام واحد اندازه گیری"
+        Me.ucfCM_MeasureUnit_2.FieldId = "RowID"
+        Me.ucfCM_MeasureUnit_2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfCM_MeasureUnit_2.ID = -1
+        Me.ucfCM_MeasureUnit_2.Location = New System.Drawing.Point(10, 69)
+        Me.ucfCM_MeasureUnit_2.LostFocusAfterSelect = True
+        Me.ucfCM_MeasureUnit_2.Name = "ucfCM_MeasureUnit_2"
+        Me.ucfCM_MeasureUnit_2.OrderByField = "RowName"
+        Me.ucfCM_MeasureUnit_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.ASC
+        Me.ucfCM_MeasureUnit_2.ReturnDesc = ""
+        Me.ucfCM_MeasureUnit_2.ReturnId = -1
+        Me.ucfCM_MeasureUnit_2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfCM_MeasureUnit_2.Size = New System.Drawing.Size(219, 21)
+        Me.ucfCM_MeasureUnit_2.TabIndex = 3
+        Me.ucfCM_MeasureUnit_2.TableName = "CM_MeasureUnit"
+        Me.ucfCM_MeasureUnit_2.WhereClause = ""
+        '
+        'txtConvertValue
+        '
+        Me.txtConvertValue.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtConvertValue.Border.Class = "TextBoxBorder"
+        Me.txtConvertValue.FocusHighlightEnabled = True
+        Me.txtConvertValue.Location = New System.Drawing.Point(235, 68)
+        Me.txtConvertValue.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtConvertValue.Name = "txtConvertValue"
+        Me.txtConvertValue.Size = New System.Drawing.Size(101, 23)
+        Me.txtConvertValue.TabIndex = 2
+        '
+        'LabelX6
+        '
+        Me.LabelX6.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX6.Location = New System.Drawing.Point(383, 68)
+        Me.LabelX6.Name = "LabelX6"
+        Me.LabelX6.Size = New System.Drawing.Size(86, 23)
+        Me.LabelX6.TabIndex = 31
+        Me.LabelX6.Text = "برابر است با"
+        '
+        'ucfCM_MeasureUnit_1
+        '
+        Me.ucfCM_MeasureUnit_1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfCM_MeasureUnit_1.BackColor = System.Drawing.Color.Transparent
+        Me.ucfCM_MeasureUnit_1.ButtonEnabled = True
+        Me.ucfCM_MeasureUnit_1.ConnectionString = ""
+        Me.ucfCM_MeasureUnit_1.FieldDesc = "RowName"
+        Me.ucfCM_MeasureUnit_1.FieldDescCaption = "نام واحد اندازه گیری"
+        Me.ucfCM_MeasureUnit_1.FieldId = "RowID"
+        Me.ucfCM_MeasureUnit_1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfCM_MeasureUnit_1.ID = -1
+        Me.ucfCM_MeasureUnit_1.Location = New System.Drawing.Point(68, 40)
+        Me.ucfCM_MeasureUnit_1.LostFocusAfterSelect = True
+        Me.ucfCM_MeasureUnit_1.Name = "ucfCM_MeasureUnit_1"
+        Me.ucfCM_MeasureUnit_1.OrderByField = "RowName"
+        Me.ucfCM_MeasureUnit_1.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.ASC
+        Me.ucfCM_MeasureUnit_1.ReturnDesc = ""
+        Me.ucfCM_MeasureUnit_1.ReturnId = -1
+        Me.ucfCM_MeasureUnit_1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfCM_MeasureUnit_1.Size = New System.Drawing.Size(268, 21)
+        Me.ucfCM_MeasureUnit_1.TabIndex = 1
+        Me.ucfCM_MeasureUnit_1.TableName = "CM_MeasureUnit"
+        Me.ucfCM_MeasureUnit_1.WhereClause = ""
+        '
+        'LabelX4
+        '
+        Me.LabelX4.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX4.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.LabelX4.ForeColor = System.Drawing.Color.Maroon
+        Me.LabelX4.Location = New System.Drawing.Point(342, 12)
+        Me.LabelX4.Name = "LabelX4"
+        Me.LabelX4.Size = New System.Drawing.Size(10, 23)
+        Me.LabelX4.TabIndex = 29
+        Me.LabelX4.Text = "*"
+        '
+        'LabelX3
+        '
+        Me.LabelX3.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX3.Location = New System.Drawing.Point(379, 12)
+        Me.LabelX3.Name = "LabelX3"
+        Me.LabelX3.Size = New System.Drawing.Size(90, 21)
+        Me.LabelX3.TabIndex = 28
+        Me.LabelX3.Text = "گروه اندازه گیری"
+        '
+        'ucfCM_MeasureGroup
+        '
+        Me.ucfCM_MeasureGroup.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfCM_MeasureGroup.BackColor = System.Drawing.Color.Transparent
+        Me.ucfCM_MeasureGroup.ButtonEnabled = True
+        Me.ucfCM_MeasureGroup.ConnectionString = ""
+        Me.ucfCM_MeasureGroup.FieldDesc = "RowName"
+        Me.ucfCM_MeasureGroup.FieldDescCaption = "نام گروه اندازه گیری"
+        Me.ucfCM_MeasureGroup.FieldId = "RowID"
+        Me.ucfCM_MeasureGroup.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfCM_MeasureGroup.ID = -1
+        Me.ucfCM_MeasureGroup.Location = New System.Drawing.Point(68, 12)
+        Me.ucfCM_MeasureGroup.LostFocusAfterSelect = True
+        Me.ucfCM_MeasureGroup.Name = "ucfCM_MeasureGroup"
+        Me.ucfCM_MeasureGroup.OrderByField = "RowName"
+        Me.ucfCM_MeasureGroup.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.ASC
+        Me.ucfCM_MeasureGroup.ReturnDesc = ""
+        Me.ucfCM_MeasureGroup.ReturnId = -1
+        Me.ucfCM_MeasureGroup.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfCM_MeasureGroup.Size = New System.Drawing.Size(268, 21)
+        Me.ucfCM_MeasureGroup.TabIndex = 0
+        Me.ucfCM_MeasureGroup.TableName = "CM_MeasureGroup"
+        Me.ucfCM_MeasureGroup.WhereClause = ""
+        '
+        'LabelX1
+        '
+        Me.LabelX1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX1.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.LabelX1.ForeColor = System.Drawing.Color.Maroon
+        Me.LabelX1.Location = New System.Drawing.Point(342, 40)
+        Me.LabelX1.Name = "LabelX1"
+        Me.LabelX1.Size = New System.Drawing.Size(10, 23)
+        Me.LabelX1.TabIndex = 15
+        Me.LabelX1.Text = "*"
+        '
+        'LabelX5
+        '
+        Me.LabelX5.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX5.Location = New System.Drawing.Point(358, 40)
+        Me.LabelX5.Name = "LabelX5"
+        Me.LabelX5.Size = New System.Drawing.Size(111, 21)
+        Me.LabelX5.TabIndex = 12
+        Me.LabelX5.Text = "هر یک"
+        '
+        'btnSaveAndClose
+        '
+        Me.btnSaveAndClose.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSaveAndClose.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSaveAndClose.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueWithBackground
+        Me.btnSaveAndClose.Image = My.Resources.Resources.disk_blue
+        Me.btnSaveAndClose.Location = New System.Drawing.Point(132, 129)
+        Me.btnSaveAndClose.Name = "btnSaveAndClose"
+        Me.btnSaveAndClose.Size = New System.Drawing.Size(101, 23)
+        Me.btnSaveAndClose.TabIndex = 6
+        Me.btnSaveAndClose.Text = "ثبت و خروج"
+        Me.btnSaveAndClose.Tooltip = "F3"
+        '
+        'btnExit
+        '
+        Me.btnExit.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnExit.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueWithBackground
+        Me.btnExit.Image = My.Resources.Resources.arrow_left_blue
+        Me.btnExit.Location = New System.Drawing.Point(29, 129)
+        Me.btnExit.Name = "btnExit"
+        Me.btnExit.Size = New System.Drawing.Size(101, 23)
+        Me.btnExit.TabIndex = 7
+        Me.btnExit.Text = "خروج"
+        Me.btnExit.Tooltip = "Esc"
+        '
+        'btnSaveAndNew
+        '
+        Me.btnSaveAndNew.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSaveAndNew.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSaveAndNew.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueWithBackground
+        Me.btnSaveAndNew.Image = My.Resources.Resources.disk_blue
+        Me.btnSaveAndNew.Location = New System.Drawing.Point(235, 129)
+        Me.btnSaveAndNew.Name = "btnSaveAndNew"
+        Me.btnSaveAndNew.Size = New System.Drawing.Size(101, 23)
+        Me.btnSaveAndNew.TabIndex = 5
+        Me.btnSaveAndNew.Text = "ثبت و جدید"
+        Me.btnSaveAndNew.Tooltip = "F2"
+        '
+        'txtRowDesc
+        '
+        Me.txtRowDesc.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtRowDesc.Border.Class = "TextBoxBorder"
+        Me.txtRowDesc.FocusHighlightEnabled = True
+        Me.txtRowDesc.Location = New System.Drawing.Point(10, 99)
+        Me.txtRowDesc.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtRowDesc.Name = "txtRowDesc"
+        Me.txtRowDesc.Size = New System.Drawing.Size(326, 23)
+        Me.txtRowDesc.TabIndex = 4
+        '
+        'LabelX2
+        '
+        Me.LabelX2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX2.Location = New System.Drawing.Point(383, 99)
+        Me.LabelX2.Name = "LabelX2"
+        Me.LabelX2.Size = New System.Drawing.Size(86, 23)
+        Me.LabelX2.TabIndex = 1
+        Me.LabelX2.Text = "توضیحات"
+        '
+        'CM_FrmNewMeasureConvert
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 16.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(476, 165)
+        Me.Controls.Add(Me.PanelBackground)
+        Me.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.Name = "CM_FrmNewMeasureConvert"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Text = "تبدیل اندازه ها"
+        Me.PanelBackground.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents PanelBackground As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents LabelX2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtRowDesc As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents btnSaveAndClose As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnExit As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnSaveAndNew As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents LabelX5 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX4 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX3 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ucfCM_MeasureGroup As MelriRia.ucFKSelector2
+    Friend WithEvents LabelX8 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ucfCM_MeasureUnit_2 As MelriRia.ucFKSelector2
+    Friend WithEvents txtConvertValue As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents LabelX6 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ucfCM_MeasureUnit_1 As MelriRia.ucFKSelector2
+End Class

@@ -1,0 +1,296 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class CM_FrmReturnGood
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(CM_FrmReturnGood))
+        Dim GridEX1_DesignTimeLayout As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout()
+        Me.PanelBackGround = New DevComponents.DotNetBar.PanelEx()
+        Me.ucWhere2 = New MelriRia.ucWhereBuilder2()
+        Me.GridEX1 = New Janus.Windows.GridEX.GridEX()
+        Me.btnExit = New DevComponents.DotNetBar.ButtonX()
+        Me.btnSelect = New DevComponents.DotNetBar.ButtonX()
+        Me.LabelX1 = New DevComponents.DotNetBar.LabelX()
+        Me.ucfCM_GoodCategory = New MelriRia.ucFKSelector()
+        Me.ucWhere1 = New MelriRia.ucWhereBuilder()
+        Me.UcGridToolBar1 = New MelriRia.ucGridToolBar()
+        Me.cboIsActive_CM_FrmReturnGood = New DevComponents.DotNetBar.Controls.ComboBoxEx()
+        Me.ComboItem1 = New DevComponents.Editors.ComboItem()
+        Me.ComboItem2 = New DevComponents.Editors.ComboItem()
+        Me.ComboItem3 = New DevComponents.Editors.ComboItem()
+        Me.PanelBackGround.SuspendLayout()
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'PanelBackGround
+        '
+        Me.PanelBackGround.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelBackGround.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelBackGround.Controls.Add(Me.ucWhere2)
+        Me.PanelBackGround.Controls.Add(Me.btnExit)
+        Me.PanelBackGround.Controls.Add(Me.btnSelect)
+        Me.PanelBackGround.Controls.Add(Me.LabelX1)
+        Me.PanelBackGround.Controls.Add(Me.ucfCM_GoodCategory)
+        Me.PanelBackGround.Controls.Add(Me.GridEX1)
+        Me.PanelBackGround.Controls.Add(Me.ucWhere1)
+        Me.PanelBackGround.Controls.Add(Me.UcGridToolBar1)
+        Me.PanelBackGround.Controls.Add(Me.cboIsActive_CM_FrmReturnGood)
+        Me.PanelBackGround.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelBackGround.Location = New System.Drawing.Point(0, 0)
+        Me.PanelBackGround.Name = "PanelBackGround"
+        Me.PanelBackGround.Size = New System.Drawing.Size(785, 346)
+        Me.PanelBackGround.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelBackGround.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelBackGround.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelBackGround.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelBackGround.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelBackGround.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelBackGround.Style.GradientAngle = 90
+        Me.PanelBackGround.TabIndex = 0
+        '
+        'ucWhere2
+        '
+        Me.ucWhere2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucWhere2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucWhere2.GridEX_Source = Me.GridEX1
+        Me.ucWhere2.Location = New System.Drawing.Point(120, 62)
+        Me.ucWhere2.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucWhere2.Name = "ucWhere2"
+        Me.ucWhere2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucWhere2.Size = New System.Drawing.Size(661, 228)
+        Me.ucWhere2.TabIndex = 14
+        Me.ucWhere2.Visible = False
+        '
+        'GridEX1
+        '
+        Me.GridEX1.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.[False]
+        Me.GridEX1.AllowRemoveColumns = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GridEX1.BuiltInTextsData = resources.GetString("GridEX1.BuiltInTextsData")
+        Me.GridEX1.CellToolTip = Janus.Windows.GridEX.CellToolTip.None
+        GridEX1_DesignTimeLayout.LayoutString = resources.GetString("GridEX1_DesignTimeLayout.LayoutString")
+        Me.GridEX1.DesignTimeLayout = GridEX1_DesignTimeLayout
+        Me.GridEX1.Font = New System.Drawing.Font("Tahoma", 8.25!)
+        Me.GridEX1.GridLineStyle = Janus.Windows.GridEX.GridLineStyle.Solid
+        Me.GridEX1.GroupByBoxVisible = False
+        Me.GridEX1.GroupMode = Janus.Windows.GridEX.GroupMode.Disabled
+        Me.GridEX1.GroupTotals = Janus.Windows.GridEX.GroupTotals.Always
+        Me.GridEX1.HideSelection = Janus.Windows.GridEX.HideSelection.[False]
+        Me.GridEX1.Location = New System.Drawing.Point(5, 90)
+        Me.GridEX1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.GridEX1.Name = "GridEX1"
+        Me.GridEX1.RecordNavigator = True
+        Me.GridEX1.RowHeaderContent = Janus.Windows.GridEX.RowHeaderContent.RowIndex
+        Me.GridEX1.RowHeaders = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection
+        Me.GridEX1.Size = New System.Drawing.Size(776, 227)
+        Me.GridEX1.TabIndex = 4
+        Me.GridEX1.TabKeyBehavior = Janus.Windows.GridEX.TabKeyBehavior.ControlNavigation
+        Me.GridEX1.VisualStyle = Janus.Windows.GridEX.VisualStyle.Office2007
+        '
+        'btnExit
+        '
+        Me.btnExit.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnExit.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueWithBackground
+        Me.btnExit.Image = My.Resources.Resources.arrow_left_blue
+        Me.btnExit.Location = New System.Drawing.Point(629, 320)
+        Me.btnExit.Name = "btnExit"
+        Me.btnExit.Size = New System.Drawing.Size(75, 23)
+        Me.btnExit.TabIndex = 49
+        Me.btnExit.Text = "خروج"
+        '
+        'btnSelect
+        '
+        Me.btnSelect.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSelect.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSelect.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueWithBackground
+        Me.btnSelect.Image = My.Resources.Resources.check21
+        Me.btnSelect.Location = New System.Drawing.Point(706, 320)
+        Me.btnSelect.Name = "btnSelect"
+        Me.btnSelect.Size = New System.Drawing.Size(75, 23)
+        Me.btnSelect.TabIndex = 48
+        Me.btnSelect.Text = "انتخاب"
+        '
+        'LabelX1
+        '
+        Me.LabelX1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX1.Location = New System.Drawing.Point(703, 38)
+        Me.LabelX1.Name = "LabelX1"
+        Me.LabelX1.Size = New System.Drawing.Size(78, 21)
+        Me.LabelX1.TabIndex = 26
+        Me.LabelX1.Text = "طبقه بندی کالا"
+        '
+        'ucfCM_GoodCategory
+        '
+        Me.ucfCM_GoodCategory.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfCM_GoodCategory.BackColor = System.Drawing.Color.Transparent
+        Me.ucfCM_GoodCategory.ButtonEnabled = True
+        Me.ucfCM_GoodCategory.ConnectionString = ""
+        Me.ucfCM_GoodCategory.FieldCode = "FullRowCode"
+        Me.ucfCM_GoodCategory.FieldCodeCaption = "کد طبقه بندی"
+        Me.ucfCM_GoodCategory.FieldDesc = "FullRowName"
+        Me.ucfCM_GoodCategory.FieldDescCaption = "نام طبقه بندی"
+        Me.ucfCM_GoodCategory.FieldId = "RowID"
+        Me.ucfCM_GoodCategory.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfCM_GoodCategory.ID = -1.0R
+        Me.ucfCM_GoodCategory.Location = New System.Drawing.Point(261, 38)
+        Me.ucfCM_GoodCategory.LostFocusAfterSelect = True
+        Me.ucfCM_GoodCategory.Name = "ucfCM_GoodCategory"
+        Me.ucfCM_GoodCategory.OrderByField = "FullRowCode"
+        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.ASC
+        Me.ucfCM_GoodCategory.ReturnCode = ""
+        Me.ucfCM_GoodCategory.ReturnDesc = ""
+        Me.ucfCM_GoodCategory.ReturnId = -1.0R
+        Me.ucfCM_GoodCategory.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfCM_GoodCategory.Size = New System.Drawing.Size(436, 21)
+        Me.ucfCM_GoodCategory.TabIndex = 25
+        Me.ucfCM_GoodCategory.TableName = "CM_GoodCategory"
+        Me.ucfCM_GoodCategory.TextCode = Nothing
+        Me.ucfCM_GoodCategory.txtCodeEnabled = True
+        Me.ucfCM_GoodCategory.WhereClause = ""
+        '
+        'ucWhere1
+        '
+        Me.ucWhere1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucWhere1.BackColor = System.Drawing.Color.Transparent
+        Me.ucWhere1.btnSearch_Enabled = True
+        Me.ucWhere1.DefaultSearchField = ""
+        Me.ucWhere1.FieldNamesCommaSeprated = ""
+        Me.ucWhere1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucWhere1.GridEX_Source = Me.GridEX1
+        Me.ucWhere1.Location = New System.Drawing.Point(261, 62)
+        Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucWhere1.Name = "ucWhere1"
+        Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FieldList
+        Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
+        Me.ucWhere1.TabIndex = 13
+        '
+        'UcGridToolBar1
+        '
+        Me.UcGridToolBar1.BackColor = System.Drawing.Color.Transparent
+        Me.UcGridToolBar1.btnChart_Visible = False
+        Me.UcGridToolBar1.btnChartImage = CType(resources.GetObject("UcGridToolBar1.btnChartImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnDelete_Visible = False
+        Me.UcGridToolBar1.btnDeleteImage = CType(resources.GetObject("UcGridToolBar1.btnDeleteImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnEdit_Visible = False
+        Me.UcGridToolBar1.btnEditImage = CType(resources.GetObject("UcGridToolBar1.btnEditImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnExit_Visible = True
+        Me.UcGridToolBar1.btnExitImage = CType(resources.GetObject("UcGridToolBar1.btnExitImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnFastReports_Visible = False
+        Me.UcGridToolBar1.btnFastReportsImage = CType(resources.GetObject("UcGridToolBar1.btnFastReportsImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnGridSettings_Visible = False
+        Me.UcGridToolBar1.btnGridSettingsImage = CType(resources.GetObject("UcGridToolBar1.btnGridSettingsImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnNew_Visible = False
+        Me.UcGridToolBar1.btnNewImage = CType(resources.GetObject("UcGridToolBar1.btnNewImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnPrintGrid_Visible = False
+        Me.UcGridToolBar1.btnPrintGridImage = CType(resources.GetObject("UcGridToolBar1.btnPrintGridImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnSaveXls_Visible = False
+        Me.UcGridToolBar1.btnSaveXLSImage = CType(resources.GetObject("UcGridToolBar1.btnSaveXLSImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnSearch_Visible = True
+        Me.UcGridToolBar1.btnSearchImage = CType(resources.GetObject("UcGridToolBar1.btnSearchImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnView_Visible = False
+        Me.UcGridToolBar1.btnViewImage = CType(resources.GetObject("UcGridToolBar1.btnViewImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.ConnectionString = Nothing
+        Me.UcGridToolBar1.DataTableChart = Nothing
+        Me.UcGridToolBar1.DataTableFastReport = Nothing
+        Me.UcGridToolBar1.DataTableFastReportParams = Nothing
+        Me.UcGridToolBar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.UcGridToolBar1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcGridToolBar1.Grid_EX = Me.GridEX1
+        Me.UcGridToolBar1.Location = New System.Drawing.Point(0, 0)
+        Me.UcGridToolBar1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.UcGridToolBar1.Name = "UcGridToolBar1"
+        Me.UcGridToolBar1.OwenerForm = Me
+        Me.UcGridToolBar1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcGridToolBar1.Size = New System.Drawing.Size(785, 33)
+        Me.UcGridToolBar1.TabIndex = 12
+        Me.UcGridToolBar1.UniqName = Nothing
+        Me.UcGridToolBar1.UniqNameReport = Nothing
+        '
+        'cboIsActive_CM_FrmReturnGood
+        '
+        Me.cboIsActive_CM_FrmReturnGood.DisplayMember = "Text"
+        Me.cboIsActive_CM_FrmReturnGood.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
+        Me.cboIsActive_CM_FrmReturnGood.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboIsActive_CM_FrmReturnGood.ItemHeight = 15
+        Me.cboIsActive_CM_FrmReturnGood.Items.AddRange(New Object() {Me.ComboItem1, Me.ComboItem2, Me.ComboItem3})
+        Me.cboIsActive_CM_FrmReturnGood.Location = New System.Drawing.Point(5, 38)
+        Me.cboIsActive_CM_FrmReturnGood.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.cboIsActive_CM_FrmReturnGood.Name = "cboIsActive_CM_FrmReturnGood"
+        Me.cboIsActive_CM_FrmReturnGood.Size = New System.Drawing.Size(87, 21)
+        Me.cboIsActive_CM_FrmReturnGood.TabIndex = 3
+        Me.cboIsActive_CM_FrmReturnGood.TabStop = False
+        '
+        'ComboItem1
+        '
+        Me.ComboItem1.Image = My.Resources.Resources.check
+        Me.ComboItem1.Text = "فعال"
+        Me.ComboItem1.TextAlignment = System.Drawing.StringAlignment.Far
+        '
+        'ComboItem2
+        '
+        Me.ComboItem2.Image = My.Resources.Resources.delete
+        Me.ComboItem2.Text = "غیرفعال"
+        Me.ComboItem2.TextAlignment = System.Drawing.StringAlignment.Far
+        '
+        'ComboItem3
+        '
+        Me.ComboItem3.Image = My.Resources.Resources.scroll
+        Me.ComboItem3.Text = "همه"
+        Me.ComboItem3.TextAlignment = System.Drawing.StringAlignment.Far
+        '
+        'CM_FrmReturnGood
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(785, 346)
+        Me.Controls.Add(Me.PanelBackGround)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Name = "CM_FrmReturnGood"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Text = "انتخاب کالا"
+        Me.PanelBackGround.ResumeLayout(False)
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents PanelBackGround As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents GridEX1 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents cboIsActive_CM_FrmReturnGood As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents ComboItem1 As DevComponents.Editors.ComboItem
+    Friend WithEvents ComboItem2 As DevComponents.Editors.ComboItem
+    Friend WithEvents ComboItem3 As DevComponents.Editors.ComboItem
+    Friend WithEvents ucWhere1 As MelriRia.ucWhereBuilder
+    Friend WithEvents UcGridToolBar1 As MelriRia.ucGridToolBar
+    Friend WithEvents ucWhere2 As MelriRia.ucWhereBuilder2
+    Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ucfCM_GoodCategory As MelriRia.ucFKSelector
+    Friend WithEvents btnExit As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnSelect As DevComponents.DotNetBar.ButtonX
+
+End Class

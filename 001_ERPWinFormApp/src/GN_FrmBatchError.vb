@@ -1,0 +1,6 @@
+''' <summary>
+''' All behaviour is set in the designer: read-only grid, export and exit.
+''' </summary>
+Public Class GN_FrmBatchError
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class GN_FrmMainERP
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,3 @@
+Partial Class GN_FrmMainERP
+    Inherits System.Windows.Forms.Form
+End Class

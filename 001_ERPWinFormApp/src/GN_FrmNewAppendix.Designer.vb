@@ -1,0 +1,179 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class GN_FrmNewAppendix
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(GN_FrmNewAppendix))
+        Me.PanelBackground = New DevComponents.DotNetBar.PanelEx
+        Me.btnRemoveFilePath = New DevComponents.DotNetBar.ButtonX
+        Me.btnSelectFilePath = New DevComponents.DotNetBar.ButtonX
+        Me.btnSaveAndClose = New DevComponents.DotNetBar.ButtonX
+        Me.btnExit = New DevComponents.DotNetBar.ButtonX
+        Me.btnSaveAndNew = New DevComponents.DotNetBar.ButtonX
+        Me.txtRowDesc = New DevComponents.DotNetBar.Controls.TextBoxX
+        Me.txtFilePath = New DevComponents.DotNetBar.Controls.TextBoxX
+        Me.LabelX2 = New DevComponents.DotNetBar.LabelX
+        Me.LabelX1 = New DevComponents.DotNetBar.LabelX
+        Me.PanelBackground.SuspendLayout()
+        Me.SuspendLayout()
+        'PanelBackground
+        Me.PanelBackground.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelBackground.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelBackground.Controls.Add(Me.btnRemoveFilePath)
+        Me.PanelBackground.Controls.Add(Me.btnSelectFilePath)
+        Me.PanelBackground.Controls.Add(Me.btnSaveAndClose)
+        Me.PanelBackground.Controls.Add(Me.btnExit)
+        Me.PanelBackground.Controls.Add(Me.btnSaveAndNew)
+        Me.PanelBackground.Controls.Add(Me.txtRowDesc)
+        Me.PanelBackground.Controls.Add(Me.txtFilePath)
+        Me.PanelBackground.Controls.Add(Me.LabelX2)
+        Me.PanelBackground.Controls.Add(Me.LabelX1)
+        Me.PanelBackground.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelBackground.Location = New System.Drawing.Point(0, 0)
+        Me.PanelBackground.Name = "PanelBackground"
+        Me.PanelBackground.Size = New System.Drawing.Size(492, 98)
+        Me.PanelBackground.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelBackground.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelBackground.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelBackground.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelBackground.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelBackground.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelBackground.Style.GradientAngle = 90
+        Me.PanelBackground.TabIndex = 0
+        'btnRemoveFilePath
+        Me.btnRemoveFilePath.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnRemoveFilePath.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnRemoveFilePath.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnRemoveFilePath.Image = My.Resources.Resources.delete21
+        Me.btnRemoveFilePath.Location = New System.Drawing.Point(346, 13)
+        Me.btnRemoveFilePath.Name = "btnRemoveFilePath"
+        Me.btnRemoveFilePath.Size = New System.Drawing.Size(28, 23)
+        Me.btnRemoveFilePath.TabIndex = 1
+        Me.btnRemoveFilePath.Tooltip = "حذف مسیر فایل"
+        'btnSelectFilePath
+        Me.btnSelectFilePath.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSelectFilePath.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSelectFilePath.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnSelectFilePath.Image = My.Resources.Resources.folder
+        Me.btnSelectFilePath.Location = New System.Drawing.Point(376, 13)
+        Me.btnSelectFilePath.Name = "btnSelectFilePath"
+        Me.btnSelectFilePath.Size = New System.Drawing.Size(28, 23)
+        Me.btnSelectFilePath.TabIndex = 0
+        Me.btnSelectFilePath.Tooltip = "انتخاب مسیر فایل"
+        'btnSaveAndClose
+        Me.btnSaveAndClose.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSaveAndClose.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSaveAndClose.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnSaveAndClose.Image = My.Resources.Resources.disk_blue
+        Me.btnSaveAndClose.Location = New System.Drawing.Point(200, 68)
+        Me.btnSaveAndClose.Name = "btnSaveAndClose"
+        Me.btnSaveAndClose.Size = New System.Drawing.Size(101, 23)
+        Me.btnSaveAndClose.TabIndex = 5
+        Me.btnSaveAndClose.Text = "ثبت و خروج"
+        Me.btnSaveAndClose.Tooltip = "F3"
+        'btnExit
+        Me.btnExit.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnExit.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnExit.Image = My.Resources.Resources.arrow_left_blue
+        Me.btnExit.Location = New System.Drawing.Point(97, 68)
+        Me.btnExit.Name = "btnExit"
+        Me.btnExit.Size = New System.Drawing.Size(101, 23)
+        Me.btnExit.TabIndex = 6
+        Me.btnExit.Text = "خروج"
+        Me.btnExit.Tooltip = "Esc"
+        'btnSaveAndNew
+        Me.btnSaveAndNew.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSaveAndNew.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSaveAndNew.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnSaveAndNew.Image = My.Resources.Resources.disk_blue
+        Me.btnSaveAndNew.Location = New System.Drawing.Point(303, 68)
+        Me.btnSaveAndNew.Name = "btnSaveAndNew"
+        Me.btnSaveAndNew.Size = New System.Drawing.Size(101, 23)
+        Me.btnSaveAndNew.TabIndex = 4
+        Me.btnSaveAndNew.Text = "ثبت و جدید"
+        Me.btnSaveAndNew.Tooltip = "F2"
+        'txtRowDesc
+        Me.txtRowDesc.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtRowDesc.Border.Class = "TextBoxBorder"
+        Me.txtRowDesc.FocusHighlightEnabled = True
+        Me.txtRowDesc.Location = New System.Drawing.Point(3, 38)
+        Me.txtRowDesc.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtRowDesc.Name = "txtRowDesc"
+        Me.txtRowDesc.Size = New System.Drawing.Size(401, 23)
+        Me.txtRowDesc.TabIndex = 3
+        'txtFilePath
+        Me.txtFilePath.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtFilePath.BackColor = System.Drawing.SystemColors.Info
+        Me.txtFilePath.Border.Class = "TextBoxBorder"
+        Me.txtFilePath.FocusHighlightEnabled = True
+        Me.txtFilePath.Location = New System.Drawing.Point(3, 13)
+        Me.txtFilePath.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtFilePath.Name = "txtFilePath"
+        Me.txtFilePath.ReadOnly = True
+        Me.txtFilePath.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.txtFilePath.Size = New System.Drawing.Size(341, 23)
+        Me.txtFilePath.TabIndex = 2
+        Me.txtFilePath.TabStop = False
+        'LabelX2
+        Me.LabelX2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX2.Location = New System.Drawing.Point(410, 38)
+        Me.LabelX2.Name = "LabelX2"
+        Me.LabelX2.Size = New System.Drawing.Size(75, 23)
+        Me.LabelX2.TabIndex = 1
+        Me.LabelX2.Text = "توضیحات"
+        'LabelX1
+        Me.LabelX1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX1.Location = New System.Drawing.Point(410, 13)
+        Me.LabelX1.Name = "LabelX1"
+        Me.LabelX1.Size = New System.Drawing.Size(75, 23)
+        Me.LabelX1.TabIndex = 0
+        Me.LabelX1.Text = "انتخاب فایل"
+        'GN_FrmNewAppendix
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 16.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(492, 98)
+        Me.Controls.Add(Me.PanelBackground)
+        Me.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.Name = "GN_FrmNewAppendix"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Text = "ضمیمه"
+        Me.PanelBackground.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents PanelBackground As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents LabelX2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtRowDesc As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtFilePath As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents btnSaveAndClose As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnExit As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnSaveAndNew As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnRemoveFilePath As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnSelectFilePath As DevComponents.DotNetBar.ButtonX
+End Class

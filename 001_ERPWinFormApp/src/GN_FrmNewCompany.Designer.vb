@@ -1,0 +1,198 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class GN_FrmNewCompany
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(GN_FrmNewCompany))
+        Me.PanelBackground = New DevComponents.DotNetBar.PanelEx
+        Me.lblRowNameStar = New DevComponents.DotNetBar.LabelX
+        Me.lblRowDesc = New DevComponents.DotNetBar.LabelX
+        Me.chkIsActive = New DevComponents.DotNetBar.Controls.CheckBoxX
+        Me.btnSaveAndClose = New DevComponents.DotNetBar.ButtonX
+        Me.btnExit = New DevComponents.DotNetBar.ButtonX
+        Me.btnSaveAndNew = New DevComponents.DotNetBar.ButtonX
+        Me.txtRowDesc = New DevComponents.DotNetBar.Controls.TextBoxX
+        Me.txtRowName = New DevComponents.DotNetBar.Controls.TextBoxX
+        Me.lblRowName = New DevComponents.DotNetBar.LabelX
+        Me.PanelBackground.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'PanelBackground
+        '
+        Me.PanelBackground.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelBackground.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelBackground.Controls.Add(Me.lblRowNameStar)
+        Me.PanelBackground.Controls.Add(Me.lblRowDesc)
+        Me.PanelBackground.Controls.Add(Me.chkIsActive)
+        Me.PanelBackground.Controls.Add(Me.btnSaveAndClose)
+        Me.PanelBackground.Controls.Add(Me.btnExit)
+        Me.PanelBackground.Controls.Add(Me.btnSaveAndNew)
+        Me.PanelBackground.Controls.Add(Me.txtRowDesc)
+        Me.PanelBackground.Controls.Add(Me.txtRowName)
+        Me.PanelBackground.Controls.Add(Me.lblRowName)
+        Me.PanelBackground.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelBackground.Location = New System.Drawing.Point(0, 0)
+        Me.PanelBackground.Name = "PanelBackground"
+        Me.PanelBackground.Size = New System.Drawing.Size(516, 107)
+        Me.PanelBackground.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelBackground.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelBackground.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelBackground.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelBackground.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelBackground.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelBackground.Style.GradientAngle = 90
+        Me.PanelBackground.TabIndex = 0
+        '
+        'lblRowNameStar
+        '
+        Me.lblRowNameStar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblRowNameStar.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.lblRowNameStar.ForeColor = System.Drawing.Color.Maroon
+        Me.lblRowNameStar.Location = New System.Drawing.Point(380, 13)
+        Me.lblRowNameStar.Name = "lblRowNameStar"
+        Me.lblRowNameStar.Size = New System.Drawing.Size(10, 23)
+        Me.lblRowNameStar.TabIndex = 36
+        Me.lblRowNameStar.Text = "*"
+        '
+        'lblRowDesc
+        '
+        Me.lblRowDesc.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblRowDesc.Location = New System.Drawing.Point(397, 44)
+        Me.lblRowDesc.Name = "lblRowDesc"
+        Me.lblRowDesc.Size = New System.Drawing.Size(112, 23)
+        Me.lblRowDesc.TabIndex = 8
+        Me.lblRowDesc.Text = "توضیحات"
+        '
+        'chkIsActive
+        '
+        Me.chkIsActive.Location = New System.Drawing.Point(12, 13)
+        Me.chkIsActive.Name = "chkIsActive"
+        Me.chkIsActive.Size = New System.Drawing.Size(64, 23)
+        Me.chkIsActive.TabIndex = 7
+        Me.chkIsActive.TabStop = False
+        Me.chkIsActive.Text = "فعال"
+        '
+        'btnSaveAndClose
+        '
+        Me.btnSaveAndClose.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSaveAndClose.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSaveAndClose.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueWithBackground
+        Me.btnSaveAndClose.Image = My.Resources.Resources.disk_blue
+        Me.btnSaveAndClose.Location = New System.Drawing.Point(129, 74)
+        Me.btnSaveAndClose.Name = "btnSaveAndClose"
+        Me.btnSaveAndClose.Size = New System.Drawing.Size(121, 23)
+        Me.btnSaveAndClose.TabIndex = 5
+        Me.btnSaveAndClose.Text = "ثبت و خروج"
+        Me.btnSaveAndClose.Tooltip = "F3"
+        '
+        'btnExit
+        '
+        Me.btnExit.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnExit.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueWithBackground
+        Me.btnExit.Image = My.Resources.Resources.arrow_left_blue
+        Me.btnExit.Location = New System.Drawing.Point(5, 74)
+        Me.btnExit.Name = "btnExit"
+        Me.btnExit.Size = New System.Drawing.Size(121, 23)
+        Me.btnExit.TabIndex = 6
+        Me.btnExit.Text = "خروج"
+        Me.btnExit.Tooltip = "Esc"
+        '
+        'btnSaveAndNew
+        '
+        Me.btnSaveAndNew.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSaveAndNew.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSaveAndNew.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueWithBackground
+        Me.btnSaveAndNew.Image = My.Resources.Resources.disk_blue
+        Me.btnSaveAndNew.Location = New System.Drawing.Point(253, 74)
+        Me.btnSaveAndNew.Name = "btnSaveAndNew"
+        Me.btnSaveAndNew.Size = New System.Drawing.Size(121, 23)
+        Me.btnSaveAndNew.TabIndex = 4
+        Me.btnSaveAndNew.Text = "ثبت و جدید"
+        Me.btnSaveAndNew.Tooltip = "F2"
+        '
+        'txtRowDesc
+        '
+        Me.txtRowDesc.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        '
+        '
+        '
+        Me.txtRowDesc.Border.Class = "TextBoxBorder"
+        Me.txtRowDesc.FocusHighlightEnabled = True
+        Me.txtRowDesc.Location = New System.Drawing.Point(12, 44)
+        Me.txtRowDesc.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtRowDesc.Name = "txtRowDesc"
+        Me.txtRowDesc.Size = New System.Drawing.Size(362, 23)
+        Me.txtRowDesc.TabIndex = 3
+        '
+        'txtRowName
+        '
+        Me.txtRowName.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        '
+        '
+        '
+        Me.txtRowName.Border.Class = "TextBoxBorder"
+        Me.txtRowName.FocusHighlightEnabled = True
+        Me.txtRowName.Location = New System.Drawing.Point(182, 13)
+        Me.txtRowName.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtRowName.Name = "txtRowName"
+        Me.txtRowName.Size = New System.Drawing.Size(192, 23)
+        Me.txtRowName.TabIndex = 2
+        '
+        'lblRowName
+        '
+        Me.lblRowName.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblRowName.Location = New System.Drawing.Point(397, 13)
+        Me.lblRowName.Name = "lblRowName"
+        Me.lblRowName.Size = New System.Drawing.Size(112, 23)
+        Me.lblRowName.TabIndex = 0
+        Me.lblRowName.Text = "نام شرکت"
+        '
+        'GN_FrmNewCompany
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 16.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(516, 107)
+        Me.Controls.Add(Me.PanelBackground)
+        Me.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.Name = "GN_FrmNewCompany"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Text = "شرکت"
+        Me.PanelBackground.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents PanelBackground As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents lblRowName As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtRowDesc As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtRowName As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents btnSaveAndClose As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnExit As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnSaveAndNew As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents chkIsActive As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents lblRowDesc As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lblRowNameStar As DevComponents.DotNetBar.LabelX
+End Class

@@ -1,0 +1,210 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class GN_FrmSelectAppendix
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(GN_FrmSelectAppendix))
+        Dim GridEX1_DesignTimeLayout As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout
+        Me.PanelBackGround = New DevComponents.DotNetBar.PanelEx
+        Me.Bar1 = New DevComponents.DotNetBar.Bar
+        Me.btnOpenFile = New DevComponents.DotNetBar.ButtonItem
+        Me.txtDocumentInfo = New DevComponents.DotNetBar.Controls.TextBoxX
+        Me.ucWhere2 = New MelriRia.ucWhereBuilder2
+        Me.GridEX1 = New Janus.Windows.GridEX.GridEX
+        Me.ucWhere1 = New MelriRia.ucWhereBuilder
+        Me.UcGridToolBar1 = New MelriRia.ucGridToolBar
+        Me.PanelBackGround.SuspendLayout()
+        CType(Me.Bar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'PanelBackGround
+        '
+        Me.PanelBackGround.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelBackGround.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelBackGround.Controls.Add(Me.Bar1)
+        Me.PanelBackGround.Controls.Add(Me.txtDocumentInfo)
+        Me.PanelBackGround.Controls.Add(Me.ucWhere2)
+        Me.PanelBackGround.Controls.Add(Me.ucWhere1)
+        Me.PanelBackGround.Controls.Add(Me.UcGridToolBar1)
+        Me.PanelBackGround.Controls.Add(Me.GridEX1)
+        Me.PanelBackGround.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelBackGround.Location = New System.Drawing.Point(0, 0)
+        Me.PanelBackGround.Name = "PanelBackGround"
+        Me.PanelBackGround.Size = New System.Drawing.Size(784, 564)
+        Me.PanelBackGround.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelBackGround.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelBackGround.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelBackGround.Style.Border = DevComponents.DotNetBar.eBorderType.Etched
+        Me.PanelBackGround.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelBackGround.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelBackGround.Style.GradientAngle = 90
+        Me.PanelBackGround.TabIndex = 0
+        '
+        'Bar1
+        '
+        Me.Bar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Bar1.DockSide = DevComponents.DotNetBar.eDockSide.Document
+        Me.Bar1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Bar1.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btnOpenFile})
+        Me.Bar1.Location = New System.Drawing.Point(0, 33)
+        Me.Bar1.Name = "Bar1"
+        Me.Bar1.Size = New System.Drawing.Size(784, 33)
+        Me.Bar1.Stretch = True
+        Me.Bar1.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.Bar1.TabIndex = 22
+        Me.Bar1.TabStop = False
+        Me.Bar1.Text = "Bar1"
+        '
+        'btnOpenFile
+        '
+        Me.btnOpenFile.Image = My.Resources.Resources.note_view
+        Me.btnOpenFile.ImageListSizeSelection = CType(-1, DevComponents.DotNetBar.eButtonImageListSelection)
+        Me.btnOpenFile.ImagePaddingHorizontal = 8
+        Me.btnOpenFile.Name = "btnOpenFile"
+        Me.btnOpenFile.Text = "مشاهده فایل ضمیمه"
+        Me.btnOpenFile.Tooltip = "مشاهده فایل ضمیمه"
+        '
+        'txtDocumentInfo
+        '
+        Me.txtDocumentInfo.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtDocumentInfo.BackColor = System.Drawing.SystemColors.Info
+        Me.txtDocumentInfo.Border.Class = "TextBoxBorder"
+        Me.txtDocumentInfo.FocusHighlightEnabled = True
+        Me.txtDocumentInfo.Location = New System.Drawing.Point(4, 69)
+        Me.txtDocumentInfo.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtDocumentInfo.Name = "txtDocumentInfo"
+        Me.txtDocumentInfo.ReadOnly = True
+        Me.txtDocumentInfo.Size = New System.Drawing.Size(776, 21)
+        Me.txtDocumentInfo.TabIndex = 15
+        Me.txtDocumentInfo.TabStop = False
+        '
+        'ucWhere2
+        '
+        Me.ucWhere2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucWhere2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucWhere2.GridEX_Source = Me.GridEX1
+        Me.ucWhere2.Location = New System.Drawing.Point(120, 92)
+        Me.ucWhere2.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucWhere2.Name = "ucWhere2"
+        Me.ucWhere2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucWhere2.Size = New System.Drawing.Size(661, 228)
+        Me.ucWhere2.TabIndex = 14
+        Me.ucWhere2.Visible = False
+        '
+        'GridEX1
+        '
+        Me.GridEX1.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.[False]
+        Me.GridEX1.AllowRemoveColumns = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GridEX1.BuiltInTextsData = resources.GetString("GridEX1.BuiltInTextsData")
+        Me.GridEX1.CellToolTip = Janus.Windows.GridEX.CellToolTip.Data
+        GridEX1_DesignTimeLayout.LayoutString = resources.GetString("GridEX1_DesignTimeLayout.LayoutString")
+        Me.GridEX1.DesignTimeLayout = GridEX1_DesignTimeLayout
+        Me.GridEX1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.GridEX1.GridLineStyle = Janus.Windows.GridEX.GridLineStyle.Solid
+        Me.GridEX1.GroupByBoxVisible = False
+        Me.GridEX1.GroupMode = Janus.Windows.GridEX.GroupMode.Disabled
+        Me.GridEX1.GroupTotals = Janus.Windows.GridEX.GroupTotals.Automatic
+        Me.GridEX1.HideSelection = Janus.Windows.GridEX.HideSelection.Highlight
+        Me.GridEX1.Location = New System.Drawing.Point(4, 120)
+        Me.GridEX1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.GridEX1.Name = "GridEX1"
+        Me.GridEX1.RecordNavigator = True
+        Me.GridEX1.RowHeaderContent = Janus.Windows.GridEX.RowHeaderContent.RowIndex
+        Me.GridEX1.RowHeaders = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.Size = New System.Drawing.Size(776, 441)
+        Me.GridEX1.TabIndex = 4
+        Me.GridEX1.TabKeyBehavior = Janus.Windows.GridEX.TabKeyBehavior.NextColumn
+        Me.GridEX1.VisualStyle = Janus.Windows.GridEX.VisualStyle.Office2003
+        '
+        'ucWhere1
+        '
+        Me.ucWhere1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucWhere1.BackColor = System.Drawing.Color.Transparent
+        Me.ucWhere1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucWhere1.GridEX_Source = Me.GridEX1
+        Me.ucWhere1.Location = New System.Drawing.Point(260, 92)
+        Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucWhere1.Name = "ucWhere1"
+        Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
+        Me.ucWhere1.TabIndex = 13
+        '
+        'UcGridToolBar1
+        '
+        Me.UcGridToolBar1.BackColor = System.Drawing.Color.Transparent
+        Me.UcGridToolBar1.btnDelete_Visible = True
+        Me.UcGridToolBar1.btnEdit_Visible = True
+        Me.UcGridToolBar1.btnExit_Visible = True
+        Me.UcGridToolBar1.btnFastReports_Visible = True
+        Me.UcGridToolBar1.btnGridSettings_Visible = True
+        Me.UcGridToolBar1.btnNew_Visible = True
+        Me.UcGridToolBar1.btnPrintGrid_Visible = True
+        Me.UcGridToolBar1.btnSaveXls_Visible = True
+        Me.UcGridToolBar1.btnSearch_Visible = True
+        Me.UcGridToolBar1.btnView_Visible = True
+        Me.UcGridToolBar1.ConnectionString = Nothing
+        Me.UcGridToolBar1.DataTableFastReport = Nothing
+        Me.UcGridToolBar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.UcGridToolBar1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcGridToolBar1.Grid_EX = Me.GridEX1
+        Me.UcGridToolBar1.Location = New System.Drawing.Point(0, 0)
+        Me.UcGridToolBar1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.UcGridToolBar1.Name = "UcGridToolBar1"
+        Me.UcGridToolBar1.OwenerForm = Me
+        Me.UcGridToolBar1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcGridToolBar1.Size = New System.Drawing.Size(784, 33)
+        Me.UcGridToolBar1.TabIndex = 12
+        Me.UcGridToolBar1.UniqName = Nothing
+        Me.UcGridToolBar1.UniqNameReport = Nothing
+        '
+        'GN_FrmSelectAppendix
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(784, 564)
+        Me.Controls.Add(Me.PanelBackGround)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Name = "GN_FrmSelectAppendix"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Text = "ضمائم"
+        Me.PanelBackGround.ResumeLayout(False)
+        CType(Me.Bar1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents PanelBackGround As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents GridEX1 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents ucWhere1 As MelriRia.ucWhereBuilder
+    Friend WithEvents UcGridToolBar1 As MelriRia.ucGridToolBar
+    Friend WithEvents ucWhere2 As MelriRia.ucWhereBuilder2
+    Friend WithEvents txtDocumentInfo As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents Bar1 As DevComponents.DotNetBar.Bar
+    Friend WithEvents btnOpenFile As DevComponents.DotNetBar.ButtonItem
+End Class

@@ -1,0 +1,55 @@
+Partial Class GN_ucMenueTreasury
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents PanelBackGround As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents btnTR_FrmSelectBankAccount As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents TabControl1 As DevComponents.DotNetBar.TabControl
+    Friend WithEvents TabControlPanel1 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents btnTR_FrmSelectChequeBook As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmSelectCoffer As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmSelectGuarantyTypeObverse As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmSelectGuarantyType As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents TabItem1 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents TabControlPanel4 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents ButtonX21 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents TabItem4 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents TabControlPanel3 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents TabItem3 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents TabControlPanel2 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents btnTR_FrmNewChequePayH As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmSelectChequePayH As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewChequePayD_1 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents TabItem2 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents ButtonX1 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents TabControl2 As DevComponents.DotNetBar.TabControl
+    Friend WithEvents TabControlPanel5 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents TabItem5 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents TabControlPanel8 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents TabItem8 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents TabControlPanel7 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents TabItem7 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents TabControlPanel6 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents TabItem6 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents btnTR_FrmNewChequePayD_2 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewChequePayD_4 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewChequePayD_3 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewChequeRecD_8 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewChequeRecD_9 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewChequeRecD_5 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewChequeRecD_7 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewChequeRecD_6 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewChequeRecD_2 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewChequeRecD_4 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewChequeRecD_3 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewChequeRecH As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewChequeRecD_1 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmSelectChequeRecH As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmSelectSafteH_Rec As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewSafteD_2 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewSafteH_Rec As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmSelectSafteH_Pay As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewSafteD_1 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnTR_FrmNewSafteH_Pay As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents TabControlPanel9 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents btnTR_FrmNewCash_Pay As DevComponents.DotNetBar.ButtonX
+End Class

@@ -1,0 +1,680 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class TR_FrmEditChequeRecD
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(TR_FrmEditChequeRecD))
+        Me.PanelBackground = New DevComponents.DotNetBar.PanelEx()
+        Me.txtTR_Fix_ChequeRecAction_N = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.ucFDate = New MelriRia.ucFarsiDate()
+        Me.txtRowDesc_D = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.LabelX7 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX6 = New DevComponents.DotNetBar.LabelX()
+        Me.GroupPanel1 = New DevComponents.DotNetBar.Controls.GroupPanel()
+        Me.txtTR_GuarantyTypeObverse_N = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtTR_GuarantyType_N = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtTR_Fix_ChequeType_N = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.LabelX13 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX12 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX8 = New DevComponents.DotNetBar.LabelX()
+        Me.txtBankAccountNo = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtFDate2 = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtFDate1 = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtGN_Person_N = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtGN_Person_C = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtSerial = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtShobeName = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtBankName = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtTR_Coffer_N = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.LabelX14 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX1 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX2 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX5 = New DevComponents.DotNetBar.LabelX()
+        Me.txtRowDesc = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.LabelX4 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX9 = New DevComponents.DotNetBar.LabelX()
+        Me.txtTot = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtBabat = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.LabelX10 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX3 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX11 = New DevComponents.DotNetBar.LabelX()
+        Me.AC_ucAutoDoc1 = New ERP_WinFormApp.AC_ucAutoDoc()
+        Me.btnSaveAndClose = New DevComponents.DotNetBar.ButtonX()
+        Me.btnExit = New DevComponents.DotNetBar.ButtonX()
+        Me.PanelBackground.SuspendLayout()
+        Me.GroupPanel1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'PanelBackground
+        '
+        Me.PanelBackground.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelBackground.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelBackground.Controls.Add(Me.txtTR_Fix_ChequeRecAction_N)
+        Me.PanelBackground.Controls.Add(Me.ucFDate)
+        Me.PanelBackground.Controls.Add(Me.txtRowDesc_D)
+        Me.PanelBackground.Controls.Add(Me.LabelX7)
+        Me.PanelBackground.Controls.Add(Me.LabelX6)
+        Me.PanelBackground.Controls.Add(Me.GroupPanel1)
+        Me.PanelBackground.Controls.Add(Me.AC_ucAutoDoc1)
+        Me.PanelBackground.Controls.Add(Me.btnSaveAndClose)
+        Me.PanelBackground.Controls.Add(Me.btnExit)
+        Me.PanelBackground.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelBackground.Location = New System.Drawing.Point(0, 0)
+        Me.PanelBackground.Name = "PanelBackground"
+        Me.PanelBackground.Size = New System.Drawing.Size(702, 567)
+        Me.PanelBackground.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelBackground.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelBackground.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelBackground.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelBackground.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelBackground.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelBackground.Style.GradientAngle = 90
+        Me.PanelBackground.TabIndex = 0
+        '
+        'txtTR_Fix_ChequeRecAction_N
+        '
+        Me.txtTR_Fix_ChequeRecAction_N.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtTR_Fix_ChequeRecAction_N.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtTR_Fix_ChequeRecAction_N.Border.Class = "TextBoxBorder"
+        Me.txtTR_Fix_ChequeRecAction_N.FocusHighlightEnabled = True
+        Me.txtTR_Fix_ChequeRecAction_N.ForeColor = System.Drawing.Color.Maroon
+        Me.txtTR_Fix_ChequeRecAction_N.Location = New System.Drawing.Point(10, 261)
+        Me.txtTR_Fix_ChequeRecAction_N.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtTR_Fix_ChequeRecAction_N.Name = "txtTR_Fix_ChequeRecAction_N"
+        Me.txtTR_Fix_ChequeRecAction_N.ReadOnly = True
+        Me.txtTR_Fix_ChequeRecAction_N.Size = New System.Drawing.Size(408, 23)
+        Me.txtTR_Fix_ChequeRecAction_N.TabIndex = 39
+        Me.txtTR_Fix_ChequeRecAction_N.TabStop = False
+        Me.txtTR_Fix_ChequeRecAction_N.Text = "عملیات"
+        Me.txtTR_Fix_ChequeRecAction_N.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        '
+        'ucFDate
+        '
+        Me.ucFDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucFDate.BackColor = System.Drawing.Color.Transparent
+        Me.ucFDate.ButtonEnabled = True
+        Me.ucFDate.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucFDate.Location = New System.Drawing.Point(471, 261)
+        Me.ucFDate.LostFocusAfterSelect = False
+        Me.ucFDate.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucFDate.Name = "ucFDate"
+        Me.ucFDate.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucFDate.Size = New System.Drawing.Size(92, 21)
+        Me.ucFDate.TabIndex = 0
+        Me.ucFDate.TabStop = False
+        Me.ucFDate.Value = "    /  /"
+        '
+        'txtRowDesc_D
+        '
+        Me.txtRowDesc_D.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        '
+        '
+        '
+        Me.txtRowDesc_D.Border.Class = "TextBoxBorder"
+        Me.txtRowDesc_D.FocusHighlightEnabled = True
+        Me.txtRowDesc_D.Location = New System.Drawing.Point(10, 285)
+        Me.txtRowDesc_D.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtRowDesc_D.Name = "txtRowDesc_D"
+        Me.txtRowDesc_D.Size = New System.Drawing.Size(553, 23)
+        Me.txtRowDesc_D.TabIndex = 1
+        '
+        'LabelX7
+        '
+        Me.LabelX7.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX7.Location = New System.Drawing.Point(569, 285)
+        Me.LabelX7.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.LabelX7.Name = "LabelX7"
+        Me.LabelX7.Size = New System.Drawing.Size(121, 23)
+        Me.LabelX7.TabIndex = 38
+        Me.LabelX7.Text = "شرح عملیات"
+        '
+        'LabelX6
+        '
+        Me.LabelX6.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX6.Location = New System.Drawing.Point(569, 261)
+        Me.LabelX6.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.LabelX6.Name = "LabelX6"
+        Me.LabelX6.Size = New System.Drawing.Size(121, 21)
+        Me.LabelX6.TabIndex = 36
+        Me.LabelX6.Text = "تاریخ عملیات *"
+        '
+        'GroupPanel1
+        '
+        Me.GroupPanel1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GroupPanel1.CanvasColor = System.Drawing.SystemColors.Control
+        Me.GroupPanel1.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.GroupPanel1.Controls.Add(Me.txtTR_GuarantyTypeObverse_N)
+        Me.GroupPanel1.Controls.Add(Me.txtTR_GuarantyType_N)
+        Me.GroupPanel1.Controls.Add(Me.txtTR_Fix_ChequeType_N)
+        Me.GroupPanel1.Controls.Add(Me.LabelX13)
+        Me.GroupPanel1.Controls.Add(Me.LabelX12)
+        Me.GroupPanel1.Controls.Add(Me.LabelX8)
+        Me.GroupPanel1.Controls.Add(Me.txtBankAccountNo)
+        Me.GroupPanel1.Controls.Add(Me.txtFDate2)
+        Me.GroupPanel1.Controls.Add(Me.txtFDate1)
+        Me.GroupPanel1.Controls.Add(Me.txtGN_Person_N)
+        Me.GroupPanel1.Controls.Add(Me.txtGN_Person_C)
+        Me.GroupPanel1.Controls.Add(Me.txtSerial)
+        Me.GroupPanel1.Controls.Add(Me.txtShobeName)
+        Me.GroupPanel1.Controls.Add(Me.txtBankName)
+        Me.GroupPanel1.Controls.Add(Me.txtTR_Coffer_N)
+        Me.GroupPanel1.Controls.Add(Me.LabelX14)
+        Me.GroupPanel1.Controls.Add(Me.LabelX1)
+        Me.GroupPanel1.Controls.Add(Me.LabelX2)
+        Me.GroupPanel1.Controls.Add(Me.LabelX5)
+        Me.GroupPanel1.Controls.Add(Me.txtRowDesc)
+        Me.GroupPanel1.Controls.Add(Me.LabelX4)
+        Me.GroupPanel1.Controls.Add(Me.LabelX9)
+        Me.GroupPanel1.Controls.Add(Me.txtTot)
+        Me.GroupPanel1.Controls.Add(Me.txtBabat)
+        Me.GroupPanel1.Controls.Add(Me.LabelX10)
+        Me.GroupPanel1.Controls.Add(Me.LabelX3)
+        Me.GroupPanel1.Controls.Add(Me.LabelX11)
+        Me.GroupPanel1.Location = New System.Drawing.Point(3, 3)
+        Me.GroupPanel1.Name = "GroupPanel1"
+        Me.GroupPanel1.Size = New System.Drawing.Size(695, 253)
+        '
+        '
+        '
+        Me.GroupPanel1.Style.BackColor2SchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.GroupPanel1.Style.BackColorGradientAngle = 90
+        Me.GroupPanel1.Style.BackColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.GroupPanel1.Style.BorderBottom = DevComponents.DotNetBar.eStyleBorderType.Solid
+        Me.GroupPanel1.Style.BorderBottomWidth = 1
+        Me.GroupPanel1.Style.BorderColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.GroupPanel1.Style.BorderLeft = DevComponents.DotNetBar.eStyleBorderType.Solid
+        Me.GroupPanel1.Style.BorderLeftWidth = 1
+        Me.GroupPanel1.Style.BorderRight = DevComponents.DotNetBar.eStyleBorderType.Solid
+        Me.GroupPanel1.Style.BorderRightWidth = 1
+        Me.GroupPanel1.Style.BorderTop = DevComponents.DotNetBar.eStyleBorderType.Solid
+        Me.GroupPanel1.Style.BorderTopWidth = 1
+        Me.GroupPanel1.Style.CornerDiameter = 4
+        Me.GroupPanel1.Style.CornerType = DevComponents.DotNetBar.eCornerType.Rounded
+        Me.GroupPanel1.Style.TextAlignment = DevComponents.DotNetBar.eStyleTextAlignment.Center
+        Me.GroupPanel1.Style.TextColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.GroupPanel1.Style.TextLineAlignment = DevComponents.DotNetBar.eStyleTextAlignment.Near
+        Me.GroupPanel1.TabIndex = 5
+        Me.GroupPanel1.Text = "مشخصات چک"
+        '
+        'txtTR_GuarantyTypeObverse_N
+        '
+        Me.txtTR_GuarantyTypeObverse_N.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtTR_GuarantyTypeObverse_N.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtTR_GuarantyTypeObverse_N.Border.Class = "TextBoxBorder"
+        Me.txtTR_GuarantyTypeObverse_N.FocusHighlightEnabled = True
+        Me.txtTR_GuarantyTypeObverse_N.Location = New System.Drawing.Point(183, 53)
+        Me.txtTR_GuarantyTypeObverse_N.Name = "txtTR_GuarantyTypeObverse_N"
+        Me.txtTR_GuarantyTypeObverse_N.ReadOnly = True
+        Me.txtTR_GuarantyTypeObverse_N.Size = New System.Drawing.Size(374, 23)
+        Me.txtTR_GuarantyTypeObverse_N.TabIndex = 52
+        Me.txtTR_GuarantyTypeObverse_N.TabStop = False
+        '
+        'txtTR_GuarantyType_N
+        '
+        Me.txtTR_GuarantyType_N.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtTR_GuarantyType_N.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtTR_GuarantyType_N.Border.Class = "TextBoxBorder"
+        Me.txtTR_GuarantyType_N.FocusHighlightEnabled = True
+        Me.txtTR_GuarantyType_N.Location = New System.Drawing.Point(183, 28)
+        Me.txtTR_GuarantyType_N.Name = "txtTR_GuarantyType_N"
+        Me.txtTR_GuarantyType_N.ReadOnly = True
+        Me.txtTR_GuarantyType_N.Size = New System.Drawing.Size(374, 23)
+        Me.txtTR_GuarantyType_N.TabIndex = 51
+        Me.txtTR_GuarantyType_N.TabStop = False
+        '
+        'txtTR_Fix_ChequeType_N
+        '
+        Me.txtTR_Fix_ChequeType_N.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtTR_Fix_ChequeType_N.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtTR_Fix_ChequeType_N.Border.Class = "TextBoxBorder"
+        Me.txtTR_Fix_ChequeType_N.FocusHighlightEnabled = True
+        Me.txtTR_Fix_ChequeType_N.Location = New System.Drawing.Point(414, 3)
+        Me.txtTR_Fix_ChequeType_N.Name = "txtTR_Fix_ChequeType_N"
+        Me.txtTR_Fix_ChequeType_N.ReadOnly = True
+        Me.txtTR_Fix_ChequeType_N.Size = New System.Drawing.Size(143, 23)
+        Me.txtTR_Fix_ChequeType_N.TabIndex = 50
+        Me.txtTR_Fix_ChequeType_N.TabStop = False
+        '
+        'LabelX13
+        '
+        Me.LabelX13.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX13.Location = New System.Drawing.Point(563, 53)
+        Me.LabelX13.Name = "LabelX13"
+        Me.LabelX13.Size = New System.Drawing.Size(121, 23)
+        Me.LabelX13.TabIndex = 49
+        Me.LabelX13.Text = "نوع طرف تضمین"
+        '
+        'LabelX12
+        '
+        Me.LabelX12.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX12.Location = New System.Drawing.Point(563, 28)
+        Me.LabelX12.Name = "LabelX12"
+        Me.LabelX12.Size = New System.Drawing.Size(121, 23)
+        Me.LabelX12.TabIndex = 48
+        Me.LabelX12.Text = "نوع تضمین"
+        '
+        'LabelX8
+        '
+        Me.LabelX8.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX8.Location = New System.Drawing.Point(563, 3)
+        Me.LabelX8.Name = "LabelX8"
+        Me.LabelX8.Size = New System.Drawing.Size(121, 23)
+        Me.LabelX8.TabIndex = 47
+        Me.LabelX8.Text = "نوع چک"
+        '
+        'txtBankAccountNo
+        '
+        Me.txtBankAccountNo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtBankAccountNo.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtBankAccountNo.Border.Class = "TextBoxBorder"
+        Me.txtBankAccountNo.FocusHighlightEnabled = True
+        Me.txtBankAccountNo.Location = New System.Drawing.Point(183, 103)
+        Me.txtBankAccountNo.Name = "txtBankAccountNo"
+        Me.txtBankAccountNo.ReadOnly = True
+        Me.txtBankAccountNo.Size = New System.Drawing.Size(123, 23)
+        Me.txtBankAccountNo.TabIndex = 41
+        Me.txtBankAccountNo.TabStop = False
+        '
+        'txtFDate2
+        '
+        Me.txtFDate2.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtFDate2.Border.Class = "TextBoxBorder"
+        Me.txtFDate2.FocusHighlightEnabled = True
+        Me.txtFDate2.Location = New System.Drawing.Point(4, 28)
+        Me.txtFDate2.Name = "txtFDate2"
+        Me.txtFDate2.ReadOnly = True
+        Me.txtFDate2.Size = New System.Drawing.Size(92, 23)
+        Me.txtFDate2.TabIndex = 40
+        Me.txtFDate2.TabStop = False
+        '
+        'txtFDate1
+        '
+        Me.txtFDate1.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtFDate1.Border.Class = "TextBoxBorder"
+        Me.txtFDate1.FocusHighlightEnabled = True
+        Me.txtFDate1.Location = New System.Drawing.Point(4, 3)
+        Me.txtFDate1.Name = "txtFDate1"
+        Me.txtFDate1.ReadOnly = True
+        Me.txtFDate1.Size = New System.Drawing.Size(92, 23)
+        Me.txtFDate1.TabIndex = 40
+        Me.txtFDate1.TabStop = False
+        '
+        'txtGN_Person_N
+        '
+        Me.txtGN_Person_N.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtGN_Person_N.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtGN_Person_N.Border.Class = "TextBoxBorder"
+        Me.txtGN_Person_N.FocusHighlightEnabled = True
+        Me.txtGN_Person_N.Location = New System.Drawing.Point(183, 153)
+        Me.txtGN_Person_N.Name = "txtGN_Person_N"
+        Me.txtGN_Person_N.ReadOnly = True
+        Me.txtGN_Person_N.Size = New System.Drawing.Size(229, 23)
+        Me.txtGN_Person_N.TabIndex = 40
+        Me.txtGN_Person_N.TabStop = False
+        '
+        'txtGN_Person_C
+        '
+        Me.txtGN_Person_C.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtGN_Person_C.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtGN_Person_C.Border.Class = "TextBoxBorder"
+        Me.txtGN_Person_C.FocusHighlightEnabled = True
+        Me.txtGN_Person_C.Location = New System.Drawing.Point(414, 153)
+        Me.txtGN_Person_C.Name = "txtGN_Person_C"
+        Me.txtGN_Person_C.ReadOnly = True
+        Me.txtGN_Person_C.Size = New System.Drawing.Size(143, 23)
+        Me.txtGN_Person_C.TabIndex = 40
+        Me.txtGN_Person_C.TabStop = False
+        '
+        'txtSerial
+        '
+        Me.txtSerial.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtSerial.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtSerial.Border.Class = "TextBoxBorder"
+        Me.txtSerial.FocusHighlightEnabled = True
+        Me.txtSerial.Location = New System.Drawing.Point(414, 128)
+        Me.txtSerial.Name = "txtSerial"
+        Me.txtSerial.ReadOnly = True
+        Me.txtSerial.Size = New System.Drawing.Size(143, 23)
+        Me.txtSerial.TabIndex = 40
+        Me.txtSerial.TabStop = False
+        '
+        'txtShobeName
+        '
+        Me.txtShobeName.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtShobeName.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtShobeName.Border.Class = "TextBoxBorder"
+        Me.txtShobeName.FocusHighlightEnabled = True
+        Me.txtShobeName.Location = New System.Drawing.Point(308, 103)
+        Me.txtShobeName.Name = "txtShobeName"
+        Me.txtShobeName.ReadOnly = True
+        Me.txtShobeName.Size = New System.Drawing.Size(104, 23)
+        Me.txtShobeName.TabIndex = 40
+        Me.txtShobeName.TabStop = False
+        '
+        'txtBankName
+        '
+        Me.txtBankName.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtBankName.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtBankName.Border.Class = "TextBoxBorder"
+        Me.txtBankName.FocusHighlightEnabled = True
+        Me.txtBankName.Location = New System.Drawing.Point(414, 103)
+        Me.txtBankName.Name = "txtBankName"
+        Me.txtBankName.ReadOnly = True
+        Me.txtBankName.Size = New System.Drawing.Size(143, 23)
+        Me.txtBankName.TabIndex = 40
+        Me.txtBankName.TabStop = False
+        '
+        'txtTR_Coffer_N
+        '
+        Me.txtTR_Coffer_N.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtTR_Coffer_N.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtTR_Coffer_N.Border.Class = "TextBoxBorder"
+        Me.txtTR_Coffer_N.FocusHighlightEnabled = True
+        Me.txtTR_Coffer_N.Location = New System.Drawing.Point(183, 78)
+        Me.txtTR_Coffer_N.Name = "txtTR_Coffer_N"
+        Me.txtTR_Coffer_N.ReadOnly = True
+        Me.txtTR_Coffer_N.Size = New System.Drawing.Size(374, 23)
+        Me.txtTR_Coffer_N.TabIndex = 40
+        Me.txtTR_Coffer_N.TabStop = False
+        '
+        'LabelX14
+        '
+        Me.LabelX14.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX14.Location = New System.Drawing.Point(563, 78)
+        Me.LabelX14.Name = "LabelX14"
+        Me.LabelX14.Size = New System.Drawing.Size(121, 23)
+        Me.LabelX14.TabIndex = 16
+        Me.LabelX14.Text = "محل دریافت (صندوق)"
+        '
+        'LabelX1
+        '
+        Me.LabelX1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX1.Location = New System.Drawing.Point(563, 103)
+        Me.LabelX1.Name = "LabelX1"
+        Me.LabelX1.Size = New System.Drawing.Size(121, 23)
+        Me.LabelX1.TabIndex = 0
+        Me.LabelX1.Text = "بانک،شعبه،حساب"
+        '
+        'LabelX2
+        '
+        Me.LabelX2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX2.Location = New System.Drawing.Point(563, 204)
+        Me.LabelX2.Name = "LabelX2"
+        Me.LabelX2.Size = New System.Drawing.Size(121, 23)
+        Me.LabelX2.TabIndex = 22
+        Me.LabelX2.Text = "توضیحات"
+        '
+        'LabelX5
+        '
+        Me.LabelX5.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX5.Location = New System.Drawing.Point(563, 153)
+        Me.LabelX5.Name = "LabelX5"
+        Me.LabelX5.Size = New System.Drawing.Size(121, 23)
+        Me.LabelX5.TabIndex = 32
+        Me.LabelX5.Text = "پرداخت کننده"
+        '
+        'txtRowDesc
+        '
+        Me.txtRowDesc.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtRowDesc.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtRowDesc.Border.Class = "TextBoxBorder"
+        Me.txtRowDesc.FocusHighlightEnabled = True
+        Me.txtRowDesc.Location = New System.Drawing.Point(4, 204)
+        Me.txtRowDesc.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtRowDesc.Name = "txtRowDesc"
+        Me.txtRowDesc.ReadOnly = True
+        Me.txtRowDesc.Size = New System.Drawing.Size(553, 23)
+        Me.txtRowDesc.TabIndex = 7
+        Me.txtRowDesc.TabStop = False
+        '
+        'LabelX4
+        '
+        Me.LabelX4.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX4.Location = New System.Drawing.Point(353, 128)
+        Me.LabelX4.Name = "LabelX4"
+        Me.LabelX4.Size = New System.Drawing.Size(55, 23)
+        Me.LabelX4.TabIndex = 31
+        Me.LabelX4.Text = "مبلغ چک"
+        '
+        'LabelX9
+        '
+        Me.LabelX9.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX9.Location = New System.Drawing.Point(563, 179)
+        Me.LabelX9.Name = "LabelX9"
+        Me.LabelX9.Size = New System.Drawing.Size(121, 23)
+        Me.LabelX9.TabIndex = 20
+        Me.LabelX9.Text = "بابت"
+        '
+        'txtTot
+        '
+        Me.txtTot.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtTot.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtTot.Border.Class = "TextBoxBorder"
+        Me.txtTot.FocusHighlightEnabled = True
+        Me.txtTot.Location = New System.Drawing.Point(183, 128)
+        Me.txtTot.Name = "txtTot"
+        Me.txtTot.ReadOnly = True
+        Me.txtTot.Size = New System.Drawing.Size(164, 23)
+        Me.txtTot.TabIndex = 30
+        Me.txtTot.TabStop = False
+        '
+        'txtBabat
+        '
+        Me.txtBabat.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtBabat.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtBabat.Border.Class = "TextBoxBorder"
+        Me.txtBabat.FocusHighlightEnabled = True
+        Me.txtBabat.Location = New System.Drawing.Point(4, 179)
+        Me.txtBabat.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtBabat.Name = "txtBabat"
+        Me.txtBabat.ReadOnly = True
+        Me.txtBabat.Size = New System.Drawing.Size(553, 23)
+        Me.txtBabat.TabIndex = 6
+        Me.txtBabat.TabStop = False
+        '
+        'LabelX10
+        '
+        Me.LabelX10.Location = New System.Drawing.Point(102, 3)
+        Me.LabelX10.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.LabelX10.Name = "LabelX10"
+        Me.LabelX10.Size = New System.Drawing.Size(73, 23)
+        Me.LabelX10.TabIndex = 8
+        Me.LabelX10.Text = "تاریخ دریافت"
+        '
+        'LabelX3
+        '
+        Me.LabelX3.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX3.Location = New System.Drawing.Point(563, 128)
+        Me.LabelX3.Name = "LabelX3"
+        Me.LabelX3.Size = New System.Drawing.Size(121, 23)
+        Me.LabelX3.TabIndex = 28
+        Me.LabelX3.Text = "شماره چک"
+        '
+        'LabelX11
+        '
+        Me.LabelX11.Location = New System.Drawing.Point(102, 28)
+        Me.LabelX11.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.LabelX11.Name = "LabelX11"
+        Me.LabelX11.Size = New System.Drawing.Size(73, 23)
+        Me.LabelX11.TabIndex = 10
+        Me.LabelX11.Text = "سررسید"
+        '
+        'AC_ucAutoDoc1
+        '
+        Me.AC_ucAutoDoc1.AC_Fix_AutoDoc_ID = CType(0, ERP_Common.Enums.AC_Fix_AutoDoc)
+        Me.AC_ucAutoDoc1.AllowEditAC_AccountFloat_ID = False
+        Me.AC_ucAutoDoc1.AllowEditAC_AccountTree_ID = False
+        Me.AC_ucAutoDoc1.AllowEditAC_ExpenseCenter_ID = False
+        Me.AC_ucAutoDoc1.AllowEditAC_Project_ID = False
+        Me.AC_ucAutoDoc1.AllowEditBedTot = False
+        Me.AC_ucAutoDoc1.AllowEditBesTot = False
+        Me.AC_ucAutoDoc1.AllowEditInGrid = False
+        Me.AC_ucAutoDoc1.AllowEditRowDesc = False
+        Me.AC_ucAutoDoc1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.AC_ucAutoDoc1.AutoDocID = CType(-1, Long)
+        Me.AC_ucAutoDoc1.btnPreferAccountTreesBySystem_Visible = True
+        Me.AC_ucAutoDoc1.btnReCreateAutoDoc_Visible = False
+        Me.AC_ucAutoDoc1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.AC_ucAutoDoc1.Location = New System.Drawing.Point(3, 344)
+        Me.AC_ucAutoDoc1.Name = "AC_ucAutoDoc1"
+        Me.AC_ucAutoDoc1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.AC_ucAutoDoc1.Size = New System.Drawing.Size(696, 218)
+        Me.AC_ucAutoDoc1.TabIndex = 4
+        Me.AC_ucAutoDoc1.TabStop = False
+        '
+        'btnSaveAndClose
+        '
+        Me.btnSaveAndClose.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSaveAndClose.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSaveAndClose.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueWithBackground
+        Me.btnSaveAndClose.Image = Global.ERP_WinFormApp.My.Resources.Resources.disk_blue
+        Me.btnSaveAndClose.Location = New System.Drawing.Point(462, 315)
+        Me.btnSaveAndClose.Name = "btnSaveAndClose"
+        Me.btnSaveAndClose.Size = New System.Drawing.Size(101, 23)
+        Me.btnSaveAndClose.TabIndex = 2
+        Me.btnSaveAndClose.Text = "ثبت و خروج"
+        Me.btnSaveAndClose.Tooltip = "F3"
+        '
+        'btnExit
+        '
+        Me.btnExit.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnExit.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueWithBackground
+        Me.btnExit.Image = Global.ERP_WinFormApp.My.Resources.Resources.arrow_left_blue
+        Me.btnExit.Location = New System.Drawing.Point(359, 315)
+        Me.btnExit.Name = "btnExit"
+        Me.btnExit.Size = New System.Drawing.Size(101, 23)
+        Me.btnExit.TabIndex = 3
+        Me.btnExit.Text = "خروج"
+        Me.btnExit.Tooltip = "Esc"
+        '
+        'TR_FrmEditChequeRecD
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 16.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(702, 567)
+        Me.Controls.Add(Me.PanelBackground)
+        Me.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.Name = "TR_FrmEditChequeRecD"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Text = "ویرایش عملیات چک دریافتی"
+        Me.PanelBackground.ResumeLayout(False)
+        Me.GroupPanel1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents PanelBackground As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents LabelX2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtRowDesc As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents btnSaveAndClose As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnExit As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents txtBabat As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents LabelX9 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX11 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX10 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX14 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents AC_ucAutoDoc1 As ERP_WinFormApp.AC_ucAutoDoc
+    Friend WithEvents LabelX5 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX4 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtTot As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents LabelX3 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents GroupPanel1 As DevComponents.DotNetBar.Controls.GroupPanel
+    Friend WithEvents LabelX7 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX6 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtRowDesc_D As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtTR_Coffer_N As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtSerial As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtShobeName As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtBankName As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtFDate2 As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtFDate1 As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtGN_Person_N As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtGN_Person_C As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents ucFDate As MelriRia.ucFarsiDate
+    Friend WithEvents txtTR_Fix_ChequeRecAction_N As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtBankAccountNo As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents LabelX13 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX12 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX8 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtTR_Fix_ChequeType_N As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtTR_GuarantyType_N As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtTR_GuarantyTypeObverse_N As DevComponents.DotNetBar.Controls.TextBoxX
+End Class

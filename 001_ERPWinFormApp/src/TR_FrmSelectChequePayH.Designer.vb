@@ -1,0 +1,572 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class TR_FrmSelectChequePayH
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(TR_FrmSelectChequePayH))
+        Dim GridEX1_DesignTimeLayout As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout()
+        Dim GridEX2_DesignTimeLayout As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout()
+        Me.PanelBackGround = New DevComponents.DotNetBar.PanelEx()
+        Me.ucWhere2 = New MelriRia.ucWhereBuilder2()
+        Me.GridEX1 = New Janus.Windows.GridEX.GridEX()
+        Me.cboTR_Fix_ChequeType = New DevComponents.DotNetBar.Controls.ComboBoxEx()
+        Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
+        Me.btnView_D = New DevComponents.DotNetBar.ButtonX()
+        Me.btnEdit_D = New DevComponents.DotNetBar.ButtonX()
+        Me.btnCancelLastOperation = New DevComponents.DotNetBar.ButtonX()
+        Me.GridEX2 = New Janus.Windows.GridEX.GridEX()
+        Me.cboFDate = New DevComponents.DotNetBar.Controls.ComboBoxEx()
+        Me.ComboItem4 = New DevComponents.Editors.ComboItem()
+        Me.ComboItem5 = New DevComponents.Editors.ComboItem()
+        Me.cboFilterTR_Fix_ChequePayAction_ID = New DevComponents.DotNetBar.Controls.ComboBoxEx()
+        Me.ComboItem1 = New DevComponents.Editors.ComboItem()
+        Me.ComboItem2 = New DevComponents.Editors.ComboItem()
+        Me.ComboItem6 = New DevComponents.Editors.ComboItem()
+        Me.ComboItem7 = New DevComponents.Editors.ComboItem()
+        Me.ComboItem8 = New DevComponents.Editors.ComboItem()
+        Me.ComboItem3 = New DevComponents.Editors.ComboItem()
+        Me.AC_ucFarsiDateAccounting1 = New AC_ucFarsiDateAccounting()
+        Me.UcFarsiDate1 = New MelriRia.ucFarsiDate()
+        Me.UcFarsiDate2 = New MelriRia.ucFarsiDate()
+        Me.lblFDate2 = New DevComponents.DotNetBar.LabelX()
+        Me.lblFDate1 = New DevComponents.DotNetBar.LabelX()
+        Me.Bar1 = New DevComponents.DotNetBar.Bar()
+        Me.btnSelectAll = New DevComponents.DotNetBar.ButtonItem()
+        Me.btnPrintCheque = New DevComponents.DotNetBar.ButtonItem()
+        Me.ProgressBarItem1 = New DevComponents.DotNetBar.ProgressBarItem()
+        Me.LabelX1 = New DevComponents.DotNetBar.LabelX()
+        Me.ucfTR_BankAccount = New MelriRia.ucFKSelector()
+        Me.ucWhere1 = New MelriRia.ucWhereBuilder()
+        Me.UcGridToolBar1 = New MelriRia.ucGridToolBar()
+        Me.btnAccountTreeStructure = New DevComponents.DotNetBar.ButtonItem()
+        Me.PanelBackGround.SuspendLayout()
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer1.Panel1.SuspendLayout()
+        Me.SplitContainer1.Panel2.SuspendLayout()
+        Me.SplitContainer1.SuspendLayout()
+        CType(Me.GridEX2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.Bar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'PanelBackGround
+        '
+        Me.PanelBackGround.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelBackGround.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelBackGround.Controls.Add(Me.ucWhere2)
+        Me.PanelBackGround.Controls.Add(Me.cboTR_Fix_ChequeType)
+        Me.PanelBackGround.Controls.Add(Me.SplitContainer1)
+        Me.PanelBackGround.Controls.Add(Me.cboFDate)
+        Me.PanelBackGround.Controls.Add(Me.cboFilterTR_Fix_ChequePayAction_ID)
+        Me.PanelBackGround.Controls.Add(Me.AC_ucFarsiDateAccounting1)
+        Me.PanelBackGround.Controls.Add(Me.UcFarsiDate2)
+        Me.PanelBackGround.Controls.Add(Me.lblFDate2)
+        Me.PanelBackGround.Controls.Add(Me.lblFDate1)
+        Me.PanelBackGround.Controls.Add(Me.UcFarsiDate1)
+        Me.PanelBackGround.Controls.Add(Me.Bar1)
+        Me.PanelBackGround.Controls.Add(Me.LabelX1)
+        Me.PanelBackGround.Controls.Add(Me.ucfTR_BankAccount)
+        Me.PanelBackGround.Controls.Add(Me.ucWhere1)
+        Me.PanelBackGround.Controls.Add(Me.UcGridToolBar1)
+        Me.PanelBackGround.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelBackGround.Location = New System.Drawing.Point(0, 0)
+        Me.PanelBackGround.Name = "PanelBackGround"
+        Me.PanelBackGround.Size = New System.Drawing.Size(784, 564)
+        Me.PanelBackGround.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelBackGround.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelBackGround.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelBackGround.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelBackGround.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelBackGround.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelBackGround.Style.GradientAngle = 90
+        Me.PanelBackGround.TabIndex = 0
+        '
+        'ucWhere2
+        '
+        Me.ucWhere2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucWhere2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucWhere2.GridEX_Source = Me.GridEX1
+        Me.ucWhere2.Location = New System.Drawing.Point(119, 116)
+        Me.ucWhere2.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucWhere2.Name = "ucWhere2"
+        Me.ucWhere2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucWhere2.Size = New System.Drawing.Size(661, 228)
+        Me.ucWhere2.TabIndex = 14
+        Me.ucWhere2.Visible = False
+        '
+        'GridEX1
+        '
+        Me.GridEX1.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.[False]
+        Me.GridEX1.AllowRemoveColumns = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.BuiltInTextsData = resources.GetString("GridEX1.BuiltInTextsData")
+        Me.GridEX1.CellToolTip = Janus.Windows.GridEX.CellToolTip.Value
+        GridEX1_DesignTimeLayout.LayoutString = resources.GetString("GridEX1_DesignTimeLayout.LayoutString")
+        Me.GridEX1.DesignTimeLayout = GridEX1_DesignTimeLayout
+        Me.GridEX1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.GridEX1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.GridEX1.GridLineStyle = Janus.Windows.GridEX.GridLineStyle.Solid
+        Me.GridEX1.GroupByBoxVisible = False
+        Me.GridEX1.GroupMode = Janus.Windows.GridEX.GroupMode.Collapsed
+        Me.GridEX1.GroupRowFormatStyle.FontBold = Janus.Windows.GridEX.TriState.[True]
+        Me.GridEX1.GroupTotals = Janus.Windows.GridEX.GroupTotals.ExpandedGroup
+        Me.GridEX1.HideSelection = Janus.Windows.GridEX.HideSelection.Highlight
+        Me.GridEX1.Location = New System.Drawing.Point(0, 0)
+        Me.GridEX1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.GridEX1.Name = "GridEX1"
+        Me.GridEX1.RecordNavigator = True
+        Me.GridEX1.RowHeaderContent = Janus.Windows.GridEX.RowHeaderContent.RowIndex
+        Me.GridEX1.RowHeaders = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection
+        Me.GridEX1.Size = New System.Drawing.Size(773, 286)
+        Me.GridEX1.TabIndex = 4
+        Me.GridEX1.TabKeyBehavior = Janus.Windows.GridEX.TabKeyBehavior.NextControl
+        Me.GridEX1.TotalRow = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.TotalRowFormatStyle.BackColor = System.Drawing.SystemColors.Info
+        Me.GridEX1.TotalRowFormatStyle.FontBold = Janus.Windows.GridEX.TriState.[True]
+        Me.GridEX1.TotalRowPosition = Janus.Windows.GridEX.TotalRowPosition.BottomFixed
+        Me.GridEX1.VisualStyle = Janus.Windows.GridEX.VisualStyle.Office2007
+        '
+        'cboTR_Fix_ChequeType
+        '
+        Me.cboTR_Fix_ChequeType.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cboTR_Fix_ChequeType.DisplayMember = "Text"
+        Me.cboTR_Fix_ChequeType.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
+        Me.cboTR_Fix_ChequeType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboTR_Fix_ChequeType.ItemHeight = 15
+        Me.cboTR_Fix_ChequeType.Location = New System.Drawing.Point(119, 92)
+        Me.cboTR_Fix_ChequeType.Name = "cboTR_Fix_ChequeType"
+        Me.cboTR_Fix_ChequeType.Size = New System.Drawing.Size(137, 21)
+        Me.cboTR_Fix_ChequeType.TabIndex = 34
+        '
+        'SplitContainer1
+        '
+        Me.SplitContainer1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.SplitContainer1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.SplitContainer1.Location = New System.Drawing.Point(3, 144)
+        Me.SplitContainer1.Name = "SplitContainer1"
+        Me.SplitContainer1.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer1.Panel1
+        '
+        Me.SplitContainer1.Panel1.Controls.Add(Me.GridEX1)
+        Me.SplitContainer1.Panel1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        '
+        'SplitContainer1.Panel2
+        '
+        Me.SplitContainer1.Panel2.Controls.Add(Me.btnView_D)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.btnEdit_D)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.btnCancelLastOperation)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.GridEX2)
+        Me.SplitContainer1.Panel2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.SplitContainer1.Size = New System.Drawing.Size(777, 417)
+        Me.SplitContainer1.SplitterDistance = 290
+        Me.SplitContainer1.TabIndex = 32
+        '
+        'btnView_D
+        '
+        Me.btnView_D.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnView_D.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnView_D.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnView_D.Image = Global.ERP_WinFormApp.My.Resources.Resources.view_24
+        Me.btnView_D.Location = New System.Drawing.Point(738, 2)
+        Me.btnView_D.Name = "btnView_D"
+        Me.btnView_D.Size = New System.Drawing.Size(35, 27)
+        Me.btnView_D.TabIndex = 34
+        Me.btnView_D.Tooltip = "مشاهده"
+        '
+        'btnEdit_D
+        '
+        Me.btnEdit_D.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnEdit_D.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnEdit_D.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnEdit_D.Image = Global.ERP_WinFormApp.My.Resources.Resources.Edit_24
+        Me.btnEdit_D.Location = New System.Drawing.Point(701, 2)
+        Me.btnEdit_D.Name = "btnEdit_D"
+        Me.btnEdit_D.Size = New System.Drawing.Size(35, 27)
+        Me.btnEdit_D.TabIndex = 33
+        Me.btnEdit_D.Tooltip = "ویرایش"
+        '
+        'btnCancelLastOperation
+        '
+        Me.btnCancelLastOperation.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnCancelLastOperation.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnCancelLastOperation.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnCancelLastOperation.Image = Global.ERP_WinFormApp.My.Resources.Resources.undo
+        Me.btnCancelLastOperation.Location = New System.Drawing.Point(567, 2)
+        Me.btnCancelLastOperation.Name = "btnCancelLastOperation"
+        Me.btnCancelLastOperation.Size = New System.Drawing.Size(132, 27)
+        Me.btnCancelLastOperation.TabIndex = 32
+        Me.btnCancelLastOperation.Text = "لغو آخرین عملیات چک"
+        '
+        'GridEX2
+        '
+        Me.GridEX2.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.[False]
+        Me.GridEX2.AllowRemoveColumns = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX2.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GridEX2.BuiltInTextsData = resources.GetString("GridEX2.BuiltInTextsData")
+        Me.GridEX2.CellToolTip = Janus.Windows.GridEX.CellToolTip.Value
+        GridEX2_DesignTimeLayout.LayoutString = resources.GetString("GridEX2_DesignTimeLayout.LayoutString")
+        Me.GridEX2.DesignTimeLayout = GridEX2_DesignTimeLayout
+        Me.GridEX2.GridLineStyle = Janus.Windows.GridEX.GridLineStyle.Solid
+        Me.GridEX2.GroupByBoxVisible = False
+        Me.GridEX2.GroupMode = Janus.Windows.GridEX.GroupMode.Collapsed
+        Me.GridEX2.GroupTotals = Janus.Windows.GridEX.GroupTotals.ExpandedGroup
+        Me.GridEX2.HideSelection = Janus.Windows.GridEX.HideSelection.Highlight
+        Me.GridEX2.Location = New System.Drawing.Point(3, 31)
+        Me.GridEX2.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.GridEX2.Name = "GridEX2"
+        Me.GridEX2.RecordNavigator = True
+        Me.GridEX2.RowHeaderContent = Janus.Windows.GridEX.RowHeaderContent.RowIndex
+        Me.GridEX2.RowHeaders = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX2.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection
+        Me.GridEX2.Size = New System.Drawing.Size(770, 86)
+        Me.GridEX2.TabIndex = 31
+        Me.GridEX2.TabKeyBehavior = Janus.Windows.GridEX.TabKeyBehavior.NextControl
+        Me.GridEX2.TotalRowFormatStyle.BackColor = System.Drawing.SystemColors.Info
+        Me.GridEX2.TotalRowFormatStyle.FontBold = Janus.Windows.GridEX.TriState.[True]
+        Me.GridEX2.TotalRowPosition = Janus.Windows.GridEX.TotalRowPosition.BottomFixed
+        Me.GridEX2.VisualStyle = Janus.Windows.GridEX.VisualStyle.Office2007
+        '
+        'cboFDate
+        '
+        Me.cboFDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cboFDate.DisplayMember = "Text"
+        Me.cboFDate.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
+        Me.cboFDate.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboFDate.ItemHeight = 15
+        Me.cboFDate.Items.AddRange(New Object() {Me.ComboItem4, Me.ComboItem5})
+        Me.cboFDate.Location = New System.Drawing.Point(556, 68)
+        Me.cboFDate.Name = "cboFDate"
+        Me.cboFDate.Size = New System.Drawing.Size(131, 21)
+        Me.cboFDate.TabIndex = 30
+        '
+        'ComboItem4
+        '
+        Me.ComboItem4.Text = "تاریخ پرداخت"
+        '
+        'ComboItem5
+        '
+        Me.ComboItem5.Text = "تاریخ سررسید"
+        '
+        'cboFilterTR_Fix_ChequePayAction_ID
+        '
+        Me.cboFilterTR_Fix_ChequePayAction_ID.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cboFilterTR_Fix_ChequePayAction_ID.DisplayMember = "Text"
+        Me.cboFilterTR_Fix_ChequePayAction_ID.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
+        Me.cboFilterTR_Fix_ChequePayAction_ID.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboFilterTR_Fix_ChequePayAction_ID.ItemHeight = 15
+        Me.cboFilterTR_Fix_ChequePayAction_ID.Items.AddRange(New Object() {Me.ComboItem1, Me.ComboItem2, Me.ComboItem6, Me.ComboItem7, Me.ComboItem8, Me.ComboItem3})
+        Me.cboFilterTR_Fix_ChequePayAction_ID.Location = New System.Drawing.Point(119, 68)
+        Me.cboFilterTR_Fix_ChequePayAction_ID.Name = "cboFilterTR_Fix_ChequePayAction_ID"
+        Me.cboFilterTR_Fix_ChequePayAction_ID.Size = New System.Drawing.Size(137, 21)
+        Me.cboFilterTR_Fix_ChequePayAction_ID.TabIndex = 29
+        '
+        'ComboItem1
+        '
+        Me.ComboItem1.Text = "چکهای پاس نشده"
+        '
+        'ComboItem2
+        '
+        Me.ComboItem2.Text = "چکهای پاس شده"
+        '
+        'ComboItem6
+        '
+        Me.ComboItem6.Text = "چکهای استرداد شده"
+        '
+        'ComboItem7
+        '
+        Me.ComboItem7.Text = "چکهای واگذار شده"
+        '
+        'ComboItem8
+        '
+        Me.ComboItem8.Text = "چکهای ابطال شده"
+        '
+        'ComboItem3
+        '
+        Me.ComboItem3.Text = "همه چکها"
+        '
+        'AC_ucFarsiDateAccounting1
+        '
+        Me.AC_ucFarsiDateAccounting1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.AC_ucFarsiDateAccounting1.BackColor = System.Drawing.Color.Transparent
+        Me.AC_ucFarsiDateAccounting1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.AC_ucFarsiDateAccounting1.Location = New System.Drawing.Point(693, 68)
+        Me.AC_ucFarsiDateAccounting1.Name = "AC_ucFarsiDateAccounting1"
+        Me.AC_ucFarsiDateAccounting1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.AC_ucFarsiDateAccounting1.Size = New System.Drawing.Size(87, 21)
+        Me.AC_ucFarsiDateAccounting1.TabIndex = 28
+        Me.AC_ucFarsiDateAccounting1.ucFarsiDate1 = Me.UcFarsiDate1
+        Me.AC_ucFarsiDateAccounting1.ucFarsiDate2 = Me.UcFarsiDate2
+        '
+        'UcFarsiDate1
+        '
+        Me.UcFarsiDate1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UcFarsiDate1.BackColor = System.Drawing.Color.Transparent
+        Me.UcFarsiDate1.ButtonEnabled = True
+        Me.UcFarsiDate1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcFarsiDate1.Location = New System.Drawing.Point(408, 68)
+        Me.UcFarsiDate1.LostFocusAfterSelect = False
+        Me.UcFarsiDate1.Name = "UcFarsiDate1"
+        Me.UcFarsiDate1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcFarsiDate1.Size = New System.Drawing.Size(92, 21)
+        Me.UcFarsiDate1.TabIndex = 25
+        Me.UcFarsiDate1.Value = "    /  /"
+        '
+        'UcFarsiDate2
+        '
+        Me.UcFarsiDate2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UcFarsiDate2.BackColor = System.Drawing.Color.Transparent
+        Me.UcFarsiDate2.ButtonEnabled = True
+        Me.UcFarsiDate2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcFarsiDate2.Location = New System.Drawing.Point(260, 68)
+        Me.UcFarsiDate2.LostFocusAfterSelect = False
+        Me.UcFarsiDate2.Name = "UcFarsiDate2"
+        Me.UcFarsiDate2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcFarsiDate2.Size = New System.Drawing.Size(92, 21)
+        Me.UcFarsiDate2.TabIndex = 27
+        Me.UcFarsiDate2.Value = "    /  /"
+        '
+        'lblFDate2
+        '
+        Me.lblFDate2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblFDate2.Location = New System.Drawing.Point(358, 68)
+        Me.lblFDate2.Name = "lblFDate2"
+        Me.lblFDate2.Size = New System.Drawing.Size(44, 21)
+        Me.lblFDate2.TabIndex = 26
+        Me.lblFDate2.Text = "تا تاریخ"
+        '
+        'lblFDate1
+        '
+        Me.lblFDate1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblFDate1.Location = New System.Drawing.Point(506, 68)
+        Me.lblFDate1.Name = "lblFDate1"
+        Me.lblFDate1.Size = New System.Drawing.Size(44, 21)
+        Me.lblFDate1.TabIndex = 24
+        Me.lblFDate1.Text = "از تاریخ"
+        '
+        'Bar1
+        '
+        Me.Bar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Bar1.DockSide = DevComponents.DotNetBar.eDockSide.Document
+        Me.Bar1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Bar1.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btnSelectAll, Me.btnPrintCheque, Me.ProgressBarItem1})
+        Me.Bar1.Location = New System.Drawing.Point(0, 33)
+        Me.Bar1.Name = "Bar1"
+        Me.Bar1.Size = New System.Drawing.Size(784, 33)
+        Me.Bar1.Stretch = True
+        Me.Bar1.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.Bar1.TabIndex = 23
+        Me.Bar1.TabStop = False
+        Me.Bar1.Text = "Bar1"
+        '
+        'btnSelectAll
+        '
+        Me.btnSelectAll.Image = Global.ERP_WinFormApp.My.Resources.Resources.selection
+        Me.btnSelectAll.ImageListSizeSelection = CType(-1, DevComponents.DotNetBar.eButtonImageListSelection)
+        Me.btnSelectAll.ImagePaddingHorizontal = 8
+        Me.btnSelectAll.Name = "btnSelectAll"
+        Me.btnSelectAll.Text = "انتخاب همه رکوردها"
+        Me.btnSelectAll.Tooltip = "انتخاب همه رکوردها"
+        '
+        'btnPrintCheque
+        '
+        Me.btnPrintCheque.Image = Global.ERP_WinFormApp.My.Resources.Resources.printer2
+        Me.btnPrintCheque.ImageListSizeSelection = CType(-1, DevComponents.DotNetBar.eButtonImageListSelection)
+        Me.btnPrintCheque.ImagePaddingHorizontal = 8
+        Me.btnPrintCheque.Name = "btnPrintCheque"
+        Me.btnPrintCheque.Text = "چاپ چک انتخاب شده"
+        Me.btnPrintCheque.Tooltip = "چاپ چک انتخاب شده"
+        '
+        'ProgressBarItem1
+        '
+        Me.ProgressBarItem1.ChunkGradientAngle = 0!
+        Me.ProgressBarItem1.MenuVisibility = DevComponents.DotNetBar.eMenuVisibility.VisibleAlways
+        Me.ProgressBarItem1.Name = "ProgressBarItem1"
+        Me.ProgressBarItem1.RecentlyUsed = False
+        Me.ProgressBarItem1.Visible = False
+        Me.ProgressBarItem1.Width = 200
+        '
+        'LabelX1
+        '
+        Me.LabelX1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX1.Location = New System.Drawing.Point(693, 92)
+        Me.LabelX1.Name = "LabelX1"
+        Me.LabelX1.Size = New System.Drawing.Size(87, 21)
+        Me.LabelX1.TabIndex = 16
+        Me.LabelX1.Text = "حساب بانکی"
+        '
+        'ucfTR_BankAccount
+        '
+        Me.ucfTR_BankAccount.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfTR_BankAccount.BackColor = System.Drawing.Color.Transparent
+        Me.ucfTR_BankAccount.ButtonEnabled = True
+        Me.ucfTR_BankAccount.ConnectionString = ""
+        Me.ucfTR_BankAccount.FieldCode = "RowCode"
+        Me.ucfTR_BankAccount.FieldCodeCaption = "شماره حساب"
+        Me.ucfTR_BankAccount.FieldDesc = "RowName"
+        Me.ucfTR_BankAccount.FieldDescCaption = "نام حساب"
+        Me.ucfTR_BankAccount.FieldId = "RowID"
+        Me.ucfTR_BankAccount.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfTR_BankAccount.ID = -1.0R
+        Me.ucfTR_BankAccount.Location = New System.Drawing.Point(260, 92)
+        Me.ucfTR_BankAccount.LostFocusAfterSelect = True
+        Me.ucfTR_BankAccount.Name = "ucfTR_BankAccount"
+        Me.ucfTR_BankAccount.OrderByField = "RowID"
+        Me.ucfTR_BankAccount.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowCodeAsc
+        Me.ucfTR_BankAccount.ReturnCode = ""
+        Me.ucfTR_BankAccount.ReturnDesc = ""
+        Me.ucfTR_BankAccount.ReturnId = -1.0R
+        Me.ucfTR_BankAccount.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfTR_BankAccount.Size = New System.Drawing.Size(427, 21)
+        Me.ucfTR_BankAccount.TabIndex = 15
+        Me.ucfTR_BankAccount.TableName = "TR_BankAccount"
+        Me.ucfTR_BankAccount.TextCode = Nothing
+        Me.ucfTR_BankAccount.txtCodeEnabled = True
+        Me.ucfTR_BankAccount.WhereClause = ""
+        '
+        'ucWhere1
+        '
+        Me.ucWhere1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucWhere1.BackColor = System.Drawing.Color.Transparent
+        Me.ucWhere1.btnSearch_Enabled = True
+        Me.ucWhere1.DefaultSearchField = ""
+        Me.ucWhere1.FieldNamesCommaSeprated = ""
+        Me.ucWhere1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucWhere1.GridEX_Source = Me.GridEX1
+        Me.ucWhere1.Location = New System.Drawing.Point(260, 116)
+        Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucWhere1.Name = "ucWhere1"
+        Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.AllColumns
+        Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
+        Me.ucWhere1.TabIndex = 13
+        '
+        'UcGridToolBar1
+        '
+        Me.UcGridToolBar1.BackColor = System.Drawing.Color.Transparent
+        Me.UcGridToolBar1.btnChart_Visible = True
+        Me.UcGridToolBar1.btnChartImage = CType(resources.GetObject("UcGridToolBar1.btnChartImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnDelete_Visible = True
+        Me.UcGridToolBar1.btnDeleteImage = CType(resources.GetObject("UcGridToolBar1.btnDeleteImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnEdit_Visible = True
+        Me.UcGridToolBar1.btnEditImage = CType(resources.GetObject("UcGridToolBar1.btnEditImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnExit_Visible = True
+        Me.UcGridToolBar1.btnExitImage = CType(resources.GetObject("UcGridToolBar1.btnExitImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnFastReports_Visible = True
+        Me.UcGridToolBar1.btnFastReportsImage = CType(resources.GetObject("UcGridToolBar1.btnFastReportsImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnGridSettings_Visible = True
+        Me.UcGridToolBar1.btnGridSettingsImage = CType(resources.GetObject("UcGridToolBar1.btnGridSettingsImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnNew_Visible = False
+        Me.UcGridToolBar1.btnNewImage = CType(resources.GetObject("UcGridToolBar1.btnNewImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnPrintGrid_Visible = True
+        Me.UcGridToolBar1.btnPrintGridImage = CType(resources.GetObject("UcGridToolBar1.btnPrintGridImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnSaveXls_Visible = True
+        Me.UcGridToolBar1.btnSaveXLSImage = CType(resources.GetObject("UcGridToolBar1.btnSaveXLSImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnSearch_Visible = True
+        Me.UcGridToolBar1.btnSearchImage = CType(resources.GetObject("UcGridToolBar1.btnSearchImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnView_Visible = True
+        Me.UcGridToolBar1.btnViewImage = CType(resources.GetObject("UcGridToolBar1.btnViewImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.ConnectionString = Nothing
+        Me.UcGridToolBar1.DataTableChart = Nothing
+        Me.UcGridToolBar1.DataTableFastReport = Nothing
+        Me.UcGridToolBar1.DataTableFastReportParams = Nothing
+        Me.UcGridToolBar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.UcGridToolBar1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcGridToolBar1.Grid_EX = Me.GridEX1
+        Me.UcGridToolBar1.Location = New System.Drawing.Point(0, 0)
+        Me.UcGridToolBar1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.UcGridToolBar1.Name = "UcGridToolBar1"
+        Me.UcGridToolBar1.OwenerForm = Me
+        Me.UcGridToolBar1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcGridToolBar1.Size = New System.Drawing.Size(784, 33)
+        Me.UcGridToolBar1.TabIndex = 12
+        Me.UcGridToolBar1.UniqName = Nothing
+        Me.UcGridToolBar1.UniqNameReport = Nothing
+        '
+        'btnAccountTreeStructure
+        '
+        Me.btnAccountTreeStructure.Image = Global.ERP_WinFormApp.My.Resources.Resources.branch
+        Me.btnAccountTreeStructure.ImageListSizeSelection = CType(-1, DevComponents.DotNetBar.eButtonImageListSelection)
+        Me.btnAccountTreeStructure.ImagePaddingHorizontal = 8
+        Me.btnAccountTreeStructure.Name = "btnAccountTreeStructure"
+        Me.btnAccountTreeStructure.Text = "ساختار درختی حسابها"
+        Me.btnAccountTreeStructure.Tooltip = "ساختار درختی حسابها"
+        '
+        'TR_FrmSelectChequePayH
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(784, 564)
+        Me.Controls.Add(Me.PanelBackGround)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Name = "TR_FrmSelectChequePayH"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Text = "چکهای پرداختی"
+        Me.PanelBackGround.ResumeLayout(False)
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer1.Panel1.ResumeLayout(False)
+        Me.SplitContainer1.Panel2.ResumeLayout(False)
+        Me.SplitContainer1.ResumeLayout(False)
+        CType(Me.GridEX2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.Bar1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents PanelBackGround As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents GridEX1 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents ucWhere1 As MelriRia.ucWhereBuilder
+    Friend WithEvents UcGridToolBar1 As MelriRia.ucGridToolBar
+    Friend WithEvents ucWhere2 As MelriRia.ucWhereBuilder2
+    Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ucfTR_BankAccount As MelriRia.ucFKSelector
+    Friend WithEvents btnAccountTreeStructure As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents Bar1 As DevComponents.DotNetBar.Bar
+    Friend WithEvents ProgressBarItem1 As DevComponents.DotNetBar.ProgressBarItem
+    Friend WithEvents btnSelectAll As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents AC_ucFarsiDateAccounting1 As AC_ucFarsiDateAccounting
+    Friend WithEvents UcFarsiDate1 As MelriRia.ucFarsiDate
+    Friend WithEvents UcFarsiDate2 As MelriRia.ucFarsiDate
+    Friend WithEvents lblFDate2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lblFDate1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents cboFilterTR_Fix_ChequePayAction_ID As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents ComboItem1 As DevComponents.Editors.ComboItem
+    Friend WithEvents ComboItem2 As DevComponents.Editors.ComboItem
+    Friend WithEvents ComboItem3 As DevComponents.Editors.ComboItem
+    Friend WithEvents cboFDate As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents ComboItem4 As DevComponents.Editors.ComboItem
+    Friend WithEvents ComboItem5 As DevComponents.Editors.ComboItem
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents GridEX2 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents btnCancelLastOperation As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents ComboItem6 As DevComponents.Editors.ComboItem
+    Friend WithEvents ComboItem7 As DevComponents.Editors.ComboItem
+    Friend WithEvents ComboItem8 As DevComponents.Editors.ComboItem
+    Friend WithEvents btnEdit_D As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnView_D As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents cboTR_Fix_ChequeType As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents btnPrintCheque As DevComponents.DotNetBar.ButtonItem
+End Class

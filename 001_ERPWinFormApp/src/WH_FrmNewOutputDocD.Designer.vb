@@ -1,0 +1,507 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class WH_FrmNewOutputDocD
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(WH_FrmNewOutputDocD))
+        Me.PanelBackground = New DevComponents.DotNetBar.PanelEx()
+        Me.chkCM_MeasureUnit = New DevComponents.DotNetBar.Controls.CheckBoxX()
+        Me.chkCM_GoodTechnicalNoH = New DevComponents.DotNetBar.Controls.CheckBoxX()
+        Me.txtBarcode = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtSearchBarcode = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtTotalPrice = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.LabelX12 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX13 = New DevComponents.DotNetBar.LabelX()
+        Me.ucmUnitPrice = New MelriRia.ucMoney()
+        Me.LabelX10 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX11 = New DevComponents.DotNetBar.LabelX()
+        Me.txtCM_Good_ID_N = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.btnSelect_CM_Good = New DevComponents.DotNetBar.ButtonX()
+        Me.LabelX7 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX9 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX8 = New DevComponents.DotNetBar.LabelX()
+        Me.txtQuantity = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.LabelX6 = New DevComponents.DotNetBar.LabelX()
+        Me.ucfCM_MeasureUnit = New MelriRia.ucFKSelector2()
+        Me.ucfCM_GoodTechnicalNoH = New MelriRia.ucFKSelector2()
+        Me.LabelX1 = New DevComponents.DotNetBar.LabelX()
+        Me.btnSaveAndClose = New DevComponents.DotNetBar.ButtonX()
+        Me.btnExit = New DevComponents.DotNetBar.ButtonX()
+        Me.btnSaveAndNew = New DevComponents.DotNetBar.ButtonX()
+        Me.txtRowDesc = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.LabelX2 = New DevComponents.DotNetBar.LabelX()
+        Me.CM_ucGoodBarcodeSearch1 = New ERP_WinFormApp.CM_ucGoodBarcodeSearch()
+        Me.lblAlarm = New DevComponents.DotNetBar.LabelX()
+        Me.PanelBackground.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'PanelBackground
+        '
+        Me.PanelBackground.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelBackground.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelBackground.Controls.Add(Me.lblAlarm)
+        Me.PanelBackground.Controls.Add(Me.chkCM_MeasureUnit)
+        Me.PanelBackground.Controls.Add(Me.chkCM_GoodTechnicalNoH)
+        Me.PanelBackground.Controls.Add(Me.txtBarcode)
+        Me.PanelBackground.Controls.Add(Me.txtSearchBarcode)
+        Me.PanelBackground.Controls.Add(Me.txtTotalPrice)
+        Me.PanelBackground.Controls.Add(Me.LabelX12)
+        Me.PanelBackground.Controls.Add(Me.LabelX13)
+        Me.PanelBackground.Controls.Add(Me.ucmUnitPrice)
+        Me.PanelBackground.Controls.Add(Me.LabelX10)
+        Me.PanelBackground.Controls.Add(Me.LabelX11)
+        Me.PanelBackground.Controls.Add(Me.txtCM_Good_ID_N)
+        Me.PanelBackground.Controls.Add(Me.btnSelect_CM_Good)
+        Me.PanelBackground.Controls.Add(Me.LabelX7)
+        Me.PanelBackground.Controls.Add(Me.LabelX9)
+        Me.PanelBackground.Controls.Add(Me.LabelX8)
+        Me.PanelBackground.Controls.Add(Me.txtQuantity)
+        Me.PanelBackground.Controls.Add(Me.LabelX6)
+        Me.PanelBackground.Controls.Add(Me.ucfCM_MeasureUnit)
+        Me.PanelBackground.Controls.Add(Me.ucfCM_GoodTechnicalNoH)
+        Me.PanelBackground.Controls.Add(Me.LabelX1)
+        Me.PanelBackground.Controls.Add(Me.btnSaveAndClose)
+        Me.PanelBackground.Controls.Add(Me.btnExit)
+        Me.PanelBackground.Controls.Add(Me.btnSaveAndNew)
+        Me.PanelBackground.Controls.Add(Me.txtRowDesc)
+        Me.PanelBackground.Controls.Add(Me.LabelX2)
+        Me.PanelBackground.Controls.Add(Me.CM_ucGoodBarcodeSearch1)
+        Me.PanelBackground.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelBackground.Location = New System.Drawing.Point(0, 0)
+        Me.PanelBackground.Name = "PanelBackground"
+        Me.PanelBackground.Size = New System.Drawing.Size(521, 300)
+        Me.PanelBackground.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelBackground.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelBackground.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelBackground.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelBackground.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelBackground.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelBackground.Style.GradientAngle = 90
+        Me.PanelBackground.TabIndex = 0
+        '
+        'chkCM_MeasureUnit
+        '
+        Me.chkCM_MeasureUnit.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.chkCM_MeasureUnit.Location = New System.Drawing.Point(412, 126)
+        Me.chkCM_MeasureUnit.Name = "chkCM_MeasureUnit"
+        Me.chkCM_MeasureUnit.Size = New System.Drawing.Size(97, 21)
+        Me.chkCM_MeasureUnit.TabIndex = 47
+        Me.chkCM_MeasureUnit.TabStop = False
+        Me.chkCM_MeasureUnit.Text = "واحد سنجش"
+        '
+        'chkCM_GoodTechnicalNoH
+        '
+        Me.chkCM_GoodTechnicalNoH.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.chkCM_GoodTechnicalNoH.Location = New System.Drawing.Point(412, 69)
+        Me.chkCM_GoodTechnicalNoH.Name = "chkCM_GoodTechnicalNoH"
+        Me.chkCM_GoodTechnicalNoH.Size = New System.Drawing.Size(97, 21)
+        Me.chkCM_GoodTechnicalNoH.TabIndex = 46
+        Me.chkCM_GoodTechnicalNoH.TabStop = False
+        Me.chkCM_GoodTechnicalNoH.Text = "شماره فنی"
+        '
+        'txtBarcode
+        '
+        Me.txtBarcode.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtBarcode.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtBarcode.Border.Class = "TextBoxBorder"
+        Me.txtBarcode.FocusHighlightEnabled = True
+        Me.txtBarcode.Location = New System.Drawing.Point(249, 40)
+        Me.txtBarcode.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtBarcode.Name = "txtBarcode"
+        Me.txtBarcode.ReadOnly = True
+        Me.txtBarcode.Size = New System.Drawing.Size(112, 23)
+        Me.txtBarcode.TabIndex = 45
+        Me.txtBarcode.TabStop = False
+        '
+        'txtSearchBarcode
+        '
+        Me.txtSearchBarcode.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        '
+        '
+        '
+        Me.txtSearchBarcode.Border.Class = "TextBoxBorder"
+        Me.txtSearchBarcode.Location = New System.Drawing.Point(214, 11)
+        Me.txtSearchBarcode.Name = "txtSearchBarcode"
+        Me.txtSearchBarcode.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.txtSearchBarcode.Size = New System.Drawing.Size(176, 23)
+        Me.txtSearchBarcode.TabIndex = 0
+        Me.txtSearchBarcode.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.txtSearchBarcode.WatermarkColor = System.Drawing.Color.LightGray
+        Me.txtSearchBarcode.WatermarkFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Italic, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.txtSearchBarcode.WatermarkText = "جستجوی بارکد کالا"
+        '
+        'txtTotalPrice
+        '
+        Me.txtTotalPrice.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtTotalPrice.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtTotalPrice.Border.Class = "TextBoxBorder"
+        Me.txtTotalPrice.FocusHighlightEnabled = True
+        Me.txtTotalPrice.Location = New System.Drawing.Point(251, 182)
+        Me.txtTotalPrice.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtTotalPrice.Name = "txtTotalPrice"
+        Me.txtTotalPrice.ReadOnly = True
+        Me.txtTotalPrice.Size = New System.Drawing.Size(139, 23)
+        Me.txtTotalPrice.TabIndex = 8
+        Me.txtTotalPrice.TabStop = False
+        Me.txtTotalPrice.Text = "0"
+        Me.txtTotalPrice.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'LabelX12
+        '
+        Me.LabelX12.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX12.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.LabelX12.ForeColor = System.Drawing.Color.Maroon
+        Me.LabelX12.Location = New System.Drawing.Point(396, 181)
+        Me.LabelX12.Name = "LabelX12"
+        Me.LabelX12.Size = New System.Drawing.Size(10, 23)
+        Me.LabelX12.TabIndex = 44
+        Me.LabelX12.Text = "*"
+        '
+        'LabelX13
+        '
+        Me.LabelX13.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX13.Location = New System.Drawing.Point(412, 182)
+        Me.LabelX13.Name = "LabelX13"
+        Me.LabelX13.Size = New System.Drawing.Size(97, 23)
+        Me.LabelX13.TabIndex = 43
+        Me.LabelX13.Text = "جمع مبلغ"
+        '
+        'ucmUnitPrice
+        '
+        Me.ucmUnitPrice.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucmUnitPrice.BackColor = System.Drawing.Color.Transparent
+        Me.ucmUnitPrice.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucmUnitPrice.Location = New System.Drawing.Point(251, 154)
+        Me.ucmUnitPrice.LostFocusAfterSelect = True
+        Me.ucmUnitPrice.Name = "ucmUnitPrice"
+        Me.ucmUnitPrice.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucmUnitPrice.Size = New System.Drawing.Size(139, 21)
+        Me.ucmUnitPrice.TabIndex = 7
+        Me.ucmUnitPrice.txtMoneyBackColor = System.Drawing.SystemColors.Window
+        Me.ucmUnitPrice.txtMoneyReadOnly = False
+        Me.ucmUnitPrice.txtMoneyTabStop = True
+        Me.ucmUnitPrice.Value = New Decimal(New Integer() {0, 0, 0, 0})
+        '
+        'LabelX10
+        '
+        Me.LabelX10.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX10.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.LabelX10.ForeColor = System.Drawing.Color.Maroon
+        Me.LabelX10.Location = New System.Drawing.Point(396, 154)
+        Me.LabelX10.Name = "LabelX10"
+        Me.LabelX10.Size = New System.Drawing.Size(10, 23)
+        Me.LabelX10.TabIndex = 41
+        Me.LabelX10.Text = "*"
+        '
+        'LabelX11
+        '
+        Me.LabelX11.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX11.Location = New System.Drawing.Point(412, 154)
+        Me.LabelX11.Name = "LabelX11"
+        Me.LabelX11.Size = New System.Drawing.Size(97, 21)
+        Me.LabelX11.TabIndex = 40
+        Me.LabelX11.Text = "بهای واحد"
+        '
+        'txtCM_Good_ID_N
+        '
+        Me.txtCM_Good_ID_N.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtCM_Good_ID_N.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtCM_Good_ID_N.Border.Class = "TextBoxBorder"
+        Me.txtCM_Good_ID_N.FocusHighlightEnabled = True
+        Me.txtCM_Good_ID_N.Location = New System.Drawing.Point(9, 40)
+        Me.txtCM_Good_ID_N.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtCM_Good_ID_N.Name = "txtCM_Good_ID_N"
+        Me.txtCM_Good_ID_N.ReadOnly = True
+        Me.txtCM_Good_ID_N.Size = New System.Drawing.Size(239, 23)
+        Me.txtCM_Good_ID_N.TabIndex = 3
+        Me.txtCM_Good_ID_N.TabStop = False
+        '
+        'btnSelect_CM_Good
+        '
+        Me.btnSelect_CM_Good.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSelect_CM_Good.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSelect_CM_Good.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnSelect_CM_Good.Location = New System.Drawing.Point(363, 40)
+        Me.btnSelect_CM_Good.Name = "btnSelect_CM_Good"
+        Me.btnSelect_CM_Good.Size = New System.Drawing.Size(27, 23)
+        Me.btnSelect_CM_Good.TabIndex = 2
+        Me.btnSelect_CM_Good.Text = "..."
+        Me.btnSelect_CM_Good.Tooltip = "F2"
+        '
+        'LabelX7
+        '
+        Me.LabelX7.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX7.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.LabelX7.ForeColor = System.Drawing.Color.Maroon
+        Me.LabelX7.Location = New System.Drawing.Point(396, 40)
+        Me.LabelX7.Name = "LabelX7"
+        Me.LabelX7.Size = New System.Drawing.Size(10, 23)
+        Me.LabelX7.TabIndex = 39
+        Me.LabelX7.Text = "*"
+        '
+        'LabelX9
+        '
+        Me.LabelX9.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX9.Location = New System.Drawing.Point(412, 40)
+        Me.LabelX9.Name = "LabelX9"
+        Me.LabelX9.Size = New System.Drawing.Size(97, 23)
+        Me.LabelX9.TabIndex = 38
+        Me.LabelX9.Text = "کالا"
+        '
+        'LabelX8
+        '
+        Me.LabelX8.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX8.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.LabelX8.ForeColor = System.Drawing.Color.Maroon
+        Me.LabelX8.Location = New System.Drawing.Point(396, 97)
+        Me.LabelX8.Name = "LabelX8"
+        Me.LabelX8.Size = New System.Drawing.Size(10, 23)
+        Me.LabelX8.TabIndex = 35
+        Me.LabelX8.Text = "*"
+        '
+        'txtQuantity
+        '
+        Me.txtQuantity.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        '
+        '
+        '
+        Me.txtQuantity.Border.Class = "TextBoxBorder"
+        Me.txtQuantity.FocusHighlightEnabled = True
+        Me.txtQuantity.Location = New System.Drawing.Point(289, 97)
+        Me.txtQuantity.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtQuantity.Name = "txtQuantity"
+        Me.txtQuantity.Size = New System.Drawing.Size(101, 23)
+        Me.txtQuantity.TabIndex = 5
+        Me.txtQuantity.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'LabelX6
+        '
+        Me.LabelX6.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX6.Location = New System.Drawing.Point(412, 97)
+        Me.LabelX6.Name = "LabelX6"
+        Me.LabelX6.Size = New System.Drawing.Size(97, 23)
+        Me.LabelX6.TabIndex = 31
+        Me.LabelX6.Text = "مقدار"
+        '
+        'ucfCM_MeasureUnit
+        '
+        Me.ucfCM_MeasureUnit.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfCM_MeasureUnit.BackColor = System.Drawing.Color.Transparent
+        Me.ucfCM_MeasureUnit.ButtonEnabled = True
+        Me.ucfCM_MeasureUnit.ConnectionString = ""
+        Me.ucfCM_MeasureUnit.FieldDesc = "RowName"
+        Me.ucfCM_MeasureUnit.FieldDescCaption = "نام واحد اندازه گیری"
+        Me.ucfCM_MeasureUnit.FieldId = "RowID"
+        Me.ucfCM_MeasureUnit.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfCM_MeasureUnit.ID = -1
+        Me.ucfCM_MeasureUnit.Location = New System.Drawing.Point(122, 127)
+        Me.ucfCM_MeasureUnit.LostFocusAfterSelect = True
+        Me.ucfCM_MeasureUnit.Name = "ucfCM_MeasureUnit"
+        Me.ucfCM_MeasureUnit.OrderByField = "RowName"
+        Me.ucfCM_MeasureUnit.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.ASC
+        Me.ucfCM_MeasureUnit.ReturnDesc = ""
+        Me.ucfCM_MeasureUnit.ReturnId = -1
+        Me.ucfCM_MeasureUnit.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfCM_MeasureUnit.Size = New System.Drawing.Size(268, 21)
+        Me.ucfCM_MeasureUnit.TabIndex = 6
+        Me.ucfCM_MeasureUnit.TableName = "CM_MeasureUnit"
+        Me.ucfCM_MeasureUnit.WhereClause = ""
+        '
+        'ucfCM_GoodTechnicalNoH
+        '
+        Me.ucfCM_GoodTechnicalNoH.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfCM_GoodTechnicalNoH.BackColor = System.Drawing.Color.Transparent
+        Me.ucfCM_GoodTechnicalNoH.ButtonEnabled = True
+        Me.ucfCM_GoodTechnicalNoH.ConnectionString = ""
+        Me.ucfCM_GoodTechnicalNoH.FieldDesc = "TechnicalNo"
+        Me.ucfCM_GoodTechnicalNoH.FieldDescCaption = "شماره فنی"
+        Me.ucfCM_GoodTechnicalNoH.FieldId = "RowID"
+        Me.ucfCM_GoodTechnicalNoH.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfCM_GoodTechnicalNoH.ID = -1
+        Me.ucfCM_GoodTechnicalNoH.Location = New System.Drawing.Point(122, 69)
+        Me.ucfCM_GoodTechnicalNoH.LostFocusAfterSelect = True
+        Me.ucfCM_GoodTechnicalNoH.Name = "ucfCM_GoodTechnicalNoH"
+        Me.ucfCM_GoodTechnicalNoH.OrderByField = "RowID"
+        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.ASC
+        Me.ucfCM_GoodTechnicalNoH.ReturnDesc = ""
+        Me.ucfCM_GoodTechnicalNoH.ReturnId = -1
+        Me.ucfCM_GoodTechnicalNoH.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfCM_GoodTechnicalNoH.Size = New System.Drawing.Size(268, 21)
+        Me.ucfCM_GoodTechnicalNoH.TabIndex = 4
+        Me.ucfCM_GoodTechnicalNoH.TableName = "CM_GoodTechnicalNoH"
+        Me.ucfCM_GoodTechnicalNoH.WhereClause = ""
+        '
+        'LabelX1
+        '
+        Me.LabelX1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX1.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.LabelX1.ForeColor = System.Drawing.Color.Maroon
+        Me.LabelX1.Location = New System.Drawing.Point(396, 127)
+        Me.LabelX1.Name = "LabelX1"
+        Me.LabelX1.Size = New System.Drawing.Size(10, 23)
+        Me.LabelX1.TabIndex = 15
+        Me.LabelX1.Text = "*"
+        '
+        'btnSaveAndClose
+        '
+        Me.btnSaveAndClose.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSaveAndClose.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSaveAndClose.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnSaveAndClose.Image = Global.ERP_WinFormApp.My.Resources.Resources.disk_blue
+        Me.btnSaveAndClose.Location = New System.Drawing.Point(186, 241)
+        Me.btnSaveAndClose.Name = "btnSaveAndClose"
+        Me.btnSaveAndClose.Size = New System.Drawing.Size(101, 23)
+        Me.btnSaveAndClose.TabIndex = 11
+        Me.btnSaveAndClose.Text = "ثبت و خروج"
+        Me.btnSaveAndClose.Tooltip = "F3"
+        '
+        'btnExit
+        '
+        Me.btnExit.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnExit.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnExit.Image = Global.ERP_WinFormApp.My.Resources.Resources.arrow_left_blue
+        Me.btnExit.Location = New System.Drawing.Point(83, 241)
+        Me.btnExit.Name = "btnExit"
+        Me.btnExit.Size = New System.Drawing.Size(101, 23)
+        Me.btnExit.TabIndex = 12
+        Me.btnExit.Text = "خروج"
+        Me.btnExit.Tooltip = "Esc"
+        '
+        'btnSaveAndNew
+        '
+        Me.btnSaveAndNew.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSaveAndNew.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSaveAndNew.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnSaveAndNew.Image = Global.ERP_WinFormApp.My.Resources.Resources.disk_blue
+        Me.btnSaveAndNew.Location = New System.Drawing.Point(289, 241)
+        Me.btnSaveAndNew.Name = "btnSaveAndNew"
+        Me.btnSaveAndNew.Size = New System.Drawing.Size(101, 23)
+        Me.btnSaveAndNew.TabIndex = 10
+        Me.btnSaveAndNew.Text = "ثبت و جدید"
+        Me.btnSaveAndNew.Tooltip = "F2"
+        '
+        'txtRowDesc
+        '
+        Me.txtRowDesc.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        '
+        '
+        '
+        Me.txtRowDesc.Border.Class = "TextBoxBorder"
+        Me.txtRowDesc.FocusHighlightEnabled = True
+        Me.txtRowDesc.Location = New System.Drawing.Point(12, 211)
+        Me.txtRowDesc.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtRowDesc.Name = "txtRowDesc"
+        Me.txtRowDesc.Size = New System.Drawing.Size(378, 23)
+        Me.txtRowDesc.TabIndex = 9
+        '
+        'LabelX2
+        '
+        Me.LabelX2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX2.Location = New System.Drawing.Point(423, 211)
+        Me.LabelX2.Name = "LabelX2"
+        Me.LabelX2.Size = New System.Drawing.Size(86, 23)
+        Me.LabelX2.TabIndex = 1
+        Me.LabelX2.Text = "توضیحات"
+        '
+        'CM_ucGoodBarcodeSearch1
+        '
+        Me.CM_ucGoodBarcodeSearch1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CM_ucGoodBarcodeSearch1.BackColor = System.Drawing.Color.Transparent
+        Me.CM_ucGoodBarcodeSearch1.CM_Good_ID = -1
+        Me.CM_ucGoodBarcodeSearch1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.CM_ucGoodBarcodeSearch1.IsActive = ERP_Common.Enums.IsActive.All
+        Me.CM_ucGoodBarcodeSearch1.Location = New System.Drawing.Point(9, 36)
+        Me.CM_ucGoodBarcodeSearch1.Name = "CM_ucGoodBarcodeSearch1"
+        Me.CM_ucGoodBarcodeSearch1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.CM_ucGoodBarcodeSearch1.RowName = ""
+        Me.CM_ucGoodBarcodeSearch1.Size = New System.Drawing.Size(506, 210)
+        Me.CM_ucGoodBarcodeSearch1.TabIndex = 1
+        Me.CM_ucGoodBarcodeSearch1.TextBoxSearch = Me.txtSearchBarcode
+        Me.CM_ucGoodBarcodeSearch1.TextRowName = Me.txtCM_Good_ID_N
+        Me.CM_ucGoodBarcodeSearch1.Visible = False
+        '
+        'lblAlarm
+        '
+        Me.lblAlarm.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblAlarm.ForeColor = System.Drawing.Color.Maroon
+        Me.lblAlarm.Location = New System.Drawing.Point(9, 270)
+        Me.lblAlarm.Name = "lblAlarm"
+        Me.lblAlarm.Size = New System.Drawing.Size(506, 23)
+        Me.lblAlarm.TabIndex = 48
+        '
+        'WH_FrmNewOutputDocD
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 16.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(521, 300)
+        Me.Controls.Add(Me.PanelBackground)
+        Me.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.Name = "WH_FrmNewOutputDocD"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Text = "اقلام حواله"
+        Me.PanelBackground.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents PanelBackground As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents LabelX2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtRowDesc As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents btnSaveAndClose As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnExit As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnSaveAndNew As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ucfCM_GoodTechnicalNoH As MelriRia.ucFKSelector2
+    Friend WithEvents LabelX8 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtQuantity As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents LabelX6 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ucfCM_MeasureUnit As MelriRia.ucFKSelector2
+    Friend WithEvents txtCM_Good_ID_N As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents btnSelect_CM_Good As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents LabelX7 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX9 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtTotalPrice As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents LabelX12 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX13 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ucmUnitPrice As MelriRia.ucMoney
+    Friend WithEvents LabelX10 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX11 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents txtSearchBarcode As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents CM_ucGoodBarcodeSearch1 As ERP_WinFormApp.CM_ucGoodBarcodeSearch
+    Friend WithEvents txtBarcode As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents chkCM_MeasureUnit As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chkCM_GoodTechnicalNoH As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents lblAlarm As DevComponents.DotNetBar.LabelX
+End Class

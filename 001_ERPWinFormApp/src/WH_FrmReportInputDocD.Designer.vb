@@ -1,0 +1,815 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class WH_FrmReportInputDocD
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim GridEX1_DesignTimeLayout As Janus.Windows.GridEX.GridEXLayout
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(WH_FrmReportInputDocD))
+        GridEX1_DesignTimeLayout = New Janus.Windows.GridEX.GridEXLayout()
+        Me.PanelBackGround = New DevComponents.DotNetBar.PanelEx()
+        Me.ucWhere2 = New MelriRia.ucWhereBuilder2()
+        Me.GridEX1 = New Janus.Windows.GridEX.GridEX()
+        Me.Bar1 = New DevComponents.DotNetBar.Bar()
+        Me.PanelFilter = New DevComponents.DotNetBar.PanelEx()
+        Me.LabelX8 = New DevComponents.DotNetBar.LabelX()
+        Me.ucfCM_GoodCategory = New MelriRia.ucFKSelector()
+        Me.LabelX7 = New DevComponents.DotNetBar.LabelX()
+        Me.ucfGN_Person = New MelriRia.ucFKSelector()
+        Me.LabelX5 = New DevComponents.DotNetBar.LabelX()
+        Me.ucfWH_Warehouse_ID_From = New MelriRia.ucFKSelector2()
+        Me.ucfWH_Fix_InputDocHType_2 = New MelriRia.ucFKSelector2()
+        Me.ucfWH_Fix_InputDocHType = New MelriRia.ucFKSelector2()
+        Me.LabelX2 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX1 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX4 = New DevComponents.DotNetBar.LabelX()
+        Me.ucfCM_GoodTechnicalNoH = New MelriRia.ucFKSelector2()
+        Me.btnRemove_CM_Good = New DevComponents.DotNetBar.ButtonX()
+        Me.txtBarcode = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtCM_Good_ID_N = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.btnSelect_CM_Good = New DevComponents.DotNetBar.ButtonX()
+        Me.LabelX9 = New DevComponents.DotNetBar.LabelX()
+        Me.LabelX3 = New DevComponents.DotNetBar.LabelX()
+        Me.ucfWH_Warehouse = New MelriRia.ucFKSelector2()
+        Me.chkFilter_FDateOrDocNo = New DevComponents.DotNetBar.Controls.CheckBoxX()
+        Me.PanelEx1 = New DevComponents.DotNetBar.PanelEx()
+        Me.optFDate = New DevComponents.DotNetBar.Controls.CheckBoxX()
+        Me.optDocNo = New DevComponents.DotNetBar.Controls.CheckBoxX()
+        Me.txtDocNo2 = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.txtDocNo1 = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.lblDocNo2 = New DevComponents.DotNetBar.LabelX()
+        Me.lblDocNo1 = New DevComponents.DotNetBar.LabelX()
+        Me.UcFarsiDate2 = New MelriRia.ucFarsiDate()
+        Me.lblFDate2 = New DevComponents.DotNetBar.LabelX()
+        Me.lblFDate1 = New DevComponents.DotNetBar.LabelX()
+        Me.UcFarsiDate1 = New MelriRia.ucFarsiDate()
+        Me.ucWhere1 = New MelriRia.ucWhereBuilder()
+        Me.UcGridToolBar1 = New MelriRia.ucGridToolBar()
+        Me.ProgressBarItem1 = New DevComponents.DotNetBar.ProgressBarItem()
+        Me.btnGN_Appendix = New DevComponents.DotNetBar.ButtonItem()
+        Me.btnSelectAll = New DevComponents.DotNetBar.ButtonItem()
+        Me.PanelBackGround.SuspendLayout()
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.Bar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.PanelFilter.SuspendLayout()
+        Me.PanelEx1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'PanelBackGround
+        '
+        Me.PanelBackGround.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelBackGround.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelBackGround.Controls.Add(Me.ucWhere2)
+        Me.PanelBackGround.Controls.Add(Me.GridEX1)
+        Me.PanelBackGround.Controls.Add(Me.Bar1)
+        Me.PanelBackGround.Controls.Add(Me.PanelFilter)
+        Me.PanelBackGround.Controls.Add(Me.ucWhere1)
+        Me.PanelBackGround.Controls.Add(Me.UcGridToolBar1)
+        Me.PanelBackGround.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PanelBackGround.Location = New System.Drawing.Point(0, 0)
+        Me.PanelBackGround.Name = "PanelBackGround"
+        Me.PanelBackGround.Size = New System.Drawing.Size(784, 564)
+        '
+        '
+        '
+        Me.PanelBackGround.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelBackGround.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelBackGround.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelBackGround.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelBackGround.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelBackGround.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelBackGround.Style.GradientAngle = 90
+        Me.PanelBackGround.TabIndex = 0
+        '
+        'ucWhere2
+        '
+        Me.ucWhere2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucWhere2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucWhere2.GridEX_Source = Me.GridEX1
+        Me.ucWhere2.Location = New System.Drawing.Point(120, 198)
+        Me.ucWhere2.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucWhere2.Name = "ucWhere2"
+        Me.ucWhere2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucWhere2.Size = New System.Drawing.Size(661, 228)
+        Me.ucWhere2.TabIndex = 1
+        Me.ucWhere2.Visible = False
+        '
+        'GridEX1
+        '
+        Me.GridEX1.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.[False]
+        Me.GridEX1.AllowRemoveColumns = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GridEX1.BuiltInTextsData = resources.GetString("GridEX1.BuiltInTextsData")
+        Me.GridEX1.CellToolTip = Janus.Windows.GridEX.CellToolTip.Caption
+        GridEX1_DesignTimeLayout.LayoutString = resources.GetString("GridEX1_DesignTimeLayout.LayoutString")
+        Me.GridEX1.DesignTimeLayout = GridEX1_DesignTimeLayout
+        Me.GridEX1.Font = New System.Drawing.Font("Tahoma", 8.25!)
+        Me.GridEX1.GridLineStyle = Janus.Windows.GridEX.GridLineStyle.Dotted
+        Me.GridEX1.GroupByBoxVisible = False
+        Me.GridEX1.GroupMode = Janus.Windows.GridEX.GroupMode.Collapsed
+        Me.GridEX1.GroupRowFormatStyle.FontBold = Janus.Windows.GridEX.TriState.[False]
+        Me.GridEX1.GroupTotals = Janus.Windows.GridEX.GroupTotals.Auto
+        Me.GridEX1.HideSelection = Janus.Windows.GridEX.HideSelection.Highlight
+        Me.GridEX1.Location = New System.Drawing.Point(4, 226)
+        Me.GridEX1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.GridEX1.Name = "GridEX1"
+        Me.GridEX1.RecordNavigator = True
+        Me.GridEX1.RowHeaderContent = Janus.Windows.GridEX.RowHeaderContent.Position
+        Me.GridEX1.RowHeaders = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection
+        Me.GridEX1.Size = New System.Drawing.Size(776, 334)
+        Me.GridEX1.TabIndex = 2
+        Me.GridEX1.TabKeyBehavior = Janus.Windows.GridEX.TabKeyBehavior.ControlNavigation
+        Me.GridEX1.TotalRow = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.TotalRowFormatStyle.BackColor = System.Drawing.SystemColors.Info
+        Me.GridEX1.TotalRowFormatStyle.FontBold = Janus.Windows.GridEX.TriState.[False]
+        Me.GridEX1.TotalRowPosition = Janus.Windows.GridEX.TotalRowPosition.BottomFixed
+        Me.GridEX1.VisualStyle = Janus.Windows.GridEX.VisualStyle.Office2003
+        '
+        'Bar1
+        '
+        Me.Bar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Bar1.DockSide = DevComponents.DotNetBar.eDockSide.Document
+        Me.Bar1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Bar1.Location = New System.Drawing.Point(0, 33)
+        Me.Bar1.Name = "Bar1"
+        Me.Bar1.Size = New System.Drawing.Size(784, 2)
+        Me.Bar1.Stretch = True
+        Me.Bar1.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.Bar1.TabIndex = 21
+        Me.Bar1.TabStop = False
+        Me.Bar1.Text = "Bar1"
+        '
+        'PanelFilter
+        '
+        Me.PanelFilter.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.PanelFilter.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelFilter.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelFilter.Controls.Add(Me.LabelX8)
+        Me.PanelFilter.Controls.Add(Me.ucfCM_GoodCategory)
+        Me.PanelFilter.Controls.Add(Me.LabelX7)
+        Me.PanelFilter.Controls.Add(Me.ucfGN_Person)
+        Me.PanelFilter.Controls.Add(Me.LabelX5)
+        Me.PanelFilter.Controls.Add(Me.ucfWH_Warehouse_ID_From)
+        Me.PanelFilter.Controls.Add(Me.ucfWH_Fix_InputDocHType_2)
+        Me.PanelFilter.Controls.Add(Me.ucfWH_Fix_InputDocHType)
+        Me.PanelFilter.Controls.Add(Me.LabelX2)
+        Me.PanelFilter.Controls.Add(Me.LabelX1)
+        Me.PanelFilter.Controls.Add(Me.LabelX4)
+        Me.PanelFilter.Controls.Add(Me.ucfCM_GoodTechnicalNoH)
+        Me.PanelFilter.Controls.Add(Me.btnRemove_CM_Good)
+        Me.PanelFilter.Controls.Add(Me.txtBarcode)
+        Me.PanelFilter.Controls.Add(Me.txtCM_Good_ID_N)
+        Me.PanelFilter.Controls.Add(Me.btnSelect_CM_Good)
+        Me.PanelFilter.Controls.Add(Me.LabelX9)
+        Me.PanelFilter.Controls.Add(Me.LabelX3)
+        Me.PanelFilter.Controls.Add(Me.ucfWH_Warehouse)
+        Me.PanelFilter.Controls.Add(Me.chkFilter_FDateOrDocNo)
+        Me.PanelFilter.Controls.Add(Me.PanelEx1)
+        Me.PanelFilter.Controls.Add(Me.txtDocNo2)
+        Me.PanelFilter.Controls.Add(Me.txtDocNo1)
+        Me.PanelFilter.Controls.Add(Me.lblDocNo2)
+        Me.PanelFilter.Controls.Add(Me.lblDocNo1)
+        Me.PanelFilter.Controls.Add(Me.UcFarsiDate2)
+        Me.PanelFilter.Controls.Add(Me.lblFDate2)
+        Me.PanelFilter.Controls.Add(Me.lblFDate1)
+        Me.PanelFilter.Controls.Add(Me.UcFarsiDate1)
+        Me.PanelFilter.Location = New System.Drawing.Point(4, 37)
+        Me.PanelFilter.Name = "PanelFilter"
+        Me.PanelFilter.Size = New System.Drawing.Size(776, 158)
+        '
+        '
+        '
+        Me.PanelFilter.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelFilter.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelFilter.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelFilter.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelFilter.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelFilter.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelFilter.Style.GradientAngle = 90
+        Me.PanelFilter.TabIndex = 0
+        '
+        'LabelX8
+        '
+        Me.LabelX8.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX8.Location = New System.Drawing.Point(703, 132)
+        Me.LabelX8.Name = "LabelX8"
+        Me.LabelX8.Size = New System.Drawing.Size(70, 21)
+        Me.LabelX8.TabIndex = 32
+        Me.LabelX8.Text = "طبقه بندی کالا"
+        '
+        'ucfCM_GoodCategory
+        '
+        Me.ucfCM_GoodCategory.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfCM_GoodCategory.BackColor = System.Drawing.Color.Transparent
+        Me.ucfCM_GoodCategory.ButtonEnabled = True
+        Me.ucfCM_GoodCategory.ConnectionString = ""
+        Me.ucfCM_GoodCategory.FieldCode = "FullRowCode"
+        Me.ucfCM_GoodCategory.FieldCodeCaption = "کد طبقه بندی"
+        Me.ucfCM_GoodCategory.FieldDesc = "FullRowName"
+        Me.ucfCM_GoodCategory.FieldDescCaption = "نام طبقه بندی"
+        Me.ucfCM_GoodCategory.FieldId = "RowID"
+        Me.ucfCM_GoodCategory.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfCM_GoodCategory.ID = -1.0R
+        Me.ucfCM_GoodCategory.Location = New System.Drawing.Point(310, 132)
+        Me.ucfCM_GoodCategory.LostFocusAfterSelect = True
+        Me.ucfCM_GoodCategory.Name = "ucfCM_GoodCategory"
+        Me.ucfCM_GoodCategory.OrderByField = "FullRowCode"
+        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfCM_GoodCategory.ReturnCode = ""
+        Me.ucfCM_GoodCategory.ReturnDesc = ""
+        Me.ucfCM_GoodCategory.ReturnId = -1.0R
+        Me.ucfCM_GoodCategory.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfCM_GoodCategory.Size = New System.Drawing.Size(389, 21)
+        Me.ucfCM_GoodCategory.TabIndex = 31
+        Me.ucfCM_GoodCategory.TableName = "CM_GoodCategory"
+        Me.ucfCM_GoodCategory.TextCode = Nothing
+        Me.ucfCM_GoodCategory.txtCodeEnabled = True
+        Me.ucfCM_GoodCategory.WhereClause = ""
+        '
+        'LabelX7
+        '
+        Me.LabelX7.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX7.Location = New System.Drawing.Point(703, 108)
+        Me.LabelX7.Name = "LabelX7"
+        Me.LabelX7.Size = New System.Drawing.Size(70, 21)
+        Me.LabelX7.TabIndex = 17
+        Me.LabelX7.Text = "تحویل دهنده"
+        '
+        'ucfGN_Person
+        '
+        Me.ucfGN_Person.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfGN_Person.BackColor = System.Drawing.Color.Transparent
+        Me.ucfGN_Person.ButtonEnabled = True
+        Me.ucfGN_Person.ConnectionString = ""
+        Me.ucfGN_Person.FieldCode = "RowCode"
+        Me.ucfGN_Person.FieldCodeCaption = "کد شخص/شرکت"
+        Me.ucfGN_Person.FieldDesc = "RowName"
+        Me.ucfGN_Person.FieldDescCaption = "نام شخص/شرکت"
+        Me.ucfGN_Person.FieldId = "RowID"
+        Me.ucfGN_Person.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfGN_Person.ID = -1.0R
+        Me.ucfGN_Person.Location = New System.Drawing.Point(310, 108)
+        Me.ucfGN_Person.LostFocusAfterSelect = True
+        Me.ucfGN_Person.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucfGN_Person.Name = "ucfGN_Person"
+        Me.ucfGN_Person.OrderByField = "RowCodeSort"
+        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfGN_Person.ReturnCode = ""
+        Me.ucfGN_Person.ReturnDesc = ""
+        Me.ucfGN_Person.ReturnId = -1.0R
+        Me.ucfGN_Person.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfGN_Person.Size = New System.Drawing.Size(389, 21)
+        Me.ucfGN_Person.TabIndex = 18
+        Me.ucfGN_Person.TableName = "GN_Person"
+        Me.ucfGN_Person.TextCode = Nothing
+        Me.ucfGN_Person.txtCodeEnabled = True
+        Me.ucfGN_Person.WhereClause = ""
+        '
+        'LabelX5
+        '
+        Me.LabelX5.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX5.Location = New System.Drawing.Point(241, 76)
+        Me.LabelX5.Name = "LabelX5"
+        Me.LabelX5.Size = New System.Drawing.Size(63, 21)
+        Me.LabelX5.TabIndex = 29
+        Me.LabelX5.Text = "انتقالی از انبار"
+        '
+        'ucfWH_Warehouse_ID_From
+        '
+        Me.ucfWH_Warehouse_ID_From.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfWH_Warehouse_ID_From.BackColor = System.Drawing.Color.Transparent
+        Me.ucfWH_Warehouse_ID_From.ButtonEnabled = True
+        Me.ucfWH_Warehouse_ID_From.ConnectionString = ""
+        Me.ucfWH_Warehouse_ID_From.FieldDesc = "RowName"
+        Me.ucfWH_Warehouse_ID_From.FieldDescCaption = "نام انبار"
+        Me.ucfWH_Warehouse_ID_From.FieldId = "RowID"
+        Me.ucfWH_Warehouse_ID_From.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfWH_Warehouse_ID_From.ID = -1.0R
+        Me.ucfWH_Warehouse_ID_From.Location = New System.Drawing.Point(3, 76)
+        Me.ucfWH_Warehouse_ID_From.LostFocusAfterSelect = True
+        Me.ucfWH_Warehouse_ID_From.Name = "ucfWH_Warehouse_ID_From"
+        Me.ucfWH_Warehouse_ID_From.OrderByField = "RowName"
+        Me.ucfWH_Warehouse_ID_From.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfWH_Warehouse_ID_From.ReturnDesc = ""
+        Me.ucfWH_Warehouse_ID_From.ReturnId = -1.0R
+        Me.ucfWH_Warehouse_ID_From.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfWH_Warehouse_ID_From.Size = New System.Drawing.Size(232, 21)
+        Me.ucfWH_Warehouse_ID_From.TabIndex = 30
+        Me.ucfWH_Warehouse_ID_From.TableName = "WH_Warehouse"
+        Me.ucfWH_Warehouse_ID_From.WhereClause = ""
+        '
+        'ucfWH_Fix_InputDocHType_2
+        '
+        Me.ucfWH_Fix_InputDocHType_2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfWH_Fix_InputDocHType_2.BackColor = System.Drawing.Color.Transparent
+        Me.ucfWH_Fix_InputDocHType_2.ButtonEnabled = True
+        Me.ucfWH_Fix_InputDocHType_2.ConnectionString = ""
+        Me.ucfWH_Fix_InputDocHType_2.FieldDesc = "Caption"
+        Me.ucfWH_Fix_InputDocHType_2.FieldDescCaption = "نحوه تحویل"
+        Me.ucfWH_Fix_InputDocHType_2.FieldId = "RowID"
+        Me.ucfWH_Fix_InputDocHType_2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfWH_Fix_InputDocHType_2.ID = -1.0R
+        Me.ucfWH_Fix_InputDocHType_2.Location = New System.Drawing.Point(65, 53)
+        Me.ucfWH_Fix_InputDocHType_2.LostFocusAfterSelect = True
+        Me.ucfWH_Fix_InputDocHType_2.Name = "ucfWH_Fix_InputDocHType_2"
+        Me.ucfWH_Fix_InputDocHType_2.OrderByField = "RowID"
+        Me.ucfWH_Fix_InputDocHType_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfWH_Fix_InputDocHType_2.ReturnDesc = ""
+        Me.ucfWH_Fix_InputDocHType_2.ReturnId = -1.0R
+        Me.ucfWH_Fix_InputDocHType_2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfWH_Fix_InputDocHType_2.Size = New System.Drawing.Size(170, 21)
+        Me.ucfWH_Fix_InputDocHType_2.TabIndex = 28
+        Me.ucfWH_Fix_InputDocHType_2.TableName = "WH_Fix_InputDocHType_2"
+        Me.ucfWH_Fix_InputDocHType_2.WhereClause = ""
+        '
+        'ucfWH_Fix_InputDocHType
+        '
+        Me.ucfWH_Fix_InputDocHType.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfWH_Fix_InputDocHType.BackColor = System.Drawing.Color.Transparent
+        Me.ucfWH_Fix_InputDocHType.ButtonEnabled = True
+        Me.ucfWH_Fix_InputDocHType.ConnectionString = ""
+        Me.ucfWH_Fix_InputDocHType.FieldDesc = "Caption"
+        Me.ucfWH_Fix_InputDocHType.FieldDescCaption = "نوع رسید"
+        Me.ucfWH_Fix_InputDocHType.FieldId = "RowID"
+        Me.ucfWH_Fix_InputDocHType.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfWH_Fix_InputDocHType.ID = -1.0R
+        Me.ucfWH_Fix_InputDocHType.Location = New System.Drawing.Point(3, 30)
+        Me.ucfWH_Fix_InputDocHType.LostFocusAfterSelect = True
+        Me.ucfWH_Fix_InputDocHType.Name = "ucfWH_Fix_InputDocHType"
+        Me.ucfWH_Fix_InputDocHType.OrderByField = "RowID"
+        Me.ucfWH_Fix_InputDocHType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfWH_Fix_InputDocHType.ReturnDesc = ""
+        Me.ucfWH_Fix_InputDocHType.ReturnId = -1.0R
+        Me.ucfWH_Fix_InputDocHType.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfWH_Fix_InputDocHType.Size = New System.Drawing.Size(232, 21)
+        Me.ucfWH_Fix_InputDocHType.TabIndex = 26
+        Me.ucfWH_Fix_InputDocHType.TableName = "WH_Fix_InputDocHType"
+        Me.ucfWH_Fix_InputDocHType.WhereClause = ""
+        '
+        'LabelX2
+        '
+        Me.LabelX2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX2.Location = New System.Drawing.Point(241, 53)
+        Me.LabelX2.Name = "LabelX2"
+        Me.LabelX2.Size = New System.Drawing.Size(63, 21)
+        Me.LabelX2.TabIndex = 27
+        Me.LabelX2.Text = "نحوه تحویل"
+        '
+        'LabelX1
+        '
+        Me.LabelX1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX1.Location = New System.Drawing.Point(241, 30)
+        Me.LabelX1.Name = "LabelX1"
+        Me.LabelX1.Size = New System.Drawing.Size(63, 21)
+        Me.LabelX1.TabIndex = 25
+        Me.LabelX1.Text = "نوع رسید"
+        '
+        'LabelX4
+        '
+        Me.LabelX4.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX4.Location = New System.Drawing.Point(703, 85)
+        Me.LabelX4.Name = "LabelX4"
+        Me.LabelX4.Size = New System.Drawing.Size(70, 21)
+        Me.LabelX4.TabIndex = 15
+        Me.LabelX4.Text = "شماره فنی"
+        '
+        'ucfCM_GoodTechnicalNoH
+        '
+        Me.ucfCM_GoodTechnicalNoH.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfCM_GoodTechnicalNoH.BackColor = System.Drawing.Color.Transparent
+        Me.ucfCM_GoodTechnicalNoH.ButtonEnabled = True
+        Me.ucfCM_GoodTechnicalNoH.ConnectionString = ""
+        Me.ucfCM_GoodTechnicalNoH.FieldDesc = "TechnicalNo"
+        Me.ucfCM_GoodTechnicalNoH.FieldDescCaption = "شماره فنی"
+        Me.ucfCM_GoodTechnicalNoH.FieldId = "RowID"
+        Me.ucfCM_GoodTechnicalNoH.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfCM_GoodTechnicalNoH.ID = -1.0R
+        Me.ucfCM_GoodTechnicalNoH.Location = New System.Drawing.Point(431, 84)
+        Me.ucfCM_GoodTechnicalNoH.LostFocusAfterSelect = True
+        Me.ucfCM_GoodTechnicalNoH.Name = "ucfCM_GoodTechnicalNoH"
+        Me.ucfCM_GoodTechnicalNoH.OrderByField = "RowID"
+        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfCM_GoodTechnicalNoH.ReturnDesc = ""
+        Me.ucfCM_GoodTechnicalNoH.ReturnId = -1.0R
+        Me.ucfCM_GoodTechnicalNoH.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfCM_GoodTechnicalNoH.Size = New System.Drawing.Size(268, 21)
+        Me.ucfCM_GoodTechnicalNoH.TabIndex = 16
+        Me.ucfCM_GoodTechnicalNoH.TableName = "CM_GoodTechnicalNoH"
+        Me.ucfCM_GoodTechnicalNoH.WhereClause = ""
+        '
+        'btnRemove_CM_Good
+        '
+        Me.btnRemove_CM_Good.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnRemove_CM_Good.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnRemove_CM_Good.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnRemove_CM_Good.Image = My.Resources.Resources.delete21
+        Me.btnRemove_CM_Good.Location = New System.Drawing.Point(644, 59)
+        Me.btnRemove_CM_Good.Name = "btnRemove_CM_Good"
+        Me.btnRemove_CM_Good.Size = New System.Drawing.Size(27, 22)
+        Me.btnRemove_CM_Good.TabIndex = 12
+        Me.btnRemove_CM_Good.Tooltip = "F2"
+        '
+        'txtBarcode
+        '
+        Me.txtBarcode.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtBarcode.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtBarcode.Border.Class = "TextBoxBorder"
+        Me.txtBarcode.FocusHighlightEnabled = True
+        Me.txtBarcode.Location = New System.Drawing.Point(530, 60)
+        Me.txtBarcode.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtBarcode.Name = "txtBarcode"
+        Me.txtBarcode.ReadOnly = True
+        Me.txtBarcode.Size = New System.Drawing.Size(112, 21)
+        Me.txtBarcode.TabIndex = 13
+        Me.txtBarcode.TabStop = False
+        '
+        'txtCM_Good_ID_N
+        '
+        Me.txtCM_Good_ID_N.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtCM_Good_ID_N.BackColor = System.Drawing.SystemColors.Info
+        '
+        '
+        '
+        Me.txtCM_Good_ID_N.Border.Class = "TextBoxBorder"
+        Me.txtCM_Good_ID_N.FocusHighlightEnabled = True
+        Me.txtCM_Good_ID_N.Location = New System.Drawing.Point(310, 60)
+        Me.txtCM_Good_ID_N.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.txtCM_Good_ID_N.Name = "txtCM_Good_ID_N"
+        Me.txtCM_Good_ID_N.ReadOnly = True
+        Me.txtCM_Good_ID_N.Size = New System.Drawing.Size(219, 21)
+        Me.txtCM_Good_ID_N.TabIndex = 14
+        Me.txtCM_Good_ID_N.TabStop = False
+        '
+        'btnSelect_CM_Good
+        '
+        Me.btnSelect_CM_Good.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        Me.btnSelect_CM_Good.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSelect_CM_Good.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btnSelect_CM_Good.Location = New System.Drawing.Point(672, 59)
+        Me.btnSelect_CM_Good.Name = "btnSelect_CM_Good"
+        Me.btnSelect_CM_Good.Size = New System.Drawing.Size(27, 22)
+        Me.btnSelect_CM_Good.TabIndex = 11
+        Me.btnSelect_CM_Good.Text = "..."
+        Me.btnSelect_CM_Good.Tooltip = "F2"
+        '
+        'LabelX9
+        '
+        Me.LabelX9.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX9.Location = New System.Drawing.Point(703, 61)
+        Me.LabelX9.Name = "LabelX9"
+        Me.LabelX9.Size = New System.Drawing.Size(70, 21)
+        Me.LabelX9.TabIndex = 10
+        Me.LabelX9.Text = "کالا"
+        '
+        'LabelX3
+        '
+        Me.LabelX3.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LabelX3.Location = New System.Drawing.Point(241, 7)
+        Me.LabelX3.Name = "LabelX3"
+        Me.LabelX3.Size = New System.Drawing.Size(63, 21)
+        Me.LabelX3.TabIndex = 19
+        Me.LabelX3.Text = "انبار"
+        '
+        'ucfWH_Warehouse
+        '
+        Me.ucfWH_Warehouse.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucfWH_Warehouse.BackColor = System.Drawing.Color.Transparent
+        Me.ucfWH_Warehouse.ButtonEnabled = True
+        Me.ucfWH_Warehouse.ConnectionString = ""
+        Me.ucfWH_Warehouse.FieldDesc = "RowName"
+        Me.ucfWH_Warehouse.FieldDescCaption = "نام انبار"
+        Me.ucfWH_Warehouse.FieldId = "RowID"
+        Me.ucfWH_Warehouse.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucfWH_Warehouse.ID = -1.0R
+        Me.ucfWH_Warehouse.Location = New System.Drawing.Point(3, 7)
+        Me.ucfWH_Warehouse.LostFocusAfterSelect = True
+        Me.ucfWH_Warehouse.Name = "ucfWH_Warehouse"
+        Me.ucfWH_Warehouse.OrderByField = "RowName"
+        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfWH_Warehouse.ReturnDesc = ""
+        Me.ucfWH_Warehouse.ReturnId = -1.0R
+        Me.ucfWH_Warehouse.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucfWH_Warehouse.Size = New System.Drawing.Size(232, 21)
+        Me.ucfWH_Warehouse.TabIndex = 20
+        Me.ucfWH_Warehouse.TableName = "WH_Warehouse"
+        Me.ucfWH_Warehouse.WhereClause = ""
+        '
+        'chkFilter_FDateOrDocNo
+        '
+        Me.chkFilter_FDateOrDocNo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.chkFilter_FDateOrDocNo.Location = New System.Drawing.Point(727, 7)
+        Me.chkFilter_FDateOrDocNo.Name = "chkFilter_FDateOrDocNo"
+        Me.chkFilter_FDateOrDocNo.Size = New System.Drawing.Size(46, 21)
+        Me.chkFilter_FDateOrDocNo.TabIndex = 0
+        Me.chkFilter_FDateOrDocNo.Text = "فیلتر"
+        '
+        'PanelEx1
+        '
+        Me.PanelEx1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.PanelEx1.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelEx1.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.PanelEx1.Controls.Add(Me.optFDate)
+        Me.PanelEx1.Controls.Add(Me.optDocNo)
+        Me.PanelEx1.Location = New System.Drawing.Point(653, 3)
+        Me.PanelEx1.Name = "PanelEx1"
+        Me.PanelEx1.Size = New System.Drawing.Size(68, 53)
+        '
+        '
+        '
+        Me.PanelEx1.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelEx1.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelEx1.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelEx1.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelEx1.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelEx1.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelEx1.Style.GradientAngle = 90
+        Me.PanelEx1.TabIndex = 1
+        '
+        'optFDate
+        '
+        Me.optFDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.optFDate.CheckBoxStyle = DevComponents.DotNetBar.eCheckBoxStyle.RadioButton
+        Me.optFDate.Checked = True
+        Me.optFDate.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.optFDate.CheckValue = "Y"
+        Me.optFDate.Location = New System.Drawing.Point(14, 4)
+        Me.optFDate.Name = "optFDate"
+        Me.optFDate.Size = New System.Drawing.Size(51, 21)
+        Me.optFDate.TabIndex = 0
+        Me.optFDate.TabStop = False
+        Me.optFDate.Text = "تاریخ"
+        '
+        'optDocNo
+        '
+        Me.optDocNo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.optDocNo.CheckBoxStyle = DevComponents.DotNetBar.eCheckBoxStyle.RadioButton
+        Me.optDocNo.Location = New System.Drawing.Point(14, 27)
+        Me.optDocNo.Name = "optDocNo"
+        Me.optDocNo.Size = New System.Drawing.Size(51, 21)
+        Me.optDocNo.TabIndex = 1
+        Me.optDocNo.TabStop = False
+        Me.optDocNo.Text = "شماره"
+        '
+        'txtDocNo2
+        '
+        Me.txtDocNo2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        '
+        '
+        '
+        Me.txtDocNo2.Border.Class = "TextBoxBorder"
+        Me.txtDocNo2.FocusHighlightEnabled = True
+        Me.txtDocNo2.Location = New System.Drawing.Point(310, 30)
+        Me.txtDocNo2.Name = "txtDocNo2"
+        Me.txtDocNo2.Size = New System.Drawing.Size(92, 21)
+        Me.txtDocNo2.TabIndex = 9
+        '
+        'txtDocNo1
+        '
+        Me.txtDocNo1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        '
+        '
+        '
+        Me.txtDocNo1.Border.Class = "TextBoxBorder"
+        Me.txtDocNo1.FocusHighlightEnabled = True
+        Me.txtDocNo1.Location = New System.Drawing.Point(482, 30)
+        Me.txtDocNo1.Name = "txtDocNo1"
+        Me.txtDocNo1.Size = New System.Drawing.Size(92, 21)
+        Me.txtDocNo1.TabIndex = 7
+        '
+        'lblDocNo2
+        '
+        Me.lblDocNo2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblDocNo2.Location = New System.Drawing.Point(409, 30)
+        Me.lblDocNo2.Name = "lblDocNo2"
+        Me.lblDocNo2.Size = New System.Drawing.Size(68, 21)
+        Me.lblDocNo2.TabIndex = 8
+        Me.lblDocNo2.Text = "تا شماره رسید"
+        '
+        'lblDocNo1
+        '
+        Me.lblDocNo1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblDocNo1.Location = New System.Drawing.Point(578, 30)
+        Me.lblDocNo1.Name = "lblDocNo1"
+        Me.lblDocNo1.Size = New System.Drawing.Size(70, 21)
+        Me.lblDocNo1.TabIndex = 6
+        Me.lblDocNo1.Text = "از شماره رسید"
+        '
+        'UcFarsiDate2
+        '
+        Me.UcFarsiDate2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UcFarsiDate2.BackColor = System.Drawing.Color.Transparent
+        Me.UcFarsiDate2.ButtonEnabled = True
+        Me.UcFarsiDate2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcFarsiDate2.Location = New System.Drawing.Point(310, 7)
+        Me.UcFarsiDate2.LostFocusAfterSelect = False
+        Me.UcFarsiDate2.Name = "UcFarsiDate2"
+        Me.UcFarsiDate2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcFarsiDate2.Size = New System.Drawing.Size(92, 21)
+        Me.UcFarsiDate2.TabIndex = 5
+        Me.UcFarsiDate2.Value = "    /  /"
+        '
+        'lblFDate2
+        '
+        Me.lblFDate2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblFDate2.Location = New System.Drawing.Point(409, 7)
+        Me.lblFDate2.Name = "lblFDate2"
+        Me.lblFDate2.Size = New System.Drawing.Size(67, 21)
+        Me.lblFDate2.TabIndex = 4
+        Me.lblFDate2.Text = "تا تاریخ"
+        '
+        'lblFDate1
+        '
+        Me.lblFDate1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblFDate1.Location = New System.Drawing.Point(578, 7)
+        Me.lblFDate1.Name = "lblFDate1"
+        Me.lblFDate1.Size = New System.Drawing.Size(70, 21)
+        Me.lblFDate1.TabIndex = 2
+        Me.lblFDate1.Text = "از تاریخ"
+        '
+        'UcFarsiDate1
+        '
+        Me.UcFarsiDate1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UcFarsiDate1.BackColor = System.Drawing.Color.Transparent
+        Me.UcFarsiDate1.ButtonEnabled = True
+        Me.UcFarsiDate1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcFarsiDate1.Location = New System.Drawing.Point(482, 7)
+        Me.UcFarsiDate1.LostFocusAfterSelect = False
+        Me.UcFarsiDate1.Name = "UcFarsiDate1"
+        Me.UcFarsiDate1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcFarsiDate1.Size = New System.Drawing.Size(92, 21)
+        Me.UcFarsiDate1.TabIndex = 3
+        Me.UcFarsiDate1.Value = "    /  /"
+        '
+        'ucWhere1
+        '
+        Me.ucWhere1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucWhere1.BackColor = System.Drawing.Color.Transparent
+        Me.ucWhere1.btnSearch_Enabled = True
+        Me.ucWhere1.DefaultSearchField = ""
+        Me.ucWhere1.FieldNamesCommaSeprated = ""
+        Me.ucWhere1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.ucWhere1.GridEX_Source = Me.GridEX1
+        Me.ucWhere1.Location = New System.Drawing.Point(260, 198)
+        Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.ucWhere1.Name = "ucWhere1"
+        Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.CustomFields
+        Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
+        Me.ucWhere1.TabIndex = 13
+        '
+        'UcGridToolBar1
+        '
+        Me.UcGridToolBar1.BackColor = System.Drawing.Color.Transparent
+        Me.UcGridToolBar1.btnChart_Visible = True
+        Me.UcGridToolBar1.btnChartImage = CType(resources.GetObject("UcGridToolBar1.btnChartImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnDelete_Visible = False
+        Me.UcGridToolBar1.btnDeleteImage = CType(resources.GetObject("UcGridToolBar1.btnDeleteImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnEdit_Visible = False
+        Me.UcGridToolBar1.btnEditImage = CType(resources.GetObject("UcGridToolBar1.btnEditImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnExit_Visible = True
+        Me.UcGridToolBar1.btnExitImage = CType(resources.GetObject("UcGridToolBar1.btnExitImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnFastReports_Visible = True
+        Me.UcGridToolBar1.btnFastReportsImage = CType(resources.GetObject("UcGridToolBar1.btnFastReportsImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnGridSettings_Visible = True
+        Me.UcGridToolBar1.btnGridSettingsImage = CType(resources.GetObject("UcGridToolBar1.btnGridSettingsImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnNew_Visible = False
+        Me.UcGridToolBar1.btnNewImage = CType(resources.GetObject("UcGridToolBar1.btnNewImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnPrintGrid_Visible = True
+        Me.UcGridToolBar1.btnPrintGridImage = CType(resources.GetObject("UcGridToolBar1.btnPrintGridImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnSaveXls_Visible = True
+        Me.UcGridToolBar1.btnSaveXLSImage = CType(resources.GetObject("UcGridToolBar1.btnSaveXLSImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnSearch_Visible = True
+        Me.UcGridToolBar1.btnSearchImage = CType(resources.GetObject("UcGridToolBar1.btnSearchImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.btnView_Visible = True
+        Me.UcGridToolBar1.btnViewImage = CType(resources.GetObject("UcGridToolBar1.btnViewImage"), System.Drawing.Image)
+        Me.UcGridToolBar1.ConnectionString = Nothing
+        Me.UcGridToolBar1.DataTableChart = Nothing
+        Me.UcGridToolBar1.DataTableFastReport = Nothing
+        Me.UcGridToolBar1.DataTableFastReportParams = Nothing
+        Me.UcGridToolBar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.UcGridToolBar1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UcGridToolBar1.Grid_EX = Me.GridEX1
+        Me.UcGridToolBar1.Location = New System.Drawing.Point(0, 0)
+        Me.UcGridToolBar1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.UcGridToolBar1.Name = "UcGridToolBar1"
+        Me.UcGridToolBar1.OwenerForm = Me
+        Me.UcGridToolBar1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UcGridToolBar1.Size = New System.Drawing.Size(784, 33)
+        Me.UcGridToolBar1.TabIndex = 12
+        Me.UcGridToolBar1.UniqName = Nothing
+        Me.UcGridToolBar1.UniqNameReport = Nothing
+        '
+        'ProgressBarItem1
+        '
+        Me.ProgressBarItem1.ChunkGradientAngle = 0.0!
+        Me.ProgressBarItem1.MenuVisibility = DevComponents.DotNetBar.eMenuVisibility.VisibleAlways
+        Me.ProgressBarItem1.Name = "ProgressBarItem1"
+        Me.ProgressBarItem1.RecentlyUsed = False
+        Me.ProgressBarItem1.Visible = False
+        Me.ProgressBarItem1.Width = 200
+        '
+        'btnGN_Appendix
+        '
+        Me.btnGN_Appendix.Image = My.Resources.Resources.paperclip
+        Me.btnGN_Appendix.ImageListSizeSelection = CType(-1, DevComponents.DotNetBar.eButtonImageListSelection)
+        Me.btnGN_Appendix.ImagePaddingHorizontal = 8
+        Me.btnGN_Appendix.Name = "btnGN_Appendix"
+        Me.btnGN_Appendix.Text = "مشاهده ضمائم"
+        Me.btnGN_Appendix.Tooltip = "مشاهده ضمائم"
+        '
+        'btnSelectAll
+        '
+        Me.btnSelectAll.Image = My.Resources.Resources.selection
+        Me.btnSelectAll.ImageListSizeSelection = CType(-1, DevComponents.DotNetBar.eButtonImageListSelection)
+        Me.btnSelectAll.ImagePaddingHorizontal = 8
+        Me.btnSelectAll.Name = "btnSelectAll"
+        Me.btnSelectAll.Text = "انتخاب همه رکوردها"
+        Me.btnSelectAll.Tooltip = "انتخاب همه رکوردها"
+        '
+        'WH_FrmReportInputDocD
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(784, 564)
+        Me.Controls.Add(Me.PanelBackGround)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Name = "WH_FrmReportInputDocD"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Text = "اقلام رسیدهای انبار"
+        Me.PanelBackGround.ResumeLayout(False)
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.Bar1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.PanelFilter.ResumeLayout(False)
+        Me.PanelEx1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents PanelBackGround As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents GridEX1 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents ucWhere1 As MelriRia.ucWhereBuilder
+    Friend WithEvents UcGridToolBar1 As MelriRia.ucGridToolBar
+    Friend WithEvents ucWhere2 As MelriRia.ucWhereBuilder2
+    Friend WithEvents PanelFilter As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents txtDocNo2 As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents txtDocNo1 As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents lblDocNo2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lblDocNo1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents UcFarsiDate2 As MelriRia.ucFarsiDate
+    Friend WithEvents lblFDate2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lblFDate1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents UcFarsiDate1 As MelriRia.ucFarsiDate
+    Friend WithEvents optDocNo As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents optFDate As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents PanelEx1 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents chkFilter_FDateOrDocNo As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents Bar1 As DevComponents.DotNetBar.Bar
+    Friend WithEvents ProgressBarItem1 As DevComponents.DotNetBar.ProgressBarItem
+    Friend WithEvents btnGN_Appendix As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnSelectAll As DevComponents.DotNetBar.ButtonItem
+  Friend WithEvents LabelX3 As DevComponents.DotNetBar.LabelX
+  Friend WithEvents ucfWH_Warehouse As MelriRia.ucFKSelector2
+  Friend WithEvents btnRemove_CM_Good As DevComponents.DotNetBar.ButtonX
+  Friend WithEvents txtBarcode As DevComponents.DotNetBar.Controls.TextBoxX
+  Friend WithEvents txtCM_Good_ID_N As DevComponents.DotNetBar.Controls.TextBoxX
+  Friend WithEvents btnSelect_CM_Good As DevComponents.DotNetBar.ButtonX
+  Friend WithEvents LabelX9 As DevComponents.DotNetBar.LabelX
+  Friend WithEvents LabelX4 As DevComponents.DotNetBar.LabelX
+  Friend WithEvents ucfCM_GoodTechnicalNoH As MelriRia.ucFKSelector2
+  Friend WithEvents LabelX2 As DevComponents.DotNetBar.LabelX
+  Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
+  Friend WithEvents ucfWH_Fix_InputDocHType As MelriRia.ucFKSelector2
+  Friend WithEvents ucfWH_Fix_InputDocHType_2 As MelriRia.ucFKSelector2
+  Friend WithEvents LabelX5 As DevComponents.DotNetBar.LabelX
+  Friend WithEvents ucfWH_Warehouse_ID_From As MelriRia.ucFKSelector2
+  Friend WithEvents LabelX7 As DevComponents.DotNetBar.LabelX
+  Friend WithEvents ucfGN_Person As MelriRia.ucFKSelector
+  Friend WithEvents LabelX8 As DevComponents.DotNetBar.LabelX
+  Friend WithEvents ucfCM_GoodCategory As MelriRia.ucFKSelector
+End Class

@@ -1,0 +1,4 @@
+Namespace BusinessCard
+Public Class BusinessCard
+End Class
+End Namespace

@@ -1,0 +1,115 @@
+Imports ERP_Common
+Imports ERP_Common.Values
+Imports ERP_Common.Enums
+Imports ERP_Common.PublicVariables
+Imports System.Data.SqlClient
+Imports AmirLibrary.AmirSQL
+Imports System.Data.SqlClient.SqlParameter
+
+
+Namespace Treasury
+Public Class TR_Fix_ChequePayAction
+
+
+#Region "Constants"
+    Private Const ClassFullName_ As String = "ERP_DatabaseLayer.Treasury.TR_Fix_ChequePayAction."
+    Public Const TableName_ As String = "TR_Fix_ChequePayAction"
+
+    Public Const RowID As String = "RowID"
+
+    Public Const RowName As String = "RowName"
+    Public Const StatusName As String = "StatusName"
+    Public Const RowDesc As String = "RowDesc"
+    Public Const UniqueIdentifierValue As String = "UniqueIdentifierValue"
+
+#End Region
+
+#Region "Variables"
+    Private Transaction_ As SqlTransaction
+    Private Connection_ As SqlConnection
+#End Region
+
+#Region "Properties"
+    Public Property Transaction() As SqlTransaction
+        Set(ByVal value As SqlTransaction)
+            Transaction_ = value
+        End Set
+        Get
+            Return Transaction_
+        End Get
+    End Property
+    Public Property Connection() As SqlConnection
+        Set(ByVal value As SqlConnection)
+            Connection_ = value
+        End Set
+        Get
+            Return Connection_
+        End Get
+    End Property
+#End Region
+
+#Region "New"
+    Public Sub New(ByVal _Transaction As SqlTransaction, ByVal _Connection As SqlConnection)
+        Transaction_ = _Transaction
+        Connection_ = _Connection
+
+    End Sub
+
+    Public Sub New()
+
+    End Sub
+#End Region
+
+#Region "Functions"
+
+    Public Function Select_By_RowID(ByVal RowID_ As Long) As DataTable
+
+        Dim Cmd As New SqlClient.SqlCommand
+        Dim Cn As New SqlClient.SqlConnection(CnString)
+        Dim Ds As New DataSet
+        Dim Da As New SqlDataAdapter
+
+        Try
+
+            Cn.Open()
+
+            Cmd = SQL_Builder.Build_SelectAll_Command(TableName_, RowID & " = @" & RowID)
+            With Cmd
+                .Connection = Cn
+                .Parameters.AddWithValue("@" & RowID, RowID_)
+            End With
+
+            Da.SelectCommand = Cmd
+            Da.Fill(Ds)
+
+        Catch ex As SqlException
+
+            With Err_
+                .ErrDesc = ex.Message
+                .ErrNumber = Err.Number & "/" & ex.ErrorCode
+                .ErrRutine = ClassFullName_ & "Select_By_RowID"
+            End With
+
+        Catch ex As Exception
+            With Err_
+                .ErrDesc = Err.Description
+                .ErrNumber = Err.Number
+                .ErrRutine = ClassFullName_ & "Select_By_RowID"
+            End With
+
+        Finally
+            Cmd.Dispose()
+            Da.Dispose()
+            If Cn.State = System.Data.ConnectionState.Open Then
+                Cn.Close()
+            End If
+        End Try
+
+        Return Ds.Tables(0)
+
+    End Function
+
+#End Region
+
+End Class
+End Namespace
