@@ -166,7 +166,7 @@ Public Class AC_FrmEditDocH_AutoDoc
     Private Sub AC_ucAutoDoc1_ReCreateAutoDoc_Click() Handles AC_ucAutoDoc1.ReCreateAutoDoc_Click
         ' Invalid data or a No answer both stop before any database work.
         If Not AC_ucAutoDoc1.IsValid_DocData Then Exit Sub
-        If AmirLibrary.Msg.Question("آیا سند حسابداری از نو صادر شود", "صدور مجدد سند حسابداری") = MsgBoxResult.No Then Exit Sub
+        If WelmeviaLibrary.Msg.Question("آیا سند حسابداری از نو صادر شود", "صدور مجدد سند حسابداری") = MsgBoxResult.No Then Exit Sub
 
         ' The error state is cleared first so that MsgErr reports only failures from this run.
         Err_.ClearErr()
@@ -217,7 +217,7 @@ Public Class AC_FrmEditDocH_AutoDoc
             ' After the refresh, an AC_DocH_ID of -1 means the control holds no voucher, so
             ' regenerating is no longer offered.
             If AC_ucAutoDoc1.AC_DocH_ID = -1 Then AC_ucAutoDoc1.btnReCreateAutoDoc_Visible = False
-            AmirLibrary.Msg.Info("عملیات با موفقیت انجام شد")
+            WelmeviaLibrary.Msg.Info("عملیات با موفقیت انجام شد")
         Else
             Err_.MsgErr()
         End If
@@ -242,8 +242,8 @@ Public Class AC_FrmEditDocH_AutoDoc
                     ' voucher.
                     DT_ = PR_InvoiceH_.Select_By_RowID(AutoDocID_)
                     If DT_.Rows.Count > 0 Then
-                        Dim DocNo_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_.Rows(0)("DocNo"), "")
-                        Dim FDate_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_.Rows(0)("FDate"), "")
+                        Dim DocNo_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_.Rows(0)("DocNo"), "")
+                        Dim FDate_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_.Rows(0)("FDate"), "")
                         txtINFO_2.Text = "شماره : " & DocNo_ & " تاریخ : " & FDate_
                     End If
                 Case Enums.AC_Fix_AutoDoc.AutoPurchaseInvoiceBack_31
@@ -253,8 +253,8 @@ Public Class AC_FrmEditDocH_AutoDoc
                     DT_ = New DataTable
                     DT_ = PR_InvoiceReturnH_.Select_By_RowID(AutoDocID_)
                     If DT_.Rows.Count > 0 Then
-                        Dim DocNo_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_.Rows(0)("DocNo"), "")
-                        Dim FDate_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_.Rows(0)("FDate"), "")
+                        Dim DocNo_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_.Rows(0)("DocNo"), "")
+                        Dim FDate_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_.Rows(0)("FDate"), "")
                         txtINFO_2.Text = "شماره : " & DocNo_ & " تاریخ : " & FDate_
                     End If
                 Case Enums.AC_Fix_AutoDoc.AutoSaleInvoice_32
@@ -264,8 +264,8 @@ Public Class AC_FrmEditDocH_AutoDoc
                     DT_ = New DataTable
                     DT_ = SL_InvoiceH_.Select_By_RowID(AutoDocID_)
                     If DT_.Rows.Count > 0 Then
-                        Dim DocNo_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_.Rows(0)("DocNo"), "")
-                        Dim FDate_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_.Rows(0)("FDate"), "")
+                        Dim DocNo_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_.Rows(0)("DocNo"), "")
+                        Dim FDate_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_.Rows(0)("FDate"), "")
                         txtINFO_2.Text = "شماره : " & DocNo_ & " تاریخ : " & FDate_
                     End If
                 Case Enums.AC_Fix_AutoDoc.AutoSaleInvoiceBack_33
@@ -275,8 +275,8 @@ Public Class AC_FrmEditDocH_AutoDoc
                     DT_ = New DataTable
                     DT_ = SL_InvoiceReturnH_.Select_By_RowID(AutoDocID_)
                     If DT_.Rows.Count > 0 Then
-                        Dim DocNo_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_.Rows(0)("DocNo"), "")
-                        Dim FDate_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_.Rows(0)("FDate"), "")
+                        Dim DocNo_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_.Rows(0)("DocNo"), "")
+                        Dim FDate_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_.Rows(0)("FDate"), "")
                         txtINFO_2.Text = "شماره : " & DocNo_ & " تاریخ : " & FDate_
                     End If
             End Select

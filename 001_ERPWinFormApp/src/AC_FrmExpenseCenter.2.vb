@@ -1,6 +1,6 @@
 Imports ERP_DatabaseLayer.Accounting
 Imports ERP_Common
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports DevComponents.DotNetBar
 ''' <summary>
 ''' Screen listing cost centers as a tree under a single root node, with the selected center's full
@@ -71,11 +71,11 @@ Public Class AC_FrmExpenseCenter
                 Exit Sub
             End If
             Dim tnode As TreeNode = Me.TreeView1.SelectedNode
-            Dim TagType As String = AmirValidation.Validating.GetStringValue(tnode.Tag, "")
-            Dim nodeText As String = AmirValidation.Validating.GetStringValue(tnode.Name, "")
+            Dim TagType As String = WelmeviaValidation.Validating.GetStringValue(tnode.Tag, "")
+            Dim nodeText As String = WelmeviaValidation.Validating.GetStringValue(tnode.Name, "")
             ' Node Name holds the center's RowID; this number is only used for center nodes, never
             ' for the root.
-            Dim nodeNo As Long = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(tnode.Name, -1))
+            Dim nodeNo As Long = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(tnode.Name, -1))
             Select Case TagType
                 Case RT
                     Dim frm As New AC_FrmSelectExpenseCenter
@@ -139,14 +139,14 @@ Public Class AC_FrmExpenseCenter
         Dim childNode As TreeNode
         For Each currFeild As DataRow In tblResult.Rows
             childNode = New TreeNode
-            childNode.Name = CStr(AmirValidation.Validating.GetNumericValue(currFeild("RowID"), -1))
+            childNode.Name = CStr(WelmeviaValidation.Validating.GetNumericValue(currFeild("RowID"), -1))
             childNode.Tag = EC
-            childNode.Text = AmirValidation.Validating.GetStringValue(currFeild("RowName"), "")
+            childNode.Text = WelmeviaValidation.Validating.GetStringValue(currFeild("RowName"), "")
             Me.ProgressBarItem1.Value += 1
             ' Lets the progress bar repaint during a long load; each node triggers its own
             ' database query.
             Application.DoEvents()
-            childNode = Me.AddNodes(childNode, Convert.ToInt64(AmirValidation.Validating.GetNumericValue(currFeild("RowID"), -1)))
+            childNode = Me.AddNodes(childNode, Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(currFeild("RowID"), -1)))
             rootTreeNode.Nodes.Add(childNode)
         Next
         Me.TreeView1.Nodes.Add(rootTreeNode)
@@ -168,11 +168,11 @@ Public Class AC_FrmExpenseCenter
         Dim childNode As TreeNode
         For Each currFeild As DataRow In tblResult.Rows
             childNode = New TreeNode
-            childNode.Name = CStr(AmirValidation.Validating.GetNumericValue(currFeild("RowID"), -1))
+            childNode.Name = CStr(WelmeviaValidation.Validating.GetNumericValue(currFeild("RowID"), -1))
             childNode.Tag = EC
-            childNode.Text = AmirValidation.Validating.GetStringValue(currFeild("RowName"), "")
+            childNode.Text = WelmeviaValidation.Validating.GetStringValue(currFeild("RowName"), "")
             Application.DoEvents()
-            childNode = Me.AddNodes(childNode, Convert.ToInt64(AmirValidation.Validating.GetNumericValue(currFeild("RowID"), -1)))
+            childNode = Me.AddNodes(childNode, Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(currFeild("RowID"), -1)))
             node_.Nodes.Add(childNode)
         Next
         tblResult = Nothing
@@ -218,8 +218,8 @@ Public Class AC_FrmExpenseCenter
                     Dim tblResult As DataTable = acExpenseCenter.Select_By_RowID(selectedNodeNo)
                     ' A center with no matching row leaves the code and name boxes unchanged.
                     If tblResult.Rows.Count > 0 Then
-                        Me.txtFullRowCode.Text = AmirValidation.Validating.GetStringValue(tblResult.Rows(0)("FullRowCode"), "")
-                        Me.txtFullRowName.Text = AmirValidation.Validating.GetStringValue(tblResult.Rows(0)("FullRowName"), "")
+                        Me.txtFullRowCode.Text = WelmeviaValidation.Validating.GetStringValue(tblResult.Rows(0)("FullRowCode"), "")
+                        Me.txtFullRowName.Text = WelmeviaValidation.Validating.GetStringValue(tblResult.Rows(0)("FullRowName"), "")
                     End If
             End Select
         Catch ex As Exception

@@ -1,6 +1,6 @@
 #Region "Imports"
 Imports System.Data.SqlClient
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports ERP_Common
 #End Region
 
@@ -189,15 +189,15 @@ Public Class AC_FrmNewAccountFloat
         Dim bao_AC_AccountFloat = New ERP_DatabaseLayer.Accounting.AC_AccountFloat
 
         'Default Values
-        txtRowCode.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
-        txtRowName.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowCode.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
+        txtRowName.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
         ' The GetFarsi result replaces each field's text before any other check runs, so the
         ' numeric and uniqueness checks see the converted text.
-        txtRowCode.Text = AmirValidation.Validating.GetFarsi(txtRowCode.Text)
-        txtRowName.Text = AmirValidation.Validating.GetFarsi(txtRowName.Text)
-        txtRowDesc.Text = AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowCode.Text = WelmeviaValidation.Validating.GetFarsi(txtRowCode.Text)
+        txtRowName.Text = WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         If FormMode_ = Enums.FrmNewEditModes.EditRow Then
             ' The edit-permission check runs before any field check, so a row that cannot be
@@ -412,13 +412,13 @@ Public Class AC_FrmNewAccountFloat
         dt = bao_AC_AccountFloat.Select_By_RowID(RowID_)
 
         If dt.Rows.Count > 0 Then
-            txtRowCode.Text = AmirValidation.Validating.GetStringValue(dt.Rows(0)("RowCode"), "")
-            txtRowName.Text = AmirValidation.Validating.GetStringValue(dt.Rows(0)("RowName"), "")
-            txtRowDesc.Text = AmirValidation.Validating.GetStringValue(dt.Rows(0)("RowDesc"), "")
+            txtRowCode.Text = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowCode"), "")
+            txtRowName.Text = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowName"), "")
+            txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowDesc"), "")
             ' Setting ID makes the selector show the stored group. It relies on the connection
             ' string and where clause set earlier in Set_ucf_Properties_ucfAC_AccountFloatGroup.
-            ucfAC_AccountFloatGroup.ID = AmirValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountFloatGroup_ID"), -1)
-            chkIsActive.Checked = AmirValidation.Validating.GetBooleanValue(dt.Rows(0)("IsActive"), False)
+            ucfAC_AccountFloatGroup.ID = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountFloatGroup_ID"), -1)
+            chkIsActive.Checked = WelmeviaValidation.Validating.GetBooleanValue(dt.Rows(0)("IsActive"), False)
         End If
 
 
@@ -533,7 +533,7 @@ Public Class AC_FrmNewAccountFloat
                 With New ERP_DatabaseLayer.Accounting.AC_AccountFloat
                     Dim dt = .Select_By_RowID(RowID_)
                     If dt.Rows.Count > 0 Then
-                        AC_AccountFloatGroup_ID = CLng(AmirValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountFloatGroup_ID"), -1))
+                        AC_AccountFloatGroup_ID = CLng(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountFloatGroup_ID"), -1))
                     End If
                 End With
 

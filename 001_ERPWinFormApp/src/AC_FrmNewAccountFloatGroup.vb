@@ -2,8 +2,8 @@ Imports System.Data
 Imports System.Data.SqlClient
 Imports ERP_Common
 Imports ERP_DatabaseLayer
-Imports AmirLibrary.AmirValidation
-Imports AmirLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
+Imports WelmeviaLibrary
 
 ''' <summary>
 ''' Edits one floating account group record in a window whose behaviour depends on FormMode_, RowID_
@@ -174,18 +174,18 @@ Public Class AC_FrmNewAccountFloatGroup
         '----------- Validate RowCode
         If txtRowCode.Text.Trim = "" Then
             Select Case CurrentLanguage
-                Case Enums.Language.FarsiLanguage : AmirLibrary.Msg.Err("کد گروه را وارد کنید", "خطا")
-                Case Enums.Language.EnglishLanguage : AmirLibrary.Msg.Err("Enter the group code.", "Error")
-                Case Enums.Language.ArabicLanguage : AmirLibrary.Msg.Err("أدخل رمز المجموعة.", "خطأ")
+                Case Enums.Language.FarsiLanguage : WelmeviaLibrary.Msg.Err("کد گروه را وارد کنید", "خطا")
+                Case Enums.Language.EnglishLanguage : WelmeviaLibrary.Msg.Err("Enter the group code.", "Error")
+                Case Enums.Language.ArabicLanguage : WelmeviaLibrary.Msg.Err("أدخل رمز المجموعة.", "خطأ")
             End Select
             txtRowCode.Focus() : Return False
         End If
         '--------- Validate Value Of RowCode 
         If Not IsNumeric(txtRowCode.Text) Then
             Select Case CurrentLanguage
-                Case Enums.Language.FarsiLanguage : AmirLibrary.Msg.Err("کد گروه صحیح نمی باشد", "خطا")
-                Case Enums.Language.EnglishLanguage : AmirLibrary.Msg.Err("Account group code is not correct", "Error")
-                Case Enums.Language.ArabicLanguage : AmirLibrary.Msg.Err("رمز مجموعة حساب غير صحيح", "خطأ")
+                Case Enums.Language.FarsiLanguage : WelmeviaLibrary.Msg.Err("کد گروه صحیح نمی باشد", "خطا")
+                Case Enums.Language.EnglishLanguage : WelmeviaLibrary.Msg.Err("Account group code is not correct", "Error")
+                Case Enums.Language.ArabicLanguage : WelmeviaLibrary.Msg.Err("رمز مجموعة حساب غير صحيح", "خطأ")
             End Select
             txtRowCode.Focus() : Return False
         End If
@@ -193,9 +193,9 @@ Public Class AC_FrmNewAccountFloatGroup
         ' "12.0" passes this test and is caught by the decimal-point check that follows.
         If txtRowCode.Text <= 0 Then
             Select Case CurrentLanguage
-                Case Enums.Language.FarsiLanguage : AmirLibrary.Msg.Err("کد گروه صحیح نمی باشد", "خطا")
-                Case Enums.Language.EnglishLanguage : AmirLibrary.Msg.Err("Account group code is not correct", "Error")
-                Case Enums.Language.ArabicLanguage : AmirLibrary.Msg.Err("رمز مجموعة حساب غير صحيح", "خطأ")
+                Case Enums.Language.FarsiLanguage : WelmeviaLibrary.Msg.Err("کد گروه صحیح نمی باشد", "خطا")
+                Case Enums.Language.EnglishLanguage : WelmeviaLibrary.Msg.Err("Account group code is not correct", "Error")
+                Case Enums.Language.ArabicLanguage : WelmeviaLibrary.Msg.Err("رمز مجموعة حساب غير صحيح", "خطأ")
             End Select
             txtRowCode.Focus() : Return False
         End If
@@ -204,9 +204,9 @@ Public Class AC_FrmNewAccountFloatGroup
         ' characters (the MaxLength) reach the uniqueness check.
         If txtRowCode.Text.Trim.Contains(".") Then
             Select Case CurrentLanguage
-                Case Enums.Language.FarsiLanguage : AmirLibrary.Msg.Err("کد گروه صحیح نمی باشد", "خطا")
-                Case Enums.Language.EnglishLanguage : AmirLibrary.Msg.Err("Account group code is not correct", "Error")
-                Case Enums.Language.ArabicLanguage : AmirLibrary.Msg.Err("رمز مجموعة حساب غير صحيح", "خطأ")
+                Case Enums.Language.FarsiLanguage : WelmeviaLibrary.Msg.Err("کد گروه صحیح نمی باشد", "خطا")
+                Case Enums.Language.EnglishLanguage : WelmeviaLibrary.Msg.Err("Account group code is not correct", "Error")
+                Case Enums.Language.ArabicLanguage : WelmeviaLibrary.Msg.Err("رمز مجموعة حساب غير صحيح", "خطأ")
             End Select
             txtRowCode.Focus() : Return False
         End If
@@ -214,9 +214,9 @@ Public Class AC_FrmNewAccountFloatGroup
         '----------- Validate RowName
         If txtRowName.Text.Trim = "" Then
             Select Case CurrentLanguage
-                Case Enums.Language.FarsiLanguage : AmirLibrary.Msg.Err("نام گروه را وارد کنید", "خطا")
-                Case Enums.Language.EnglishLanguage : AmirLibrary.Msg.Err("Enter the account name", "Error")
-                Case Enums.Language.ArabicLanguage : AmirLibrary.Msg.Err("أدخل اسم الحساب", "خطأ")
+                Case Enums.Language.FarsiLanguage : WelmeviaLibrary.Msg.Err("نام گروه را وارد کنید", "خطا")
+                Case Enums.Language.EnglishLanguage : WelmeviaLibrary.Msg.Err("Enter the account name", "Error")
+                Case Enums.Language.ArabicLanguage : WelmeviaLibrary.Msg.Err("أدخل اسم الحساب", "خطأ")
             End Select
             txtRowName.Focus() : Return False
         End If
@@ -224,9 +224,9 @@ Public Class AC_FrmNewAccountFloatGroup
         '--------- Validate Uniqueness Of RowCode 
         If cls.IsUnique_RowCode(txtRowCode.Text.Trim, RowID_) = False Then
             Select Case CurrentLanguage
-                Case Enums.Language.FarsiLanguage : AmirLibrary.Msg.Err("کد تکراری می باشد", "خطا")
-                Case Enums.Language.EnglishLanguage : AmirLibrary.Msg.Err("Code is duplicated", "Error")
-                Case Enums.Language.ArabicLanguage : AmirLibrary.Msg.Err("يتم تكرار التعليمات البرمجية", "خطأ")
+                Case Enums.Language.FarsiLanguage : WelmeviaLibrary.Msg.Err("کد تکراری می باشد", "خطا")
+                Case Enums.Language.EnglishLanguage : WelmeviaLibrary.Msg.Err("Code is duplicated", "Error")
+                Case Enums.Language.ArabicLanguage : WelmeviaLibrary.Msg.Err("يتم تكرار التعليمات البرمجية", "خطأ")
             End Select
             txtRowCode.Focus() : Return False
         End If
@@ -234,9 +234,9 @@ Public Class AC_FrmNewAccountFloatGroup
         '--------- Validate Uniqueness Of RowName 
         If cls.IsUnique_RowName(txtRowName.Text.Trim, RowID_) = False Then
             Select Case CurrentLanguage
-                Case Enums.Language.FarsiLanguage : AmirLibrary.Msg.Err("نام تکراری می باشد", "خطا")
-                Case Enums.Language.EnglishLanguage : AmirLibrary.Msg.Err("The name is duplicated", "Error")
-                Case Enums.Language.ArabicLanguage : AmirLibrary.Msg.Err("يتم تكرار الاسم", "خطأ")
+                Case Enums.Language.FarsiLanguage : WelmeviaLibrary.Msg.Err("نام تکراری می باشد", "خطا")
+                Case Enums.Language.EnglishLanguage : WelmeviaLibrary.Msg.Err("The name is duplicated", "Error")
+                Case Enums.Language.ArabicLanguage : WelmeviaLibrary.Msg.Err("يتم تكرار الاسم", "خطأ")
             End Select
             txtRowName.Focus() : Return False
         End If

@@ -1,6 +1,6 @@
 Imports ERP_Common
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_DatabaseLayer
 Imports ERP_DatabaseLayer.General
 
@@ -173,13 +173,13 @@ Public Class AC_FrmNewAccountTreeKol
 
         ' Normalizes the three text boxes in place, so the user sees the cleaned text, and INSERT_
         ' and UPDATE_ later read exactly what was checked.
-        txtRowCode.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
-        txtRowName.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowCode.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
+        txtRowName.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
-        txtRowCode.Text = AmirValidation.Validating.GetFarsi(txtRowCode.Text)
-        txtRowName.Text = AmirValidation.Validating.GetFarsi(txtRowName.Text)
-        txtRowDesc.Text = AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowCode.Text = WelmeviaValidation.Validating.GetFarsi(txtRowCode.Text)
+        txtRowName.Text = WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         ' A ReturnId of -1 is the selector's value when no group is chosen; the designer starts it
         ' at -1.
@@ -383,15 +383,15 @@ Public Class AC_FrmNewAccountTreeKol
         dt = AC_AccountTree_New.Select_By_RowID(RowID_)
 
         If dt.Rows.Count > 0 Then
-            txtRowCode.Text = AmirValidation.Validating.GetStringValue(dt.Rows(0)("RowCode"), "")
-            txtRowName.Text = AmirValidation.Validating.GetStringValue(dt.Rows(0)("RowName"), "")
-            txtRowDesc.Text = AmirValidation.Validating.GetStringValue(dt.Rows(0)("RowDesc"), "")
+            txtRowCode.Text = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowCode"), "")
+            txtRowName.Text = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowName"), "")
+            txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowDesc"), "")
 
             ' Setting ID on the selector resolves the group against its where clause. That clause
             ' is built before this method runs, which is why FormLoadEvents calls
             ' Set_ucf_Properties_ucfAC_AccountGroup first.
-            ucfAC_AccountGroup.ID = AmirValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountGroup_ID"), -1D)
-            chkIsActive.Checked = AmirValidation.Validating.GetBooleanValue(dt.Rows(0)("IsActive"), False)
+            ucfAC_AccountGroup.ID = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountGroup_ID"), -1D)
+            chkIsActive.Checked = WelmeviaValidation.Validating.GetBooleanValue(dt.Rows(0)("IsActive"), False)
         End If
 
         dt = Nothing
@@ -498,7 +498,7 @@ Public Class AC_FrmNewAccountTreeKol
                 Dim AC_AccountTree_ As New ERP_DatabaseLayer.Accounting.AC_AccountTree
                 Dim dt_ As DataTable = AC_AccountTree_.Select_By_RowID(RowID_)
                 If dt_.Rows.Count > 0 Then
-                    AC_AccountGroup_ID_IN_ = AmirValidation.Validating.GetNumericValue(dt_.Rows(0)("AC_AccountGroup_ID"), -1D)
+                    AC_AccountGroup_ID_IN_ = WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(0)("AC_AccountGroup_ID"), -1D)
                 End If
 
                 whereclause_ &= "and ((IsActive = 1) OR (RowID = " & AC_AccountGroup_ID_IN_ & ")) " & vbCrLf

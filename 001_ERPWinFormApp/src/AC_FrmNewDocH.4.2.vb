@@ -16,14 +16,14 @@ Partial Public Class AC_FrmNewDocH
         Dim DT_Temp As DataTable = AC_DocH.Select_By_RowID(Me.RowID_)
         Dim Old_AC_FinancialYear_ID As Long = -1
         If DT_Temp.Rows.Count > 0 Then
-            Old_AC_FinancialYear_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_Temp.Rows(0).Item("AC_FinancialYear_ID"), -1)
+            Old_AC_FinancialYear_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_Temp.Rows(0).Item("AC_FinancialYear_ID"), -1)
         End If
 
         ' The text boxes themselves are normalised, so the value that is checked and saved is the
         ' one the user sees.
         txtDocNo.Text = txtDocNo.Text.Trim
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         Select Case Me.FormMode_
             Case ERP_Common.Enums.FrmNewEditModes.FrmMode_New
@@ -40,7 +40,7 @@ Partial Public Class AC_FrmNewDocH
         ' A line still open for editing would not be in the grid yet, so the user must confirm or
         ' cancel it first.
         If Me.FormMode_TempDocD_ = ERP_Common.Enums.FrmNewEditModes.FrmMode_Edit Then
-            AmirLibrary.Msg.Err("وضعیت آرتیکل در حال ویرایش را مشخص سازید" & vbCrLf & "در صورت عدم تمایل به ویرایش آرتیکل دکمه انصراف را کلیک کنید", "خطا")
+            WelmeviaLibrary.Msg.Err("وضعیت آرتیکل در حال ویرایش را مشخص سازید" & vbCrLf & "در صورت عدم تمایل به ویرایش آرتیکل دکمه انصراف را کلیک کنید", "خطا")
             Me.btnCancelEditMode.Focus()
             Return False
         End If
@@ -48,66 +48,66 @@ Partial Public Class AC_FrmNewDocH
         ' A voucher can only be edited while its own financial year is the current one.
         If Me.FormMode_ = ERP_Common.Enums.FrmNewEditModes.FrmMode_Edit _
              AndAlso Old_AC_FinancialYear_ID <> ERP_Common.PublicVariables.CurrentFinancialYearInfo_.RowID Then
-            AmirLibrary.Msg.Err("سند مربوطه به دوره مالی جاری نمی باشد" & vbCrLf & "امکان ویرایش سند فقط در دوره مالی مربوط به خودش ممکن است", "خطا")
+            WelmeviaLibrary.Msg.Err("سند مربوطه به دوره مالی جاری نمی باشد" & vbCrLf & "امکان ویرایش سند فقط در دوره مالی مربوط به خودش ممکن است", "خطا")
             Return False
         End If
 
         If txtDocNo.Text.Trim = "" Then
-            AmirLibrary.Msg.Err("شماره سند را وارد کنید", "خطا") : Me.txtDocNo.Focus() : Return False
+            WelmeviaLibrary.Msg.Err("شماره سند را وارد کنید", "خطا") : Me.txtDocNo.Focus() : Return False
         End If
         If IsNumeric(txtDocNo.Text) = False Then
-            AmirLibrary.Msg.Err("شماره سند صحیح نمی باشد", "خطا") : Me.txtDocNo.Focus() : Return False
+            WelmeviaLibrary.Msg.Err("شماره سند صحیح نمی باشد", "خطا") : Me.txtDocNo.Focus() : Return False
         End If
         ' This is a numeric comparison because IsNumeric passed above. "0" and "-3" are rejected
         ' here, and "12.5" is rejected by the dot check.
         If txtDocNo.Text <= CDbl(0) Then
-            AmirLibrary.Msg.Err("شماره سند صحیح نمی باشد", "خطا") : Me.txtDocNo.Focus() : Return False
+            WelmeviaLibrary.Msg.Err("شماره سند صحیح نمی باشد", "خطا") : Me.txtDocNo.Focus() : Return False
         End If
         If txtDocNo.Text.Contains(".") Then
-            AmirLibrary.Msg.Err("شماره سند صحیح نمی باشد", "خطا") : Me.txtDocNo.Focus() : Return False
+            WelmeviaLibrary.Msg.Err("شماره سند صحیح نمی باشد", "خطا") : Me.txtDocNo.Focus() : Return False
         End If
         If ucfAC_Fix_DocHType_ID.ReturnId = -1 Then
-            AmirLibrary.Msg.Err("نوع سند را مشخص سازید", "خطا") : Me.ucfAC_Fix_DocHType_ID.Focus() : Return False
+            WelmeviaLibrary.Msg.Err("نوع سند را مشخص سازید", "خطا") : Me.ucfAC_Fix_DocHType_ID.Focus() : Return False
         End If
-        If AmirLibrary.FarsiDate.Test_Date(UcFarsiDate1.Value) <> "" Then AmirLibrary.Msg.Err(AmirLibrary.FarsiDate.Test_Date(UcFarsiDate1.Value), "خطا") : Me.UcFarsiDate1.Focus() : Return False
+        If WelmeviaLibrary.FarsiDate.Test_Date(UcFarsiDate1.Value) <> "" Then WelmeviaLibrary.Msg.Err(WelmeviaLibrary.FarsiDate.Test_Date(UcFarsiDate1.Value), "خطا") : Me.UcFarsiDate1.Focus() : Return False
         ' Both bounds are inclusive, so the first and last day of the financial year are accepted.
         If UcFarsiDate1.Value < ERP_Common.PublicVariables.CurrentFinancialYearInfo_.FDateStart Or UcFarsiDate1.Value > ERP_Common.PublicVariables.CurrentFinancialYearInfo_.FDateEnd Then
-            AmirLibrary.Msg.Err("تاریخ سند در محدوده تاریخ دوره مالی نمی باشد", "خطا") : Me.UcFarsiDate1.Focus() : Return False
+            WelmeviaLibrary.Msg.Err("تاریخ سند در محدوده تاریخ دوره مالی نمی باشد", "خطا") : Me.UcFarsiDate1.Focus() : Return False
         End If
 
 
         ' When unbalanced vouchers are not allowed, any non-zero difference is rejected. Text that
         ' is not numeric reads as -1 and is also rejected.
         If GN_AppSetting.Get_CanInsertNotBalancedAccountingDoc = False Then
-            If AmirLibrary.AmirValidation.Validating.GetNumericValue(Me.txtBedAndBesVariance.Text, -1) <> 0 Then
-                AmirLibrary.Msg.Err("سند تراز نیست", "خطا")
+            If WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.txtBedAndBesVariance.Text, -1) <> 0 Then
+                WelmeviaLibrary.Msg.Err("سند تراز نیست", "خطا")
                 Return False
             End If
         End If
         ' An accepted voucher must balance even when the setting allows unbalanced vouchers.
         If AC_AcceptDocH.Is_Accepted(Me.RowID_) Then
-            If AmirLibrary.AmirValidation.Validating.GetNumericValue(Me.txtBedAndBesVariance.Text, -1) <> 0 Then
-                AmirLibrary.Msg.Err("سند تراز نیست" & vbCrLf & "این سند تایید شده است ، حتمآ باید تراز باشد", "خطا")
+            If WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.txtBedAndBesVariance.Text, -1) <> 0 Then
+                WelmeviaLibrary.Msg.Err("سند تراز نیست" & vbCrLf & "این سند تایید شده است ، حتمآ باید تراز باشد", "خطا")
                 Return False
             End If
         End If
 
-        If AC_DocH.IsUnique_DocNo(txtDocNo.Text, Me.RowID_) = False Then AmirLibrary.Msg.Err("شماره سند تکراری می باشد", "خطا") : Me.txtDocNo.Focus() : Return False
+        If AC_DocH.IsUnique_DocNo(txtDocNo.Text, Me.RowID_) = False Then WelmeviaLibrary.Msg.Err("شماره سند تکراری می باشد", "خطا") : Me.txtDocNo.Focus() : Return False
         ' Only one opening voucher and one closing voucher may exist per financial year.
         If ucfAC_Fix_DocHType_ID.ReturnId = ERP_Common.Enums.AC_Fix_DocHType.Opening Then
             If AC_DocH.IsUnique_AC_Fix_DocHType_ID(ERP_Common.Enums.AC_Fix_DocHType.Opening, Me.RowID_) = False Then
-                AmirLibrary.Msg.Err("سند افتتاحیه قبلآ ثبت شده است" & vbCrLf & "هر دوره مالی فقط میتواند یک سند افتتاحیه داشته باشد", "خطا") : Me.ucfAC_Fix_DocHType_ID.Focus() : Return False
+                WelmeviaLibrary.Msg.Err("سند افتتاحیه قبلآ ثبت شده است" & vbCrLf & "هر دوره مالی فقط میتواند یک سند افتتاحیه داشته باشد", "خطا") : Me.ucfAC_Fix_DocHType_ID.Focus() : Return False
             End If
         End If
         If ucfAC_Fix_DocHType_ID.ReturnId = ERP_Common.Enums.AC_Fix_DocHType.Closing Then
             If AC_DocH.IsUnique_AC_Fix_DocHType_ID(ERP_Common.Enums.AC_Fix_DocHType.Closing, Me.RowID_) = False Then
-                AmirLibrary.Msg.Err("سند اختتامیه قبلآ ثبت شده است" & vbCrLf & "هر دوره مالی فقط میتواند یک سند اختتامیه داشته باشد", "خطا") : Me.ucfAC_Fix_DocHType_ID.Focus() : Return False
+                WelmeviaLibrary.Msg.Err("سند اختتامیه قبلآ ثبت شده است" & vbCrLf & "هر دوره مالی فقط میتواند یک سند اختتامیه داشته باشد", "خطا") : Me.ucfAC_Fix_DocHType_ID.Focus() : Return False
             End If
         End If
 
         ' A voucher with no lines is saved only if the user answers Yes.
         If Me.GridEX1.RowCount = 0 Then
-            If AmirLibrary.Msg.Question("این سند هیچ آرتیکلی ندارد" & vbCrLf & "آیا از ادامه عملیات مطمئن هستید", "ثبت سند خالی") = MsgBoxResult.No Then
+            If WelmeviaLibrary.Msg.Question("این سند هیچ آرتیکلی ندارد" & vbCrLf & "آیا از ادامه عملیات مطمئن هستید", "ثبت سند خالی") = MsgBoxResult.No Then
                 Return False
             End If
         End If
@@ -119,59 +119,59 @@ Partial Public Class AC_FrmNewDocH
         ' Each of the following queries returns the first offending account. Find moves the grid
         ' to its first row so the user sees which line fails.
         If DT_Temp_1.Rows.Count > 0 Then
-            Dim AC_AccountTree_ID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_Temp_1.Rows(0).Item("AC_AccountTree_ID"), -1)
+            Dim AC_AccountTree_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_Temp_1.Rows(0).Item("AC_AccountTree_ID"), -1)
             Me.GridEX1.Find(Me.GridEX1.CurrentTable.Columns("AC_AccountTree_ID"), Janus.Windows.GridEX.ConditionOperator.Equal, AC_AccountTree_ID, -1, 1)
-            AmirLibrary.Msg.Err("این حساب دارای زیر حساب می باشد" & vbCrLf & "امکان ثبت آرتیکل فقط برای آخرین سطح تعریف شده حساب مجاز میباشد", "خطا")
+            WelmeviaLibrary.Msg.Err("این حساب دارای زیر حساب می باشد" & vbCrLf & "امکان ثبت آرتیکل فقط برای آخرین سطح تعریف شده حساب مجاز میباشد", "خطا")
             Return False
         End If
 
         'چک میکنیم که برای حساب هایی که در تعریف حساب -شناور دارند حتمآ شناور تعیین شده باشد
         Dim DT_Temp_2 As DataTable = Me.Select_First_AC_AccountTree_ID_Not_Valid_HasAccountFloat_1()
         If DT_Temp_2.Rows.Count > 0 Then
-            Dim AC_AccountTree_ID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_Temp_2.Rows(0).Item("AC_AccountTree_ID"), -1)
+            Dim AC_AccountTree_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_Temp_2.Rows(0).Item("AC_AccountTree_ID"), -1)
             Me.GridEX1.Find(Me.GridEX1.CurrentTable.Columns("AC_AccountTree_ID"), Janus.Windows.GridEX.ConditionOperator.Equal, AC_AccountTree_ID, -1, 1)
-            AmirLibrary.Msg.Err("برای این حساب حتمآ باید حساب شناور تعیین شود" & vbCrLf & "برای حسابهایی که در تعاریف حسابها دارای شناور تعریف شده اند تعیین حساب شناور الزامی است", "خطا")
+            WelmeviaLibrary.Msg.Err("برای این حساب حتمآ باید حساب شناور تعیین شود" & vbCrLf & "برای حسابهایی که در تعاریف حسابها دارای شناور تعریف شده اند تعیین حساب شناور الزامی است", "خطا")
             Return False
         End If
         ' The reverse rule: a float account may not be given to a line whose account is defined
         ' without one. The expense centre and project checks below follow the same pair of rules.
         Dim DT_Temp_3 As DataTable = Me.Select_First_AC_AccountTree_ID_Not_Valid_HasAccountFloat_2()
         If DT_Temp_3.Rows.Count > 0 Then
-            Dim AC_AccountTree_ID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_Temp_3.Rows(0).Item("AC_AccountTree_ID"), -1)
+            Dim AC_AccountTree_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_Temp_3.Rows(0).Item("AC_AccountTree_ID"), -1)
             Me.GridEX1.Find(Me.GridEX1.CurrentTable.Columns("AC_AccountTree_ID"), Janus.Windows.GridEX.ConditionOperator.Equal, AC_AccountTree_ID, -1, 1)
-            AmirLibrary.Msg.Err("برای این حساب نباید حساب شناور تعیین شود" & vbCrLf & "برای حسابهایی که در تعاریف حسابها بدون شناور تعریف شده اند تعیین حساب شناور ممکن نیست", "خطا")
+            WelmeviaLibrary.Msg.Err("برای این حساب نباید حساب شناور تعیین شود" & vbCrLf & "برای حسابهایی که در تعاریف حسابها بدون شناور تعریف شده اند تعیین حساب شناور ممکن نیست", "خطا")
             Return False
         End If
 
         'چک میکنیم که برای حساب هایی که در تعریف حساب -مرکزهزینه دارند حتمآ مرکزهزینه تعیین شده باشد
         Dim DT_Temp_5 As DataTable = Me.Select_First_AC_AccountTree_ID_Not_Valid_HasExpenseCenter_1()
         If DT_Temp_5.Rows.Count > 0 Then
-            Dim AC_AccountTree_ID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_Temp_5.Rows(0).Item("AC_AccountTree_ID"), -1)
+            Dim AC_AccountTree_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_Temp_5.Rows(0).Item("AC_AccountTree_ID"), -1)
             Me.GridEX1.Find(Me.GridEX1.CurrentTable.Columns("AC_AccountTree_ID"), Janus.Windows.GridEX.ConditionOperator.Equal, AC_AccountTree_ID, -1, 1)
-            AmirLibrary.Msg.Err("برای این حساب حتمآ باید مرکزهزینه تعیین شود" & vbCrLf & "برای حسابهایی که در تعاریف حسابها دارای مرکزهزینه تعریف شده اند تعیین مرکزهزینه الزامی است", "خطا")
+            WelmeviaLibrary.Msg.Err("برای این حساب حتمآ باید مرکزهزینه تعیین شود" & vbCrLf & "برای حسابهایی که در تعاریف حسابها دارای مرکزهزینه تعریف شده اند تعیین مرکزهزینه الزامی است", "خطا")
             Return False
         End If
         Dim DT_Temp_6 As DataTable = Me.Select_First_AC_AccountTree_ID_Not_Valid_HasExpenseCenter_2()
         If DT_Temp_6.Rows.Count > 0 Then
-            Dim AC_AccountTree_ID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_Temp_6.Rows(0).Item("AC_AccountTree_ID"), -1)
+            Dim AC_AccountTree_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_Temp_6.Rows(0).Item("AC_AccountTree_ID"), -1)
             Me.GridEX1.Find(Me.GridEX1.CurrentTable.Columns("AC_AccountTree_ID"), Janus.Windows.GridEX.ConditionOperator.Equal, AC_AccountTree_ID, -1, 1)
-            AmirLibrary.Msg.Err("برای این حساب نباید مرکزهزینه تعیین شود" & vbCrLf & "برای حسابهایی که در تعاریف حسابها بدون مرکزهزینه تعریف شده اند تعیین مرکزهزینه ممکن نیست", "خطا")
+            WelmeviaLibrary.Msg.Err("برای این حساب نباید مرکزهزینه تعیین شود" & vbCrLf & "برای حسابهایی که در تعاریف حسابها بدون مرکزهزینه تعریف شده اند تعیین مرکزهزینه ممکن نیست", "خطا")
             Return False
         End If
 
         'چک میکنیم که برای حساب هایی که در تعریف حساب -پروژه دارند حتمآ پروژه تعیین شده باشد
         Dim DT_Temp_7 As DataTable = Me.Select_First_AC_AccountTree_ID_Not_Valid_HasProject_1()
         If DT_Temp_7.Rows.Count > 0 Then
-            Dim AC_AccountTree_ID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_Temp_7.Rows(0).Item("AC_AccountTree_ID"), -1)
+            Dim AC_AccountTree_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_Temp_7.Rows(0).Item("AC_AccountTree_ID"), -1)
             Me.GridEX1.Find(Me.GridEX1.CurrentTable.Columns("AC_AccountTree_ID"), Janus.Windows.GridEX.ConditionOperator.Equal, AC_AccountTree_ID, -1, 1)
-            AmirLibrary.Msg.Err("برای این حساب حتمآ باید پروژه تعیین شود" & vbCrLf & "برای حسابهایی که در تعاریف حسابها دارای پروژه تعریف شده اند تعیین پروژه الزامی است", "خطا")
+            WelmeviaLibrary.Msg.Err("برای این حساب حتمآ باید پروژه تعیین شود" & vbCrLf & "برای حسابهایی که در تعاریف حسابها دارای پروژه تعریف شده اند تعیین پروژه الزامی است", "خطا")
             Return False
         End If
         Dim DT_Temp_8 As DataTable = Me.Select_First_AC_AccountTree_ID_Not_Valid_HasProject_2()
         If DT_Temp_8.Rows.Count > 0 Then
-            Dim AC_AccountTree_ID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_Temp_8.Rows(0).Item("AC_AccountTree_ID"), -1)
+            Dim AC_AccountTree_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_Temp_8.Rows(0).Item("AC_AccountTree_ID"), -1)
             Me.GridEX1.Find(Me.GridEX1.CurrentTable.Columns("AC_AccountTree_ID"), Janus.Windows.GridEX.ConditionOperator.Equal, AC_AccountTree_ID, -1, 1)
-            AmirLibrary.Msg.Err("برای این حساب نباید پروژه تعیین شود" & vbCrLf & "برای حسابهایی که در تعاریف حسابها بدون پروژه تعریف شده اند تعیین پروژه ممکن نیست", "خطا")
+            WelmeviaLibrary.Msg.Err("برای این حساب نباید پروژه تعیین شود" & vbCrLf & "برای حسابهایی که در تعاریف حسابها بدون پروژه تعریف شده اند تعیین پروژه ممکن نیست", "خطا")
             Return False
         End If
 
@@ -196,34 +196,34 @@ Partial Public Class AC_FrmNewDocH
     Private Function Validating_TempDocD() As Boolean
         Dim AC_AccountTree As New ERP_DatabaseLayer.Accounting.AC_AccountTree
 
-        txtRowDesc_DocD.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc_DocD.Text.Trim())
-        txtRowDesc_DocD.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowDesc_DocD.Text)
+        txtRowDesc_DocD.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc_DocD.Text.Trim())
+        txtRowDesc_DocD.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc_DocD.Text)
 
         If Me.AC_ucAccLastLevelSearch1.AC_AccountTree_ID = -1 Then
-            AmirLibrary.Msg.Err("حسابی انتخاب نشده است", "خطا")
+            WelmeviaLibrary.Msg.Err("حسابی انتخاب نشده است", "خطا")
             Me.txtSearch_AC_AccountTree.Focus()
             Return False
         End If
 
         If Me.ucBedTot.Value = 0 And Me.ucBesTot.Value = 0 Then
-            AmirLibrary.Msg.Err("مبلغ بدهکار یا بستانکار مشخص نیست", "خطا")
+            WelmeviaLibrary.Msg.Err("مبلغ بدهکار یا بستانکار مشخص نیست", "خطا")
             Me.ucBedTot.Focus()
             Return False
         End If
 
         If Me.ucBedTot.Value > 0 And Me.ucBesTot.Value > 0 Then
-            AmirLibrary.Msg.Err("فقط یکی از مبالغ بدهکار یا بستانکار را وارد کنید" & vbCrLf & "همزمان نمیتوانید هر دو مبلغ را وارد نمائید", "خطا")
+            WelmeviaLibrary.Msg.Err("فقط یکی از مبالغ بدهکار یا بستانکار را وارد کنید" & vbCrLf & "همزمان نمیتوانید هر دو مبلغ را وارد نمائید", "خطا")
             Me.ucBedTot.Focus()
             Return False
         End If
 
         If Me.ucBedTot.Value < 0 Then
-            AmirLibrary.Msg.Err("مبلغ نمیتواند عددی منفی باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("مبلغ نمیتواند عددی منفی باشد", "خطا")
             Me.ucBedTot.Focus()
             Return False
         End If
         If Me.ucBesTot.Value < 0 Then
-            AmirLibrary.Msg.Err("مبلغ نمیتواند عددی منفی باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("مبلغ نمیتواند عددی منفی باشد", "خطا")
             Me.ucBesTot.Focus()
             Return False
         End If
@@ -233,14 +233,14 @@ Partial Public Class AC_FrmNewDocH
         ' selected account is defined with one. -1 means nothing is selected.
         If AC_AccountTree.Get_HasAccountFloat(Me.AC_ucAccLastLevelSearch1.AC_AccountTree_ID) Then
             If Me.ucfAC_AccountFloat.ReturnId = -1 Then
-                AmirLibrary.Msg.Err("برای این حساب باید حساب شناور انتخاب نمایید", "خطا")
+                WelmeviaLibrary.Msg.Err("برای این حساب باید حساب شناور انتخاب نمایید", "خطا")
                 Me.ucfAC_AccountFloat.Focus()
                 Return False
             End If
         End If
         If AC_AccountTree.Get_HasAccountFloat(Me.AC_ucAccLastLevelSearch1.AC_AccountTree_ID) = False Then
             If Me.ucfAC_AccountFloat.ReturnId <> -1 Then
-                AmirLibrary.Msg.Err("برای این حساب نمیتوانید حساب شناور انتخاب نمایید", "خطا")
+                WelmeviaLibrary.Msg.Err("برای این حساب نمیتوانید حساب شناور انتخاب نمایید", "خطا")
                 Me.ucfAC_AccountFloat.Focus()
                 Return False
             End If
@@ -248,14 +248,14 @@ Partial Public Class AC_FrmNewDocH
 
         If AC_AccountTree.Get_HasExpenseCenter(Me.AC_ucAccLastLevelSearch1.AC_AccountTree_ID) Then
             If Me.AC_ucExpenseCenterLastLevelSearch1.AC_ExpenseCenter_ID = -1 Then
-                AmirLibrary.Msg.Err("برای این حساب باید مرکز هزینه انتخاب نمایید", "خطا")
+                WelmeviaLibrary.Msg.Err("برای این حساب باید مرکز هزینه انتخاب نمایید", "خطا")
                 Me.txtSearchAC_ExpenseCenter.Focus()
                 Return False
             End If
         End If
         If AC_AccountTree.Get_HasExpenseCenter(Me.AC_ucAccLastLevelSearch1.AC_AccountTree_ID) = False Then
             If Me.AC_ucExpenseCenterLastLevelSearch1.AC_ExpenseCenter_ID <> -1 Then
-                AmirLibrary.Msg.Err("برای این حساب نمیتوانید مرکز هزینه انتخاب نمایید", "خطا")
+                WelmeviaLibrary.Msg.Err("برای این حساب نمیتوانید مرکز هزینه انتخاب نمایید", "خطا")
                 Me.txtSearchAC_ExpenseCenter.Focus()
                 Return False
             End If
@@ -263,14 +263,14 @@ Partial Public Class AC_FrmNewDocH
 
         If AC_AccountTree.Get_HasProject(Me.AC_ucAccLastLevelSearch1.AC_AccountTree_ID) Then
             If Me.AC_ucProjectLastLevelSearch1.AC_Project_ID = -1 Then
-                AmirLibrary.Msg.Err("برای این حساب باید پروژه انتخاب نمایید", "خطا")
+                WelmeviaLibrary.Msg.Err("برای این حساب باید پروژه انتخاب نمایید", "خطا")
                 Me.txtSearch_AC_Project.Focus()
                 Return False
             End If
         End If
         If AC_AccountTree.Get_HasProject(Me.AC_ucAccLastLevelSearch1.AC_AccountTree_ID) = False Then
             If Me.AC_ucProjectLastLevelSearch1.AC_Project_ID <> -1 Then
-                AmirLibrary.Msg.Err("برای این حساب نمیتوانید پروژه انتخاب نمایید", "خطا")
+                WelmeviaLibrary.Msg.Err("برای این حساب نمیتوانید پروژه انتخاب نمایید", "خطا")
                 Me.txtSearch_AC_Project.Focus()
                 Return False
             End If
@@ -327,7 +327,7 @@ Partial Public Class AC_FrmNewDocH
                 ' A process step that already has a RecordRowID has produced a voucher before, so
                 ' a second one is refused. If the step row is not found, the save goes ahead.
                 If DT_Temp.Rows.Count > 0 Then
-                    Dim tmpRecordRowID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_Temp.Rows(0).Item("RecordRowID"), -1)
+                    Dim tmpRecordRowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_Temp.Rows(0).Item("RecordRowID"), -1)
                     If tmpRecordRowID <> -1 Then
                         ERP_Common.PublicVariables.Err_.ErrDesc = "این کار قبلآ انجام شده است" & vbCrLf & "در صورت نیاز از طریق کارتابل کار مورد نظر را ویرایش کنید"
                         RecordOK = False : GoTo continue_
@@ -391,7 +391,7 @@ continue_:  If RecordOK = False Then
             End If
 
         Catch ex As Exception
-            AmirLibrary.Msg.Err(ex.Message, "خطا")
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             If RecordOK Then
                 Tran_Main.Commit()
@@ -412,10 +412,10 @@ continue_:  Return RecordOK
         Dim DT_AC_DocH As New DataTable
         DT_AC_DocH = AC_DocH.Select_By_RowID(Me.RowID_)
         If DT_AC_DocH.Rows.Count > 0 Then
-            txtDocNo.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_AC_DocH.Rows(0).Item("DocNo"), "")
-            txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_AC_DocH.Rows(0).Item("RowDesc"), "")
-            UcFarsiDate1.Value = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_AC_DocH.Rows(0).Item("FDate"), "")
-            Me.ucfAC_Fix_DocHType_ID.ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_AC_DocH.Rows(0).Item("AC_Fix_DocHType_ID"), -1)
+            txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_AC_DocH.Rows(0).Item("DocNo"), "")
+            txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_AC_DocH.Rows(0).Item("RowDesc"), "")
+            UcFarsiDate1.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_AC_DocH.Rows(0).Item("FDate"), "")
+            Me.ucfAC_Fix_DocHType_ID.ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_AC_DocH.Rows(0).Item("AC_Fix_DocHType_ID"), -1)
         End If
         DT_AC_DocH = Nothing
         AC_DocH = Nothing
@@ -433,21 +433,21 @@ continue_:  Return RecordOK
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' RowID_TempDocD_ remembers which working-copy line is being edited.
-        Me.RowID_TempDocD_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Me.RowID_TempDocD_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
         Dim DT_TempDocD As New DataTable
         DT_TempDocD = Select_By_RowID_TempDocD(Me.RowID_TempDocD_)
         If DT_TempDocD.Rows.Count > 0 Then
-            AC_ucAccLastLevelSearch1.ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_TempDocD.Rows(0).Item("AC_AccountTree_ID"), -1)
-            AC_ucExpenseCenterLastLevelSearch1.ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_TempDocD.Rows(0).Item("AC_ExpenseCenter_ID"), -1)
-            AC_ucProjectLastLevelSearch1.ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_TempDocD.Rows(0).Item("AC_Project_ID"), -1)
-            Me.ucfAC_AccountFloat.ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_TempDocD.Rows(0).Item("AC_AccountFloat_ID"), -1)
+            AC_ucAccLastLevelSearch1.ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_TempDocD.Rows(0).Item("AC_AccountTree_ID"), -1)
+            AC_ucExpenseCenterLastLevelSearch1.ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_TempDocD.Rows(0).Item("AC_ExpenseCenter_ID"), -1)
+            AC_ucProjectLastLevelSearch1.ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_TempDocD.Rows(0).Item("AC_Project_ID"), -1)
+            Me.ucfAC_AccountFloat.ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_TempDocD.Rows(0).Item("AC_AccountFloat_ID"), -1)
             ' The code text is cleared when the line has no float account, so a code from the
             ' previous line is not left showing.
             If Me.ucfAC_AccountFloat.ID = -1 Then Me.ucfAC_AccountFloat.TextCode = ""
-            txtRowDesc_DocD.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_TempDocD.Rows(0).Item("RowDesc"), "")
-            ucBedTot.Value = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_TempDocD.Rows(0).Item("BedTot"), 0)
-            ucBesTot.Value = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_TempDocD.Rows(0).Item("BesTot"), 0)
+            txtRowDesc_DocD.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_TempDocD.Rows(0).Item("RowDesc"), "")
+            ucBedTot.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_TempDocD.Rows(0).Item("BedTot"), 0)
+            ucBesTot.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_TempDocD.Rows(0).Item("BesTot"), 0)
         End If
         DT_TempDocD = Nothing
     End Sub

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
-Imports AmirLibrary
-Imports AmirLibrary.AmirSQL
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaSQL
 Imports DevComponents.DotNetBar
 Imports ERP_Common
 Imports ERP_WinFormApp.AmirComponent_SearchItem
@@ -137,7 +137,7 @@ Partial Public Class AC_FrmNewDocH
         Try
             Try
                 '------------------
-                cmd = AmirSQL.SQL_Builder.Build_SelectAll_Command("#AC_DocD", "RowID = @RowID")
+                cmd = WelmeviaSQL.SQL_Builder.Build_SelectAll_Command("#AC_DocD", "RowID = @RowID")
 
                 With cmd
                     .Connection = cn_Temp
@@ -229,7 +229,7 @@ Partial Public Class AC_FrmNewDocH
                 Fields = New Object() {"RowID", "AC_AccountTree_ID", "AC_AccountFloat_ID", "AC_ExpenseCenter_ID", "AC_Project_ID", "Tot", "BedTot", "BesTot", "SortInDocH", "RowDesc", "GN_Fix_Systems_ID", "AC_Fix_AutoDoc_ID", "AutoDoc_Recognition", "AutoDocID"}
                 FieldsVal = New Object() {RowID, AC_AccountTree_ID_, AC_AccountFloat_ID_, AC_ExpenseCenter_ID_, AC_Project_ID_, Tot, BedTot_, BesTot_, SortInDocH, RowDesc_, GN_Fix_Systems_ID_, AC_Fix_AutoDoc_ID_, AutoDoc_Recognition_, AutoDocID_}
 
-                cmd = AmirSQL.SQL_Builder.Build_Insert_Command("#AC_DocD", Fields, FieldsVal)
+                cmd = WelmeviaSQL.SQL_Builder.Build_Insert_Command("#AC_DocD", Fields, FieldsVal)
                 With cmd
                     .Connection = cn_Temp
                 End With
@@ -301,7 +301,7 @@ Partial Public Class AC_FrmNewDocH
                 Fields = New Object() {"AC_AccountTree_ID", "AC_AccountFloat_ID", "AC_ExpenseCenter_ID", "AC_Project_ID", "Tot", "BedTot", "BesTot", "RowDesc"}
                 FieldsVal = New Object() {AC_AccountTree_ID_, AC_AccountFloat_ID_, AC_ExpenseCenter_ID_, AC_Project_ID_, Tot, BedTot_, BesTot_, RowDesc_}
 
-                cmd = AmirSQL.SQL_Builder.Build_Update_Command("#AC_DocD", Fields, FieldsVal, "(RowID = @RowID)")
+                cmd = WelmeviaSQL.SQL_Builder.Build_Update_Command("#AC_DocD", Fields, FieldsVal, "(RowID = @RowID)")
                 With cmd
                     .Connection = cn_Temp
                     .Parameters.AddWithValue("@RowID", RowID_)
@@ -340,7 +340,7 @@ Partial Public Class AC_FrmNewDocH
                 ' carrying another system value stays in the table, and the call returns False.
                 FieldsVal = New Object() {RowID_, Enums.GN_Fix_Systems.ERP_Programming}
 
-                cmd = AmirSQL.SQL_Builder.Build_Delete_Command("#AC_DocD", Fields, FieldsVal)
+                cmd = WelmeviaSQL.SQL_Builder.Build_Delete_Command("#AC_DocD", Fields, FieldsVal)
                 With cmd
                     .Connection = cn_Temp
                 End With
@@ -378,7 +378,7 @@ Partial Public Class AC_FrmNewDocH
                 Fields = New Object() {"SortInDocH"}
                 FieldsVal = New Object() {SortInDocH_}
 
-                cmd = AmirSQL.SQL_Builder.Build_Update_Command("#AC_DocD", Fields, FieldsVal, "(RowID = @RowID)")
+                cmd = WelmeviaSQL.SQL_Builder.Build_Update_Command("#AC_DocD", Fields, FieldsVal, "(RowID = @RowID)")
                 With cmd
                     .Connection = cn_Temp
                     .Parameters.AddWithValue("@RowID", RowID_)

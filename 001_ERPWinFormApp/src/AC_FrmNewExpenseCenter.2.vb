@@ -1,5 +1,5 @@
-Imports AmirLibrary.AmirValidation.Validating
-Imports AmirLibrary.Msg
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
+Imports WelmeviaLibrary.Msg
 Imports System.Data.SqlClient
 Imports System.Math
 Imports System.Windows.Forms.SendKeys

@@ -5,8 +5,8 @@ Imports ERP_Common
 Imports ERP_Common.Enums
 Imports DevComponents.DotNetBar
 Imports Janus.Windows.GridEX
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 ''' <summary>
 ''' Adds, edits or views one expense center row under a parent center chosen in the selector. The
 ''' caller sets FormMode_, RowID_, AC_ExpenseCenter_ID_ and CalledForm_ before the form loads, and
@@ -195,8 +195,8 @@ Public Class AC_FrmNewExpenseCenter
         Dim DB As New AC_ExpenseCenter
         ' Each field is trimmed before the extra-blank helper runs on it, and the result is
         ' written back to the textbox.
-        txtRowCode.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim()) : txtRowName.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim()) : txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
-        txtRowCode.Text = AmirValidation.Validating.GetFarsi(txtRowCode.Text) : txtRowName.Text = AmirValidation.Validating.GetFarsi(txtRowName.Text) : txtRowDesc.Text = AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowCode.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim()) : txtRowName.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim()) : txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
+        txtRowCode.Text = WelmeviaValidation.Validating.GetFarsi(txtRowCode.Text) : txtRowName.Text = WelmeviaValidation.Validating.GetFarsi(txtRowName.Text) : txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         If txtRowCode.Text.Trim() = "" Then
             Select Case PublicVariables.CurrentLanguage
@@ -370,11 +370,11 @@ Public Class AC_FrmNewExpenseCenter
         Dim DT As New DataTable
         DT = DB.Select_By_RowID(RowID_)
         If DT.Rows.Count > 0 Then
-            txtRowCode.Text = AmirValidation.Validating.GetStringValue(DT.Rows(0)("RowCode"), "")
-            txtRowName.Text = AmirValidation.Validating.GetStringValue(DT.Rows(0)("RowName"), "")
-            txtRowDesc.Text = AmirValidation.Validating.GetStringValue(DT.Rows(0)("RowDesc"), "")
-            ucfAC_ExpenseCenter.ID = AmirValidation.Validating.GetNumericValue(DT.Rows(0)("AC_ExpenseCenter_ID"), -1D)
-            chkIsActive.Checked = AmirValidation.Validating.GetBooleanValue(DT.Rows(0)("IsActive"), False)
+            txtRowCode.Text = WelmeviaValidation.Validating.GetStringValue(DT.Rows(0)("RowCode"), "")
+            txtRowName.Text = WelmeviaValidation.Validating.GetStringValue(DT.Rows(0)("RowName"), "")
+            txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(DT.Rows(0)("RowDesc"), "")
+            ucfAC_ExpenseCenter.ID = WelmeviaValidation.Validating.GetNumericValue(DT.Rows(0)("AC_ExpenseCenter_ID"), -1D)
+            chkIsActive.Checked = WelmeviaValidation.Validating.GetBooleanValue(DT.Rows(0)("IsActive"), False)
         End If
         DT = Nothing
         DB = Nothing
@@ -485,7 +485,7 @@ Public Class AC_FrmNewExpenseCenter
             Dim DB As New AC_ExpenseCenter
             Dim DT As DataTable = DB.Select_By_RowID(CLng(ucfAC_ExpenseCenter.ReturnId))
             '------------------------------------------------
-            If DT.Rows.Count > 0 Then FullRowCode_ = AmirValidation.Validating.GetStringValue(DT.Rows(0)("FullRowCode"), "")
+            If DT.Rows.Count > 0 Then FullRowCode_ = WelmeviaValidation.Validating.GetStringValue(DT.Rows(0)("FullRowCode"), "")
             Dim _RowCode_ As String = ""
             If IsNumeric(txtRowCode.Text) Then _RowCode_ = txtRowCode.Text
             txtFullRowCode.Text = FullRowCode_ & "-" & _RowCode_.Trim()

@@ -215,8 +215,8 @@ Public Class AC_FrmReportDaftarRozname
         End If
 
 
-        _DocNo1 = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
-        _DocNo2 = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
+        _DocNo1 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        _DocNo2 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
         _SearchDocs = Enums.SearchDocs.All
         If chkFilter_FDateOrDocNo.Checked Then
             If optDocNo.Checked Then
@@ -238,7 +238,7 @@ Public Class AC_FrmReportDaftarRozname
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -325,7 +325,7 @@ Public Class AC_FrmReportDaftarRozname
 
         Dim _RowID_Doc As Long
 
-        _RowID_Doc = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("AC_DocH_ID").Value, -1)
+        _RowID_Doc = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("AC_DocH_ID").Value, -1)
         If ERP_DatabaseLayer.General.Functions.IsLocked(Enums.GN_Fix_LockedRecordsType.ACDocH, _RowID_Doc, True) Then Exit Sub
 
         Dim FrmNewDocH As New AC_FrmNewDocH
@@ -333,8 +333,8 @@ Public Class AC_FrmReportDaftarRozname
             .ApplyLanguage()
             .CalledFormName_ = Me.Name
             .FormMode_ = Enums.FrmNewEditModes.EditRow
-            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("AC_DocH_ID").Value, -1)
-            .RowID_DocD_ForFind_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("AC_DocH_ID").Value, -1)
+            .RowID_DocD_ForFind_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
 
@@ -351,8 +351,8 @@ Public Class AC_FrmReportDaftarRozname
             .ApplyLanguage()
             .CalledFormName_ = Me.Name
             .FormMode_ = Enums.FrmNewEditModes.ViewOnly
-            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("AC_DocH_ID").Value, -1)
-            .RowID_DocD_ForFind_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("AC_DocH_ID").Value, -1)
+            .RowID_DocD_ForFind_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
 

@@ -1,8 +1,8 @@
 Imports ERP_DatabaseLayer.Accounting
 Imports ERP_Common.Enums
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 Public Class AC_FrmReportGardeshAccountFloatsInOneExpenseCenter
 
 #Region "Delegates"

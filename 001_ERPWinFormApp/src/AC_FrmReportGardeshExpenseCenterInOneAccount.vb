@@ -2,8 +2,8 @@ Imports ERP_Common
 Imports ERP_DatabaseLayer
 Imports ERP_DatabaseLayer.Accounting
 Imports ERP_Common.Enums
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 
 
 Public Class AC_FrmReportGardeshExpenseCenterInOneAccount

@@ -1,7 +1,7 @@
 Imports DevComponents.DotNetBar
 Imports ERP_Common
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 Public Class AC_FrmReportGardeshProjectInOneAccount
     Dim current_RowID As Int64 = -1
     ''' <summary>

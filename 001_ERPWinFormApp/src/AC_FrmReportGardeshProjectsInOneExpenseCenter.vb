@@ -8,8 +8,8 @@ Public Class AC_FrmReportGardeshProjectsInOneExpenseCenter
     ''' Both dates default to the same value and are copied into the date pickers on load. Set them
     ''' before Show to change the range.
     ''' </summary>
-    Public FarsiDate_1 As String = AmirLibrary.FarsiDate.strFarsiDate
-    Public FarsiDate_2 As String = AmirLibrary.FarsiDate.strFarsiDate
+    Public FarsiDate_1 As String = WelmeviaLibrary.FarsiDate.strFarsiDate
+    Public FarsiDate_2 As String = WelmeviaLibrary.FarsiDate.strFarsiDate
     ''' <summary>
     ''' Read only on load, so it must be set before the form is shown.
     ''' </summary>
@@ -102,8 +102,8 @@ Public Class AC_FrmReportGardeshProjectsInOneExpenseCenter
         Dim AC_ExpenseCenter_ID_C As String
 
         ' A missing cell value becomes "", which the journal form then receives as its filter.
-        AC_Project_ID_C = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_Project_ID_C").Value, "")
-        AC_ExpenseCenter_ID_C = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_ExpenseCenter_ID_C").Value, "")
+        AC_Project_ID_C = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_Project_ID_C").Value, "")
+        AC_ExpenseCenter_ID_C = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_ExpenseCenter_ID_C").Value, "")
 
         Dim frm As AC_FrmReportDaftarRozname
         frm = New AC_FrmReportDaftarRozname
@@ -227,8 +227,8 @@ Public Class AC_FrmReportGardeshProjectsInOneExpenseCenter
 
         Dim AccountMaster As New ERP_DatabaseLayer.Accounting.AC_Reports
         ' A blank or non-numeric document number becomes -1.
-        Dim DocNo_1 As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim DocNo_2 As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim DocNo_1 As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim DocNo_2 As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
 
         ' SearchDocs stays All while the filter box is off. The dates and document numbers are
         ' still passed to the query either way.

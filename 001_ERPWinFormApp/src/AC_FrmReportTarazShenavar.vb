@@ -1,6 +1,6 @@
 Imports ERP_DatabaseLayer.Accounting
 Imports ERP_Common
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 
 ''' <summary>
 ''' Report form that shows, per floating account, debit and credit turnover and balances in GridEX1,

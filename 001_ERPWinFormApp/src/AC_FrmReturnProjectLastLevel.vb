@@ -1,5 +1,5 @@
 Imports ERP_DatabaseLayer.Accounting
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_Common
 Imports Janus.Windows
 Public Class AC_FrmReturnProjectLastLevel

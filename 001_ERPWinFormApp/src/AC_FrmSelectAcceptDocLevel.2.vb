@@ -3,7 +3,7 @@ Imports ERP_Common.PublicVariables
 Imports ERP_Common.Enums
 Imports System.Data.SqlClient
 Imports ERP_DatabaseLayer
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 
 Public Class AC_FrmSelectAcceptDocLevel
 
@@ -254,7 +254,7 @@ Public Class AC_FrmSelectAcceptDocLevel
 
     Dim RowsCount As Integer = GridEX1.SelectedItems.Count
     If RowsCount = 0 Then Exit Sub
-    If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
+    If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
 
     Dim cn As SqlConnection = New SqlConnection(PublicVariables.CnString)
     Dim Save_sucses As Integer = 0
@@ -308,7 +308,7 @@ Public Class AC_FrmSelectAcceptDocLevel
       If Errors = False Then
         If Save_sucses > 0 Then
           Fill_Grid()
-          AmirLibrary.Msg.Info("تعداد " & Save_sucses.ToString & " رکورد حذف گردید ")
+          WelmeviaLibrary.Msg.Info("تعداد " & Save_sucses.ToString & " رکورد حذف گردید ")
 
         End If
 

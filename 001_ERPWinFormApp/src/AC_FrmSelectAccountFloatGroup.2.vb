@@ -77,7 +77,7 @@ Public Class AC_FrmSelectAccountFloatGroup
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim AC_AccountFloatGroup_ID_ As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim AC_AccountFloatGroup_ID_ As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
         Select Case e.Column.Key.ToUpper
             Case "btnViewDetails".ToUpper
@@ -201,7 +201,7 @@ Public Class AC_FrmSelectAccountFloatGroup
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub SetFastReportDataTable()
         Dim dt As DataTable = dt_.Copy
@@ -256,7 +256,7 @@ Public Class AC_FrmSelectAccountFloatGroup
             .CalledFormName_ = Me.Name
 
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit_
-            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
             .Show()
         End With
@@ -269,7 +269,7 @@ Public Class AC_FrmSelectAccountFloatGroup
             .CalledFormName_ = Me.Name
 
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View_
-            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
             .Show()
         End With
@@ -302,14 +302,14 @@ Public Class AC_FrmSelectAccountFloatGroup
         End With
 
         Try
-            If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then
+            If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then
                 Exit Sub
             End If
 
             For Each _SelectedItem As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim AC_AccountFloatGroup_ID As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(_SelectedItem.GetRow.Cells("RowID").Value, -1)
+                Dim AC_AccountFloatGroup_ID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_SelectedItem.GetRow.Cells("RowID").Value, -1)
 
-                If _AC_AccountFloatGroup.Delete_(AmirLibrary.AmirValidation.Validating.GetNumericValue(AC_AccountFloatGroup_ID, -1)) Then
+                If _AC_AccountFloatGroup.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(AC_AccountFloatGroup_ID, -1)) Then
                     DeletedRowCount += 1
                 Else
                     HasError = True
@@ -326,7 +326,7 @@ Public Class AC_FrmSelectAccountFloatGroup
                 _Tn.Commit()
                 If DeletedRowCount > 0 Then
                     Call Fill_Grid()
-                    AmirLibrary.Msg.Info("تعداد " & DeletedRowCount.ToString & " رکورد حذف گردید ")
+                    WelmeviaLibrary.Msg.Info("تعداد " & DeletedRowCount.ToString & " رکورد حذف گردید ")
                 End If
             Else
                 _Tn.Rollback()
@@ -359,9 +359,9 @@ Public Class AC_FrmSelectAccountFloatGroup
 
         Try
             For Each dr As DataRow In dt.Rows
-                Dim AC_AccountFloatGroup_Code As String = AmirLibrary.AmirValidation.Validating.GetStringValue(dr("RowCode"), String.Empty)
-                Dim AC_AccountFloatGroup_Name As String = AmirLibrary.AmirValidation.Validating.GetStringValue(dr("RowName"), String.Empty)
-                Dim AC_AccountFloatGroup_Desc As String = AmirLibrary.AmirValidation.Validating.GetStringValue(dr("RowDesc"), String.Empty)
+                Dim AC_AccountFloatGroup_Code As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr("RowCode"), String.Empty)
+                Dim AC_AccountFloatGroup_Name As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr("RowName"), String.Empty)
+                Dim AC_AccountFloatGroup_Desc As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr("RowDesc"), String.Empty)
 
                 If _AC_AccountFloatGroup.IsUnique_RowCode(AC_AccountFloatGroup_Code.Trim, -1) AndAlso _AC_AccountFloatGroup.IsUnique_RowName(AC_AccountFloatGroup_Name.Trim, -1) Then
                     Dim AC_AccountFloatGroup_UniqueIdentifierValue As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString

@@ -1,4 +1,4 @@
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports ERP_Common
 Imports ERP_DatabaseLayer
 Imports ERP_DatabaseLayer.Accounting
@@ -83,7 +83,7 @@ Public Class AC_FrmSelectAccountTree
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim currentPrimaryKey_ As Int64 = CType(AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
+        Dim currentPrimaryKey_ As Int64 = CType(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
         ' Keys are compared in upper case, so the grid's column key casing does not matter.
         ' btnViewDetails opens a new window, and btnViewDetails2 drills in place.
         Select Case e.Column.Key.ToUpper
@@ -144,7 +144,7 @@ Public Class AC_FrmSelectAccountTree
     Private Sub btnCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopy.Click
         If Not (General.Functions.IsAccess(4005, True)) Then Exit Sub
         If GridEX1.SelectedItems.Count = 0 Then Exit Sub
-        If ucfAC_AccountTree.ReturnId = -1 Then AmirLibrary.Msg.Err("امکان کپی کردن حساب های سطح یک وجود ندارد", "خطا")
+        If ucfAC_AccountTree.ReturnId = -1 Then WelmeviaLibrary.Msg.Err("امکان کپی کردن حساب های سطح یک وجود ندارد", "خطا")
 
         Dim total_rows As Integer = GridEX1.SelectedItems.Count
         Dim number_row_ As Integer
@@ -164,7 +164,7 @@ Public Class AC_FrmSelectAccountTree
             number_row_ = 0
 
             For Each row_ As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim GN_Company_ID_ As Int64 = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(row_.GetRow().Cells("RowID").Value, -1), Int64)
+                Dim GN_Company_ID_ As Int64 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row_.GetRow().Cells("RowID").Value, -1), Int64)
 
                 ' Only RowIDs are stored, and the rows are read again at paste time, so edits made
                 ' between copy and paste are included.
@@ -186,8 +186,8 @@ Public Class AC_FrmSelectAccountTree
     Private Sub btnPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPaste.Click
         If Not (General.Functions.IsAccess(4005, True)) Then Exit Sub
         ' The buffer stays Nothing until the first copy.
-        If ClsGeneral.AC_Copy_Paste_AccountTree_ Is Nothing Then AmirLibrary.Msg.Err("اطلاعاتی کپی نشده است", "خطا") : Exit Sub
-        If ucfAC_AccountTree.ReturnId = -1 Then AmirLibrary.Msg.Err("امکان کپی کردن حساب های سطح یک وجود ندارد", "خطا") : Exit Sub
+        If ClsGeneral.AC_Copy_Paste_AccountTree_ Is Nothing Then WelmeviaLibrary.Msg.Err("اطلاعاتی کپی نشده است", "خطا") : Exit Sub
+        If ucfAC_AccountTree.ReturnId = -1 Then WelmeviaLibrary.Msg.Err("امکان کپی کردن حساب های سطح یک وجود ندارد", "خطا") : Exit Sub
         If (Insert_From_Copied_Data()) Then
             Fill_Grid()
         End If
@@ -269,7 +269,7 @@ Public Class AC_FrmSelectAccountTree
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
+        current_RowID = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
     End Sub
     Private Sub SetFastReportDataTable()
         ' A copy is taken so that removing columns for reports does not touch the grid's table.
@@ -331,7 +331,7 @@ Public Class AC_FrmSelectAccountTree
         With NewForm
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.EditMode
-            .RowID_ = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
+            .RowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
 
             .ShowDialog()
         End With
@@ -341,7 +341,7 @@ Public Class AC_FrmSelectAccountTree
         With NewForm
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.ViewMode
-            .RowID_ = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
+            .RowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
 
             .Show()
         End With
@@ -374,13 +374,13 @@ Public Class AC_FrmSelectAccountTree
         Try
             ' Exit Sub here still runs the Finally block, which commits the empty transaction and
             ' closes the connection.
-            If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = Microsoft.VisualBasic.MsgBoxResult.No Then
+            If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = Microsoft.VisualBasic.MsgBoxResult.No Then
                 Exit Sub
             End If
 
             For Each row_ As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim AC_AccountTree_ID_DEL As Int64 = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(row_.GetRow().Cells("RowID").Value, -1), Int64)
-                If AC_AccountTree_.Delete_(CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(AC_AccountTree_ID_DEL, -1), Int64)) Then
+                Dim AC_AccountTree_ID_DEL As Int64 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row_.GetRow().Cells("RowID").Value, -1), Int64)
+                If AC_AccountTree_.Delete_(CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(AC_AccountTree_ID_DEL, -1), Int64)) Then
                     total_deleted_row = total_deleted_row + 1
                 Else
                     HasError = True
@@ -400,7 +400,7 @@ Public Class AC_FrmSelectAccountTree
                     ' The grid is refilled only after the commit, so it never shows rows from a
                     ' transaction that was rolled back.
                     Fill_Grid()
-                    AmirLibrary.Msg.Info("تعداد " & total_deleted_row.ToString & " رکورد حذف گردید ")
+                    WelmeviaLibrary.Msg.Info("تعداد " & total_deleted_row.ToString & " رکورد حذف گردید ")
                 End If
             End If
             cn.Close()
@@ -441,9 +441,9 @@ Public Class AC_FrmSelectAccountTree
                 ' A copied RowID that no longer exists is skipped and does not advance the
                 ' progress bar.
                 If Dt_.Rows.Count > 0 Then
-                    Dim RowCode_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(Dt_.Rows(0)("RowCode"), "")
-                    Dim RowName_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(Dt_.Rows(0)("RowName"), "")
-                    Dim RowDesc_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(Dt_.Rows(0)("RowDesc"), "")
+                    Dim RowCode_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dt_.Rows(0)("RowCode"), "")
+                    Dim RowName_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dt_.Rows(0)("RowName"), "")
+                    Dim RowDesc_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dt_.Rows(0)("RowDesc"), "")
                     Dim UniqueIdentifier_ As String = General.Functions.Get_UniqueIdentifier().ToString
                     ' When the code or name already exists under the target parent, the GoTo skips
                     ' both the insert and the copy of that account's whole subtree.
@@ -498,7 +498,7 @@ NextRowCopyData:
             Dim CurrentRowID_ As Int64 = AC_AccountTree_ID_
             Dim row_exists As Boolean
             For Each row_ As DataRow In dt_SubItems.Rows
-                CurrentRowID_ = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(row_("RowID"), -1), Int64)
+                CurrentRowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row_("RowID"), -1), Int64)
                 row_exists = False
                 ' Rows created earlier in this paste are skipped. The sub-account query runs
                 ' inside the open transaction, so without this check, pasting a branch into itself
@@ -511,9 +511,9 @@ NextRowCopyData:
                 Next
 
                 If row_exists = False Then
-                    Dim RowCode_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(row_("RowCode"), "")
-                    Dim RowName_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(row_("RowName"), "")
-                    Dim RowDesc_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(row_("RowDesc"), "")
+                    Dim RowCode_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(row_("RowCode"), "")
+                    Dim RowName_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(row_("RowName"), "")
+                    Dim RowDesc_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(row_("RowDesc"), "")
                     Dim UniqueIdentifier_ As String = General.Functions.Get_UniqueIdentifier().ToString
                     If AC_AccountTree_.IsUnique_RowCode(RowCode_.Trim, -1, CType(New_AC_AccountTree_ID_, Int64)) AndAlso AC_AccountTree_.IsUnique_RowName(RowName_.Trim, -1, CType(New_AC_AccountTree_ID_, Int64)) Then
                         If Not AC_AccountTree_.Insert_(-1, New_AC_AccountTree_ID_, RowCode_, RowName_, RowDesc_, UniqueIdentifier_) Then HasError = True : Exit Try
@@ -566,8 +566,8 @@ NextRowCopyData:
         Dim AC_AccountTree_ID_ As Int64 = -1
         Dim AC_AccountGroup_ID_ As Int64 = -1
         If dt.Rows.Count > 0 Then
-            AC_AccountTree_ID_ = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountTree_ID"), -1), Int64)
-            AC_AccountGroup_ID_ = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountGroup_ID"), -1), Int64)
+            AC_AccountTree_ID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountTree_ID"), -1), Int64)
+            AC_AccountGroup_ID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountGroup_ID"), -1), Int64)
 
         End If
 
@@ -594,7 +594,7 @@ NextRowCopyData:
         Dim AC_AccountTree_ As New AC_AccountTree
         Dim dt As DataTable = AC_AccountTree_.Select_By_RowID(ucfAC_AccountTree.ReturnId)
         If dt.Rows.Count > 0 Then
-            Dim AC_AccountTree_ID_ As Int64 = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountTree_ID"), -1), Int64)
+            Dim AC_AccountTree_ID_ As Int64 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountTree_ID"), -1), Int64)
             If AC_AccountTree_ID_ = -1 Then
                 btnDrillBack.Enabled = False
             End If

@@ -2,7 +2,7 @@ Imports System.Data.OleDb
 Imports System.Data.SqlClient
 Imports ERP_Common
 Imports ERP_DatabaseLayer
-Imports AmirLibrary
+Imports WelmeviaLibrary
 
 Public Class AC_FrmSelectAccountTreeKol
 
@@ -112,7 +112,7 @@ Public Class AC_FrmSelectAccountTreeKol
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim RowID_ As Int64 = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
+        Dim RowID_ As Int64 = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
 
         ' Column keys are compared case-insensitively.
         Select Case e.Column.Key.ToUpper
@@ -317,7 +317,7 @@ Public Class AC_FrmSelectAccountTreeKol
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
+        current_RowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -383,7 +383,7 @@ Public Class AC_FrmSelectAccountTreeKol
         With frm
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.FrmEdit
-            .RowID_ = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
+            .RowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
             .Show()
         End With
     End Sub
@@ -393,7 +393,7 @@ Public Class AC_FrmSelectAccountTreeKol
         With frm
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.FrmView
-            .RowID_ = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
+            .RowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
             .Show()
         End With
     End Sub
@@ -428,8 +428,8 @@ Public Class AC_FrmSelectAccountTreeKol
             ' Stops at the first failed delete and moves the grid to that row. The Finally then
             ' rolls back every delete in this batch, so no partial deletion is kept.
             For Each drv In GridEX1.SelectedItems
-                Dim RowID_ As Int64 = AmirValidation.Validating.GetNumericValue(drv.GetRow.Cells("RowID").Value)
-                If (DB.Delete_(AmirValidation.Validating.GetNumericValue(RowID_))) Then
+                Dim RowID_ As Int64 = WelmeviaValidation.Validating.GetNumericValue(drv.GetRow.Cells("RowID").Value)
+                If (DB.Delete_(WelmeviaValidation.Validating.GetNumericValue(RowID_))) Then
                     ResultCount += 1
                 Else
                     OperationHasError = True
@@ -491,12 +491,12 @@ Public Class AC_FrmSelectAccountTreeKol
 
             For Each dtrow As DataRow In dtSelectedItems.Rows
                 ' A missing RowID becomes -1, which gives that row no sub-accounts to copy.
-                Dim RowID_ As Int64 = AmirValidation.Validating.GetNumericValue(dtrow.Item("RowID"), -1)
-                Dim AC_AccountGroup_ID_C_ As String = AmirValidation.Validating.GetStringValue(dtrow.Item("AC_AccountGroup_ID_C"), "")
-                Dim AC_AccountGroup_ID_N_ As String = AmirValidation.Validating.GetStringValue(dtrow.Item("AC_AccountGroup_ID_N"), "")
-                Dim RowCode_ As String = AmirValidation.Validating.GetStringValue(dtrow.Item("RowCode"), "")
-                Dim RowName_ As String = AmirValidation.Validating.GetStringValue(dtrow.Item("RowName"), "")
-                Dim RowDesc_ As String = AmirValidation.Validating.GetStringValue(dtrow.Item("RowDesc"), "")
+                Dim RowID_ As Int64 = WelmeviaValidation.Validating.GetNumericValue(dtrow.Item("RowID"), -1)
+                Dim AC_AccountGroup_ID_C_ As String = WelmeviaValidation.Validating.GetStringValue(dtrow.Item("AC_AccountGroup_ID_C"), "")
+                Dim AC_AccountGroup_ID_N_ As String = WelmeviaValidation.Validating.GetStringValue(dtrow.Item("AC_AccountGroup_ID_N"), "")
+                Dim RowCode_ As String = WelmeviaValidation.Validating.GetStringValue(dtrow.Item("RowCode"), "")
+                Dim RowName_ As String = WelmeviaValidation.Validating.GetStringValue(dtrow.Item("RowName"), "")
+                Dim RowDesc_ As String = WelmeviaValidation.Validating.GetStringValue(dtrow.Item("RowDesc"), "")
 
                 ' Account groups are stored per company and financial year (see the selector
                 ' filter), so the source group is matched by code and name, not by its old ID.
@@ -561,11 +561,11 @@ Public Class AC_FrmSelectAccountTreeKol
 
 
             For Each dtrow As DataRow In dtSelectedItems.Rows
-                Dim RowID_ As Int64 = AmirValidation.Validating.GetNumericValue(dtrow.Item("RowID"), -1)
-                Dim RowCode_ As String = AmirValidation.Validating.GetStringValue(dtrow.Item("RowCode"), "")
-                Dim RowName_ As String = AmirValidation.Validating.GetStringValue(dtrow.Item("RowName"), "")
-                Dim RowDesc_ As String = AmirValidation.Validating.GetStringValue(dtrow.Item("RowDesc"), "")
-                Dim HasAccountFloat_ As Boolean = AmirValidation.Validating.GetBooleanValue(dtrow.Item("HasAccountFloat"), False)
+                Dim RowID_ As Int64 = WelmeviaValidation.Validating.GetNumericValue(dtrow.Item("RowID"), -1)
+                Dim RowCode_ As String = WelmeviaValidation.Validating.GetStringValue(dtrow.Item("RowCode"), "")
+                Dim RowName_ As String = WelmeviaValidation.Validating.GetStringValue(dtrow.Item("RowName"), "")
+                Dim RowDesc_ As String = WelmeviaValidation.Validating.GetStringValue(dtrow.Item("RowDesc"), "")
+                Dim HasAccountFloat_ As Boolean = WelmeviaValidation.Validating.GetBooleanValue(dtrow.Item("HasAccountFloat"), False)
 
                 ' A sub-account whose code or name already exists under the new parent is skipped
                 ' together with its whole subtree, because the recursive copy sits inside this If.

@@ -1,10 +1,10 @@
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
-Imports AmirLibrary.AmirDatabase
-Imports AmirLibrary.ShamsiDateTime
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
+Imports WelmeviaLibrary.AmirDatabase
+Imports WelmeviaLibrary.ShamsiDateTime
 Imports MelriRia.Enums
 Imports System.Data.SqlClient
-Imports AmirLibrary.AmirNumbers
+Imports WelmeviaLibrary.AmirNumbers
 Imports ERP_DatabaseLayer.General
 Imports ERP_DatabaseLayer.Accounting
 Imports ERP_Common

@@ -1,5 +1,5 @@
 Imports ERP_DatabaseLayer.Accounting
-Imports AmirLibrary.AmirValidation.Validating
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
 Imports ERP_Common.PublicVariables
 ''' <summary>
 ''' A read-only view of one voucher, with totals per general-ledger account and previous/next

@@ -1,9 +1,9 @@
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_Common
 Imports ERP_DatabaseLayer
 Imports ERP_DatabaseLayer.Accounting
 Imports DevComponents.DotNetBar
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports Janus.Windows.GridEX
 
 Public Class AC_FrmViewDocH_AccountsLastLevel

@@ -1,7 +1,7 @@
 Imports ERP_Common.PublicVariables, ERP_Common.Enums, ERP_Common.Resource_Functions
 Imports ERP_DatabaseLayer.General, ERP_DatabaseLayer.Accounting
-Imports AmirLibrary
-Imports AmirLibrary.FarsiDate, AmirLibrary.AmirConverter, AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.FarsiDate, WelmeviaLibrary.AmirConverter, WelmeviaLibrary.WelmeviaValidation
 
 Public Class AC_ucDocHSelector
 

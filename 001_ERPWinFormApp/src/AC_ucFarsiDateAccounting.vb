@@ -1,7 +1,7 @@
 Imports ERP_Common
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary
-Imports AmirLibrary.FarsiDate
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.FarsiDate
 
 Public Class AC_ucFarsiDateAccounting
 

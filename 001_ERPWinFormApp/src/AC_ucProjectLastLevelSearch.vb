@@ -1,7 +1,7 @@
 Imports ERP_DatabaseLayer.Accounting
 Imports ERP_Common
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports Janus.Windows.GridEX
 
 Public Class AC_ucProjectLastLevelSearch

@@ -1,5 +1,5 @@
 Imports MelriRia
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_Common
 Imports ERP_DatabaseLayer.Banking
 Public Class BN_FrmCustomersRelations_Tree
@@ -71,11 +71,11 @@ Public Class BN_FrmCustomersRelations_Tree
         Dim SelectedNode As TreeNode
         SelectedNode = TreeView1.SelectedNode
 
-        Dim SelectedNodeType As String = AmirLibrary.AmirValidation.Validating.GetStringValue(SelectedNode.Tag, "")
-        Dim SelectedNodeName As String = AmirLibrary.AmirValidation.Validating.GetStringValue(SelectedNode.Name, "")
+        Dim SelectedNodeType As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(SelectedNode.Tag, "")
+        Dim SelectedNodeName As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(SelectedNode.Name, "")
         ' A child node's Name holds its customer ID as text, so it parses back to the ID. The
         ' root's Name is the RootNode constant, which yields -1, but the RT case never uses it.
-        Dim SelectedNodeName_Type_Long As Long = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(SelectedNode.Name, -1D))
+        Dim SelectedNodeName_Type_Long As Long = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(SelectedNode.Name, -1D))
         ' Only a related customer opens the relations form. Selecting the root does nothing,
         ' because this window is already showing that customer.
         Select Case SelectedNodeType
@@ -142,7 +142,7 @@ Public Class BN_FrmCustomersRelations_Tree
             Dim BN_Customer_ID_2_ As Long = -1
             ' A missing or non-numeric partner ID becomes -1, and the node is still added with
             ' that ID as its Name.
-            BN_Customer_ID_2_ = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(row_("BN_Customer_ID_2"), -1D))
+            BN_Customer_ID_2_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row_("BN_Customer_ID_2"), -1D))
             newNode_.Name = CStr(BN_Customer_ID_2_)
             newNode_.Tag = Node
             newNode_.Text = BN_Customer_DatabaseLayer.Get_GN_Person_ID_N(BN_Customer_ID_2_) & _
@@ -182,7 +182,7 @@ Public Class BN_FrmCustomersRelations_Tree
         For Each row_ As DataRow In Rows_.Rows
             Dim newNode_ As TreeNode = New TreeNode()
             Dim BN_Customer_ID_2_ As Long = -1
-            BN_Customer_ID_2_ = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(row_("BN_Customer_ID_2"), -1D))
+            BN_Customer_ID_2_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row_("BN_Customer_ID_2"), -1D))
             newNode_.Name = CStr(BN_Customer_ID_2_)
             newNode_.Tag = Node
             newNode_.Text = BN_Customer_DatabaseLayer.Get_GN_Person_ID_N(BN_Customer_ID_2_) & _
@@ -281,9 +281,9 @@ Public Class BN_FrmCustomersRelations_Tree
             Dim SelectedNode As TreeNode
             SelectedNode = TreeView1.SelectedNode
 
-            Dim SelectedNodeType As String = AmirLibrary.AmirValidation.Validating.GetStringValue(SelectedNode.Tag, "")
-            Dim SelectedNodeName As String = AmirLibrary.AmirValidation.Validating.GetStringValue(SelectedNode.Name, "")
-            Dim SelectedNodeName_Type_Long As Long = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(SelectedNode.Name, -1D))
+            Dim SelectedNodeType As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(SelectedNode.Tag, "")
+            Dim SelectedNodeName As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(SelectedNode.Name, "")
+            Dim SelectedNodeName_Type_Long As Long = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(SelectedNode.Name, -1D))
             Select Case SelectedNodeType
                 Case RT
                     Return

@@ -159,15 +159,15 @@ Public Class BN_FrmEditAccountBookPage_1
 
         Dim BN_AccountBookPage_ As New ERP_DatabaseLayer.Banking.BN_AccountBookPage
 
-        ' The trimmed description goes through two AmirLibrary normalisers, and each result is
+        ' The trimmed description goes through two WelmeviaLibrary normalisers, and each result is
         ' written back into the text box.
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         ' Test_Date returns an error message for an invalid date and an empty string for a valid
         ' one; any non-empty result is shown and blocks the save.
-        If AmirLibrary.FarsiDate.Test_Date(maskFDate.Text) <> "" Then
-            AmirLibrary.Msg.Err(AmirLibrary.FarsiDate.Test_Date(maskFDate.Text), "خطا")
+        If WelmeviaLibrary.FarsiDate.Test_Date(maskFDate.Text) <> "" Then
+            WelmeviaLibrary.Msg.Err(WelmeviaLibrary.FarsiDate.Test_Date(maskFDate.Text), "خطا")
             maskFDate.Focus()
             Return False
         End If
@@ -252,22 +252,22 @@ Public Class BN_FrmEditAccountBookPage_1
 
         If dt.Rows.Count > 0 Then
 
-            txtSerial.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("Serial"), "")
+            txtSerial.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("Serial"), "")
 
             Select Case UpdateMode_
 
                 Case UpdateMode.برگشت_زدن_چک
 
                     If BN_AccountBookPage_.Get_IsReturned(Me.RowID_) Then
-                        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("ReturnDesc"), "")
-                        maskFDate.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("ReturnFDate"), "")
+                        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("ReturnDesc"), "")
+                        maskFDate.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("ReturnFDate"), "")
                     End If
 
                 Case UpdateMode.رفع_سوء_اثر_چک_برگشتی
 
                     If BN_AccountBookPage_.Get_IsEliminateAdverseEffect(Me.RowID_) Then
-                        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("EliminateAdverseEffectDesc"), "")
-                        maskFDate.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("IsEliminateAdverseEffectFDate"), "")
+                        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("EliminateAdverseEffectDesc"), "")
+                        maskFDate.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("IsEliminateAdverseEffectFDate"), "")
                     End If
             End Select
 

@@ -1,5 +1,5 @@
 Imports ERP_DatabaseLayer
-Imports AmirLibrary.AmirValidation.Validating
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
 Imports Janus.Windows.GridEX
 Imports ERP_DatabaseLayer.Banking
 

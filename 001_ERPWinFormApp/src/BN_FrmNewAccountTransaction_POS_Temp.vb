@@ -4,7 +4,7 @@ Imports ERP_Common.Enums
 Imports ERP_Common.PublicClasses
 Imports ERP_Common.PublicVariables
 Imports ERP_DatabaseLayer
-Imports AmirLibrary.Msg
+Imports WelmeviaLibrary.Msg
 
 ''' <summary>
 ''' A modal dialog that carries one POS deposit record in Return_INFO. Whatever Return_INFO holds
@@ -126,35 +126,35 @@ Public Class BN_FrmNewAccountTransaction_POS_Temp
     ''' message, focuses that control and returns False.
     ''' </summary>
     Private Function Validating_() As Boolean
-        txtPOS_AccountOwnerName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtPOS_AccountOwnerName.Text.Trim)
-        txtPOS_Bank.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtPOS_Bank.Text.Trim)
-        txtPOS_CardNo.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtPOS_CardNo.Text.Trim)
+        txtPOS_AccountOwnerName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtPOS_AccountOwnerName.Text.Trim)
+        txtPOS_Bank.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtPOS_Bank.Text.Trim)
+        txtPOS_CardNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtPOS_CardNo.Text.Trim)
 
-        txtPOS_AccountOwnerName.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtPOS_AccountOwnerName.Text.Trim)
-        txtPOS_Bank.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtPOS_Bank.Text.Trim)
-        txtPOS_CardNo.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtPOS_CardNo.Text.Trim)
+        txtPOS_AccountOwnerName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtPOS_AccountOwnerName.Text.Trim)
+        txtPOS_Bank.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtPOS_Bank.Text.Trim)
+        txtPOS_CardNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtPOS_CardNo.Text.Trim)
 
         ' -1 is also the designer's initial ReturnId, so an untouched selector fails here.
         If ucfTR_BankAccountPOS.ReturnId = -1 Then
-            AmirLibrary.Msg.Err("پوز بانکی را انتخاب کنید", "خطا")
+            WelmeviaLibrary.Msg.Err("پوز بانکی را انتخاب کنید", "خطا")
             ucfTR_BankAccountPOS.Focus()
             Return False
         End If
 
         ' The length is checked after cleanup, so a box holding only spaces counts as empty.
         If txtPOS_Bank.Text.Trim.Length = 0 Then
-            AmirLibrary.Msg.Err("نام بانک را وارد نمایید", "خطا")
+            WelmeviaLibrary.Msg.Err("نام بانک را وارد نمایید", "خطا")
             txtPOS_Bank.Focus()
             Return False
         End If
 
         If txtPOS_CardNo.Text.Trim.Length = 0 Then
-            AmirLibrary.Msg.Err("شماره کارت را وارد نمایید", "خطا")
+            WelmeviaLibrary.Msg.Err("شماره کارت را وارد نمایید", "خطا")
             txtPOS_CardNo.Focus()
             Return False
         End If
         If txtPOS_AccountOwnerName.Text.Trim.Length = 0 Then
-            AmirLibrary.Msg.Err("نام صاحب حساب را وارد نمایید", "خطا")
+            WelmeviaLibrary.Msg.Err("نام صاحب حساب را وارد نمایید", "خطا")
             txtPOS_AccountOwnerName.Focus()
             Return False
         End If

@@ -1,5 +1,5 @@
 Imports ERP_Common
-Imports AmirLibrary
+Imports WelmeviaLibrary
 
 ''' <summary>
 ''' Lets the user choose a bank account, a cheque book, an unused cheque page and a due date for a

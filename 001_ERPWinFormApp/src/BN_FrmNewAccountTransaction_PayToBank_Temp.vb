@@ -1,10 +1,10 @@
-Imports AmirLibrary.Msg
+Imports WelmeviaLibrary.Msg
 Imports ERP_Common.PublicVariables
 Imports System.Drawing
 Imports ERP_DatabaseLayer.Banking.BN_AccountTransaction
 Imports ERP_Common.PublicVariables.Err_
 Imports ERP_Common.Enums
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports Janus.Windows.GridEX
 Imports ERP_DatabaseLayer
 ''' <summary>
@@ -96,17 +96,17 @@ Public Class BN_FrmNewAccountTransaction_PayToBank_Temp
 
         ' Trimmed before extra blanks are removed, and written back so the user sees the text that
         ' will be returned.
-        txtPayToPersonName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtPayToPersonName.Text.Trim)
-        txtPayToBank.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtPayToBank.Text.Trim)
-        txtPayToBranch.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtPayToBranch.Text.Trim)
-        txtPayToAccountNo.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtPayToAccountNo.Text.Trim)
+        txtPayToPersonName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtPayToPersonName.Text.Trim)
+        txtPayToBank.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtPayToBank.Text.Trim)
+        txtPayToBranch.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtPayToBranch.Text.Trim)
+        txtPayToAccountNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtPayToAccountNo.Text.Trim)
 
         ' Second pass on the already collapsed text, trimmed again; the account number goes
         ' through it too.
-        txtPayToPersonName.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtPayToPersonName.Text.Trim)
-        txtPayToBank.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtPayToBank.Text.Trim)
-        txtPayToBranch.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtPayToBranch.Text.Trim)
-        txtPayToAccountNo.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtPayToAccountNo.Text.Trim)
+        txtPayToPersonName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtPayToPersonName.Text.Trim)
+        txtPayToBank.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtPayToBank.Text.Trim)
+        txtPayToBranch.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtPayToBranch.Text.Trim)
+        txtPayToAccountNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtPayToAccountNo.Text.Trim)
 
         '''''''''''''''''''''''''
         If txtPayToBank.Text.Trim.Length = 0 Then

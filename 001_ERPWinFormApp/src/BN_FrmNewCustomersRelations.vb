@@ -8,7 +8,7 @@ Imports System.Data.OleDb
 Imports Microsoft
 Imports Janus.Windows.GridEX
 
-Imports AmirLibrary
+Imports WelmeviaLibrary
 
 Imports ERP_Common.Enums
 Imports ERP_Common.PublicVariables
@@ -216,11 +216,11 @@ Public Class BN_FrmNewCustomersRelations
 
         ' Trims and collapses blanks before the empty check below, so a relation made only of
         ' spaces is rejected.
-        txtRelationToCustomer1.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRelationToCustomer1.Text.Trim())
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
+        txtRelationToCustomer1.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRelationToCustomer1.Text.Trim())
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
 
-        txtRelationToCustomer1.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRelationToCustomer1.Text)
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRelationToCustomer1.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRelationToCustomer1.Text)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         ' The checks run in order and stop at the first failure, show one error and move focus to
         ' the control that needs fixing.
@@ -328,12 +328,12 @@ Public Class BN_FrmNewCustomersRelations
         DT = _BL.Select_By_RowID(RowID_)
 
         If (DT.Rows.Count > 0) Then
-            txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT.Rows(0)("RowDesc"), "")
-            txtRelationToCustomer1.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT.Rows(0)("RelationToCustomer1"), "")
+            txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0)("RowDesc"), "")
+            txtRelationToCustomer1.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0)("RelationToCustomer1"), "")
 
             ' A null ID column becomes -1, which validation then treats as no customer selected.
-            BN_Customer_ID_1_ = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(DT.Rows(0)("BN_Customer_ID_1"), -1))
-            BN_Customer_ID_2_ = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(DT.Rows(0)("BN_Customer_ID_2"), -1))
+            BN_Customer_ID_1_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT.Rows(0)("BN_Customer_ID_1"), -1))
+            BN_Customer_ID_2_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT.Rows(0)("BN_Customer_ID_2"), -1))
 
             Dim _BN_Customer As New ERP_DatabaseLayer.Banking.BN_Customer()
 

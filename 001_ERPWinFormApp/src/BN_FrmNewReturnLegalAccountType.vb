@@ -4,8 +4,8 @@ Imports System.Data.SqlClient
 Imports ERP_Common
 Imports ERP_Common.Enums
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 
 ''' <summary>
 ''' Lets the user pick a legal account type from a grid, or add the search text as a new type, and

@@ -171,17 +171,17 @@ Public Class BN_FrmReportAccountTransaction
                     .Visible = True
                 End With
                 For i = 0 To _Count
-                    Dim _FDate As String = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(i).Item("FDate"), "")
+                    Dim _FDate As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(i).Item("FDate"), "")
                     ' Defaults to today's server date, so the last row measures its balance up to
                     ' now.
                     Dim _FDate_Next As String = PublicVariables.FDate_Server
                     ' True for every row except the last, which keeps the read of row i + 1 inside
                     ' the table.
                     If _Count >= i + 1 Then
-                        _FDate_Next = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(i + 1).Item("FDate"), "")
+                        _FDate_Next = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(i + 1).Item("FDate"), "")
                     End If
-                    Dim _EnDate As Date = AmirLibrary.FarsiDate.En_Date(_FDate)
-                    Dim _EnDate_Next As Date = AmirLibrary.FarsiDate.En_Date(_FDate_Next)
+                    Dim _EnDate As Date = WelmeviaLibrary.FarsiDate.En_Date(_FDate)
+                    Dim _EnDate_Next As Date = WelmeviaLibrary.FarsiDate.En_Date(_FDate_Next)
                     '========================
                     Dim RemainedPrice_Days_ As Integer = DateDiff(DateInterval.Day, _EnDate, _EnDate_Next)
                     '========================
@@ -218,20 +218,20 @@ Public Class BN_FrmReportAccountTransaction
                     .Visible = True
                 End With
                 For i = 0 To _Count
-                    Dim _FDate As String = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(i).Item("FDate"), "")
+                    Dim _FDate As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(i).Item("FDate"), "")
                     Dim _FDate_Next As String = PublicVariables.FDate_Server
                     If _Count >= i + 1 Then
-                        _FDate_Next = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(i + 1).Item("FDate"), "")
+                        _FDate_Next = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(i + 1).Item("FDate"), "")
                     End If
-                    Dim _EnDate As Date = AmirLibrary.FarsiDate.En_Date(_FDate)
-                    Dim _EnDate_Next As Date = AmirLibrary.FarsiDate.En_Date(_FDate_Next)
+                    Dim _EnDate As Date = WelmeviaLibrary.FarsiDate.En_Date(_FDate)
+                    Dim _EnDate_Next As Date = WelmeviaLibrary.FarsiDate.En_Date(_FDate_Next)
                     '=======================================
                     Dim RemainedPrice_Days_ As Integer = DateDiff(DateInterval.Day, _EnDate, _EnDate_Next)
                     '=======================================
                     Dim AllocatedLoan_ As Decimal = 0
                     ' Balance after this row's transaction, falling back to 0 when the cell is not
                     ' numeric.
-                    Dim RemainedPrice_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_.Rows(i).Item("RemainedPrice"), 0)
+                    Dim RemainedPrice_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(i).Item("RemainedPrice"), 0)
                     '======================================= AllocatedLoan
                     Dim _RemainedPrice_Days As Integer = RemainedPrice_Days_
                     ' The day count is capped only for the product below. The uncapped value is
@@ -286,7 +286,7 @@ Public Class BN_FrmReportAccountTransaction
             .IsShowMaximized = False
             ' Passes the current transaction's RowID, or -1 if the cell cannot be read as a
             ' number, and opens the dialog modally.
-            .BN_AccountTransaction_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .BN_AccountTransaction_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .ShowDialog()
         End With
     End Sub
@@ -359,7 +359,7 @@ Public Class BN_FrmReportAccountTransaction
         If IsNothing(GridEX1.CurrentRow) Then Return
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
         ' A non-numeric or empty RowID cell also yields -1.
-        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     '==============================================================
     Private Sub SetFastReportDataTable()
@@ -561,7 +561,7 @@ Public Class BN_FrmReportAccountTransaction
         If ERP_WinFormApp.General.GN_Validation.CanDelete(True) = False Then Return
         '===================================
         For Each Row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-            Dim BN_AccountTransaction_ID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(Row.GetRow.Cells("RowID").Value, -1)
+            Dim BN_AccountTransaction_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Row.GetRow.Cells("RowID").Value, -1)
             Dim BN_AccountTransaction_ As New ERP_DatabaseLayer.Banking.BN_AccountTransaction
             If BN_AccountTransaction_.CanDelete(BN_AccountTransaction_ID, True) = False Then
                 GridEX1.MoveTo(Row.GetRow)
@@ -569,7 +569,7 @@ Public Class BN_FrmReportAccountTransaction
             End If
         Next
         '===================================
-        If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Return
+        If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Return
         '==================================================================
         Dim Res As Boolean = False
         ERP_Common.PublicVariables.Err_.ClearErr()
@@ -595,7 +595,7 @@ Public Class BN_FrmReportAccountTransaction
             Dim AC_DocD_ As New ERP_DatabaseLayer.Accounting.AC_DocD(_Transaction, cn)
             '================================
             For Each Row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim BN_AccountTransaction_ID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(Row.GetRow.Cells("RowID").Value, -1)
+                Dim BN_AccountTransaction_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Row.GetRow.Cells("RowID").Value, -1)
                 Dim BN_Fix_AccountTransactionType_ID As Integer = BN_AccountTransaction_.Get_BN_Fix_AccountTransactionType_ID(BN_AccountTransaction_ID)
                 Dim BN_Account_ID As Long = BN_AccountTransaction_.Get_BN_Account_ID(BN_AccountTransaction_ID)
 
@@ -729,7 +729,7 @@ Public Class BN_FrmReportAccountTransaction
             ' reflect the removed rows, and the number of deleted rows is reported.
             If counter > 0 Then
                 SHOW_INFO_()
-                AmirLibrary.Msg.Info("تعداد " & counter.ToString & " رکورد حذف گردید ", "توجه")
+                WelmeviaLibrary.Msg.Info("تعداد " & counter.ToString & " رکورد حذف گردید ", "توجه")
             End If
         Else
             PublicVariables.Err_.MsgErr()

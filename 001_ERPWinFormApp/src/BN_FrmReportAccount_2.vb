@@ -1,7 +1,7 @@
 Imports ERP_DatabaseLayer
 Imports DevComponents.Editors
 Imports DevComponents.DotNetBar.Controls
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports System.Security.Cryptography
 Imports System.Text
 Imports DevComponents.DotNetBar
@@ -100,8 +100,8 @@ Public Class BN_FrmReportAccount_2
         ' Characters 0 to 3 of strFarsiDate become the year, and characters 5 and 6 become the
         ' month. The string therefore needs at least seven characters, with one separator
         ' character after the year.
-        txtYear.Text = AmirLibrary.FarsiDate.strFarsiDate.Substring(0, 4)
-        Dim t As Integer = CInt(AmirLibrary.FarsiDate.strFarsiDate.Substring(5, 2))
+        txtYear.Text = WelmeviaLibrary.FarsiDate.strFarsiDate.Substring(0, 4)
+        Dim t As Integer = CInt(WelmeviaLibrary.FarsiDate.strFarsiDate.Substring(5, 2))
         ' A month part of "07" gives t = 7 and index 6, the seventh item. A value of t outside 1
         ' to 12 makes this setter throw, and nothing in the load path catches it.
         cboMonth.SelectedIndex = t - 1
@@ -171,7 +171,7 @@ Public Class BN_FrmReportAccount_2
         Try
             ' The year comes from GetNumericValue called with the text and 1300, then is converted
             ' to Int32. The month is the combo index plus one, so index 0 means month 1.
-            Dim Year_ As Integer = System.Convert.ToInt32(AmirLibrary.AmirValidation.Validating.GetNumericValue(txtYear.Text, 1300))
+            Dim Year_ As Integer = System.Convert.ToInt32(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtYear.Text, 1300))
             Dim Month_ As Integer = cboMonth.SelectedIndex + 1
             ' This count sets how many days, and so how many points and queries, the loop
             ' produces.
@@ -204,7 +204,7 @@ Public Class BN_FrmReportAccount_2
     End Sub
     Private Sub Fill_Chart_Monthly_Open()
         Try
-            Dim Year_ As Integer = System.Convert.ToInt32(AmirLibrary.AmirValidation.Validating.GetNumericValue(txtYear.Text, 1300))
+            Dim Year_ As Integer = System.Convert.ToInt32(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtYear.Text, 1300))
             Dim strFDate As String
             Dim i As Integer
             Dim Count As Integer
@@ -236,7 +236,7 @@ Public Class BN_FrmReportAccount_2
     ''' </summary>
     Private Sub Fill_Chart_Daily_Close()
         Try
-            Dim Year_ As Integer = System.Convert.ToInt32(AmirLibrary.AmirValidation.Validating.GetNumericValue(txtYear.Text, 1300))
+            Dim Year_ As Integer = System.Convert.ToInt32(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtYear.Text, 1300))
             Dim Month_ As Integer = cboMonth.SelectedIndex + 1
             Dim MonthDayCount_ As Integer = ERP_Common.Common.Common.Get_Month_DaysCount(Month_, Year_)
 
@@ -266,7 +266,7 @@ Public Class BN_FrmReportAccount_2
     ''' </summary>
     Private Sub Fill_Chart_Monthly_Close()
         Try
-            Dim Year_ As Integer = System.Convert.ToInt32(AmirLibrary.AmirValidation.Validating.GetNumericValue(txtYear.Text, 1300))
+            Dim Year_ As Integer = System.Convert.ToInt32(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtYear.Text, 1300))
             Dim strFDate As String
             Dim i As Integer
             Dim Count As Integer

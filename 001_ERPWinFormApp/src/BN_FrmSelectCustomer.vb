@@ -1,9 +1,9 @@
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports System.Linq
 Imports ERP_Common
 Imports ERP_Common.Enums
 Imports ERP_DatabaseLayer.Banking
-Imports AmirLibrary
+Imports WelmeviaLibrary
 
 ''' <summary>
 ''' Lists banking customers in a grid that only shows rows once a search has supplied a filter. Both

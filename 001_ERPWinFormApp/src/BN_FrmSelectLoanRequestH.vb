@@ -6,10 +6,10 @@ Imports Janus.Windows
 Imports Janus.Windows.GridEX
 Imports MelriRia
 Imports ERP_Common.Enums
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_Common
 Imports ERP_DatabaseLayer.Banking
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Public Class BN_FrmSelectLoanRequestH
 
 

@@ -12,9 +12,9 @@ Imports ERP_Common.Classes.Cls_GlobalSetting
 Imports ERP_DatabaseLayer.CommodityManagement
 Imports ERP_DatabaseLayer.Core
 
-Imports AmirLibrary.AmirValidation
-Imports AmirLibrary.AmirXtraControls
-Imports AmirLibrary.AmirFunction
+Imports WelmeviaLibrary.WelmeviaValidation
+Imports WelmeviaLibrary.AmirXtraControls
+Imports WelmeviaLibrary.AmirFunction
 Imports System.Linq
 
 #End Region

@@ -1,10 +1,10 @@
-Imports AmirLibrary.AmirDatabase.DataTools
+Imports WelmeviaLibrary.AmirDatabase.DataTools
 Imports ERP_DatabaseLayer
-Imports AmirLibrary.Msg
+Imports WelmeviaLibrary.Msg
 Imports ERP_Common
-Imports AmirLibrary.AmirValidation.Validating
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
 Imports System.Data.SqlClient
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports ERP_DatabaseLayer.CommodityManagement
 
 Public Class CM_FrmNewCodingSystems
@@ -113,8 +113,8 @@ Public Class CM_FrmNewCodingSystems
 
         ' Blanks are collapsed and Farsi normalised before the empty and uniqueness checks, so the
         ' checked, shown and saved name are the same text.
-        Me.txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(Me.txtRowName.Text.Trim)
-        Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim)
+        Me.txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtRowName.Text.Trim)
+        Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim)
 
         Me.txtRowName.Text = GetFarsi(Me.txtRowName.Text)
         Me.txtRowDesc.Text = GetFarsi(Me.txtRowDesc.Text)

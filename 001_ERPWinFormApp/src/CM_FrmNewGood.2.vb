@@ -1,5 +1,5 @@
 Imports ERP_DatabaseLayer.CommodityManagement
-Imports AmirLibrary
+Imports WelmeviaLibrary
 
 
 Partial Public Class CM_FrmNewGood
@@ -133,15 +133,15 @@ Partial Public Class CM_FrmNewGood
 
 
 		'--------------- Trim and Set Farsi
-		txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-		txtRowNameAlias.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowNameAlias.Text.Trim)
-		txtRowNameEN.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowNameEN.Text.Trim)
-		txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+		txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+		txtRowNameAlias.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowNameAlias.Text.Trim)
+		txtRowNameEN.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowNameEN.Text.Trim)
+		txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
-		txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowName.Text)
-		txtRowNameAlias.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowNameAlias.Text)
-		txtRowNameEN.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowNameEN.Text)
-		txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+		txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
+		txtRowNameAlias.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowNameAlias.Text)
+		txtRowNameEN.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowNameEN.Text)
+		txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
 
 		If txtRowName.Text.Trim = "" Then
@@ -205,7 +205,7 @@ Partial Public Class CM_FrmNewGood
 		' At least one non-blank barcode is required; rows with an empty Barcode cell do not
 		' count.
 		For iRow As Integer = 0 To GridEX_CM_GoodCodes.RowCount - 1
-			_barcode = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("Barcode").Value, "")
+			_barcode = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("Barcode").Value, "")
 			If _barcode.Trim.Length > 0 Then
 				ExistBarcode = True
 				Exit For
@@ -219,11 +219,11 @@ Partial Public Class CM_FrmNewGood
 
 		'-------------- Check duplicate Barcode
 		For iRow As Integer = 0 To GridEX_CM_GoodCodes.RowCount - 1
-			_barcode = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("Barcode").Value, "")
+			_barcode = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("Barcode").Value, "")
 			If _barcode.Trim.Length > 0 Then
 				For jRow As Integer = 0 To GridEX_CM_GoodCodes.RowCount - 1
 					If jRow <> iRow Then
-						Dim _barcode2 As String = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX_CM_GoodCodes.GetRow(jRow).Cells("Barcode").Value, "")
+						Dim _barcode2 As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX_CM_GoodCodes.GetRow(jRow).Cells("Barcode").Value, "")
 						If _barcode2.Trim.Length > 0 Then
 							If _barcode.Trim.ToUpper = _barcode2.Trim.ToUpper Then
 								Msg.Err("بارکد تکراری می باشد", "خطا")
@@ -306,9 +306,9 @@ Partial Public Class CM_FrmNewGood
 
 
 			For iRow As Integer = 0 To GridEX_CM_GoodCodes.RowCount - 1
-				_Barcode = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("Barcode").Value, "")
-				_CM_GoodCodes_RowID = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("RowID").Value, -1))
-				_CM_CodingSystems_ID = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("CM_CodingSystems_ID").Value, -1))
+				_Barcode = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("Barcode").Value, "")
+				_CM_GoodCodes_RowID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("RowID").Value, -1))
+				_CM_CodingSystems_ID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("CM_CodingSystems_ID").Value, -1))
 
 				If _Barcode.Trim.Length > 0 Then
 					_RowGuidID_CM_GoodCodes = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString()
@@ -372,9 +372,9 @@ ExitTry:
 
 
 			For iRow As Integer = 0 To GridEX_CM_GoodCodes.RowCount - 1
-				_Barcode = AmirLibrary.AmirValidation.Validating.GetStringValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("Barcode").Value, "")
-				_CM_GoodCodes_RowID = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("RowID").Value, -1))
-				_CM_CodingSystems_ID = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("CM_CodingSystems_ID").Value, -1))
+				_Barcode = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("Barcode").Value, "")
+				_CM_GoodCodes_RowID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("RowID").Value, -1))
+				_CM_CodingSystems_ID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX_CM_GoodCodes.GetRow(iRow).Cells("CM_CodingSystems_ID").Value, -1))
 
 				If _Barcode.Trim.Length > 0 Then
 					_RowGuidID_CM_GoodCodes = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString()
@@ -420,23 +420,23 @@ ExitTry:
 				' The type is set before the units because its SelectedValueChanged handler
 				' overwrites both unit selectors; assigning the units afterwards keeps the stored
 				' values.
-				cboCM_Fix_GoodType1.SelectedValue = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("CM_Fix_GoodType1_ID"), -1)
+				cboCM_Fix_GoodType1.SelectedValue = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("CM_Fix_GoodType1_ID"), -1)
 
-				txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
-				txtRowNameEN.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowNameEN"), "")
-				txtRowNameAlias.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowNameAlias"), "")
-				txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
+				txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+				txtRowNameEN.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowNameEN"), "")
+				txtRowNameAlias.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowNameAlias"), "")
+				txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
 
-				chkCanPurchase.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt.Rows(0).Item("CanPurchase"), False)
-				chkCanSale.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt.Rows(0).Item("CanSale"), False)
-				chkIsActive.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt.Rows(0).Item("IsActive"), False)
+				chkCanPurchase.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt.Rows(0).Item("CanPurchase"), False)
+				chkCanSale.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt.Rows(0).Item("CanSale"), False)
+				chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt.Rows(0).Item("IsActive"), False)
 
 
 				' Unit 2 is assigned after unit 1 because the selectedID_Changed handler for unit
 				' 1 sets unit 2 to -1 whenever that event fires.
-				ucfCM_MeasureUnit_1.ID = CDbl(AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("CM_MeasureUnit_ID_Main"), -1))
-				ucfCM_MeasureUnit_2.ID = CDbl(AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("CM_MeasureUnit_ID_Default"), -1))
-				ucfCM_GoodCategory.ID = CDbl(AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("CM_GoodCategory_ID"), -1))
+				ucfCM_MeasureUnit_1.ID = CDbl(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("CM_MeasureUnit_ID_Main"), -1))
+				ucfCM_MeasureUnit_2.ID = CDbl(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("CM_MeasureUnit_ID_Default"), -1))
+				ucfCM_GoodCategory.ID = CDbl(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("CM_GoodCategory_ID"), -1))
 
 			End If
 

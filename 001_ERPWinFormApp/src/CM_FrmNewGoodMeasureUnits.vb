@@ -107,12 +107,12 @@ Public Class CM_FrmNewGoodMeasureUnits
 
         ' The description is normalised in the text box itself, so the user sees the same text
         ' that gets saved.
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         ' The selector returns -1 when no unit is chosen.
         If ucfCM_MeasureUnit.ReturnId = -1 Then
-            AmirLibrary.Msg.Err("واحد اندازه گیری را انتخاب کنید", "خطا")
+            WelmeviaLibrary.Msg.Err("واحد اندازه گیری را انتخاب کنید", "خطا")
             ucfCM_MeasureUnit.Focus()
             Return False
         End If
@@ -120,7 +120,7 @@ Public Class CM_FrmNewGoodMeasureUnits
         ' RowID_ is passed so the row being edited is not counted as its own duplicate. In insert
         ' mode it is -1.
         If CM_GoodMeasureUnits.IsUnique_CM_MeasureUnit_ID(CLng(ucfCM_MeasureUnit.ReturnId), CM_Good_ID_, RowID_) = False Then
-            AmirLibrary.Msg.Err("واحد اندازه گیری انتخاب شده تکراری می باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("واحد اندازه گیری انتخاب شده تکراری می باشد", "خطا")
             ucfCM_MeasureUnit.Focus()
             Return False
         End If
@@ -128,7 +128,7 @@ Public Class CM_FrmNewGoodMeasureUnits
         ' Items of type 2 are rejected before the conversion checks, with no change to the
         ' selector focus.
         If Good.Get_CM_Fix_GoodType1_ID(CM_Good_ID_) = 2 Then
-            AmirLibrary.Msg.Err("کالای انتخاب شده از نوع مجموعه کالا می باشد" & vbCrLf & "امکان ادامه عملیات وجود ندارد", "خطا")
+            WelmeviaLibrary.Msg.Err("کالای انتخاب شده از نوع مجموعه کالا می باشد" & vbCrLf & "امکان ادامه عملیات وجود ندارد", "خطا")
             Return False
         End If
         ConvertID = CInt(Good.Get_CM_MeasureUnit_ID_Main(CM_Good_ID_))
@@ -141,7 +141,7 @@ Public Class CM_FrmNewGoodMeasureUnits
                 msg_ &= "در قسمت تبدیل اندازه ها نسبت تبدیل" & vbCrLf
                 msg_ &= ucfCM_MeasureUnit.ReturnDesc & " به " & ConvertDesc & vbCrLf
                 msg_ &= "تعریف نشده است"
-                AmirLibrary.Msg.Err(msg_, "خطا")
+                WelmeviaLibrary.Msg.Err(msg_, "خطا")
                 ucfCM_MeasureUnit.Focus()
                 Return False
             End If
@@ -151,7 +151,7 @@ Public Class CM_FrmNewGoodMeasureUnits
                 msg_ &= "در قسمت تبدیل اندازه ها نسبت تبدیل" & vbCrLf
                 msg_ &= ConvertDesc & " به " & ucfCM_MeasureUnit.ReturnDesc & vbCrLf
                 msg_ &= "تعریف نشده است"
-                AmirLibrary.Msg.Err(msg_, "خطا")
+                WelmeviaLibrary.Msg.Err(msg_, "خطا")
                 ucfCM_MeasureUnit.Focus()
                 Return False
             End If
@@ -235,10 +235,10 @@ Excep:
             Dim Dt As New DataTable
             Dt = CM_GoodMeasureUnits.Select_By_RowID(RowID_)
             If Dt.Rows.Count > 0 Then
-                txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dt.Rows(0)("RowDesc"), "")
+                txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dt.Rows(0)("RowDesc"), "")
                 ' A null column gives -1, which leaves the selector empty.
-                CM_MeasureUnit_ID_ = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(Dt.Rows(0)("CM_MeasureUnit_ID"), -1))
-                CM_Good_ID_ = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(Dt.Rows(0)("CM_Good_ID"), -1))
+                CM_MeasureUnit_ID_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0)("CM_MeasureUnit_ID"), -1))
+                CM_Good_ID_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0)("CM_Good_ID"), -1))
 
             End If
 

@@ -2,8 +2,8 @@ Imports ERP_DatabaseLayer.Auditing
 Imports ERP_DatabaseLayer
 Imports ERP_Common
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports System
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class CM_FrmNewMeasureGroup

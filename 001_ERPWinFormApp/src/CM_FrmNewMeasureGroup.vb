@@ -1,7 +1,7 @@
 Imports ERP_Common
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports System.Data
 Imports System.Data.SqlClient
 Imports ERP_DatabaseLayer
@@ -98,11 +98,11 @@ Public Class CM_FrmNewMeasureGroup
         Dim _CM_MeasureGroup As New ERP_DatabaseLayer.CommodityManagement.CM_MeasureGroup
         ' Cleaned text is written back to the boxes, so INSERT_ and UPDATE_ save exactly the text
         ' that was validated.
-        txtRowName.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim())
-        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
+        txtRowName.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim())
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
 
-        txtRowName.Text = AmirValidation.Validating.GetFarsi(txtRowName.Text)
-        txtRowDesc.Text = AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowName.Text = WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         If txtRowName.Text.Trim = "" Then
             Msg.Err("نام گروه را وارد کنید", "خطا")
@@ -177,9 +177,9 @@ Public Class CM_FrmNewMeasureGroup
             ' With no matching row the fields keep their current values and no error is shown,
             ' because _Res still becomes True.
             If _CM_DT.Rows.Count > 0 Then
-                txtRowName.Text = AmirValidation.Validating.GetStringValue(_CM_DT.Rows(0)("RowName"), "")
-                txtRowDesc.Text = AmirValidation.Validating.GetStringValue(_CM_DT.Rows(0)("RowDesc"), "")
-                chkIsActive.Checked = AmirValidation.Validating.GetBooleanValue(_CM_DT.Rows(0)("IsActive"), False)
+                txtRowName.Text = WelmeviaValidation.Validating.GetStringValue(_CM_DT.Rows(0)("RowName"), "")
+                txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(_CM_DT.Rows(0)("RowDesc"), "")
+                chkIsActive.Checked = WelmeviaValidation.Validating.GetBooleanValue(_CM_DT.Rows(0)("IsActive"), False)
             End If
 
             _Res = True

@@ -1,6 +1,6 @@
 Imports ERP_DatabaseLayer
 Imports ERP_Common
-Imports AmirLibrary
+Imports WelmeviaLibrary
 
 Public Class CM_FrmReturnGood
 
@@ -180,7 +180,7 @@ Public Class CM_FrmReturnGood
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' A missing or non-numeric RowID becomes -1, but IsSelected is still set.
-        ReturnRowID_ = CLng(AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        ReturnRowID_ = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
         Me.IsSelected_ = True
         Me.Close()
     End Sub
@@ -257,7 +257,7 @@ Public Class CM_FrmReturnGood
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = CLng(AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        current_RowID = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
     End Sub
 
     Private Sub SetFastReportDataTable()

@@ -7,8 +7,8 @@ Imports Janus.Windows.GridEX
 
 Imports ERP_Common
 Imports ERP_DatabaseLayer
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 
 Public Class CM_FrmSelectMeasureUnit
     Private current_RowID As Int64 = -1

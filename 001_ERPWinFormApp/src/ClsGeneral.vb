@@ -78,7 +78,7 @@ Public Class ClsGeneral
         Dim Date_Server_FarsiDay As String = ""
         Try
             Dim Date_Server As String = Functions.Get_ServerDate_MMDDYYYY()
-            Date_Server_FarsiDay = AmirLibrary.FarsiDate.Fa_Date(CDate(Date_Server))
+            Date_Server_FarsiDay = WelmeviaLibrary.FarsiDate.Fa_Date(CDate(Date_Server))
         Catch ex As Exception
         End Try
         ' The result stays empty if reading the server date or converting it throws.

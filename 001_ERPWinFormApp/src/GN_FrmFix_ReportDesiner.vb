@@ -1,4 +1,4 @@
-Imports AmirLibrary.Msg
+Imports WelmeviaLibrary.Msg
 Imports ERP_Common.PublicVariables
 Imports System.Data.SqlClient
 Imports ERP_DatabaseLayer

@@ -1,5 +1,5 @@
 Imports ERP_Common
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Partial Public Class GN_FrmMainERP
     Inherits System.Windows.Forms.Form
 
@@ -503,13 +503,13 @@ Partial Public Class GN_FrmMainERP
 
             Dim ChildNode_ As New TreeNode
 
-            ChildNode_.Name = AmirValidation.Validating.GetNumericValue(DataRow_("RowID"), -1)
+            ChildNode_.Name = WelmeviaValidation.Validating.GetNumericValue(DataRow_("RowID"), -1)
             ChildNode_.Tag = MN
-            ChildNode_.Text = AmirValidation.Validating.GetStringValue(DataRow_("RowName"), "")
+            ChildNode_.Text = WelmeviaValidation.Validating.GetStringValue(DataRow_("RowName"), "")
 
             ProgressBarItem1.Value += 1
             Application.DoEvents()
-            ChildNode_ = AddNodes(ChildNode_, AmirValidation.Validating.GetNumericValue(DataRow_("RowID"), -1))
+            ChildNode_ = AddNodes(ChildNode_, WelmeviaValidation.Validating.GetNumericValue(DataRow_("RowID"), -1))
             RootNode_.Nodes.Add(ChildNode_)
 
         Next
@@ -537,19 +537,19 @@ Partial Public Class GN_FrmMainERP
 
             Dim ChildNode_ As New TreeNode
 
-            ChildNode_.Name = AmirValidation.Validating.GetNumericValue(DataRow_("RowID"), -1)
+            ChildNode_.Name = WelmeviaValidation.Validating.GetNumericValue(DataRow_("RowID"), -1)
             ChildNode_.Tag = MN
-            ChildNode_.Text = AmirValidation.Validating.GetStringValue(DataRow_("RowName"), "")
+            ChildNode_.Text = WelmeviaValidation.Validating.GetStringValue(DataRow_("RowName"), "")
 
 
-            Dim IsLeaf_ As Boolean = AmirValidation.Validating.GetBooleanValue(DataRow_("IsLeaf"), False)
+            Dim IsLeaf_ As Boolean = WelmeviaValidation.Validating.GetBooleanValue(DataRow_("IsLeaf"), False)
 
             If IsLeaf_ = True Then
                 ChildNode_.ForeColor = Color.Blue
             End If
 
             Application.DoEvents()
-            ChildNode_ = AddNodes(ChildNode_, AmirValidation.Validating.GetNumericValue(DataRow_("RowID"), -1))
+            ChildNode_ = AddNodes(ChildNode_, WelmeviaValidation.Validating.GetNumericValue(DataRow_("RowID"), -1))
             node_.Nodes.Add(ChildNode_)
 
         Next
@@ -637,10 +637,10 @@ Partial Public Class GN_FrmMainERP
 
             PublicVariables.FDate_Server = ClsGeneral.Get_FDate_Server()
 
-            If AmirLibrary.FarsiDate.strFarsiDate <> PublicVariables.FDate_Server Then
+            If WelmeviaLibrary.FarsiDate.strFarsiDate <> PublicVariables.FDate_Server Then
 
                 Msg.Info("تاریخ سیستم با تاریخ سرور متفاوت می باشد" & vbCrLf & vbCrLf & _
-                         "تاریخ سیستم : " & AmirLibrary.FarsiDate.strFarsiDate & vbCrLf & _
+                         "تاریخ سیستم : " & WelmeviaLibrary.FarsiDate.strFarsiDate & vbCrLf & _
                          "تاریخ سرور : " & PublicVariables.FDate_Server _
                          , "توجه")
 

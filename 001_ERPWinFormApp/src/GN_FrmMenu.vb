@@ -5,8 +5,8 @@ Imports System.Data
 Imports System.Data.SqlClient
 Imports ERP_DatabaseLayer
 Imports ERP_Common
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 ''' <summary>
 ''' Full-screen menu drawn entirely onto PictureBox1, showing one level at a time. GN_Menue_ID_
 ''' selects the level, FuncIcon_Nodes holds its entries, FuncIcon_Parent the level itself and
@@ -810,21 +810,21 @@ Public Class GN_FrmMenu
             '-----------For Nodes --------------------------------------
             FuncIcon_Nodes(idx) = New General.FuncIcon()
             ' A null RowID reads as -1.
-            FuncIcon_Nodes(idx).RowID = AmirValidation.Validating.GetNumericValue(dt_for_Nodes.Rows(idx)("RowID"), -1)
-            FuncIcon_Nodes(idx).FunctionName = AmirValidation.Validating.GetStringValue(dt_for_Nodes.Rows(idx)("RowName"), "")
+            FuncIcon_Nodes(idx).RowID = WelmeviaValidation.Validating.GetNumericValue(dt_for_Nodes.Rows(idx)("RowID"), -1)
+            FuncIcon_Nodes(idx).FunctionName = WelmeviaValidation.Validating.GetStringValue(dt_for_Nodes.Rows(idx)("RowName"), "")
             ' Name and caption both come from RowName.
-            FuncIcon_Nodes(idx).FunctionCaption = AmirValidation.Validating.GetStringValue(dt_for_Nodes.Rows(idx)("RowName"), "")
-            FuncIcon_Nodes(idx).FunctionDesc = AmirValidation.Validating.GetStringValue(dt_for_Nodes.Rows(idx)("RowDesc"), "")
+            FuncIcon_Nodes(idx).FunctionCaption = WelmeviaValidation.Validating.GetStringValue(dt_for_Nodes.Rows(idx)("RowName"), "")
+            FuncIcon_Nodes(idx).FunctionDesc = WelmeviaValidation.Validating.GetStringValue(dt_for_Nodes.Rows(idx)("RowDesc"), "")
             FuncIcon_Nodes(idx).BrushIcon = BrushIcon_Default_Nodes
             FuncIcon_Nodes(idx).IsFocused = False
             FuncIcon_Nodes(idx).SizeIcon = New Size(IconWidth_Nodes, IconHeight_Nodes)
 
-            FuncIcon_Nodes(idx).IsLeaf = AmirValidation.Validating.GetBooleanValue(dt_for_Nodes.Rows(idx)("IsLeaf"), False)
-            FuncIcon_Nodes(idx).LeafNodeFunctionType = AmirValidation.Validating.GetStringValue(dt_for_Nodes.Rows(idx)("LeafNodeFunctionType"), "")
+            FuncIcon_Nodes(idx).IsLeaf = WelmeviaValidation.Validating.GetBooleanValue(dt_for_Nodes.Rows(idx)("IsLeaf"), False)
+            FuncIcon_Nodes(idx).LeafNodeFunctionType = WelmeviaValidation.Validating.GetStringValue(dt_for_Nodes.Rows(idx)("LeafNodeFunctionType"), "")
 
             '------------Load Image For Nodes --------------------------
             Dim ms_nodes As System.IO.MemoryStream = _
-                objGN_Menue.GetImage(AmirValidation.Validating.GetNumericValue(dt_for_Nodes.Rows(idx)("RowID"), -1))
+                objGN_Menue.GetImage(WelmeviaValidation.Validating.GetNumericValue(dt_for_Nodes.Rows(idx)("RowID"), -1))
             Try
                 ' The stream from GetImage is not disposed here. GDI+ keeps reading the source
                 ' stream for the life of a Bitmap made by FromStream, so closing it would break
@@ -846,10 +846,10 @@ Public Class GN_FrmMenu
         ' With no row, FuncIcon_Parent and Bitmap_Parent keep the previous level's values.
         If dt_for_Parent.Rows.Count > 0 Then
             With FuncIcon_Parent
-                .RowID = AmirValidation.Validating.GetNumericValue(dt_for_Parent.Rows(0)("RowID"), -1)
-                .FunctionName = AmirValidation.Validating.GetStringValue(dt_for_Parent.Rows(0)("RowName"), "")
-                .FunctionCaption = AmirValidation.Validating.GetStringValue(dt_for_Parent.Rows(0)("RowName"), "")
-                .FunctionDesc = AmirValidation.Validating.GetStringValue(dt_for_Parent.Rows(0)("RowDesc"), "")
+                .RowID = WelmeviaValidation.Validating.GetNumericValue(dt_for_Parent.Rows(0)("RowID"), -1)
+                .FunctionName = WelmeviaValidation.Validating.GetStringValue(dt_for_Parent.Rows(0)("RowName"), "")
+                .FunctionCaption = WelmeviaValidation.Validating.GetStringValue(dt_for_Parent.Rows(0)("RowName"), "")
+                .FunctionDesc = WelmeviaValidation.Validating.GetStringValue(dt_for_Parent.Rows(0)("RowDesc"), "")
                 ' Paint recomputes this from the box width before it is used.
                 .LocationIcon = _
                     New Point(Me.PictureBox1.Width - IconWidth_Nodes, 10)
@@ -858,7 +858,7 @@ Public Class GN_FrmMenu
             End With
             '---------Load Image for Parent---------------
             Dim ms_parent As System.IO.MemoryStream = _
-                objGN_Menue.GetImage(AmirValidation.Validating.GetNumericValue(dt_for_Parent.Rows(0)("RowID"), -1))
+                objGN_Menue.GetImage(WelmeviaValidation.Validating.GetNumericValue(dt_for_Parent.Rows(0)("RowID"), -1))
             Try
                 Bitmap_Parent = _
                         Bitmap.FromStream(ms_parent, True)
@@ -890,19 +890,19 @@ Public Class GN_FrmMenu
             Dim dt As DataTable = objGN_Menue.Select_By_RowID(GN_Menu_FatherID)
             If dt.Rows.Count > 0 Then
                 Temp_FuncIcon_Path(Cnt) = New General.FuncIcon()
-                Temp_FuncIcon_Path(Cnt).RowID = AmirValidation.Validating.GetNumericValue(dt.Rows(0)("RowID"), -1)
-                Temp_FuncIcon_Path(Cnt).FunctionName = AmirValidation.Validating.GetStringValue(dt.Rows(0)("RowName"), "")
-                Temp_FuncIcon_Path(Cnt).FunctionCaption = AmirValidation.Validating.GetStringValue(dt.Rows(0)("RowName"), "")
-                Temp_FuncIcon_Path(Cnt).FunctionDesc = AmirValidation.Validating.GetStringValue(dt.Rows(0)("RowDesc"), "")
+                Temp_FuncIcon_Path(Cnt).RowID = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("RowID"), -1)
+                Temp_FuncIcon_Path(Cnt).FunctionName = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowName"), "")
+                Temp_FuncIcon_Path(Cnt).FunctionCaption = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowName"), "")
+                Temp_FuncIcon_Path(Cnt).FunctionDesc = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowDesc"), "")
                 Temp_FuncIcon_Path(Cnt).BrushIcon = BrushIcon_Default_Path
                 Temp_FuncIcon_Path(Cnt).IsFocused = False
                 Temp_FuncIcon_Path(Cnt).SizeIcon = New Size(X_Bitmap_Nodes_Param * 6, Y_Bitmap_Nodes_Param * 6)
                 '-->
                 GN_Menu_FatherID = _
-                    CLng(AmirValidation.Validating.GetNumericValue(dt.Rows(0)("GN_Menue_ID"), -1))
+                    CLng(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("GN_Menue_ID"), -1))
                 '---------Load Image for Path---------------
                 Dim ms_path As System.IO.MemoryStream = _
-                    objGN_Menue.GetImage(AmirValidation.Validating.GetNumericValue(dt.Rows(0)("RowID"), -1))
+                    objGN_Menue.GetImage(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("RowID"), -1))
                 Try
                     Temp_Bitmap_Path(Cnt) = _
                         Bitmap.FromStream(ms_path, True)
@@ -934,7 +934,7 @@ Public Class GN_FrmMenu
             Dim dt As DataTable = objGN_Menue.Select_By_RowID(GN_Menue_ID_)
             If dt.Rows.Count > 0 Then
                 Dim intFatherID As Long = _
-                        AmirValidation.Validating.GetNumericValue(dt.Rows(0)("GN_Menue_ID"), -1)
+                        WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("GN_Menue_ID"), -1)
                 ' A null parent reads as -1; the level is then kept but still reloaded.
                 If Not intFatherID = -1 Then
                     ' CInt throws OverflowException if the parent id is outside the Integer range.

@@ -8,7 +8,7 @@ Imports ERP_Common.ReportFunctions
 Imports ERP_DatabaseLayer
 Imports ERP_DatabaseLayer.General
 Imports ERP_Common.Enums
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 
 
 #End Region

@@ -1,9 +1,9 @@
 Imports System.Data.SqlClient
-Imports AmirLibrary.Msg
+Imports WelmeviaLibrary.Msg
 Imports ERP_Common.PublicVariables
 Imports clsG = ERP_WinFormApp.ClsGeneral
 Imports clsF = ERP_DatabaseLayer.General.Functions
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 
 ''' <summary>
 ''' The caller shows this form, then reads IsSelected and ReturnRowID after it closes; closing by
@@ -146,7 +146,7 @@ Public Class GN_FrmNewReturnJobs
         If (GridEX1.CurrentRow.RowIndex < 0) Then Return
 
         ' -1 is passed as the fallback when the RowID cell can't be read as a number.
-        ReturnRowID_ = CLng(Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)))
+        ReturnRowID_ = CLng(Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)))
         IsSelected_ = True
 
         Me.Close()
@@ -232,7 +232,7 @@ Public Class GN_FrmNewReturnJobs
         If (IsNothing(GridEX1.CurrentRow)) Then Return
         If (GridEX1.CurrentRow.RowIndex < 0) Then Return
 
-        current_RowID = CLng(Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)))
+        current_RowID = CLng(Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)))
 
     End Sub
 
@@ -261,18 +261,18 @@ Public Class GN_FrmNewReturnJobs
         Dim oWork_ As New ERP_DatabaseLayer.General.GN_Jobs
 
         'نام شغل 
-        txtSearch.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtSearch.Text.Trim)
-        txtSearch.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtSearch.Text)
+        txtSearch.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtSearch.Text.Trim)
+        txtSearch.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtSearch.Text)
 
         If (txtSearch.Text.Trim = "") Then
-            AmirLibrary.Msg.Err("نام شغل را وارد کنید", "خطا")
+            WelmeviaLibrary.Msg.Err("نام شغل را وارد کنید", "خطا")
             txtSearch.Focus()
             Return False
         End If
         ' Uniqueness is checked against the normalized text, which is the same text INSERT_ later
         ' writes.
         If (Not oWork_.IsUnique_RowName(txtSearch.Text.Trim, -1)) Then
-            AmirLibrary.Msg.Err("نام شغل تکراری می باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("نام شغل تکراری می باشد", "خطا")
             txtSearch.Focus()
             Return False
         End If

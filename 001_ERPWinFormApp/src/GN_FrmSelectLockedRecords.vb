@@ -1,6 +1,6 @@
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports System.Data.SqlClient
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports ERP_Common
 Imports MelriRia
 Imports ERP_DatabaseLayer
@@ -194,7 +194,7 @@ Public Class GN_FrmSelectLockedRecords
         If IsNothing(Me.GridEX1.CurrentRow) = True Then Exit Sub
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' A RowID cell that is not numeric gives -1, the same as having no current row.
-        current_RowID = CLng(AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        current_RowID = CLng(WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1D))
     End Sub
     Private Sub SetFastReportDataTable()
         ' Works on a copy so removing columns and renaming captions never touches the table bound
@@ -265,9 +265,9 @@ Public Class GN_FrmSelectLockedRecords
             ' Iterates the grid's selection in its stored order; the loop stops at the first
             ' failure.
             For Each checkedRow As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim currRowID As Long = CLng(AmirValidation.Validating.GetNumericValue(checkedRow.GetRow.Cells("RowID").Value, -1D))
+                Dim currRowID As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(checkedRow.GetRow.Cells("RowID").Value, -1D))
                 ' Delete_ receives the row's RowID, or -1 when the cell is not numeric.
-                If obj.Delete_(CLng(AmirValidation.Validating.GetNumericValue(currRowID, -1D))) = True Then
+                If obj.Delete_(CLng(WelmeviaValidation.Validating.GetNumericValue(currRowID, -1D))) = True Then
                     SuccessedCount = SuccessedCount + 1
                 Else
                     bError = True

@@ -1,5 +1,5 @@
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation.Validating
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
 Imports ERP_Common.PublicVariables
 Imports ERP_DatabaseLayer.General.Functions
 Imports Janus.Windows.GridEX

@@ -1,7 +1,7 @@
 Imports ERP_Common.Enums
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary.Msg
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.Msg
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_DatabaseLayer.Purchase
 Imports System.Data.SqlClient
 Imports ERP_DatabaseLayer.General

@@ -2,8 +2,8 @@ Imports ERP_DatabaseLayer
 Imports ERP_DatabaseLayer.General
 Imports ERP_Common
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 
 ''' <summary>
 ''' Add, edit or view form for one purchase invoice extra-charge type and its linked accounts.

@@ -8,8 +8,8 @@ Imports ERP_DatabaseLayer.Warehouse
 Imports ERP_DatabaseLayer.CommodityManagement
 Imports ERP_DatabaseLayer.Purchase
 Imports ERP_DatabaseLayer.Accounting
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports MelriRia
 
 ''' <summary>
@@ -225,11 +225,11 @@ Public Class PR_FrmNewInvoiceReturnD
         Dim PR_InvoiceReturnH_ As PR_InvoiceReturnH = New PR_InvoiceReturnH
 
         'RowDesc
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
         'Quantity
         txtQuantity.Text = txtQuantity.Text.Trim
         'RowDesc
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
         'TotalPrice
         If IsNumeric(txtTotalPrice.Text) = False Then txtTotalPrice.Text = "0"
 

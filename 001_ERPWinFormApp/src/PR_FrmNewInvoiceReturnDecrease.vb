@@ -159,8 +159,8 @@ Public Class PR_FrmNewInvoiceReturnDecrease
 
         ' Blank trimming runs before GetFarsi, and both run before any check, so the cleaned text
         ' is what gets saved.
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
 
         Select Case FormMode_
             Case ERP_Common.Enums.FrmNewEditModes.Insert_Mode
@@ -171,27 +171,27 @@ Public Class PR_FrmNewInvoiceReturnDecrease
 
         ' -1 means no deduction type has been picked.
         If ucfPR_InvoiceDecreaseType.ReturnId = -1 Then
-            AmirLibrary.Msg.Err("نوع کسورات را تعیین نمایید", "خطا")
+            WelmeviaLibrary.Msg.Err("نوع کسورات را تعیین نمایید", "خطا")
             ucfPR_InvoiceDecreaseType.Focus()
             Return False
         End If
 
         If optPercent.Checked = True Then
             If IsNumeric(txtDecreasePercent.Text) = False Then
-                AmirLibrary.Msg.Err("درصد صحیح نمی باشد", "خطا")
+                WelmeviaLibrary.Msg.Err("درصد صحیح نمی باشد", "خطا")
                 txtDecreasePercent.Focus()
                 Return False
             End If
 
             ' The percent must lie in the range greater than 0 and at most 100.
             If CDec(txtDecreasePercent.Text) <= 0 Then
-                AmirLibrary.Msg.Err("درصد صحیح نمی باشد", "خطا")
+                WelmeviaLibrary.Msg.Err("درصد صحیح نمی باشد", "خطا")
                 txtDecreasePercent.Focus()
                 Return False
             End If
 
             If CDec(txtDecreasePercent.Text) > 100 Then
-                AmirLibrary.Msg.Err("درصد صحیح نمی باشد", "خطا")
+                WelmeviaLibrary.Msg.Err("درصد صحیح نمی باشد", "خطا")
                 txtDecreasePercent.Focus()
                 Return False
             End If
@@ -201,8 +201,8 @@ Public Class PR_FrmNewInvoiceReturnDecrease
             ' the amount was derived from the displayed figure. If they differ, the user either
             ' takes the new total, which recomputes the amount before saving, or the save is
             ' cancelled.
-            If PR_InvoiceReturnH_.Get_SumItemTot(PR_InvoiceReturnH_ID_) <> AmirLibrary.AmirValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0) Then
-                If AmirLibrary.Msg.Question("جمع مبالغ کالاهای فاکتور تغییر یافته است" & ControlChars.NewLine & _
+            If PR_InvoiceReturnH_.Get_SumItemTot(PR_InvoiceReturnH_ID_) <> WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0) Then
+                If WelmeviaLibrary.Msg.Question("جمع مبالغ کالاهای فاکتور تغییر یافته است" & ControlChars.NewLine & _
                                             "آیا مبلغ جدید نمایش داده شود", "هشدار") = MsgBoxResult.Yes Then
                     txtSumItemTot.Text = PR_InvoiceReturnH_.Get_SumItemTot(PR_InvoiceReturnH_ID_).ToString("#,##0")
                     Calc_And_Show_Percent()
@@ -216,7 +216,7 @@ Public Class PR_FrmNewInvoiceReturnDecrease
         If optTot.Checked = True Then
             ' In amount mode the amount must be greater than 0.
             If ucmDecreaseTot.Value <= 0 Then
-                AmirLibrary.Msg.Err("مبلغ صحیح نمی باشد", "خطا")
+                WelmeviaLibrary.Msg.Err("مبلغ صحیح نمی باشد", "خطا")
                 ucmDecreaseTot.Focus()
                 Return False
             End If
@@ -251,7 +251,7 @@ Public Class PR_FrmNewInvoiceReturnDecrease
             ' the one computed by Calc_And_Show_Percent. In amount mode the percent is the "0" set
             ' when the mode was switched.
             If PR_InvoiceReturnDecrease_.Insert_(PR_InvoiceReturnH_ID_, ucfPR_InvoiceDecreaseType.ReturnId, DecreaseType_, _
-                                                AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDecreasePercent.Text, 0), ucmDecreaseTot.Value, _
+                                                WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDecreasePercent.Text, 0), ucmDecreaseTot.Value, _
                                                 txtRowDesc.Text, RowIdentifier_) = False Then
                 GoTo LabelExit
             End If
@@ -305,7 +305,7 @@ LabelExit:
             DT_Header = PR_InvoiceReturnH_.Select_By_RowID(PR_InvoiceReturnH_ID_)
             If DT_Header.Rows.Count > 0 Then
                 ' A missing SumItemTot is shown as -1.
-                txtSumItemTot.Text = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_Header.Rows(0).Item("SumItemTot"), -1).ToString("#,##0")
+                txtSumItemTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_Header.Rows(0).Item("SumItemTot"), -1).ToString("#,##0")
             End If
 
             Result = True
@@ -338,7 +338,7 @@ LabelExit:
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' A RowID that is not numeric gives -1.
-        current_RowID = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        current_RowID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
     End Sub
 
     Private Sub FormLoadEvents()
@@ -451,8 +451,8 @@ LabelExit:
     Private Sub Calc_And_Show_Percent()
         Try
             ' Empty or non-numeric text counts as 0, so typing part of a number never throws.
-            Dim Percent_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDecreasePercent.Text, 0)
-            Dim PriceTot_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
+            Dim Percent_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDecreasePercent.Text, 0)
+            Dim PriceTot_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
             Dim res As Decimal = 0
 
             ' Example: 5 percent of an item total of 1,200,000 gives 1,200,000 × 5 / 100 = 60,000.
@@ -498,7 +498,7 @@ LabelExit:
         Dim SelectedItems_Cnt As Integer = GridEX1.SelectedItems.Count
         ' When nothing is selected, the method returns without asking.
         If SelectedItems_Cnt = 0 Then Exit Sub
-        If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
+        If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
 
         Dim Result As Boolean = False
         ERP_Common.PublicVariables.Err_.ClearErr()
@@ -522,9 +522,9 @@ LabelExit:
             ' All selected rows are deleted in one transaction. On the first failed delete the
             ' grid moves to that row and nothing is committed.
             For Each Row_ As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim EntityID_ As Long = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(Row_.GetRow.Cells("RowID").Value, -1))
+                Dim EntityID_ As Long = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Row_.GetRow.Cells("RowID").Value, -1))
 
-                If PR_InvoiceReturnDecrease_.Delete_(Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(EntityID_, -1))) = False Then
+                If PR_InvoiceReturnDecrease_.Delete_(Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(EntityID_, -1))) = False Then
                     GridEX1.MoveTo(Row_.GetRow)
                     GoTo LabelExit
                 End If
@@ -573,7 +573,7 @@ LabelExit:
             ' form refresh only after a full commit.
             If RecordCount > 0 Then
                 Fill_Grid()
-                AmirLibrary.Msg.Info("تعداد " & RecordCount.ToString & " رکورد حذف گردید ")
+                WelmeviaLibrary.Msg.Info("تعداد " & RecordCount.ToString & " رکورد حذف گردید ")
 
 
                 If IsNothing(CalledForm_) = False Then

@@ -1,5 +1,5 @@
 Imports DevComponents.DotNetBar
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports ERP_Common.PublicVariables
 Imports ERP_DatabaseLayer.Purchase
 Imports System.Data.SqlClient
@@ -159,9 +159,9 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             ' unique identifier. An invoice with no lines is linked without copying anything.
             For i As Integer = 0 To DT_PR_InvoiceD.Rows.Count - 1
                 'insert invoice items
-                If Not (OBJ_PR_InvoiceReturnD.Insert_(RowID_, Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_PR_InvoiceD.Rows(i)("CM_Good_ID"), -1)), _
-                             AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_PR_InvoiceD.Rows(i)("CM_GoodTechnicalNoH_ID"), -1), Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_PR_InvoiceD.Rows(i)("CM_MeasureUnit_ID"), -1)), -1, 2, 2, 0, 0, 0, 0, _
-                             AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_PR_InvoiceD.Rows(i)("Quantity"), -1), AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_PR_InvoiceD.Rows(i)("UnitPrice"), -1), "", Functions.Get_UniqueIdentifier().ToString())) Then Exit Try
+                If Not (OBJ_PR_InvoiceReturnD.Insert_(RowID_, Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_PR_InvoiceD.Rows(i)("CM_Good_ID"), -1)), _
+                             WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_PR_InvoiceD.Rows(i)("CM_GoodTechnicalNoH_ID"), -1), Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_PR_InvoiceD.Rows(i)("CM_MeasureUnit_ID"), -1)), -1, 2, 2, 0, 0, 0, 0, _
+                             WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_PR_InvoiceD.Rows(i)("Quantity"), -1), WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_PR_InvoiceD.Rows(i)("UnitPrice"), -1), "", Functions.Get_UniqueIdentifier().ToString())) Then Exit Try
             Next
 
             ' The voucher is rebuilt after the lines are copied, so it covers them.
@@ -195,8 +195,8 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             Dim InvoiceInfo As New DataTable()
             InvoiceInfo = OBJ.Select_By_RowID(PR_InvoiceH_ID_)
             If (InvoiceInfo.Rows.Count > 0) Then
-                Dim FDate As String = AmirLibrary.AmirValidation.Validating.GetStringValue(InvoiceInfo.Rows(0)("FDate"), "")
-                Dim DocNo As String = AmirLibrary.AmirValidation.Validating.GetStringValue(InvoiceInfo.Rows(0)("DocNo"), "")
+                Dim FDate As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(InvoiceInfo.Rows(0)("FDate"), "")
+                Dim DocNo As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(InvoiceInfo.Rows(0)("DocNo"), "")
                 txtPR_InvoiceH_Info.Text = "فاکتور خرید شماره " + DocNo + " بتاریخ " + FDate
             End If
             ResultBol = True
@@ -222,8 +222,8 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             Dim InfoRecPay As New DataTable()
             InfoRecPay = OBJ.Select_By_RowID(ID)
             If (InfoRecPay.Rows.Count > 0) Then
-                Dim FDate As String = AmirLibrary.AmirValidation.Validating.GetStringValue(InfoRecPay.Rows(0)("FDate"), "")
-                Dim DocNo As String = AmirLibrary.AmirValidation.Validating.GetStringValue(InfoRecPay.Rows(0)("DocNo"), "")
+                Dim FDate As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(InfoRecPay.Rows(0)("FDate"), "")
+                Dim DocNo As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(InfoRecPay.Rows(0)("DocNo"), "")
                 lblTR_RecPayH_Info.Text = "رسید دریافت شماره " + DocNo + " بتاریخ " + FDate
             End If
             ResultBol = True
@@ -303,7 +303,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
         If Not (CanEdit) Then Exit Sub
 
         ' A missing RowID becomes -1 and is passed on as is.
-        Dim RowID As Int64 = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        Dim RowID As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
 
         Dim FrmD As PR_FrmNewInvoiceReturnD
         FrmD = New PR_FrmNewInvoiceReturnD()
@@ -331,7 +331,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
         With FrmD
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View
-            .RowID_ = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            .RowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .ShowDialog()
         End With
 
@@ -375,12 +375,12 @@ Partial Public Class PR_FrmNewInvoiceReturnH
 
             For Each selectedItem As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
 
-                Dim PR_InvoiceReturnD_RowID As Int64 = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(selectedItem.GetRow.Cells("RowID").Value, -1))
+                Dim PR_InvoiceReturnD_RowID As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(selectedItem.GetRow.Cells("RowID").Value, -1))
 
                 ' If a line cannot be deleted, the grid moves to that row and the whole batch is
                 ' abandoned. Nothing is committed, so lines already deleted earlier in this loop
                 ' are rolled back when the connection closes.
-                If Not (OBJ_PR_InvoiceReturnD.Delete_(Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(PR_InvoiceReturnD_RowID, -1)))) Then
+                If Not (OBJ_PR_InvoiceReturnD.Delete_(Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(PR_InvoiceReturnD_RowID, -1)))) Then
                     GridEX1.MoveTo(selectedItem.GetRow())
                     Exit Try
                 End If

@@ -4,8 +4,8 @@ Imports ERP_Common.PublicVariables
 Imports ERP_DatabaseLayer.General
 Imports ERP_DatabaseLayer.Accounting
 Imports ERP_DatabaseLayer.Purchase
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 
 ''' <summary>
 ''' Lists, adds and deletes the extra charges of one purchase-return invoice. The caller sets
@@ -128,8 +128,8 @@ Public Class PR_FrmNewInvoiceReturnIncrease
         Dim CLS_H As New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH
         ' The description is normalised before validation so that the stored text matches what is
         ' shown.
-        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
-        txtRowDesc.Text = AmirValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
 
         Select Case FormMode_
             Case Enums.FrmNewEditModes.FRM_NEW
@@ -166,7 +166,7 @@ Public Class PR_FrmNewInvoiceReturnIncrease
             End If
 
             'CHECK CHENGE FacTOR_TOT
-            If CLS_H.Get_SumItemTot(PR_InvoiceReturnH_ID_) <> AmirValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0) Then
+            If CLS_H.Get_SumItemTot(PR_InvoiceReturnH_ID_) <> WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0) Then
                 If Msg.Question("جمع مبالغ کالاهای فاکتور تغییر یافته است" & vbCrLf & "آیا مبلغ جدید نمایش داده شود", "هشدار") = MsgBoxResult.Yes Then
                     txtSumItemTot.Text = CLS_H.Get_SumItemTot(PR_InvoiceReturnH_ID_).ToString("#,##0")
                     ' Recomputing here keeps the saved amount consistent with the refreshed total.
@@ -256,7 +256,7 @@ RoleBack:
             If dt.Rows.Count > 0 Then
                 ' If SumItemTot cannot be read as a number, -1 is shown. The value is formatted
                 ' with thousands separators.
-                txtSumItemTot.Text = AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("SumItemTot"), -1).ToString("#,##0")
+                txtSumItemTot.Text = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("SumItemTot"), -1).ToString("#,##0")
             End If
 
             bRes = True
@@ -286,7 +286,7 @@ RoleBack:
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
         ' The current row's ID is captured before the grid is rebound, so Fill_Grid can select the
         ' same record again.
-        current_RowID = CType(AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
+        current_RowID = CType(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
 
 
     End Sub
@@ -386,8 +386,8 @@ RoleBack:
     End Sub
     Private Sub Calc_And_Show_Percent()
         Try
-            Dim PercentValue As Decimal = AmirValidation.Validating.GetNumericValue(txtIncreasePercent.Text, Decimal.Zero)
-            Dim FactorTot As Decimal = AmirValidation.Validating.GetNumericValue(txtSumItemTot.Text, Decimal.Zero)
+            Dim PercentValue As Decimal = WelmeviaValidation.Validating.GetNumericValue(txtIncreasePercent.Text, Decimal.Zero)
+            Dim FactorTot As Decimal = WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, Decimal.Zero)
             Dim TotalPercentIncrease As Decimal = 0
             ' The charge is the percent of the goods total. For example, 12.5 on a total of
             ' 1,000,000 gives 125,000. The result is written to ucmIncreaseTot, and that value is
@@ -453,8 +453,8 @@ RoleBack:
             For Each item As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
                 ' All selected rows are deleted in one transaction. On the first failure the grid
                 ' moves to that row, and none of the deletions are kept.
-                ids = CType(AmirValidation.Validating.GetNumericValue(item.GetRow.Cells("RowID").Value, -1), Int64)
-                If cls.Delete_(CType(AmirValidation.Validating.GetNumericValue(ids, -1), Int64)) = False Then
+                ids = CType(WelmeviaValidation.Validating.GetNumericValue(item.GetRow.Cells("RowID").Value, -1), Int64)
+                If cls.Delete_(CType(WelmeviaValidation.Validating.GetNumericValue(ids, -1), Int64)) = False Then
                     GridEX1.MoveTo(item.GetRow)
                     GoTo RoleBack
                 End If

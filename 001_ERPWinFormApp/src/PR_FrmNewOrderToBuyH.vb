@@ -42,7 +42,7 @@ Public Class PR_FrmNewOrderToBuyH
 
         ' Proposes the next document number and today's date; both stay editable until save.
         Show_New_DocNo()
-        ucFDate.Value = AmirLibrary.FarsiDate.strFarsiDate
+        ucFDate.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
         ucFDate.TabStop = False
 
         btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Focus()
@@ -192,8 +192,8 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
             Case "Count_DocD".ToUpper
                 ' This local RowID_ is the order line's ID from the grid and shadows the form's
                 ' header RowID_. The same shadowing occurs in btnEdit_Click and DeleteRecord.
-                Dim RowID_ As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
-                Dim Count_DocD As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Count_DocD").Value, 0)
+                Dim RowID_ As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+                Dim Count_DocD As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Count_DocD").Value, 0)
                 ' The component view opens only for lines whose Count_DocD is above zero; an empty
                 ' or null cell counts as 0.
                 If Count_DocD <= 0 Then Exit Sub
@@ -386,13 +386,13 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
 
         ' Normalisation runs before any check and is written back into the text boxes. The values
         ' validated, saved and shown are therefore the same.
-        txtDocNo.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtDocNo.Text.Trim)
-        txtConditions.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtConditions.Text.Trim)
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtDocNo.Text.Trim)
+        txtConditions.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtConditions.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
-        txtDocNo.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtDocNo.Text.Trim)
-        txtConditions.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtConditions.Text.Trim)
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
+        txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtDocNo.Text.Trim)
+        txtConditions.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtConditions.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
 
         Select Case FormMode_
             Case Enums.FrmNewEditModes.New_
@@ -403,20 +403,20 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
         End Select
 
         If GN_Person_GN_Fix_PersonType_ID_Vendor_ = -1 Then
-            AmirLibrary.Msg.Err("فروشنده را انتخاب کنید", "خطا")
+            WelmeviaLibrary.Msg.Err("فروشنده را انتخاب کنید", "خطا")
             btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Focus()
             Return False
         End If
 
         If txtDocNo.Text.Trim = "" Then
-            AmirLibrary.Msg.Err("شماره برگه را وارد کنید", "خطا")
+            WelmeviaLibrary.Msg.Err("شماره برگه را وارد کنید", "خطا")
             txtDocNo.Focus()
             Return False
         End If
 
 
         If IsNumeric(txtDocNo.Text) = False Then
-            AmirLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             txtDocNo.Focus()
             Return False
         End If
@@ -425,7 +425,7 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
         ' This conversion runs only after IsNumeric has passed, so non-numeric text never reaches
         ' CType.
         If CType(txtDocNo.Text, Decimal) <= 0 Then
-            AmirLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             txtDocNo.Focus()
             Return False
         End If
@@ -434,20 +434,20 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
         ' Rejects a decimal point, so "12.5" or "12.0" fails even though it is numeric and above
         ' zero. Together these checks accept only whole numbers of 1 or more.
         If txtDocNo.Text.Contains(".") Then
-            AmirLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             txtDocNo.Focus()
             Return False
         End If
 
 
-        If AmirLibrary.FarsiDate.Test_Date(ucFDate.Value) <> "" Then
-            AmirLibrary.Msg.Err(AmirLibrary.FarsiDate.Test_Date(ucFDate.Value), "خطا")
+        If WelmeviaLibrary.FarsiDate.Test_Date(ucFDate.Value) <> "" Then
+            WelmeviaLibrary.Msg.Err(WelmeviaLibrary.FarsiDate.Test_Date(ucFDate.Value), "خطا")
             ucFDate.Focus()
             Return False
         End If
         ' RowID_ is passed with the document number and is -1 until the first insert.
         If obj.IsUnique_DocNo(txtDocNo.Text, Me.RowID_) = False Then
-            AmirLibrary.Msg.Err("شماره برگه تکراری می باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("شماره برگه تکراری می باشد", "خطا")
             txtDocNo.Focus()
             Return False
         End If
@@ -484,7 +484,7 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
                 ' The insert is abandoned with a message instead of linking a second header to the
                 ' same step.
                 If dt.Rows.Count > 0 Then
-                    Dim RecordRowID As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("RecordRowID"), -1)
+                    Dim RecordRowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("RecordRowID"), -1)
                     If RecordRowID <> -1 Then
                         PublicVariables.Err_.ErrDesc = "این کار قبلآ انجام شده است" & vbNewLine & "در صورت نیاز از طریق کارتابل کار مورد نظر را ویرایش کنید"
                         GoTo ExitError
@@ -562,14 +562,14 @@ ExitError:
             Dim dt As New DataTable
             dt = obj.Select_By_RowID(Me.RowID_)
             If dt.Rows.Count > 0 Then
-                GN_Person_GN_Fix_PersonType_ID_Vendor_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("GN_Person_GN_Fix_PersonType_ID_Vendor"), -1)
-                ucFDate.Value = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("FDate"), "")
-                txtDocNo.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("DocNo"), "")
-                txtConditions.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("Conditions"), "")
-                txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
+                GN_Person_GN_Fix_PersonType_ID_Vendor_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("GN_Person_GN_Fix_PersonType_ID_Vendor"), -1)
+                ucFDate.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("FDate"), "")
+                txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("DocNo"), "")
+                txtConditions.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("Conditions"), "")
+                txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
                 ' A null SumItemTot shows as "-1". For example, 1234567 is shown as "1,234,567".
-                txtSumItemTot.Text = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("SumItemTot"), -1).ToString("#,##0")
-                Show_PR_BeforeInvoiceH_Info(AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("PR_BeforeInvoiceH_ID"), -1))
+                txtSumItemTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("SumItemTot"), -1).ToString("#,##0")
+                Show_PR_BeforeInvoiceH_Info(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("PR_BeforeInvoiceH_ID"), -1))
             End If
 
             ' These lookups run even when no header row was found, using the vendor ID already
@@ -593,7 +593,7 @@ ExitError:
             Dim dt As New DataTable
             dt = obj.Select_By_RowID(Me.RowID_)
             If dt.Rows.Count > 0 Then
-                txtSumItemTot.Text = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("SumItemTot"), -1).ToString("#,##0")
+                txtSumItemTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("SumItemTot"), -1).ToString("#,##0")
             End If
             result = True
         Catch ex As Exception
@@ -623,7 +623,7 @@ ExitError:
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     Private Sub FormLoadEvents()
@@ -834,7 +834,7 @@ ExitError:
             For i As Integer = 0 To dt.Rows.Count - 1
                 ' Each copied line gets its own new unique identifier. A missing Quantity becomes
                 ' -1 and a missing UnitPrice becomes 0.
-                If objPR_OrderToBuyD.Insert_(Me.RowID_, AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("CM_Good_ID"), -1), AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("CM_GoodTechnicalNoH_ID"), -1), AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("CM_MeasureUnit_ID"), -1), -1, AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("Quantity"), -1), AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("UnitPrice"), 0), "", ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString()) = False Then GoTo ExitError
+                If objPR_OrderToBuyD.Insert_(Me.RowID_, WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("CM_Good_ID"), -1), WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("CM_GoodTechnicalNoH_ID"), -1), WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("CM_MeasureUnit_ID"), -1), -1, WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("Quantity"), -1), WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("UnitPrice"), 0), "", ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString()) = False Then GoTo ExitError
             Next
             tr.Commit()
             result = True
@@ -856,8 +856,8 @@ ExitError:
             Dim dt As New DataTable
             dt = obj.Select_By_RowID(PR_BeforeInvoiceH_ID_)
             If dt.Rows.Count > 0 Then
-                Dim FDate As String = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("FDate"), "")
-                Dim DocNo As String = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("DocNo"), "")
+                Dim FDate As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("FDate"), "")
+                Dim DocNo As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("DocNo"), "")
                 txtPR_BeforeInvoiceH_Info.Text = "پیش فاکتور خرید شماره " & DocNo & " بتاریخ " & FDate
 
             End If
@@ -906,7 +906,7 @@ ExitError:
         If GridEX1.RowCount = 0 Then Exit Sub
         If GridEX1.CurrentRow Is Nothing Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        Dim RowID_ As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim RowID_ As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         Dim EditFrm As New PR_FrmNewOrderToBuyD
         With EditFrm
             .CalledForm_ = Me
@@ -925,7 +925,7 @@ ExitError:
         With ViewFrm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
-            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .ShowDialog()
         End With
     End Sub
@@ -941,7 +941,7 @@ ExitError:
         ' transaction.
         Dim SelectedRowCount As Integer = GridEX1.SelectedItems.Count
         If SelectedRowCount = 0 Then Exit Sub
-        If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
+        If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
         Dim result As Boolean = False
         PublicVariables.Err_.ClearErr()
 
@@ -963,7 +963,7 @@ ExitError:
 
             Dim objDelete As New ERP_DatabaseLayer.Purchase.PR_OrderToBuyD(tr, connSQL)
             For Each ItemSelected As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim RowID_ As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(ItemSelected.GetRow.Cells("RowID").Value, -1)
+                Dim RowID_ As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ItemSelected.GetRow.Cells("RowID").Value, -1)
                 If objDelete.Delete_(RowID_) = True Then
 
 
@@ -994,7 +994,7 @@ ExitError:
             ' The grid is reloaded and a count shown only when something was deleted.
             If DeleteCount > 0 Then
                 Fill_Grid()
-                AmirLibrary.Msg.Info("تعداد " & DeleteCount.ToString & " رکورد حذف گردید ")
+                WelmeviaLibrary.Msg.Info("تعداد " & DeleteCount.ToString & " رکورد حذف گردید ")
             End If
         Else
             PublicVariables.Err_.MsgErr()

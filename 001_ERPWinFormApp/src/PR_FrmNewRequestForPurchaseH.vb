@@ -1,7 +1,7 @@
 Imports ERP_DatabaseLayer.General.Functions
 Imports ERP_Common
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports PurchaseDB = ERP_DatabaseLayer.Purchase
 Imports WorkflowDB = ERP_DatabaseLayer.Workflow
 Imports WarehouseDB = ERP_DatabaseLayer.Warehouse
@@ -357,11 +357,11 @@ Public Class PR_FrmNewRequestForPurchaseH
 
         ' The text is normalised and written back before validation, so the value checked for
         ' uniqueness is the same value that gets saved.
-        txtDocNo.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtDocNo.Text.Trim)
-        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtDocNo.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtDocNo.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
-        txtDocNo.Text = AmirValidation.Validating.GetFarsi(txtDocNo.Text.Trim)
-        txtRowDesc.Text = AmirValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
+        txtDocNo.Text = WelmeviaValidation.Validating.GetFarsi(txtDocNo.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
 
         Select Case FormMode_
             Case Enums.FrmNewEditModes.Add
@@ -478,7 +478,7 @@ Public Class PR_FrmNewRequestForPurchaseH
                 Dim dt As DataTable = od.Select_By_RowID(WF_WorkParams_.WF_ProcessStep_ID)
 
                 If dt.Rows.Count > 0 Then
-                    Dim RecordRowID As Int64 = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(dt.Rows(0)("RecordRowID"), -1))
+                    Dim RecordRowID As Int64 = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("RecordRowID"), -1))
 
                     ' A step that already points to a record has been carried out before. The
                     ' insert is abandoned without Commit, so no second header is created for the
@@ -579,13 +579,13 @@ Public Class PR_FrmNewRequestForPurchaseH
             If dt.Rows.Count > 0 Then
                 ' The clerk list is filtered by the selected warehouse, so the warehouse is set
                 ' before the clerk.
-                ucfWH_Warehouse.ID = AmirValidation.Validating.GetNumericValue(dt.Rows(0)("WH_Warehouse_ID"), -1)
-                cboWH_StockClerk.SelectedValue = AmirValidation.Validating.GetNumericValue(dt.Rows(0)("WH_StockClerk_ID"), -1)
+                ucfWH_Warehouse.ID = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("WH_Warehouse_ID"), -1)
+                cboWH_StockClerk.SelectedValue = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("WH_StockClerk_ID"), -1)
 
-                ucfHO_OrganizationChart.ID = AmirValidation.Validating.GetNumericValue(dt.Rows(0)("HO_OrganizationChart_ID"), -1)
-                ucFDate.Value = AmirValidation.Validating.GetStringValue(dt.Rows(0)("FDate"), "")
-                txtDocNo.Text = AmirValidation.Validating.GetStringValue(dt.Rows(0)("DocNo"), "")
-                txtRowDesc.Text = AmirValidation.Validating.GetStringValue(dt.Rows(0)("RowDesc"), "")
+                ucfHO_OrganizationChart.ID = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("HO_OrganizationChart_ID"), -1)
+                ucFDate.Value = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FDate"), "")
+                txtDocNo.Text = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("DocNo"), "")
+                txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowDesc"), "")
             End If
             Call Fill_Grid()
             res = True
@@ -616,7 +616,7 @@ Public Class PR_FrmNewRequestForPurchaseH
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
 #End Region
@@ -715,7 +715,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             Dim m As New PurchaseDB.PR_RequestForPurchaseH
             Dim dt As DataTable = m.Select_By_RowID(RowID_)
             If dt.Rows.Count > 0 Then
-                WH_Warehouse_ID = AmirValidation.Validating.GetNumericValue(dt.Rows(0)("WH_Warehouse_ID"), -1)
+                WH_Warehouse_ID = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("WH_Warehouse_ID"), -1)
             End If
 
             ' Active warehouses are listed, plus the one already stored on this header. That keeps
@@ -736,7 +736,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             Dim m As New PurchaseDB.PR_RequestForPurchaseH
             Dim dt As DataTable = m.Select_By_RowID(RowID_)
             If dt.Rows.Count > 0 Then
-                HO_OrganizationChart_ID = AmirValidation.Validating.GetNumericValue(dt.Rows(0)("HO_OrganizationChart_ID"), -1)
+                HO_OrganizationChart_ID = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("HO_OrganizationChart_ID"), -1)
             End If
 
             ' This follows the same rule as the warehouse: active units plus the unit already
@@ -814,7 +814,7 @@ Public Class PR_FrmNewRequestForPurchaseH
                 Dim oHeader As New PurchaseDB.PR_RequestForPurchaseH
                 Dim dtHeader As DataTable = oHeader.Select_By_RowID(RowID_)
                 If dtHeader.Rows.Count > 0 Then
-                    WH_StockClerk_ID = AmirValidation.Validating.GetNumericValue(dtHeader.Rows(0)("WH_StockClerk_ID"), -1)
+                    WH_StockClerk_ID = WelmeviaValidation.Validating.GetNumericValue(dtHeader.Rows(0)("WH_StockClerk_ID"), -1)
                 End If
                 strWhere &= "AND ((IsActive=1) OR (RowID = " & WH_StockClerk_ID & "))" & vbCrLf
 
@@ -823,7 +823,7 @@ Public Class PR_FrmNewRequestForPurchaseH
                 Dim oHeader As New PurchaseDB.PR_RequestForPurchaseH
                 Dim dtHeader As DataTable = oHeader.Select_By_RowID(RowID_)
                 If dtHeader.Rows.Count > 0 Then
-                    WH_StockClerk_ID = AmirValidation.Validating.GetNumericValue(dtHeader.Rows(0)("WH_StockClerk_ID"), -1)
+                    WH_StockClerk_ID = WelmeviaValidation.Validating.GetNumericValue(dtHeader.Rows(0)("WH_StockClerk_ID"), -1)
                 End If
                 strWhere &= "AND (RowID = " & WH_StockClerk_ID & ")" & vbCrLf
 
@@ -868,7 +868,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             If GridEX1.RowCount > 0 Then
                 If IsNothing(GridEX1.CurrentRow) = False Then
                     If GridEX1.CurrentRow.RowIndex >= 0 Then
-                        RowID = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+                        RowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
                     End If
                 End If
             End If
@@ -909,7 +909,7 @@ Public Class PR_FrmNewRequestForPurchaseH
                 .WF_Process_ID_ = o.Get_WF_Process_ID(WF_WorkParams_.WF_ProcessStep_ID)
                 .WF_ProcessStep_ID_Previous_ = WF_WorkParams_.WF_ProcessStep_ID
                 ' The item is sent using the current line's RowID, not the header's.
-                .RecordRowID_ = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+                .RecordRowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
                 .ShowDialog()
 
@@ -965,7 +965,7 @@ Public Class PR_FrmNewRequestForPurchaseH
         If GridEX1.CurrentRow Is Nothing Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim RowID As Int64 = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim RowID As Int64 = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
         ' The line-level CanEdit check runs before the editor opens, so a line that may not be
         ' edited is never opened in Edit mode.
@@ -992,7 +992,7 @@ Public Class PR_FrmNewRequestForPurchaseH
         With New PR_FrmNewRequestForPurchaseD
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.Show
-            .RowID_ = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .ShowDialog()
         End With
     End Sub
@@ -1007,7 +1007,7 @@ Public Class PR_FrmNewRequestForPurchaseH
 
         'آياتمام رکورد هائ که کاربر انتخاب کرده است مجوز حذف دارند
         For Each row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-            Dim RowID As Int64 = AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
+            Dim RowID As Int64 = WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
             Dim o As New PurchaseDB.PR_RequestForPurchaseD()
             If o.CanDelete(RowID, True) = False Then
                 GridEX1.MoveTo(row.GetRow)
@@ -1039,8 +1039,8 @@ Public Class PR_FrmNewRequestForPurchaseH
             ' All deletions share one transaction. The first failure stops the loop before Commit,
             ' focuses the failing line, and none of the deletions are kept.
             For Each row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim RowID As Int64 = AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
-                If o.Delete_(AmirValidation.Validating.GetNumericValue(RowID, -1)) = True Then
+                Dim RowID As Int64 = WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
+                If o.Delete_(WelmeviaValidation.Validating.GetNumericValue(RowID, -1)) = True Then
                     LastRecordCount += 1
                 Else
                     GridEX1.MoveTo(row.GetRow)
@@ -1081,7 +1081,7 @@ Public Class PR_FrmNewRequestForPurchaseH
 
         'آياتمام رکورد هائ که کاربر انتخاب کرده است مجوز ویرایش دارند
         For Each row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-            Dim RowID As Int64 = AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
+            Dim RowID As Int64 = WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
             Dim o As New PurchaseDB.PR_RequestForPurchaseD()
             If o.CanEdit(RowID, True) = False Then
                 GridEX1.MoveTo(row.GetRow)
@@ -1121,7 +1121,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             ' Date updates share one transaction, so the first failure leaves every line with its
             ' old date.
             For Each row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim RowID As Int64 = AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
+                Dim RowID As Int64 = WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
                 If o.Update_FDateNeed(RowID, FDate) = True Then
                     LastRecordCount += 1
                 Else

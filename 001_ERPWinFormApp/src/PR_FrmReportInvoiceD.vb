@@ -229,8 +229,8 @@ Public Class PR_FrmReportInvoiceD
         ' condition built elsewhere, so any replacement must keep that form.
         WhereCondition_ = "and (0=1)"
 
-        UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
-        UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
 
         Me.Fill_Grid()
         ucWhere1.UserControl_Load()
@@ -274,8 +274,8 @@ Public Class PR_FrmReportInvoiceD
         Dim objView As New ERP_DatabaseLayer.Purchase.PR_Reports
 
         ' Blank or non-numeric text gives the fallback -1.
-        Dim DocNo1 As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim DocNo2 As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim DocNo1 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim DocNo2 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
         ' With the filter unchecked the mode is ALL. The dates and numbers are still passed, but
         ' the mode decides whether they apply.
         Dim DocNoOrFDate As ERP_Common.Enums.SearchDocs = ERP_Common.Enums.SearchDocs.ALL
@@ -313,7 +313,7 @@ Public Class PR_FrmReportInvoiceD
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub SetFastReportDataTable()
         ' The grid keeps dt_, so the report and chart work on a copy. Removing RowID and changing
@@ -469,7 +469,7 @@ Public Class PR_FrmReportInvoiceD
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' A non-numeric RowID gives -1, which is still passed to the header lookup.
-        Dim c_key_ As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim c_key_ As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
         'گرفتن شماره ردیف خطی
         Dim objDocD As New ERP_DatabaseLayer.Purchase.PR_InvoiceD
@@ -503,7 +503,7 @@ Public Class PR_FrmReportInvoiceD
             Dim objCM_Good As New ERP_DatabaseLayer.CommodityManagement.CM_Good
             Dim dt As DataTable = objCM_Good.Select_By_RowID(CM_Good_ID_)
             If dt.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
             End If
         Catch ex As Exception
         End Try

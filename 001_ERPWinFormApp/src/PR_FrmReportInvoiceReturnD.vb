@@ -1,6 +1,6 @@
 Imports ERP_DatabaseLayer
 Imports ERP_Common
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports DevComponents.DotNetBar
 
 
@@ -232,8 +232,8 @@ Public Class PR_FrmReportInvoiceReturnD
         End With
         ' Both search handlers replace this, so rows appear only after the user searches.
         WhereCondition_ = "and (0=1)" 'بمنظور عدم اجرای اتوماتیک همه رکوردها 
-        UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
-        UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
 
         ' The grid is bound before the where builders and the toolbar are loaded; the designer
         ' points all three at GridEX1.

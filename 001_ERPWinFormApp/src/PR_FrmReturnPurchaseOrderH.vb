@@ -187,7 +187,7 @@ Public Class PR_FrmReturnPurchaseOrderH
 
         ' ReturnRowID becomes -1 if the RowID cell is not numeric, yet IsSelected is still set to
         ' True.
-        ReturnRowID_ = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        ReturnRowID_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
         IsSelected_ = True
         Me.Close()
     End Sub
@@ -210,8 +210,8 @@ Public Class PR_FrmReturnPurchaseOrderH
         ' the caller before showing is not used. The search controls later replace it with their
         ' own clause.
         WhereCondition_ = "and (1=1)"
-        UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
-        UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
         ' The grid is filled before the search controls load. ucWhere1 is set to take its fields
         ' from the grid's current columns.
         Fill_Grid()
@@ -229,8 +229,8 @@ Public Class PR_FrmReturnPurchaseOrderH
         Set_current_RowID()
         Dim obj As New ERP_DatabaseLayer.Purchase.PR_PurchaseOrderH
         ' Blank or non-numeric document numbers become -1.
-        Dim dNo1 As Int64 = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo1.Text, -1))
-        Dim dNo2 As Int64 = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo2.Text, -1))
+        Dim dNo1 As Int64 = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1))
+        Dim dNo2 As Int64 = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1))
 
         ' No date or number filter applies unless the Filter box is checked. Both date values and
         ' both numbers are always passed; only SearchDocs_ decides which pair Select_All uses.
@@ -261,7 +261,7 @@ Public Class PR_FrmReturnPurchaseOrderH
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        current_RowID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
     End Sub
     Private Sub SetFastReportDataTable()
     End Sub

@@ -1,4 +1,4 @@
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports ERP_Common.PublicVariables
 
 ''' <summary>
@@ -85,13 +85,13 @@ Public Class PR_FrmViewBeforeInvoiceD_Components
 
                 ' If no detail row exists, CM_Good_ID_ stays -1 and the item and barcode lookups
                 ' below run with -1.
-                CM_Good_ID_ = AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("CM_Good_ID"), -1)
+                CM_Good_ID_ = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("CM_Good_ID"), -1)
 
                 ' Needs CM_Good_ID_ set first. It has its own Try, so a barcode failure does not
                 ' stop the name and technical number lookups.
                 ShowBarcode()
 
-                CM_GoodTechnicalNoH_ID_ = AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("CM_GoodTechnicalNoH_ID"), -1)
+                CM_GoodTechnicalNoH_ID_ = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("CM_GoodTechnicalNoH_ID"), -1)
 
             End If
 
@@ -101,7 +101,7 @@ Public Class PR_FrmViewBeforeInvoiceD_Components
             dt1 = New DataTable
             dt1 = objCommodity1.Select_By_RowID(CM_Good_ID_)
             If dt1.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = AmirValidation.Validating.GetStringValue(dt1.Rows(0).Item("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaValidation.Validating.GetStringValue(dt1.Rows(0).Item("RowName"), "")
             End If
 
 
@@ -110,7 +110,7 @@ Public Class PR_FrmViewBeforeInvoiceD_Components
             dt2 = New DataTable
             dt2 = objCommodity2.Select_By_RowID(CM_GoodTechnicalNoH_ID_)
             If dt2.Rows.Count > 0 Then
-                txtTechnicalNo.Text = AmirValidation.Validating.GetStringValue(dt2.Rows(0).Item("TechnicalNo"), "")
+                txtTechnicalNo.Text = WelmeviaValidation.Validating.GetStringValue(dt2.Rows(0).Item("TechnicalNo"), "")
             End If
 
             ret_Renamed = True
@@ -162,7 +162,7 @@ Public Class PR_FrmViewBeforeInvoiceD_Components
             Exit Sub
         End If
 
-        current_RowID = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
     End Sub
 

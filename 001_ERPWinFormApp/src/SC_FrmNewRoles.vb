@@ -1,7 +1,7 @@
 Imports ERP_Common
 Imports ERP_DatabaseLayer
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 
 Imports System
 Imports System.Drawing
@@ -144,8 +144,8 @@ Public Class SC_FrmNewRoles
     Private Function Validating_() As Boolean
         Dim DBCode_ As New ERP_DatabaseLayer.Security.SC_Roles
         '-------------------------------
-        txtRowName.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowName.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
         '-------------------------------
         If txtRowName.Text.Trim = "" Then
             Msg.Err("نام نقش را وارد کنید", "خطا")
@@ -238,9 +238,9 @@ Public Class SC_FrmNewRoles
             ' If no row matches RowID_, the fields stay empty.
             If Dt_.Rows.Count > 0 Then
                 With Dt_
-                    txtRowName.Text = AmirValidation.Validating.GetStringValue(.Rows(0).Item("RowName"), "")
-                    txtRowDesc.Text = AmirValidation.Validating.GetStringValue(.Rows(0).Item("RowDesc"), "")
-                    chkIsActive.Checked = AmirValidation.Validating.GetBooleanValue(.Rows(0).Item("IsActive"), False)
+                    txtRowName.Text = WelmeviaValidation.Validating.GetStringValue(.Rows(0).Item("RowName"), "")
+                    txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(.Rows(0).Item("RowDesc"), "")
+                    chkIsActive.Checked = WelmeviaValidation.Validating.GetBooleanValue(.Rows(0).Item("IsActive"), False)
                 End With
             End If
             '----------------------------

@@ -1,4 +1,4 @@
-Imports AmirLibrary.AmirValidation.Validating
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
 Imports ERP_Common
 Public Class SC_FrmSelectRolesFix_AppObject
 

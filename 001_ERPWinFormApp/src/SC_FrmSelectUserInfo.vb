@@ -142,7 +142,7 @@ Partial Public Class SC_FrmSelectUserInfo
         With New SC_FrmSelectUserInfoRoles
             .IsShowMaximized = False
             ' GetNumericValue yields -1 when the cell is not numeric.
-            .UserInfo_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .UserInfo_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
             .Focus()
         End With
@@ -159,7 +159,7 @@ Partial Public Class SC_FrmSelectUserInfo
         If GridEX1.CurrentRow Is Nothing Then Return
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
         Dim obj As New SC_FrmChangePassword
-        obj.RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        obj.RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         ' Password change opens modally; the roles and document-level forms open modeless.
         obj.ShowDialog()
     End Sub
@@ -170,7 +170,7 @@ Partial Public Class SC_FrmSelectUserInfo
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
         With New SC_FrmSelectUserInfo_AC_AcceptDocLevel
             .IsShowMaximized = False
-            .UserInfo_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .UserInfo_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
             .Focus()
         End With
@@ -233,7 +233,7 @@ Partial Public Class SC_FrmSelectUserInfo
         If GridEX1.RowCount < 0 Then Return
         If IsNothing(GridEX1.CurrentRow) = True Then Return
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
-        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub SetFastReportDataTable()
         ' Works on a copy so that removing RowID and renaming captions for reports and charts
@@ -271,7 +271,7 @@ Partial Public Class SC_FrmSelectUserInfo
         With New SC_FrmNewUserInfo
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit
-            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -282,7 +282,7 @@ Partial Public Class SC_FrmSelectUserInfo
         With New SC_FrmNewUserInfo
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View
-            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -313,11 +313,11 @@ Partial Public Class SC_FrmSelectUserInfo
             ' The connection and transaction are already open here. Exit Sub still runs Finally,
             ' so answering No commits an empty transaction and closes the connection. No message
             ' appears because count is 0.
-            If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
+            If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
             Dim row As GridEXSelectedItem
             Dim RecordID As Int64
             For Each row In GridEX1.SelectedItems
-                RecordID = AmirLibrary.AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
+                RecordID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
                 If _SC_UserInfo.Delete_(RecordID) = True Then
                     count += 1
                 Else
@@ -339,7 +339,7 @@ Partial Public Class SC_FrmSelectUserInfo
             If IsRollBack = False Then
                 tr.Commit()
                 If count > 0 Then
-                    AmirLibrary.Msg.Info("تعداد " & count.ToString & " رکورد حذف گردید ")
+                    WelmeviaLibrary.Msg.Info("تعداد " & count.ToString & " رکورد حذف گردید ")
                     Me.Fill_Grid()
                 End If
             Else

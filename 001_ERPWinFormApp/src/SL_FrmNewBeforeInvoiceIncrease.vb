@@ -1,5 +1,5 @@
 Imports Janus.Windows.GridEX
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports ERP_Common
 Imports ERP_DatabaseLayer
 Imports ERP_DatabaseLayer.Sale
@@ -134,8 +134,8 @@ Public Class SL_FrmNewBeforeInvoiceIncrease
 
         ' The description is normalised before validation, so the saved text matches what the box
         ' then shows.
-        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
-        txtRowDesc.Text = AmirValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
 
         If ucfSL_InvoiceIncreaseType.ReturnId = -1 Then
             Msg.Err("نوع اضافات را تعیین نمایید", "خطا")
@@ -162,7 +162,7 @@ Public Class SL_FrmNewBeforeInvoiceIncrease
             End If
 
             'Calculate
-            If OBJ_SL_BeforeInvoiceH.Get_SumItemTot(Me.SL_BeforeInvoiceH_ID_) <> AmirValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0) Then
+            If OBJ_SL_BeforeInvoiceH.Get_SumItemTot(Me.SL_BeforeInvoiceH_ID_) <> WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0) Then
                 If Msg.Question("جمع مبالغ کالاهای فاکتور تغییر یافته است" & vbCrLf _
                             & "آیا مبلغ جدید نمایش داده شود", "هشدار") = MsgBoxResult.Yes Then
                     txtSumItemTot.Text = (OBJ_SL_BeforeInvoiceH.Get_SumItemTot(Me.SL_BeforeInvoiceH_ID_)).ToString("#,##0")
@@ -248,7 +248,7 @@ OutOfTry:
             DT = OBJ_SL_BeforeInvoiceH.Select_By_RowID(Me.SL_BeforeInvoiceH_ID_)
 
             If DT.Rows.Count > 0 Then
-                Me.txtSumItemTot.Text = AmirValidation.Validating.GetNumericValue(DT.Rows(0).Item("SumItemTot"), -1).ToString("#,##0")
+                Me.txtSumItemTot.Text = WelmeviaValidation.Validating.GetNumericValue(DT.Rows(0).Item("SumItemTot"), -1).ToString("#,##0")
             End If
             
             result = True
@@ -280,7 +280,7 @@ OutOfTry:
         If Microsoft.VisualBasic.IsNothing(GridEX1.CurrentRow) Then Return
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
 
-        current_RowID = AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub FormLoadEvents()
         txtRowDesc.MaxLength = 500
@@ -391,9 +391,9 @@ OutOfTry:
         Try
             ' Text that is not numeric is read with 0 as the fallback, so the amount becomes 0
             ' rather than raising an error.
-            Dim P As Decimal = AmirValidation.Validating.GetNumericValue(txtIncreasePercent.Text, 0)
+            Dim P As Decimal = WelmeviaValidation.Validating.GetNumericValue(txtIncreasePercent.Text, 0)
             Dim I_ As Decimal
-            Dim T As Decimal = AmirValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
+            Dim T As Decimal = WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
             I_ = 0
 
             ' For example, 12.5 percent of 2,000,000 gives 250,000.
@@ -459,9 +459,9 @@ OutOfTry:
             ' All selected rows are deleted in one transaction. The first failed delete stops the
             ' loop, moves the grid to that row and skips the commit, so nothing is deleted.
             For Each c As GridEXSelectedItem In GridEX1.SelectedItems
-                Dim RowID As Int64 = AmirValidation.Validating.GetNumericValue(c.GetRow.Cells("RowID").Value, -1)
+                Dim RowID As Int64 = WelmeviaValidation.Validating.GetNumericValue(c.GetRow.Cells("RowID").Value, -1)
 
-                If Not OBJ.Delete_(AmirValidation.Validating.GetNumericValue(RowID, -1)) Then
+                If Not OBJ.Delete_(WelmeviaValidation.Validating.GetNumericValue(RowID, -1)) Then
 
                     GridEX1.MoveTo(c.GetRow)
                     GoTo outOfTry

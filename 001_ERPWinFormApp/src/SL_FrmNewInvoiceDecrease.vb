@@ -1,4 +1,4 @@
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_Common.PublicVariables
 Imports ERP_Common
 Imports ERP_DatabaseLayer
@@ -6,7 +6,7 @@ Imports ERP_DatabaseLayer.General
 Imports ERP_DatabaseLayer.Accounting
 Imports ERP_DatabaseLayer.Sale
 Imports Janus.Windows.GridEX
-Imports AmirLibrary
+Imports WelmeviaLibrary
 
 Public Class SL_FrmNewInvoiceDecrease
     Public FormMode_ As Enums.FrmNewEditModes = Enums.FrmNewEditModes.NewMode
@@ -155,8 +155,8 @@ Public Class SL_FrmNewInvoiceDecrease
     ''' </summary>
     Private Function Validating_() As Boolean
         Dim O_Inv As New Sale.SL_InvoiceH
-        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
-        txtRowDesc.Text = AmirValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
         ' -1 means no type is chosen. CLEAR_DATA_ sets this state after each save.
         If (ucfSL_InvoiceDecreaseType.ReturnId = -1) Then
             Msg.Err("نوع کسورات را تعیین نمایید", "خطا")
@@ -181,7 +181,7 @@ Public Class SL_FrmNewInvoiceDecrease
                 ' The amount is worked out from the total shown on screen, so it is compared with
                 ' the invoice's current total. If the user declines to refresh, saving stops
                 ' rather than storing an amount based on an old total.
-                If O_Inv.Get_SumItemTot(SL_InvoiceH_ID_) <> AmirValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0) Then
+                If O_Inv.Get_SumItemTot(SL_InvoiceH_ID_) <> WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0) Then
                     If Msg.Question("جمع مبالغ کالاهای فاکتور تغییر یافته است" + vbNewLine + "آیا مبلغ جدید نمایش داده شود", "هشدار") = MsgBoxResult.Yes Then
                         txtSumItemTot.Text = O_Inv.Get_SumItemTot(SL_InvoiceH_ID_).ToString("#,##0")
                         Call Calc_And_Show_Percent()
@@ -236,7 +236,7 @@ Public Class SL_FrmNewInvoiceDecrease
             ' Both the percent and the amount are stored whatever the type. In amount mode the
             ' percent box was reset to "0", and in percent mode the amount holds the value worked
             ' out from the items' total.
-            If Not O_SL_InvDec.Insert_(SL_InvoiceH_ID_, CLng(ucfSL_InvoiceDecreaseType.ReturnId), OpType, AmirValidation.Validating.GetNumericValue(txtDecreasePercent.Text, 0), ucmDecreaseTot.Value, txtRowDesc.Text, tmpGuid) Then
+            If Not O_SL_InvDec.Insert_(SL_InvoiceH_ID_, CLng(ucfSL_InvoiceDecreaseType.ReturnId), OpType, WelmeviaValidation.Validating.GetNumericValue(txtDecreasePercent.Text, 0), ucmDecreaseTot.Value, txtRowDesc.Text, tmpGuid) Then
                 Exit Try
             Else    ''''''''''''''''''''''' Check for Auto Doc
                 Dim Oset As New GN_AppSetting
@@ -270,7 +270,7 @@ Public Class SL_FrmNewInvoiceDecrease
             Dim tbl As New DataTable
             tbl = O.Select_By_RowID(SL_InvoiceH_ID_)
             If tbl.Rows.Count > 0 Then
-                txtSumItemTot.Text = AmirValidation.Validating.GetNumericValue(tbl.Rows(0)("SumItemTot")).ToString("#,##0")
+                txtSumItemTot.Text = WelmeviaValidation.Validating.GetNumericValue(tbl.Rows(0)("SumItemTot")).ToString("#,##0")
             End If
             blnRet = True
         Catch ex As Exception
@@ -301,7 +301,7 @@ Public Class SL_FrmNewInvoiceDecrease
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
+        current_RowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
     End Sub
 
 #End Region
@@ -435,8 +435,8 @@ Public Class SL_FrmNewInvoiceDecrease
     ''' </summary>
     Private Sub Calc_And_Show_Percent()
         Try
-            Dim dPercent As Decimal = AmirValidation.Validating.GetNumericValue(txtDecreasePercent.Text, 0)
-            Dim dTot As Decimal = AmirValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
+            Dim dPercent As Decimal = WelmeviaValidation.Validating.GetNumericValue(txtDecreasePercent.Text, 0)
+            Dim dTot As Decimal = WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
             Dim dVal As Decimal = 0
 
             dVal = dPercent * dTot / 100
@@ -510,8 +510,8 @@ Public Class SL_FrmNewInvoiceDecrease
             Dim O_SL_InvoiceH As New Sale.SL_InvoiceH(mySaveTransaction, myConn)
 
             For Each oRow As GridEXSelectedItem In GridEX1.SelectedItems
-                Dim RowID As Long = AmirValidation.Validating.GetNumericValue(oRow.GetRow.Cells("RowID").Value)
-                If Not O_SL_InvoiceDecrease.Delete_(AmirValidation.Validating.GetNumericValue(RowID)) Then
+                Dim RowID As Long = WelmeviaValidation.Validating.GetNumericValue(oRow.GetRow.Cells("RowID").Value)
+                If Not O_SL_InvoiceDecrease.Delete_(WelmeviaValidation.Validating.GetNumericValue(RowID)) Then
                     GridEX1.MoveTo(oRow.GetRow)
                     Exit Try
                 Else

@@ -1,5 +1,5 @@
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_Common
 Imports System.Windows.Forms
 Imports System.Data.SqlClient
@@ -118,11 +118,11 @@ Public Class SL_FrmNewInvoiceDecreaseType
         Dim InvoiceDecrease_ As New ERP_DatabaseLayer.Sale.SL_InvoiceDecreaseType
         ' The cleaned text is written back to the boxes, so exactly what is checked is what gets
         ' saved.
-        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
-        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowName.Text)
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
 
         If txtRowName.Text.Trim = "" Then
@@ -159,7 +159,7 @@ Public Class SL_FrmNewInvoiceDecreaseType
             If InvoiceDecrease_.Insert_(txtRowName.Text, txtRowDesc.Text, UniqueIdentifier_) = False Then GoTo Exit_Try
             ' Insert_ returns only success, so the new row is found again by its unique
             ' identifier. The value is -1 if no row matches.
-            Item_RowID = AmirValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("SL_InvoiceDecreaseType", UniqueIdentifier_), -1)
+            Item_RowID = WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("SL_InvoiceDecreaseType", UniqueIdentifier_), -1)
             AC_ucAccountTreeForOtherParts1.OtherParts_RowID = Item_RowID
 
             ' Accounts are saved in the same transaction as the row. If either step fails, Commit
@@ -221,9 +221,9 @@ Exit_Try:
             tbl_ = InvoiceDecrease_.Select_By_RowID(Me.RowID_)
             ' If no row is found, the fields stay as they are and no error is shown.
             If tbl_.Rows.Count > 0 Then
-                txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(tbl_.Rows(0).Item("RowName"), "")
-                txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(tbl_.Rows(0).Item("RowDesc"), "")
-                chkIsActive.Checked = AmirValidation.Validating.GetBooleanValue(tbl_.Rows(0).Item("IsActive"), False)
+                txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(tbl_.Rows(0).Item("RowName"), "")
+                txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(tbl_.Rows(0).Item("RowDesc"), "")
+                chkIsActive.Checked = WelmeviaValidation.Validating.GetBooleanValue(tbl_.Rows(0).Item("IsActive"), False)
             End If
 
             Res_ = True

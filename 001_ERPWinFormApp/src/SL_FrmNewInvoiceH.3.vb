@@ -170,28 +170,28 @@ Partial Public Class SL_FrmNewInvoiceH
 
         ' Extra blanks are removed first and then GetFarsi is applied. The results are written
         ' back to the controls, so the saved text matches what is on screen.
-        Me.txtDocNo.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(Me.txtDocNo.Text.Trim)
-        Me.txtConditions.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(Me.txtConditions.Text.Trim)
-        Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim)
+        Me.txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtDocNo.Text.Trim)
+        Me.txtConditions.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtConditions.Text.Trim)
+        Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim)
 
-        Me.txtDocNo.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(Me.txtDocNo.Text.Trim)
-        Me.txtConditions.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(Me.txtConditions.Text.Trim)
-        Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(Me.txtRowDesc.Text.Trim)
+        Me.txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Me.txtDocNo.Text.Trim)
+        Me.txtConditions.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Me.txtConditions.Text.Trim)
+        Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Me.txtRowDesc.Text.Trim)
 
         If GN_Person_GN_Fix_PersonType_ID_Customer_ = -1 Then
-            Global.AmirLibrary.Msg.Err("مشتری را انتخاب کنید", "خطا")
+            Global.WelmeviaLibrary.Msg.Err("مشتری را انتخاب کنید", "خطا")
             Me.btnSelect_GN_Person_GN_Fix_PersonType_Customer.Focus()
             Return False
         End If
 
         If ucfSL_AccDocPatternType_InvoiceH.ReturnId = -1 Then
-            Global.AmirLibrary.Msg.Err("نوع فاکتور را انتخاب کنید", "خطا")
+            Global.WelmeviaLibrary.Msg.Err("نوع فاکتور را انتخاب کنید", "خطا")
             Me.ucfSL_AccDocPatternType_InvoiceH.Focus()
             Return False
         End If
 
         If Me.txtDocNo.Text.Trim = "" Then
-            Global.AmirLibrary.Msg.Err("شماره برگه را وارد کنید", "خطا")
+            Global.WelmeviaLibrary.Msg.Err("شماره برگه را وارد کنید", "خطا")
             Me.txtDocNo.Focus()
             Return False
         End If
@@ -200,34 +200,34 @@ Partial Public Class SL_FrmNewInvoiceH
         ' "12.5" passes the first two checks but fails the third, and "-5" fails at the zero
         ' check. CLng at 237 runs only after all three pass.
         If IsNumeric(Me.txtDocNo.Text) = False Then
-            Global.AmirLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
+            Global.WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             Me.txtDocNo.Focus()
             Return False
         End If
 
         If CDec(Me.txtDocNo.Text) <= 0 Then
-            Global.AmirLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
+            Global.WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             Me.txtDocNo.Focus()
             Return False
         End If
 
         If Me.txtDocNo.Text.Contains(".") = True Then
-            Global.AmirLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
+            Global.WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             Me.txtDocNo.Focus()
             Return False
         End If
 
         ' Test_Date returns an empty string for a valid date and the error text otherwise. It is
         ' called again only to show that text.
-        If Global.AmirLibrary.FarsiDate.Test_Date(ucFDate.Value) <> "" Then
-            Global.AmirLibrary.Msg.Err(Global.AmirLibrary.FarsiDate.Test_Date(ucFDate.Value), "خطا")
+        If Global.WelmeviaLibrary.FarsiDate.Test_Date(ucFDate.Value) <> "" Then
+            Global.WelmeviaLibrary.Msg.Err(Global.WelmeviaLibrary.FarsiDate.Test_Date(ucFDate.Value), "خطا")
             Me.ucFDate.Focus()
             Return False
         End If
 
 
         If ucfSL_SaleCenter.ReturnId = -1 Then
-            Global.AmirLibrary.Msg.Err("مرکز فروش را انتخاب کنید", "خطا")
+            Global.WelmeviaLibrary.Msg.Err("مرکز فروش را انتخاب کنید", "خطا")
             Me.ucfSL_SaleCenter.Focus()
             Return False
         End If
@@ -235,7 +235,7 @@ Partial Public Class SL_FrmNewInvoiceH
         ' The current RowID_ is excluded from the uniqueness check, so an edit may keep its own
         ' number. On a first insert RowID_ is -1.
         If SL_InvoiceH_.IsUnique_DocNo(CLng(Me.txtDocNo.Text), RowID_) = False Then
-            Global.AmirLibrary.Msg.Err("شماره برگه تکراری می باشد", "خطا")
+            Global.WelmeviaLibrary.Msg.Err("شماره برگه تکراری می باشد", "خطا")
             Me.txtDocNo.Focus()
             Return False
         End If
@@ -251,7 +251,7 @@ Partial Public Class SL_FrmNewInvoiceH
         ' The label's visibility is the only sign that the warehouse dialog was confirmed. While
         ' the button is shown, saving is blocked until the label appears.
         If Me.btnWH_OutputDocH.Visible = True And Me.lblWH_OutputDocH_SelectionMode.Visible = False Then
-            Global.AmirLibrary.Msg.Err("اطلاعات حواله انبار را وارد نمایید", "خطا")
+            Global.WelmeviaLibrary.Msg.Err("اطلاعات حواله انبار را وارد نمایید", "خطا")
             Me.btnWH_OutputDocH.Focus()
             Return False
         End If
@@ -340,7 +340,7 @@ Partial Public Class SL_FrmNewInvoiceH
                 ' a null or non-numeric RecordRowID into -1, so only a real stored id stops the
                 ' insert. The message in ErrDesc is shown by MsgErr after the connection closes.
                 If dt.Rows.Count > 0 Then
-                    Dim RecordRowID = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0)("RecordRowID"), -1))
+                    Dim RecordRowID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("RecordRowID"), -1))
                     If RecordRowID <> -1 Then
                         ERP_Common.PublicVariables.Err_.ErrDesc = "این کار قبلآ انجام شده است" & vbCrLf & "در صورت نیاز از طریق کارتابل کار مورد نظر را ویرایش کنید"
                         Exit Try

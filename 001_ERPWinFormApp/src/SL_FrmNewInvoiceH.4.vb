@@ -1,9 +1,9 @@
 Imports ERP_Common
 
 Imports ERP_WinFormApp.UIUtilities
-Imports AmirLibrary.UIUtilities
+Imports WelmeviaLibrary.UIUtilities
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports ERP_DatabaseLayer
 
 Partial Public Class SL_FrmNewInvoiceH
@@ -24,36 +24,36 @@ Partial Public Class SL_FrmNewInvoiceH
             If _dt.Rows.Count > 0 Then
                 ' -1 is the fallback for a null value. These fields are only set when the invoice
                 ' row exists, but the lookups further down run in every case.
-                GN_Person_GN_Fix_PersonType_ID_Customer_ = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("GN_Person_GN_Fix_PersonType_ID_Customer"), -1), Int64)
-                GN_Person_GN_Fix_PersonType_ID_Marketer_ = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("GN_Person_GN_Fix_PersonType_ID_Marketer"), -1), Int64)
-                ucfSL_SaleCenter.ID = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_SaleCenter_ID"), -1), Double)
-                ucfSL_DeliveryPlace.ID = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_DeliveryPlace_ID"), -1), Double)
-                ucfSL_AccDocPatternType_InvoiceH.ID = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_AccDocPatternType_InvoiceH_ID"), -1), Double)
+                GN_Person_GN_Fix_PersonType_ID_Customer_ = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("GN_Person_GN_Fix_PersonType_ID_Customer"), -1), Int64)
+                GN_Person_GN_Fix_PersonType_ID_Marketer_ = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("GN_Person_GN_Fix_PersonType_ID_Marketer"), -1), Int64)
+                ucfSL_SaleCenter.ID = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_SaleCenter_ID"), -1), Double)
+                ucfSL_DeliveryPlace.ID = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_DeliveryPlace_ID"), -1), Double)
+                ucfSL_AccDocPatternType_InvoiceH.ID = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_AccDocPatternType_InvoiceH_ID"), -1), Double)
 
-                ucFDate.Value = AmirValidation.Validating.GetStringValue(_dt.Rows(0)("FDate"), "")
-                txtDocNo.Text = AmirValidation.Validating.GetStringValue(_dt.Rows(0)("DocNo"), "")
-                txtConditions.Text = AmirValidation.Validating.GetStringValue(_dt.Rows(0)("Conditions"), "")
-                txtRowDesc.Text = AmirValidation.Validating.GetStringValue(_dt.Rows(0)("RowDesc"), "")
+                ucFDate.Value = WelmeviaValidation.Validating.GetStringValue(_dt.Rows(0)("FDate"), "")
+                txtDocNo.Text = WelmeviaValidation.Validating.GetStringValue(_dt.Rows(0)("DocNo"), "")
+                txtConditions.Text = WelmeviaValidation.Validating.GetStringValue(_dt.Rows(0)("Conditions"), "")
+                txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(_dt.Rows(0)("RowDesc"), "")
 
-                Show_SL_BeforeInvoiceH_Info(CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_BeforeInvoiceH_ID"), -1), Int64))
+                Show_SL_BeforeInvoiceH_Info(CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_BeforeInvoiceH_ID"), -1), Int64))
 
                 ' "#,##0" shows whole numbers with group separators and rounds away any fraction.
                 ' For example, 1234567.6 is shown as "1,234,568". A null falls back to -1 and is
                 ' shown as "-1".
-                txtSumItemTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SumItemTot"), -1), Decimal).ToString("#,##0")
-                txtSumDiscountItemTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SumDiscountItemTot"), -1), Decimal).ToString("#,##0")
-                txtSumTaxItemTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SumTaxItemTot"), -1), Decimal).ToString("#,##0")
+                txtSumItemTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SumItemTot"), -1), Decimal).ToString("#,##0")
+                txtSumDiscountItemTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SumDiscountItemTot"), -1), Decimal).ToString("#,##0")
+                txtSumTaxItemTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SumTaxItemTot"), -1), Decimal).ToString("#,##0")
 
                 ' The percentages are copied as raw strings, without the grouping format used for
                 ' the amounts.
-                txtDiscountPercent.Text = AmirValidation.Validating.GetStringValue(_dt.Rows(0)("DiscountPercent"), "")
-                txtDiscountTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("DiscountTot"), -1), Decimal).ToString("#,##0")
-                txtTaxPercent.Text = AmirValidation.Validating.GetStringValue(_dt.Rows(0)("TaxPercent"), "")
-                txtTaxTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("TaxTot"), -1), Decimal).ToString("#,##0")
+                txtDiscountPercent.Text = WelmeviaValidation.Validating.GetStringValue(_dt.Rows(0)("DiscountPercent"), "")
+                txtDiscountTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("DiscountTot"), -1), Decimal).ToString("#,##0")
+                txtTaxPercent.Text = WelmeviaValidation.Validating.GetStringValue(_dt.Rows(0)("TaxPercent"), "")
+                txtTaxTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("TaxTot"), -1), Decimal).ToString("#,##0")
 
-                txtSumInvoiceIncreaseTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SumInvoiceIncreaseTot"), -1), Decimal).ToString("#,##0")
-                txtSumInvoiceDecreaseTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SumInvoiceDecreaseTot"), -1), Decimal).ToString("#,##0")
-                txtPayableTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("PayableTot"), -1), Decimal).ToString("#,##0")
+                txtSumInvoiceIncreaseTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SumInvoiceIncreaseTot"), -1), Decimal).ToString("#,##0")
+                txtSumInvoiceDecreaseTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SumInvoiceDecreaseTot"), -1), Decimal).ToString("#,##0")
+                txtPayableTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("PayableTot"), -1), Decimal).ToString("#,##0")
             End If
             ' These lookups run even when no invoice row was found, using whatever the customer
             ' and marketer fields already hold.
@@ -74,15 +74,15 @@ Partial Public Class SL_FrmNewInvoiceH
                 _dt_ = oWH_OutputDocH_.Select_By_RowID(_WH_OutputDocH_RowID)
 
                 If _dt_.Rows.Count > 0 Then
-                    WH_OutputDocH_INFO_.DocNo = CType(AmirValidation.Validating.GetNumericValue(_dt_.Rows(0)("DocNo"), -1), Int64)
-                    WH_OutputDocH_INFO_.FDate = AmirValidation.Validating.GetStringValue(_dt_.Rows(0)("FDate"), "")
-                    WH_OutputDocH_INFO_.GN_Person_ID = CType(AmirValidation.Validating.GetNumericValue(_dt_.Rows(0)("GN_Person_ID"), -1), Int64)
-                    WH_OutputDocH_INFO_.WH_StockClerk_ID = CType(AmirValidation.Validating.GetNumericValue(_dt_.Rows(0)("WH_StockClerk_ID"), -1), Int64)
-                    WH_OutputDocH_INFO_.WH_Warehouse_ID = CType(AmirValidation.Validating.GetNumericValue(_dt_.Rows(0)("WH_Warehouse_ID"), -1), Int64)
-                    WH_OutputDocH_INFO_.RowDesc = AmirValidation.Validating.GetStringValue(_dt_.Rows(0)("RowDesc"), "")
-                    WH_OutputDocH_INFO_.GN_Person_GN_Fix_PersonType_ID = CType(AmirValidation.Validating.GetNumericValue(_dt_.Rows(0)("GN_Person_GN_Fix_PersonType_ID"), -1), Int64)
-                    WH_OutputDocH_INFO_.HO_OrganizationChart_ID = CType(AmirValidation.Validating.GetNumericValue(_dt_.Rows(0)("HO_OrganizationChart_ID"), -1), Int64)
-                    WH_OutputDocH_INFO_.WH_Fix_OutputDocHDestination_ID = CType(AmirValidation.Validating.GetNumericValue(_dt_.Rows(0)("WH_Fix_OutputDocHDestination_ID"), -1), Int32)
+                    WH_OutputDocH_INFO_.DocNo = CType(WelmeviaValidation.Validating.GetNumericValue(_dt_.Rows(0)("DocNo"), -1), Int64)
+                    WH_OutputDocH_INFO_.FDate = WelmeviaValidation.Validating.GetStringValue(_dt_.Rows(0)("FDate"), "")
+                    WH_OutputDocH_INFO_.GN_Person_ID = CType(WelmeviaValidation.Validating.GetNumericValue(_dt_.Rows(0)("GN_Person_ID"), -1), Int64)
+                    WH_OutputDocH_INFO_.WH_StockClerk_ID = CType(WelmeviaValidation.Validating.GetNumericValue(_dt_.Rows(0)("WH_StockClerk_ID"), -1), Int64)
+                    WH_OutputDocH_INFO_.WH_Warehouse_ID = CType(WelmeviaValidation.Validating.GetNumericValue(_dt_.Rows(0)("WH_Warehouse_ID"), -1), Int64)
+                    WH_OutputDocH_INFO_.RowDesc = WelmeviaValidation.Validating.GetStringValue(_dt_.Rows(0)("RowDesc"), "")
+                    WH_OutputDocH_INFO_.GN_Person_GN_Fix_PersonType_ID = CType(WelmeviaValidation.Validating.GetNumericValue(_dt_.Rows(0)("GN_Person_GN_Fix_PersonType_ID"), -1), Int64)
+                    WH_OutputDocH_INFO_.HO_OrganizationChart_ID = CType(WelmeviaValidation.Validating.GetNumericValue(_dt_.Rows(0)("HO_OrganizationChart_ID"), -1), Int64)
+                    WH_OutputDocH_INFO_.WH_Fix_OutputDocHDestination_ID = CType(WelmeviaValidation.Validating.GetNumericValue(_dt_.Rows(0)("WH_Fix_OutputDocHDestination_ID"), -1), Int32)
                 End If
             End If
 
@@ -110,18 +110,18 @@ Partial Public Class SL_FrmNewInvoiceH
             _dt = oSL_InvoiceH_.Select_By_RowID(RowID_)
             If _dt.Rows.Count > 0 Then
 
-                txtSumItemTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SumItemTot"), -1), Decimal).ToString("#,##0")
-                txtSumDiscountItemTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SumDiscountItemTot"), -1), Decimal).ToString("#,##0")
-                txtSumTaxItemTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SumTaxItemTot"), -1), Decimal).ToString("#,##0")
+                txtSumItemTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SumItemTot"), -1), Decimal).ToString("#,##0")
+                txtSumDiscountItemTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SumDiscountItemTot"), -1), Decimal).ToString("#,##0")
+                txtSumTaxItemTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SumTaxItemTot"), -1), Decimal).ToString("#,##0")
 
-                txtDiscountPercent.Text = AmirValidation.Validating.GetStringValue(_dt.Rows(0)("DiscountPercent"), "")
-                txtDiscountTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("DiscountTot"), -1), Decimal).ToString("#,##0")
-                txtTaxPercent.Text = AmirValidation.Validating.GetStringValue(_dt.Rows(0)("TaxPercent"), "")
-                txtTaxTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("TaxTot"), -1), Decimal).ToString("#,##0")
+                txtDiscountPercent.Text = WelmeviaValidation.Validating.GetStringValue(_dt.Rows(0)("DiscountPercent"), "")
+                txtDiscountTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("DiscountTot"), -1), Decimal).ToString("#,##0")
+                txtTaxPercent.Text = WelmeviaValidation.Validating.GetStringValue(_dt.Rows(0)("TaxPercent"), "")
+                txtTaxTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("TaxTot"), -1), Decimal).ToString("#,##0")
 
-                txtSumInvoiceIncreaseTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SumInvoiceIncreaseTot"), -1), Decimal).ToString("#,##0")
-                txtSumInvoiceDecreaseTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SumInvoiceDecreaseTot"), -1), Decimal).ToString("#,##0")
-                txtPayableTot.Text = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("PayableTot"), -1), Decimal).ToString("#,##0")
+                txtSumInvoiceIncreaseTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SumInvoiceIncreaseTot"), -1), Decimal).ToString("#,##0")
+                txtSumInvoiceDecreaseTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SumInvoiceDecreaseTot"), -1), Decimal).ToString("#,##0")
+                txtPayableTot.Text = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("PayableTot"), -1), Decimal).ToString("#,##0")
             End If
 
             ' This overwrites the SumInvoiceIncreaseTot value from the header row with the sum of
@@ -168,7 +168,7 @@ Partial Public Class SL_FrmNewInvoiceH
         If GridEX1.CurrentRow.RowIndex < 0 Then
             Exit Sub
         End If
-        current_RowID = CType(AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
+        current_RowID = CType(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
     End Sub
 
     Private Sub FormLoadEvents()
@@ -313,7 +313,7 @@ Partial Public Class SL_FrmNewInvoiceH
             ' selector setups below each read it again the same way.
             _dt = oSL_InvoiceH_.Select_By_RowID(RowID_)
             If _dt.Rows.Count > 0 Then
-                _Current_SL_SaleCenter_ID = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_SaleCenter_ID"), -1), Int64)
+                _Current_SL_SaleCenter_ID = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_SaleCenter_ID"), -1), Int64)
             End If
 
             _WhereClause = _WhereClause & "AND ((IsActive=1) OR (RowID = " & _Current_SL_SaleCenter_ID & "))" & vbCrLf
@@ -336,7 +336,7 @@ Partial Public Class SL_FrmNewInvoiceH
             Dim _dt As DataTable
             _dt = oSL_InvoiceH_.Select_By_RowID(RowID_)
             If _dt.Rows.Count > 0 Then
-                _Current_SL_DeliveryPlace_ID = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_DeliveryPlace_ID"), -1), Int64)
+                _Current_SL_DeliveryPlace_ID = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_DeliveryPlace_ID"), -1), Int64)
             End If
 
             _WhereClause = _WhereClause & "AND ((IsActive=1) OR (RowID = " & _Current_SL_DeliveryPlace_ID & "))" & vbCrLf
@@ -360,7 +360,7 @@ Partial Public Class SL_FrmNewInvoiceH
             Dim _dt As DataTable
             _dt = oSL_InvoiceH_.Select_By_RowID(RowID_)
             If _dt.Rows.Count > 0 Then
-                _Current_SL_AccDocPatternType_InvoiceH_ID = CType(AmirValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_AccDocPatternType_InvoiceH_ID"), -1), Int64)
+                _Current_SL_AccDocPatternType_InvoiceH_ID = CType(WelmeviaValidation.Validating.GetNumericValue(_dt.Rows(0)("SL_AccDocPatternType_InvoiceH_ID"), -1), Int64)
             End If
 
             _WhereClause = _WhereClause & "AND ((IsActive=1) OR (RowID = " & _Current_SL_AccDocPatternType_InvoiceH_ID & "))" & vbCrLf

@@ -1,7 +1,7 @@
 Imports ERP_Common
 Imports ERP_DatabaseLayer
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 
 ''' <summary>
 ''' Add/edit/view window for one invoice increase type. Callers set FormMode_, RowID_ and
@@ -97,11 +97,11 @@ Public Class SL_FrmNewInvoiceIncreaseType
     Private Function Validating_() As Boolean
         Dim sl_InvoiceIncreaseType_DL As New Sale.SL_InvoiceIncreaseType
         'remove extra blank from str
-        txtRowName.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowName.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
         'Fix YE KAF Arabic
-        txtRowName.Text = AmirValidation.Validating.GetFarsi(txtRowName.Text)
-        txtRowDesc.Text = AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowName.Text = WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         If txtRowName.Text.Trim = "" Then
             Msg.Err("نوع اضافات فاکتور فروش را وارد کنید", "خطا")
@@ -134,7 +134,7 @@ Public Class SL_FrmNewInvoiceIncreaseType
             If Not sl_InvoiceIncreaseType_DL.Insert_(txtRowName.Text, txtRowDesc.Text, uniqueId) Then Exit Try
             ' The new row is found again through the unique identifier stored with it. A
             ' non-numeric result gives -1.
-            Dim R_ID As Int64 = CLng(AmirValidation.Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("SL_InvoiceIncreaseType", uniqueId), -1D))
+            Dim R_ID As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("SL_InvoiceIncreaseType", uniqueId), -1D))
 
             ' The accounts must be linked to the new row id before Save_Data runs.
             AC_ucAccountTreeForOtherParts1.OtherParts_RowID = R_ID
@@ -192,9 +192,9 @@ Public Class SL_FrmNewInvoiceIncreaseType
             dt = sl_InvoiceIncreaseType_DL.Select_By_RowID(RowID_)
             ' If no row matches, the fields stay empty. Null columns become "" or False.
             If dt.Rows.Count > 0 Then
-                txtRowName.Text = AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
-                txtRowDesc.Text = AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
-                chkIsActive.Checked = AmirValidation.Validating.GetBooleanValue(dt.Rows(0).Item("IsActive"), False)
+                txtRowName.Text = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+                txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
+                chkIsActive.Checked = WelmeviaValidation.Validating.GetBooleanValue(dt.Rows(0).Item("IsActive"), False)
             End If
             IsDoneSuccessfuly = True
         Catch ex As Exception

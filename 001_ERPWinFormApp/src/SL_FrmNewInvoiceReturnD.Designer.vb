@@ -1,4 +1,4 @@
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports ERP_Common
 Imports ERP_Common.PublicVariables
 Imports ERP_DatabaseLayer

@@ -1,4 +1,4 @@
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports ERP_Common
 Imports ERP_Common.PublicVariables
 Imports ERP_DatabaseLayer
@@ -146,7 +146,7 @@ Public Class SL_FrmNewInvoiceReturnD
     Private Sub btnDiscount_Click(sender As System.Object, e As System.EventArgs) Handles btnDiscount.Click
         Dim SelectForm As New ERP_WinFormApp.GN_FrmReturnPercentOrTot
         With SelectForm
-            .TotalTot = AmirValidation.Validating.GetNumericValue(txtTotalPrice.Text, 0)
+            .TotalTot = WelmeviaValidation.Validating.GetNumericValue(txtTotalPrice.Text, 0)
             .ShowDialog()
             If .IsSelected = True Then
                 txtDiscountPercent.Text = .PercentValue
@@ -158,7 +158,7 @@ Public Class SL_FrmNewInvoiceReturnD
     Private Sub btnTax_Click(sender As System.Object, e As System.EventArgs) Handles btnTax.Click
         Dim SelectForm As New ERP_WinFormApp.GN_FrmReturnPercentOrTot
         With SelectForm
-            .TotalTot = AmirValidation.Validating.GetNumericValue(txtTotalPrice.Text, 0)
+            .TotalTot = WelmeviaValidation.Validating.GetNumericValue(txtTotalPrice.Text, 0)
             .ShowDialog()
             If .IsSelected = True Then
                 txtTaxPercent.Text = .PercentValue
@@ -213,43 +213,43 @@ Public Class SL_FrmNewInvoiceReturnD
         Dim SL_InvoiceReturnD_ As New ERP_DatabaseLayer.Sale.SL_InvoiceReturnD
         Dim SL_InvoiceReturnH_ As New ERP_DatabaseLayer.Sale.SL_InvoiceReturnH
 
-        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
         txtQuantity.Text = txtQuantity.Text.Trim
 
-        txtRowDesc.Text = AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         ' A non-numeric total is forced to "0", so later parsing of it cannot fail.
         If IsNumeric(txtTotalPrice.Text) = False Then txtTotalPrice.Text = "0"
 
         If CM_Good_ID_ = -1 Then
-            AmirLibrary.Msg.Err("کالا را انتخاب کنید", "خطا")
+            WelmeviaLibrary.Msg.Err("کالا را انتخاب کنید", "خطا")
             btnSelect_CM_Good.Focus()
             Return False
         End If
 
         If IsNumeric(txtQuantity.Text) = False Then
-            AmirLibrary.Msg.Err("مقدار صحیح نمی باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("مقدار صحیح نمی باشد", "خطا")
             txtQuantity.Focus()
             Return False
         Else
             ' The quantity must be strictly positive. Zero is rejected the same way as non-numeric
             ' text.
             If CDec(txtQuantity.Text) <= 0 Then
-                AmirLibrary.Msg.Err("مقدار صحیح نمی باشد", "خطا")
+                WelmeviaLibrary.Msg.Err("مقدار صحیح نمی باشد", "خطا")
                 txtQuantity.Focus()
                 Return False
             End If
         End If
 
         If ucfCM_MeasureUnit.ReturnId = -1 Then
-            AmirLibrary.Msg.Err("واحد اندازه گیری را انتخاب کنید", "خطا")
+            WelmeviaLibrary.Msg.Err("واحد اندازه گیری را انتخاب کنید", "خطا")
             ucfCM_MeasureUnit.Focus()
             Return False
         End If
 
         ' A unit price of zero is allowed. Only a negative price is rejected.
         If ucmUnitPrice.Value < 0 Then
-            AmirLibrary.Msg.Err("بهای واحد صحیح نمی باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("بهای واحد صحیح نمی باشد", "خطا")
             txtQuantity.Focus()
             Return False
         End If
@@ -283,10 +283,10 @@ Public Class SL_FrmNewInvoiceReturnD
             Dim TaxPercent As Decimal = 0
             Dim TaxTot As Decimal = 0
 
-            DiscountPercent = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDiscountPercent.Text, 0)
-            DiscountTot = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDiscountTot.Text, 0)
-            TaxPercent = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtTaxPercent.Text, 0)
-            TaxTot = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtTaxTot.Text, 0)
+            DiscountPercent = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDiscountPercent.Text, 0)
+            DiscountTot = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDiscountTot.Text, 0)
+            TaxPercent = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtTaxPercent.Text, 0)
+            TaxTot = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtTaxTot.Text, 0)
             ' The mode is Percent when a percent above zero was given, otherwise Price, meaning a
             ' fixed amount.
             If DiscountPercent > 0 Then SL_Fix_PercentOrPrice_DiscountPercentOrPrice_ = Enums.SL_Fix_PercentOrPrice.Percent
@@ -338,10 +338,10 @@ EndOfFunction:
             Dim TaxPercent As Decimal = 0
             Dim TaxTot As Decimal = 0
 
-            DiscountPercent = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDiscountPercent.Text, 0)
-            DiscountTot = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDiscountTot.Text, 0)
-            TaxPercent = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtTaxPercent.Text, 0)
-            TaxTot = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtTaxTot.Text, 0)
+            DiscountPercent = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDiscountPercent.Text, 0)
+            DiscountTot = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDiscountTot.Text, 0)
+            TaxPercent = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtTaxPercent.Text, 0)
+            TaxTot = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtTaxTot.Text, 0)
             If DiscountPercent > 0 Then SL_Fix_PercentOrPrice_DiscountPercentOrPrice_ = Enums.SL_Fix_PercentOrPrice.Percent
             If TaxPercent > 0 Then SL_Fix_PercentOrPrice_TaxPercentOrPrice_ = Enums.SL_Fix_PercentOrPrice.Percent
 
@@ -391,36 +391,36 @@ EndOfFunction:
             Dim DT As New DataTable
             DT = SL_InvoiceReturnD_.Select_By_RowID(RowID_)
             If DT.Rows.Count > 0 Then
-                SL_InvoiceReturnH_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT.Rows(0).Item("SL_InvoiceReturnH_ID"), -1)
-                CM_Good_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT.Rows(0).Item("CM_Good_ID"), -1)
+                SL_InvoiceReturnH_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT.Rows(0).Item("SL_InvoiceReturnH_ID"), -1)
+                CM_Good_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT.Rows(0).Item("CM_Good_ID"), -1)
                 ' CM_Good_ID_ must be set before the selector filters are built, because the
                 ' filters embed it. The selector IDs are set after the filters so they resolve
                 ' inside the filtered list.
                 Set_ucf_Properties_ucfCM_GoodTechnicalNoH()
                 Set_ucf_Properties_ucfCM_MeasureUnit()
                 ShowBarcode()
-                ucfCM_GoodTechnicalNoH.ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT.Rows(0).Item("CM_GoodTechnicalNoH_ID"), -1)
-                ucfCM_MeasureUnit.ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT.Rows(0).Item("CM_MeasureUnit_ID"), -1)
-                ucmUnitPrice.Value = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT.Rows(0).Item("UnitPrice"), -1)
+                ucfCM_GoodTechnicalNoH.ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT.Rows(0).Item("CM_GoodTechnicalNoH_ID"), -1)
+                ucfCM_MeasureUnit.ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT.Rows(0).Item("CM_MeasureUnit_ID"), -1)
+                ucmUnitPrice.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT.Rows(0).Item("UnitPrice"), -1)
 
                 ' Setting the quantity fires txtQuantity_TextChanged, which recomputes the total.
                 ' The stored totals are written after it, so they replace the computed ones.
                 ' PayableTot is written last so the stored value is what is shown.
-                txtQuantity.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT.Rows(0).Item("Quantity"), "")
-                txtTotalPrice.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT.Rows(0).Item("TotalPrice"), "")
-                txtDiscountPercent.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT.Rows(0).Item("DiscountPercent"), "")
-                txtDiscountTot.Text = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT.Rows(0).Item("DiscountTot"), -1).ToString("#,##0")
-                txtTaxPercent.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT.Rows(0).Item("TaxPercent"), "")
-                txtTaxTot.Text = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT.Rows(0).Item("TaxTot"), -1).ToString("#,##0")
-                txtPayableTot.Text = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT.Rows(0).Item("PayableTot"), -1).ToString("#,##0")
+                txtQuantity.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("Quantity"), "")
+                txtTotalPrice.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("TotalPrice"), "")
+                txtDiscountPercent.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("DiscountPercent"), "")
+                txtDiscountTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT.Rows(0).Item("DiscountTot"), -1).ToString("#,##0")
+                txtTaxPercent.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("TaxPercent"), "")
+                txtTaxTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT.Rows(0).Item("TaxTot"), -1).ToString("#,##0")
+                txtPayableTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT.Rows(0).Item("PayableTot"), -1).ToString("#,##0")
 
-                txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT.Rows(0).Item("RowDesc"), "")
+                txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("RowDesc"), "")
             End If
 
             Dim CM_Good_ As New ERP_DatabaseLayer.CommodityManagement.CM_Good
             DT = CM_Good_.Select_By_RowID(CM_Good_ID_)
             If DT.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT.Rows(0).Item("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("RowName"), "")
             End If
 
             OutputValue = True
@@ -548,9 +548,9 @@ EndOfFunction:
         txtTotalPrice.Text = ValTotalPrice
     End Sub
     Private Sub CalcAndShow_PayableTot()
-        Dim TotalPrice_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtTotalPrice.Text, 0)
-        Dim DiscountTot_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDiscountTot.Text, 0)
-        Dim TaxTot_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtTaxTot.Text, 0)
+        Dim TotalPrice_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtTotalPrice.Text, 0)
+        Dim DiscountTot_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDiscountTot.Text, 0)
+        Dim TaxTot_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtTaxTot.Text, 0)
 
         ' For example, 37,500 + 3,375 (9% tax) - 1,875 (5% discount) = 39,000.
         Dim PayableTot_ As Decimal = TotalPrice_ + TaxTot_ - DiscountTot_
@@ -558,11 +558,11 @@ EndOfFunction:
     End Sub
     Private Sub Calc_And_Show_DiscountPercent()
         Try
-            Dim DiscountPercent As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDiscountPercent.Text, 0)
+            Dim DiscountPercent As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDiscountPercent.Text, 0)
             ' Only a percent above zero drives the amount. A fixed amount entered with percent 0
             ' stays as it is when the total changes.
             If DiscountPercent > 0 Then
-                Dim TotalPrice_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtTotalPrice.Text, 0)
+                Dim TotalPrice_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtTotalPrice.Text, 0)
                 Dim DiscountTot As Decimal = 0
                 ' For example, 7% of 1,230 = 86.1 is shown as "86". INSERT_ and UPDATE_ read this
                 ' shown value, so the saved amount is the rounded one.
@@ -574,9 +574,9 @@ EndOfFunction:
     End Sub
     Private Sub Calc_And_Show_TaxPercent()
         Try
-            Dim TaxPercent As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtTaxPercent.Text, 0)
+            Dim TaxPercent As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtTaxPercent.Text, 0)
             If TaxPercent > 0 Then
-                Dim TotalPrice_ As Decimal = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtTotalPrice.Text, 0)
+                Dim TotalPrice_ As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtTotalPrice.Text, 0)
                 Dim TaxTot As Decimal = 0
                 TaxTot = (TaxPercent * TotalPrice_) / 100
                 txtTaxTot.Text = TaxTot.ToString("#,##0")
@@ -598,11 +598,11 @@ EndOfFunction:
             Dim DT As DataTable
             DT = CM_Good_.Select_By_RowID(CM_Good_ID_)
             If DT.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT.Rows(0).Item("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("RowName"), "")
                 ' The good's default unit is preselected only for a new row. In edit mode the
                 ' stored unit is kept.
                 If FormMode_ = Enums.FrmNewEditModes.NewForm Then
-                    ucfCM_MeasureUnit.ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT.Rows(0).Item("CM_MeasureUnit_ID_Default"), -1)
+                    ucfCM_MeasureUnit.ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT.Rows(0).Item("CM_MeasureUnit_ID_Default"), -1)
                 End If
             End If
         Catch ex As Exception

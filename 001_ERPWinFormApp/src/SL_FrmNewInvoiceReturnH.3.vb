@@ -3,8 +3,8 @@ Imports ERP_Common.Enums
 Imports ERP_DatabaseLayer
 Imports Janus.Windows.GridEX
 Imports System.Linq
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 
 Partial Public Class SL_FrmNewInvoiceReturnH
     Inherits System.Windows.Forms.Form
@@ -274,12 +274,12 @@ Partial Public Class SL_FrmNewInvoiceReturnH
         Dim InvoiceReturnD_DB As New ERP_DatabaseLayer.Sale.SL_InvoiceReturnD
 
 
-        txtDocNo.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtDocNo.Text.Trim)
-        txtConditions.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtConditions.Text.Trim)
-        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
-        txtDocNo.Text = AmirValidation.Validating.GetFarsi(txtDocNo.Text.Trim)
-        txtConditions.Text = AmirValidation.Validating.GetFarsi(txtConditions.Text.Trim)
-        txtRowDesc.Text = AmirValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
+        txtDocNo.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtDocNo.Text.Trim)
+        txtConditions.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtConditions.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtDocNo.Text = WelmeviaValidation.Validating.GetFarsi(txtDocNo.Text.Trim)
+        txtConditions.Text = WelmeviaValidation.Validating.GetFarsi(txtConditions.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
 
 
         ' -1 means no customer was chosen. The marketer is saved without a check.
@@ -431,7 +431,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                 Dim WF_ProcessStep As New ERP_DatabaseLayer.Workflow.WF_ProcessStep(Tx, Cn)
                 Dim dtWF_ProcessStep As DataTable = WF_ProcessStep.Select_By_RowID(Me.WF_WorkParams_.WF_ProcessStep_ID)
                 If dtWF_ProcessStep.Rows.Count > 0 Then
-                    Dim RecordRowID As Long = AmirValidation.Validating.GetNumericValue(dtWF_ProcessStep.Rows(0).Item("RecordRowID"), -1)
+                    Dim RecordRowID As Long = WelmeviaValidation.Validating.GetNumericValue(dtWF_ProcessStep.Rows(0).Item("RecordRowID"), -1)
                     If RecordRowID <> -1 Then
                         ERP_Common.PublicVariables.Err_.ErrDesc = "این کار قبلآ انجام شده است" & vbCrLf & "در صورت نیاز از طریق کارتابل کار مورد نظر را ویرایش کنید"
                         Exit Try

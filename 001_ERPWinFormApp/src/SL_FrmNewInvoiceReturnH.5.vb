@@ -294,8 +294,8 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             _TR_RecPayH = objTR_RecPayH.Select_By_RowID(_TR_RecPayH_ID)
             If _TR_RecPayH.Rows.Count > 0 Then
 
-                Dim _FDate As String = AmirLibrary.AmirValidation.Validating.GetStringValue(_TR_RecPayH.Rows(0)("FDate"), "")
-                Dim _DocNo As String = AmirLibrary.AmirValidation.Validating.GetStringValue(_TR_RecPayH.Rows(0)("DocNo"), "")
+                Dim _FDate As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(_TR_RecPayH.Rows(0)("FDate"), "")
+                Dim _DocNo As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(_TR_RecPayH.Rows(0)("DocNo"), "")
 
                 lblTR_RecPayH_Info.Text = "اعلامیه پرداخت شماره " & _DocNo & " بتاریخ " & _FDate
 
@@ -346,7 +346,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                 ' price. Missing IDs, quantity or price fall back to -1. Each copied line gets a
                 ' new unique identifier, so copying the same invoice twice adds duplicate lines
                 ' rather than replacing them.
-                If objSL_InvoiceReturnD.Insert_(RowID_, CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("CM_Good_ID"), -1), Int64), AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("CM_GoodTechnicalNoH_ID"), -1), CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("CM_MeasureUnit_ID"), -1), Int64), -1, 2, 2, 0, 0, 0, 0, AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("Quantity"), -1), AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("UnitPrice"), -1), "", ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString) = False Then
+                If objSL_InvoiceReturnD.Insert_(RowID_, CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("CM_Good_ID"), -1), Int64), WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("CM_GoodTechnicalNoH_ID"), -1), CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("CM_MeasureUnit_ID"), -1), Int64), -1, 2, 2, 0, 0, 0, 0, WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("Quantity"), -1), WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("UnitPrice"), -1), "", ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString) = False Then
                     Exit Try
                 End If
             Next
@@ -402,8 +402,8 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             dt_SL_InvoiceH = objSL_InvoiceH.Select_By_RowID(SL_InvoiceH_ID_)
             If dt_SL_InvoiceH.Rows.Count > 0 Then
 
-                Dim _FDate As String = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_SL_InvoiceH.Rows(0)("FDate"), "")
-                Dim _DocNo As String = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_SL_InvoiceH.Rows(0)("DocNo"), "")
+                Dim _FDate As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_SL_InvoiceH.Rows(0)("FDate"), "")
+                Dim _DocNo As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_SL_InvoiceH.Rows(0)("DocNo"), "")
 
                 txtSL_InvoiceH_Info.Text = "فاکتور فروش شماره " & _DocNo & " بتاریخ " & _FDate
 
@@ -489,7 +489,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             Exit Sub
         End If
 
-        Dim _RowID As Int64 = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
+        Dim _RowID As Int64 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
 
         Dim frm As New SL_FrmNewInvoiceReturnD
         With frm
@@ -523,7 +523,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View
-            .RowID_ = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
+            .RowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
 
             .ShowDialog()
         End With
@@ -548,7 +548,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
         ' Nothing selected means no confirmation prompt and no database work.
         If RowCount = 0 Then Exit Sub
 
-        If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
+        If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
 
         Dim Result As Boolean = False
 
@@ -577,9 +577,9 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             ' For each selected line, the return line is deleted first and then its warehouse
             ' line, if one exists. The first failure stops the loop and nothing is committed.
             For Each it As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim _RowID As Int64 = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(it.GetRow.Cells("RowID").Value, -1), Int64)
+                Dim _RowID As Int64 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(it.GetRow.Cells("RowID").Value, -1), Int64)
 
-                If objSL_InvoiceReturnD.Delete_(AmirLibrary.AmirValidation.Validating.GetNumericValue(_RowID, -1)) = False Then
+                If objSL_InvoiceReturnD.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_RowID, -1)) = False Then
                     ' Moves the grid to the row that failed so the user can see which line blocked
                     ' the delete.
                     GridEX1.MoveTo(it.GetRow)
@@ -630,7 +630,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
         If Result = True Then
             If Count > 0 Then
                 Fill_Grid()
-                AmirLibrary.Msg.Info("تعداد " & Count.ToString & " رکورد حذف گردید ")
+                WelmeviaLibrary.Msg.Info("تعداد " & Count.ToString & " رکورد حذف گردید ")
             End If
         Else
             ERP_Common.PublicVariables.Err_.MsgErr()

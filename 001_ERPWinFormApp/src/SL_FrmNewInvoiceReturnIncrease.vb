@@ -2,8 +2,8 @@ Imports ERP_Common
 Imports System.Data.DataRowExtensions
 Imports System.Data.SqlClient
 Imports ERP_DatabaseLayer.Sale
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports MelriRia
 Imports ERP_DatabaseLayer
 Imports ERP_DatabaseLayer.General

@@ -3,7 +3,7 @@ Imports ERP_Common.PublicVariables
 
 Imports ERP_WinFormApp.ClsGeneral
 Imports ERP_DatabaseLayer
-Imports AmirLibrary
+Imports WelmeviaLibrary
 
 ''' <summary>
 ''' Screen for one price announcement header and its price lines. The header must be saved before
@@ -340,11 +340,11 @@ Public Class SL_FrmNewPriceListH
 
         ' Blanks are trimmed and the text is normalised before the checks, and the cleaned text is
         ' written back into the boxes.
-        Me.txtDocNo.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(Me.txtDocNo.Text.Trim)
-        Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim)
+        Me.txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtDocNo.Text.Trim)
+        Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim)
 
-        Me.txtDocNo.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(Me.txtDocNo.Text.Trim)
-        Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(Me.txtRowDesc.Text.Trim)
+        Me.txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Me.txtDocNo.Text.Trim)
+        Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Me.txtRowDesc.Text.Trim)
 
         If Me.txtDocNo.Text.Trim = "" Then
             Msg.Err("شماره برگه را وارد کنید", "خطا")
@@ -431,7 +431,7 @@ Public Class SL_FrmNewPriceListH
                 ' Each workflow step may be linked to one record. If the step already has a
                 ' RecordRowID, the insert is refused and not committed.
                 If DT_WF_ProcessStep.Rows.Count > 0 Then
-                    Dim RecordRowID As Long = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_WF_ProcessStep.Rows(0)("RecordRowID"), -1), Long)
+                    Dim RecordRowID As Long = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_WF_ProcessStep.Rows(0)("RecordRowID"), -1), Long)
                     If RecordRowID <> -1 Then
                         PublicVariables.Err_.ErrDesc = "این کار قبلآ انجام شده است" + vbCrLf + _
                                                        "در صورت نیاز از طریق کارتابل کار مورد نظر را ویرایش کنید"
@@ -542,12 +542,12 @@ Err_:
             ' When no row is found, the header fields keep their previous values, but the grid is
             ' still reloaded.
             If DT_SL_PriceListH.Rows.Count > 0 Then
-                Me.ucfSL_SaleCenter.ID = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_SL_PriceListH.Rows(0)("SL_SaleCenter_ID"), -1), Double)
-                Me.ucFDate.Value = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_SL_PriceListH.Rows(0)("FDate"), "")
-                Me.ucFDateStart.Value = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_SL_PriceListH.Rows(0)("FDateStart"), "")
-                Me.txtDocNo.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_SL_PriceListH.Rows(0)("DocNo"), "")
-                Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_SL_PriceListH.Rows(0)("RowDesc"), "")
-                Me.chkIsVoid.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(DT_SL_PriceListH.Rows(0)("IsVoid"), False)
+                Me.ucfSL_SaleCenter.ID = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_SL_PriceListH.Rows(0)("SL_SaleCenter_ID"), -1), Double)
+                Me.ucFDate.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_SL_PriceListH.Rows(0)("FDate"), "")
+                Me.ucFDateStart.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_SL_PriceListH.Rows(0)("FDateStart"), "")
+                Me.txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_SL_PriceListH.Rows(0)("DocNo"), "")
+                Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_SL_PriceListH.Rows(0)("RowDesc"), "")
+                Me.chkIsVoid.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(DT_SL_PriceListH.Rows(0)("IsVoid"), False)
             End If
 
             Fill_Grid()
@@ -588,7 +588,7 @@ Err_:
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' Gives -1 when the RowID cell is empty or not numeric.
-        Me.current_RowID = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
+        Me.current_RowID = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
     End Sub
 #End Region
 
@@ -682,7 +682,7 @@ Err_:
             Dim DT_SL_PriceListH As DataTable
             DT_SL_PriceListH = DBTable_SL_PriceListH.Select_By_RowID(Me.RowID_)
             If DT_SL_PriceListH.Rows.Count > 0 Then
-                SL_SaleCenter_ID = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_SL_PriceListH.Rows(0)("SL_SaleCenter_ID"), -1), Long)
+                SL_SaleCenter_ID = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_SL_PriceListH.Rows(0)("SL_SaleCenter_ID"), -1), Long)
             End If
             ' Only active centres are listed, plus the header's current centre. With RowID_ -1 no
             ' row matches -1, so only active centres appear.
@@ -804,7 +804,7 @@ Err_:
 
         ' This local variable hides the form's RowID_ field. It holds the line's ID, not the
         ' header's.
-        Dim RowID_ As Long = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
+        Dim RowID_ As Long = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
         Dim __SL_FrmNewPriceListD As New SL_FrmNewPriceListD
         With __SL_FrmNewPriceListD
             .CalledForm_ = Me
@@ -823,7 +823,7 @@ Err_:
         With __SL_FrmNewPriceListD
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
-            .RowID_ = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
+            .RowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
             .ShowDialog()
         End With
     End Sub
@@ -858,9 +858,9 @@ Err_:
             Dim DBTable_SL_PriceListD As New ERP_DatabaseLayer.Sale.SL_PriceListD(tr, cn)
             '------------------------
             For Each GridEXSelectedItem_ As Janus.Windows.GridEX.GridEXSelectedItem In Me.GridEX1.SelectedItems
-                Dim RowID As Long = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEXSelectedItem_.GetRow.Cells("RowID").Value, -1), Long)
+                Dim RowID As Long = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXSelectedItem_.GetRow.Cells("RowID").Value, -1), Long)
                 '________________________________________________________________
-                If DBTable_SL_PriceListD.Delete_(CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(RowID, -1), Long)) Then
+                If DBTable_SL_PriceListD.Delete_(CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID, -1), Long)) Then
                     Cnt += 1
                 Else
                     Me.GridEX1.MoveTo(GridEXSelectedItem_.GetRow())

@@ -3,7 +3,7 @@ Imports ERP_Common.Enums
 Imports ERP_DatabaseLayer
 
 Imports MelriRia
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_Common.PublicVariables
 
 Public Class SL_FrmReportBeforeInvoiceD
@@ -315,8 +315,8 @@ Public Class SL_FrmReportBeforeInvoiceD
         WhereCondition_ = "and (0=1)"
         ' Both dates default to today's Farsi date, so switching on the date filter without
         ' editing the dates searches a single day.
-        UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
-        UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
 
         ' The grid is filled before the where builders and the toolbar load, so GridEX1 already
         ' has its data source when they do.

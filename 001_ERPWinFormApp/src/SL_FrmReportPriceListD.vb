@@ -192,8 +192,8 @@ Public Class SL_FrmReportPriceListD
         WhereCondition_ = ("and (0=1)")
 
         ' Both date bounds start at today.
-        UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
-        UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
         Fill_Grid()
         ucWhere1.UserControl_Load()
         ucWhere2.UserControl_Load()
@@ -241,8 +241,8 @@ Public Class SL_FrmReportPriceListD
         Dim O_Obj As New ERP_DatabaseLayer.Sale.SL_Reports
 
         ' Text that is empty or not numeric becomes -1.
-        Dim DocNo1 As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim DocNo2 As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim DocNo1 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim DocNo2 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
 
         ' When the filter box is unchecked, the mode stays All. The dates and numbers are still
         ' passed, and the mode tells the query whether to use them.
@@ -285,7 +285,7 @@ Public Class SL_FrmReportPriceListD
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells.Item("RowID").Value, -1), Int64)
+        current_RowID = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells.Item("RowID").Value, -1), Int64)
     End Sub
     Private Sub SetFastReportDataTable()
         ' This works on a copy, so removing RowID and renaming captions leave the grid's table
@@ -416,7 +416,7 @@ Public Class SL_FrmReportPriceListD
         Dim FrmNewPriceListH_ As SL_FrmNewPriceListH
         Dim SL_PriceListD_ As ERP_DatabaseLayer.Sale.SL_PriceListD
 
-        Dim PriceListD_ID As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells.Item("RowID").Value, -1)
+        Dim PriceListD_ID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells.Item("RowID").Value, -1)
 
         SL_PriceListD_ = New ERP_DatabaseLayer.Sale.SL_PriceListD
 
@@ -452,7 +452,7 @@ Public Class SL_FrmReportPriceListD
             Dim dt As DataTable = O_CM_Good.Select_By_RowID(CM_Good_ID_)
             ' If the good is not found, the name box keeps its previous text.
             If dt.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
             End If
         Catch ex As Exception
         End Try

@@ -1,7 +1,7 @@
 Imports ERP_DatabaseLayer.General
 Imports Janus.Windows.GridEX
 Imports ERP_Common
-Imports AmirLibrary.AmirValidation.Validating
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
 Imports ERP_DatabaseLayer.Sale
 Imports ERP_WinFormApp.ClsGeneral
 ''' <summary>
@@ -211,8 +211,8 @@ Public Class SL_FrmReturnInvoiceH_ForWH_OutputDocH
     WhereCondition_ = "and (1=1)"
     ' Both bounds default to today, so turning on the date filter without editing the dates shows
     ' only today's documents.
-    UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
-    UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
+    UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+    UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
 
 
     Fill_Grid()

@@ -1,6 +1,6 @@
 Imports ERP_Common
 Imports ERP_DatabaseLayer
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports MelriRia
 
 Public Class SL_FrmReturnInvoiceReturnH_ForWH_InputDocH
@@ -185,7 +185,7 @@ Public Class SL_FrmReturnInvoiceReturnH_ForWH_InputDocH
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' A missing or non-numeric RowID yields -1 while IsSelected is still set True. Callers
         ' should check ReturnRowID as well as IsSelected.
-        Me.ReturnRowID_ = AmirValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Me.ReturnRowID_ = WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
         ' Callers read IsSelected after ShowDialog. It stays False when the form is closed with
         ' Exit or Escape.
         Me.IsSelected_ = True
@@ -245,8 +245,8 @@ Public Class SL_FrmReturnInvoiceReturnH_ForWH_InputDocH
         Dim DocNo1_, DocNo2_ As Int64
         Dim SearchDocs_ As ERP_Common.Enums.SearchDocs
         ' Empty or non-numeric text becomes -1.
-        DocNo1_ = AmirValidation.Validating.GetNumericValue(Me.txtDocNo1.Text, -1)
-        DocNo2_ = AmirValidation.Validating.GetNumericValue(Me.txtDocNo2.Text, -1)
+        DocNo1_ = WelmeviaValidation.Validating.GetNumericValue(Me.txtDocNo1.Text, -1)
+        DocNo2_ = WelmeviaValidation.Validating.GetNumericValue(Me.txtDocNo2.Text, -1)
         ' Stays NoSearch unless the filter box is checked. The date and number range values are
         ' still passed below either way.
         SearchDocs_ = Enums.SearchDocs.NoSearch
@@ -271,7 +271,7 @@ Public Class SL_FrmReturnInvoiceReturnH_ForWH_InputDocH
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub SetFastReportDataTable()
     End Sub

@@ -1,4 +1,4 @@
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_Common
 
 Public Class SL_FrmSelectInvoiceReturnH
@@ -339,8 +339,8 @@ Public Class SL_FrmSelectInvoiceReturnH
         ' (1=1) always holds, so the first load has no extra where-builder restriction.
         WhereCondition_ = "and (1=1)"
         ' Both dates default to today, so date mode starts as a one-day range.
-        UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
-        UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
 
         Fill_Grid()
         ucWhere1.UserControl_Load()
@@ -591,7 +591,7 @@ Public Class SL_FrmSelectInvoiceReturnH
         ' connection is opened.
         Dim DeletedRows As Integer = GridEX1.SelectedItems.Count
         If DeletedRows = 0 Then Exit Sub
-        If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
+        If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
         Dim Result_ As Boolean = False
         ERP_Common.PublicVariables.Err_.ClearErr()
 
@@ -658,7 +658,7 @@ Public Class SL_FrmSelectInvoiceReturnH
             If DeletedRecordsCount > 0 Then
                 ' The grid is reloaded only after a successful commit.
                 Fill_Grid()
-                AmirLibrary.Msg.Info("تعداد " & DeletedRecordsCount.ToString & " رکورد حذف گردید ")
+                WelmeviaLibrary.Msg.Info("تعداد " & DeletedRecordsCount.ToString & " رکورد حذف گردید ")
 
             End If
         Else

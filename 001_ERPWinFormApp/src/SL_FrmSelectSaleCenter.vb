@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports ERP_Common
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_DatabaseLayer
 Imports System.Data.SqlClient
 Public Class SL_FrmSelectSaleCenter

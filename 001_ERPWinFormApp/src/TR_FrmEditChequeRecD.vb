@@ -116,15 +116,15 @@ Public Class TR_FrmEditChequeRecD
         GN_AppSetting = New GN_AppSetting
         Dim IsAC_AutoDoc_TR As Boolean = GN_AppSetting.Get_IsAC_AutoDoc_TR()
 
-        Me.txtRowDesc_D.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(Me.txtRowDesc_D.Text.Trim)
-        Me.txtRowDesc_D.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(Me.txtRowDesc_D.Text)
+        Me.txtRowDesc_D.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtRowDesc_D.Text.Trim)
+        Me.txtRowDesc_D.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Me.txtRowDesc_D.Text)
 
         'IF This User Proviledge Can Edit...
         If Not General.GN_Validation.CanEdit(True) Then Return False
 
         ' Test_Date returns an empty string for a valid date and an error message otherwise. The
         ' date is required.
-        If AmirLibrary.FarsiDate.Test_Date(Me.ucFDate.Value) <> "" Then AmirLibrary.Msg.Err(AmirLibrary.FarsiDate.Test_Date(Me.ucFDate.Value), "خطا") : Me.ucFDate.Focus() : Return False
+        If WelmeviaLibrary.FarsiDate.Test_Date(Me.ucFDate.Value) <> "" Then WelmeviaLibrary.Msg.Err(WelmeviaLibrary.FarsiDate.Test_Date(Me.ucFDate.Value), "خطا") : Me.ucFDate.Focus() : Return False
 
         ' The voucher grid is checked only when it is shown and automatic vouchers are off. That
         ' is the same condition under which UPDATE_ saves the grid instead of rebuilding the
@@ -225,43 +225,43 @@ Public Class TR_FrmEditChequeRecD
             If Dtbl.Rows.Count > 0 Then
                 ' Both date and description come from the stored action row, so the editable
                 ' fields open with the saved values.
-                Me.ucFDate.Value = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("FDate"), "")
-                Me.txtRowDesc_D.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("RowDesc"), "")
+                Me.ucFDate.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("FDate"), "")
+                Me.txtRowDesc_D.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("RowDesc"), "")
                 ' Stored on the form because FormLoadEvents uses it as the voucher key for action
                 ' 1.
-                Me._TR_ChequeRecH_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_ChequeRecH_ID"), -1)
+                Me._TR_ChequeRecH_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_ChequeRecH_ID"), -1)
 
                 ' Stored on the form because FormLoadEvents chooses the voucher kind from it after
                 ' this method returns.
-                TR_Fix_ChequeRecAction_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1)
-                TR_Fix_ChequeType_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_Fix_ChequeType_ID"), -1)
-                TR_GuarantyType_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_GuarantyType_ID"), -1)
-                TR_GuarantyTypeObverse_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
+                TR_Fix_ChequeRecAction_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1)
+                TR_Fix_ChequeType_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_Fix_ChequeType_ID"), -1)
+                TR_GuarantyType_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_GuarantyType_ID"), -1)
+                TR_GuarantyTypeObverse_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
 
             End If
 
             Dim TR_Fix_ChequeRecAction As New TR_Fix_ChequeRecAction
             Dtbl_TR_Fix_ChequeRecAction = TR_Fix_ChequeRecAction.Select_By_RowID(Me.TR_Fix_ChequeRecAction_ID_)
             If Dtbl_TR_Fix_ChequeRecAction.Rows.Count > 0 Then
-                Me.txtTR_Fix_ChequeRecAction_N.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl_TR_Fix_ChequeRecAction.Rows(0).Item("RowName"), "")
+                Me.txtTR_Fix_ChequeRecAction_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl_TR_Fix_ChequeRecAction.Rows(0).Item("RowName"), "")
             End If
 
             Dim TR_Fix_ChequeType As New TR_Fix_ChequeType
             Dtbl_TR_Fix_ChequeType = TR_Fix_ChequeType.Select_By_RowID(TR_Fix_ChequeType_ID)
             If Dtbl_TR_Fix_ChequeType.Rows.Count > 0 Then
-                Me.txtTR_Fix_ChequeType_N.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl_TR_Fix_ChequeType.Rows(0).Item("RowName"), "")
+                Me.txtTR_Fix_ChequeType_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl_TR_Fix_ChequeType.Rows(0).Item("RowName"), "")
             End If
 
             Dim TR_GuarantyType As New TR_GuarantyType
             Dtbl_TR_GuarantyType = TR_GuarantyType.Select_By_RowID(TR_GuarantyType_ID)
             If Dtbl_TR_GuarantyType.Rows.Count > 0 Then
-                Me.txtTR_GuarantyType_N.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl_TR_GuarantyType.Rows(0).Item("RowName"), "")
+                Me.txtTR_GuarantyType_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl_TR_GuarantyType.Rows(0).Item("RowName"), "")
             End If
 
             Dim TR_GuarantyTypeObverse As New TR_GuarantyTypeObverse
             Dtbl_TR_GuarantyTypeObverse = TR_GuarantyTypeObverse.Select_By_RowID(TR_GuarantyTypeObverse_ID)
             If Dtbl_TR_GuarantyTypeObverse.Rows.Count > 0 Then
-                Me.txtTR_GuarantyTypeObverse_N.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl_TR_GuarantyTypeObverse.Rows(0).Item("RowName"), "")
+                Me.txtTR_GuarantyTypeObverse_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl_TR_GuarantyTypeObverse.Rows(0).Item("RowName"), "")
             End If
 
             Dim TR_ChequeRecH As New TR_ChequeRecH, GN_Person_ID As Int64 = -1, TR_Coffer_ID As Int64 = -1
@@ -270,20 +270,20 @@ Public Class TR_FrmEditChequeRecD
             ' stay empty.
             Dtbl = TR_ChequeRecH.Select_By_RowID(Me._TR_ChequeRecH_ID)
             If Dtbl.Rows.Count > 0 Then
-                Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("RowDesc"), "")
-                Me.txtBabat.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("Babat"), "")
-                Me.txtBankName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("BankName"), "")
-                Me.txtShobeName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("ShobeName"), "")
-                Me.txtBankAccountNo.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("BankAccountNo"), "")
-                Me.txtSerial.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("Serial"), "")
+                Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("RowDesc"), "")
+                Me.txtBabat.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("Babat"), "")
+                Me.txtBankName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("BankName"), "")
+                Me.txtShobeName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("ShobeName"), "")
+                Me.txtBankAccountNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("BankAccountNo"), "")
+                Me.txtSerial.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("Serial"), "")
                 ' Shown with thousands separators and no decimals. For example, 1234567 shows as
                 ' "1,234,567".
-                Me.txtTot.Text = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("Tot"), 0).ToString("#,##0")
-                GN_Person_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("GN_Person_ID"), -1)
-                TR_Coffer_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_Coffer_ID"), -1)
+                Me.txtTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("Tot"), 0).ToString("#,##0")
+                GN_Person_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("GN_Person_ID"), -1)
+                TR_Coffer_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_Coffer_ID"), -1)
 
-                Me.txtFDate1.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("FDate1"), "")
-                Me.txtFDate2.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("FDate2"), "")
+                Me.txtFDate1.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("FDate1"), "")
+                Me.txtFDate2.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("FDate2"), "")
             End If
 
             Dtbl = Nothing
@@ -292,7 +292,7 @@ Public Class TR_FrmEditChequeRecD
 
             Dtbl = TR_Coffer.Select_By_RowID(TR_Coffer_ID)
             If Dtbl.Rows.Count > 0 Then
-                Me.txtTR_Coffer_N.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("RowName"), "")
+                Me.txtTR_Coffer_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("RowName"), "")
             End If
 
             Dtbl = Nothing
@@ -300,8 +300,8 @@ Public Class TR_FrmEditChequeRecD
             Dim GN_Person As New GN_Person
             Dtbl = GN_Person.Select_By_RowID(GN_Person_ID)
             If Dtbl.Rows.Count > 0 Then
-                Me.txtGN_Person_C.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("RowCode"), "")
-                Me.txtGN_Person_N.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("RowName"), "")
+                Me.txtGN_Person_C.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("RowCode"), "")
+                Me.txtGN_Person_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl.Rows(0).Item("RowName"), "")
             End If
             Dtbl = Nothing
         Catch ex As Exception
@@ -455,15 +455,15 @@ Public Class TR_FrmEditChequeRecD
             ' If the row is missing, every ID below stays -1.
             Dtbl = TR_ChequeRecD.Select_By_RowID(Me.RowID_)
             If Dtbl.Rows.Count > 0 Then
-                TR_ChequeRecH_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_ChequeRecH_ID"), -1)
-                TR_Fix_ChequeRecAction_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1)
-                TR_Fix_ChequeType_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_Fix_ChequeType_ID"), -1)
+                TR_ChequeRecH_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_ChequeRecH_ID"), -1)
+                TR_Fix_ChequeRecAction_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1)
+                TR_Fix_ChequeType_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_Fix_ChequeType_ID"), -1)
 
-                TR_GuarantyType_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_GuarantyType_ID"), -1)
-                TR_GuarantyTypeObverse_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
-                GN_Person_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("GN_Person_ID"), -1)
-                TR_Coffer_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_Coffer_ID"), -1)
-                TR_BankAccount_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_BankAccount_ID"), -1)
+                TR_GuarantyType_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_GuarantyType_ID"), -1)
+                TR_GuarantyTypeObverse_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
+                GN_Person_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("GN_Person_ID"), -1)
+                TR_Coffer_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_Coffer_ID"), -1)
+                TR_BankAccount_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("TR_BankAccount_ID"), -1)
             End If
 
             Dim TR_ChequeRecH As New TR_ChequeRecH
@@ -471,8 +471,8 @@ Public Class TR_FrmEditChequeRecD
             ' The cases below use one or the other on purpose per action.
             Dtbl2 = TR_ChequeRecH.Select_By_RowID(TR_ChequeRecH_ID)
             If Dtbl2.Rows.Count > 0 Then
-                GN_Person_Trader_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl2.Rows(0).Item("GN_Person_ID"), -1)
-                TR_Coffer_ID_MainCoffer = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl2.Rows(0).Item("TR_Coffer_ID"), -1)
+                GN_Person_Trader_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl2.Rows(0).Item("GN_Person_ID"), -1)
+                TR_Coffer_ID_MainCoffer = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl2.Rows(0).Item("TR_Coffer_ID"), -1)
             End If
 
             Dim AC_AccountTree_ForOtherParts As New AC_AccountTree_ForOtherParts
@@ -489,7 +489,7 @@ Public Class TR_FrmEditChequeRecD
 
                     Dtbl = GN_Person.Select_By_RowID(GN_Person_Trader_ID)
                     If Dtbl.Rows.Count > 0 Then
-                        AC_AccountFloat_ID_GN_Person_Trader = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
+                        AC_AccountFloat_ID_GN_Person_Trader = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
                     End If
 
                     ' Cheque types other than 1 and 2 leave the grid unchanged.
@@ -518,7 +518,7 @@ Public Class TR_FrmEditChequeRecD
 
                     Dtbl = GN_Person.Select_By_RowID(GN_Person_Trader_ID)
                     If Dtbl.Rows.Count > 0 Then
-                        AC_AccountFloat_ID_GN_Person_Trader = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
+                        AC_AccountFloat_ID_GN_Person_Trader = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
                     End If
 
 
@@ -552,7 +552,7 @@ Public Class TR_FrmEditChequeRecD
 
                     Dtbl = GN_Person.Select_By_RowID(GN_Person_Trader_ID)
                     If Dtbl.Rows.Count > 0 Then
-                        AC_AccountFloat_ID_GN_Person_Trader = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
+                        AC_AccountFloat_ID_GN_Person_Trader = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
                     End If
                     Select Case TR_Fix_ChequeType_ID
                         Case 1 'چک حواله مشتری
@@ -588,12 +588,12 @@ Public Class TR_FrmEditChequeRecD
                     ' person. The header person's float goes to AC_AccountFloat_ID_Payer.
                     Dtbl = GN_Person.Select_By_RowID(GN_Person_ID)
                     If Dtbl.Rows.Count > 0 Then
-                        AC_AccountFloat_ID_GN_Person_Trader = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
+                        AC_AccountFloat_ID_GN_Person_Trader = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
                     End If
                     Dtbl = Nothing
                     Dtbl = GN_Person.Select_By_RowID(GN_Person_Trader_ID)
                     If Dtbl.Rows.Count > 0 Then
-                        AC_AccountFloat_ID_Payer = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
+                        AC_AccountFloat_ID_Payer = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
                     End If
 
                     Select Case TR_Fix_ChequeType_ID
@@ -631,7 +631,7 @@ Public Class TR_FrmEditChequeRecD
 
                     Dtbl = GN_Person.Select_By_RowID(GN_Person_Trader_ID)
                     If Dtbl.Rows.Count > 0 Then
-                        AC_AccountFloat_ID_GN_Person_Trader = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
+                        AC_AccountFloat_ID_GN_Person_Trader = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
                     End If
 
 
@@ -661,7 +661,7 @@ Public Class TR_FrmEditChequeRecD
 
                     Dtbl = GN_Person.Select_By_RowID(GN_Person_ID)       'Trader
                     If Dtbl.Rows.Count > 0 Then
-                        AC_AccountFloat_ID_GN_Person_Trader = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
+                        AC_AccountFloat_ID_GN_Person_Trader = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
                     End If
 
                     Select Case TR_Fix_ChequeType_ID
@@ -687,7 +687,7 @@ Public Class TR_FrmEditChequeRecD
 
                     Dtbl = GN_Person.Select_By_RowID(GN_Person_Trader_ID)       'Trader
                     If Dtbl.Rows.Count > 0 Then
-                        AC_AccountFloat_ID_GN_Person_Trader = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
+                        AC_AccountFloat_ID_GN_Person_Trader = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
                     End If
                     Select Case TR_Fix_ChequeType_ID
                         Case 1  ', "چک"
@@ -732,7 +732,7 @@ Public Class TR_FrmEditChequeRecD
 
                     Dtbl = GN_Person.Select_By_RowID(GN_Person_Trader_ID)       'Trader
                     If Dtbl.Rows.Count > 0 Then
-                        AC_AccountFloat_ID_GN_Person_Trader = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
+                        AC_AccountFloat_ID_GN_Person_Trader = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
                     End If
 
                     Select Case TR_Fix_ChequeType_ID
@@ -760,7 +760,7 @@ Public Class TR_FrmEditChequeRecD
 
                     Dtbl = GN_Person.Select_By_RowID(GN_Person_Trader_ID)       'Trader
                     If Dtbl.Rows.Count > 0 Then
-                        AC_AccountFloat_ID_GN_Person_Trader = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
+                        AC_AccountFloat_ID_GN_Person_Trader = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dtbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
                     End If
 
                     Select Case TR_Fix_ChequeType_ID

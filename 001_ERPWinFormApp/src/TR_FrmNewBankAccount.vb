@@ -124,38 +124,38 @@ Public Class TR_FrmNewBankAccount
         Dim Bank As New ERP_DatabaseLayer.Treasury.TR_BankAccount
 
         ' Validating Text Values
-        txtRowCode.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
-        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowCode.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
         ' Changing Text To Farsi
-        txtRowCode.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowCode.Text)
-        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowName.Text)
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowCode.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowCode.Text)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         ' Validating
         If txtRowCode.Text.Trim = "" Then
-            AmirLibrary.Msg.Err("شماره حساب را وارد کنید", "خطا")
+            WelmeviaLibrary.Msg.Err("شماره حساب را وارد کنید", "خطا")
             txtRowCode.Focus()
             Return False
         ElseIf txtRowName.Text.Trim = "" Then
-            AmirLibrary.Msg.Err("نام حساب را وارد کنید", "خطا")
+            WelmeviaLibrary.Msg.Err("نام حساب را وارد کنید", "خطا")
             txtRowName.Focus()
             Return False
         ElseIf Not Bank.IsUnique_RowCode(txtRowCode.Text.Trim, Me.RowID_) Then
-            AmirLibrary.Msg.Err("شماره حساب تکراری می باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("شماره حساب تکراری می باشد", "خطا")
             txtRowCode.Focus()
             Return False
         ElseIf Not Bank.IsUnique_RowName(txtRowName.Text.Trim, Me.RowID_) Then
-            AmirLibrary.Msg.Err("نام حساب تکراری می باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("نام حساب تکراری می باشد", "خطا")
             txtRowName.Focus()
             Return False
         ElseIf ucmRemainedTot.Value < 0 Then
-            AmirLibrary.Msg.Err("مانده اول دوره صحیح نمی باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("مانده اول دوره صحیح نمی باشد", "خطا")
             ucmRemainedTot.Focus()
             Return False
         ElseIf ucmRemainedTot.Value > 0 And cboAC_Fix_RemainedType.SelectedValue = ERP_Common.Enums.AC_Fix_RemainedType.None Then
-            AmirLibrary.Msg.Err("نوع مانده اول دوره را مشخص سازید", "خطا")
+            WelmeviaLibrary.Msg.Err("نوع مانده اول دوره را مشخص سازید", "خطا")
             cboAC_Fix_RemainedType.Focus()
             Return False
         ElseIf ucmRemainedTot.Value = 0 Then
@@ -203,7 +203,7 @@ Public Class TR_FrmNewBankAccount
 
                 ' The new row's RowID is read back through the unique identifier written with it.
                 ' A non-numeric result becomes -1.
-                CurrentRowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_BankAccount", UniqueIdentifier_), -1)
+                CurrentRowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_BankAccount", UniqueIdentifier_), -1)
 
                 ' The tree saves its ledger links against this RowID, so it must be set before
                 ' Save_Data.
@@ -299,13 +299,13 @@ Public Class TR_FrmNewBankAccount
 
         ' When no row is found, the fields keep their current values.
         If dt.Rows.Count > 0 Then
-            txtRowCode.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowCode"), "")
-            txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
-            txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
-            chkIsActive.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt.Rows(0).Item("IsActive"), False)
-            ucmRemainedTot.Value = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("RemainedTot"), 0)
+            txtRowCode.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowCode"), "")
+            txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+            txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
+            chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt.Rows(0).Item("IsActive"), False)
+            ucmRemainedTot.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("RemainedTot"), 0)
             ' A missing or non-numeric type falls back to None.
-            cboAC_Fix_RemainedType.SelectedValue = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("AC_Fix_RemainedType_ID"), ERP_Common.Enums.AC_Fix_RemainedType.None)
+            cboAC_Fix_RemainedType.SelectedValue = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("AC_Fix_RemainedType_ID"), ERP_Common.Enums.AC_Fix_RemainedType.None)
         End If
 
         dt = Nothing

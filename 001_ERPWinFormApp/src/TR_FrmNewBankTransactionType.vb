@@ -120,16 +120,16 @@ Public Class TR_FrmNewBankTransactionType
 
         Dim TR_BankTransactionType_ As New TR_BankTransactionType()
 
-        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim())
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim())
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
 
-        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowName.Text)
-        txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         '---------------------------------------------------------------------------------
         If TR_Fix_BankTransactionType_ID_ = Enums.TR_Fix_BankTransactionType.BankDeposit Then
             If txtRowName.Text.Trim = "" Then
-                AmirLibrary.Msg.Err("نوع واریز را وارد کنید", "خطا")
+                WelmeviaLibrary.Msg.Err("نوع واریز را وارد کنید", "خطا")
                 txtRowName.Focus()
                 Return False
             End If
@@ -138,7 +138,7 @@ Public Class TR_FrmNewBankTransactionType
             ' and RowID_ is passed along with the name. A type value other than these two skips
             ' both the empty check and the uniqueness check.
             If Not TR_BankTransactionType_.IsUnique_RowName(TR_Fix_BankTransactionType_ID_, txtRowName.Text.Trim, RowID_) Then
-                AmirLibrary.Msg.Err("نوع واریز تکراری می باشد", "خطا")
+                WelmeviaLibrary.Msg.Err("نوع واریز تکراری می باشد", "خطا")
                 txtRowName.Focus()
                 Return False
             End If
@@ -146,14 +146,14 @@ Public Class TR_FrmNewBankTransactionType
         '---------------------------------------------------------------------------------
         If TR_Fix_BankTransactionType_ID_ = Enums.TR_Fix_BankTransactionType.BankWithdrawal Then
             If txtRowName.Text.Trim = "" Then
-                AmirLibrary.Msg.Err("نوع برداشت را وارد کنید", "خطا")
+                WelmeviaLibrary.Msg.Err("نوع برداشت را وارد کنید", "خطا")
                 txtRowName.Focus()
                 Return False
             End If
 
 
             If Not TR_BankTransactionType_.IsUnique_RowName(TR_Fix_BankTransactionType_ID_, txtRowName.Text.Trim, RowID_) Then
-                AmirLibrary.Msg.Err("نوع برداشت تکراری می باشد", "خطا")
+                WelmeviaLibrary.Msg.Err("نوع برداشت تکراری می باشد", "خطا")
                 txtRowName.Focus()
                 Return False
             End If
@@ -195,7 +195,7 @@ Public Class TR_FrmNewBankTransactionType
 
             ' If the lookup gives nothing numeric, the id becomes -1 and the account tree is saved
             ' against -1.
-            Dim OtherParts_RowID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_BankTransactionType", NewUniqueIdentifier), -1)
+            Dim OtherParts_RowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_BankTransactionType", NewUniqueIdentifier), -1)
 
             AC_ucAccountTreeForOtherParts1.OtherParts_RowID = OtherParts_RowID
 
@@ -275,9 +275,9 @@ Public Class TR_FrmNewBankTransactionType
         If dt_.Rows.Count > 0 Then
 
 
-            txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(0)("RowName"), "")
-            txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_.Rows(0)("RowDesc"), "")
-            chkIsActive.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(dt_.Rows(0)("IsActive"), False)
+            txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0)("RowName"), "")
+            txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0)("RowDesc"), "")
+            chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0)("IsActive"), False)
 
         End If
 

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_Common
 
 Public Class TR_FrmNewChequeBookPage

@@ -1,8 +1,8 @@
-Imports AmirLibrary
-Imports AmirLibrary.AmirDatabase
-Imports AmirLibrary.FarsiDate
-Imports AmirLibrary.Msg
-Imports AmirLibrary.AmirValidation.Validating
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.AmirDatabase
+Imports WelmeviaLibrary.FarsiDate
+Imports WelmeviaLibrary.Msg
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
 Imports ERP_WinFormApp.General
 Imports ERP_DatabaseLayer.General
 Imports ERP_DatabaseLayer.Treasury
@@ -140,7 +140,7 @@ Public Class TR_FrmNewChequeRecD_1
 
             For Each Item_ As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
                 ' A missing or non-numeric RowID becomes -1.
-                Dim Master_RowID_ As Int64 = AmirValidation.Validating.GetNumericValue(Item_.GetRow.Cells("RowID").Value, -1)
+                Dim Master_RowID_ As Int64 = WelmeviaValidation.Validating.GetNumericValue(Item_.GetRow.Cells("RowID").Value, -1)
 
                 ' The detail row with the highest RowID holds the cheque's latest action. With no
                 ' detail rows, all the "Last" values stay -1 and no action check below matches.
@@ -151,10 +151,10 @@ Public Class TR_FrmNewChequeRecD_1
                 Dim LastTR_GuarantyType_ID As Int64 = -1
                 Dim LastTR_GuarantyTypeObverse_ID As Int64 = -1
                 If dt_.Rows.Count > 0 Then
-                    LastTR_Fix_ChequeRecAction_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1)
-                    LastTR_Fix_ChequeType_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_.Rows(0).Item("TR_Fix_ChequeType_ID"), -1)
-                    LastTR_GuarantyType_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_.Rows(0).Item("TR_GuarantyType_ID"), -1)
-                    LastTR_GuarantyTypeObverse_ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
+                    LastTR_Fix_ChequeRecAction_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1)
+                    LastTR_Fix_ChequeType_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(0).Item("TR_Fix_ChequeType_ID"), -1)
+                    LastTR_GuarantyType_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(0).Item("TR_GuarantyType_ID"), -1)
+                    LastTR_GuarantyTypeObverse_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
                 End If
 
                 ' A cheque whose latest action is final cannot be cashed again. One such cheque
@@ -202,7 +202,7 @@ Public Class TR_FrmNewChequeRecD_1
                     LastTR_GuarantyTypeObverse_ID = -1
                 End If
 
-                Dim RowDesc_D As String = AmirLibrary.AmirValidation.Validating.GetStringValue(Item_.GetRow.Cells("RowDesc_D").Value, "")
+                Dim RowDesc_D As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Item_.GetRow.Cells("RowDesc_D").Value, "")
                 ' A fresh identifier is stored with the new detail row so its RowID can be found
                 ' again right after the insert.
                 Dim Refrence_GN_DocumentAttachment_UniqueIdentifier As String = Get_UniqueIdentifier.ToString

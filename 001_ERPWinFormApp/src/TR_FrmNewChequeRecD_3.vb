@@ -1,5 +1,5 @@
 Imports ERP_Common
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports ERP_DatabaseLayer
 Imports ERP_DatabaseLayer.Treasury
 Imports ERP_Common.PublicVariables
@@ -158,7 +158,7 @@ Public Class TR_FrmNewChequeRecD_3
             For _Row_ As Integer = 0 To Me.GridEX1.SelectedItems.Count - 1
                 Dim RowItem As GridEXSelectedItem = Me.GridEX1.SelectedItems(_Row_)
                 ' A row without a usable RowID gives -1.
-                Dim TR_ChequeRecH_ID_ As Long = AmirValidation.Validating.GetNumericValue(RowItem.GetRow.Cells("RowID").Value, -1)
+                Dim TR_ChequeRecH_ID_ As Long = WelmeviaValidation.Validating.GetNumericValue(RowItem.GetRow.Cells("RowID").Value, -1)
                 Dim UDT As String = Nothing
                 Dim TR_ChequeRecD_ As Long
 
@@ -174,10 +174,10 @@ Public Class TR_FrmNewChequeRecD_3
                 ' If the cheque has no detail row, the action stays -1 and passes every check
                 ' below. The -1 type and guaranty values are then inserted.
                 If dtChekRecD.Rows.Count > 0 Then
-                    TR_Fix_ChequeRecAction_ID = AmirValidation.Validating.GetNumericValue(dtChekRecD.Rows(0)("TR_Fix_ChequeRecAction_ID"), -1)
-                    TR_Fix_ChequeType_ID = AmirValidation.Validating.GetNumericValue(dtChekRecD.Rows(0)("TR_Fix_ChequeType_ID"), -1)
-                    TR_GuarantyType_ID = AmirValidation.Validating.GetNumericValue(dtChekRecD.Rows(0)("TR_GuarantyType_ID"), -1)
-                    TR_GuarantyTypeObverse_ID = AmirValidation.Validating.GetNumericValue(dtChekRecD.Rows(0)("TR_GuarantyTypeObverse_ID"), -1)
+                    TR_Fix_ChequeRecAction_ID = WelmeviaValidation.Validating.GetNumericValue(dtChekRecD.Rows(0)("TR_Fix_ChequeRecAction_ID"), -1)
+                    TR_Fix_ChequeType_ID = WelmeviaValidation.Validating.GetNumericValue(dtChekRecD.Rows(0)("TR_Fix_ChequeType_ID"), -1)
+                    TR_GuarantyType_ID = WelmeviaValidation.Validating.GetNumericValue(dtChekRecD.Rows(0)("TR_GuarantyType_ID"), -1)
+                    TR_GuarantyTypeObverse_ID = WelmeviaValidation.Validating.GetNumericValue(dtChekRecD.Rows(0)("TR_GuarantyTypeObverse_ID"), -1)
 
                 End If
 
@@ -228,15 +228,15 @@ Public Class TR_FrmNewChequeRecD_3
 
                     If dtRecPayH.Rows.Count > 0 Then
 
-                        PrevTR_Coffer_ID_From = AmirValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("TR_Coffer_ID_From"), -1)
-                        PrevTR_Fix_RecPayHType_ID = AmirValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("TR_Fix_RecPayHType_ID"), -1)
-                        PrevGN_Person_ID_To = AmirValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("GN_Person_ID_To"), -1)
+                        PrevTR_Coffer_ID_From = WelmeviaValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("TR_Coffer_ID_From"), -1)
+                        PrevTR_Fix_RecPayHType_ID = WelmeviaValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("TR_Fix_RecPayHType_ID"), -1)
+                        PrevGN_Person_ID_To = WelmeviaValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("GN_Person_ID_To"), -1)
                     End If
 
                     Dim CurrentTR_Coffer_ID As Long = -1
                     Dim dtChecRecH As DataTable = objChekRecH.Select_By_RowID(TR_ChequeRecH_ID_)
                     If dtChecRecH.Rows.Count > 0 Then
-                        CurrentTR_Coffer_ID = AmirValidation.Validating.GetNumericValue(dtChecRecH.Rows(0)("TR_Coffer_ID"), -1)
+                        CurrentTR_Coffer_ID = WelmeviaValidation.Validating.GetNumericValue(dtChecRecH.Rows(0)("TR_Coffer_ID"), -1)
                     End If
 
                     ' Only payment vouchers are checked: the cheque must sit in the voucher's
@@ -259,7 +259,7 @@ Public Class TR_FrmNewChequeRecD_3
                     End Select
                 End If
 
-                Dim RowDesc_D As String = AmirValidation.Validating.GetStringValue(RowItem.GetRow.Cells("RowDesc_D").Value, "")
+                Dim RowDesc_D As String = WelmeviaValidation.Validating.GetStringValue(RowItem.GetRow.Cells("RowDesc_D").Value, "")
                 ' The new detail row's ID is read back through this identifier after the insert.
                 UDT = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
 
@@ -376,7 +376,7 @@ Public Class TR_FrmNewChequeRecD_3
             Dim PrevTR_Coffer_ID_From As Long = -1
 
             If dtRecPayH.Rows.Count > 0 Then
-                PrevTR_Coffer_ID_From = AmirValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("TR_Coffer_ID_From"), -1)
+                PrevTR_Coffer_ID_From = WelmeviaValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("TR_Coffer_ID_From"), -1)
 
             End If
             ' In voucher mode only cheques in the voucher's source coffer are listed. If the
@@ -413,11 +413,11 @@ Public Class TR_FrmNewChequeRecD_3
             Dim PrevGN_Person_ID_To As Long = -1
 
             If dtRecPayH.Rows.Count > 0 Then
-                TR_RecPayH_DocNo = AmirValidation.Validating.GetStringValue(dtRecPayH.Rows(0)("DocNo"), "")
-                TR_Fix_RecPayType_ID = AmirValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("TR_Fix_RecPayType_ID"), -1)
-                TR_Coffer_ID_From = AmirValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("TR_Coffer_ID_From"), -1)
-                TR_Fix_RecPayHType_ID = AmirValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("TR_Fix_RecPayHType_ID"), -1)
-                PrevGN_Person_ID_To = AmirValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("GN_Person_ID_To"), -1)
+                TR_RecPayH_DocNo = WelmeviaValidation.Validating.GetStringValue(dtRecPayH.Rows(0)("DocNo"), "")
+                TR_Fix_RecPayType_ID = WelmeviaValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("TR_Fix_RecPayType_ID"), -1)
+                TR_Coffer_ID_From = WelmeviaValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("TR_Coffer_ID_From"), -1)
+                TR_Fix_RecPayHType_ID = WelmeviaValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("TR_Fix_RecPayHType_ID"), -1)
+                PrevGN_Person_ID_To = WelmeviaValidation.Validating.GetNumericValue(dtRecPayH.Rows(0)("GN_Person_ID_To"), -1)
             End If
             ' Voucher types other than receipts and payments leave the label empty.
             Select Case TR_Fix_RecPayType_ID

@@ -1,7 +1,7 @@
 Imports ERP_Common
 Imports ERP_DatabaseLayer
 Imports ERP_DatabaseLayer.General
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Public Class TR_FrmNewChequeRecD_4
 
 #Region "          MY VARIABLES        "
@@ -137,7 +137,7 @@ Public Class TR_FrmNewChequeRecD_4
     ''' </summary>
     Private Function Validating_() As Boolean
         If General.GN_Validation.CanEdit(True) = False Then Return False
-        If AmirLibrary.FarsiDate.Test_Date(Me.ucFDate.Value) <> "" Then
+        If WelmeviaLibrary.FarsiDate.Test_Date(Me.ucFDate.Value) <> "" Then
             Msg.Err(FarsiDate.Test_Date(Me.ucFDate.Value), "خطا")
             ucFDate.Focus()
             Exit Function
@@ -176,7 +176,7 @@ Public Class TR_FrmNewChequeRecD_4
             For Each SelectedRow_ As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
 
                 ' RowID in the grid is the cheque header ID. A missing value gives -1.
-                Dim TR_ChequeRecH_ID_ As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(SelectedRow_.GetRow.Cells("RowID").Value, -1)
+                Dim TR_ChequeRecH_ID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(SelectedRow_.GetRow.Cells("RowID").Value, -1)
 
                 ' The latest detail row holds the cheque's current state. With no detail row the
                 ' action stays -1 and passes every check below.
@@ -187,10 +187,10 @@ Public Class TR_FrmNewChequeRecD_4
                 Dim TR_GuarantyType_ID_ As Long = -1
                 Dim TR_GuarantyTypeObverse_ID_ As Long = -1
                 If Dt_TR_ChequeRecD.Rows.Count > 0 Then
-                    TR_Fix_ChequeRecAction_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dt_TR_ChequeRecD.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1)
-                    TR_Fix_ChequeType_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dt_TR_ChequeRecD.Rows(0).Item("TR_Fix_ChequeType_ID"), -1)
-                    TR_GuarantyType_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dt_TR_ChequeRecD.Rows(0).Item("TR_GuarantyType_ID"), -1)
-                    TR_GuarantyTypeObverse_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(Dt_TR_ChequeRecD.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
+                    TR_Fix_ChequeRecAction_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dt_TR_ChequeRecD.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1)
+                    TR_Fix_ChequeType_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dt_TR_ChequeRecD.Rows(0).Item("TR_Fix_ChequeType_ID"), -1)
+                    TR_GuarantyType_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dt_TR_ChequeRecD.Rows(0).Item("TR_GuarantyType_ID"), -1)
+                    TR_GuarantyTypeObverse_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dt_TR_ChequeRecD.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
                 End If
 
                 If TR_Fix_ChequeRecAction_ID_ = Enums.TR_Fix_ChequeRecAction.Wu Then
@@ -241,16 +241,16 @@ Public Class TR_FrmNewChequeRecD_4
                     Dim TR_BankAccount_ID_To_ As Long = -1
 
                     If dt_TR_RecPayH.Rows.Count > 0 Then
-                        TR_Coffer_ID_From_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_Coffer_ID_From"), -1)
-                        TR_Fix_RecPayHType_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_Fix_RecPayHType_ID"), -1)
-                        TR_BankAccount_ID_To_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_BankAccount_ID_To"), -1)
+                        TR_Coffer_ID_From_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_Coffer_ID_From"), -1)
+                        TR_Fix_RecPayHType_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_Fix_RecPayHType_ID"), -1)
+                        TR_BankAccount_ID_To_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_BankAccount_ID_To"), -1)
                     End If
 
 
                     Dim TR_Coffer_ID_ As Long = -1
                     Dim dt_TR_ChequeRecH As DataTable = obj_TR_ChequeRecH.Select_By_RowID(TR_ChequeRecH_ID_)
                     If dt_TR_ChequeRecH.Rows.Count > 0 Then
-                        TR_Coffer_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_TR_ChequeRecH.Rows(0).Item("TR_Coffer_ID"), -1)
+                        TR_Coffer_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_TR_ChequeRecH.Rows(0).Item("TR_Coffer_ID"), -1)
                     End If
 
                     Select Case TR_Fix_RecPayHType_ID_
@@ -281,7 +281,7 @@ Public Class TR_FrmNewChequeRecD_4
                     TR_GuarantyTypeObverse_ID_ = -1
                 End If
 
-                Dim RowDesc_ As String = AmirLibrary.AmirValidation.Validating.GetStringValue(SelectedRow_.GetRow.Cells("RowDesc_D").Value, "")
+                Dim RowDesc_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(SelectedRow_.GetRow.Cells("RowDesc_D").Value, "")
 
                 Dim RowGuid_ As String = Functions.Get_UniqueIdentifier.ToString
                 If Not obj_TR_ChequeRecD.Insert_( _
@@ -402,7 +402,7 @@ Public Class TR_FrmNewChequeRecD_4
             Dim TR_Coffer_ID_ As Long = -1
             If dt_TR_RecPayH.Rows.Count > 0 Then
 
-                TR_Coffer_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_Coffer_ID_From"), -1)
+                TR_Coffer_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_Coffer_ID_From"), -1)
             End If
 
             Filters &= "AND (TR_Coffer_ID = " & TR_Coffer_ID_ & ")" & vbCrLf
@@ -441,12 +441,12 @@ Public Class TR_FrmNewChequeRecD_4
             TR_Fix_RecPayHType_ID_ = -1
             TR_BankAccount_ID_To_ = -1
             If dt_TR_RecPayH.Rows.Count > 0 Then
-                TR_RecPayH_DocNo_ = AmirLibrary.AmirValidation.Validating.GetStringValue(dt_TR_RecPayH.Rows(0).Item("DocNo"), "")
+                TR_RecPayH_DocNo_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_TR_RecPayH.Rows(0).Item("DocNo"), "")
 
-                TR_Fix_RecPayType_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_Fix_RecPayType_ID"), -1)
-                TR_Coffer_ID_From_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_Coffer_ID_From"), -1)
-                TR_Fix_RecPayHType_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_Fix_RecPayHType_ID"), -1)
-                TR_BankAccount_ID_To_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_BankAccount_ID_To"), -1)
+                TR_Fix_RecPayType_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_Fix_RecPayType_ID"), -1)
+                TR_Coffer_ID_From_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_Coffer_ID_From"), -1)
+                TR_Fix_RecPayHType_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_Fix_RecPayHType_ID"), -1)
+                TR_BankAccount_ID_To_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_TR_RecPayH.Rows(0).Item("TR_BankAccount_ID_To"), -1)
             End If
             Select Case TR_Fix_RecPayType_ID_
                 Case Enums.TR_Fix_RecPayType.Daryaft

@@ -1,7 +1,7 @@
 Imports ERP_Common
 Imports ERP_Common.PublicVariables
 Imports ERP_Common.Enums
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports System.Data.SqlClient
 Imports ERP_WinFormApp.General.CLS
 Imports ERP_DatabaseLayer.General
@@ -137,7 +137,7 @@ Public Class TR_FrmNewChequeRecD_5
             For Each gv As GridEXSelectedItem In GridEX1.SelectedItems
 
                 ' RowID in the grid row is the cheque header ID. A non-numeric value becomes -1.
-                Dim TR_ChequeRecH_ID As Long = AmirValidation.Validating.GetNumericValue(gv.GetRow().Cells("RowID").Value, -1)
+                Dim TR_ChequeRecH_ID As Long = WelmeviaValidation.Validating.GetNumericValue(gv.GetRow().Cells("RowID").Value, -1)
                 ' The detail row with the highest RowID is treated as the cheque's current state
                 ' and current holder.
                 Dim TR_ChequeRecD_ID As Long = TR_ChequeRecD_.Get_Max_RowID(TR_ChequeRecH_ID)
@@ -148,8 +148,8 @@ Public Class TR_FrmNewChequeRecD_5
                 Dim TR_Fix_ChequeRecAction_ID As Long = -1
                 Dim GN_Person_ID As Long = -1
                 If Tbl_TR_ChequeRecD.Rows.Count > 0 Then
-                    TR_Fix_ChequeRecAction_ID = AmirValidation.Validating.GetNumericValue(Tbl_TR_ChequeRecD.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1)
-                    GN_Person_ID = AmirValidation.Validating.GetNumericValue(Tbl_TR_ChequeRecD.Rows(0).Item("GN_Person_ID"), -1)
+                    TR_Fix_ChequeRecAction_ID = WelmeviaValidation.Validating.GetNumericValue(Tbl_TR_ChequeRecD.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1)
+                    GN_Person_ID = WelmeviaValidation.Validating.GetNumericValue(Tbl_TR_ChequeRecD.Rows(0).Item("GN_Person_ID"), -1)
                 End If
                 ' Cheques whose latest action is one of these states are rejected. Any other
                 ' action falls through and is returned.
@@ -202,16 +202,16 @@ Public Class TR_FrmNewChequeRecD_5
                     Dim TR_Fix_RecPayHType_ID As Integer = -1
                     Dim GN_Person_ID_To As Long = -1
                     If Tbl_TR_RecPayH.Rows.Count > 0 Then
-                        TR_Coffer_ID_From = AmirValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("TR_Coffer_ID_From"), -1)
-                        TR_Fix_RecPayHType_ID = AmirValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("TR_Fix_RecPayHType_ID"), -1)
-                        GN_Person_ID_To = AmirValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("GN_Person_ID_To"), -1)
+                        TR_Coffer_ID_From = WelmeviaValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("TR_Coffer_ID_From"), -1)
+                        TR_Fix_RecPayHType_ID = WelmeviaValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("TR_Fix_RecPayHType_ID"), -1)
+                        GN_Person_ID_To = WelmeviaValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("GN_Person_ID_To"), -1)
                     End If
 
 
                     Dim TR_Coffer_ID As Long = -1
                     Dim Tbl_TR_ChequeRecH As DataTable = TR_ChequeRecH_.Select_By_RowID(TR_ChequeRecH_ID)
                     If Tbl_TR_ChequeRecH.Rows.Count > 0 Then
-                        TR_Coffer_ID = AmirValidation.Validating.GetNumericValue(Tbl_TR_ChequeRecH.Rows(0).Item("TR_Coffer_ID"), -1)
+                        TR_Coffer_ID = WelmeviaValidation.Validating.GetNumericValue(Tbl_TR_ChequeRecH.Rows(0).Item("TR_Coffer_ID"), -1)
                     End If
 
                     ' For a receipt voucher, the cheque's coffer and its latest holder must match
@@ -234,7 +234,7 @@ Public Class TR_FrmNewChequeRecD_5
                 '--------------------------------------------------------------------------------------------------------------
 
 
-                Dim RowDesc As String = AmirValidation.Validating.GetStringValue(gv.GetRow.Cells("RowDesc_D").Value, "")
+                Dim RowDesc As String = WelmeviaValidation.Validating.GetStringValue(gv.GetRow.Cells("RowDesc_D").Value, "")
                 ' The new row is tagged with a fresh identifier so its RowID can be looked up
                 ' right after the insert.
                 Dim UniqueIdentifier As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
@@ -337,8 +337,8 @@ Public Class TR_FrmNewChequeRecD_5
             Dim Tbl_TR_RecPayH As DataTable = TR_RecPayH_.Select_By_RowID(TR_RecPayH_ID_)
             Dim TR_Coffer_ID_From As Long = -1
             If Tbl_TR_RecPayH.Rows.Count > 0 Then
-                TR_Coffer_ID_From = AmirValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("TR_Coffer_ID_From"), -1)
-                GN_Person_ID_ = AmirValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("GN_Person_ID_To"), -1)
+                TR_Coffer_ID_From = WelmeviaValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("TR_Coffer_ID_From"), -1)
+                GN_Person_ID_ = WelmeviaValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("GN_Person_ID_To"), -1)
             End If
 
             ' Limits the list to cheques held in the voucher's source coffer.
@@ -351,14 +351,14 @@ Public Class TR_FrmNewChequeRecD_5
             '----------------------------------------------
             Dim Tbl_Final As DataTable = Tbl.Copy
             For i As Integer = 0 To Tbl_Final.Rows.Count - 1
-                Dim TR_ChequeRecH_ID As Long = AmirValidation.Validating.GetNumericValue(Tbl_Final.Rows(i).Item("RowID"), -1)
+                Dim TR_ChequeRecH_ID As Long = WelmeviaValidation.Validating.GetNumericValue(Tbl_Final.Rows(i).Item("RowID"), -1)
                 '---------------------------------------------------------------
                 Dim TR_ChequeRecD_ As New TR_ChequeRecD
                 Dim TR_ChequeRecD_ID As Long = TR_ChequeRecD_.Get_Max_RowID(TR_ChequeRecH_ID)
                 Dim Tbl_TR_ChequeRecD As DataTable = TR_ChequeRecD_.Select_By_RowID(TR_ChequeRecD_ID)
                 ' Cheques with no detail row are kept in the list.
                 If Tbl_TR_ChequeRecD.Rows.Count > 0 Then
-                    Dim GN_Person_ID As Long = AmirValidation.Validating.GetNumericValue(Tbl_TR_ChequeRecD.Rows(0).Item("GN_Person_ID"), -1)
+                    Dim GN_Person_ID As Long = WelmeviaValidation.Validating.GetNumericValue(Tbl_TR_ChequeRecD.Rows(0).Item("GN_Person_ID"), -1)
                     ' Only cheques whose latest holder is the voucher's target person are kept.
                     If GN_Person_ID <> GN_Person_ID_ Then
                         Tbl.Rows(i).Delete()
@@ -389,11 +389,11 @@ Public Class TR_FrmNewChequeRecD_5
             Dim TR_Fix_RecPayHType_ID As Integer = -1
             Dim GN_Person_ID_To As Long = -1
             If Tbl_TR_RecPayH.Rows.Count > 0 Then
-                DocNo = AmirValidation.Validating.GetStringValue(Tbl_TR_RecPayH.Rows(0).Item("DocNo"), "")
-                TR_Fix_RecPayType_ID = AmirValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("TR_Fix_RecPayType_ID"), -1)
-                TR_Coffer_ID_From = AmirValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("TR_Coffer_ID_From"), -1)
-                TR_Fix_RecPayHType_ID = AmirValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("TR_Fix_RecPayHType_ID"), -1)
-                GN_Person_ID_To = AmirValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("GN_Person_ID_To"), -1)
+                DocNo = WelmeviaValidation.Validating.GetStringValue(Tbl_TR_RecPayH.Rows(0).Item("DocNo"), "")
+                TR_Fix_RecPayType_ID = WelmeviaValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("TR_Fix_RecPayType_ID"), -1)
+                TR_Coffer_ID_From = WelmeviaValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("TR_Coffer_ID_From"), -1)
+                TR_Fix_RecPayHType_ID = WelmeviaValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("TR_Fix_RecPayHType_ID"), -1)
+                GN_Person_ID_To = WelmeviaValidation.Validating.GetNumericValue(Tbl_TR_RecPayH.Rows(0).Item("GN_Person_ID_To"), -1)
             End If
 
             If TR_Fix_RecPayType_ID = Enums.TR_Fix_RecPayType.Received Then

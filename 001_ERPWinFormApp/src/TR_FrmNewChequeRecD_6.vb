@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports ERP_Common
 Imports ERP_DatabaseLayer
 Imports ERP_DatabaseLayer.Treasury
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Public Class TR_FrmNewChequeRecD_6
 
     Public FormMode_ As Enums.FrmNewEditModes = Enums.FrmNewEditModes.None
@@ -158,7 +158,7 @@ Public Class TR_FrmNewChequeRecD_6
             For Each SelectedGridExRow In GridEX1.SelectedItems
 
                 ' RowID in the grid is the cheque header ID. A non-numeric cell gives -1.
-                TR_ChequeRecH_ID_ = CLng(AmirValidation.Validating.GetNumericValue(SelectedGridExRow.GetRow().Cells("RowID").Value, -1))
+                TR_ChequeRecH_ID_ = CLng(WelmeviaValidation.Validating.GetNumericValue(SelectedGridExRow.GetRow().Cells("RowID").Value, -1))
                 ' The newest detail row of the header holds the cheque's current status and bank
                 ' account.
                 TR_ChequeRecD_LastRowID = TR_ChequeRecD_.Get_Max_RowID(TR_ChequeRecH_ID_)
@@ -170,8 +170,8 @@ Public Class TR_FrmNewChequeRecD_6
                 TR_BankAccountID = -1
 
                 If dt_.Rows.Count > 0 Then
-                    TR_Fix_ChequeRecAction_ID = CLng(AmirValidation.Validating.GetNumericValue(dt_.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1))
-                    TR_BankAccountID = CLng(AmirValidation.Validating.GetNumericValue(dt_.Rows(0).Item("TR_BankAccount_ID"), -1))
+                    TR_Fix_ChequeRecAction_ID = CLng(WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1))
+                    TR_BankAccountID = CLng(WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(0).Item("TR_BankAccount_ID"), -1))
                 End If
 
                 ' Statuses 1, 2, 3, 4, 6, 7, 8, 9 and 10 stop the whole batch. Any other value
@@ -216,7 +216,7 @@ Public Class TR_FrmNewChequeRecD_6
                     Exit Try
                 End If
 
-                RowDesc_ = AmirValidation.Validating.GetStringValue(SelectedGridExRow.GetRow().Cells("RowDesc_D").Value, "")
+                RowDesc_ = WelmeviaValidation.Validating.GetStringValue(SelectedGridExRow.GetRow().Cells("RowDesc_D").Value, "")
                 UniqueIdentifier = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString
 
                 ' The return row keeps the bank account from the cheque's last detail row, so it

@@ -1,5 +1,5 @@
 Imports ERP_DatabaseLayer
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports ERP_Common
 Public Class TR_FrmNewChequeRecD_7
     Public FormMode_ As Enums.FrmNewEditModes = Enums.FrmNewEditModes.New_Mode
@@ -115,7 +115,7 @@ Public Class TR_FrmNewChequeRecD_7
             ' Every selected cheque goes through the same transaction, so one refused or failed
             ' row leaves the whole batch unsaved.
             For Each Row_ As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim TR_ChequeRecH_ID As Long = CType(AmirValidation.Validating.GetNumericValue(Row_.GetRow.Cells("RowID").Value, -1), Long)
+                Dim TR_ChequeRecH_ID As Long = CType(WelmeviaValidation.Validating.GetNumericValue(Row_.GetRow.Cells("RowID").Value, -1), Long)
                 Dim TR_ChequeRecD_ID As Long = Nothing
                 Dim TR_ChequeRecAction_ID As Long = -1
                 Dim TR_BankAccount_ID As Long = -1
@@ -126,10 +126,10 @@ Public Class TR_FrmNewChequeRecD_7
                 ' With no detail row the action stays -1, matches none of the refused values below
                 ' and goes ahead, as does action 5.
                 If dt_ChequeRecD.Rows.Count > 0 Then
-                    TR_ChequeRecAction_ID = CType(AmirValidation.Validating.GetNumericValue(dt_ChequeRecD.Rows(0)("TR_Fix_ChequeRecAction_ID"), -1), Long)
+                    TR_ChequeRecAction_ID = CType(WelmeviaValidation.Validating.GetNumericValue(dt_ChequeRecD.Rows(0)("TR_Fix_ChequeRecAction_ID"), -1), Long)
                     ' The bank account is carried over from the latest detail row so the new row
                     ' stays on the account the cheque was deposited to.
-                    TR_BankAccount_ID = CType(AmirValidation.Validating.GetNumericValue(dt_ChequeRecD.Rows(0)("TR_BankAccount_ID"), -1), Long)
+                    TR_BankAccount_ID = CType(WelmeviaValidation.Validating.GetNumericValue(dt_ChequeRecD.Rows(0)("TR_BankAccount_ID"), -1), Long)
                 End If
                 If TR_ChequeRecAction_ID = 1 Then
                     Err_.ErrDesc = "چک انتخاب شده در وضعیت وصول نشده می باشد، امکان ادامه عملیات وجود ندارد"
@@ -172,7 +172,7 @@ Public Class TR_FrmNewChequeRecD_7
                     Exit Try
                 End If
 
-                Dim RowDesc_D As String = AmirValidation.Validating.GetStringValue(Row_.GetRow.Cells("RowDesc_D").Value, "")
+                Dim RowDesc_D As String = WelmeviaValidation.Validating.GetStringValue(Row_.GetRow.Cells("RowDesc_D").Value, "")
                 ' Insert_ reports only success, so this key is the only way to find the new detail
                 ' row's ID afterwards.
                 Dim UniqueIdentifier As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString

@@ -1,8 +1,8 @@
 Imports ERP_Common.Enums
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary
-Imports AmirLibrary.FarsiDate
-Imports AmirLibrary.AmirValidation.Validating
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.FarsiDate
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
 Imports ERP_DatabaseLayer.General.Functions
 
 Public Class TR_FrmNewChequeRecD_8

@@ -104,14 +104,14 @@ Public Class TR_FrmNewCoffer
     Private Function Validating_() As Boolean
         Dim TR_Coffer As New ERP_DatabaseLayer.Treasury.TR_Coffer
         'بررسی لزوم وارد کردن فیلدهای ضروری
-        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim) : txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
-        txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowName.Text) : txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
-        If txtRowName.Text.Trim = "" Then AmirLibrary.Msg.Err("نام صندوق را وارد کنید", "خطا") : txtRowName.Focus() : Return False
-        If Not TR_Coffer.IsUnique_RowName(txtRowName.Text.Trim, RowID_) Then AmirLibrary.Msg.Err("نام صندوق تکراری می باشد", "خطا") : txtRowName.Focus() : Return False
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim) : txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowName.Text) : txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
+        If txtRowName.Text.Trim = "" Then WelmeviaLibrary.Msg.Err("نام صندوق را وارد کنید", "خطا") : txtRowName.Focus() : Return False
+        If Not TR_Coffer.IsUnique_RowName(txtRowName.Text.Trim, RowID_) Then WelmeviaLibrary.Msg.Err("نام صندوق تکراری می باشد", "خطا") : txtRowName.Focus() : Return False
         ' A zero balance always ends up with type Zero, while a positive balance must have a type
         ' other than Zero.
-        If ucmRemainedTot.Value < 0 Then AmirLibrary.Msg.Err("مانده اول دوره صحیح نمی باشد", "خطا") : ucmRemainedTot.Focus() : Return False
-        If ucmRemainedTot.Value > 0 And cboAC_Fix_RemainedType.SelectedValue = Enums.AC_Fix_RemainedType.Zero Then AmirLibrary.Msg.Err("نوع مانده اول دوره را مشخص سازید", "خطا") : cboAC_Fix_RemainedType.Focus() : Return False
+        If ucmRemainedTot.Value < 0 Then WelmeviaLibrary.Msg.Err("مانده اول دوره صحیح نمی باشد", "خطا") : ucmRemainedTot.Focus() : Return False
+        If ucmRemainedTot.Value > 0 And cboAC_Fix_RemainedType.SelectedValue = Enums.AC_Fix_RemainedType.Zero Then WelmeviaLibrary.Msg.Err("نوع مانده اول دوره را مشخص سازید", "خطا") : cboAC_Fix_RemainedType.Focus() : Return False
         If ucmRemainedTot.Value = 0 Then cboAC_Fix_RemainedType.SelectedValue = Enums.AC_Fix_RemainedType.Zero
         Return True
     End Function
@@ -141,7 +141,7 @@ Public Class TR_FrmNewCoffer
             End If
 
             ' This local RowID_ hides the field, so the form's RowID_ is not changed by an insert.
-            Dim RowID_ As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_Coffer", UniqIdentifier_), -1)
+            Dim RowID_ As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_Coffer", UniqIdentifier_), -1)
 
             AC_ucAccountTreeForOtherParts1.OtherParts_RowID = RowID_
             ' The account links are written in the same transaction, so they are committed
@@ -204,10 +204,10 @@ Public Class TR_FrmNewCoffer
         DT_ = TR_Coffer.Select_By_RowID(RowID_)
 
         If DT_.Rows.Count > 0 Then
-            txtRowName.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_.Rows(0).Item("RowName"), "") : txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(DT_.Rows(0).Item("RowDesc"), "")
-            chkIsActive.Checked = AmirLibrary.AmirValidation.Validating.GetBooleanValue(DT_.Rows(0).Item("IsActive"), False)
-            ucmRemainedTot.Value = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_.Rows(0).Item("RemainedTot"), 0)
-            cboAC_Fix_RemainedType.SelectedValue = AmirLibrary.AmirValidation.Validating.GetNumericValue(DT_.Rows(0).Item("AC_Fix_RemainedType_ID"), 1)
+            txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_.Rows(0).Item("RowName"), "") : txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT_.Rows(0).Item("RowDesc"), "")
+            chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(DT_.Rows(0).Item("IsActive"), False)
+            ucmRemainedTot.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_.Rows(0).Item("RemainedTot"), 0)
+            cboAC_Fix_RemainedType.SelectedValue = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_.Rows(0).Item("AC_Fix_RemainedType_ID"), 1)
         End If
 
         DT_ = Nothing : TR_Coffer = Nothing

@@ -90,14 +90,14 @@ Public Class TR_FrmNewDraft
                 Dim i As Integer
                 For i = 0 To AC_ucAutoDoc1.GridEX1.RowCount - 1
                     '--------------------------------------------------------------------------------
-                    If AmirLibrary.AmirValidation.Validating.GetNumericValue(AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("AutoDoc_Recognition").Value, -1) = 1 Then    'تفضیلی  
+                    If WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("AutoDoc_Recognition").Value, -1) = 1 Then    'تفضیلی  
                         AC_ucAutoDoc1.GridEX1.GetRow(i).BeginEdit()
                         AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("BedTot").Value = ucTot.Value
                         AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("BesTot").Value = 0
                         AC_ucAutoDoc1.GridEX1.GetRow(i).EndEdit()
                     End If
                     '--------------------------------------------------------------------------------
-                    If AmirLibrary.AmirValidation.Validating.GetNumericValue(AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("AutoDoc_Recognition").Value, -1) = 2 Then    'تفضیلی بستانکار
+                    If WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("AutoDoc_Recognition").Value, -1) = 2 Then    'تفضیلی بستانکار
                         AC_ucAutoDoc1.GridEX1.GetRow(i).BeginEdit()
                         AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("BedTot").Value = 0
                         AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("BesTot").Value = ucTot.Value
@@ -191,13 +191,13 @@ Public Class TR_FrmNewDraft
         Dim GN_AppSetting As New ERP_DatabaseLayer.General.GN_AppSetting
         Dim IsAC_AutoDoc_TR As Boolean = GN_AppSetting.Get_IsAC_AutoDoc_TR()
         '-------------------------------------------------------
-        Me.txtSerial.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(Me.txtSerial.Text.Trim())
-        Me.txtBabat.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(Me.txtBabat.Text.Trim())
-        Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim())
+        Me.txtSerial.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtSerial.Text.Trim())
+        Me.txtBabat.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtBabat.Text.Trim())
+        Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim())
         '-------------------------------------------------------
-        Me.txtSerial.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(Me.txtSerial.Text.Trim())
-        Me.txtBabat.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(Me.txtBabat.Text.Trim())
-        Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetFarsi(Me.txtRowDesc.Text.Trim())
+        Me.txtSerial.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Me.txtSerial.Text.Trim())
+        Me.txtBabat.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Me.txtBabat.Text.Trim())
+        Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Me.txtRowDesc.Text.Trim())
         '-------------------------------------------------------
         Select Case FormMode_
             Case ERP_Common.Enums.FrmNewEditModes.AddNew
@@ -207,37 +207,37 @@ Public Class TR_FrmNewDraft
         End Select
         '-------------------------------------------------------
         If Me.ucfTR_BankAccount.ReturnId = -1 Then
-            AmirLibrary.Msg.Err("حساب بانکی را انتخاب کنید", "خطا")
+            WelmeviaLibrary.Msg.Err("حساب بانکی را انتخاب کنید", "خطا")
             Me.ucfTR_BankAccount.Focus()
             Return False
         End If
         '-------------------------------------------------------
         If Me.ucfGN_Person.ReturnId = -1 Then
-            AmirLibrary.Msg.Err("واریز کننده را انتخاب کنید", "خطا")
+            WelmeviaLibrary.Msg.Err("واریز کننده را انتخاب کنید", "خطا")
             Me.ucfGN_Person.Focus()
             Return False
         End If
         '-------------------------------------------------------
         If Me.txtSerial.Text.Trim() = "" Then
-            AmirLibrary.Msg.Err("شماره حواله را وارد کنید", "خطا")
+            WelmeviaLibrary.Msg.Err("شماره حواله را وارد کنید", "خطا")
             Me.txtSerial.Focus()
             Return False
         End If
         '-------------------------------------------------------
-        If AmirLibrary.FarsiDate.Test_Date(Me.ucFDate1.Value) <> "" Then
-            AmirLibrary.Msg.Err(AmirLibrary.FarsiDate.Test_Date(Me.ucFDate1.Value), "خطا")
+        If WelmeviaLibrary.FarsiDate.Test_Date(Me.ucFDate1.Value) <> "" Then
+            WelmeviaLibrary.Msg.Err(WelmeviaLibrary.FarsiDate.Test_Date(Me.ucFDate1.Value), "خطا")
             Me.ucFDate1.Focus()
             Return False
         End If
         '-------------------------------------------------------
-        If AmirLibrary.FarsiDate.Test_Date(Me.ucFDate2.Value) <> "" Then
-            AmirLibrary.Msg.Err(AmirLibrary.FarsiDate.Test_Date(Me.ucFDate2.Value), "خطا")
+        If WelmeviaLibrary.FarsiDate.Test_Date(Me.ucFDate2.Value) <> "" Then
+            WelmeviaLibrary.Msg.Err(WelmeviaLibrary.FarsiDate.Test_Date(Me.ucFDate2.Value), "خطا")
             Me.ucFDate2.Focus()
             Return False
         End If
         '-------------------------------------------------------
         If Me.ucTot.Value <= 0 Then
-            AmirLibrary.Msg.Err("مبلغ صحیح نمی باشد", "خطا")
+            WelmeviaLibrary.Msg.Err("مبلغ صحیح نمی باشد", "خطا")
             Me.ucTot.Focus()
             Return False
         End If
@@ -251,7 +251,7 @@ Public Class TR_FrmNewDraft
             Dim AC_DocH_ID As Long = -1
             AC_DocH_ID = AC_DocD.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.TR_Draft, Me.RowID_)
             If AC_DocH_ID <> -1 Then
-                AmirLibrary.Msg.Err("در حین ویرایش برای برگه انتخاب شده سند حسابداری صادره شده است " _
+                WelmeviaLibrary.Msg.Err("در حین ویرایش برای برگه انتخاب شده سند حسابداری صادره شده است " _
                                     & "،در حال حاضر امکان ویرایش وجود ندارد" _
                                     & vbNewLine _
                                     & "جهت ویرایش این برگه مجددآ آنرا برای ویرایش انتخاب نمایید", "خطا")
@@ -297,7 +297,7 @@ Public Class TR_FrmNewDraft
                 ' A step that already has a RecordRowID was done by an earlier save. Refusing here
                 ' keeps one slip per workflow step.
                 If dtProcessStep.Rows.Count > 0 Then
-                    Dim RecordRowID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(dtProcessStep.Rows(0).Item("RecordRowID"), -1)
+                    Dim RecordRowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dtProcessStep.Rows(0).Item("RecordRowID"), -1)
                     If RecordRowID <> -1 Then
                         With ERP_Common.PublicVariables.Err_
                             .ErrDesc = "این کار قبلآ انجام شده است" _
@@ -424,17 +424,17 @@ Ok_:
         Dim dt As New DataTable
         dt = DT_.Select_By_RowID(Me.RowID_)
         If dt.Rows.Count > 0 Then
-            Me.txtRowDesc.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
-            Me.txtBabat.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("Babat"), "")
-            Me.ucTot.Value = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("Tot"), 0)
+            Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
+            Me.txtBabat.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("Babat"), "")
+            Me.ucTot.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("Tot"), 0)
             '----------------------------------------------------------------------------------------------
-            Me.ucfTR_BankAccount.ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("TR_BankAccount_ID"), -1)
-            Me.ucfGN_Person.ID = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("GN_Person_ID"), -1)
+            Me.ucfTR_BankAccount.ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("TR_BankAccount_ID"), -1)
+            Me.ucfGN_Person.ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("GN_Person_ID"), -1)
             '----------------------------------------------------------------------------------------------
-            Me.ucFDate1.Value = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("FDate1"), "")
-            Me.ucFDate2.Value = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("FDate2"), "")
+            Me.ucFDate1.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("FDate1"), "")
+            Me.ucFDate2.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("FDate2"), "")
             '----------------------------------------------------------------------------------------------
-            Me.txtSerial.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("Serial"), "")
+            Me.txtSerial.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("Serial"), "")
             '----------------------------------------------------------------------------------------------
         End If
         '---------------------------------------------      
@@ -460,8 +460,8 @@ Ok_:
             Case ERP_Common.Enums.FrmNewEditModes.AddNew
                 Me.Text = "افزودن حواله واریزی به بانک"
                 ' New slips start with today's date as both the entry date and the slip date.
-                Me.ucFDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
-                Me.ucFDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
+                Me.ucFDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+                Me.ucFDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
                 Me.AC_ucAutoDoc1.Visible = False
                 ' The voucher grid is hidden in AddNew, and the form shrinks by the grid's height
                 ' so no empty space remains.
@@ -565,7 +565,7 @@ Ok_:
                     Dim DT_ As New ERP_DatabaseLayer.Treasury.TR_Draft
                     Dim dt As DataTable = DT_.Select_By_RowID(Me.RowID_)
                     If dt.Rows.Count > 0 Then
-                        TR_BankAccount_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("TR_BankAccount_ID"), -1)
+                        TR_BankAccount_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("TR_BankAccount_ID"), -1)
                     End If
                     ' If the slip is not found, the id stays -1 and only active accounts match.
                     WhereCluase_ += "AND ((IsActive=1) OR (RowID = " & TR_BankAccount_ID_ & "))" + vbNewLine
@@ -592,7 +592,7 @@ Ok_:
                     Dim DT_ As New ERP_DatabaseLayer.Treasury.TR_Draft
                     Dim dt As DataTable = DT_.Select_By_RowID(Me.RowID_)
                     If dt.Rows.Count > 0 Then
-                        GN_Person_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("GN_Person_ID"), -1)
+                        GN_Person_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("GN_Person_ID"), -1)
                     End If
                     WhereCluase_ += "AND ((IsActive=1) OR (RowID = " & GN_Person_ID_ & "))" + vbNewLine
             End Select
@@ -670,7 +670,7 @@ Ok_:
             Dim dt As DataTable = GN_Person.Select_By_RowID(GN_Person_ID)
             If dt.Rows.Count > 0 Then
                 ' A depositor that is not found leaves the float account at -1.
-                AC_AccountFloat_ID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(dt.Rows(0).Item("AC_AccountFloat_ID"), -1)
+                AC_AccountFloat_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("AC_AccountFloat_ID"), -1)
             End If
             '---------------------------------------------------------
             Dim AC_AccountTree_ForOtherParts As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts

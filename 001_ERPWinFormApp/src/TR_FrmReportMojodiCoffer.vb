@@ -7,8 +7,8 @@ Imports ERP_Common
 Imports ERP_Common.Enums
 Imports ERP_Common.PublicVariables
 
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 
 ''' <summary>
 ''' Shows the movements and running balance of one cash box over a date range, with optional

@@ -2,8 +2,8 @@ Imports System.Data.SqlClient
 Imports System.Security.Cryptography
 Imports DevComponents.DotNetBar
 
-Imports AmirLibrary.FarsiDate
-Imports AmirLibrary.AmirValidation.Validating
+Imports WelmeviaLibrary.FarsiDate
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
 Imports System.Data.SqlClient.SqlException
 
 Imports ERP_Common.PublicVariables
@@ -152,8 +152,8 @@ Public Class TR_FrmReturnDraft
         End If
 
 
-        UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
-        UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
         Call Fill_Combo()
         ' Set before Fill_Grid so the first load has a defined sort column.
         cboFDate.SelectedIndex = 0

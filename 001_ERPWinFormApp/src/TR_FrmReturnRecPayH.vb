@@ -1,5 +1,5 @@
 Imports Janus.Windows.GridEX
-Imports AmirLibrary.AmirValidation.Validating
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
 
 ''' <summary>
 ''' Caller sets TR_Fix_RecPayType_ID_, GN_Person_ID_ and IsShowMaximized before showing the form,
@@ -166,8 +166,8 @@ Public Class TR_FrmReturnRecPayH
                 Me.GridEX1.CurrentTable.Columns("PersonName").Caption = "نام تحویل دهنده"
         End Select
 
-        Me.UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
-        Me.UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
+        Me.UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+        Me.UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
 
         Fill_Combo()
         Dim strWhere As String

@@ -1,6 +1,6 @@
 Imports Janus.Windows.GridEX
 Imports System.Data.SqlClient
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_Common
 Imports ERP_DatabaseLayer.General.Functions
 
@@ -288,7 +288,7 @@ Public Class TR_FrmSelectBankAccount
         If IsAccess(13001, True) = False Then Exit Sub
         Dim SelectedCount As Integer = GridEX1.SelectedItems.Count
         If SelectedCount = 0 Then Exit Sub
-        If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
+        If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
 
         Dim cn As New SqlConnection(PublicVariables.CnString)
         Dim DeletedRowCount As Integer = 0
@@ -331,7 +331,7 @@ Public Class TR_FrmSelectBankAccount
                 tr.Commit()
                 If DeletedRowCount > 0 Then
                     Fill_Grid()
-                    AmirLibrary.Msg.Info("تعداد " & DeletedRowCount.ToString & " رکورد حذف گردید ")
+                    WelmeviaLibrary.Msg.Info("تعداد " & DeletedRowCount.ToString & " رکورد حذف گردید ")
                 End If
             Else
                 tr.Rollback()

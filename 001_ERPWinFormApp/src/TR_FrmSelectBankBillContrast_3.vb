@@ -4,7 +4,7 @@ Imports ERP_Common.PublicVariables
 Imports ERP_DatabaseLayer.Treasury
 Imports ERP_Common.Enums
 Imports ERP_DatabaseLayer.General
-Imports AmirLibrary
+Imports WelmeviaLibrary
 
 Public Class TR_FrmSelectBankBillContrast_3
 
@@ -193,7 +193,7 @@ Public Class TR_FrmSelectBankBillContrast_3
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
 
         ' GetNumericValue gives -1 when the cell is empty or not numeric.
-        current_RowID = CLng(AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        current_RowID = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
     End Sub
     Private Sub SetFastReportDataTable()
         ' Works on a copy so that removing columns leaves the bound grid table untouched. Every
@@ -237,7 +237,7 @@ Public Class TR_FrmSelectBankBillContrast_3
         Dim TR_BankBillContrast_ As TR_BankBillContrast
         Dim RowID As Int64 = -1
         If GridEX1.RowCount > 0 AndAlso Not IsNothing(GridEX1.CurrentRow) AndAlso GridEX1.CurrentRow.RowIndex > -1 Then
-            RowID = CLng(AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            RowID = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
         End If
         TR_BankBillContrast_ = New TR_BankBillContrast
         dt2 = TR_BankBillContrast_.Select_All_2(RowID, "")
@@ -249,8 +249,8 @@ Public Class TR_FrmSelectBankBillContrast_3
         If GridEX2.CurrentRow.RowIndex < 0 Then Exit Sub
         ' The lower grid's document is opened by RowID_Khazane, not by its own RowID. The type id
         ' below picks the edit form, and a type not listed opens nothing.
-        Dim rID As Int64 = CLng(AmirValidation.Validating.GetNumericValue(GridEX2.CurrentRow.Cells("RowID_Khazane").Value, -1))
-        Dim TR_Fix_AffectedInBankType_ID As Int64 = CLng(AmirValidation.Validating.GetNumericValue(GridEX2.CurrentRow.Cells("TR_Fix_AffectedInBankType_ID").Value, -1))
+        Dim rID As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX2.CurrentRow.Cells("RowID_Khazane").Value, -1))
+        Dim TR_Fix_AffectedInBankType_ID As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX2.CurrentRow.Cells("TR_Fix_AffectedInBankType_ID").Value, -1))
 
         Select Case TR_Fix_AffectedInBankType_ID
             Case 102 'TR_ChequeRecD
@@ -311,7 +311,7 @@ Public Class TR_FrmSelectBankBillContrast_3
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' Opens the bank statement line itself in edit mode as a non-modal form.
-        Dim rID As Int64 = CLng(AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        Dim rID As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
         Dim frm As New TR_FrmNewBankBill
 
         With frm
@@ -350,21 +350,21 @@ Public Class TR_FrmSelectBankBillContrast_3
         End With
         Try
             For Each row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim rid_ As Int64 = CLng(AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1))
+                Dim rid_ As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1))
                 Dim dt As DataTable = ac.Select_All_2(rid_, "")
                 For i As Integer = 0 To dt.Rows.Count - 1
-                    Dim TR_BankTransaction_ID As Int64 = CLng(AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_BankTransaction_ID"), -1))
-                    Dim TR_Draft_ID As Int64 = CLng(AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_Draft_ID"), -1))
-                    Dim TR_ChequeRecD_ID As Int64 = CLng(AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_ChequeRecD_ID"), -1))
-                    Dim TR_BankToBank_ID As Int64 = CLng(AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_BankToBank_ID"), -1))
-                    Dim TR_ChequePayD_ID As Int64 = CLng(AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_ChequePayD_ID"), -1))
-                    Dim TR_BankTransaction_2_ID As Int64 = CLng(AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_BankTransaction_2_ID"), -1))
-                    Dim TR_Fix_AffectedInBankType_ID As Int32 = CInt(AmirValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_Fix_AffectedInBankType_ID"), -1))
+                    Dim TR_BankTransaction_ID As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_BankTransaction_ID"), -1))
+                    Dim TR_Draft_ID As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_Draft_ID"), -1))
+                    Dim TR_ChequeRecD_ID As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_ChequeRecD_ID"), -1))
+                    Dim TR_BankToBank_ID As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_BankToBank_ID"), -1))
+                    Dim TR_ChequePayD_ID As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_ChequePayD_ID"), -1))
+                    Dim TR_BankTransaction_2_ID As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_BankTransaction_2_ID"), -1))
+                    Dim TR_Fix_AffectedInBankType_ID As Int32 = CInt(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("TR_Fix_AffectedInBankType_ID"), -1))
 
                     Dim dt_ As DataTable = ac.Select_All_1(TR_BankTransaction_ID, TR_Draft_ID, TR_ChequeRecD_ID, TR_BankToBank_ID, TR_ChequePayD_ID, TR_BankTransaction_2_ID, "")
 
                     For j As Integer = 0 To dt_.Rows.Count - 1
-                        Dim RowID As Int64 = CLng(AmirValidation.Validating.GetNumericValue(dt_.Rows(j).Item("RowID"), -1))
+                        Dim RowID As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(j).Item("RowID"), -1))
 
                         If ac.Delete_(RowID) = False Then
                             IsErr = True

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-Imports AmirLibrary.Msg
+Imports WelmeviaLibrary.Msg
 Imports ERP_Common.PublicVariables
 
 
@@ -234,7 +234,7 @@ Public Class TR_FrmSelectBankTransactionType
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' Gives -1 when the cell value is not numeric.
-        current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -314,7 +314,7 @@ Public Class TR_FrmSelectBankTransactionType
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit
             ' -1 is passed when the RowID cell is not numeric.
-            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -326,7 +326,7 @@ Public Class TR_FrmSelectBankTransactionType
         With frm
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View
-            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -343,7 +343,7 @@ Public Class TR_FrmSelectBankTransactionType
         ' The count also sets the progress bar maximum, so each processed row moves it one step.
         Dim SelectedItemsCount As Integer = GridEX1.SelectedItems.Count
         If SelectedItemsCount = 0 Then Exit Sub
-        If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
+        If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
 
         Dim cn As New SqlConnection(CnString)
         Dim TotalSucceeded As Integer = 0
@@ -368,10 +368,10 @@ Public Class TR_FrmSelectBankTransactionType
             For Each thisrow As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
                 ' This local hides the form-level current_RowID, so the loop does not disturb the
                 ' row Fill_Grid restores.
-                Dim current_RowID As Int64 = AmirLibrary.AmirValidation.Validating.GetNumericValue(thisrow.GetRow.Cells("RowID").Value, -1)
+                Dim current_RowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(thisrow.GetRow.Cells("RowID").Value, -1)
 
                 'Delete in TR_BankTransactionType table
-                If O_TR_BankTransactionType.Delete_(AmirLibrary.AmirValidation.Validating.GetNumericValue(current_RowID, -1)) Then
+                If O_TR_BankTransactionType.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(current_RowID, -1)) Then
                     TotalSucceeded += 1
                 Else
                     ErrorOccured = True
@@ -415,7 +415,7 @@ Public Class TR_FrmSelectBankTransactionType
             ' After a failure the grid is left on the row that failed.
             If ErrorOccured = False And TotalSucceeded > 0 Then
                 Fill_Grid()
-                AmirLibrary.Msg.Info("تعداد " & TotalSucceeded.ToString & " رکورد حذف گردید ")
+                WelmeviaLibrary.Msg.Info("تعداد " & TotalSucceeded.ToString & " رکورد حذف گردید ")
             End If
             ProgressBarItem1.Visible = False
         End Try

@@ -1,7 +1,7 @@
 Imports DevComponents.AdvTree
 Imports ERP_DatabaseLayer
 Imports ERP_Common
-Imports AmirLibrary
+Imports WelmeviaLibrary
 Imports System.Drawing.Printing
 Imports ERP_WinFormApp.Workflow.Graph
 
@@ -83,7 +83,7 @@ Public Class WF_WorkflowGraph
                 txtFunctionTypeName.Text = Nodes(index).FunctionTypeName
 
                 ' The dtNodes row index equals the Nodes index here.
-                Node_RowID = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(dtNodes(index).Item("Node_RowID"), -1))
+                Node_RowID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dtNodes(index).Item("Node_RowID"), -1))
                 Exit For
 
             End If
@@ -115,9 +115,9 @@ Public Class WF_WorkflowGraph
         ' Links are drawn before nodes, so the ellipses cover the line ends.
         For i = 0 To dtRelation.Rows.Count - 1
 
-            Node_RowID_Left_CLng = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(dtRelation.Rows(i).Item("Node_RowID_Left"), -1))
-            Node_RowID_Right_CLng = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(dtRelation.Rows(i).Item("Node_RowID_Right"), -1))
-            IsCycle_ = AmirValidation.Validating.GetBooleanValue(dtRelation.Rows(i).Item("IsCycle"), False)
+            Node_RowID_Left_CLng = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dtRelation.Rows(i).Item("Node_RowID_Left"), -1))
+            Node_RowID_Right_CLng = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dtRelation.Rows(i).Item("Node_RowID_Right"), -1))
+            IsCycle_ = WelmeviaValidation.Validating.GetBooleanValue(dtRelation.Rows(i).Item("IsCycle"), False)
 
             IndexLeft_ = Get_Node_ArrayIndex_By_NodeRowID(Node_RowID_Left_CLng)
             IndexRight_ = Get_Node_ArrayIndex_By_NodeRowID(Node_RowID_Right_CLng)
@@ -131,7 +131,7 @@ Public Class WF_WorkflowGraph
 
             Dim WF_Fix_AcceptCondition_ID_ As Integer
 
-            WF_Fix_AcceptCondition_ID_ = Convert.ToInt32(AmirValidation.Validating.GetNumericValue(dtRelation.Rows(i).Item("WF_Fix_AcceptCondition_ID"), -1))
+            WF_Fix_AcceptCondition_ID_ = Convert.ToInt32(WelmeviaValidation.Validating.GetNumericValue(dtRelation.Rows(i).Item("WF_Fix_AcceptCondition_ID"), -1))
 
             If IsCycle_ = False Then
 
@@ -275,7 +275,7 @@ Public Class WF_WorkflowGraph
 
             ' The hidden txtSelectedNodeRowID holds the selection. A matching node gets a tomato
             ' outline and underline.
-            If AmirValidation.Validating.GetNumericValue(dtNodes(index).Item("Node_RowID"), -1) = AmirValidation.Validating.GetNumericValue(txtSelectedNodeRowID.Text, -1) Then
+            If WelmeviaValidation.Validating.GetNumericValue(dtNodes(index).Item("Node_RowID"), -1) = WelmeviaValidation.Validating.GetNumericValue(txtSelectedNodeRowID.Text, -1) Then
 
                 e.Graphics.DrawLine(Pens.Tomato, New Point(Nodes(index).Get_Rectangle.X, Nodes(index).Get_Rectangle.Bottom + 6), New Point(Nodes(index).Get_Rectangle.Right, Nodes(index).Get_Rectangle.Bottom + 6))
 
@@ -293,7 +293,7 @@ Public Class WF_WorkflowGraph
         Try
 
             btnViewSelectedNodesGraph.Enabled = False
-            Dim NodeRowID_ As Long = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(txtSelectedNodeRowID.Text, -1))
+            Dim NodeRowID_ As Long = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(txtSelectedNodeRowID.Text, -1))
 
             ' Only positive ids enable the button, but the next-steps query still runs for -1. Any
             ' exception leaves the button disabled.
@@ -318,7 +318,7 @@ Public Class WF_WorkflowGraph
         Try
             Dim RowID_ As Long
 
-            RowID_ = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(txtSelectedNodeRowID.Text, -1))
+            RowID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(txtSelectedNodeRowID.Text, -1))
 
             If RowID_ = -1 Then Exit Sub
 
@@ -480,7 +480,7 @@ Public Class WF_WorkflowGraph
             Dim dr() As DataRow = dtNodes.Select("Node_RowID = '" & Node_RowID_ & "' ")
 
             If dr.Length > 0 Then
-                Select_dtNodes_Node_Level = Convert.ToInt32(AmirValidation.Validating.GetNumericValue(dr(0).Item("Node_Level"), -1))
+                Select_dtNodes_Node_Level = Convert.ToInt32(WelmeviaValidation.Validating.GetNumericValue(dr(0).Item("Node_Level"), -1))
             End If
 
         Catch ex As Exception
@@ -496,9 +496,9 @@ Public Class WF_WorkflowGraph
 
             For index = 0 To dtNodes.Rows.Count - 1
 
-                If AmirValidation.Validating.GetBooleanValue(dtNodes.Rows(index).Item("IsSearched"), False) = False Then
+                If WelmeviaValidation.Validating.GetBooleanValue(dtNodes.Rows(index).Item("IsSearched"), False) = False Then
 
-                    Get_Node_RowID_ForSearch = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(dtNodes.Rows(index).Item("Node_RowID"), -1))
+                    Get_Node_RowID_ForSearch = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dtNodes.Rows(index).Item("Node_RowID"), -1))
                     Exit Function
 
                 End If
@@ -518,7 +518,7 @@ Public Class WF_WorkflowGraph
 
             For index = 0 To dtNodes.Rows.Count - 1
 
-                If AmirValidation.Validating.GetNumericValue(dtNodes.Rows(index).Item("Node_RowID"), -1) = Node_RowID_ Then
+                If WelmeviaValidation.Validating.GetNumericValue(dtNodes.Rows(index).Item("Node_RowID"), -1) = Node_RowID_ Then
                     IsExist_Node_RowID = True
                     Exit For
                 End If
@@ -542,7 +542,7 @@ Public Class WF_WorkflowGraph
 
             For index = 0 To dtNodes.Rows.Count - 1
 
-                If AmirValidation.Validating.GetNumericValue(dtNodes.Rows(index).Item("Node_RowID"), -1) = Node_RowID_ Then
+                If WelmeviaValidation.Validating.GetNumericValue(dtNodes.Rows(index).Item("Node_RowID"), -1) = Node_RowID_ Then
                     Get_Node_ArrayIndex_By_NodeRowID = index
                     Exit For
                 End If
@@ -576,7 +576,7 @@ Public Class WF_WorkflowGraph
                 ' links is never flagged.
                 For index = 0 To dtRelation.Rows.Count - 1
 
-                    If AmirValidation.Validating.GetNumericValue(dtRelation.Rows(index).Item("Node_RowID_Left"), -1) = Node_RowID_Right_ Then
+                    If WelmeviaValidation.Validating.GetNumericValue(dtRelation.Rows(index).Item("Node_RowID_Left"), -1) = Node_RowID_Right_ Then
                         IsCycle_ = True
                         Exit For
                     End If
@@ -604,7 +604,7 @@ Public Class WF_WorkflowGraph
 
             For index = 0 To dtRelation.Rows.Count - 1
 
-                If (AmirValidation.Validating.GetNumericValue(dtRelation.Rows(index).Item("Node_RowID_Left"), -1) = Node_RowID_Left_ And (AmirValidation.Validating.GetNumericValue(dtRelation.Rows(index).Item("Node_RowID_Right"), -1) = Node_RowID_Right_)) Then
+                If (WelmeviaValidation.Validating.GetNumericValue(dtRelation.Rows(index).Item("Node_RowID_Left"), -1) = Node_RowID_Left_ And (WelmeviaValidation.Validating.GetNumericValue(dtRelation.Rows(index).Item("Node_RowID_Right"), -1) = Node_RowID_Right_)) Then
                     IsExist_Relation = True
                     Exit For
                 End If
@@ -647,8 +647,8 @@ Public Class WF_WorkflowGraph
 
                 For index = 0 To dtNextFunctions.Rows.Count - 1
 
-                    Dim Node_RowID_Right_ As Long = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(dtNextFunctions.Rows(index).Item("WF_WorkflowFix_Function_ID_Right"), -1))
-                    Dim WF_Fix_AcceptCondition_ID_ As Integer = Convert.ToInt32(AmirValidation.Validating.GetNumericValue(dtNextFunctions.Rows(index).Item("WF_Fix_AcceptCondition_ID"), -1))
+                    Dim Node_RowID_Right_ As Long = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dtNextFunctions.Rows(index).Item("WF_WorkflowFix_Function_ID_Right"), -1))
+                    Dim WF_Fix_AcceptCondition_ID_ As Integer = Convert.ToInt32(WelmeviaValidation.Validating.GetNumericValue(dtNextFunctions.Rows(index).Item("WF_Fix_AcceptCondition_ID"), -1))
 
                     ' Skips a pair that the query returns twice, so that link is drawn only once.
                     If IsExist_Relation(Node_RowID_, Node_RowID_Right_) = False Then
@@ -687,7 +687,7 @@ Public Class WF_WorkflowGraph
 
             Dim x_, y_ As Integer
 
-            x_ = AmirValidation.Validating.GetNumericValue(dtNodes.Rows(index).Item("Node_Level"), -1) * 110
+            x_ = WelmeviaValidation.Validating.GetNumericValue(dtNodes.Rows(index).Item("Node_Level"), -1) * 110
             y_ = 60
 
             ' Stacks nodes of one level down a column, 110 pixels apart. Three nodes at level 2
@@ -706,7 +706,7 @@ Public Class WF_WorkflowGraph
 
         For index = 0 To dtNodes.Rows.Count - 1
 
-            Dim Node_RowID_ As Long = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(dtNodes(index).Item("Node_RowID"), -1))
+            Dim Node_RowID_ As Long = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dtNodes(index).Item("Node_RowID"), -1))
             Dim WF_WorkflowFix_Function_ID_ As Long = -1
 
             Dim RowName_Function_ As String = ""
@@ -724,8 +724,8 @@ Public Class WF_WorkflowGraph
             Dim dtNode As DataTable = wfNodes_.Select_By_RowID(Node_RowID_)
 
             If dtNode.Rows.Count > 0 Then
-                RowName_Function_ = AmirValidation.Validating.GetStringValue(dtNode.Rows(0).Item("RowName"), "")
-                WF_WorkflowFix_Function_ID_ = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(dtNode.Rows(0).Item("WF_Fix_Function_ID"), -1))
+                RowName_Function_ = WelmeviaValidation.Validating.GetStringValue(dtNode.Rows(0).Item("RowName"), "")
+                WF_WorkflowFix_Function_ID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dtNode.Rows(0).Item("WF_Fix_Function_ID"), -1))
             End If
 
             Dim wfFunction_ As New ERP_DatabaseLayer.Workflow.WF_Fix_Function
@@ -733,8 +733,8 @@ Public Class WF_WorkflowGraph
             Dim dtFunction As DataTable = wfFunction_.Select_By_RowID(WF_WorkflowFix_Function_ID_)
 
             If dtFunction.Rows.Count > 0 Then
-                RowName_Function_Instance_ = AmirValidation.Validating.GetStringValue(dtFunction.Rows(0).Item("RowName"), "")
-                WF_Fix_FunctionType_ID_ = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(dtFunction.Rows(0).Item("WF_Fix_FunctionType_ID"), -1))
+                RowName_Function_Instance_ = WelmeviaValidation.Validating.GetStringValue(dtFunction.Rows(0).Item("RowName"), "")
+                WF_Fix_FunctionType_ID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dtFunction.Rows(0).Item("WF_Fix_FunctionType_ID"), -1))
             End If
 
             Dim wfFunctionType_ As New ERP_DatabaseLayer.Workflow.WF_Fix_FunctionType
@@ -742,7 +742,7 @@ Public Class WF_WorkflowGraph
             Dim dtFunctionType As DataTable = wfFunctionType_.Select_By_RowID(WF_Fix_FunctionType_ID_)
 
             If dtFunctionType.Rows.Count > 0 Then
-                RowName_Function_Type_ = AmirValidation.Validating.GetStringValue(dtFunctionType.Rows(0).Item("RowName"), "")
+                RowName_Function_Type_ = WelmeviaValidation.Validating.GetStringValue(dtFunctionType.Rows(0).Item("RowName"), "")
             End If
 
             Nodes(index).FunctionID = WF_WorkflowFix_Function_ID_

@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
 Imports ERP_Common
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_WinFormApp.General
 
 Public Class WH_FrmNewInputDocD
@@ -179,9 +179,9 @@ Public Class WH_FrmNewInputDocD
     End Sub
 
     Private Function Validating_() As Boolean
-        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
         txtQuantity.Text = txtQuantity.Text.Trim
-        txtRowDesc.Text = AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         ' A non-numeric total is reset to "0" for display only. The saved values are quantity and
         ' unit price.

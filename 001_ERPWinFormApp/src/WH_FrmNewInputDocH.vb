@@ -7,9 +7,9 @@ Imports ERP_Common.PublicVariables
 Imports Janus.Windows.GridEX
 Imports System.Data.SqlClient
 Imports ERP_DatabaseLayer.General.Functions
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation.Validating
-Imports AmirLibrary.FarsiDate
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
+Imports WelmeviaLibrary.FarsiDate
 Imports ERP_WinFormApp.General
 
 #End Region

@@ -1,7 +1,7 @@
 Imports ERP_Common
 Imports System.Data.SqlClient
 Imports ERP_DatabaseLayer.Warehouse
-Imports AmirLibrary
+Imports WelmeviaLibrary
 
 Public Class WH_FrmNewRequestFromWarehouseD
 
@@ -181,9 +181,9 @@ Public Class WH_FrmNewRequestFromWarehouseD
 
         ' The text is normalised before it is checked, so the saved value is the trimmed,
         ' single-spaced, converted form.
-        txtRowDesc.Text = AmirValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
         txtQuantity.Text = txtQuantity.Text.Trim
-        txtRowDesc.Text = AmirValidation.Validating.GetFarsi(txtRowDesc.Text)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
 
         '-------------------------------------------------------------
@@ -312,17 +312,17 @@ Public Class WH_FrmNewRequestFromWarehouseD
             DT_ = DBWRequestFromWarehouseD.Select_By_RowID(RowID_)
             If DT_.Rows.Count > 0 Then
                 ' A null column becomes -1, which the rest of the form treats as "none".
-                WH_RequestFromWarehouseH_ID_ = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(DT_.Rows(0).Item("WH_RequestFromWarehouseH_ID"), -1))
-                CM_Good_ID_ = Convert.ToInt64(AmirValidation.Validating.GetNumericValue(DT_.Rows(0).Item("CM_Good_ID"), -1))
+                WH_RequestFromWarehouseH_ID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(DT_.Rows(0).Item("WH_RequestFromWarehouseH_ID"), -1))
+                CM_Good_ID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(DT_.Rows(0).Item("CM_Good_ID"), -1))
                 ' The filters are built only after CM_Good_ID_ is read from the record and before
                 ' the saved ids are assigned, so the selectors are limited to this good.
                 Set_ucf_Properties_ucfCM_GoodTechnicalNoH()
                 Set_ucf_Properties_ucfCM_MeasureUnit()
                 ShowBarcode()
-                ucfCM_GoodTechnicalNoH.ID = Convert.ToDouble(AmirValidation.Validating.GetNumericValue(DT_.Rows(0).Item("CM_GoodTechnicalNoH_ID"), -1))
-                ucfCM_MeasureUnit.ID = Convert.ToDouble(AmirValidation.Validating.GetNumericValue(DT_.Rows(0).Item("CM_MeasureUnit_ID"), -1))
-                txtQuantity.Text = AmirValidation.Validating.GetStringValue(DT_.Rows(0).Item("Quantity"), "")
-                txtRowDesc.Text = AmirValidation.Validating.GetStringValue(DT_.Rows(0).Item("RowDesc"), "")
+                ucfCM_GoodTechnicalNoH.ID = Convert.ToDouble(WelmeviaValidation.Validating.GetNumericValue(DT_.Rows(0).Item("CM_GoodTechnicalNoH_ID"), -1))
+                ucfCM_MeasureUnit.ID = Convert.ToDouble(WelmeviaValidation.Validating.GetNumericValue(DT_.Rows(0).Item("CM_MeasureUnit_ID"), -1))
+                txtQuantity.Text = WelmeviaValidation.Validating.GetStringValue(DT_.Rows(0).Item("Quantity"), "")
+                txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(DT_.Rows(0).Item("RowDesc"), "")
             End If
 
 
@@ -333,7 +333,7 @@ Public Class WH_FrmNewRequestFromWarehouseD
             ' keeps its earlier value.
             dt_good = cm_good.Select_By_RowID(CM_Good_ID_)
             If dt_good.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = AmirValidation.Validating.GetStringValue(dt_good.Rows(0).Item("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaValidation.Validating.GetStringValue(dt_good.Rows(0).Item("RowName"), "")
             End If
 
             Success = True
@@ -455,11 +455,11 @@ Public Class WH_FrmNewRequestFromWarehouseD
 
             dt_good = cm_good.Select_By_RowID(CM_Good_ID_)
             If dt_good.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = AmirValidation.Validating.GetStringValue(dt_good.Rows(0).Item("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaValidation.Validating.GetStringValue(dt_good.Rows(0).Item("RowName"), "")
                 ' The good's default unit is filled in only when adding. In edit mode, picking
                 ' another good leaves the unit empty and the user must choose one.
                 If FormMode_ = Enums.FrmNewEditModes.FrmNewMode Then
-                    ucfCM_MeasureUnit.ID = Convert.ToDouble(AmirValidation.Validating.GetNumericValue(dt_good.Rows(0).Item("CM_MeasureUnit_ID_Default"), -1))
+                    ucfCM_MeasureUnit.ID = Convert.ToDouble(WelmeviaValidation.Validating.GetNumericValue(dt_good.Rows(0).Item("CM_MeasureUnit_ID_Default"), -1))
                 End If
             End If
 

@@ -1,6 +1,6 @@
 Imports ERP_Common
-Imports AmirLibrary
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.WelmeviaValidation
 
 Public Class WH_FrmNewWarehouse
     ''' <summary>

@@ -225,8 +225,8 @@ Public Class WH_FrmReportRequestFromWarehouseD
         '------------------------------------
         WhereCondition_ = "and (0=1)"
 
-        UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
-        UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
 
         ' First fill uses the "and (0=1)" condition, so the grid binds with no rows until the user
         ' searches. The where builders and toolbar are loaded only after this first bind.
@@ -302,8 +302,8 @@ Public Class WH_FrmReportRequestFromWarehouseD
         Dim dbs As New ERP_DatabaseLayer.Warehouse.WH_Reports
 
         ' Blank or non-numeric text falls back to -1.
-        Dim DocNo1 As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim DocNo2 As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim DocNo1 As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim DocNo2 As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
 
         ' Stays All while the filter box is unchecked. The date and number values are still
         ' passed, but SearchDoc decides which of them applies.
@@ -335,7 +335,7 @@ Public Class WH_FrmReportRequestFromWarehouseD
         If GridEX1.RowCount >= 0 Then
             If IsNothing(GridEX1.CurrentRow) Then Exit Sub
             If GridEX1.CurrentRow.RowIndex >= 0 Then
-                Me.current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells.Item("RowID").Value, -1)
+                Me.current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells.Item("RowID").Value, -1)
             End If
         End If
     End Sub
@@ -459,7 +459,7 @@ Public Class WH_FrmReportRequestFromWarehouseD
 
         ' RowID here is the line item's ID. The form opened below edits the request header, so the
         ' header ID is looked up first.
-        Dim RowID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells.Item("RowID").Value, -1)
+        Dim RowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells.Item("RowID").Value, -1)
 
         Dim db As New ERP_DatabaseLayer.Warehouse.WH_RequestFromWarehouseD
         Dim WH_RequestFromWarehouseH_ID As Long = db.Get_WH_RequestFromWarehouseH_ID(RowID)
@@ -497,7 +497,7 @@ Public Class WH_FrmReportRequestFromWarehouseD
             ' If the good is not found, the old name is left in the box.
             Dim dt = db.Select_By_RowID(Me.CM_Good_ID_)
             If dt.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = AmirLibrary.AmirValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
             End If
         Catch ex As Exception
 

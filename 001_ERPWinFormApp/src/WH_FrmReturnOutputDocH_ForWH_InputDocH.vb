@@ -206,7 +206,7 @@ Public Class WH_FrmReturnOutputDocH_ForWH_InputDocH
             Exit Sub
         End If
         '*******************************************************************
-        ReturnRowID_ = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
+        ReturnRowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
         ' Only this path sets IsSelected. After Exit or Escape the caller sees False, and
         ' ReturnRowID keeps its last value (-1 if no row was ever picked).
         IsSelected_ = True
@@ -249,8 +249,8 @@ Public Class WH_FrmReturnOutputDocH_ForWH_InputDocH
         WhereCondition_ = "and (1=1)"
 
         ' Both date bounds start at today's date.
-        UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
-        UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
 
         Call Fill_Grid()
 
@@ -326,8 +326,8 @@ Public Class WH_FrmReturnOutputDocH_ForWH_InputDocH
 
         objWH_OutputDocH = New ERP_DatabaseLayer.Warehouse.WH_OutputDocH
         '------------------------
-        FromDocNo = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo1.Text, -1), Long)
-        ToDocNo = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(txtDocNo2.Text, -1), Long)
+        FromDocNo = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1), Long)
+        ToDocNo = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1), Long)
         '------------------------
 
         FilterType = Enums.SearchDocs.no_filter
@@ -368,7 +368,7 @@ Public Class WH_FrmReturnOutputDocH_ForWH_InputDocH
         If GridEX1.CurrentRow.RowIndex < 0 Then
             Exit Sub
         End If
-        current_RowID = CType(AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
+        current_RowID = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
     End Sub
 
     Private Sub SetFastReportDataTable()

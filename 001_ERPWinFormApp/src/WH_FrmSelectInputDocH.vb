@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
 Imports System.Windows.Forms.ComboBox
 Imports Janus.Windows.GridEX
-Imports AmirLibrary.AmirValidation
-Imports AmirLibrary.AmirValidation.Validating
+Imports WelmeviaLibrary.WelmeviaValidation
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
 Imports ERP_Common
 Imports ERP_Common.PublicVariables
 Imports ERP_Common.Enums
@@ -202,8 +202,8 @@ Public Class WH_FrmSelectInputDocH
         ' The first fill uses a condition that can never be true, so the grid opens empty until
         ' the user runs a search from either where builder.
         WhereCondition_ = "and (0=1)"
-        UcFarsiDate1.Value = AmirLibrary.FarsiDate.strFarsiDate
-        UcFarsiDate2.Value = AmirLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate1.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
+        UcFarsiDate2.Value = WelmeviaLibrary.FarsiDate.strFarsiDate
         Call Fill_Grid()
 
         ucWhere1.UserControl_Load()
@@ -434,7 +434,7 @@ Public Class WH_FrmSelectInputDocH
         ' With no selected rows the loop above does nothing, so the method stops here.
         If dtSelectedItem = 0 Then Exit Sub
 
-        If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
+        If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
 
         Dim Result As Boolean
         Dim DeleteCounter As Integer
@@ -498,7 +498,7 @@ Public Class WH_FrmSelectInputDocH
         If Result = True Then
             If DeleteCounter > 0 Then
                 Call Fill_Grid()
-                AmirLibrary.Msg.Info("تعداد " & DeleteCounter.ToString & " رکورد حذف گردید ")
+                WelmeviaLibrary.Msg.Info("تعداد " & DeleteCounter.ToString & " رکورد حذف گردید ")
             End If
         Else
             PublicVariables.Err_.MsgErr()

@@ -202,7 +202,7 @@ Public Class WH_FrmSelectWarehouse
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Me.current_RowID = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
+        Me.current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
 
     End Sub
 
@@ -262,7 +262,7 @@ Public Class WH_FrmSelectWarehouse
         With frm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.EditForm
-            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
             .Show()
         End With
 
@@ -276,7 +276,7 @@ Public Class WH_FrmSelectWarehouse
         With frm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.ViewForm
-            .RowID_ = AmirLibrary.AmirValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value)
             .Show()
         End With
     End Sub
@@ -286,7 +286,7 @@ Public Class WH_FrmSelectWarehouse
         ' Taken before the loop so the progress bar maximum matches the number of rows processed.
         Dim selected_count As Integer = GridEX1.SelectedItems.Count
         If selected_count = 0 Then Exit Sub
-        If AmirLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
+        If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
 
         Dim Is_Success As Boolean = False
 
@@ -318,9 +318,9 @@ Public Class WH_FrmSelectWarehouse
             obj = New ERP_DatabaseLayer.Warehouse.WH_Warehouse(tr, cn)
 
             For Each row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim Row_ID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value)
+                Dim Row_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value)
 
-                If obj.Delete_(AmirLibrary.AmirValidation.Validating.GetNumericValue(Row_ID)) Then
+                If obj.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Row_ID)) Then
                     delete_count += 1
                 Else
                     GridEX1.MoveTo(row.GetRow)
@@ -349,7 +349,7 @@ Public Class WH_FrmSelectWarehouse
         If Is_Success Then
             If delete_count > 0 Then
                 Me.Fill_Grid()
-                AmirLibrary.Msg.Info("تعداد " & delete_count.ToString & " رکورد حذف گردید ")
+                WelmeviaLibrary.Msg.Info("تعداد " & delete_count.ToString & " رکورد حذف گردید ")
             End If
         Else
             PublicVariables.Err_.MsgErr()
@@ -370,7 +370,7 @@ Public Class WH_FrmSelectWarehouse
         Else
             msg__ = "آیا از غیر فعال کردن رکوردهای انتخاب شده مطمئن هستید"
         End If
-        If AmirLibrary.Msg.Question(msg__, "تغییر وضعیت فعال") = MsgBoxResult.No Then Exit Sub
+        If WelmeviaLibrary.Msg.Question(msg__, "تغییر وضعیت فعال") = MsgBoxResult.No Then Exit Sub
 
         Dim Is_Success As Boolean = False
 
@@ -398,7 +398,7 @@ Public Class WH_FrmSelectWarehouse
             obj = New ERP_DatabaseLayer.SharedSQL.SharedSQL(tr, cn)
 
             For Each row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim Row_ID As Long = AmirLibrary.AmirValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value)
+                Dim Row_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value)
 
                 ' The status change goes through the shared routine by table name, so the name
                 ' must match the database table.
@@ -429,7 +429,7 @@ Public Class WH_FrmSelectWarehouse
         If Is_Success Then
             If update_count > 0 Then
                 Me.Fill_Grid()
-                AmirLibrary.Msg.Info("تعداد " & update_count.ToString & " رکورد بروزرسانی گردید ")
+                WelmeviaLibrary.Msg.Info("تعداد " & update_count.ToString & " رکورد بروزرسانی گردید ")
             End If
         Else
             PublicVariables.Err_.MsgErr()

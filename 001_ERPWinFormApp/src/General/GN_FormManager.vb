@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports ERP_DatabaseLayer.Accounting
 Imports ERP_DatabaseLayer.Security
 Imports ERP_WinFormApp.General
-Imports AmirLibrary
+Imports WelmeviaLibrary
 
 Namespace General
 ''' <summary>
@@ -2289,12 +2289,12 @@ Public Class GN_FormManager
             .btnSelect_Account.Enabled = False
             .btnRemove_Account.Enabled = False
             ' The date filter is switched on with date mode chosen. Both bounds get the same
-            ' AmirLibrary.FarsiDate.strFarsiDate value, so the range starts and ends on a single
+            ' WelmeviaLibrary.FarsiDate.strFarsiDate value, so the range starts and ends on a single
             ' day.
             .chkFilter_FDateOrDocNo.Checked = True
             .optFDate.Checked = True
-            .FarsiDate_1 = AmirLibrary.FarsiDate.strFarsiDate
-            .FarsiDate_2 = AmirLibrary.FarsiDate.strFarsiDate
+            .FarsiDate_1 = WelmeviaLibrary.FarsiDate.strFarsiDate
+            .FarsiDate_2 = WelmeviaLibrary.FarsiDate.strFarsiDate
             ' The whole filter panel is disabled after presetting, so the user cannot change the
             ' account, mode or dates in this window.
             .PanelFilter.Enabled = False

@@ -2,7 +2,7 @@ Option Strict On
 Imports System.Data.SqlClient
 Imports ERP_Common
 Imports ERP_Common.Enums
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Namespace Accounting
     Partial Public Class AC_AutoDoc
 #Region "Public Functions"

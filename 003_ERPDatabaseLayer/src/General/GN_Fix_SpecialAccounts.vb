@@ -1,11 +1,11 @@
-Imports AmirLibrary.AmirSQL
+Imports WelmeviaLibrary.WelmeviaSQL
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.WelmeviaValidation
 Imports System.Data.SqlClient
 Imports ERP_Common.FixedWordClass
 Imports ERP_Common.PublicStringClass
-Imports AmirLibrary
-Imports AmirLibrary.AmirDataBaseClass
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.AmirDataBaseClass
 Imports ERP_Common.PublicClasses
 
 Namespace General
@@ -55,7 +55,7 @@ Namespace General
             Dim Cm As New SqlCommand
             Try
                 Cn.Open()
-                Cm = AmirSQL.SQL_Builder.Build_SelectAll_Command(TableName_, "RowID = @RowID")
+                Cm = WelmeviaSQL.SQL_Builder.Build_SelectAll_Command(TableName_, "RowID = @RowID")
                 With Cm
                     .Connection = Cn
                     .CommandTimeout = 2000
@@ -147,7 +147,7 @@ Namespace General
                     .CommandText = Q
                     .Parameters.AddWithValue("@RowID", RowID_)
                 End With
-                Re = AmirValidation.Validating.GetStringValue(Cm.ExecuteScalar, "")
+                Re = WelmeviaValidation.Validating.GetStringValue(Cm.ExecuteScalar, "")
 
             Catch SqlExp As SqlException
                 Err_.ErrDesc = SqlExp.Message

@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports ERP_Common
 Imports ERP_Common.Enums
 Imports ERP_Common.GetSysCode
-Imports AmirLibrary.AmirValidation.Validating
+Imports WelmeviaLibrary.WelmeviaValidation.Validating
 Imports System.IO
 
 

@@ -3,10 +3,10 @@ Imports ERP_DatabaseLayer.GeneralInfo
 Imports ERP_DatabaseLayer.Configuration
 Imports System.Data.SqlClient
 Imports ERP_Common
-Imports AmirLibrary.Common
-Imports AmirLibrary.AmirSQL
-Imports AmirLibrary.AmirValidation
-Imports AmirLibrary.AmirFile
+Imports WelmeviaLibrary.Common
+Imports WelmeviaLibrary.WelmeviaSQL
+Imports WelmeviaLibrary.WelmeviaValidation
+Imports WelmeviaLibrary.AmirFile
 
 Namespace HumanAndOrganization
 
@@ -96,7 +96,7 @@ Public Class HO_PersonnelPost
             Dim UserCode As Integer = PublicVariables.CurrentUserInfo_.RowID
 #Enable Warning BC42016 ' Conversion from 'Long' to 'Integer' may raise   OverflowException.
 
-            Dim sFarsiDate As String = AmirLibrary.FarsiDate.strFarsiDate
+            Dim sFarsiDate As String = WelmeviaLibrary.FarsiDate.strFarsiDate
             Dim sFTime As String = Common.MyFormatTime()
 
             Dim FieldName_Insert As Object() = {GN_Company_ID,
@@ -158,7 +158,7 @@ Public Class HO_PersonnelPost
             Dim UserCode As Integer = PublicVariables.CurrentUserInfo_.RowID
 #Enable Warning BC42016 ' Conversion from 'Long' to 'Integer' may raise   OverflowException.
 
-            Dim SFarsiDate As String = AmirLibrary.FarsiDate.strFarsiDate
+            Dim SFarsiDate As String = WelmeviaLibrary.FarsiDate.strFarsiDate
             Dim SFTime As String = Common.MyFormatTime()
             Dim sGetDate As String = "<<Sql_Keyword>> GETDATE() "
             Dim sRowUpdateVersion As String = "<<Sql_Keyword>> (" & RowUpdateVersion & " + 1) "

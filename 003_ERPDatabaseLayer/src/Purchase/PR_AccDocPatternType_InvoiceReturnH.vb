@@ -58,8 +58,8 @@ Public Class PR_AccDocPatternType_InvoiceReturnH
         Try
             Dim GN_Company_ID_ As Integer = CInt(PublicVariables.CurrentCompanyInfo_.RowID)
             Dim InsertedBy_ As Integer = CInt(PublicVariables.CurrentUserInfo_.RowID)
-            Dim FDateInsert_ As String = Amirlibrary.FarsiDate.strFarsiDate
-            Dim FTimeInsert_ As String = Amirlibrary.Common.Common.MyFormatTime()
+            Dim FDateInsert_ As String = WelmeviaLibrary.FarsiDate.strFarsiDate
+            Dim FTimeInsert_ As String = WelmeviaLibrary.Common.Common.MyFormatTime()
 
             Dim _Insert_Fields() As Object = {GN_Company_ID, RowName, RowDesc, _
             UniqueIdentifierValue, _
@@ -102,8 +102,8 @@ Public Class PR_AccDocPatternType_InvoiceReturnH
         Dim cmd As New SqlCommand
         Try
             Dim UpdatedBy_ As Integer = CInt(PublicVariables.CurrentUserInfo_.RowID)
-            Dim FDateUpdate_ As String = Amirlibrary.FarsiDate.strFarsiDate
-            Dim FTimeUpdate_ As String = Amirlibrary.Common.Common.MyFormatTime()
+            Dim FDateUpdate_ As String = WelmeviaLibrary.FarsiDate.strFarsiDate
+            Dim FTimeUpdate_ As String = WelmeviaLibrary.Common.Common.MyFormatTime()
             Dim UpdateServerDateTime_ As String = "<<Sql_Keyword>> GETDATE() "
             Dim RowUpdateVersion_ As String = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 

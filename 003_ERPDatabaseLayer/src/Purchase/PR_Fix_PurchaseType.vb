@@ -1,10 +1,10 @@
 Option Explicit On
 Imports System.Data.SqlClient
-Imports AmirLibrary.AmirSQL
+Imports WelmeviaLibrary.WelmeviaSQL
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary.AmirDateTime
-Imports AmirLibrary.AmirNumericFormating
-Imports AmirLibrary.AmirValidation
+Imports WelmeviaLibrary.AmirDateTime
+Imports WelmeviaLibrary.AmirNumericFormating
+Imports WelmeviaLibrary.WelmeviaValidation
 
 
 Namespace Purchase

@@ -1,13 +1,13 @@
 Imports ERP_Common
 Imports ERP_Common.PublicVariables
-Imports AmirLibrary
-Imports AmirLibrary.amirConvert
-Imports AmirLibrary.Common
-Imports AmirLibrary.FarsiDate
+Imports WelmeviaLibrary
+Imports WelmeviaLibrary.amirConvert
+Imports WelmeviaLibrary.Common
+Imports WelmeviaLibrary.FarsiDate
 Imports System.Data.SqlClient
 Imports ERP_Common.Enums
 Imports ERP_DatabaseLayer.General
-Imports AmirLibrary.AmirSQL
+Imports WelmeviaLibrary.WelmeviaSQL
 
 Namespace Purchase
     Public Class PR_InvoiceReturnH
@@ -97,7 +97,7 @@ Namespace Purchase
                 Dim GN_Company_ID_ As Integer = CurrentCompanyInfo_.RowID
                 Dim InsertedBy_ As Integer = CurrentUserInfo_.RowID
                 Dim FDateInsert_ As String = FarsiDate.strFarsiDate
-                Dim FTimeInsert_ As String = AmirLibrary.Common.Common.MyFormatTime()
+                Dim FTimeInsert_ As String = WelmeviaLibrary.Common.Common.MyFormatTime()
                 Dim LineOrder_ As Integer = 0
                 Dim SumItemTot_ As Decimal = Nothing
                 Dim SumDiscountItemTot_ As Decimal = Nothing
@@ -210,7 +210,7 @@ Namespace Purchase
             Try
                 Dim UpdatedBy_ As Integer = CurrentUserInfo_.RowID
                 Dim FDateUpdate_ As String = FarsiDate.strFarsiDate
-                Dim FTimeUpdate_ As String = AmirLibrary.Common.Common.MyFormatTime()
+                Dim FTimeUpdate_ As String = WelmeviaLibrary.Common.Common.MyFormatTime()
                 Dim UpdateServerDateTime_ As String = "<<Sql_Keyword>> GETDATE() "
                 Dim RowUpdateVersion_ As String = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 
@@ -290,7 +290,7 @@ Namespace Purchase
 
                 Dim UpdatedBy_ As Integer = CurrentUserInfo_.RowID
                 Dim FDateUpdate_ As String = FarsiDate.strFarsiDate
-                Dim FTimeUpdate_ As String = AmirLibrary.Common.Common.MyFormatTime()
+                Dim FTimeUpdate_ As String = WelmeviaLibrary.Common.Common.MyFormatTime()
                 Dim UpdateServerDateTime_ As String = "<<Sql_Keyword>> GETDATE() "
                 Dim RowUpdateVersion_ As String = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 
@@ -367,7 +367,7 @@ Namespace Purchase
 
                 Dim UpdatedBy_ As Integer = CurrentUserInfo_.RowID
                 Dim FDateUpdate_ As String = FarsiDate.strFarsiDate
-                Dim FTimeUpdate_ As String = AmirLibrary.Common.Common.MyFormatTime()
+                Dim FTimeUpdate_ As String = WelmeviaLibrary.Common.Common.MyFormatTime()
                 Dim UpdateServerDateTime_ As String = "<<Sql_Keyword>> GETDATE() "
                 Dim RowUpdateVersion_ As String = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 
@@ -440,7 +440,7 @@ Namespace Purchase
 
                 Dim UpdatedBy_ As Integer = CurrentUserInfo_.RowID
                 Dim FDateUpdate_ As String = FarsiDate.strFarsiDate
-                Dim FTimeUpdate_ As String = AmirLibrary.Common.Common.MyFormatTime()
+                Dim FTimeUpdate_ As String = WelmeviaLibrary.Common.Common.MyFormatTime()
                 Dim UpdateServerDateTime_ As String = "<<Sql_Keyword>> GETDATE() "
                 Dim RowUpdateVersion_ As String = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 
@@ -504,7 +504,7 @@ Namespace Purchase
 
                 Dim UpdatedBy_ As Integer = CurrentUserInfo_.RowID
                 Dim FDateUpdate_ As String = FarsiDate.strFarsiDate
-                Dim FTimeUpdate_ As String = AmirLibrary.Common.Common.MyFormatTime()
+                Dim FTimeUpdate_ As String = WelmeviaLibrary.Common.Common.MyFormatTime()
                 Dim UpdateServerDateTime_ As String = "<<Sql_Keyword>> GETDATE() "
                 Dim RowUpdateVersion_ As String = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 
@@ -770,7 +770,7 @@ Namespace Purchase
                 End With
 
                 ResultCount = Nothing
-                ResultCount = CType(AmirValidation.Validating.GetNumericValue(cm.ExecuteScalar, 0), Long)
+                ResultCount = CType(WelmeviaValidation.Validating.GetNumericValue(cm.ExecuteScalar, 0), Long)
 
                 If ResultCount = 0 Then
                     RetVal = True
@@ -820,7 +820,7 @@ Namespace Purchase
                     .Parameters.AddWithValue("@GN_Company_ID", CurrentCompanyInfo_.RowID)
                 End With
 
-                RetVal = CType(AmirValidation.Validating.GetNumericValue(cm.ExecuteScalar, 1), Long)
+                RetVal = CType(WelmeviaValidation.Validating.GetNumericValue(cm.ExecuteScalar, 1), Long)
 
             Catch sqlExc As SqlException
                 With Err_
@@ -864,7 +864,7 @@ Namespace Purchase
                     .Parameters.AddWithValue("@RowID", RowID_)
                 End With
 
-                RetVal = AmirValidation.Validating.GetNumericValue(cm.ExecuteScalar, 0)
+                RetVal = WelmeviaValidation.Validating.GetNumericValue(cm.ExecuteScalar, 0)
 
             Catch sqlExc As SqlException
                 With Err_
@@ -908,7 +908,7 @@ Namespace Purchase
                     .Parameters.AddWithValue("@RowID", RowID_)
                 End With
 
-                RetVal = CType(AmirValidation.Validating.GetNumericValue(cm.ExecuteScalar, -1), Long)
+                RetVal = CType(WelmeviaValidation.Validating.GetNumericValue(cm.ExecuteScalar, -1), Long)
 
             Catch sqlExc As SqlException
                 With Err_
@@ -952,7 +952,7 @@ Namespace Purchase
                     .Parameters.AddWithValue("@RowID", RowID_)
                 End With
 
-                RetVal = CType(AmirValidation.Validating.GetNumericValue(cm.ExecuteScalar, -1), Long)
+                RetVal = CType(WelmeviaValidation.Validating.GetNumericValue(cm.ExecuteScalar, -1), Long)
 
             Catch sqlExc As SqlException
                 With Err_
@@ -996,7 +996,7 @@ Namespace Purchase
                     .Parameters.AddWithValue("@RowID", RowID_)
                 End With
 
-                RetVal = CType(AmirValidation.Validating.GetNumericValue(cm.ExecuteScalar, -1), Long)
+                RetVal = CType(WelmeviaValidation.Validating.GetNumericValue(cm.ExecuteScalar, -1), Long)
 
             Catch sqlExc As SqlException
                 With Err_
@@ -1040,7 +1040,7 @@ Namespace Purchase
                     .Parameters.AddWithValue("@RowID", RowID_)
                 End With
 
-                RetVal = CType(AmirValidation.Validating.GetNumericValue(cm.ExecuteScalar, -1), Long)
+                RetVal = CType(WelmeviaValidation.Validating.GetNumericValue(cm.ExecuteScalar, -1), Long)
 
             Catch sqlExc As SqlException
                 With Err_
@@ -1084,7 +1084,7 @@ Namespace Purchase
                     .Parameters.AddWithValue("@RowID", RowID_)
                 End With
 
-                RetVal = AmirValidation.Validating.GetStringValue(cm.ExecuteScalar, 0)
+                RetVal = WelmeviaValidation.Validating.GetStringValue(cm.ExecuteScalar, 0)
 
             Catch sqlExc As SqlException
                 With Err_
@@ -1196,7 +1196,7 @@ Namespace Purchase
                     Dim DT_ACDH As DataTable = AC_DocH.Select_By_RowID(AC_DocH_ID_)
                     Dim AC_FinancialYear_ID_ As Long = -1
                     If DT_ACDH.Rows.Count > 0 Then
-                        AC_FinancialYear_ID_ = CType(AmirValidation.Validating.GetNumericValue(DT_ACDH.Rows(0).Item("AC_FinancialYear_ID"), -1), Long)
+                        AC_FinancialYear_ID_ = CType(WelmeviaValidation.Validating.GetNumericValue(DT_ACDH.Rows(0).Item("AC_FinancialYear_ID"), -1), Long)
                     End If
 
                     If General.Functions.IsLocked(Enums.GN_Fix_LockedRecordsType.AC_DocH, AC_DocH_ID_, False) Then
@@ -1241,7 +1241,7 @@ Namespace Purchase
                         Dim DT_ACDH As DataTable = AC_DocH.Select_By_RowID(AC_DocH_ID_)
                         Dim AC_FinancialYear_ID_ As Long = -1
                         If DT_ACDH.Rows.Count > 0 Then
-                            AC_FinancialYear_ID_ = CType(AmirValidation.Validating.GetNumericValue(DT_ACDH.Rows(0).Item("AC_FinancialYear_ID"), -1), Long)
+                            AC_FinancialYear_ID_ = CType(WelmeviaValidation.Validating.GetNumericValue(DT_ACDH.Rows(0).Item("AC_FinancialYear_ID"), -1), Long)
                         End If
 
                         If General.Functions.IsLocked(Enums.GN_Fix_LockedRecordsType.AC_DocH, AC_DocH_ID_, False) Then

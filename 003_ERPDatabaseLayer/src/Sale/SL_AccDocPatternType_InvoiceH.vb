@@ -76,14 +76,14 @@ Namespace Sale
 
                 GN_Company_ID_ = CInt(ERP_Common.PublicVariables.CurrentCompanyInfo_.RowID)
                 InsertedBy_ = CInt(ERP_Common.PublicVariables.CurrentUserInfo_.RowID)
-                FDateInsert_ = AmirLibrary.FarsiDate.strFarsiDate
-                FTimeInsert_ = AmirLibrary.Common.Common.MyFormatTime()
+                FDateInsert_ = WelmeviaLibrary.FarsiDate.strFarsiDate
+                FTimeInsert_ = WelmeviaLibrary.Common.Common.MyFormatTime()
 
 
                 FieldsVL_ = New Object() {GN_Company_ID, RowName, RowDesc, UniqueIdentifierValue, InsertedBy, FDateInsert, FTimeInsert}
                 ValuesVL_ = New Object() {GN_Company_ID_, RowName_, RowDesc_, UniqueIdentifierValue_, InsertedBy_, FDateInsert_, FTimeInsert_}
 
-                myCommand = AmirLibrary.AmirSQL.SQL_Builder.Build_Insert_Command(TableName_, FieldsVL_, ValuesVL_)
+                myCommand = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_Insert_Command(TableName_, FieldsVL_, ValuesVL_)
                 With myCommand
                     .Connection = Connection_
                     .Transaction = Transaction_
@@ -133,8 +133,8 @@ Namespace Sale
                 Dim ValuesVL_ As Object()
 
                 UpdatedBy_ = CInt(ERP_Common.PublicVariables.CurrentUserInfo_.RowID)
-                FDateUpdate_ = AmirLibrary.FarsiDate.strFarsiDate
-                FTimeUpdate_ = AmirLibrary.Common.Common.MyFormatTime()
+                FDateUpdate_ = WelmeviaLibrary.FarsiDate.strFarsiDate
+                FTimeUpdate_ = WelmeviaLibrary.Common.Common.MyFormatTime()
                 UpdateServerDateTime_ = "<<Sql_Keyword>> GETDATE() "
                 RowUpdateVersion_ = "<<Sql_Keyword>> (" & RowUpdateVersion & " + 1) "
 
@@ -142,7 +142,7 @@ Namespace Sale
                 FieldsVL_ = New Object() {RowName, IsActive, RowDesc, UpdatedBy, FDateUpdate, FTimeUpdate, UpdateServerDateTime, RowUpdateVersion}
                 ValuesVL_ = New Object() {RowName_, IsActive_, RowDesc_, UpdatedBy_, FDateUpdate_, FTimeUpdate_, UpdateServerDateTime_, RowUpdateVersion_}
 
-                myCommand = AmirLibrary.AmirSQL.SQL_Builder.Build_Update_Command(TableName_, FieldsVL_, ValuesVL_, "(" & RowID & " = @" & RowID & ")")
+                myCommand = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_Update_Command(TableName_, FieldsVL_, ValuesVL_, "(" & RowID & " = @" & RowID & ")")
 
                 With myCommand
                     .Connection = Connection_
@@ -193,7 +193,7 @@ Namespace Sale
                 FieldsVL_ = New Object() {RowID}
                 ValuesVL_ = New Object() {RowID_}
 
-                myCommand = AmirLibrary.AmirSQL.SQL_Builder.Build_Delete_Command(TableName_, FieldsVL_, ValuesVL_)
+                myCommand = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_Delete_Command(TableName_, FieldsVL_, ValuesVL_)
 
                 With myCommand
                     .Connection = Connection_
@@ -238,7 +238,7 @@ Namespace Sale
             Try
                 myConnection.Open()
 
-                myCommand = AmirLibrary.AmirSQL.SQL_Builder.Build_SelectAll_Command(TableName_, RowID & " = @" & RowID)
+                myCommand = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_SelectAll_Command(TableName_, RowID & " = @" & RowID)
 
                 With myCommand
                     .Connection = myConnection
@@ -384,13 +384,13 @@ Namespace Sale
                     .CommandText = Qr_Str
                     .Parameters.AddWithValue("@" & GN_Company_ID, ERP_Common.PublicVariables.CurrentCompanyInfo_.RowID)
                     .Parameters.AddWithValue("@" & RowName, RowName_)
-                    .Parameters.AddWithValue("@" & RowName & "_Farsi", AmirLibrary.AmirValidation.Validating.GetFarsi(RowName_))
-                    .Parameters.AddWithValue("@" & RowName & "_Arabic", AmirLibrary.AmirValidation.Validating.GetArabic(RowName_))
+                    .Parameters.AddWithValue("@" & RowName & "_Farsi", WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(RowName_))
+                    .Parameters.AddWithValue("@" & RowName & "_Arabic", WelmeviaLibrary.WelmeviaValidation.Validating.GetArabic(RowName_))
                     .Parameters.AddWithValue("@" & RowID, RowID_)
                 End With
 
                 Dim Count_ As Long = 0
-                Count_ = CLng(AmirLibrary.AmirValidation.Validating.GetNumericValue(myCommand.ExecuteScalar(), 0D))
+                Count_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(myCommand.ExecuteScalar(), 0D))
 
                 If Count_ = 0 Then
                     Result = True

@@ -67,8 +67,8 @@ Public Class SL_BeforeInvoiceDecrease
         Try
             Dim GN_Company_ID_ As Integer = ERP_Common.PublicVariables.CurrentCompanyInfo_.RowID
             Dim InsertedBy_ As Integer = ERP_Common.PublicVariables.CurrentUserInfo_.RowID
-            Dim FDateInsert_ As String = AmirLibrary.FarsiDate.strFarsiDate
-            Dim FTimeInsert_ As String = AmirLibrary.Common.Common.MyFormatTime
+            Dim FDateInsert_ As String = WelmeviaLibrary.FarsiDate.strFarsiDate
+            Dim FTimeInsert_ As String = WelmeviaLibrary.Common.Common.MyFormatTime
 
             Dim Names_() As Object = _
             {GN_Company_ID, SL_BeforeInvoiceH_ID, SL_InvoiceDecreaseType_ID, _
@@ -80,7 +80,7 @@ Public Class SL_BeforeInvoiceDecrease
             SL_Fix_PercentOrPrice_ID_, DecreasePercent_, DecreaseTot_, RowDesc_, _
             InsertedBy_, FDateInsert_, FTimeInsert_, UniqueIdentifierValue_}
 
-            MyCommand = AmirLibrary.AmirSQL.SQL_Builder.Build_Insert_Command(TableName_, Names_, Values_)
+            MyCommand = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_Insert_Command(TableName_, Names_, Values_)
 
             With MyCommand
                 .Connection = Connection_
@@ -122,7 +122,7 @@ Public Class SL_BeforeInvoiceDecrease
             Dim Where_ As Object() = {RowID}
             Dim WhereValues_ As Object() = {RowID_}
 
-            MyCommand = AmirLibrary.AmirSQL.SQL_Builder.Build_Delete_Command(TableName_, Where_, WhereValues_)
+            MyCommand = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_Delete_Command(TableName_, Where_, WhereValues_)
 
             With MyCommand
                 .Connection = Connection_
@@ -170,7 +170,7 @@ Public Class SL_BeforeInvoiceDecrease
 
             Cn_.Open()
 
-            MyCommand = AmirLibrary.AmirSQL.SQL_Builder.Build_SelectAll_Command(TableName_, "RowID = @RowID")
+            MyCommand = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_SelectAll_Command(TableName_, "RowID = @RowID")
             With MyCommand
                 .Connection = Cn_
                 .CommandTimeout = 2000
@@ -291,7 +291,7 @@ Public Class SL_BeforeInvoiceDecrease
                 .Parameters.AddWithValue("@RowID", RowID_)
             End With
 
-            Get_SL_BeforeInvoiceH_ID = Convert.ToInt64(AmirLibrary.AmirValidation.Validating.GetNumericValue(MyCommand.ExecuteScalar, -1))
+            Get_SL_BeforeInvoiceH_ID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(MyCommand.ExecuteScalar, -1))
 
         Catch ex As SqlClient.SqlException
             Dim Err_ = ERP_Common.PublicVariables.Err_
@@ -335,7 +335,7 @@ Public Class SL_BeforeInvoiceDecrease
                 .Parameters.AddWithValue("@SL_BeforeInvoiceH_ID", SL_BeforeInvoiceH_ID_)
             End With
 
-            Get_Sum_DecreaseTot = AmirLibrary.AmirValidation.Validating.GetNumericValue(MyCommand.ExecuteScalar, 0)
+            Get_Sum_DecreaseTot = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(MyCommand.ExecuteScalar, 0)
 
         Catch ex As SqlClient.SqlException
             Dim Err_ = ERP_Common.PublicVariables.Err_

@@ -3,7 +3,7 @@ Imports ERP_Common.Values
 Imports ERP_Common.Enums
 Imports ERP_Common.PublicVariables
 Imports System.Data.SqlClient
-Imports AmirLibrary.AmirSQL
+Imports WelmeviaLibrary.WelmeviaSQL
 Imports System.Data.SqlClient.SqlParameter
 
 
