@@ -21,7 +21,7 @@ Partial Public Class AC_AutoDoc
         ' detail row is first posted by its own routine. Then the articles stored under AECL_ and
         ' this batch are read as per-account sums, deleted, and re-inserted as those sums. It
         ' returns False as soon as any routine, the delete or an insert fails.
-        Dim AECL_ As AC_Fix_AutoDoc = Nothing
+        Dim AECL_ As ERP_Common.Enums.AC_Fix_AutoDoc = Nothing
 
         '----------------------------------------------------------------
 
@@ -47,10 +47,10 @@ Partial Public Class AC_AutoDoc
             Select Case TR_Fix_RecPayType_ID
                 Case GN_Fix_RecPayType.Receive
                     DocDesc = "رسید دریافت شماره " & DocNo.ToString & " "
-                    AECL_ = AC_Fix_AutoDoc.TR_RecPayH_Rec
+                    AECL_ = ERP_Common.Enums.AC_Fix_AutoDoc.TR_RecPayH_Rec
                 Case GN_Fix_RecPayType.Payment
                     DocDesc = "اعلامیه پرداخت شماره " & DocNo.ToString & " "
-                    AECL_ = AC_Fix_AutoDoc.TR_RecPayH_Pay
+                    AECL_ = ERP_Common.Enums.AC_Fix_AutoDoc.TR_RecPayH_Pay
             End Select
 
 
@@ -311,7 +311,7 @@ ExitFunction:
     ''' </summary>
     Public Function PR_InvoiceH_1(ByVal PR_InvoiceH_ID_ As Int64, ByVal AC_DocH_ID_ As Int64, ByVal AutoDocMode_ As AutoDocMode) As Boolean
 
-        Dim AECL_ As AC_Fix_AutoDoc = Nothing
+        Dim AECL_ As ERP_Common.Enums.AC_Fix_AutoDoc = Nothing
         Dim AC_AccountTree_Purchase As Int64
         Dim AC_AccountTree_PurchaseTax As Int64
         Dim AC_AccountTree_PurchaseDiscount As Int64
@@ -408,7 +408,7 @@ ExitFunction:
             DocDesc &= "فاکتور خرید شماره " & DocNo & " به تاریخ " & FDate
 
 
-            AECL_ = AC_Fix_AutoDoc.PR_InvoiceH_Buy
+            AECL_ = ERP_Common.Enums.AC_Fix_AutoDoc.PR_InvoiceH_Buy
 
             Select Case AutoDocMode_
                 Case AutoDocMode.INSERT

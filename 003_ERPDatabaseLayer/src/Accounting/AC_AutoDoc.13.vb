@@ -205,10 +205,10 @@ Namespace Accounting
                     Select Case TR_RecPayH_Fix_RecPayType_ID
                         Case Enums.TR_Fix_RecPayType.Recipt
                             Description = "رسید دریافت شماره " & TR_RecPayH_ID_No.ToString() & " "
-                            Fix_AutoDocTransmit = AC_Fix_AutoDoc.TR_RecPayH_1
+                            Fix_AutoDocTransmit = ERP_Common.Enums.AC_Fix_AutoDoc.TR_RecPayH_1
                         Case Enums.TR_Fix_RecPayType.Payment
                             Description = "اعلامیه پرداخت شماره " & TR_RecPayH_ID_No.ToString() & " "
-                            Fix_AutoDocTransmit = AC_Fix_AutoDoc.TR_RecPayH_0
+                            Fix_AutoDocTransmit = ERP_Common.Enums.AC_Fix_AutoDoc.TR_RecPayH_0
                         Case Else
                     End Select
                 End If

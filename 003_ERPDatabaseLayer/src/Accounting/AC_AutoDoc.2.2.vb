@@ -98,26 +98,26 @@ Partial Public Class AC_AutoDoc
             ' the bank and person payable heads. A GUARANTY cheque needs the guarantee and obverse
             ' heads. The unused pair may stay -1.
             Dim AC_AccountTree_CH_ID As Long = AC_AccountTree_CH.Get_AC_AccountTree_ID(AC_Fix_AccountTreeMode.BANK_PAYABLE, TR_BankAccount_ID_)
-            If AC_AccountTree_CH_ID = -1 And TR_Fix_ChequeType_ID = TR_Fix_ChequeType.NORMAL Then
+            If AC_AccountTree_CH_ID = -1 And TR_Fix_ChequeType_ID = ERP_Common.Enums.TR_Fix_ChequeType.NORMAL Then
                 PublicVariables.Err_.ErrDesc = "سر فصل مربوط به اسناد پرداختنی حساب بانکی یافت نشد"
                 Exit Try
             End If
 
             Dim AC_AccountTree_DE_ID As Long = AC_AccountTree_CH.Get_AC_AccountTree_ID(AC_Fix_AccountTreeMode.PEOPLE_OR_COMPANY_PAYABLE, GN_Person_ID_)
-            If AC_AccountTree_DE_ID = -1 And TR_Fix_ChequeType_ID = TR_Fix_ChequeType.NORMAL Then
+            If AC_AccountTree_DE_ID = -1 And TR_Fix_ChequeType_ID = ERP_Common.Enums.TR_Fix_ChequeType.NORMAL Then
                 PublicVariables.Err_.ErrDesc = "سر فصل مربوط به حسابهای پرداختنی اشخاص یا شرکتها یافت نشد"
                 Exit Try
             End If
 
 
             Dim AC_AccountTree_DE_ID_G As Long = AC_AccountTree_CH.Get_AC_AccountTree_ID(AC_Fix_AccountTreeMode.GUARANTEE, TR_GuarantyType_ID)
-            If AC_AccountTree_DE_ID_G = -1 And TR_Fix_ChequeType_ID = TR_Fix_ChequeType.GUARANTY Then
+            If AC_AccountTree_DE_ID_G = -1 And TR_Fix_ChequeType_ID = ERP_Common.Enums.TR_Fix_ChequeType.GUARANTY Then
                 PublicVariables.Err_.ErrDesc = "سر فصل مربوط به اسناد انتظامی نوع تضمین یافت نشد"
                 Exit Try
             End If
 
             Dim AC_AccountTree_DE_ID_O As Long = AC_AccountTree_CH.Get_AC_AccountTree_ID(AC_Fix_AccountTreeMode.GUARANTEE_OBVERSE, TR_GuarantyTypeObverse_ID)
-            If AC_AccountTree_DE_ID_O = -1 And TR_Fix_ChequeType_ID = TR_Fix_ChequeType.GUARANTY Then
+            If AC_AccountTree_DE_ID_O = -1 And TR_Fix_ChequeType_ID = ERP_Common.Enums.TR_Fix_ChequeType.GUARANTY Then
                 PublicVariables.Err_.ErrDesc = "سر فصل مربوط به طرف حساب انتظامی نوع طرف تضمین یافت نشد"
                 Exit Try
             End If
@@ -180,7 +180,7 @@ Partial Public Class AC_AutoDoc
             RowDesc += "استرداد چک "
             ' Only guarantee cheques get the extra word. Each part ends with a space, so the text
             ' has a trailing space.
-            If TR_Fix_ChequeType_ID = TR_Fix_ChequeType.GUARANTY Then
+            If TR_Fix_ChequeType_ID = ERP_Common.Enums.TR_Fix_ChequeType.GUARANTY Then
                 RowDesc += "تضمینی "
             End If
             RowDesc += "شماره " & Serial_.ToString & " "
@@ -201,10 +201,10 @@ Partial Public Class AC_AutoDoc
             ' payable head the second. For a GUARANTY cheque, the guarantee head takes the first
             ' line and the obverse head the second. Any other type leaves both at -1.
             Select Case TR_Fix_ChequeType_ID
-                Case TR_Fix_ChequeType.NORMAL
+                Case ERP_Common.Enums.TR_Fix_ChequeType.NORMAL
                     DE_ID_CH = AC_AccountTree_CH_ID
                     DE_ID_DE = AC_AccountTree_DE_ID
-                Case TR_Fix_ChequeType.GUARANTY
+                Case ERP_Common.Enums.TR_Fix_ChequeType.GUARANTY
                     DE_ID_CH = AC_AccountTree_DE_ID_G
                     DE_ID_DE = AC_AccountTree_DE_ID_O
             End Select
@@ -349,26 +349,26 @@ Partial Public Class AC_AutoDoc
             ' Required heads depend on the cheque type, as in TR_ChequePayD_2. The pair not used
             ' by this type may stay -1.
             Dim AC_AccountTree_CH_ID As Long = AC_AccountTree_CH.Get_AC_AccountTree_ID(AC_Fix_AccountTreeMode.BANK_PAYABLE, TR_BankAccount_ID_)
-            If AC_AccountTree_CH_ID = -1 And TR_Fix_ChequeType_ID = TR_Fix_ChequeType.NORMAL Then
+            If AC_AccountTree_CH_ID = -1 And TR_Fix_ChequeType_ID = ERP_Common.Enums.TR_Fix_ChequeType.NORMAL Then
                 PublicVariables.Err_.ErrDesc = "سر فصل مربوط به اسناد پرداختنی حساب بانکی یافت نشد"
                 Exit Try
             End If
 
             Dim AC_AccountTree_DE_ID As Long = AC_AccountTree_CH.Get_AC_AccountTree_ID(AC_Fix_AccountTreeMode.PEOPLE_OR_COMPANY_PAYABLE, GN_Person_ID_)
-            If AC_AccountTree_DE_ID = -1 And TR_Fix_ChequeType_ID = TR_Fix_ChequeType.NORMAL Then
+            If AC_AccountTree_DE_ID = -1 And TR_Fix_ChequeType_ID = ERP_Common.Enums.TR_Fix_ChequeType.NORMAL Then
                 PublicVariables.Err_.ErrDesc = "سر فصل مربوط به حسابهای پرداختنی اشخاص یا شرکتها یافت نشد"
                 Exit Try
             End If
 
 
             Dim AC_AccountTree_DE_ID_G As Long = AC_AccountTree_CH.Get_AC_AccountTree_ID(AC_Fix_AccountTreeMode.GUARANTEE, TR_GuarantyType_ID)
-            If AC_AccountTree_DE_ID_G = -1 And TR_Fix_ChequeType_ID = TR_Fix_ChequeType.GUARANTY Then
+            If AC_AccountTree_DE_ID_G = -1 And TR_Fix_ChequeType_ID = ERP_Common.Enums.TR_Fix_ChequeType.GUARANTY Then
                 PublicVariables.Err_.ErrDesc = "سر فصل مربوط به اسناد انتظامی نوع تضمین یافت نشد"
                 Exit Try
             End If
 
             Dim AC_AccountTree_DE_ID_O As Long = AC_AccountTree_CH.Get_AC_AccountTree_ID(AC_Fix_AccountTreeMode.GUARANTEE_OBVERSE, TR_GuarantyTypeObverse_ID)
-            If AC_AccountTree_DE_ID_O = -1 And TR_Fix_ChequeType_ID = TR_Fix_ChequeType.GUARANTY Then
+            If AC_AccountTree_DE_ID_O = -1 And TR_Fix_ChequeType_ID = ERP_Common.Enums.TR_Fix_ChequeType.GUARANTY Then
                 PublicVariables.Err_.ErrDesc = "سر فصل مربوط به طرف حساب انتظامی نوع طرف تضمین یافت نشد"
                 Exit Try
             End If
@@ -425,7 +425,7 @@ Partial Public Class AC_AutoDoc
 
             Dim RowDesc As String = ""
             RowDesc += "واگذاری چک "
-            If TR_Fix_ChequeType_ID = TR_Fix_ChequeType.GUARANTY Then
+            If TR_Fix_ChequeType_ID = ERP_Common.Enums.TR_Fix_ChequeType.GUARANTY Then
                 RowDesc += "تضمینی "
             End If
             RowDesc += "شماره " & Serial_.ToString & " "
@@ -446,11 +446,11 @@ Partial Public Class AC_AutoDoc
             ' for guarantees, takes the first line. The bank payable head, or the guarantee head,
             ' takes the second.
             Select Case TR_Fix_ChequeType_ID
-                Case TR_Fix_ChequeType.NORMAL
+                Case ERP_Common.Enums.TR_Fix_ChequeType.NORMAL
                     DE_ID_CH = AC_AccountTree_DE_ID
                     DE_ID_DE = AC_AccountTree_CH_ID
 
-                Case TR_Fix_ChequeType.GUARANTY
+                Case ERP_Common.Enums.TR_Fix_ChequeType.GUARANTY
                     DE_ID_CH = AC_AccountTree_DE_ID_O
                     DE_ID_DE = AC_AccountTree_DE_ID_G
 

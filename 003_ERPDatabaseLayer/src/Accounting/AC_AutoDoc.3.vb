@@ -31,7 +31,7 @@ Partial Public Class AC_AutoDoc
 
         Try
 
-            Dim AC_Fix_AutoDoc_ As AC_Fix_AutoDoc = 0
+            Dim AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc = 0
             Dim SL_InvoiceReturnH_No_ As Long = -1
             Dim FDate_ As String = ""
 
@@ -195,7 +195,7 @@ Partial Public Class AC_AutoDoc
                             If obj_AC_DocD.Insert_( _
                                 AC_DocH_ID_, AC_AccountTree_ID_Inventory_, _
                                 -1, -1, -1, _
-                                GN_Fix_Systems.SL_InvoiceReturnH, _
+                                ERP_Common.Enums.GN_Fix_Systems.SL_InvoiceReturnH, _
                                 SumItemTot_, 0, _
                                 SortInDocH_ID_, _
                                 AC_Fix_AutoDoc_, SL_InvoiceReturnH_ID_, SortInDocH_No_, _
@@ -226,7 +226,7 @@ Partial Public Class AC_AutoDoc
                         If obj_AC_DocD.Insert_( _
                             AC_DocH_ID_, AC_AccountTree_ID_Tax_, _
                             -1, -1, -1, _
-                            GN_Fix_Systems.SL_InvoiceReturnH, _
+                            ERP_Common.Enums.GN_Fix_Systems.SL_InvoiceReturnH, _
                             TaxTot_ + SumTaxItemTot_, 0, _
                             SortInDocH_ID_, _
                             AC_Fix_AutoDoc_, SL_InvoiceReturnH_ID_, SortInDocH_No_, _
@@ -281,7 +281,7 @@ Partial Public Class AC_AutoDoc
                         If obj_AC_DocD.Insert_( _
                             AC_DocH_ID_, AC_AccountTree_ID_Increase_, _
                             -1, -1, -1, _
-                            GN_Fix_Systems.SL_InvoiceReturnH, _
+                            ERP_Common.Enums.GN_Fix_Systems.SL_InvoiceReturnH, _
                             Price_, 0, _
                             SortInDocH_ID_, _
                             AC_Fix_AutoDoc_, SL_InvoiceReturnH_ID_, SortInDocH_No_, _
@@ -307,7 +307,7 @@ Partial Public Class AC_AutoDoc
                         If obj_AC_DocD.Insert_( _
                             AC_DocH_ID_, AC_AccountTree_ID_DiscountTot_, _
                             -1, -1, -1, _
-                            GN_Fix_Systems.SL_InvoiceReturnH, _
+                            ERP_Common.Enums.GN_Fix_Systems.SL_InvoiceReturnH, _
                             0, PriceTot_ + SumPriceTot_, _
                             SortInDocH_ID_, _
                             AC_Fix_AutoDoc_, SL_InvoiceReturnH_ID_, SortInDocH_No_, _
@@ -359,7 +359,7 @@ Partial Public Class AC_AutoDoc
                         If obj_AC_DocD.Insert_( _
                             AC_DocH_ID_, AC_AccountTree_ID_Decrease_, _
                             -1, -1, -1, _
-                            GN_Fix_Systems.SL_InvoiceReturnH, _
+                            ERP_Common.Enums.GN_Fix_Systems.SL_InvoiceReturnH, _
                             0, Price_, _
                             SortInDocH_ID_, _
                             AC_Fix_AutoDoc_, SL_InvoiceReturnH_ID_, SortInDocH_No_, _
@@ -388,7 +388,7 @@ Partial Public Class AC_AutoDoc
                         If obj_AC_DocD.Insert_( _
                             AC_DocH_ID_, AC_AccountTree_ID_Person_, _
                             AC_AccountFloat_ID_Person_, -1, -1, _
-                            GN_Fix_Systems.SL_InvoiceReturnH, _
+                            ERP_Common.Enums.GN_Fix_Systems.SL_InvoiceReturnH, _
                             0, PayableTot_, _
                             SortInDocH_ID_, _
                             AC_Fix_AutoDoc_, SL_InvoiceReturnH_ID_, SortInDocH_No_, _
@@ -441,7 +441,7 @@ Partial Public Class AC_AutoDoc
 
         Try
 
-            Dim AC_Fix_AutoDoc_ As AC_Fix_AutoDoc = 0
+            Dim AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc = 0
             Dim BN_Account_ID_ As Long = -1
             Dim AccountNo_ As String = ""
             Dim BN_Fix_AccountType1_ID_ As Integer = -1
@@ -545,7 +545,7 @@ Partial Public Class AC_AutoDoc
                         If obj_AC_DocD.Insert_( _
                             AC_DocH_ID_, AC_AccountTree_ID_StockCoffer_, _
                             -1, -1, -1, _
-                            GN_Fix_Systems.BN_AccountTransaction, _
+                            ERP_Common.Enums.GN_Fix_Systems.BN_AccountTransaction, _
                             InPrice_, 0, _
                             SortInDocH_ID_, _
                             AC_Fix_AutoDoc_, BN_AccountTransaction_ID_, SortInDocH_No_, _
@@ -569,7 +569,7 @@ Partial Public Class AC_AutoDoc
                         If obj_AC_DocD.Insert_( _
                             AC_DocH_ID_, AC_AccountTree_ID_BankAccount_, _
                             AC_AccountFloat_ID_BankAccount_, -1, -1, _
-                            GN_Fix_Systems.BN_AccountTransaction, _
+                            ERP_Common.Enums.GN_Fix_Systems.BN_AccountTransaction, _
                             0, InPrice_, _
                             SortInDocH_ID_, _
                             AC_Fix_AutoDoc_, BN_AccountTransaction_ID_, SortInDocH_No_, _
@@ -617,7 +617,7 @@ Partial Public Class AC_AutoDoc
 
         Try
 
-            Dim AC_Fix_AutoDoc_ As AC_Fix_AutoDoc = 0
+            Dim AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc = 0
             Dim BN_Account_ID_ As Long = -1
             Dim AccountNo_ As String = ""
             Dim BN_Fix_AccountType1_ID_ As Integer = -1
@@ -724,7 +724,7 @@ Partial Public Class AC_AutoDoc
                         If obj_AC_DocD.Insert_( _
                             AC_DocH_ID_, AC_AccountTree_ID_StockBankAccount_, _
                             -1, -1, -1, _
-                            GN_Fix_Systems.BN_AccountTransaction, _
+                            ERP_Common.Enums.GN_Fix_Systems.BN_AccountTransaction, _
                             InPrice_, 0, _
                             SortInDocH_ID_, _
                             AC_Fix_AutoDoc_, BN_AccountTransaction_ID_, SortInDocH_No_, _
@@ -748,7 +748,7 @@ Partial Public Class AC_AutoDoc
                         If obj_AC_DocD.Insert_( _
                             AC_DocH_ID_, AC_AccountTree_ID_BankAccount_, _
                             AC_AccountFloat_ID_BankAccount_, -1, -1, _
-                            GN_Fix_Systems.BN_AccountTransaction, _
+                            ERP_Common.Enums.GN_Fix_Systems.BN_AccountTransaction, _
                             0, InPrice_, _
                             SortInDocH_ID_, _
                             AC_Fix_AutoDoc_, BN_AccountTransaction_ID_, SortInDocH_No_, _

@@ -52,7 +52,7 @@ Namespace Accounting
                 Dim GNP As GN_Person
                 Dim TRChqRecD As TR_ChequeRecD
                 Dim TRChqRecH As TR_ChequeRecH
-                Dim AC_Fix_AutoDoc_ As AC_Fix_AutoDoc
+                Dim AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc
                 Dim DebtorTitle_ As String
                 Dim DebtorTitle1_ As String
                 Dim AC_DocD_SortIn As Long
@@ -136,7 +136,7 @@ Namespace Accounting
                 If Dt2.Rows.Count > 0 Then
                     AC_AccountFloat_ID_Creditor = GetNumericValue(Dt2.Rows(0)("AC_AccountFloat_ID"), -1)
                 End If
-                AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.NAMOSHAKAS
+                AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.NAMOSHAKAS
                 TR_RecPayH_DocNo_ = -1
                 TR_Fix_RecPayType_ID_ = -1
                 TR_Fix_RecPayHType_ID_ = -1
@@ -157,11 +157,11 @@ Namespace Accounting
                         Case 1
                             ' دریافت
                             DebtorTitle1_ = "رسید دریافت شماره " & TR_RecPayH_DocNo_.ToString & " "
-                            AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.DAFTAN
+                            AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.DAFTAN
                         Case 2
                             ' پرداخت
                             DebtorTitle1_ = "اعلامیه پرداخت شماره " & TR_RecPayH_DocNo_.ToString & " "
-                            AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.PARDAKHTANI
+                            AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.PARDAKHTANI
                     End Select
                 End If
                 ' Only AC_DocD receives Transaction_ and Connection_. The reads above use objects
@@ -173,7 +173,7 @@ Namespace Accounting
                 ' outside that mode is it replaced with ChequeRecW.
                 If TR_RecPayH_Mode = True Then
                 Else
-                    AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.ChequeRecW
+                    AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.ChequeRecW
                 End If
                 DocD_ReferenceCode = ""
                 DebtorTitle_ = ""
@@ -209,22 +209,22 @@ Namespace Accounting
                             ' them on the next line, so each pair nets to zero. With TotalPrice
                             ' 1,000,000 the document gets six lines, and both amount columns total
                             ' 3,000,000.
-                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_GuarantiObverseInterval, AC_AccountFloat_ID_Creditor, -1, -1, GN_Fix_Systems.BAZARYABI, TotalPrice, 0, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
+                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_GuarantiObverseInterval, AC_AccountFloat_ID_Creditor, -1, -1, ERP_Common.Enums.GN_Fix_Systems.BAZARYABI, TotalPrice, 0, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
                             DocD_ReferenceCode = Get_UniqueIdentifier.ToString
                             AC_DocD_SortIn = ACCD.Get_New_SortInDocH(AC_DocH_ID_)
                             DocD_RowNumber += 1
-                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_GuarantiInterval, -1, -1, -1, GN_Fix_Systems.BAZARYABI, 0, TotalPrice, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
+                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_GuarantiInterval, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.BAZARYABI, 0, TotalPrice, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
                             DocD_ReferenceCode = Get_UniqueIdentifier.ToString
                             AC_DocD_SortIn = ACCD.Get_New_SortInDocH(AC_DocH_ID_)
                             DocD_RowNumber += 1
                             ' This line and the last line both use the code 6 coffer account, with
                             ' the amount in opposite columns. So for a guarantee cheque that
                             ' account nets to zero within this document.
-                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Doc_Credit, -1, -1, -1, GN_Fix_Systems.BAZARYABI, TotalPrice, 0, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
+                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Doc_Credit, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.BAZARYABI, TotalPrice, 0, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
                             DocD_ReferenceCode = Get_UniqueIdentifier.ToString
                             AC_DocD_SortIn = ACCD.Get_New_SortInDocH(AC_DocH_ID_)
                             DocD_RowNumber += 1
-                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_TasdiHesabDaryafti, AC_AccountFloat_ID_Creditor, -1, -1, GN_Fix_Systems.BAZARYABI, 0, TotalPrice, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
+                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_TasdiHesabDaryafti, AC_AccountFloat_ID_Creditor, -1, -1, ERP_Common.Enums.GN_Fix_Systems.BAZARYABI, 0, TotalPrice, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
                         End If
                         DocD_ReferenceCode = Get_UniqueIdentifier.ToString
                         AC_DocD_SortIn = ACCD.Get_New_SortInDocH(AC_DocH_ID_)
@@ -232,11 +232,11 @@ Namespace Accounting
                         ' When Insert_ returns False, control jumps to ExitTry and the method
                         ' returns False without setting Err_ here. Lines already inserted by this
                         ' call are not removed by this method.
-                        If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_TasdiHesabPardakhtani, AC_AccountFloat_ID_Debtor, -1, -1, GN_Fix_Systems.BAZARYABI, TotalPrice, 0, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
+                        If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_TasdiHesabPardakhtani, AC_AccountFloat_ID_Debtor, -1, -1, ERP_Common.Enums.GN_Fix_Systems.BAZARYABI, TotalPrice, 0, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
                         DocD_ReferenceCode = Get_UniqueIdentifier.ToString
                         AC_DocD_SortIn = ACCD.Get_New_SortInDocH(AC_DocH_ID_)
                         DocD_RowNumber += 1
-                        If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Doc_Credit, -1, -1, -1, GN_Fix_Systems.BAZARYABI, 0, TotalPrice, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
+                        If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Doc_Credit, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.BAZARYABI, 0, TotalPrice, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
                     Case AutoDocMode.UPDATE
                 End Select
                 RslBl = True
@@ -293,7 +293,7 @@ ExitTry:
                 Dim GNP As GN_Person
                 Dim TRChqRecD As TR_ChequeRecD
                 Dim TRChqRecH As TR_ChequeRecH
-                Dim AC_Fix_AutoDoc_ As AC_Fix_AutoDoc
+                Dim AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc
                 Dim DebtorTitle_ As String
                 Dim DebtorTitle1_ As String
                 Dim AC_DocD_SortIn As Long
@@ -366,7 +366,7 @@ ExitTry:
                 If Dt2.Rows.Count > 0 Then
                     AC_AccountFloat_ID_Debtor = GetNumericValue(Dt2.Rows(0)("AC_AccountFloat_ID"), -1)
                 End If
-                AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.NAMOSHAKAS
+                AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.NAMOSHAKAS
                 TR_RecPayH_DocNo_ = -1
                 TR_Fix_RecPayType_ID_ = -1
                 TR_Fix_RecPayHType_ID_ = -1
@@ -384,11 +384,11 @@ ExitTry:
                         Case 1
                             ' دریافت 
                             DebtorTitle1_ = "رسید دریافت شماره " & TR_RecPayH_DocNo_.ToString & " "
-                            AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.DAFTAN
+                            AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.DAFTAN
                         Case 2
                             ' پرداخت
                             DebtorTitle1_ = "اعلامیه پرداخت شماره " & TR_RecPayH_DocNo_.ToString & " "
-                            AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.PARDAKHTANI
+                            AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.PARDAKHTANI
                     End Select
                 End If
                 ACCD = New AC_DocD(Transaction_, Connection_)
@@ -398,7 +398,7 @@ ExitTry:
                 Else
                     ' ChequeRecCashAccount replaces the kind only outside receipt/payment mode. In
                     ' that mode the kind chosen from the header stays.
-                    AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.ChequeRecCashAccount
+                    AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.ChequeRecCashAccount
                 End If
                 DocD_ReferenceCode = ""
                 DebtorTitle_ = ""
@@ -424,19 +424,19 @@ ExitTry:
                             DocD_RowNumber += 1
                             ' Unlike the handover, both guarantee lines that carry a float use the
                             ' header person's float ID.
-                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_GuarantiObverseInterval, AC_AccountFloat_ID_Debtor, -1, -1, GN_Fix_Systems.BAZARYABI, TotalPrice, 0, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
+                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_GuarantiObverseInterval, AC_AccountFloat_ID_Debtor, -1, -1, ERP_Common.Enums.GN_Fix_Systems.BAZARYABI, TotalPrice, 0, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
                             DocD_ReferenceCode = Get_UniqueIdentifier.ToString
                             AC_DocD_SortIn = ACCD.Get_New_SortInDocH(AC_DocH_ID_)
                             DocD_RowNumber += 1
-                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_GuarantiInterval, -1, -1, -1, GN_Fix_Systems.BAZARYABI, 0, TotalPrice, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
+                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_GuarantiInterval, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.BAZARYABI, 0, TotalPrice, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
                             DocD_ReferenceCode = Get_UniqueIdentifier.ToString
                             AC_DocD_SortIn = ACCD.Get_New_SortInDocH(AC_DocH_ID_)
                             DocD_RowNumber += 1
-                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Doc_Credit, -1, -1, -1, GN_Fix_Systems.BAZARYABI, TotalPrice, 0, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
+                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Doc_Credit, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.BAZARYABI, TotalPrice, 0, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
                             DocD_ReferenceCode = Get_UniqueIdentifier.ToString
                             AC_DocD_SortIn = ACCD.Get_New_SortInDocH(AC_DocH_ID_)
                             DocD_RowNumber += 1
-                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_TasdiHesabDaryafti, AC_AccountFloat_ID_Debtor, -1, -1, GN_Fix_Systems.BAZARYABI, 0, TotalPrice, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
+                            If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_TasdiHesabDaryafti, AC_AccountFloat_ID_Debtor, -1, -1, ERP_Common.Enums.GN_Fix_Systems.BAZARYABI, 0, TotalPrice, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
                         End If
                         DocD_ReferenceCode = Get_UniqueIdentifier.ToString
                         AC_DocD_SortIn = ACCD.Get_New_SortInDocH(AC_DocH_ID_)
@@ -445,11 +445,11 @@ ExitTry:
                         ' the reverse against the coffer account. With TotalPrice 500,000, a
                         ' guarantee cheque gives six lines totalling 1,500,000 in each column, and
                         ' the coffer account nets to zero.
-                        If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Doc_Debit, -1, -1, -1, GN_Fix_Systems.BAZARYABI, TotalPrice, 0, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
+                        If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Doc_Debit, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.BAZARYABI, TotalPrice, 0, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
                         DocD_ReferenceCode = Get_UniqueIdentifier.ToString
                         AC_DocD_SortIn = ACCD.Get_New_SortInDocH(AC_DocH_ID_)
                         DocD_RowNumber += 1
-                        If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Doc_Credit, -1, -1, -1, GN_Fix_Systems.BAZARYABI, 0, TotalPrice, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
+                        If ACCD.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Doc_Credit, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.BAZARYABI, 0, TotalPrice, AC_DocD_SortIn, AC_Fix_AutoDoc_, ParentTable_ID_, DocD_RowNumber, DebtorTitle_, DocD_ReferenceCode) = False Then GoTo ExitTry
                     Case AutoDocMode.UPDATE
                 End Select
                 RslBl = True

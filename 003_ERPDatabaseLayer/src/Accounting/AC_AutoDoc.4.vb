@@ -120,7 +120,7 @@ Partial Public Class AC_AutoDoc
                         ' First line: the account resolved from TR_BankAccount_ID, with no
                         ' floating account and the amount in the first of the two amount
                         ' arguments.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_Coffer, -1, -1, -1, GN_Fix_Systems.حسابداری, Price, 0,
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_Coffer, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.حسابداری, Price, 0,
                                                 SortInDocH, AC_Fix_AutoDoc_, Oprid, SortInDocD, Abstract_, UniqueID) Then
                             GoTo ExitPart
                         End If
@@ -133,7 +133,7 @@ Partial Public Class AC_AutoDoc
                         ' Mirror line on the receive-order account with the floating account,
                         ' amount in the second argument, so the pair balances. Price 500 gives
                         ' 500/0 and 0/500.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_DocsReceiveOrder, AC_AccountFloat_ID, -1, -1, GN_Fix_Systems.حسابداری, 0, Price,
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_DocsReceiveOrder, AC_AccountFloat_ID, -1, -1, ERP_Common.Enums.GN_Fix_Systems.حسابداری, 0, Price,
                                                 SortInDocH, AC_Fix_AutoDoc_, Oprid, SortInDocD, Abstract_, UniqueID) Then
                             ' If this insert fails, the first line has already been sent through
                             ' the transaction, and returning False is the only sign that the pair
@@ -249,7 +249,7 @@ ExitPart:
                         SortInDocD += 1
                         ' Here the receive-order account with its floating detail takes the amount
                         ' in the first argument, the reverse of the deposit case.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_DocsReceiveOrder, AC_AccountFloat_ID, -1, -1, GN_Fix_Systems.حسابداری, Price, 0,
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_DocsReceiveOrder, AC_AccountFloat_ID, -1, -1, ERP_Common.Enums.GN_Fix_Systems.حسابداری, Price, 0,
                                                 SortInDocH, AC_Fix_AutoDoc_, Oprid, SortInDocD, Abstract_, UniqueID) Then
                             GoTo ExitPart
                         End If
@@ -261,7 +261,7 @@ ExitPart:
                         SortInDocD += 1
                         ' The coffer account takes the amount in the second argument. Price 200
                         ' yields 200/0 on the bank-side line and 0/200 on this one.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_Coffer, -1, -1, -1, GN_Fix_Systems.حسابداری, 0, Price,
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_Coffer, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.حسابداری, 0, Price,
                                                 SortInDocH, AC_Fix_AutoDoc_, Oprid, SortInDocD, Abstract_, UniqueID) Then
                             GoTo ExitPart
                         End If
@@ -375,7 +375,7 @@ ExitPart:
                         SortInDocD += 1
                         ' First line: the receive-order account with its floating detail, amount
                         ' in the first argument.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_DocsReceiveOrder, AC_AccountFloat_ID, -1, -1, GN_Fix_Systems.حسابداری, Price, 0,
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_DocsReceiveOrder, AC_AccountFloat_ID, -1, -1, ERP_Common.Enums.GN_Fix_Systems.حسابداری, Price, 0,
                                                 SortInDocH, AC_Fix_AutoDoc_, Oprid, SortInDocD, Abstract_, UniqueID) Then
                             GoTo ExitPart
                         End If
@@ -387,7 +387,7 @@ ExitPart:
                         SortInDocD += 1
                         ' Second line: the payable account, amount in the second argument, closing
                         ' the pair with equal totals.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_DocsPay, -1, -1, -1, GN_Fix_Systems.حسابداری, 0, Price,
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_DocsPay, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.حسابداری, 0, Price,
                                                 SortInDocH, AC_Fix_AutoDoc_, Oprid, SortInDocD, Abstract_, UniqueID) Then
                             GoTo ExitPart
                         End If
@@ -514,14 +514,14 @@ ExitPart:
                     SortInDocD += 1
                     ' First line: the received-documents account with the amount in the first
                     ' argument; the single-line If leaves on failure.
-                    If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_DocsRecive, -1, -1, -1, GN_Fix_Systems.حسابداری, Tot, 0, SortInDocH, AC_Fix_AutoDoc_, Oprid, SortInDocD, Abstract_, UniqueID) Then GoTo ExitPart
+                    If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_DocsRecive, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.حسابداری, Tot, 0, SortInDocH, AC_Fix_AutoDoc_, Oprid, SortInDocD, Abstract_, UniqueID) Then GoTo ExitPart
 
                     UniqueID = Functions.Get_UniqueIdentifier.ToString
                     SortInDocH = AC_DocD_.Get_New_SortInDocH(AC_DocH_ID_)
                     SortInDocD += 1
                     ' Receive-order account with its floating detail, amount in the second
                     ' argument. Tot 1000 gives 1000/0 and 0/1000.
-                    If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_DocsReceiveOrder, AC_AccountFloat_ID, -1, -1, GN_Fix_Systems.حسابداری, 0, Tot, SortInDocH, AC_Fix_AutoDoc_, Oprid, SortInDocD, Abstract_, UniqueID) Then GoTo ExitPart
+                    If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Locator_DocsReceiveOrder, AC_AccountFloat_ID, -1, -1, ERP_Common.Enums.GN_Fix_Systems.حسابداری, 0, Tot, SortInDocH, AC_Fix_AutoDoc_, Oprid, SortInDocD, Abstract_, UniqueID) Then GoTo ExitPart
 
                 Case AutoDocMode.UPDATE
             End Select

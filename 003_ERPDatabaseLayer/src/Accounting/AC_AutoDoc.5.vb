@@ -14,6 +14,10 @@ Partial Public Class AC_AutoDoc
     Public Enum AutoDocMode
         INSERT = 1
         UPDATE = 2
+        DELETE = 3
+        Delivery = INSERT
+        EditMode = INSERT
+        ReCreateAutoDoc = INSERT
     End Enum
 
 #Region "6.2.2 درج سند حسابداری انتقال بین حسابهای بانکی"

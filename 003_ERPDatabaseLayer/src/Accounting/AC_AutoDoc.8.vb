@@ -141,7 +141,7 @@ Namespace Accounting
                         ' account, and the second credits the same Tot_. Both must carry the same
                         ' amount or the voucher stops balancing; for Tot_ = 500000 the lines are
                         ' 500000/0 and 0/500000.
-                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Cash_, , , , ERP_Common.Enums.GN_Fix_Systems.Treasury, Tot_, 0, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
+                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Cash_, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Treasury, Tot_, 0, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
                             ' An insert failure returns False without setting ErrDesc here. If the
                             ' second insert fails, the first line is already written through
                             ' Transaction_, so a balanced voucher then depends on how the caller
@@ -154,7 +154,7 @@ Namespace Accounting
                         SortInGroup_ += 1
                         ' The credit line goes to the person's receivable, with the person's float
                         ' account attached. The float is -1 when the person row was not found.
-                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_AccountRec_, AC_AccountFloat_ID_Person_, , , ERP_Common.Enums.GN_Fix_Systems.Treasury, 0, Tot_, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
+                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_AccountRec_, AC_AccountFloat_ID_Person_, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Treasury, 0, Tot_, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
                             GoTo Err
                         End If
 
@@ -295,7 +295,7 @@ Err:
                         ' Here the debit comes first and carries the person's float account, the
                         ' reverse of TR_Cash_1. For Tot_ = 500000 the payable gets 500000 debit
                         ' and the cash box 500000 credit.
-                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_AccountPay_, AC_AccountFloat_ID_Person_, , , ERP_Common.Enums.GN_Fix_Systems.Treasury, Tot_, 0, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
+                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_AccountPay_, AC_AccountFloat_ID_Person_, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Treasury, Tot_, 0, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
                             GoTo Err
                         End If
 
@@ -304,7 +304,7 @@ Err:
                         SortInGroup_ += 1
                         ' The credit to the cash box has no float account and must carry the same
                         ' Tot_ as the debit line.
-                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Cash_, , , , ERP_Common.Enums.GN_Fix_Systems.Treasury, 0, Tot_, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
+                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Cash_, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Treasury, 0, Tot_, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
                             GoTo Err
                         End If
 
@@ -429,14 +429,14 @@ Err:
                         SortInGroup_ += 1
                         ' The bank account is debited first by Tot_, then the cash box is credited
                         ' by the same amount.
-                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_BankAccount_ID_, , , , ERP_Common.Enums.GN_Fix_Systems.Treasury, Tot_, 0, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
+                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_BankAccount_ID_, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Treasury, Tot_, 0, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
                             GoTo Err
                         End If
 
                         Ref_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
                         GroupID_ = C_DocD_.Get_New_SortInDocH(AC_DocH_ID_)
                         SortInGroup_ += 1
-                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Cash_, , , , ERP_Common.Enums.GN_Fix_Systems.Treasury, 0, Tot_, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
+                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Cash_, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Treasury, 0, Tot_, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
                             GoTo Err
                         End If
 
@@ -556,14 +556,14 @@ Err:
                         ' The cash box is debited first by Tot_. The following line credits the
                         ' bank account heading by the same amount, so for Tot_ = 500000 both sides
                         ' total 500000.
-                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Cash_, , , , ERP_Common.Enums.GN_Fix_Systems.Treasury, Tot_, 0, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
+                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Cash_, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Treasury, Tot_, 0, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
                             GoTo Err
                         End If
 
                         Ref_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
                         GroupID_ = C_DocD_.Get_New_SortInDocH(AC_DocH_ID_)
                         SortInGroup_ += 1
-                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_BankAccount_ID_, , , , ERP_Common.Enums.GN_Fix_Systems.Treasury, 0, Tot_, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
+                        If C_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_BankAccount_ID_, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Treasury, 0, Tot_, GroupID_, RecPayType_, TR_ID_, SortInGroup_, Description_, Ref_) = False Then
                             GoTo Err
                         End If
 

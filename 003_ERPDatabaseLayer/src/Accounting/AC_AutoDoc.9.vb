@@ -61,7 +61,7 @@ Namespace Accounting
                Exit Try
             End If
 
-            Dim AC_Fix_AutoDoc_ As AC_Fix_AutoDoc
+            Dim AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc
             AC_Fix_AutoDoc_ = 0
 
             Dim RecPayHNo As Long = -1
@@ -87,10 +87,10 @@ Namespace Accounting
                Select Case RecPayHType_
                   Case 1 'رسید دریافت
                      RecPayHTitle_ = "رسید دریافت شماره " & RecPayHNo.ToString & " "
-                     AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.Treasury_RecPayH_1
+                     AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.Treasury_RecPayH_1
                   Case 2 'اعلامیه پرداخت 
                      RecPayHTitle_ = "اعلامیه پرداخت شماره " & RecPayHNo.ToString & " "
-                     AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.Treasury_RecPayH_2
+                     AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.Treasury_RecPayH_2
                End Select
             End If
 
@@ -104,7 +104,7 @@ Namespace Accounting
             ' gets Treasury_BankToBank.
             If TR_RecPayH_Mode = True Then
             Else
-               AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.Treasury_BankToBank
+               AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.Treasury_BankToBank
             End If
 
             Dim AC_DocD_Serial_ As String = ""
@@ -135,14 +135,14 @@ Namespace Accounting
                   ' Destination head is debited first and source head credited second, both for
                   ' Tot, so the entry balances. Example: moving 5,000,000 gives row 1 on the To
                   ' head as 5,000,000 / 0 and row 2 on the From head as 0 / 5,000,000.
-                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankAccount_AC_AccountTree_ID_To_, -1, -1, -1, GN_Fix_Systems.TR, Tot, 0, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
+                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankAccount_AC_AccountTree_ID_To_, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.TR, Tot, 0, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
 
                   AC_DocD_Serial_ = General.Functions.Get_UniqueIdentifier.ToString
                   AC_DocD_SortInDocH_ID = AC_DocD_.Get_New_SortInDocH(AC_DocH_ID_)
                   AC_DocD_RowNo_ += 1
                   ' If the first row was inserted and this one fails, the method returns False
                   ' with one row already written through Transaction_.
-                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankAccount_AC_AccountTree_ID_From_, -1, -1, -1, GN_Fix_Systems.TR, 0, Tot, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
+                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankAccount_AC_AccountTree_ID_From_, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.TR, 0, Tot, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
 
                Case AC_AutoDoc.AutoDocMode.UPDATE
 
@@ -201,7 +201,7 @@ Namespace Accounting
                Exit Try
             End If
 
-            Dim AC_Fix_AutoDoc_ As AC_Fix_AutoDoc
+            Dim AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc
             AC_Fix_AutoDoc_ = 0
 
             Dim RecPayHNo As Long = -1
@@ -227,10 +227,10 @@ Namespace Accounting
                Select Case RecPayHType_
                   Case 1 'رسید دریافت
                      RecPayHTitle_ = "رسید دریافت شماره " & RecPayHNo.ToString & " "
-                     AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.Treasury_RecPayH_1
+                     AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.Treasury_RecPayH_1
                   Case 2 'اعلامیه پرداخت 
                      RecPayHTitle_ = "اعلامیه پرداخت شماره " & RecPayHNo.ToString & " "
-                     AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.Treasury_RecPayH_2
+                     AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.Treasury_RecPayH_2
                End Select
             End If
 
@@ -242,7 +242,7 @@ Namespace Accounting
             ' Treasury_CofferToCoffer.
             If TR_RecPayH_Mode = True Then
             Else
-               AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.Treasury_CofferToCoffer
+               AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.Treasury_CofferToCoffer
             End If
 
             Dim AC_DocD_Serial_ As String = ""
@@ -267,12 +267,12 @@ Namespace Accounting
                   ' Destination coffer head is debited and source coffer head credited for the
                   ' same Tot, so the two rows always cancel out. Example: 800,000 moved gives To
                   ' 800,000 / 0, then From 0 / 800,000.
-                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_Coffer_AC_AccountTree_ID_To_, -1, -1, -1, GN_Fix_Systems.TR, Tot, 0, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
+                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_Coffer_AC_AccountTree_ID_To_, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.TR, Tot, 0, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
 
                   AC_DocD_Serial_ = General.Functions.Get_UniqueIdentifier.ToString
                   AC_DocD_SortInDocH_ID = AC_DocD_.Get_New_SortInDocH(AC_DocH_ID_)
                   AC_DocD_RowNo_ += 1
-                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_Coffer_AC_AccountTree_ID_From_, -1, -1, -1, GN_Fix_Systems.TR, 0, Tot, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
+                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_Coffer_AC_AccountTree_ID_From_, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.TR, 0, Tot, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
 
                Case AC_AutoDoc.AutoDocMode.UPDATE
 
@@ -341,8 +341,8 @@ Namespace Accounting
             Dim AC_DocD_SortInDocH_ID As Long = 0
             Dim AC_DocD_RowNo_ As Integer = 0
 
-            Dim AC_Fix_AutoDoc_ As AC_Fix_AutoDoc
-            AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.Treasury_Draft
+            Dim AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc
+            AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.Treasury_Draft
             Dim AC_DocD_Serial_ As String = ""
             Dim Description As String
             Description = ""
@@ -357,12 +357,12 @@ Namespace Accounting
                   AC_DocD_RowNo_ += 1
                   ' Bank head is debited; the person's receivable head is credited in the next
                   ' row, carrying the person's float ID, which the bank row does not carry.
-                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankAccount_AC_AccountTree_ID, -1, -1, -1, GN_Fix_Systems.TR, Tot, 0, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_Draft_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
+                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankAccount_AC_AccountTree_ID, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.TR, Tot, 0, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_Draft_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
 
                   AC_DocD_Serial_ = General.Functions.Get_UniqueIdentifier.ToString
                   AC_DocD_SortInDocH_ID = AC_DocD_.Get_New_SortInDocH(AC_DocH_ID_)
                   AC_DocD_RowNo_ += 1
-                  If AC_DocD_.Insert_(AC_DocH_ID_, GN_Person_AC_AccountTree_ID, AC_AccountFloat_ID, -1, -1, GN_Fix_Systems.TR, 0, Tot, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_Draft_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
+                  If AC_DocD_.Insert_(AC_DocH_ID_, GN_Person_AC_AccountTree_ID, AC_AccountFloat_ID, -1, -1, ERP_Common.Enums.GN_Fix_Systems.TR, 0, Tot, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_Draft_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
 
                Case AC_AutoDoc.AutoDocMode.UPDATE
             End Select
@@ -421,8 +421,8 @@ Namespace Accounting
                Exit Try
             End If
 
-            Dim AC_Fix_AutoDoc_ As AC_Fix_AutoDoc
-            AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.Treasury_BankTransaction_2_1
+            Dim AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc
+            AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.Treasury_BankTransaction_2_1
 
             Dim AC_DocD_ As New AC_DocD(Transaction_, Connection_)
             Dim AC_DocD_SortInDocH_ID As Long = 0
@@ -441,12 +441,12 @@ Namespace Accounting
                   AC_DocD_RowNo_ += 1
                   ' Deposit debits the bank head and credits the head of the deposit type, both
                   ' for Tot.
-                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankAccount_AC_AccountTree_ID, -1, -1, -1, GN_Fix_Systems.TR, Tot, 0, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
+                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankAccount_AC_AccountTree_ID, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.TR, Tot, 0, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
 
                   AC_DocD_Serial_ = General.Functions.Get_UniqueIdentifier.ToString
                   AC_DocD_SortInDocH_ID = AC_DocD_.Get_New_SortInDocH(AC_DocH_ID_)
                   AC_DocD_RowNo_ += 1
-                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankTransactionType_AC_AccountTree_ID, -1, -1, -1, GN_Fix_Systems.TR, 0, Tot, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
+                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankTransactionType_AC_AccountTree_ID, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.TR, 0, Tot, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
 
                Case AC_AutoDoc.AutoDocMode.UPDATE
 
@@ -505,8 +505,8 @@ Namespace Accounting
                Exit Try
             End If
 
-            Dim AC_Fix_AutoDoc_ As AC_Fix_AutoDoc
-            AC_Fix_AutoDoc_ = AC_Fix_AutoDoc.Treasury_BankTransaction_2_2
+            Dim AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc
+            AC_Fix_AutoDoc_ = ERP_Common.Enums.AC_Fix_AutoDoc.Treasury_BankTransaction_2_2
 
             Dim AC_DocD_ As New AC_DocD(Transaction_, Connection_)
             Dim AC_DocD_SortInDocH_ID As Long = 0
@@ -526,12 +526,12 @@ Namespace Accounting
                   ' Withdrawal reverses the deposit order: the withdrawal-type head is debited and
                   ' the bank head credited. Example: withdrawing 2,000,000 gives row 1 on the type
                   ' head as 2,000,000 / 0 and row 2 on the bank head as 0 / 2,000,000.
-                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankTransactionType_AC_AccountTree_ID, -1, -1, -1, GN_Fix_Systems.TR, Tot, 0, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
+                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankTransactionType_AC_AccountTree_ID, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.TR, Tot, 0, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
 
                   AC_DocD_Serial_ = General.Functions.Get_UniqueIdentifier.ToString
                   AC_DocD_SortInDocH_ID = AC_DocD_.Get_New_SortInDocH(AC_DocH_ID_)
                   AC_DocD_RowNo_ += 1
-                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankAccount_AC_AccountTree_ID, -1, -1, -1, GN_Fix_Systems.TR, 0, Tot, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
+                  If AC_DocD_.Insert_(AC_DocH_ID_, TR_BankAccount_AC_AccountTree_ID, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.TR, 0, Tot, AC_DocD_SortInDocH_ID, AC_Fix_AutoDoc_, TR_ID_, AC_DocD_RowNo_, Description, AC_DocD_Serial_) = False Then Exit Try
 
                Case AC_AutoDoc.AutoDocMode.UPDATE
             End Select

@@ -48,7 +48,7 @@ Namespace Accounting
                 Dim AC_AccountTree_ID_Payable As Long
                 Dim AC_AccountFloat_ID_ As Long
 
-                Dim DocAutoExt_Mode As AC_Fix_AutoDoc
+                Dim DocAutoExt_Mode As ERP_Common.Enums.AC_Fix_AutoDoc
                 Dim ChequeRecD_DocRowNumber As Integer
                 Dim ChequeRecD_DocRowID As Long
                 ' -1 marks "not found" for every id in this method, matching the default passed to
@@ -144,10 +144,10 @@ Namespace Accounting
                     Select Case TR_Fix_RecPayType_ID
                         Case 1
                             GN_DocTypeTitle_ = "رسید دریافت شماره " & DocNo.ToString & " "
-                            DocAutoExt_Mode = AC_Fix_AutoDoc.RecPay_Recive
+                            DocAutoExt_Mode = ERP_Common.Enums.AC_Fix_AutoDoc.RecPay_Recive
                         Case 2
                             GN_DocTypeTitle_ = "اعلامیه پرداخت شماره " & DocNo.ToString & " "
-                            DocAutoExt_Mode = AC_Fix_AutoDoc.RecPay_Payment
+                            DocAutoExt_Mode = ERP_Common.Enums.AC_Fix_AutoDoc.RecPay_Payment
                     End Select
                 End If
 
@@ -159,7 +159,7 @@ Namespace Accounting
 
                 Else
                     'دستی
-                    DocAutoExt_Mode = AC_Fix_AutoDoc.ChequeRecive_Back
+                    DocAutoExt_Mode = ERP_Common.Enums.AC_Fix_AutoDoc.ChequeRecive_Back
                 End If
 
                 '                     بدهکار              بستانکار
@@ -205,7 +205,7 @@ Namespace Accounting
                         ' Debit row: Amount in the debit column and 0 in the credit column. For a
                         ' total of 250000 the debit is 250000, and the credit row below mirrors
                         ' it, so the entry balances. FF is a fresh unique identifier per row.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Recievable, -1, -1, -1, GN_Fix_Systems.Accounting, Amount, 0, ChequeRecD_DocRowID, DocAutoExt_Mode, DocRow_SourceID, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Recievable, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, Amount, 0, ChequeRecD_DocRowID, DocAutoExt_Mode, DocRow_SourceID, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
                             Exit Function
                         End If
                         '----------------------------------------------------++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
@@ -217,7 +217,7 @@ Namespace Accounting
                         ' Credit row on the payer's payable heading, carrying the payer's float
                         ' id. If this insert fails, the debit row already written is not removed
                         ' here; the method just returns False.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Payable, AC_AccountFloat_ID_, -1, -1, GN_Fix_Systems.Accounting, 0, Amount, ChequeRecD_DocRowID, DocAutoExt_Mode, DocRow_SourceID, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Payable, AC_AccountFloat_ID_, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, 0, Amount, ChequeRecD_DocRowID, DocAutoExt_Mode, DocRow_SourceID, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
                             Exit Function
                         End If
                         '----------------------------------------------------
@@ -251,7 +251,7 @@ Namespace Accounting
             Try
 
                 Dim AC_AccountTree_ID_RecievableInCallectionInBank, AC_AccountTree_ID_Recievable As Long
-                Dim DocAutoExt_Mode As AC_Fix_AutoDoc
+                Dim DocAutoExt_Mode As ERP_Common.Enums.AC_Fix_AutoDoc
                 Dim ChequeRecD_DocRowNumber As Integer
                 Dim ChequeRecD_DocRowID As Long
                 Dim GN_Person_ID As Long = -1
@@ -317,7 +317,7 @@ Namespace Accounting
                 ChequeRecD_DocRowID = 0 : ChequeRecD_DocRowNumber = 0
                 ' The row kind is fixed in this method, with no header-dependent choice as in
                 ' TR_ChequeRecD_5.
-                DocAutoExt_Mode = AC_Fix_AutoDoc.BankRecive_CHK_Edit
+                DocAutoExt_Mode = ERP_Common.Enums.AC_Fix_AutoDoc.BankRecive_CHK_Edit
 
                 '                     بدهکار              بستانکار
                 ' چک دریافتی در جریان   
@@ -343,7 +343,7 @@ Namespace Accounting
                         ' inserted.
                         ChequeRecD_DocRowID = AC_DocD_.Get_New_SortInDocH(AC_DocH_ID_)
                         ChequeRecD_DocRowNumber += 1
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Recievable, -1, -1, -1, GN_Fix_Systems.Accounting, Amount, 0, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Recievable, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, Amount, 0, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
                             Exit Function
                         End If
                         '----------------------------------------------------
@@ -354,7 +354,7 @@ Namespace Accounting
                         ChequeRecD_DocRowNumber += 1
                         ' Credit row: 0 debit and Amount credit on the in-collection heading, with
                         ' no float id, so the debit and credit totals are equal.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_RecievableInCallectionInBank, -1, -1, -1, GN_Fix_Systems.Accounting, 0, Amount, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_RecievableInCallectionInBank, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, 0, Amount, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
                             Exit Function
                         End If
                         '----------------------------------------------------
@@ -385,7 +385,7 @@ Namespace Accounting
             Try
 
                 Dim AC_AccountTree_ID_RecievableInCallectionInBank, AC_AccountTree_ID_BankAccount As Long
-                Dim DocAutoExt_Mode As AC_Fix_AutoDoc
+                Dim DocAutoExt_Mode As ERP_Common.Enums.AC_Fix_AutoDoc
                 Dim ChequeRecD_DocRowNumber As Integer
                 Dim ChequeRecD_DocRowID As Long
                 Dim Tr_ChequeRecH_ID As Long = -1
@@ -442,7 +442,7 @@ Namespace Accounting
                 Dim AC_DocD_ As New AC_DocD(Transaction_, Connection_)
                 ChequeRecD_DocRowID = 0 : ChequeRecD_DocRowNumber = 0
                 ' Row kind for a collected cheque, fixed for both rows of this entry.
-                DocAutoExt_Mode = AC_Fix_AutoDoc.BankRecive_CHK
+                DocAutoExt_Mode = ERP_Common.Enums.AC_Fix_AutoDoc.BankRecive_CHK
 
                 '                     بدهکار              بستانکار
                 '   حسابهای بانکی
@@ -468,7 +468,7 @@ Namespace Accounting
                         ChequeRecD_DocRowNumber += 1
                         ' Debit row on the bank balance heading for the full Amount, with no float
                         ' id, tagged with the cheque operation row as its source.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_BankAccount, -1, -1, -1, GN_Fix_Systems.Accounting, Amount, 0, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_BankAccount, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, Amount, 0, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
                             Exit Function
                         End If
                         '----------------------------------------------------
@@ -480,7 +480,7 @@ Namespace Accounting
                         ChequeRecD_DocRowNumber += 1
                         ' Credit row that balances the debit above. A failure here returns False
                         ' with the debit row already inserted.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_RecievableInCallectionInBank, -1, -1, -1, GN_Fix_Systems.Accounting, 0, Amount, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_RecievableInCallectionInBank, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, 0, Amount, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
                             Exit Function
                         End If
                         '----------------------------------------------------

@@ -125,7 +125,7 @@ Namespace Accounting
 
         End Function
 
-        Public Function Insert_(ByVal DocNo_ As Int64, ByVal FDate_ As String, ByVal AC_Fix_DocHType_ID_ As AC_Fix_DocHType, ByVal GN_Fix_Systems_ID_ As GN_Fix_Systems, ByVal RowDesc_ As String, ByVal UniqueIdentifierValue_ As String) As Boolean
+        Public Function Insert_(ByVal DocNo_ As Int64, ByVal FDate_ As String, ByVal AC_Fix_DocHType_ID_ As AC_Fix_DocHType, ByVal GN_Fix_Systems_ID_ As Enums.GN_Fix_Systems, ByVal RowDesc_ As String, ByVal UniqueIdentifierValue_ As String) As Boolean
             Dim Result As Boolean = False
             Dim Cmd As New SqlCommand
             Dim i_ As Integer
@@ -879,7 +879,7 @@ Namespace Accounting
 
         End Function
 
-        Public Function Get_RowID_By_GN_Fix_Systems_ID(ByVal GN_Fix_Systems_ID_ As GN_Fix_Systems, ByVal FDate_ As String) As Int64
+        Public Function Get_RowID_By_GN_Fix_Systems_ID(ByVal GN_Fix_Systems_ID_ As Enums.GN_Fix_Systems, ByVal FDate_ As String) As Int64
             Dim Result As Int64 = 1
             Dim cn As New SqlConnection(CnString)
             Dim Cmd As New SqlCommand

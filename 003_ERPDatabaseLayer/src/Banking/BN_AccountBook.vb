@@ -33,6 +33,17 @@ Namespace Banking
         Public Const UpdateServerDateTime As String = "UpdateServerDateTime"
         Public Const RowUpdateVersion As String = "RowUpdateVersion"
         Public Const UniqueIdentifierValue As String = "UniqueIdentifierValue"
+        ' Names of the fixed table of book types and of the columns Select_All adds.
+        Public Class BN_Fix_AccountBookType_Fields
+            Public Const TableName_ As String = "BN_Fix_AccountBookType"
+            Public Const RowID As String = "RowID"
+            Public Const Caption As String = "Caption"
+        End Class
+        Public Class BN_AccountBook_Properties
+            Public Const BN_Fix_AccountBookType_ID_N As String = "BN_Fix_AccountBookType_ID_N"
+            Public Const InsertedBy_N As String = "InsertedBy_N"
+            Public Const UpdatedBy_N As String = "UpdatedBy_N"
+        End Class
 
         Private Transaction_ As SqlTransaction
         Public Property Transaction() As SqlTransaction
@@ -357,8 +368,8 @@ Namespace Banking
                 Detail_StrSql &= ",U2.RowName AS " & BN_AccountBook_Properties.UpdatedBy_N & ControlChars.NewLine
                 Detail_StrSql &= "FROM " & TableName_ & " A " & ControlChars.NewLine
                 Detail_StrSql &= "LEFT JOIN " & BN_Fix_AccountBookType_Fields.TableName_ & " FABT ON A." & BN_Fix_AccountBookType_ID & " = FABT." & BN_Fix_AccountBookType_Fields.RowID & ControlChars.NewLine
-                Detail_StrSql &= "LEFT JOIN " & SC_UserInfo_Fields.TableName_ & " U1 ON A." & InsertedBy & " = U1." & SC_UserInfo_Fields.RowID & ControlChars.NewLine
-                Detail_StrSql &= "LEFT JOIN " & SC_UserInfo_Fields.TableName_ & " U2 ON A." & UpdatedBy & " = U2." & SC_UserInfo_Fields.RowID & ControlChars.NewLine
+                Detail_StrSql &= "LEFT JOIN " & SC_UserInfo.TableName_ & " U1 ON A." & InsertedBy & " = U1." & SC_UserInfo.RowID & ControlChars.NewLine
+                Detail_StrSql &= "LEFT JOIN " & SC_UserInfo.TableName_ & " U2 ON A." & UpdatedBy & " = U2." & SC_UserInfo.RowID & ControlChars.NewLine
                 Detail_StrSql &= "WHERE (A." & GN_Company_ID & " = @" & GN_Company_ID & ")" & ControlChars.NewLine
                 Detail_StrSql &= "AND (A." & BN_Account_ID & " = @" & BN_Account_ID & ")" & ControlChars.NewLine
                 Detail_StrSql &= IsActiveWhere & ControlChars.NewLine

@@ -107,7 +107,7 @@ Public Class BN_AccountBookPage
 
             Dim UserID_ As Integer = PublicVariables.CurrentUserInfo_.RowID
             Dim _FDateInsert As String = FarsiDate.strFarsiDate
-            Dim _FTimeInsert As String = Common.MyFormatTime
+            Dim _FTimeInsert As String = WelmeviaLibrary.Common.Common.MyFormatTime
 
             ArrColumnValues_(0) = CompanyID_
             ArrColumnValues_(1) = BN_AccountBook_ID_
@@ -169,7 +169,7 @@ Public Class BN_AccountBookPage
             Dim ArrColumnValues_(9) As Object
             Dim UserID_ As Integer = PublicVariables.CurrentUserInfo_.RowID
             Dim _FDateUpdate As String = FarsiDate.strFarsiDate
-            Dim _FTimeUpdate As String = Common.MyFormatTime
+            Dim _FTimeUpdate As String = WelmeviaLibrary.Common.Common.MyFormatTime
             Dim getDateTime As String = "<<Sql_Keyword>> GETDATE() "
             Dim getRowUpdateVersion As String = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 
@@ -227,7 +227,7 @@ Public Class BN_AccountBookPage
             Dim ArrColumnValues_(5) As Object
             Dim UserID_ As Integer = PublicVariables.CurrentUserInfo_.RowID
             Dim _FDateUpdate As String = FarsiDate.strFarsiDate
-            Dim _FTimeUpdate As String = Common.MyFormatTime
+            Dim _FTimeUpdate As String = WelmeviaLibrary.Common.Common.MyFormatTime
             Dim getDateTime As String = "<<Sql_Keyword>> GETDATE() "
             Dim getRowUpdateVersion As String = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 
@@ -282,7 +282,7 @@ Public Class BN_AccountBookPage
             Dim ArrColumnValues_(5) As Object
             Dim UserID_ As Integer = PublicVariables.CurrentUserInfo_.RowID
             Dim _FDateUpdate As String = FarsiDate.strFarsiDate
-            Dim _FTimeUpdate As String = Common.MyFormatTime
+            Dim _FTimeUpdate As String = WelmeviaLibrary.Common.Common.MyFormatTime
             Dim getDateTime As String = "<<Sql_Keyword>> GETDATE() "
             Dim getRowUpdateVersion As String = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 
@@ -338,7 +338,7 @@ Public Class BN_AccountBookPage
             Dim ArrColumnValues_(6) As Object
             Dim UserID_ As Integer = PublicVariables.CurrentUserInfo_.RowID
             Dim _FDateUpdate As String = FarsiDate.strFarsiDate
-            Dim _FTimeUpdate As String = Common.MyFormatTime
+            Dim _FTimeUpdate As String = WelmeviaLibrary.Common.Common.MyFormatTime
             Dim getDateTime As String = "<<Sql_Keyword>> GETDATE() "
             Dim getRowUpdateVersion As String = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 
@@ -398,7 +398,7 @@ Public Class BN_AccountBookPage
             Dim ArrColumnValues_(7) As Object
             Dim UserID_ As Integer = PublicVariables.CurrentUserInfo_.RowID
             Dim _FDateUpdate As String = FarsiDate.strFarsiDate
-            Dim _FTimeUpdate As String = Common.MyFormatTime
+            Dim _FTimeUpdate As String = WelmeviaLibrary.Common.Common.MyFormatTime
             Dim getDateTime As String = "<<Sql_Keyword>> GETDATE() "
             Dim getRowUpdateVersion As String = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 
@@ -459,7 +459,7 @@ Public Class BN_AccountBookPage
             Dim ArrColumnValues_(7) As Object
             Dim UserID_ As Integer = PublicVariables.CurrentUserInfo_.RowID
             Dim _FDateUpdate As String = FarsiDate.strFarsiDate
-            Dim _FTimeUpdate As String = Common.MyFormatTime
+            Dim _FTimeUpdate As String = WelmeviaLibrary.Common.Common.MyFormatTime
             Dim getDateTime As String = "<<Sql_Keyword>> GETDATE() "
             Dim getRowUpdateVersion As String = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 

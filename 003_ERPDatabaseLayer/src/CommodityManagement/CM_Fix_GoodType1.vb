@@ -11,6 +11,8 @@ Public Class CM_Fix_GoodType1
     Public Const Caption As String = "Caption"
     Public Const RowDesc As String = "RowDesc"
     Public Const UniqueIdentifierValue As String = "UniqueIdentifierValue"
+    ' Type of a good made of components (WH_OutputDocD compares the same value, 2).
+    Public Const Ajza As Integer = 2
     '------------------------------------------------------
     '------------------------------------------------------
     Private Transaction_ As SqlTransaction

@@ -25,6 +25,10 @@ Namespace CommodityManagement
         Public Const CM_MeasureUnit_ID_Main As String = "CM_MeasureUnit_ID_Main"
         Public Const CM_MeasureUnit_ID_Default As String = "CM_MeasureUnit_ID_Default"
         Public Const CM_Fix_GoodType1_ID As String = "CM_Fix_GoodType1_ID"
+        ' Values of CM_Fix_GoodType1_ID read by callers; 2 is a good made of components.
+        Public Enum Const_CM_Fix_GoodType1
+            Value02_IsMarkett = 2
+        End Enum
         Public Const RowName As String = "RowName"
         Public Const RowNameEN As String = "RowNameEN"
         Public Const RowNameAlias As String = "RowNameAlias"
@@ -111,7 +115,7 @@ Namespace CommodityManagement
                 Dim _FTimeInsert As String
 
                 _FDateInsert = FarsiDate.strFarsiDate
-                _FTimeInsert = Common.MyFormatTime()
+                _FTimeInsert = WelmeviaLibrary.Common.Common.MyFormatTime()
                 Dim Columns() As Object = { _
                                         GN_Company_ID, _
                                         RowName, _
@@ -224,7 +228,7 @@ Namespace CommodityManagement
                 Dim _RowUpdateVersion As String
 
                 _FDateUpdate = FarsiDate.strFarsiDate
-                _FTimeUpdate = Common.MyFormatTime()
+                _FTimeUpdate = WelmeviaLibrary.Common.Common.MyFormatTime()
                 _UpdateServerDateTime = "<<Sql_Keyword>> GETDATE() "
                 _RowUpdateVersion = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 

@@ -269,6 +269,7 @@ Namespace General
         End Sub
     End Class
 End Namespace
+#If False Then ' SC_Fix_AppObject is built from Security/DataStructure.vb
 Namespace Security
     Public Class SC_Fix_AppObject
         Private Const ClassFullName_ As String = "SR_DatabaseLayer\Namespace Security\" & _
@@ -401,3 +402,4 @@ Namespace Security
         End Function
     End Class
 End Namespace
+#End If

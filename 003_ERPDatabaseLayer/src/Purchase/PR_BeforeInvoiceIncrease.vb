@@ -85,7 +85,7 @@ Namespace Purchase
                 GN_Company_ID_ = CurrentCompanyInfo_.RowID
                 InsertedBy_ = CurrentUserInfo_.RowID
                 FDateInsert_ = FarsiDate.strFarsiDate
-                FTimeInsert_ = Common.MyFormatTime()
+                FTimeInsert_ = WelmeviaLibrary.Common.Common.MyFormatTime()
 
                 FieldNames_ = New Object() {GN_Company_ID, PR_BeforeInvoiceH_ID, PR_InvoiceIncreaseType_ID, PR_Fix_PercentOrPrice_ID _
                                             , IncreasePercent, IncreaseTot, RowDesc _

@@ -129,7 +129,7 @@ Public Class PR_InvoiceD
 
             'بررسی کنیم اگر کالا دارای اجزا بود اجزا را هم درج کنیم
             Dim CM_Good_ = New ERP_DatabaseLayer.CommodityManagement.CM_Good
-            If CM_Good_.Get_CM_Fix_GoodType1_ID(CM_Good_ID_) = ClassCommodityManagement.CM_Fix_GoodType1.Part Then
+            If CM_Good_.Get_CM_Fix_GoodType1_ID(CM_Good_ID_) = ERP_Common.Enums.CM_Fix_GoodType1.Product Then
 
                 Dim CM_GoodComponents_ = New ERP_DatabaseLayer.CommodityManagement. _
                                         CM_GoodComponents
@@ -152,8 +152,8 @@ Public Class PR_InvoiceD
                                 -1, _
                                 CM_MeasureUnit_ID_Component, _
                                 PR_InvoiceD_ID__, _
-                                ClassGeneral.Fix_PercentOrPrice.Price, _
-                                ClassGeneral.Fix_PercentOrPrice.Price, _
+                                ERP_Common.Enums.PR_Fix_PercentOrPrice.Price, _
+                                ERP_Common.Enums.PR_Fix_PercentOrPrice.Price, _
                                 0, _
                                 0, _
                                 0, _
@@ -336,7 +336,7 @@ Line_Exit:
 
             'بررسی کنیم اگر کالا دارای اجزا بود اجزا را هم درج کنیم
             Dim CM_Good_ = New ERP_DatabaseLayer.CommodityManagement.CM_Good
-            If CM_Good_.Get_CM_Fix_GoodType1_ID(CM_Good_ID_) = ClassCommodityManagement.CM_Fix_GoodType1.Part Then
+            If CM_Good_.Get_CM_Fix_GoodType1_ID(CM_Good_ID_) = ERP_Common.Enums.CM_Fix_GoodType1.Product Then
 
                 Dim PR_InvoiceD_ID_ As Int64 = RowID_
                 Dim PR_InvoiceH_ID_ As Int64 = -1
@@ -370,8 +370,8 @@ Line_Exit:
                                 -1, _
                                 CM_MeasureUnit_ID_Component, _
                                 PR_InvoiceD_ID_, _
-                                ClassGeneral.Fix_PercentOrPrice.Price, _
-                                ClassGeneral.Fix_PercentOrPrice.Price, _
+                                ERP_Common.Enums.PR_Fix_PercentOrPrice.Price, _
+                                ERP_Common.Enums.PR_Fix_PercentOrPrice.Price, _
                                 0, _
                                 0, _
                                 0, _

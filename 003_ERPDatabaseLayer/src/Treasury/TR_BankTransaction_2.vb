@@ -592,9 +592,9 @@ Namespace Treasury
             Dim AC_DocH_ID As Long = -1
             Select Case BankTransactionType_ID
                 Case TR_Fix_BankTransactionType.Receipt
-                    AC_DocH_ID = DD.Get_AC_DocH_ID(AC_Fix_AutoDoc.BankReceipt, RowID_)
+                    AC_DocH_ID = DD.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.BankReceipt, RowID_)
                 Case TR_Fix_BankTransactionType.Payment
-                    AC_DocH_ID = DD.Get_AC_DocH_ID(AC_Fix_AutoDoc.BankPayment, RowID_)
+                    AC_DocH_ID = DD.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.BankPayment, RowID_)
             End Select
             If AC_DocH_ID <> -1 Then
                 Dim DocHDT As DataTable = DH.Select_By_RowID(AC_DocH_ID)
@@ -643,9 +643,9 @@ x:
             Dim AC_DocH_ID As Long = -1
             Select Case BankTransactionType_ID
                 Case TR_Fix_BankTransactionType.Receipt
-                    AC_DocH_ID = DD.Get_AC_DocH_ID(AC_Fix_AutoDoc.BankReceipt, RowID_)
+                    AC_DocH_ID = DD.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.BankReceipt, RowID_)
                 Case TR_Fix_BankTransactionType.Payment
-                    AC_DocH_ID = DD.Get_AC_DocH_ID(AC_Fix_AutoDoc.BankPayment, RowID_)
+                    AC_DocH_ID = DD.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.BankPayment, RowID_)
             End Select
             If AC_DocH_ID <> -1 Then
                 Dim DocHDT As DataTable = DH.Select_By_RowID(AC_DocH_ID)

@@ -78,7 +78,7 @@ Namespace Treasury
                 Dim CurrentCompanyInfo__ As Integer = CInt(ERP_Common.PublicVariables.CurrentCompanyInfo_.RowID)
                 Dim CurrentUserInfo__ As Integer = CInt(ERP_Common.PublicVariables.CurrentUserInfo_.RowID)
                 Dim CurrentDate__ As String = FarsiDate.strFarsiDate
-                Dim CurrentTime__ As String = Common.MyFormatTime
+                Dim CurrentTime__ As String = WelmeviaLibrary.Common.Common.MyFormatTime
 
                 Dim CommandFieldsNames__() As Object = {GN_Company_ID, TR_BankAccount_ID, RowName, FirstSerial, _
                         SerialFixPart, SerialCount, RowDesc, _
@@ -116,7 +116,7 @@ Namespace Treasury
             Try
                 Dim CurrentUserInfo__ As Integer = CInt(ERP_Common.PublicVariables.CurrentUserInfo_.RowID)
                 Dim CurrentDate__ As String = FarsiDate.strFarsiDate
-                Dim CurrentTime__ As String = Common.MyFormatTime
+                Dim CurrentTime__ As String = WelmeviaLibrary.Common.Common.MyFormatTime
                 Dim UpdateServerDateTime__ As String = "<<Sql_Keyword>> GETDATE() "
                 Dim RowUpdateVersion__ As String = "<<Sql_Keyword>> (RowUpdateVersion + 1) "
 

@@ -739,6 +739,41 @@ Namespace Treasury
         End Function
 
         ''' <summary>
+        ''' حساب بانکی دسته چکی که برگه چک پرداختی از آن است؛ اگر یافت نشود -1
+        ''' </summary>
+        Public Function Get_TR_BankAccount_ID(ByVal RowID_ As Long) As Long
+            Dim Rtn As Long = -1
+            Dim Cn As New SqlConnection(CnString)
+            Dim SqlCmd As New SqlCommand
+            Try
+                Dim Str1 As String = ""
+                Str1 &= " SET TRANSACTION ISOLATION LEVEL READ UNCOMMITTED; " & vbCrLf
+                Str1 &= "SELECT CB.TR_BankAccount_ID" & vbCrLf
+                Str1 &= "FROM TR_ChequePayD A" & vbCrLf
+                Str1 &= "INNER JOIN TR_ChequePayH CPH ON A.TR_ChequePayH_ID = CPH.RowID" & vbCrLf
+                Str1 &= "INNER JOIN TR_ChequeBookPage CBP ON CPH.TR_ChequeBookPage_ID = CBP.RowID" & vbCrLf
+                Str1 &= "INNER JOIN TR_ChequeBook CB ON CBP.TR_ChequeBook_ID = CB.RowID" & vbCrLf
+                Str1 &= "WHERE (A.RowID = @RowID)" & vbCrLf
+
+                Cn.Open()
+                With SqlCmd
+                    .Connection = Cn
+                    .CommandType = CommandType.Text
+                    .CommandText = Str1
+                    .Parameters.AddWithValue("@RowID", RowID_)
+                End With
+                Rtn = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(SqlCmd.ExecuteScalar, -1))
+
+            Catch SqlExp As SqlException
+                Msg.ErrSql(Msg.GetFarsiException(SqlExp))
+            Finally
+                SqlCmd.Dispose()
+                If Cn.State = ConnectionState.Open Then Cn.Close()
+            End Try
+            Return Rtn
+        End Function
+
+        ''' <summary>
         ''' بررسی می نماید که آیا رکورد انتخاب شده اجازه ویرایش دارد یا خیر
         ''' </summary>
         ''' <param name="RowID_">شماره ردیف</param>

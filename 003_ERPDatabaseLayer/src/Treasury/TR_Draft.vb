@@ -282,7 +282,7 @@ Namespace Treasury
                 Sql_Select_ &= "LEFT JOIN SC_UserInfo U1 ON A." & TR_Draft.InsertedBy & " = U1.RowID" & vbCrLf
                 Sql_Select_ &= "LEFT JOIN SC_UserInfo U2 ON A." & TR_Draft.UpdatedBy & " = U2.RowID" & vbCrLf
                 Sql_Select_ &= "LEFT JOIN " & AC_DocD.TableName_ & " DD ON A." & RowID & " = DD." & AC_DocD.AutoDocID & _
-                                " AND DD." & AC_DocD.AC_Fix_AutoDoc_ID & " = " & CInt(AC_Fix_AutoDoc.TR_Draft) & " AND DD." & AC_DocD.AutoDoc_Recognition & " = " & CInt(GN_YesNo.Yes) & vbCrLf
+                                " AND DD." & AC_DocD.AC_Fix_AutoDoc_ID & " = " & CInt(ERP_Common.Enums.AC_Fix_AutoDoc.TR_Draft) & " AND DD." & AC_DocD.AutoDoc_Recognition & " = " & CInt(GN_YesNo.Yes) & vbCrLf
                 Sql_Select_ &= "LEFT JOIN " & AC_DocH.TableName_ & " DH ON DD." & AC_DocD.AC_DocH_ID & " = DH." & AC_DocH.RowID & vbCrLf
                 Sql_Select_ &= "LEFT JOIN " & AC_FinancialYear.TableName_ & " FY ON DH." & AC_DocH.AC_FinancialYear_ID & " = FY." & AC_FinancialYear.RowID & vbCrLf
                 Sql_Select_ &= "WHERE (A." & TR_Draft.GN_Company_ID & " = @GN_Company_ID)" & vbCrLf
@@ -366,7 +366,7 @@ Namespace Treasury
                 Sql_Select_ &= "LEFT JOIN SC_UserInfo U1 ON A." & TR_Draft.InsertedBy & " = U1.RowID" & vbCrLf
                 Sql_Select_ &= "LEFT JOIN SC_UserInfo U2 ON A." & TR_Draft.UpdatedBy & " = U2.RowID" & vbCrLf
                 Sql_Select_ &= "LEFT JOIN " & AC_DocD.TableName_ & " DD ON A." & RowID & " = DD." & AC_DocD.AutoDocID & _
-                                " AND DD." & AC_DocD.AC_Fix_AutoDoc_ID & " = " & CInt(AC_Fix_AutoDoc.TR_Draft) & " AND DD." & AC_DocD.AutoDoc_Recognition & " = " & CInt(GN_YesNo.Yes) & vbCrLf
+                                " AND DD." & AC_DocD.AC_Fix_AutoDoc_ID & " = " & CInt(ERP_Common.Enums.AC_Fix_AutoDoc.TR_Draft) & " AND DD." & AC_DocD.AutoDoc_Recognition & " = " & CInt(GN_YesNo.Yes) & vbCrLf
                 Sql_Select_ &= "LEFT JOIN " & AC_DocH.TableName_ & " DH ON DD." & AC_DocD.AC_DocH_ID & " = DH." & AC_DocH.RowID & vbCrLf
                 Sql_Select_ &= "LEFT JOIN " & AC_FinancialYear.TableName_ & " FY ON DH." & AC_DocH.AC_FinancialYear_ID & " = FY." & AC_FinancialYear.RowID & vbCrLf
                 Sql_Select_ &= "WHERE (DD." & AC_DocD.RowID & " IS NULL)" & vbCrLf
@@ -441,7 +441,7 @@ Namespace Treasury
             Dim AC_DocDC As New Accounting.AC_DocD
             Dim AC_DocHC As New Accounting.AC_DocH
             Dim AC_DocH_ID As Int64 = -1
-            AC_DocH_ID = AC_DocDC.Get_AC_DocH_ID(AC_Fix_AutoDoc.TR_Draft, RowID_)
+            AC_DocH_ID = AC_DocDC.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.TR_Draft, RowID_)
             If AC_DocH_ID <> -1 Then
 
                 Dim dt2 As DataTable = AC_DocHC.Select_By_RowID(AC_DocH_ID)
@@ -482,7 +482,7 @@ ExitProc:
             Dim AC_DocDC As New Accounting.AC_DocD
             Dim AC_DocHC As New Accounting.AC_DocH
             Dim AC_DocH_ID As Int64 = -1
-            AC_DocH_ID = AC_DocDC.Get_AC_DocH_ID(AC_Fix_AutoDoc.TR_Draft, RowID_)
+            AC_DocH_ID = AC_DocDC.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.TR_Draft, RowID_)
             If AC_DocH_ID <> -1 Then
 
                 Dim dt2 As DataTable = AC_DocHC.Select_By_RowID(AC_DocH_ID)

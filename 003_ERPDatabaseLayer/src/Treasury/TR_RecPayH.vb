@@ -68,7 +68,7 @@ Public Class TR_RecPayH
 #End Region
 #Region " Methods "
     Public Function Insert_(ByVal TR_Fix_RecPayType_ID_ As TR_Fix_RecPayType, _
-                            ByVal TR_Fix_RecPayHType_ID_ As TR_Fix_RecPayHType, _
+                            ByVal TR_Fix_RecPayHType_ID_ As ERP_Common.Enums.TR_Fix_RecPayHType, _
                             ByVal GN_Person_ID_To_ As Object, _
                             ByVal TR_Coffer_ID_From_ As Object, _
                             ByVal TR_BankAccount_ID_From_ As Object, _
@@ -155,7 +155,7 @@ Public Class TR_RecPayH
     End Function
 
     Public Function Update_(ByVal RowID_ As Long, _
-                            ByVal TR_Fix_RecPayHType_ID_ As TR_Fix_RecPayHType, _
+                            ByVal TR_Fix_RecPayHType_ID_ As ERP_Common.Enums.TR_Fix_RecPayHType, _
                             ByVal GN_Person_ID_To_ As Object, _
                             ByVal TR_Coffer_ID_From_ As Object, _
                             ByVal TR_BankAccount_ID_From_ As Object, _

@@ -61,7 +61,7 @@ Namespace Treasury
             MyBase.New()
         End Sub
 
-        Public Function Insert_(ByVal TR_SafteH_ID_ As Long, ByVal TR_Fix_SafteAction_ID_ As TR_Fix_SafteAction, ByVal FDate_ As String, ByVal RowDesc_ As String, ByVal TR_RecPayH_ID_ As Object, ByVal UniqueIdentifierValue_ As String) As Boolean
+        Public Function Insert_(ByVal TR_SafteH_ID_ As Long, ByVal TR_Fix_SafteAction_ID_ As ERP_Common.Enums.TR_Fix_SafteAction, ByVal FDate_ As String, ByVal RowDesc_ As String, ByVal TR_RecPayH_ID_ As Object, ByVal UniqueIdentifierValue_ As String) As Boolean
             Dim Result As Boolean = False
             Dim Cmd As New SqlClient.SqlCommand
 
@@ -555,7 +555,7 @@ Namespace Treasury
             Return Result
         End Function
 
-        Public Function Select_For_AutoDoc(ByVal TR_Fix_SafteType_ID_ As TR_Fix_SafteType, ByVal TR_Fix_SafteAction_ID_ As TR_Fix_SafteAction, ByVal Where_ As String) As DataTable
+        Public Function Select_For_AutoDoc(ByVal TR_Fix_SafteType_ID_ As TR_Fix_SafteType, ByVal TR_Fix_SafteAction_ID_ As ERP_Common.Enums.TR_Fix_SafteAction, ByVal Where_ As String) As DataTable
             Dim Ds As New DataSet
             Dim Dt As New DataTable
             Dim Da As New SqlDataAdapter
@@ -592,10 +592,10 @@ Namespace Treasury
                 SStrSql += "LEFT JOIN SC_UserInfo U2 ON A.UpdatedBy = U2.RowID" & vbCrLf
 
                 Select Case TR_Fix_SafteAction_ID_
-                    Case TR_Fix_SafteAction.TakhfifKhoroji
+                    Case ERP_Common.Enums.TR_Fix_SafteAction.TakhfifKhoroji
                         SStrSql += "LEFT JOIN AC_DocD DD ON A.RowID = DD.AutoDocID AND DD.AC_Fix_AutoDoc_ID = 17 AND DD.AutoDoc_Recognition = 1" & vbCrLf
 
-                    Case TR_Fix_SafteAction.KesrKhoroji
+                    Case ERP_Common.Enums.TR_Fix_SafteAction.KesrKhoroji
                         SStrSql += "LEFT JOIN AC_DocD DD ON A.RowID = DD.AutoDocID AND DD.AC_Fix_AutoDoc_ID = 18 AND DD.AutoDoc_Recognition = 1" & vbCrLf
 
                 End Select

@@ -80,7 +80,7 @@ Namespace Treasury
                         ByVal TR_GuarantyTypeObverse_ID_ As Int64, _
                         ByVal GN_Person_ID_ As Int64, _
                         ByVal TR_Coffer_ID_ As Int64, _
-                        ByVal TR_Fix_SafteAction_ID_ As TR_Fix_SafteAction, _
+                        ByVal TR_Fix_SafteAction_ID_ As ERP_Common.Enums.TR_Fix_SafteAction, _
                         ByVal Price_ As Decimal, _
                         ByVal Tot_ As Decimal, _
                         ByVal Babat_ As String, _
@@ -273,7 +273,7 @@ Namespace Treasury
 
         Public Function Update_( _
                        ByVal RowID_ As Int64, _
-                       ByVal TR_Fix_SafteAction_ID_ As TR_Fix_SafteAction) As Boolean
+                       ByVal TR_Fix_SafteAction_ID_ As ERP_Common.Enums.TR_Fix_SafteAction) As Boolean
 
             Dim result As Boolean = False
 

@@ -10,6 +10,7 @@ Namespace Workflow
         Public Const RowID = "RowID"
         Public Const GN_Fix_Systems_ID = "GN_Fix_Systems_ID"
         Public Const WF_Fix_FunctionType_ID = "WF_Fix_FunctionType_ID"
+        Public Const WF_Fix_Function_ID = "WF_Fix_Function_ID"
         Public Const RowName = "RowName"
         Public Const RowDesc = "RowDesc"
         Public Const UniqueIdentifierValue = "UniqueIdentifierValue"
