@@ -53,14 +53,14 @@ Partial Public Class AC_FrmAutoDoc
             Dim AC_DocH_ID As Int64 = -1
             Select Case Me.ucDocHSelector1.CreateDocMode
                 Case AC_ucDocHSelector.DocMode.سند_جدید
-                    Dim UN As String = General.Functions.Get_UniqueIdentifier.ToString
+                    Dim UN As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
                     If DocH.Insert_(CLng(ucDocHSelector1.DocNo), ucDocHSelector1.FDate, Enums.AC_Fix_DocHType.واسط, cboGN_Fix_Systems.SelectedValue, ucDocHSelector1.RowDesc, UN) = False Then
                         GoTo EndProc
                     End If
 
                     ' Insert_ reports only success, so the new header's RowID is looked up by the
                     ' unique identifier that was passed in.
-                    AC_DocH_ID = General.Functions.Get_RowID_By_UniqueIdentifier("AC_DocH", UN)
+                    AC_DocH_ID = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_DocH", UN)
 
                 Case AC_ucDocHSelector.DocMode.انتخاب_سند
                     AC_DocH_ID = ucDocHSelector1.AC_DocH_ID
@@ -75,7 +75,7 @@ Partial Public Class AC_FrmAutoDoc
             For Each R_ As Janus.Windows.GridEX.GridEXSelectedItem In Me.GridEX1.SelectedItems
                 ' A missing or non-numeric RowID cell becomes -1 and is still passed to the
                 ' posting routine.
-                Dim RowID As Int64 = Validating.GetNumericValue(R_.GetRow.Cells("RowID").Value, -1)
+                Dim RowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(R_.GetRow.Cells("RowID").Value, -1)
 
                 ' A type value with no matching Case posts nothing for the row, but the row is
                 ' still counted and the progress bar still advances.

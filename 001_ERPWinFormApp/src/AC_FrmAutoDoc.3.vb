@@ -24,144 +24,144 @@ Partial Public Class AC_FrmAutoDoc
                 Dim obj As New Treasury.TR_ChequePayD
                 ' The argument is a comma-separated list of action codes passed as text. Spend
                 ' takes two codes in one query; the other paid-cheque sources take one each.
-                _Dt = obj.Select_For_AutoDoc("1,3")
+                _Dt = obj.Select_For_AutoDoc("1,3", "")
 
             Case Enums.AC_Fix_AutoDoc.Disposal
                 Dim obj As New Treasury.TR_ChequePayD
-                _Dt = obj.Select_For_AutoDoc("2")
+                _Dt = obj.Select_For_AutoDoc("2", "")
 
             Case Enums.AC_Fix_AutoDoc.ChangingChequePay
                 Dim obj As New Treasury.TR_ChequePayD
-                _Dt = obj.Select_For_AutoDoc("4")
+                _Dt = obj.Select_For_AutoDoc("4", "")
 
             Case Enums.AC_Fix_AutoDoc.EndorseDisposal
                 Dim obj As New Treasury.TR_ChequePayD
-                _Dt = obj.Select_For_AutoDoc("5")
+                _Dt = obj.Select_For_AutoDoc("5", "")
 
                 'دریافت
             Case Enums.AC_Fix_AutoDoc.receipt
                 ' This source reads the received-cheque header with no filter. The cases below
                 ' read detail rows filtered by action.
                 Dim obj As New Treasury.TR_ChequeRecH
-                _Dt = obj.Select_For_AutoDoc
+                _Dt = obj.Select_For_AutoDoc("")
 
             Case Enums.AC_Fix_AutoDoc.Receive
                 Dim obj As New Treasury.TR_ChequeRecD
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.Receive)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.Receive, "")
 
             Case Enums.AC_Fix_AutoDoc.CollectionCheque
                 Dim obj As New Treasury.TR_ChequeRecD
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.CollectionCheque)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.CollectionCheque, "")
 
             Case Enums.AC_Fix_AutoDoc.selves
                 Dim obj As New Treasury.TR_ChequeRecD
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.FromSelf)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.FromSelf, "")
 
             Case Enums.AC_Fix_AutoDoc.SuccessiveSelf
                 Dim obj As New Treasury.TR_ChequeRecD
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.EndorsementFromSelf)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.EndorsementFromSelf, "")
 
             Case Enums.AC_Fix_AutoDoc.Discount
                 Dim obj As New Treasury.TR_ChequeRecD
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.Discount)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.Discount, "")
 
             Case Enums.AC_Fix_AutoDoc.Damage
                 Dim obj As New Treasury.TR_ChequeRecD
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.CollectionInDoubt)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.CollectionInDoubt, "")
 
             Case Enums.AC_Fix_AutoDoc.FinalDamage
                 Dim obj As New Treasury.TR_ChequeRecD
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.FinaleCollectionInDoubt)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.FinaleCollectionInDoubt, "")
 
             Case Enums.AC_Fix_AutoDoc.DerbAz
                 Dim obj As New Treasury.TR_ChequeRecD
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.AllReject)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.AllReject, "")
 
             Case Enums.AC_Fix_AutoDoc.Return
                 Dim obj As New Treasury.TR_ChequeRecD
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.EndorsementDisposal)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_ChequeRecAction.EndorsementDisposal, "")
 
             Case Enums.AC_Fix_AutoDoc.SafteReceipt
                 Dim obj As New Treasury.TR_SafteH
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_SafteType.Receipt)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_SafteType.Receipt, "")
 
             Case Enums.AC_Fix_AutoDoc.Pay
                 Dim obj As New Treasury.TR_SafteH
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_SafteType.Pay)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_SafteType.Pay, "")
 
             Case Enums.AC_Fix_AutoDoc.Transfer
                 Dim obj As New Treasury.TR_SafteD
                 ' Both type and action filter the rows. A transfer is a payment with the Transfer
                 ' action; the next case is a receipt with the ReceiptFromAnotherCoffer action.
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_SafteType.Pay, Enums.TR_Fix_SafteAction.Transfer)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_SafteType.Pay, Enums.TR_Fix_SafteAction.Transfer, "")
 
             Case Enums.AC_Fix_AutoDoc.ReceiptFromAnotherCoffer
                 Dim obj As New Treasury.TR_SafteD
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_SafteType.receipt, Enums.TR_Fix_SafteAction.ReceiptFromAnotherCoffer)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_SafteType.receipt, Enums.TR_Fix_SafteAction.ReceiptFromAnotherCoffer, "")
 
             Case Enums.AC_Fix_AutoDoc.cashIncome
                 Dim obj As New Treasury.TR_Cash
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_CashType.Income)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_CashType.Income, "")
 
             Case Enums.AC_Fix_AutoDoc.Cashexpenses
                 Dim obj As New Treasury.TR_Cash
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_CashType.expenses)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_CashType.expenses, "")
 
             Case Enums.AC_Fix_AutoDoc.BankProfit
                 ' BankProfit and BankCosts read TR_BankTransaction. BankIncome and bankCost
                 ' further down read TR_BankTransaction_2 with the same type values, so the two
                 ' pairs are separate sources and need separate layouts.
                 Dim obj As New Treasury.TR_BankTransaction
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_BankTransactionType.Income)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_BankTransactionType.Income, "")
 
             Case Enums.AC_Fix_AutoDoc.BankCosts
                 Dim obj As New Treasury.TR_BankTransaction
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_BankTransactionType.expenses)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_BankTransactionType.expenses, "")
 
             Case Enums.AC_Fix_AutoDoc.transport
                 Dim obj As New Treasury.TR_BankToBank
-                _Dt = obj.Select_For_AutoDoc()
+                _Dt = obj.Select_For_AutoDoc("")
 
             Case Enums.AC_Fix_AutoDoc.transportCoffer
                 Dim obj As New Treasury.TR_CofferToCoffer
-                _Dt = obj.Select_For_AutoDoc()
+                _Dt = obj.Select_For_AutoDoc("")
 
             Case Enums.AC_Fix_AutoDoc.DraftPay
                 Dim obj As New Treasury.TR_Draft
-                _Dt = obj.Select_For_AutoDoc()
+                _Dt = obj.Select_For_AutoDoc("")
 
             Case Enums.AC_Fix_AutoDoc.Indebted
                 Dim obj As New Treasury.TR_RecPayH
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_RecPayType.pay)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_RecPayType.pay, "")
 
             Case Enums.AC_Fix_AutoDoc.debtor
                 Dim obj As New Treasury.TR_RecPayH
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_RecPayType.receipt)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_RecPayType.receipt, "")
 
 
             Case Enums.AC_Fix_AutoDoc.BankIncome
                 Dim obj As New Treasury.TR_BankTransaction_2
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_BankTransactionType.Income)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_BankTransactionType.Income, "")
 
             Case Enums.AC_Fix_AutoDoc.bankCost
                 Dim obj As New Treasury.TR_BankTransaction_2
-                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_BankTransactionType.expenses)
+                _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_BankTransactionType.expenses, "")
 
             Case Enums.AC_Fix_AutoDoc.PurchaseInvoice
                 Dim obj As New Purchase.PR_InvoiceH
-                _Dt = obj.Select_For_AutoDoc()
+                _Dt = obj.Select_For_AutoDoc("")
 
             Case Enums.AC_Fix_AutoDoc.PurchaseReturnInvoice
                 Dim obj As New Purchase.PR_InvoiceReturnH
-                _Dt = obj.Select_For_AutoDoc()
+                _Dt = obj.Select_For_AutoDoc("")
 
             Case Enums.AC_Fix_AutoDoc.SaleInvoice
                 Dim obj As New Sale.SL_InvoiceH
-                _Dt = obj.Select_For_AutoDoc()
+                _Dt = obj.Select_For_AutoDoc("")
 
             Case Enums.AC_Fix_AutoDoc.SaleReturnInvoice
                 Dim obj As New Sale.SL_InvoiceReturnH
-                _Dt = obj.Select_For_AutoDoc()
+                _Dt = obj.Select_For_AutoDoc("")
         End Select
 
         ' Assigning Nothing here clears the grid, so an unmatched source shows an empty grid

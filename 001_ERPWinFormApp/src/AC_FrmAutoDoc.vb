@@ -98,7 +98,7 @@ Partial Public Class AC_FrmAutoDoc
         ' With no rows selected the loop does not run and validation passes.
         For Each _SI As Janus.Windows.GridEX.GridEXSelectedItem In Me.GridEX1.SelectedItems
             ' A RowID that is not numeric becomes -1 and is still looked up as an ID.
-            Dim _ID_ As Int64 = CType(Validating.GetNumericValue(_SI.GetRow.Cells("RowID").Value, -1), Int64)
+            Dim _ID_ As Int64 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_SI.GetRow.Cells("RowID").Value, -1), Int64)
             ' -1 means no voucher exists for this row under the chosen voucher type; any other
             ' header ID refuses the whole save.
             If _DocH_DB.Get_AC_DocH_ID(CType(Me.cboAC_Fix_AutoDoc.SelectedValue, AC_Fix_AutoDoc), _ID_) <> -1 Then

@@ -168,7 +168,7 @@ Public Class AC_FrmFindInNewDocH
 
         ' This is reached only when no row from the start position to the end of the grid matched.
         ' That includes starting past the last row.
-        Msg.Info("جستجو پایان یافت")
+        WelmeviaLibrary.Msg.Info("جستجو پایان یافت")
 
     End Sub
 
@@ -251,7 +251,7 @@ Public Class AC_FrmFindInNewDocH
             End Select
         Next
 
-        Msg.Info("جستجو پایان یافت")
+        WelmeviaLibrary.Msg.Info("جستجو پایان یافت")
 
     End Sub
 

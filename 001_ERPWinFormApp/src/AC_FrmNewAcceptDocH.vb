@@ -16,6 +16,11 @@ Imports System.Windows.Forms
 ''' right away.
 ''' </summary>
 Public Class AC_FrmNewAcceptDocH
+
+    ''' <summary>
+    ''' Base of the window names WF_Operations gives this form when a workflow step opens it.
+    ''' </summary>
+    Public Const MyFormName As String = "AC_FrmNewAcceptDocH"
     ''' <summary>
     ''' -1 means no voucher is set. Every lookup then runs against -1 and the screen shows empty
     ''' fields.

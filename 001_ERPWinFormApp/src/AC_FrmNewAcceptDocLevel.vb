@@ -60,7 +60,7 @@ Public Class AC_FrmNewAcceptDocLevel
     Private Sub btnSaveAndClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveAndClose.Click
         SaveData(True)
     End Sub
-    Private Sub ThisForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub ThisForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         SaveSettings()
     End Sub
     ''' <summary>
@@ -68,7 +68,7 @@ Public Class AC_FrmNewAcceptDocLevel
     ''' button; the designer sets KeyPreview so the form sees these keys before the focused text
     ''' box.
     ''' </summary>
-    Private Sub ThisForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ThisForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape
                 btnExit.PerformClick()
@@ -84,7 +84,7 @@ Public Class AC_FrmNewAcceptDocLevel
 
 
     End Sub
-    Private Sub ThisForm_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ThisForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FormLoadEvents()
     End Sub
     ''' <summary>

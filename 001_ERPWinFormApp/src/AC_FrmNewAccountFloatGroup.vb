@@ -62,7 +62,7 @@ Public Class AC_FrmNewAccountFloatGroup
         SaveData(True)
     End Sub
 
-    Private Sub ThisForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub ThisForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         '-------------- Save Settings
         SaveSettings()
     End Sub
@@ -152,15 +152,15 @@ Public Class AC_FrmNewAccountFloatGroup
         Dim cls As New ERP_DatabaseLayer.Accounting.AC_AccountFloatGroup
 
         '--------- Remove Not Standard Blanks
-        txtRowCode.Text = Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
-        txtRowName.Text = Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowCode.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
 
         '--------- Change Not Standard Characters
-        txtRowCode.Text = Validating.GetFarsi(txtRowCode.Text)
-        txtRowName.Text = Validating.GetFarsi(txtRowName.Text)
-        txtRowDesc.Text = Validating.GetFarsi(txtRowDesc.Text)
+        txtRowCode.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowCode.Text)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         '----------- Editing Permissions
         If FormMode_ = Enums.FrmNewEditModes.EditMode Then
@@ -323,10 +323,10 @@ Public Class AC_FrmNewAccountFloatGroup
 
         dt = cls.Select_By_RowID(RowID_)
         If dt.Rows.Count > 0 Then
-            txtRowCode.Text = Validating.GetStringValue(dt.Rows(0).Item("RowCode"), "")
-            txtRowName.Text = Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
-            txtRowDesc.Text = Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
-            chkIsActive.Checked = Validating.GetBooleanValue(dt.Rows(0).Item("IsActive"), False)
+            txtRowCode.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowCode"), "")
+            txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+            txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
+            chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt.Rows(0).Item("IsActive"), False)
         End If
         dt = Nothing : cls = Nothing
     End Sub

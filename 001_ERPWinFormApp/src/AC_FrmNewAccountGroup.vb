@@ -207,7 +207,7 @@ Public Class AC_FrmNewAccountGroup
             Open_Connection_.Open()
             Trans_ = Open_Connection_.BeginTransaction()
             Dim dal As New Accounting.AC_AccountGroup(Trans_, Open_Connection_)
-            Dim Nextid As String = General.Get_UniqueIdentifier.ToString
+            Dim Nextid As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
 
             ' The transaction commits only when Insert_ returns True; otherwise it is rolled back.
             ' An exception leaves Res False, so SaveData neither closes nor clears the form.
@@ -371,6 +371,18 @@ Public Class AC_FrmNewAccountGroup
 
     Private Sub SetUserAccess()
 
+    End Sub
+
+    ''' <summary>
+    ''' Called by AC_FrmSelectAccountGroup before Show. The captions are set in FormLoadEvents;
+    ''' only the reading direction follows the current language here.
+    ''' </summary>
+    Public Sub ApplyLanguage()
+        If PublicVariables.CurrentLanguage = Enums.Language.English Then
+            Me.RightToLeft = Windows.Forms.RightToLeft.No
+        Else
+            Me.RightToLeft = Windows.Forms.RightToLeft.Yes
+        End If
     End Sub
 
 #End Region

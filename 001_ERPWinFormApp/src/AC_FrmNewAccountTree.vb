@@ -395,7 +395,7 @@ Public Class AC_FrmNewAccountTree
             Dim DL As New AC_AccountTree(TR, Cn)
             ' A fresh identifier is stored with the new row. That is how the next step finds the
             ' RowID the insert produced.
-            Dim UniqueIdentifier As String = General.Functions.Get_UniqueIdentifier().ToString()
+            Dim UniqueIdentifier As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
 
 
 
@@ -404,7 +404,7 @@ Public Class AC_FrmNewAccountTree
             If DL.Insert_(-1, ucfAC_AccountTree.ReturnId, txtRowCode.Text.Trim(), txtRowName.Text.Trim(), txtRowDesc.Text.Trim(), UniqueIdentifier) = False Then Exit Try
             ' New_RowID_ is the key used by the three flag updates below, so this lookup must run
             ' after the insert.
-            Dim New_RowID_ As Long = General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", UniqueIdentifier)
+            Dim New_RowID_ As Long = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", UniqueIdentifier)
 
             ' The three flags are written one by one, each checked, in the same order as in
             ' UPDATE_.

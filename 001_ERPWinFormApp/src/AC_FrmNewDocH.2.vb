@@ -41,9 +41,9 @@ Partial Public Class AC_FrmNewDocH
     ''' Order on closing: release the edit lock on the voucher header, then close the temporary
     ''' connection, then persist form settings. View and Add modes take no unlock step.
     ''' </summary>
-    Private Sub ThisForm_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub ThisForm_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Me.FormMode_ = Enums.FrmNewEditModes.Edit Then
-            General.Operations.Unlock_Recod(Enums.GN_Fix_LockedRecordsType.AC_DocH, RowID_)
+            ERP_DatabaseLayer.General.Operations.Unlock_Recod(Enums.GN_Fix_LockedRecordsType.AC_DocH, RowID_)
         End If
 
         ' A connection that is not open is left as it is and stays assigned.
@@ -59,7 +59,7 @@ Partial Public Class AC_FrmNewDocH
     ''' Keyboard shortcuts are routed through the buttons so each key runs the same code as a click:
     ''' F2 saves and starts a new voucher, F3 saves and closes, F8 saves the current line.
     ''' </summary>
-    Private Sub ThisForm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ThisForm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape        '---------------------------------------------------------- Escape
                 ' Escape is consumed only while the cancel-edit button is visible. Otherwise the
@@ -81,7 +81,7 @@ Partial Public Class AC_FrmNewDocH
         End Select
     End Sub
 
-    Private Sub ThisForm_Load(sender As Object, e As System.EventArgs)
+    Private Sub ThisForm_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         FormLoadEvents()
     End Sub
 

@@ -52,7 +52,7 @@ Partial Public Class AC_FrmNewDocH
             ' ReDim with an upper bound of Count gives Count + 1 slots. For example, 3 selected
             ' rows give slots 0 to 3, and slot 3 is always left as Nothing. Any earlier copy is
             ' discarded here.
-            ReDim AC_Copy_Paste_DocD_(GridEX1.SelectedItems.Count)
+            ReDim ClsGeneral.AC_Copy_Paste_DocD_(GridEX1.SelectedItems.Count)
 
             i = 0
             For Each row As GridEXSelectedItem In GridEX1.SelectedItems
@@ -65,8 +65,8 @@ Partial Public Class AC_FrmNewDocH
                 ' Nothing slots, so a line that has vanished from the temp table is silently left
                 ' out.
                 If dt.Rows.Count > 0 Then
-                    AC_Copy_Paste_DocD_(i) = New AC_Copy_Paste_DocD
-                    With AC_Copy_Paste_DocD_(i)
+                    ClsGeneral.AC_Copy_Paste_DocD_(i) = New AC_Copy_Paste_DocD
+                    With ClsGeneral.AC_Copy_Paste_DocD_(i)
 
                         .RowID = EcoRowID
                         .AC_AccountFloat_ID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountFloat_ID")))
@@ -120,16 +120,16 @@ Partial Public Class AC_FrmNewDocH
                 .Visible = True
                 ' The maximum is the array's upper bound, which is one more than the number of
                 ' copied lines because of the extra slot that btnCopy_Click leaves.
-                .Maximum = UBound(AC_Copy_Paste_DocD_)
+                .Maximum = UBound(ClsGeneral.AC_Copy_Paste_DocD_)
                 .Minimum = 0
                 .Value = 0
             End With
 
-            For i As Integer = 0 To UBound(AC_Copy_Paste_DocD_)
+            For i As Integer = 0 To UBound(ClsGeneral.AC_Copy_Paste_DocD_)
                 ' Skips the trailing empty slot and any slot whose source row was not found during
                 ' the copy.
-                If Not IsNothing(AC_Copy_Paste_DocD_(i)) Then
-                    With AC_Copy_Paste_DocD_(i)
+                If Not IsNothing(ClsGeneral.AC_Copy_Paste_DocD_(i)) Then
+                    With ClsGeneral.AC_Copy_Paste_DocD_(i)
                         ' Only the account, float, expense centre, project, debit, credit and
                         ' description values are passed. The copied RowID and Tot are not used,
                         ' and the fixed system is always Accounting with -1 for the last three
@@ -141,7 +141,7 @@ Partial Public Class AC_FrmNewDocH
                                            .BedTot, _
                                            .BesTot, _
                                            .RowDesc, _
-                                           GN_Fix_Systems.Accounting, -1, -1, -1) = True Then
+                                           Enums.GN_Fix_Systems.Accounting, -1, -1, -1) = True Then
                             RefreshData = True
                         End If
                     End With

@@ -249,7 +249,7 @@ Partial Public Class AC_FrmNewDocH
             If a.Insert_(txtDocNo.Text, _
                          UcFarsiDate1.Value, _
                          ucfAC_Fix_DocHType_ID.ReturnId, _
-                         GN_Fix_Systems.AC, _
+                         Enums.GN_Fix_Systems.AC, _
                          txtRowDesc.Text.Trim, _
                          UniqueIdentifier_ID) = False Then
                 IsOK = False

@@ -462,7 +462,7 @@ Partial Public Class AC_FrmNewDocH
                 ' arguments.
                 Insert_TempDocD(AC_AccountTree_ID_, AC_AccountFloat_ID_, AC_ExpenseCenter_ID_, AC_Project_ID_, _
                                 Mon_BesTot, Mon_BedTot, RowDesc_, _
-                                GN_Fix_Systems.AC, -1, -1, -1)
+                                Enums.GN_Fix_Systems.AC, -1, -1, -1)
                 AddedCount_ += 1
                 ProgressBar_TempDocD.Value += 1
                 ' DoEvents lets the progress bar repaint between inserts. It also lets other
@@ -588,7 +588,7 @@ Partial Public Class AC_FrmNewDocH
                 BesTot_ = GetNumericValue(dt_.Rows(i)("BesTot"), -1)
                 Insert_TempDocD(RowID_, AC_AccountFloat_ID_, AC_ExpenseCenter_ID_, AC_Project_ID_, _
                                 BesTot_, BedTot_, RowDesc_, _
-                                GN_Fix_Systems.AC, -1, -1, -1)
+                                Enums.GN_Fix_Systems.AC, -1, -1, -1)
                 AddedCount_ += 1
                 ProgressBar_TempDocD.Value += 1
                 My.Application.DoEvents()

@@ -4,6 +4,11 @@ Imports ERP_Common.Enums
 Partial Public Class AC_FrmNewDocH
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>
+    ''' Base of the window names WF_Operations gives this form when a workflow step opens it.
+    ''' </summary>
+    Public Const MyFormName As String = "AC_FrmNewDocH"
+
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 

@@ -86,11 +86,11 @@ Public Class AC_FrmNewExpenseCenter
 #End Region
 
 #Region "Form Events"
-    Private Sub ThisForm_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub ThisForm_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         SaveSettings()
     End Sub
 
-    Private Sub ThisForm_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ThisForm_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Keyboard shortcuts matching the button tooltips; the designer sets KeyPreview, so the
         ' form sees these keys even while a textbox has focus.
         Select Case e.KeyCode
@@ -103,7 +103,7 @@ Public Class AC_FrmNewExpenseCenter
         End Select
     End Sub
 
-    Private Sub ThisForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ThisForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FormLoadEvents()
     End Sub
 #End Region
@@ -309,7 +309,7 @@ Public Class AC_FrmNewExpenseCenter
             ConnectionObject.Open()
             TransactionObject = ConnectionObject.BeginTransaction
             Dim Get_UniqueIdentifier_ As String
-            Get_UniqueIdentifier_ = General.Functions.Get_UniqueIdentifier.ToString
+            Get_UniqueIdentifier_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             Dim DB As New AC_ExpenseCenter(TransactionObject, ConnectionObject)
             If (DB.Insert_(ucfAC_ExpenseCenter.ReturnId, txtRowCode.Text.Trim, txtRowName.Text.Trim, txtRowDesc.Text.Trim, Get_UniqueIdentifier_)) Then
                 TransactionObject.Commit()

@@ -77,7 +77,7 @@ Public Class AC_FrmNewProject
     ''' <summary>
     ''' Settings are saved on close, pairing with LoadSettings at the end of FormLoadEvents.
     ''' </summary>
-    Private Sub ThisForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub ThisForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         SaveSettings()
     End Sub
     ''' <summary>
@@ -85,7 +85,7 @@ Public Class AC_FrmNewProject
     ''' control; PerformClick sends them through the buttons, so a disabled button also disables its
     ''' key.
     ''' </summary>
-    Private Sub ThisForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ThisForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape
                 btnExit.PerformClick()
@@ -95,7 +95,7 @@ Public Class AC_FrmNewProject
                 btnSaveAndClose.PerformClick()
         End Select
     End Sub
-    Private Sub ThisForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ThisForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FormLoadEvents()
     End Sub
     ''' <summary>
@@ -186,13 +186,13 @@ Public Class AC_FrmNewProject
         Dim objRowInfo As New AC_Project
         ' The cleaned text is written back into the boxes, so the values checked here are the same
         ' ones INSERT_ and UPDATE_ later read from the controls.
-        txtRowCode.Text = Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
-        txtRowName.Text = Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowCode.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowCode.Text.Trim)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
-        txtRowCode.Text = Validating.GetFarsi(txtRowCode.Text)
-        txtRowName.Text = Validating.GetFarsi(txtRowName.Text)
-        txtRowDesc.Text = Validating.GetFarsi(txtRowDesc.Text)
+        txtRowCode.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowCode.Text)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         If txtRowCode.Text.Trim = "" Then
             Select Case PublicVariables.CurrentLanguage
@@ -376,12 +376,12 @@ Public Class AC_FrmNewProject
         dt = objRowInfo.Select_By_RowID(Me.RowID_)
         If dt.Rows.Count > 0 Then
             ' Setting the code text raises TextChanged, which runs Show_FullRowCode.
-            txtRowCode.Text = Validating.GetStringValue(dt.Rows(0)("RowCode"))
-            txtRowName.Text = Validating.GetStringValue(dt.Rows(0)("RowName"))
-            txtRowDesc.Text = Validating.GetStringValue(dt.Rows(0)("RowDesc"))
-            ucfAC_Project.ID = Validating.GetNumericValue(dt.Rows(0)("AC_Project_ID"))
+            txtRowCode.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowCode"))
+            txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowName"))
+            txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowDesc"))
+            ucfAC_Project.ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_Project_ID"))
 
-            chkIsActive.Checked = Validating.GetBooleanValue(dt.Rows(0)("IsActive"))
+            chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt.Rows(0)("IsActive"))
         End If
         dt = Nothing
         objRowInfo = Nothing
@@ -517,7 +517,7 @@ Public Class AC_FrmNewProject
             ' one query.
             dt = objRowQuery.Select_By_RowID(ucfAC_Project.ReturnId)
             If dt.Rows.Count > 0 Then
-                FullRowCode_ = Validating.GetStringValue(dt.Rows(0)("FullRowCode"))
+                FullRowCode_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FullRowCode"))
             End If
 
 

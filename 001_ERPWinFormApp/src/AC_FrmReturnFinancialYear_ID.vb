@@ -120,8 +120,8 @@ Public Class AC_FrmReturnFinancialYear_ID
             Return
         End If
 
-        Dim CurrentPerson_ID As Int64 = CType(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
-        Dim CurrentFinancialYear_ID As Int64 = CType(Validating.GetNumericValue(GridEX2.CurrentRow.Cells("RowID").Value, -1), Int64)
+        Dim CurrentPerson_ID As Int64 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
+        Dim CurrentFinancialYear_ID As Int64 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX2.CurrentRow.Cells("RowID").Value, -1), Int64)
         GN_Company_ID_ = CurrentPerson_ID
         AC_FinancialYear_ID_ = CurrentFinancialYear_ID
         IsSelected_ = True
@@ -143,7 +143,7 @@ Public Class AC_FrmReturnFinancialYear_ID
     Public Sub Fill_Grid()
         Set_current_RowID()
 
-        Dim objGN_Company As New General.GN_Company
+        Dim objGN_Company As New ERP_DatabaseLayer.General.GN_Company
         Dim dt As New DataTable
         dt = objGN_Company.Select_All(CType(cboIsActive_GN_Company.SelectedIndex, Enums.IsActive), WhereCondition_Company_)
         GridEX1.DataSource = dt
@@ -179,7 +179,7 @@ Public Class AC_FrmReturnFinancialYear_ID
         If GridEX1.CurrentRow.RowIndex < 0 Then
             Return
         End If
-        current_RowID = CType(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
+        current_RowID = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
     End Sub
     Private Sub Set_current_RowID_2()
         current_RowID_2 = -1
@@ -192,7 +192,7 @@ Public Class AC_FrmReturnFinancialYear_ID
         If GridEX2.CurrentRow.RowIndex < 0 Then
             Return
         End If
-        current_RowID_2 = CType(Validating.GetNumericValue(GridEX2.CurrentRow.Cells("RowID").Value, -1), Int64)
+        current_RowID_2 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX2.CurrentRow.Cells("RowID").Value, -1), Int64)
     End Sub
 
     Private Sub LoadSettings()

@@ -3,6 +3,8 @@ Imports WelmeviaLibrary.WelmeviaValidation
 Imports ERP_Common
 Imports Janus.Windows
 Public Class AC_FrmReturnProjectLastLevel
+    ' RowID value that stands for no project chosen.
+    Const Unknow As Int64 = -1
     Dim current_RowID As Int64 = Unknow
     Dim AC_Project_ID_ As Int64 = Unknow
     Dim FullRowCode_ As String = ""

@@ -109,7 +109,7 @@ Public Class AC_FrmSelectAccountFloatGroup
         If GridEX1.RowCount = 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        Dim EditRowID As Long = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim EditRowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         Select Case e.Column.Key.ToUpper
             Case "btnViewDetails".ToUpper
                 With New AC_FrmSelectAccountFloat
@@ -243,7 +243,7 @@ Public Class AC_FrmSelectAccountFloatGroup
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     ''' <summary>
     ''' Works on a copy so that dropping key and audit columns for the report and chart doesn't
@@ -298,7 +298,7 @@ Public Class AC_FrmSelectAccountFloatGroup
         If GridEX1.RowCount = 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        Dim EditRowID As Long = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim EditRowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         Dim acagc As New Accounting.AC_AccountFloatGroup
 
         If acagc.CanEdit(EditRowID, True) = False Then Exit Sub
@@ -322,7 +322,7 @@ Public Class AC_FrmSelectAccountFloatGroup
             .ApplyLanguage()
             .CalledFormName_ = Me.Name
             .FormMode_ = FrmNewEditModes.ViewMode
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -335,7 +335,7 @@ Public Class AC_FrmSelectAccountFloatGroup
     Private Sub DeleteRecord()
         If IsAccess(3005, True) = False Then Exit Sub
         For Each r As GridEXSelectedItem In GridEX1.SelectedItems
-            Dim RowID As Long = Validating.GetNumericValue(r.GetRow.Cells("RowID").Value, -1)
+            Dim RowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(r.GetRow.Cells("RowID").Value, -1)
             Dim acagcCheck As New Accounting.AC_AccountFloatGroup
             If acagcCheck.CanDelete(RowID, True) = False Then GridEX1.MoveTo(r.GetRow) : Exit Sub
         Next
@@ -369,8 +369,8 @@ Public Class AC_FrmSelectAccountFloatGroup
             ' Reads RowID again from each selected grid row; a value that isn't numeric becomes
             ' -1.
             For Each r As GridEXSelectedItem In GridEX1.SelectedItems
-                Dim RowID As Long = Validating.GetNumericValue(r.GetRow.Cells("RowID").Value, -1)
-                If acagc.Delete_(Validating.GetNumericValue(RowID, -1)) = True Then
+                Dim RowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(r.GetRow.Cells("RowID").Value, -1)
+                If acagc.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID, -1)) = True Then
                     DeletedCount = DeletedCount + 1
                 Else
                     HaveError = True
@@ -436,9 +436,9 @@ Public Class AC_FrmSelectAccountFloatGroup
         End With
         Try
             For Each dr As DataRow In dt.Rows
-                Dim RowCode As String = Validating.GetStringValue(dr("RowCode"), "")
-                Dim RowName As String = Validating.GetStringValue(dr("RowName"), "")
-                Dim RowDesc As String = Validating.GetStringValue(dr("RowDesc"), "")
+                Dim RowCode As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr("RowCode"), "")
+                Dim RowName As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr("RowName"), "")
+                Dim RowDesc As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr("RowDesc"), "")
                 ' Uniqueness is tested with -1 as the row to exclude, because these are new rows
                 ' with no RowID of their own yet.
                 If cagc.IsUnique_RowCode(RowCode.Trim, -1) = True AndAlso cagc.IsUnique_RowName(RowName.Trim, -1) = True Then

@@ -600,7 +600,7 @@ Public Class AC_FrmSelectAccountGroup
                 ' A group is inserted only if its trimmed code and its trimmed name are both still
                 ' unique; rows that clash are skipped without a message, yet still move the
                 ' progress bar forward.
-                If obj.IsUnique_RowCode(RowCode.Trim) = True AndAlso obj.IsUnique_RowName(RowName.Trim) = True Then
+                If obj.IsUnique_RowCode(RowCode.Trim, -1) = True AndAlso obj.IsUnique_RowName(RowName.Trim, -1) = True Then
                     ' Each copied group gets a fresh unique identifier instead of keeping the
                     ' source row's value.
                     UniqueIdentifierValue = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString

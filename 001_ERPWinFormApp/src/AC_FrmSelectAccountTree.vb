@@ -227,7 +227,7 @@ Public Class AC_FrmSelectAccountTree
     '----------------------------------------------------------------
     Private Sub btnCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopy.Click
         ' Copy and Paste share the same access check, so a user who may copy may also paste.
-        If General.Functions.IsAccess(4005, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(4005, True) = False Then Exit Sub
 
         If Me.GridEX1.SelectedItems.Count = 0 Then Exit Sub
 
@@ -302,7 +302,7 @@ Public Class AC_FrmSelectAccountTree
     End Sub
     '----------------------------------------------------------------
     Private Sub btnPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPaste.Click
-        If General.Functions.IsAccess(4005, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(4005, True) = False Then Exit Sub
 
         ' Nothing means Copy has never run since the buffer was created.
         If ClsGeneral.AC_Copy_Paste_AccountTree_ Is Nothing Then
@@ -491,7 +491,7 @@ Public Class AC_FrmSelectAccountTree
     '----------------------------------------------------------------
     Private Sub ShowNewForm()
         ' Stops unless the user passes the access check for adding.
-        If General.Functions.IsAccess(1002, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(1002, True) = False Then Exit Sub
 
         Dim frmNew As New AC_FrmNewAccountTree
         With frmNew
@@ -509,7 +509,7 @@ Public Class AC_FrmSelectAccountTree
     Private Sub ShowEditForm()
         ' Editing needs its own access check and a current row; the dialog is modal, so this form
         ' waits until it closes.
-        If General.Functions.IsAccess(2002, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(2002, True) = False Then Exit Sub
         If IsNothing(Me.GridEX1.CurrentRow) Then Exit Sub
 
         Dim frmNew As New AC_FrmNewAccountTree
@@ -543,7 +543,7 @@ Public Class AC_FrmSelectAccountTree
     '----------------------------------------------------------------
     Private Sub DeleteRecord()
         ' Stops unless the user passes the access check for deleting.
-        If General.Functions.IsAccess(3002, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(3002, True) = False Then Exit Sub
 
         Dim c_ = GridEX1.SelectedItems.Count
 
@@ -685,7 +685,7 @@ Public Class AC_FrmSelectAccountTree
 
                     ' A fresh unique identifier is stored with the new row so its RowID can be
                     ' found again right after the insert.
-                    Dim UniqueIdentifierValue_ As String = General.Functions.Get_UniqueIdentifier.ToString
+                    Dim UniqueIdentifierValue_ As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
 
 
                     ' The root is inserted only when its trimmed code and name are both unique;
@@ -703,7 +703,7 @@ Public Class AC_FrmSelectAccountTree
 
                             ' Finds the new row's RowID through the unique identifier saved with
                             ' it.
-                            Dim New_AC_AccountTree_ID_ As Int64 = CLng(General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", UniqueIdentifierValue_))
+                            Dim New_AC_AccountTree_ID_ As Int64 = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", UniqueIdentifierValue_))
 
                             ' With one slot, the first ID goes into index 0 without growing the
                             ' array; the array grows only once it already holds more than one
@@ -792,7 +792,7 @@ Public Class AC_FrmSelectAccountTree
                     Dim RowName_ As String = WelmeviaValidation.Validating.GetStringValue(row_("RowName"), "")
                     Dim RowDesc_ As String = WelmeviaValidation.Validating.GetStringValue(row_("RowDesc"), "")
 
-                    Dim UniqueIdentifierValue_ As String = General.Functions.Get_UniqueIdentifier.ToString
+                    Dim UniqueIdentifierValue_ As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
 
                     ' Uniqueness is checked within the new parent; a child that fails the check is
                     ' not inserted.
@@ -807,7 +807,7 @@ Public Class AC_FrmSelectAccountTree
 
                     ' The child's new RowID is looked up through its unique identifier, recorded
                     ' in Inserted_RowIds, and used as the parent for the next level.
-                    Dim New_AC_AccountTree_ID2_ As Int64 = CLng(General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", UniqueIdentifierValue_))
+                    Dim New_AC_AccountTree_ID2_ As Int64 = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", UniqueIdentifierValue_))
 
                     ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
                     Inserted_RowIds(UBound(Inserted_RowIds)) = New_AC_AccountTree_ID2_

@@ -106,11 +106,11 @@ Public Class AC_FrmSelectAccountTreeKol
     ''' Persists the active-status choice on close, so that LoadSettings can restore it the next
     ''' time the form opens.
     ''' </summary>
-    Private Sub ThisForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub ThisForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         SaveSettings()
     End Sub
 
-    Private Sub ThisForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ThisForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FormLoadEvents()
     End Sub
 
@@ -119,7 +119,7 @@ Public Class AC_FrmSelectAccountTreeKol
     ''' first hides the advanced search panel and closes the form only when that panel is already
     ''' hidden.
     ''' </summary>
-    Private Sub ThisForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ThisForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape
                 If ucWhere2.Visible Then
@@ -254,7 +254,7 @@ Public Class AC_FrmSelectAccountTreeKol
     Private Sub btnInsertDataFromOtherFinancialYears_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInsertDataFromOtherFinancialYears.Click
         ' The access check runs before the picker opens, so a user without access never sees the
         ' dialog.
-        If IsAccess(4001, True) = False Then Exit Sub
+        If Functions.IsAccess(4001, True) = False Then Exit Sub
 
         Dim Frm As AC_FrmReturnFinancialYear_ID
         Dim WhereString_Company As String = ""
@@ -303,7 +303,7 @@ Public Class AC_FrmSelectAccountTreeKol
     Private Sub btnAddViaExcel1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddViaExcel1.Click
         ' All four imports check the same access code and open modally with this form as
         ' CalledForm_; this handler does not reload the grid when the dialog closes.
-        If IsAccess(4002, True) = False Then Return
+        If Functions.IsAccess(4002, True) = False Then Return
         Dim Frm As New AC_FrmTransferAccountKol_ViaExcel
         With Frm
             .CalledForm_ = Me
@@ -312,7 +312,7 @@ Public Class AC_FrmSelectAccountTreeKol
     End Sub
 
     Private Sub btnAddViaExcel2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddViaExcel2.Click
-        If IsAccess(4002, True) = False Then Return
+        If Functions.IsAccess(4002, True) = False Then Return
 
         Dim Frm As New AC_FrmTransferAccountMoeen_ViaExcel
         With Frm
@@ -322,7 +322,7 @@ Public Class AC_FrmSelectAccountTreeKol
     End Sub
 
     Private Sub btnAddViaExcel3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddViaExcel3.Click
-        If IsAccess(4002, True) = False Then Return
+        If Functions.IsAccess(4002, True) = False Then Return
 
         Dim Frm As New AC_FrmTransferAccountTafsili1_ViaExcel
         With Frm
@@ -332,7 +332,7 @@ Public Class AC_FrmSelectAccountTreeKol
     End Sub
 
     Private Sub btnAddViaExcel4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddViaExcel4.Click
-        If IsAccess(4002, True) = False Then Return
+        If Functions.IsAccess(4002, True) = False Then Return
 
         Dim Frm As New AC_FrmTransferAccountTafsili2_ViaExcel
         With Frm
@@ -480,7 +480,7 @@ Public Class AC_FrmSelectAccountTreeKol
     Private Sub ShowNewForm()
         ' A new account opens preset to the group chosen in the filter, or to -1 when no group is
         ' selected.
-        If IsAccess(1002, True) = False Then Exit Sub
+        If Functions.IsAccess(1002, True) = False Then Exit Sub
 
         Dim Frm As New AC_FrmNewAccountTreeKol
         With Frm
@@ -492,7 +492,7 @@ Public Class AC_FrmSelectAccountTreeKol
     End Sub
 
     Private Sub ShowEditForm()
-        If IsAccess(2002, True) = False Then Exit Sub
+        If Functions.IsAccess(2002, True) = False Then Exit Sub
 
         Dim Frm As New AC_FrmNewAccountTreeKol
         With Frm
@@ -525,7 +525,7 @@ Public Class AC_FrmSelectAccountTreeKol
 #Region "Delete Record"
     '<summary> DELETE rows that selected (change IsActive to NO) </summary>
     Private Sub DeleteRecord()
-        If IsAccess(3002, True) = False Then Exit Sub
+        If Functions.IsAccess(3002, True) = False Then Exit Sub
 
         Dim SelectedRows As Integer
         SelectedRows = GridEX1.SelectedItems.Count
@@ -691,7 +691,7 @@ Public Class AC_FrmSelectAccountTreeKol
                     ' copied under that existing account.
                     If objAccountTree_New.IsUnique_RowCode_Kol(RowCode_.Trim, -1) = True Then
                         If objAccountTree_New.IsUnique_RowName_Kol(RowName_.Trim, -1) = True Then
-                            UniqueIdentifierValue_ = Get_UniqueIdentifier.ToString
+                            UniqueIdentifierValue_ = Functions.Get_UniqueIdentifier.ToString
                             ' Top-level rows are inserted with -1 as the parent argument and a
                             ' fresh unique identifier; a False result rolls back everything copied
                             ' so far.
@@ -775,7 +775,7 @@ Public Class AC_FrmSelectAccountTreeKol
                 ' parent is skipped together with all of its descendants.
                 If objAccountTree_New.IsUnique_RowCode(RowCode_.Trim, -1, New_AC_AccountTree_ID_) = True Then
                     If objAccountTree_New.IsUnique_RowName(RowName_.Trim, -1, New_AC_AccountTree_ID_) = True Then
-                        UniqueIdentifierValue_ = Get_UniqueIdentifier.ToString
+                        UniqueIdentifierValue_ = Functions.Get_UniqueIdentifier.ToString
                         ' Sub-accounts are inserted with -1 as the group and the new parent's
                         ' RowID.
                         If objAccountTree_New.Insert_(-1, New_AC_AccountTree_ID_, RowCode_, RowName_, RowDesc_, UniqueIdentifierValue_) = False Then

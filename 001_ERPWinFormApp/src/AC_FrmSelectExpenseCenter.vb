@@ -293,7 +293,7 @@ Public Class AC_FrmSelectExpenseCenter
   Handles btnCopy.Click
 
     '----------------------------------------------------------------------------------- Check Access
-    If (General.Functions.IsAccess(4008, True) = False) Then
+    If (ERP_DatabaseLayer.General.Functions.IsAccess(4008, True) = False) Then
       Exit Sub
     End If
 
@@ -326,13 +326,13 @@ Public Class AC_FrmSelectExpenseCenter
 
       ' Each copy replaces the earlier set, sized to the current selection. For example, 3
       ' selected rows fill indexes 0 to 2.
-      ReDim AC_Copy_Paste_ExpenseCenter_(GridEX1.SelectedItems.Count - 1)
+      ReDim ClsGeneral.AC_Copy_Paste_ExpenseCenter_(GridEX1.SelectedItems.Count - 1)
       Dim CurrentIndex As Integer = 0
       For Each gxi As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
 
         Dim ID As Long = CType(WelmeviaValidation.Validating.GetNumericValue(gxi.GetRow.Cells("RowID").Value, -1), Long)
-        AC_Copy_Paste_ExpenseCenter_(CurrentIndex) = New Accounting.AC_Copy_Paste_ExpenseCenter
-        With AC_Copy_Paste_ExpenseCenter_(CurrentIndex)
+        ClsGeneral.AC_Copy_Paste_ExpenseCenter_(CurrentIndex) = New Accounting.AC_Copy_Paste_ExpenseCenter
+        With ClsGeneral.AC_Copy_Paste_ExpenseCenter_(CurrentIndex)
           .RowID = ID
         End With
         CurrentIndex += 1
@@ -357,12 +357,12 @@ Public Class AC_FrmSelectExpenseCenter
   Handles btnPaste.Click
 
     '----------------------------------------------------------------------------------- Check Access
-    If (General.Functions.IsAccess(4008, True) = False) Then
+    If (ERP_DatabaseLayer.General.Functions.IsAccess(4008, True) = False) Then
       Exit Sub
     End If
 
     '----------------------------------------------------------------------------------- validations
-    If (AC_Copy_Paste_ExpenseCenter_ Is Nothing) Then
+    If (ClsGeneral.AC_Copy_Paste_ExpenseCenter_ Is Nothing) Then
       Select Case PublicVariables.CurrentLanguage
         Case Enums.Language.Persian
           Msg.Err("اطلاعاتی کپی نشده است", "خطا")
@@ -582,7 +582,7 @@ Public Class AC_FrmSelectExpenseCenter
   ''' </summary>
   Private Sub ShowNewForm()
 
-    If (General.Functions.IsAccess(1003, True) = False) Then
+    If (ERP_DatabaseLayer.General.Functions.IsAccess(1003, True) = False) Then
       Exit Sub
     End If
 
@@ -601,7 +601,7 @@ Public Class AC_FrmSelectExpenseCenter
   ''' </summary>
   Private Sub ShowEditForm()
 
-    If (General.Functions.IsAccess(2003, True) = False) Then
+    If (ERP_DatabaseLayer.General.Functions.IsAccess(2003, True) = False) Then
       Exit Sub
     End If
 
@@ -639,7 +639,7 @@ Public Class AC_FrmSelectExpenseCenter
   Private Sub DeleteRecord()
 
     '----------------------------------------------------------------------------------- Check Access
-    If (General.Functions.IsAccess(3003, True) = False) Then
+    If (ERP_DatabaseLayer.General.Functions.IsAccess(3003, True) = False) Then
       Exit Sub
     End If
 
@@ -750,7 +750,7 @@ Public Class AC_FrmSelectExpenseCenter
 
     With ProgressBarItem1
       .Visible = True
-      .Maximum = AC_Copy_Paste_ExpenseCenter_.Length
+      .Maximum = ClsGeneral.AC_Copy_Paste_ExpenseCenter_.Length
       .Minimum = 0
       .Value = 0
     End With
@@ -773,9 +773,9 @@ Public Class AC_FrmSelectExpenseCenter
       Dim UniqueIdentifier As String
       ' Copied rows that no longer exist in the database are skipped and do not advance the
       ' progress bar.
-      For i As Integer = LBound(AC_Copy_Paste_ExpenseCenter_) To UBound(AC_Copy_Paste_ExpenseCenter_)
+      For i As Integer = LBound(ClsGeneral.AC_Copy_Paste_ExpenseCenter_) To UBound(ClsGeneral.AC_Copy_Paste_ExpenseCenter_)
 
-        RowID = AC_Copy_Paste_ExpenseCenter_(i).RowID
+        RowID = ClsGeneral.AC_Copy_Paste_ExpenseCenter_(i).RowID
         dt = objAC_ExpenseCenter.Select_By_RowID(RowID)
 
         If (dt.Rows.Count > 0) Then
@@ -1012,7 +1012,7 @@ Public Class AC_FrmSelectExpenseCenter
 
     Try
       cboIsActive_AC_ExpenseCenter.SelectedIndex = Settings_cboIsActive.Default.cboIsActive_AC_ExpenseCenter
-      Call SetDatagridviewStyle(GridEX1)
+      Call ClsGeneral.SetDatagridviewStyle(GridEX1)
     Catch ex As Exception
     End Try
 

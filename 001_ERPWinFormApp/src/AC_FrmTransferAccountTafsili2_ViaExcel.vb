@@ -181,24 +181,24 @@ Public Class AC_FrmTransferAccountTafsili2_ViaExcel
                         ' Cells are read by display position, not by name: position 0 is the
                         ' level-1 code, 1 the account code, 2 the name and 3 the description.
                         ' Moving a column in the grid changes which value lands where.
-                        Dim level1 As String = Validating.GetStringValue(UcReadExcel1.CurrentGridEX.GetRow(iRow).Cells(UcReadExcel1.CurrentGridEX.CurrentTable.Columns.GetColumnInPosition(0)).Value, "")
-                        Dim level2 As String = Validating.GetStringValue(UcReadExcel1.CurrentGridEX.GetRow(iRow).Cells(UcReadExcel1.CurrentGridEX.CurrentTable.Columns.GetColumnInPosition(1)).Value, "")
-                        Dim level3 As String = Validating.GetStringValue(UcReadExcel1.CurrentGridEX.GetRow(iRow).Cells(UcReadExcel1.CurrentGridEX.CurrentTable.Columns.GetColumnInPosition(2)).Value, "")
+                        Dim level1 As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(UcReadExcel1.CurrentGridEX.GetRow(iRow).Cells(UcReadExcel1.CurrentGridEX.CurrentTable.Columns.GetColumnInPosition(0)).Value, "")
+                        Dim level2 As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(UcReadExcel1.CurrentGridEX.GetRow(iRow).Cells(UcReadExcel1.CurrentGridEX.CurrentTable.Columns.GetColumnInPosition(1)).Value, "")
+                        Dim level3 As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(UcReadExcel1.CurrentGridEX.GetRow(iRow).Cells(UcReadExcel1.CurrentGridEX.CurrentTable.Columns.GetColumnInPosition(2)).Value, "")
                         Dim Desc As String = ""
                         ' The description is read only when a fourth column exists; otherwise it
                         ' stays empty.
-                        If UcReadExcel1.CurrentGridEX.CurrentTable.Columns.Count >= 4 Then Desc = Validating.GetStringValue(UcReadExcel1.CurrentGridEX.GetRow(iRow).Cells(UcReadExcel1.CurrentGridEX.CurrentTable.Columns.GetColumnInPosition(3)).Value, "")
+                        If UcReadExcel1.CurrentGridEX.CurrentTable.Columns.Count >= 4 Then Desc = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(UcReadExcel1.CurrentGridEX.GetRow(iRow).Cells(UcReadExcel1.CurrentGridEX.CurrentTable.Columns.GetColumnInPosition(3)).Value, "")
 
-                        level1 = Validating.GetRemoveExtraBlank(level1).Trim
-                        level2 = Validating.GetRemoveExtraBlank(level2).Trim
-                        level3 = Validating.GetRemoveExtraBlank(level3).Trim
-                        Desc = Validating.GetRemoveExtraBlank(Desc).Trim
+                        level1 = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(level1).Trim
+                        level2 = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(level2).Trim
+                        level3 = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(level3).Trim
+                        Desc = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Desc).Trim
 
 
-                        level1 = Validating.GetFarsi(level1).Trim
-                        level2 = Validating.GetFarsi(level2)
-                        level3 = Validating.GetFarsi(level3)
-                        Desc = Validating.GetFarsi(Desc)
+                        level1 = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(level1).Trim
+                        level2 = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(level2)
+                        level3 = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(level3)
+                        Desc = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Desc)
 
 
                         If level1 = "" Then
@@ -239,7 +239,7 @@ Public Class AC_FrmTransferAccountTafsili2_ViaExcel
                         ' When several level-1 rows match, only the first is used as the parent.
                         Dim DT_Parent As DataTable = .Select_All_LastNode_ExactlySame_FullRowCode(ERP_Common.Enums.IsActive.EnabledAndDisabled, level1, False)
                         If DT_Parent.Rows.Count > 0 Then
-                            RowID_Parent = Convert.ToInt64(Validating.GetNumericValue(DT_Parent.Rows(0)("RowID"), -1))
+                            RowID_Parent = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(DT_Parent.Rows(0)("RowID"), -1))
 
                         Else
 

@@ -143,7 +143,7 @@ Public Class AC_FrmViewDocH_AccountsLastLevel
 
         First_DocNo = obj.Get_First_DocNo
         LastDocNo = obj.Get_Last_DocNo
-        CurDocNo = Validating.GetNumericValue(txtSearch.Text, 0)
+        CurDocNo = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSearch.Text, 0)
 
         If CurDocNo < LastDocNo Then
             New_DocNo = CurDocNo + 1
@@ -163,7 +163,7 @@ Public Class AC_FrmViewDocH_AccountsLastLevel
 
         First_DocNo = obj.Get_First_DocNo
         LastDocNo = obj.Get_Last_DocNo
-        CurDocNo = Validating.GetNumericValue(txtSearch.Text, 0)
+        CurDocNo = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSearch.Text, 0)
 
         If CurDocNo > First_DocNo Then
             New_DocNo = CurDocNo - 1
@@ -221,17 +221,17 @@ Public Class AC_FrmViewDocH_AccountsLastLevel
         dt = Obj.Select_By_RowID_FullInfo(RowID_, "")
 
         If dt.Rows.Count > 0 Then
-            txtDocNo.Text = Validating.GetStringValue(dt.Rows(0)("DocNo"), "")
-            txtRowDesc.Text = Validating.GetStringValue(dt.Rows(0)("RowDesc"), "")
-            txtFDate.Text = Validating.GetStringValue(dt.Rows(0)("FDate"), "")
-            txtInsertedBy_N.Text = Validating.GetStringValue(dt.Rows(0)("InsertedBy_N"), "")
-            txtUpdatedBy_N.Text = Validating.GetStringValue(dt.Rows(0)("UpdatedBy_N"), "")
-            txtAC_Fix_DocHType_ID_N.Text = Validating.GetStringValue(dt.Rows(0)("AC_Fix_DocHType_ID_N"), "")
-            txtFDateInsert.Text = Validating.GetStringValue(dt.Rows(0)("FDateInsert"), "")
-            txtFDateUpdate.Text = Validating.GetStringValue(dt.Rows(0)("FDateUpdate"), "")
-            txtFTimeInsert.Text = Validating.GetStringValue(dt.Rows(0)("FTimeInsert"), "")
-            txtFTimeUpdate.Text = Validating.GetStringValue(dt.Rows(0)("FTimeUpdate"), "")
-            txtRowUpdateVersion.Text = Validating.GetStringValue(dt.Rows(0)("RowUpdateVersion"), "")
+            txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("DocNo"), "")
+            txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowDesc"), "")
+            txtFDate.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FDate"), "")
+            txtInsertedBy_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("InsertedBy_N"), "")
+            txtUpdatedBy_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("UpdatedBy_N"), "")
+            txtAC_Fix_DocHType_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("AC_Fix_DocHType_ID_N"), "")
+            txtFDateInsert.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FDateInsert"), "")
+            txtFDateUpdate.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FDateUpdate"), "")
+            txtFTimeInsert.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FTimeInsert"), "")
+            txtFTimeUpdate.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FTimeUpdate"), "")
+            txtRowUpdateVersion.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowUpdateVersion"), "")
         Else
             txtDocNo.Text = ""
             txtRowDesc.Text = ""
@@ -268,7 +268,7 @@ Public Class AC_FrmViewDocH_AccountsLastLevel
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     '***********************************************************'
     Private Sub SetFastReportDataTable()
@@ -341,7 +341,7 @@ Public Class AC_FrmViewDocH_AccountsLastLevel
 
         Try
             Dim DocNo As Int64
-            DocNo = Validating.GetNumericValue(txtSearch.Text, -1)
+            DocNo = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSearch.Text, -1)
 
             Dim Obj As New AC_DocH
             RowID_ = Obj.Get_RowID(DocNo)

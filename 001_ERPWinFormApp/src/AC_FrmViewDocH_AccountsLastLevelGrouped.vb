@@ -127,7 +127,7 @@ Public Class AC_FrmViewDocH_AccountsLastLevelGrouped
         Dim First As Int64 = Obj.Get_First_DocNo
         Dim Last As Int64 = Obj.Get_Last_DocNo()
         ' Empty or non-numeric text counts as 0.
-        OldNo = Validating.GetNumericValue(txtSearch.Text, 0)
+        OldNo = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSearch.Text, 0)
         If (OldNo < Last) Then
             DocNoChanged = OldNo + 1
             txtSearch.Text = DocNoChanged.ToString
@@ -148,7 +148,7 @@ Public Class AC_FrmViewDocH_AccountsLastLevelGrouped
         Dim Obj As AC_DocH = New AC_DocH()
         Dim First As Int64 = Obj.Get_First_DocNo
         Dim Last As Int64 = Obj.Get_Last_DocNo()
-        OldNo = Validating.GetNumericValue(txtSearch.Text, 0)
+        OldNo = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSearch.Text, 0)
         If (OldNo > First) Then
             DocNoChanged = OldNo - 1
             If DocNoChanged <= 0 Then DocNoChanged = 0
@@ -204,17 +204,17 @@ Public Class AC_FrmViewDocH_AccountsLastLevelGrouped
         Dim dt As DataTable = New DataTable
         dt = Obj.Select_By_RowID_FullInfo(RowID_, "")
         If dt.Rows.Count > 0 Then
-            txtDocNo.Text = Validating.GetStringValue(dt.Rows(0)("DocNo"), "")
-            txtRowDesc.Text = Validating.GetStringValue(dt.Rows(0)("RowDesc"), "")
-            txtFDate.Text = Validating.GetStringValue(dt.Rows(0)("FDate"), "")
-            txtInsertedBy_N.Text = Validating.GetStringValue(dt.Rows(0)("InsertedBy_N"), "")
-            txtUpdatedBy_N.Text = Validating.GetStringValue(dt.Rows(0)("UpdatedBy_N"), "")
-            txtAC_Fix_DocHType_ID_N.Text = Validating.GetStringValue(dt.Rows(0)("AC_Fix_DocHType_ID_N"), "")
-            txtFDateInsert.Text = Validating.GetStringValue(dt.Rows(0)("FDateInsert"), "")
-            txtFDateUpdate.Text = Validating.GetStringValue(dt.Rows(0)("FDateUpdate"), "")
-            txtFTimeInsert.Text = Validating.GetStringValue(dt.Rows(0)("FTimeInsert"), "")
-            txtFTimeUpdate.Text = Validating.GetStringValue(dt.Rows(0)("FTimeUpdate"), "")
-            txtRowUpdateVersion.Text = Validating.GetStringValue(dt.Rows(0)("RowUpdateVersion"), "")
+            txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("DocNo"), "")
+            txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowDesc"), "")
+            txtFDate.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FDate"), "")
+            txtInsertedBy_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("InsertedBy_N"), "")
+            txtUpdatedBy_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("UpdatedBy_N"), "")
+            txtAC_Fix_DocHType_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("AC_Fix_DocHType_ID_N"), "")
+            txtFDateInsert.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FDateInsert"), "")
+            txtFDateUpdate.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FDateUpdate"), "")
+            txtFTimeInsert.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FTimeInsert"), "")
+            txtFTimeUpdate.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FTimeUpdate"), "")
+            txtRowUpdateVersion.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowUpdateVersion"), "")
         Else
             txtDocNo.Text = ""
             txtRowDesc.Text = ""
@@ -257,7 +257,7 @@ Public Class AC_FrmViewDocH_AccountsLastLevelGrouped
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
     End Sub
     Private Sub SetFastReportDataTable()
@@ -316,7 +316,7 @@ Public Class AC_FrmViewDocH_AccountsLastLevelGrouped
         My.Application.DoEvents()
         Try
             ' Non-numeric text becomes -1.
-            Dim DocNo As Int64 = Validating.GetNumericValue(txtSearch.Text, -1)
+            Dim DocNo As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSearch.Text, -1)
             Dim Obj As AC_DocH = New AC_DocH
             RowID_ = Obj.Get_RowID(DocNo)
             Obj = Nothing

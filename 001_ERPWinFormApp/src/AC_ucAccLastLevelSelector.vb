@@ -63,8 +63,8 @@ Public Class AC_ucAccLastLevelSelector
                 ' An ID with no row, such as -1, clears both code and name but still raises the
                 ' change event.
                 If dt.Rows.Count > 0 Then
-                    FullRowCode = Validating.GetStringValue(dt.Rows(0)("FullRowCode"), "")
-                    FullRowName = Validating.GetStringValue(dt.Rows(0)("FullRowName"), "")
+                    FullRowCode = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FullRowCode"), "")
+                    FullRowName = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FullRowName"), "")
                 End If
 
                 txtFullRowCode.Text = FullRowCode

@@ -175,12 +175,12 @@ Public Class AC_ucDocHSelector
             Return qFlag
         End Get
     End Property
-    Private GN_Fix_Systems_ID_ As GN_Fix_Systems
-    Public Property GN_Fix_Systems_ID() As GN_Fix_Systems
+    Private GN_Fix_Systems_ID_ As ERP_Common.Enums.GN_Fix_Systems
+    Public Property GN_Fix_Systems_ID() As ERP_Common.Enums.GN_Fix_Systems
         Get
             Return GN_Fix_Systems_ID_
         End Get
-        Set(ByVal value As GN_Fix_Systems)
+        Set(ByVal value As ERP_Common.Enums.GN_Fix_Systems)
             GN_Fix_Systems_ID_ = value
         End Set
     End Property
@@ -354,13 +354,13 @@ Public Class AC_ucDocHSelector
                     If ReturnValue = -1 Then
                         Dim DocNo As Long = o_AC_DocH.Get_New_DocNo
                         Dim RowDesc As String = ""
-                        Dim UniqueIdentifier As String = Get_UniqueIdentifier().ToString
+                        Dim UniqueIdentifier As String = Functions.Get_UniqueIdentifier().ToString
                         ' A failed insert leaves by Exit Try, so Commit is skipped and ReturnValue
                         ' stays -1.
                         If Not o_AC_DocH.Insert_(DocNo, TodayFDate, AC_Fix_DocHType.سند_روزانه__افتتاحیه__اختتامیه, GN_Fix_Systems_ID_, RowDesc, UniqueIdentifier) Then Exit Try
 
                         ' The identifier made above is the only key used to find the new row.
-                        ReturnValue = Get_RowID_By_UniqueIdentifier("AC_DocH", UniqueIdentifier)
+                        ReturnValue = Functions.Get_RowID_By_UniqueIdentifier("AC_DocH", UniqueIdentifier)
                     End If
 
                     ' Reached only when the lookup and any insert completed without exception.

@@ -102,8 +102,8 @@ Public Class AC_ucExpenseCenterLastLevelSearch
                 Dim Code As String = ""
                 Dim Name As String = ""
                 If DT.Rows.Count > 0 Then
-                    Code = Validating.GetStringValue(DT.Rows(0).Item("FullRowCode"), "")
-                    Name = Validating.GetStringValue(DT.Rows(0).Item("FullRowName"), "")
+                    Code = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("FullRowCode"), "")
+                    Name = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("FullRowName"), "")
                 End If
 
                 ' Assigning the search text raises TextChanged, which re-queries and rebinds the
@@ -257,9 +257,9 @@ Public Class AC_ucExpenseCenterLastLevelSearch
 
 
         If IsRowExists Then
-            AC_ExpenseCenter_ID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
-            FullRowCode_ = Validating.GetStringValue(GridEX1.CurrentRow.Cells("FullRowCode").Value, "")
-            FullRowName_ = Validating.GetStringValue(GridEX1.CurrentRow.Cells("FullRowName").Value, "")
+            AC_ExpenseCenter_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            FullRowCode_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("FullRowCode").Value, "")
+            FullRowName_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("FullRowName").Value, "")
         End If
 
         TextFullRowCode_.Text = FullRowCode_

@@ -127,8 +127,8 @@ Public Class AC_ucProjectLastLevelSearch
                 Dim sName As String = ""
 
                 If dtResult.Rows.Count > 0 Then
-                    sCode = Validating.GetStringValue(dtResult.Rows(0).Item("FullRowCode"), "")
-                    sName = Validating.GetStringValue(dtResult.Rows(0).Item("FullRowName"), "")
+                    sCode = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dtResult.Rows(0).Item("FullRowCode"), "")
+                    sName = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dtResult.Rows(0).Item("FullRowName"), "")
                 End If
 
                 ' This must be set before the read-only boxes. The TextChanged search it fires
@@ -310,9 +310,9 @@ Public Class AC_ucProjectLastLevelSearch
         If HasRow Then
             ' The grid's data source must supply RowID, FullRowCode and FullRowName columns; an
             ' empty cell falls back to -1 or an empty string.
-            AC_Project_ID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
-            FullRowCode_ = Validating.GetStringValue(GridEX1.CurrentRow.Cells("FullRowCode").Value, "")
-            FullRowName_ = Validating.GetStringValue(GridEX1.CurrentRow.Cells("FullRowName").Value, "")
+            AC_Project_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            FullRowCode_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("FullRowCode").Value, "")
+            FullRowName_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("FullRowName").Value, "")
         End If
 
         TextFullRowCode_.Text = FullRowCode_

@@ -27,7 +27,7 @@ Public Class TR_FrmEditChequeRecD
     ''' Filled in FormLoadEvents from the action ID. For an action ID outside 1 to 10 this keeps its
     ''' default and AutoDocID stays -1.
     ''' </summary>
-    Private AC_Fix_AutoDoc_ID_ As AC_Fix_AutoDoc
+    Private AC_Fix_AutoDoc_ID_ As ERP_Common.Enums.AC_Fix_AutoDoc
     Private AutoDocID As Int64 = -1
 
 #Region "Form Events"
@@ -183,13 +183,13 @@ Public Class TR_FrmEditChequeRecD
                         Dim AC_Fix_AutoDoc_ID_ As Integer = TR_RecPayH.Get_AC_Fix_AutoDoc(Me.TR_RecPayH_ID_)
 
                         'ایجاد سند حسابداری
-                        If Not AC_AutoDoc.Create_AutoDoc(Me.TR_RecPayH_ID_, FDate_, AC_Fix_AutoDoc_ID_, GN_Fix_Systems.Treasury) Then Exit Try
+                        If Not AC_AutoDoc.Create_AutoDoc(Me.TR_RecPayH_ID_, FDate_, AC_Fix_AutoDoc_ID_, ERP_Common.Enums.GN_Fix_Systems.Treasury) Then Exit Try
 
                     Else
                         ' Rebuilds with the key and kind chosen in FormLoadEvents and the date
                         ' just entered. For action 1 the key is the cheque header ID, not this
                         ' row.
-                        If Not AC_AutoDoc.Create_AutoDoc(Me.AutoDocID, Me.ucFDate.Value, Me.AC_Fix_AutoDoc_ID_, GN_Fix_Systems.Treasury) Then Exit Try
+                        If Not AC_AutoDoc.Create_AutoDoc(Me.AutoDocID, Me.ucFDate.Value, Me.AC_Fix_AutoDoc_ID_, ERP_Common.Enums.GN_Fix_Systems.Treasury) Then Exit Try
                     End If
                 Else
                     ' Manual vouchers: the grid rows are saved on the same connection and
@@ -240,13 +240,13 @@ Public Class TR_FrmEditChequeRecD
 
             End If
 
-            Dim TR_Fix_ChequeRecAction As New TR_Fix_ChequeRecAction
+            Dim TR_Fix_ChequeRecAction As New ERP_DatabaseLayer.Treasury.TR_Fix_ChequeRecAction
             Dtbl_TR_Fix_ChequeRecAction = TR_Fix_ChequeRecAction.Select_By_RowID(Me.TR_Fix_ChequeRecAction_ID_)
             If Dtbl_TR_Fix_ChequeRecAction.Rows.Count > 0 Then
                 Me.txtTR_Fix_ChequeRecAction_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl_TR_Fix_ChequeRecAction.Rows(0).Item("RowName"), "")
             End If
 
-            Dim TR_Fix_ChequeType As New TR_Fix_ChequeType
+            Dim TR_Fix_ChequeType As New ERP_DatabaseLayer.Treasury.TR_Fix_ChequeType
             Dtbl_TR_Fix_ChequeType = TR_Fix_ChequeType.Select_By_RowID(TR_Fix_ChequeType_ID)
             If Dtbl_TR_Fix_ChequeType.Rows.Count > 0 Then
                 Me.txtTR_Fix_ChequeType_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Dtbl_TR_Fix_ChequeType.Rows(0).Item("RowName"), "")

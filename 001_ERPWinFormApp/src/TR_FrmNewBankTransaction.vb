@@ -239,9 +239,9 @@ Public Class TR_FrmNewBankTransaction
         '-------------------
         Select Case FormMode_
             Case Enums.FrmNewEditModes.New_
-                If Not CanInsert(True) Then Return False
+                If Not GN_Validation.CanInsert(True) Then Return False
             Case Enums.FrmNewEditModes.Edit
-                If Not CanEdit(True) Then Return False
+                If Not GN_Validation.CanEdit(True) Then Return False
         End Select
         '-------------------
         If ucfTR_Coffer.ReturnId = -1 Then

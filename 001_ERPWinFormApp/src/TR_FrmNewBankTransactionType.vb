@@ -195,7 +195,7 @@ Public Class TR_FrmNewBankTransactionType
 
             ' If the lookup gives nothing numeric, the id becomes -1 and the account tree is saved
             ' against -1.
-            Dim OtherParts_RowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_BankTransactionType", NewUniqueIdentifier), -1)
+            Dim OtherParts_RowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_BankTransactionType", NewUniqueIdentifier), -1)
 
             AC_ucAccountTreeForOtherParts1.OtherParts_RowID = OtherParts_RowID
 

@@ -85,8 +85,8 @@ Public Class TR_FrmNewChequeBookPage
 
         ' The cleaned description is written back into the box, so UPDATE_ saves exactly what the
         ' user sees.
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
-        txtRowDesc.Text = Validating.GetFarsi(txtRowDesc.Text)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         ' Voiding is refused only when the box is checked and the page is already used in an
         ' issued cheque. Clearing the void flag is always allowed.
@@ -129,9 +129,9 @@ Public Class TR_FrmNewChequeBookPage
         Dim _Tb As New DataTable
         _Tb = obj_.Select_By_RowID(RowID_)
         If _Tb.Rows.Count > 0 Then
-            txtSerial.Text = Validating.GetStringValue(_Tb.Rows(0).Item("Serial"), "")
-            txtRowDesc.Text = Validating.GetStringValue(_Tb.Rows(0).Item("RowDesc"), "")
-            chkIsVoid.Checked = Validating.GetBooleanValue(_Tb.Rows(0).Item("IsVoid"), False)
+            txtSerial.Text = WelmeviaValidation.Validating.GetStringValue(_Tb.Rows(0).Item("Serial"), "")
+            txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(_Tb.Rows(0).Item("RowDesc"), "")
+            chkIsVoid.Checked = WelmeviaValidation.Validating.GetBooleanValue(_Tb.Rows(0).Item("IsVoid"), False)
         End If
         _Tb = Nothing : obj_ = Nothing
     End Sub

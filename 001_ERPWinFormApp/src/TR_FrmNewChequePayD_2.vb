@@ -320,14 +320,14 @@ Public Class TR_FrmNewChequePayD_2
                         If AC_AutoDoc_.Create_AutoDoc(TR_RecPayH_ID_, _
                                                         O_FDate, _
                                                         CType(O_AC_Fix_AutoDoc, Enums.AC_Fix_AutoDoc), _
-                                                        GN_Fix_Systems.TR) = False Then
+                                                        ERP_Common.Enums.GN_Fix_Systems.TR) = False Then
                             Exit Try
                         End If
                     Else
                         If AC_AutoDoc_.Create_AutoDoc(ID_Created_, _
                                                         ucFDate.Value, _
                                                         Enums.AC_Fix_AutoDoc.Treasury_ChequePayD_Refund, _
-                                                        GN_Fix_Systems.TR) = False Then
+                                                        ERP_Common.Enums.GN_Fix_Systems.TR) = False Then
                             GridEX1.MoveTo(Selected_.GetRow)
                             Exit Try
                         End If

@@ -292,7 +292,7 @@ save_end_:
 
     Private Sub Fill_Combo()
         '/////////////////////////////////////////////////////////////////////////////////////////////
-        Dim TR_Fix_ChequeType_ As New TR_Fix_ChequeType
+        Dim TR_Fix_ChequeType_ As New ERP_DatabaseLayer.Treasury.TR_Fix_ChequeType
         Dim Dt_cboTR_Fix_ChequeType As DataTable = TR_Fix_ChequeType_.Select_All("")
 
         With cboTR_Fix_ChequeType

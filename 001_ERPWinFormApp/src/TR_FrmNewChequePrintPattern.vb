@@ -181,10 +181,10 @@ Public Class TR_FrmNewChequePrintPattern
 
         Dim CPP_ As New TR_ChequePrintPattern
 
-        txtRowName.Text = Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
-        txtRowName.Text = Validating.GetFarsi(txtRowName.Text)
-        txtRowDesc.Text = Validating.GetFarsi(txtRowDesc.Text)
+        txtRowName.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowName.Text = WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         If txtRowName.Text.Trim = "" Then
 
@@ -233,7 +233,7 @@ Public Class TR_FrmNewChequePrintPattern
                                                                                                                 Exit Try
             ' Rows are created with a fresh unique identifier and then looked up by it to get
             ' their ID. A failed lookup gives -1, which would then be used as the parent ID.
-            Dim patternID_ As Int64 = Convert.ToInt64(Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintPattern", UniqueIdentifierPattern), -1D))
+            Dim patternID_ As Int64 = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintPattern", UniqueIdentifierPattern), -1D))
             '=== Insert in TR_ChequePrintPattern Table ===
             '================================================
 
@@ -291,7 +291,7 @@ Public Class TR_FrmNewChequePrintPattern
             ' The first argument is the control key. Each control row needs its property row
             ' inserted before the next control starts.
             If ChequePrintControls.Insert_("FDate", patternID_, "تاریخ", "", uniqueIdentifier_Controls_) = False Then Exit Try
-            ControlID_ = Convert.ToInt64(Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
+            ControlID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
 
             '******************************
             uniqueIdentifier_ControlsProperty_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
@@ -313,7 +313,7 @@ Public Class TR_FrmNewChequePrintPattern
             '*****************************
             uniqueIdentifier_Controls_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             If ChequePrintControls.Insert_("FDateHorof", patternID_, "تاریخ به حروف", "", uniqueIdentifier_Controls_) = False Then Exit Try
-            ControlID_ = Convert.ToInt64(Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
+            ControlID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
 
             '******************************
             uniqueIdentifier_ControlsProperty_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
@@ -336,7 +336,7 @@ Public Class TR_FrmNewChequePrintPattern
             '*****************************
             uniqueIdentifier_Controls_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             If ChequePrintControls.Insert_("Price", patternID_, "مبلغ چک", "", uniqueIdentifier_Controls_) = False Then Exit Try
-            ControlID_ = Convert.ToInt64(Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
+            ControlID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
 
             '******************************
             uniqueIdentifier_ControlsProperty_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
@@ -357,7 +357,7 @@ Public Class TR_FrmNewChequePrintPattern
             '*****************************
             uniqueIdentifier_Controls_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             If ChequePrintControls.Insert_("PricePerferazh", patternID_, "پرفراژ مبلغ چک", "", uniqueIdentifier_Controls_) = False Then Exit Try
-            ControlID_ = Convert.ToInt64(Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
+            ControlID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
 
             '******************************
             uniqueIdentifier_ControlsProperty_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
@@ -380,7 +380,7 @@ Public Class TR_FrmNewChequePrintPattern
             '*****************************
             uniqueIdentifier_Controls_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             If ChequePrintControls.Insert_("PriceHorofRial", patternID_, "مبلغ چک به حروف و ریال", "", uniqueIdentifier_Controls_) = False Then Exit Try
-            ControlID_ = Convert.ToInt64(Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
+            ControlID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
 
             '******************************
             uniqueIdentifier_ControlsProperty_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
@@ -401,7 +401,7 @@ Public Class TR_FrmNewChequePrintPattern
             '*****************************
             uniqueIdentifier_Controls_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             If ChequePrintControls.Insert_("PriceHorofToman", patternID_, "مبلغ چک به حروف و تومان", "", uniqueIdentifier_Controls_) = False Then Exit Try
-            ControlID_ = Convert.ToInt64(Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
+            ControlID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
 
             '******************************
             uniqueIdentifier_ControlsProperty_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
@@ -422,7 +422,7 @@ Public Class TR_FrmNewChequePrintPattern
             '*****************************
             uniqueIdentifier_Controls_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             If ChequePrintControls.Insert_("DarVajh", patternID_, "در وجه", "", uniqueIdentifier_Controls_) = False Then Exit Try
-            ControlID_ = Convert.ToInt64(Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
+            ControlID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
 
             '******************************
             uniqueIdentifier_ControlsProperty_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
@@ -444,7 +444,7 @@ Public Class TR_FrmNewChequePrintPattern
             '*****************************
             uniqueIdentifier_Controls_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             If ChequePrintControls.Insert_("HavaleKard", patternID_, "خط زدن حواله کرد", "", uniqueIdentifier_Controls_) = False Then Exit Try
-            ControlID_ = Convert.ToInt64(Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
+            ControlID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
 
             '******************************
             uniqueIdentifier_ControlsProperty_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
@@ -465,7 +465,7 @@ Public Class TR_FrmNewChequePrintPattern
             '*****************************
             uniqueIdentifier_Controls_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             If ChequePrintControls.Insert_("FixDesc", patternID_, "توضیحات ثابت", "", uniqueIdentifier_Controls_) = False Then Exit Try
-            ControlID_ = Convert.ToInt64(Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
+            ControlID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
 
             '******************************
             uniqueIdentifier_ControlsProperty_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
@@ -486,7 +486,7 @@ Public Class TR_FrmNewChequePrintPattern
             '*****************************
             uniqueIdentifier_Controls_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             If ChequePrintControls.Insert_("ParamDesc", patternID_, "توضیحات متغیر", "", uniqueIdentifier_Controls_) = False Then Exit Try
-            ControlID_ = Convert.ToInt64(Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
+            ControlID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_ChequePrintControls", uniqueIdentifier_Controls_), -1D))
 
             '******************************
             uniqueIdentifier_ControlsProperty_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
@@ -581,9 +581,9 @@ Public Class TR_FrmNewChequePrintPattern
 
         If dt_.Rows.Count > 0 Then
 
-            txtRowName.Text = Validating.GetStringValue(dt_.Rows(0)("RowName"), "")
-            txtRowDesc.Text = Validating.GetStringValue(dt_.Rows(0)("RowDesc"), "")
-            chkIsActive.Checked = Validating.GetBooleanValue(dt_.Rows(0)("IsActive"), False)
+            txtRowName.Text = WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0)("RowName"), "")
+            txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0)("RowDesc"), "")
+            chkIsActive.Checked = WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0)("IsActive"), False)
 
         End If
 

@@ -63,7 +63,7 @@ Public Class TR_FrmNewChequeRecD_1
         If FormMode_ = Enums.FrmNewEditModes.NewRecord Then
             ' Only new records are gated by this access check; edit and view modes go straight to
             ' validation.
-            If IsAccess(14008, True) Then
+            If Functions.IsAccess(14008, True) Then
             Else
                 Exit Sub
             End If
@@ -205,7 +205,7 @@ Public Class TR_FrmNewChequeRecD_1
                 Dim RowDesc_D As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Item_.GetRow.Cells("RowDesc_D").Value, "")
                 ' A fresh identifier is stored with the new detail row so its RowID can be found
                 ' again right after the insert.
-                Dim Refrence_GN_DocumentAttachment_UniqueIdentifier As String = Get_UniqueIdentifier.ToString
+                Dim Refrence_GN_DocumentAttachment_UniqueIdentifier As String = Functions.Get_UniqueIdentifier.ToString
 
 
                 If TR_ChequeRecD_DL.Insert_(Master_RowID_, LastTR_Fix_ChequeType_ID, LastTR_GuarantyType_ID, LastTR_GuarantyTypeObverse_ID, ERP_Common.Enums.TR_Fix_ChequeRecAction.AssetLiquidated, ucFDate.Value, ucfTR_Coffer.ReturnId, -1, -1, RowDesc_D, -1, Refrence_GN_DocumentAttachment_UniqueIdentifier) = False Then
@@ -215,7 +215,7 @@ Public Class TR_FrmNewChequeRecD_1
 
                 ' The voucher below needs the new detail row's RowID, looked up through the
                 ' identifier.
-                Dim D_RowID_ As Int64 = Get_RowID_By_UniqueIdentifier("TR_ChequeRecD", Refrence_GN_DocumentAttachment_UniqueIdentifier)
+                Dim D_RowID_ As Int64 = Functions.Get_RowID_By_UniqueIdentifier("TR_ChequeRecD", Refrence_GN_DocumentAttachment_UniqueIdentifier)
                 ' Keeps the header's status in line with the detail action just inserted.
                 If TR_ChequeRecH_DL.Update_(Master_RowID_, ERP_Common.Enums.TR_Fix_ChequeRecAction.AssetLiquidated) = False Then
                     GridEX1.MoveTo(Item_.GetRow)

@@ -162,7 +162,7 @@ Public Class TR_FrmNewChequeRecD_2
 
                 '------------------------------------------------------------------------------------------------------
                 'GET MAX ROWID OF TR_CHEQUERECD
-                Dim TR_ChequeRecH_RowID As Long = CType(Validating.GetNumericValue(RowIndex_.GetRow.Cells("RowID").Value, -1), Long)
+                Dim TR_ChequeRecH_RowID As Long = CType(WelmeviaValidation.Validating.GetNumericValue(RowIndex_.GetRow.Cells("RowID").Value, -1), Long)
                 ' The newest detail row holds the cheque's current action, which decides below
                 ' whether it may still be bounced.
                 MaxRowID = oTR_ChequeRecD.Get_Max_RowID(TR_ChequeRecH_RowID)
@@ -180,11 +180,11 @@ Public Class TR_FrmNewChequeRecD_2
                 ' With no detail row the action stays -1, so none of the checks below match and
                 ' the insert goes ahead with -1 type and guaranty IDs.
                 If oRead.Rows.Count > 0 Then
-                    LastChequeRecAction = CType(Validating.GetNumericValue(oRead.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1), Long)
-                    LastChequeRecTypeRowID = CType(Validating.GetNumericValue(oRead.Rows(0).Item("TR_Fix_ChequeType_ID"), -1), Integer)
+                    LastChequeRecAction = CType(WelmeviaValidation.Validating.GetNumericValue(oRead.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1), Long)
+                    LastChequeRecTypeRowID = CType(WelmeviaValidation.Validating.GetNumericValue(oRead.Rows(0).Item("TR_Fix_ChequeType_ID"), -1), Integer)
 
-                    TR_GuarantyType_ID = CType(Validating.GetNumericValue(oRead.Rows(0).Item("TR_GuarantyType_ID"), -1), Long)
-                    TR_GuarantyTypeObverse_ID = CType(Validating.GetNumericValue(oRead.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1), Long)
+                    TR_GuarantyType_ID = CType(WelmeviaValidation.Validating.GetNumericValue(oRead.Rows(0).Item("TR_GuarantyType_ID"), -1), Long)
+                    TR_GuarantyTypeObverse_ID = CType(WelmeviaValidation.Validating.GetNumericValue(oRead.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1), Long)
 
                 End If
                 '-------------------------------------------
@@ -242,7 +242,7 @@ Public Class TR_FrmNewChequeRecD_2
                 End If
 
                 '------------------------------------------------------------------------------------------------------
-                Dim RowDesc As String = Validating.GetStringValue(RowIndex_.GetRow.Cells("RowDesc_D").Value, "")
+                Dim RowDesc As String = WelmeviaValidation.Validating.GetStringValue(RowIndex_.GetRow.Cells("RowDesc_D").Value, "")
 
 
                 ' Insert_ returns only a Boolean, so this identifier is the way to find the new
@@ -288,7 +288,7 @@ Public Class TR_FrmNewChequeRecD_2
                 If IsAC_AutoDoc_GN Then
                     '------------------------------------------------------------------------------------------------------------------------
                     Dim oAcc_AutoDoc As New Accounting.AC_AutoDoc(oTrans, oConn)
-                    If oAcc_AutoDoc.Create_AutoDoc(TR_ChequeRecD_RowID, Me.ucFDate.Value, AC_Fix_AutoDoc.Treasury_ChequeR_D, GN_Fix_Systems.Treasury) = False Then
+                    If oAcc_AutoDoc.Create_AutoDoc(TR_ChequeRecD_RowID, Me.ucFDate.Value, ERP_Common.Enums.AC_Fix_AutoDoc.Treasury_ChequeR_D, GN_Fix_Systems.Treasury) = False Then
                         Me.GridEX1.MoveTo(RowIndex_.GetRow)
                         GoTo END_OF_ACTIONS
                     End If

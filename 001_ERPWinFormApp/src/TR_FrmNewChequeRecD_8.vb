@@ -494,7 +494,7 @@ Public Class TR_FrmNewChequeRecD_8
     Private Sub LoadSettings()
         Try
 
-            SetDatagridviewStyle(GridEX1)
+            ClsGeneral.SetDatagridviewStyle(GridEX1)
         Catch Ex As Exception
         End Try
 

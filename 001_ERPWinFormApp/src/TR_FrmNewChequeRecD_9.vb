@@ -161,37 +161,37 @@ Public Class TR_FrmNewChequeRecD_9
 
                 ' Each refusal sets the message and moves the grid to the offending row, so the
                 ' user sees which cheque stopped the batch.
-                If Old_G_TR_Fix_ChequeRecAction_ID = TR_Fix_ChequeRecAction.Paid Then
+                If Old_G_TR_Fix_ChequeRecAction_ID = ERP_Common.Enums.TR_Fix_ChequeRecAction.Paid Then
                     Err_.ErrDesc = "چک انتخاب شده قبلآ وصول شده است، امکان ادامه عملیات وجود ندارد"
                     GridEX1.MoveTo(SelectedRow_.GetRow)
                     GoTo Exit_Sub
                 End If
 
-                If Old_G_TR_Fix_ChequeRecAction_ID = TR_Fix_ChequeRecAction.Assigned Then
+                If Old_G_TR_Fix_ChequeRecAction_ID = ERP_Common.Enums.TR_Fix_ChequeRecAction.Assigned Then
                     Err_.ErrDesc = "چک انتخاب شده قبلآ واگذار شده است، امکان ادامه عملیات وجود ندارد"
                     GridEX1.MoveTo(SelectedRow_.GetRow)
                     GoTo Exit_Sub
                 End If
 
-                If Old_G_TR_Fix_ChequeRecAction_ID = TR_Fix_ChequeRecAction.Deposited Then
+                If Old_G_TR_Fix_ChequeRecAction_ID = ERP_Common.Enums.TR_Fix_ChequeRecAction.Deposited Then
                     Err_.ErrDesc = "چک انتخاب شده قبلآ به حساب خوابانده شده است، امکان ادامه عملیات وجود ندارد"
                     GridEX1.MoveTo(SelectedRow_.GetRow)
                     GoTo Exit_Sub
                 End If
 
-                If Old_G_TR_Fix_ChequeRecAction_ID = TR_Fix_ChequeRecAction.ClearedOnBankAccount Then
+                If Old_G_TR_Fix_ChequeRecAction_ID = ERP_Common.Enums.TR_Fix_ChequeRecAction.ClearedOnBankAccount Then
                     Err_.ErrDesc = "چک انتخاب شده قبلآ در حساب بانکی اعلام وصول شده است، امکان ادامه عملیات وجود ندارد"
                     GridEX1.MoveTo(SelectedRow_.GetRow)
                     GoTo Exit_Sub
                 End If
 
-                If Old_G_TR_Fix_ChequeRecAction_ID = TR_Fix_ChequeRecAction.Returned Then
+                If Old_G_TR_Fix_ChequeRecAction_ID = ERP_Common.Enums.TR_Fix_ChequeRecAction.Returned Then
                     Err_.ErrDesc = "چک انتخاب شده قبلآ عودت داده شده است، امکان ادامه عملیات وجود ندارد"
                     GridEX1.MoveTo(SelectedRow_.GetRow)
                     GoTo Exit_Sub
                 End If
 
-                If Old_G_TR_Fix_ChequeRecAction_ID = TR_Fix_ChequeRecAction.ChequeSettlement Then
+                If Old_G_TR_Fix_ChequeRecAction_ID = ERP_Common.Enums.TR_Fix_ChequeRecAction.ChequeSettlement Then
                     Err_.ErrDesc = "چک انتخاب شده قبلآ سوخت شده است، امکان ادامه عملیات وجود ندارد"
                     GridEX1.MoveTo(SelectedRow_.GetRow)
                     GoTo Exit_Sub
@@ -199,7 +199,7 @@ Public Class TR_FrmNewChequeRecD_9
 
                 ' A cheque whose last action is OnPayment is written off as OnDelivery, with both
                 ' guaranty IDs cleared.
-                If Old_G_TR_Fix_ChequeRecAction_ID = TR_Fix_ChequeRecAction.OnPayment Then
+                If Old_G_TR_Fix_ChequeRecAction_ID = ERP_Common.Enums.TR_Fix_ChequeRecAction.OnPayment Then
                     Old_G_TR_Fix_ChequeType_ID = ERP_Common.Enums.TR_Fix_ChequeType.OnDelivery
                     Old_G_TR_GuarantyType_ID = -1
                     Old_G_TR_GuarantyTypeObverse_ID = -1
@@ -208,10 +208,10 @@ Public Class TR_FrmNewChequeRecD_9
                 Dim RowDesc_D As String = GetStringValue(SelectedRow_.GetRow.Cells("RowDesc_D").Value, "")
                 ' This fresh identifier is the only link used to find the RowID of the inserted
                 ' detail row. The voucher needs that RowID.
-                Dim UniqueIdentifier_ As String = Get_UniqueIdentifier().ToString
+                Dim UniqueIdentifier_ As String = Functions.Get_UniqueIdentifier().ToString
 
                 If TR_ChequeRecD_.Insert_(TR_ChequeRecH_H_, Old_G_TR_Fix_ChequeType_ID, Old_G_TR_GuarantyType_ID, Old_G_TR_GuarantyTypeObverse_ID, _
-                                          TR_Fix_ChequeRecAction.ChequeSettlement, ucFDate.Value, -1, _
+                                          ERP_Common.Enums.TR_Fix_ChequeRecAction.ChequeSettlement, ucFDate.Value, -1, _
                                           Old_G_TR_BankAccount_ID, -1, _
                                           RowDesc_D, -1, UniqueIdentifier_) = False Then
 
@@ -219,11 +219,11 @@ Public Class TR_FrmNewChequeRecD_9
                     GoTo Exit_Sub
                 End If
 
-                Dim TR_ChequeRecD_D As Long = CLng(Get_RowID_By_UniqueIdentifier("TR_ChequeRecD", UniqueIdentifier_))
+                Dim TR_ChequeRecD_D As Long = CLng(Functions.Get_RowID_By_UniqueIdentifier("TR_ChequeRecD", UniqueIdentifier_))
 
                 ' The header status must match the new detail action. Otherwise the cheque keeps
                 ' its old status in the header.
-                If TR_ChequeRecH_.Update_(TR_ChequeRecH_H_, TR_Fix_ChequeRecAction.ChequeSettlement) = False Then
+                If TR_ChequeRecH_.Update_(TR_ChequeRecH_H_, ERP_Common.Enums.TR_Fix_ChequeRecAction.ChequeSettlement) = False Then
                     GridEX1.MoveTo(SelectedRow_.GetRow)
                     GoTo Exit_Sub
                 End If
@@ -235,7 +235,7 @@ Public Class TR_FrmNewChequeRecD_9
                 ' voucher leaves this cheque's rows uncommitted too.
                 If Is_AC_AutoDoc_TR_ = True Then
                     Dim AC_AutoDoc_ As New ERP_DatabaseLayer.Accounting.AC_AutoDoc(Tr_, Cn_)
-                    If AC_AutoDoc_.Create_AutoDoc(TR_ChequeRecD_D, ucFDate.Value, AC_Fix_AutoDoc.TR_14_SettlementOfReceiptCheque, GN_Fix_Systems.Treasury) = False Then
+                    If AC_AutoDoc_.Create_AutoDoc(TR_ChequeRecD_D, ucFDate.Value, AC_Fix_AutoDoc.TR_14_SettlementOfReceiptCheque, ERP_Common.Enums.GN_Fix_Systems.Treasury) = False Then
                         GridEX1.MoveTo(SelectedRow_.GetRow)
                         GoTo Exit_Sub
                     End If

@@ -12,7 +12,7 @@ Partial Public Class TR_FrmNewRecPayH
         Dim id As Long = -1
         Dim TR_RECPAYH_OBJ_ As New ERP_DatabaseLayer.Treasury.TR_RecPayH
 
-        DT_ = TR_RECPAYH_OBJ_.Select_By_RowID(_RowID:=RowID_)
+        DT_ = TR_RECPAYH_OBJ_.Select_By_RowID(RowID_:=RowID_)
         ' If no header row matches RowID_, the controls keep their current values, but the lines
         ' grid is still refreshed below.
         If (DT_.Rows.Count > 0) Then
@@ -47,7 +47,7 @@ Partial Public Class TR_FrmNewRecPayH
         '''''''''''''''''''
         Dim TR_RECPAYD_OBJ_ As New ERP_DatabaseLayer.Treasury.TR_RecPayD
 
-        DT_ = TR_RECPAYD_OBJ_.Select_All(_TR_RecPayH_ID:=RowID_, _CustomWhereClause:="")
+        DT_ = TR_RECPAYD_OBJ_.Select_All(TR_RecPayH_ID_:=RowID_, Where_:="")
 
         GridEX1.DataSource = DT_
         ' Moves the selection back to the row that was current before the refresh. When
@@ -253,7 +253,7 @@ Partial Public Class TR_FrmNewRecPayH
             Dim TR_RECPAYH_OBJ_ As New ERP_DatabaseLayer.Treasury.TR_RecPayH
             Dim DT_ As New DataTable
 
-            DT_ = TR_RECPAYH_OBJ_.Select_By_RowID(_RowID:=RowID_)
+            DT_ = TR_RECPAYH_OBJ_.Select_By_RowID(RowID_:=RowID_)
             If (DT_.Rows.Count > 0) Then
                 id = GetNumericValue(DT_.Rows(0)("GN_Person_ID_To"), -1)
             End If
@@ -279,7 +279,7 @@ Partial Public Class TR_FrmNewRecPayH
             Dim TR_RECPAYH_OBJ_ As New ERP_DatabaseLayer.Treasury.TR_RecPayH
             Dim DT_ As New DataTable
 
-            DT_ = TR_RECPAYH_OBJ_.Select_By_RowID(_RowID:=RowID_)
+            DT_ = TR_RECPAYH_OBJ_.Select_By_RowID(RowID_:=RowID_)
             If (DT_.Rows.Count > 0) Then
                 id = GetNumericValue(DT_.Rows(0)("TR_Coffer_ID_From"), -1)
             End If
@@ -302,7 +302,7 @@ Partial Public Class TR_FrmNewRecPayH
             Dim TR_RECPAYH_OBJ_ As New ERP_DatabaseLayer.Treasury.TR_RecPayH
             Dim DT_ As New DataTable
 
-            DT_ = TR_RECPAYH_OBJ_.Select_By_RowID(_RowID:=RowID_)
+            DT_ = TR_RECPAYH_OBJ_.Select_By_RowID(RowID_:=RowID_)
             If (DT_.Rows.Count > 0) Then
                 id = GetNumericValue(DT_.Rows(0)("TR_Coffer_ID_To"), -1)
             End If
@@ -325,7 +325,7 @@ Partial Public Class TR_FrmNewRecPayH
             Dim TR_RECPAYH_OBJ_ As New ERP_DatabaseLayer.Treasury.TR_RecPayH
             Dim DT_ As New DataTable
 
-            DT_ = TR_RECPAYH_OBJ_.Select_By_RowID(_RowID:=RowID_)
+            DT_ = TR_RECPAYH_OBJ_.Select_By_RowID(RowID_:=RowID_)
             If (DT_.Rows.Count > 0) Then
                 id = GetNumericValue(DT_.Rows(0)("TR_BankAccount_ID_From"), -1)
             End If
@@ -349,7 +349,7 @@ Partial Public Class TR_FrmNewRecPayH
             Dim TR_RECPAYH_OBJ_ As New ERP_DatabaseLayer.Treasury.TR_RecPayH
             Dim DT_ As New DataTable
 
-            DT_ = TR_RECPAYH_OBJ_.Select_By_RowID(_RowID:=RowID_)
+            DT_ = TR_RECPAYH_OBJ_.Select_By_RowID(RowID_:=RowID_)
             If (DT_.Rows.Count > 0) Then
                 id = GetNumericValue(DT_.Rows(0)("TR_BankAccount_ID_To"), -1)
             End If

@@ -313,8 +313,8 @@ Partial Public Class TR_FrmNewRecPayH
             If GridEX1.CurrentRow Is Nothing Then Exit Try
             If GridEX1.CurrentRow.RowIndex < 0 Then Exit Try
             '-------------
-            Dim TR_RecPayD_ID As Int64 = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RecordRowID").Value, -1))
-            Dim TR_RecPayE_ID As Int64 = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            Dim TR_RecPayD_ID As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RecordRowID").Value, -1))
+            Dim TR_RecPayE_ID As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
 
             Dim ctrlTR_RecPayD As New ERP_DatabaseLayer.Treasury.TR_RecPayD
             ' The type comes from the database by line id, not from the grid. A type that matches
@@ -333,7 +333,7 @@ Partial Public Class TR_FrmNewRecPayH
                     ' form still opens, with RowID_ set to -1.
                     Dim TR_ChequePayH_ID As Int64 = -1
                     If dtChequePayD.Rows.Count > 0 Then
-                        TR_ChequePayH_ID = Convert.ToInt64(Validating.GetNumericValue(dtChequePayD.Rows(0).Item("TR_ChequePayH_ID"), -1))
+                        TR_ChequePayH_ID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dtChequePayD.Rows(0).Item("TR_ChequePayH_ID"), -1))
                     End If
 
                     Dim ObjForm As New TR_FrmNewChequePayH
@@ -359,7 +359,7 @@ Partial Public Class TR_FrmNewRecPayH
 
                     Dim TR_SafteH_ID As Int64 = -1
                     If dtSafteD.Rows.Count > 0 Then
-                        TR_SafteH_ID = Convert.ToInt64(Validating.GetNumericValue(dtSafteD.Rows(0).Item("TR_SafteH_ID"), -1))
+                        TR_SafteH_ID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dtSafteD.Rows(0).Item("TR_SafteH_ID"), -1))
                     End If
 
 
@@ -396,7 +396,7 @@ Partial Public Class TR_FrmNewRecPayH
 
                     Dim TR_ChequeRecH_ID As Int64 = -1
                     If dtChequeRecD.Rows.Count > 0 Then
-                        TR_ChequeRecH_ID = Convert.ToInt64(Validating.GetNumericValue(dtChequeRecD.Rows(0).Item("TR_ChequeRecH_ID"), -1))
+                        TR_ChequeRecH_ID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dtChequeRecD.Rows(0).Item("TR_ChequeRecH_ID"), -1))
                     End If
 
                     Dim ObjForm As New TR_FrmNewChequeRecH

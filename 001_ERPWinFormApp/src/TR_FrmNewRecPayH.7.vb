@@ -47,13 +47,13 @@ Partial Public Class TR_FrmNewRecPayH
             If dt.Rows.Count > 0 Then
                 ' The cheque header ID; every later lookup of the last or remaining actions is
                 ' scoped to it.
-                TargetRowID = Validating.GetNumericValue(dt.Rows(0)("TR_ChequeRecH_ID"), -1)
-                TR_Fix_ChequeRecAction_ID_1 = Validating.GetNumericValue(dt.Rows(0)("TR_Fix_ChequeRecAction_ID"), -1)
+                TargetRowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("TR_ChequeRecH_ID"), -1)
+                TR_Fix_ChequeRecAction_ID_1 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("TR_Fix_ChequeRecAction_ID"), -1)
             End If
 
             ' Only the cheque's newest action can be undone. Undoing an older one would leave
             ' later actions that were based on it.
-            Dim Max_RowID As Int64 = Validating.GetNumericValue(TR_ChequeRecD_DBO.Get_Max_RowID(TargetRowID), -1)
+            Dim Max_RowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(TR_ChequeRecD_DBO.Get_Max_RowID(TargetRowID), -1)
             If TR_ChequeRecD_ID_ <> Max_RowID Then
                 IsErr = True
                 Err_.ErrDesc = "عملیات انتخاب شده آخرین عملیات چک نمی باشد، امکان حذف وجود ندارد"
@@ -68,31 +68,31 @@ Partial Public Class TR_FrmNewRecPayH
             End If
 
             ''''''************************************************************************************************
-            Dim AC_Fix_AutoDoc_ID_ As AC_Fix_AutoDoc = AC_Fix_AutoDoc.NULL_0
+            Dim AC_Fix_AutoDoc_ID_ As ERP_Common.Enums.AC_Fix_AutoDoc = ERP_Common.Enums.AC_Fix_AutoDoc.NULL_0
             ' Maps the action to the auto-document kind its accounting lines were saved under.
             ' RecInit_1 and any unlisted action keep NULL_0.
             Select Case TR_Fix_ChequeRecAction_ID_1
-                Case TR_Fix_ChequeRecAction.RecInit_1
-                Case TR_Fix_ChequeRecAction.HavaleToAnotherBank_2
-                    AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.CRAction_HavaleToAnotherBank_4
-                Case TR_Fix_ChequeRecAction.HavaleToAnotherGuaranty_3
-                    AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.CRAction_HavaleToAnotherGuaranty_5
-                Case TR_Fix_ChequeRecAction.ReturnToCustomer_4
-                    AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.CRAction_ReturnToCustomer_6
-                Case TR_Fix_ChequeRecAction.BackTo_Moshtari_5
-                    AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.CRAction_BackTo_Moshtari_12
+                Case ERP_Common.Enums.TR_Fix_ChequeRecAction.RecInit_1
+                Case ERP_Common.Enums.TR_Fix_ChequeRecAction.HavaleToAnotherBank_2
+                    AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.CRAction_HavaleToAnotherBank_4
+                Case ERP_Common.Enums.TR_Fix_ChequeRecAction.HavaleToAnotherGuaranty_3
+                    AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.CRAction_HavaleToAnotherGuaranty_5
+                Case ERP_Common.Enums.TR_Fix_ChequeRecAction.ReturnToCustomer_4
+                    AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.CRAction_ReturnToCustomer_6
+                Case ERP_Common.Enums.TR_Fix_ChequeRecAction.BackTo_Moshtari_5
+                    AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.CRAction_BackTo_Moshtari_12
 
                     ''***************************************
-                Case TR_Fix_ChequeRecAction.PayToCreditor_6
-                    AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.CRAction_PayToCreditor_7
-                Case TR_Fix_ChequeRecAction.BargashtBeKhazane_7
-                    AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.CRAction_BargashtKhazane_8
-                Case TR_Fix_ChequeRecAction.BackTo_Bede_8
-                    AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.CRAction_BackTo_Bede_9
-                Case TR_Fix_ChequeRecAction.BackTo_SayyadBank_9
-                    AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.CRAction_BackTo_SayyadBank_13
-                Case TR_Fix_ChequeRecAction.PassToNextGuaranty_10
-                    AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.CRAction_PassToNextGuaranty_14
+                Case ERP_Common.Enums.TR_Fix_ChequeRecAction.PayToCreditor_6
+                    AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.CRAction_PayToCreditor_7
+                Case ERP_Common.Enums.TR_Fix_ChequeRecAction.BargashtBeKhazane_7
+                    AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.CRAction_BargashtKhazane_8
+                Case ERP_Common.Enums.TR_Fix_ChequeRecAction.BackTo_Bede_8
+                    AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.CRAction_BackTo_Bede_9
+                Case ERP_Common.Enums.TR_Fix_ChequeRecAction.BackTo_SayyadBank_9
+                    AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.CRAction_BackTo_SayyadBank_13
+                Case ERP_Common.Enums.TR_Fix_ChequeRecAction.PassToNextGuaranty_10
+                    AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.CRAction_PassToNextGuaranty_14
 
             End Select
 
@@ -105,7 +105,7 @@ Partial Public Class TR_FrmNewRecPayH
             If AC_DocH_ID_ <> -1 Then
                 ' A document that is open for editing elsewhere must not lose lines underneath
                 ' that editor.
-                If IsLocked(GN_Fix_LockedRecordsType.AC_DocH_1, AC_DocH_ID_, False) = True Then
+                If Functions.IsLocked(GN_Fix_LockedRecordsType.AC_DocH_1, AC_DocH_ID_, False) = True Then
                     Err_.ErrDesc = "سند حسابداری انتخاب شده در دست ویرایش می باشد، امکان ادامه عملیات بر روی این سند وجود ندارد"
                     IsErr = True
                     Exit Sub
@@ -119,7 +119,7 @@ Partial Public Class TR_FrmNewRecPayH
                 ' refuses the undo.
                 ActiveFY_ID = -1
                 If dt_AC_DocH.Rows.Count > 0 Then
-                    ActiveFY_ID = Validating.GetNumericValue(dt_AC_DocH.Rows(0).Item("AC_FinancialYear_ID"), -1)
+                    ActiveFY_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_AC_DocH.Rows(0).Item("AC_FinancialYear_ID"), -1)
                 End If
 
                 ' Only documents of the current financial year may be changed by this undo.
@@ -150,7 +150,7 @@ Partial Public Class TR_FrmNewRecPayH
 
             Dim Fix_ChequeAction_ID As Int32 = -1
             If dt_MaxRow.Rows.Count > 0 Then
-                Fix_ChequeAction_ID = Validating.GetNumericValue(dt_MaxRow.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1)
+                Fix_ChequeAction_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_MaxRow.Rows(0).Item("TR_Fix_ChequeRecAction_ID"), -1)
             End If
 
             ' Sets the cheque header status back to the previous action. If no row is found, -1 is
@@ -183,7 +183,7 @@ Partial Public Class TR_FrmNewRecPayH
                 Dim FDate As String = TR_RecPayH_DBO.Get_FDate(RowID_)
                 Dim AC_Fix_AutoDoc_ID As Int32 = TR_RecPayH_DBO.Get_AC_Fix_AutoDoc(RowID_)
 
-                Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, GN_Fix_Systems.Treasury_2)
+                Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, ERP_Common.Enums.GN_Fix_Systems.Treasury_2)
                 If ret = False Then
                     Exit Sub
                 End If
@@ -240,16 +240,16 @@ Partial Public Class TR_FrmNewRecPayH
             Dim TR_Fix_ChequeRecAction_ID_1 As Int32 = -1
             Dim dt As DataTable = TR_SafteD_DBO.Select_By_RowID(TR_SafteD_ID_)
             If dt.Rows.Count > 0 Then
-                TargetRowID = Validating.GetNumericValue(dt.Rows(0)("TR_SafteH_ID"), -1)
+                TargetRowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("TR_SafteH_ID"), -1)
                 ' Despite its name, this variable holds the TR_Fix_SafteAction_ID column value.
-                TR_Fix_ChequeRecAction_ID_1 = Validating.GetNumericValue(dt.Rows(0)("TR_Fix_SafteAction_ID"), -1)
+                TR_Fix_ChequeRecAction_ID_1 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("TR_Fix_SafteAction_ID"), -1)
             End If
 
 
-            Dim AC_Fix_AutoDoc_ID_ As AC_Fix_AutoDoc = AC_Fix_AutoDoc.NULL_0
+            Dim AC_Fix_AutoDoc_ID_ As ERP_Common.Enums.AC_Fix_AutoDoc = ERP_Common.Enums.AC_Fix_AutoDoc.NULL_0
 
             ' Only the newest promissory note action may be undone.
-            Dim Max_RowID As Int64 = Validating.GetNumericValue(TR_SafteD_DBO.Get_Max_RowID(TargetRowID), -1)
+            Dim Max_RowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(TR_SafteD_DBO.Get_Max_RowID(TargetRowID), -1)
             If TR_SafteD_ID_ <> Max_RowID Then
                 IsErr = True
                 Err_.ErrDesc = "عملیات انتخاب شده آخرین عملیات سفته نمی باشد، امکان حذف وجود ندارد"
@@ -266,13 +266,13 @@ Partial Public Class TR_FrmNewRecPayH
             ' In Visual Basic an empty Case does not share the next Case's body. RecInit_1,
             ' ReturnToBE_3 and unlisted actions keep NULL_0.
             Select Case TR_Fix_ChequeRecAction_ID_1
-                Case TR_Fix_SafteAction.RecInit_1
+                Case ERP_Common.Enums.TR_Fix_SafteAction.RecInit_1
                 ''''''''''*********************************************************************
-                Case TR_Fix_SafteAction.ReturnToBE_3
-                Case TR_Fix_SafteAction.BackToCreditor_4
-                    AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.Safte_Pay_By_SafteBE_18
-                Case TR_Fix_SafteAction.BackToCustomer_2
-                    AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.Saftecreditor_PayToCustomer_17
+                Case ERP_Common.Enums.TR_Fix_SafteAction.ReturnToBE_3
+                Case ERP_Common.Enums.TR_Fix_SafteAction.BackToCreditor_4
+                    AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.Safte_Pay_By_SafteBE_18
+                Case ERP_Common.Enums.TR_Fix_SafteAction.BackToCustomer_2
+                    AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.Saftecreditor_PayToCustomer_17
             End Select
 
             ''''''************************************************************************************************
@@ -280,7 +280,7 @@ Partial Public Class TR_FrmNewRecPayH
             AC_DocH_ID_ = AC_DocD_DBO.Get_AC_DocH_ID(AC_Fix_AutoDoc_ID_, TR_SafteD_ID_)
 
             If AC_DocH_ID_ <> -1 Then
-                If IsLocked(GN_Fix_LockedRecordsType.AC_DocH_1, AC_DocH_ID_, False) = True Then
+                If Functions.IsLocked(GN_Fix_LockedRecordsType.AC_DocH_1, AC_DocH_ID_, False) = True Then
                     Err_.ErrDesc = "سند حسابداری انتخاب شده در دست ویرایش می باشد، امکان ادامه عملیات بر روی این سند وجود ندارد"
                     IsErr = True
                     Exit Sub
@@ -294,7 +294,7 @@ Partial Public Class TR_FrmNewRecPayH
 
                 ActiveFY_ID = -1
                 If dt_AC_DocH.Rows.Count > 0 Then
-                    ActiveFY_ID = Validating.GetNumericValue(dt_AC_DocH.Rows(0).Item("AC_FinancialYear_ID"), -1)
+                    ActiveFY_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_AC_DocH.Rows(0).Item("AC_FinancialYear_ID"), -1)
                 End If
 
                 If ActiveFY_ID <> CurrentFinancialYearInfo_.RowID Then
@@ -321,7 +321,7 @@ Partial Public Class TR_FrmNewRecPayH
 
             Dim Fix_ChequeAction_ID As Int32 = -1
             If dt_MaxRow.Rows.Count > 0 Then
-                Fix_ChequeAction_ID = Validating.GetNumericValue(dt_MaxRow.Rows(0).Item("TR_Fix_SafteAction_ID"), -1)
+                Fix_ChequeAction_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_MaxRow.Rows(0).Item("TR_Fix_SafteAction_ID"), -1)
             End If
 
             ' Sets the promissory note header status back to that action.
@@ -347,7 +347,7 @@ Partial Public Class TR_FrmNewRecPayH
                 Dim FDate As String = TR_RecPayH_DBO.Get_FDate(RowID_)
                 Dim AC_Fix_AutoDoc_ID As Int32 = TR_RecPayH_DBO.Get_AC_Fix_AutoDoc(RowID_)
 
-                Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, GN_Fix_Systems.Treasury_2)
+                Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, ERP_Common.Enums.GN_Fix_Systems.Treasury_2)
                 If ret = False Then
                     Exit Sub
                 End If
@@ -405,13 +405,13 @@ Partial Public Class TR_FrmNewRecPayH
             Dim TR_Fix_ChequePayAction_ID_1 As Int32 = -1
             Dim dt As DataTable = TR_ChequePayD_DBO.Select_By_RowID(TR_ChequePayD_ID_)
             If dt.Rows.Count > 0 Then
-                TargetRowID = Validating.GetNumericValue(dt.Rows(0)("TR_ChequePayH_ID"), -1)
-                TR_Fix_ChequePayAction_ID_1 = Validating.GetNumericValue(dt.Rows(0)("TR_Fix_ChequePayAction_ID"), -1)
+                TargetRowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("TR_ChequePayH_ID"), -1)
+                TR_Fix_ChequePayAction_ID_1 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("TR_Fix_ChequePayAction_ID"), -1)
             End If
 
 
             ' Only the newest paid-cheque action may be undone.
-            Dim Max_RowID As Int64 = Validating.GetNumericValue(TR_ChequePayD_DBO.Get_Max_RowID(TargetRowID), -1)
+            Dim Max_RowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(TR_ChequePayD_DBO.Get_Max_RowID(TargetRowID), -1)
             If TR_ChequePayD_ID_ <> Max_RowID Then
                 IsErr = True
                 Err_.ErrDesc = "عملیات انتخاب شده آخرین عملیات چک نمی باشد، امکان حذف وجود ندارد"
@@ -431,26 +431,26 @@ Partial Public Class TR_FrmNewRecPayH
             ' look for a document under ChequePay_1, and BackTo_Person_6 leaves -1, which skips
             ' the checks.
             Select Case TR_Fix_ChequePayAction_ID_1
-                Case TR_Fix_ChequePayAction.BedehiPay_1
-                    AC_DocH_ID_ = AC_DocD_DBO.Get_AC_DocH_ID(AC_Fix_AutoDoc.ChequePay_1, TR_ChequePayD_ID_)
+                Case ERP_Common.Enums.TR_Fix_ChequePayAction.BedehiPay_1
+                    AC_DocH_ID_ = AC_DocD_DBO.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.ChequePay_1, TR_ChequePayD_ID_)
 
-                Case TR_Fix_ChequePayAction.HavaleToPerson_2
-                    AC_DocH_ID_ = AC_DocD_DBO.Get_AC_DocH_ID(AC_Fix_AutoDoc.ChequePay_2, TR_ChequePayD_ID_)
+                Case ERP_Common.Enums.TR_Fix_ChequePayAction.HavaleToPerson_2
+                    AC_DocH_ID_ = AC_DocD_DBO.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.ChequePay_2, TR_ChequePayD_ID_)
 
-                Case TR_Fix_ChequePayAction.HavaleToAnotherBank_3
-                    AC_DocH_ID_ = AC_DocD_DBO.Get_AC_DocH_ID(AC_Fix_AutoDoc.ChequePay_1, TR_ChequePayD_ID_)
+                Case ERP_Common.Enums.TR_Fix_ChequePayAction.HavaleToAnotherBank_3
+                    AC_DocH_ID_ = AC_DocD_DBO.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.ChequePay_1, TR_ChequePayD_ID_)
 
-                Case TR_Fix_ChequePayAction.PayToAnotherBank_4
-                    AC_DocH_ID_ = AC_DocD_DBO.Get_AC_DocH_ID(AC_Fix_AutoDoc.ChequePay_Pay_In_OtherBank_10, TR_ChequePayD_ID_)
+                Case ERP_Common.Enums.TR_Fix_ChequePayAction.PayToAnotherBank_4
+                    AC_DocH_ID_ = AC_DocD_DBO.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.ChequePay_Pay_In_OtherBank_10, TR_ChequePayD_ID_)
 
-                Case TR_Fix_ChequePayAction.BackTo_SayyadBank_5
-                    AC_DocH_ID_ = AC_DocD_DBO.Get_AC_DocH_ID(AC_Fix_AutoDoc.ChequePay_Out_Bank_11, TR_ChequePayD_ID_)
+                Case ERP_Common.Enums.TR_Fix_ChequePayAction.BackTo_SayyadBank_5
+                    AC_DocH_ID_ = AC_DocD_DBO.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.ChequePay_Out_Bank_11, TR_ChequePayD_ID_)
 
-                Case TR_Fix_ChequePayAction.BackTo_Person_6
+                Case ERP_Common.Enums.TR_Fix_ChequePayAction.BackTo_Person_6
             End Select
             ''''''************************************************************************************************
             If AC_DocH_ID_ <> -1 Then
-                If IsLocked(GN_Fix_LockedRecordsType.AC_DocH_1, AC_DocH_ID_, False) = True Then
+                If Functions.IsLocked(GN_Fix_LockedRecordsType.AC_DocH_1, AC_DocH_ID_, False) = True Then
                     Err_.ErrDesc = "سند حسابداری انتخاب شده در دست ویرایش می باشد، امکان ادامه عملیات بر روی این سند وجود ندارد"
                     IsErr = True
                     Exit Sub
@@ -463,7 +463,7 @@ Partial Public Class TR_FrmNewRecPayH
 
                 ActiveFY_ID = -1
                 If dt_AC_DocH.Rows.Count > 0 Then
-                    ActiveFY_ID = Validating.GetNumericValue(dt_AC_DocH.Rows(0).Item("AC_FinancialYear_ID"), -1)
+                    ActiveFY_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_AC_DocH.Rows(0).Item("AC_FinancialYear_ID"), -1)
                 End If
 
                 If ActiveFY_ID <> CurrentFinancialYearInfo_.RowID Then
@@ -483,30 +483,30 @@ Partial Public Class TR_FrmNewRecPayH
             ' Only HavaleToPerson_2, PayToAnotherBank_4 and BackTo_SayyadBank_5 have accounting
             ' lines deleted here. The other actions delete none in this step.
             Select Case TR_Fix_ChequePayAction_ID_1
-                Case TR_Fix_ChequePayAction.BedehiPay_1
+                Case ERP_Common.Enums.TR_Fix_ChequePayAction.BedehiPay_1
 
-                Case TR_Fix_ChequePayAction.HavaleToPerson_2
-                    If AC_DocD_DBO.Delete_2(AC_Fix_AutoDoc.ChequePay_2, TR_ChequePayD_ID_) = False Then
+                Case ERP_Common.Enums.TR_Fix_ChequePayAction.HavaleToPerson_2
+                    If AC_DocD_DBO.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.ChequePay_2, TR_ChequePayD_ID_) = False Then
                         IsErr = True
                         Exit Sub
                     End If
-                Case TR_Fix_ChequePayAction.HavaleToAnotherBank_3
+                Case ERP_Common.Enums.TR_Fix_ChequePayAction.HavaleToAnotherBank_3
 
 
-                Case TR_Fix_ChequePayAction.PayToAnotherBank_4
-                    If AC_DocD_DBO.Delete_2(AC_Fix_AutoDoc.ChequePay_Pay_In_OtherBank_10, TR_ChequePayD_ID_) = False Then
-                        IsErr = True
-                        Exit Sub
-                    End If
-
-
-                Case TR_Fix_ChequePayAction.BackTo_SayyadBank_5
-                    If AC_DocD_DBO.Delete_2(AC_Fix_AutoDoc.ChequePay_Out_Bank_11, TR_ChequePayD_ID_) = False Then
+                Case ERP_Common.Enums.TR_Fix_ChequePayAction.PayToAnotherBank_4
+                    If AC_DocD_DBO.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.ChequePay_Pay_In_OtherBank_10, TR_ChequePayD_ID_) = False Then
                         IsErr = True
                         Exit Sub
                     End If
 
-                Case TR_Fix_ChequePayAction.BackTo_Person_6
+
+                Case ERP_Common.Enums.TR_Fix_ChequePayAction.BackTo_SayyadBank_5
+                    If AC_DocD_DBO.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.ChequePay_Out_Bank_11, TR_ChequePayD_ID_) = False Then
+                        IsErr = True
+                        Exit Sub
+                    End If
+
+                Case ERP_Common.Enums.TR_Fix_ChequePayAction.BackTo_Person_6
 
             End Select
 
@@ -527,17 +527,17 @@ Partial Public Class TR_FrmNewRecPayH
             Dim GN_PersonType_ID_ As Int64 = -1
 
             If dt_MaxRow.Rows.Count > 0 Then
-                Fix_ChequeAction_ID = Validating.GetNumericValue(dt_MaxRow.Rows(0).Item("TR_Fix_ChequePayAction_ID"), -1)
-                Fix_ChequeType_ID_ = Validating.GetNumericValue(dt_MaxRow.Rows(0).Item("TR_Fix_ChequeType_ID"), -1)
+                Fix_ChequeAction_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_MaxRow.Rows(0).Item("TR_Fix_ChequePayAction_ID"), -1)
+                Fix_ChequeType_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_MaxRow.Rows(0).Item("TR_Fix_ChequeType_ID"), -1)
 
-                TR_GuarantyType_ID_ = Validating.GetNumericValue(dt_MaxRow.Rows(0).Item("TR_GuarantyType_ID"), -1)
-                TR_GuarantyTypeObverse_ID_ = Validating.GetNumericValue(dt_MaxRow.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
+                TR_GuarantyType_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_MaxRow.Rows(0).Item("TR_GuarantyType_ID"), -1)
+                TR_GuarantyTypeObverse_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_MaxRow.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
 
-                Tot_ = Validating.GetNumericValue(dt_MaxRow.Rows(0)("Tot"), -1)
-                FDate_ = Validating.GetStringValue(dt_MaxRow.Rows(0).Item("FDate2"), "")
+                Tot_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_MaxRow.Rows(0)("Tot"), -1)
+                FDate_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_MaxRow.Rows(0).Item("FDate2"), "")
                 ' The GN_Person_ID column is read into GN_PersonType_ID_ and passed on as the
                 ' person argument.
-                GN_PersonType_ID_ = Validating.GetNumericValue(dt_MaxRow.Rows(0)("GN_Person_ID"), -1)
+                GN_PersonType_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_MaxRow.Rows(0)("GN_Person_ID"), -1)
 
             End If
 
@@ -574,7 +574,7 @@ Partial Public Class TR_FrmNewRecPayH
                 Dim FDate As String = TR_RecPayH_DBO.Get_FDate(RowID_)
                 Dim AC_Fix_AutoDoc_ID As Int32 = TR_RecPayH_DBO.Get_AC_Fix_AutoDoc(RowID_)
 
-                Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, GN_Fix_Systems.Treasury_2)
+                Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, ERP_Common.Enums.GN_Fix_Systems.Treasury_2)
                 If ret = False Then
                     Exit Sub
                 End If
@@ -627,14 +627,14 @@ Partial Public Class TR_FrmNewRecPayH
             End If
 
             Dim Fix_BankTrans_ID As Int32 = TR_BankTransaction_DBO.Get_TR_Fix_BankTransactionType_ID(TR_BankTransaction_ID_)
-            Dim AC_Fix_AutoDoc_ID_ As AC_Fix_AutoDoc = AC_Fix_AutoDoc.NULL_0
+            Dim AC_Fix_AutoDoc_ID_ As ERP_Common.Enums.AC_Fix_AutoDoc = ERP_Common.Enums.AC_Fix_AutoDoc.NULL_0
             ' Variz_1 lines are stored under TR_BankTransaction_23 and Bardasht_2 lines under
             ' TR_BankTransaction_24. Any other type keeps NULL_0.
             Select Case Fix_BankTrans_ID
                 Case TR_Fix_BankTransactionType.Variz_1
-                    AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.TR_BankTransaction_23
+                    AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.TR_BankTransaction_23
                 Case TR_Fix_BankTransactionType.Bardasht_2
-                    AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.TR_BankTransaction_24
+                    AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.TR_BankTransaction_24
             End Select
 
             ' Here the accounting lines are removed before the bank row itself.
@@ -664,7 +664,7 @@ Partial Public Class TR_FrmNewRecPayH
                 Dim FDate As String = TR_RecPayH_DBO.Get_FDate(RowID_)
                 Dim AC_Fix_AutoDoc_ID As Int32 = TR_RecPayH_DBO.Get_AC_Fix_AutoDoc(RowID_)
 
-                Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, GN_Fix_Systems.Treasury_2)
+                Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, ERP_Common.Enums.GN_Fix_Systems.Treasury_2)
                 If ret = False Then
                     Exit Sub
                 End If
@@ -714,9 +714,9 @@ Partial Public Class TR_FrmNewRecPayH
                 Exit Sub
             End If
 
-            Dim AC_Fix_AutoDoc_ID_ As AC_Fix_AutoDoc = AC_Fix_AutoDoc.NULL_0
+            Dim AC_Fix_AutoDoc_ID_ As ERP_Common.Enums.AC_Fix_AutoDoc = ERP_Common.Enums.AC_Fix_AutoDoc.NULL_0
             ' Transfers always store their accounting lines under TR_BankToBank_25.
-            AC_Fix_AutoDoc_ID_ = AC_Fix_AutoDoc.TR_BankToBank_25
+            AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.TR_BankToBank_25
 
             ' Accounting lines go first, then the transfer row, then the voucher line.
             If AC_DocD_DBO.Delete_2(AC_Fix_AutoDoc_ID_, TR_BankToBank_ID_) = False Then
@@ -744,7 +744,7 @@ Partial Public Class TR_FrmNewRecPayH
                 Dim FDate As String = TR_RecPayH_DBO.Get_FDate(RowID_)
                 Dim AC_Fix_AutoDoc_ID As Int32 = TR_RecPayH_DBO.Get_AC_Fix_AutoDoc(RowID_)
 
-                Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, GN_Fix_Systems.Treasury_2)
+                Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, ERP_Common.Enums.GN_Fix_Systems.Treasury_2)
                 If ret = False Then
                     Exit Sub
                 End If

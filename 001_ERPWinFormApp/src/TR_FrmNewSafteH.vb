@@ -113,14 +113,14 @@ Public Class TR_FrmNewSafteH
             ' hidden and there are no rows to keep in step.
             If AC_ucAutoDoc1.Visible And FormMode_ = Enums.FrmNewEditModes.Edit Then
                 For i = 0 To AC_ucAutoDoc1.GridEX1.RowCount - 1
-                    If Validating.GetNumericValue(AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("AutoDoc_Recognition").Value, -1) = 1 Then
+                    If WelmeviaValidation.Validating.GetNumericValue(AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("AutoDoc_Recognition").Value, -1) = 1 Then
                         AC_ucAutoDoc1.GridEX1.GetRow(i).BeginEdit()
                         AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("BedTot").Value = ucTot.Value
                         AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("BesTot").Value = 0
                         AC_ucAutoDoc1.GridEX1.GetRow(i).EndEdit()
                     End If
 
-                    If Validating.GetNumericValue(AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("AutoDoc_Recognition").Value, -1) = 2 Then
+                    If WelmeviaValidation.Validating.GetNumericValue(AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("AutoDoc_Recognition").Value, -1) = 2 Then
                         AC_ucAutoDoc1.GridEX1.GetRow(i).BeginEdit()
                         AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("BedTot").Value = 0
                         AC_ucAutoDoc1.GridEX1.GetRow(i).Cells("BesTot").Value = ucTot.Value
@@ -159,9 +159,9 @@ Public Class TR_FrmNewSafteH
         If FormMode_ = Enums.FrmNewEditModes.Add Then
             Select Case TR_Fix_SafteType_ID_
                 Case Enums.TR_Fix_SafteType.Saftes_Daryafti
-                    If Not General.Functions.IsAccess(11011, True) Then Exit Sub
+                    If Not ERP_DatabaseLayer.General.Functions.IsAccess(11011, True) Then Exit Sub
                 Case Enums.TR_Fix_SafteType.Saftes_Pardakhti
-                    If Not General.Functions.IsAccess(11010, True) Then Exit Sub
+                    If Not ERP_DatabaseLayer.General.Functions.IsAccess(11010, True) Then Exit Sub
             End Select
         End If
 
@@ -223,21 +223,21 @@ Public Class TR_FrmNewSafteH
     Private Function Validating_() As Boolean
         Dim _TR_SafteH As New Treasury.TR_SafteH
         Dim _TR_SafteD As New Treasury.TR_SafteD
-        Dim _GN_AppSetting As New General.GN_AppSetting
+        Dim _GN_AppSetting As New ERP_DatabaseLayer.General.GN_AppSetting
         Dim _IsAC_AutoDoc_TR As Boolean
         _IsAC_AutoDoc_TR = _GN_AppSetting.Get_IsAC_AutoDoc_TR
 
         ' Blanks are collapsed, then characters are normalised by GetFarsi. The results are
         ' written back to the boxes, so the saved text matches what the user sees.
-        txtSeri.Text = Validating.GetRemoveExtraBlank(txtSeri.Text.Trim)
-        txtSerial.Text = Validating.GetRemoveExtraBlank(txtSerial.Text.Trim)
-        txtBabat.Text = Validating.GetRemoveExtraBlank(txtBabat.Text.Trim)
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtSeri.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtSeri.Text.Trim)
+        txtSerial.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtSerial.Text.Trim)
+        txtBabat.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtBabat.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
-        txtSeri.Text = Validating.GetFarsi(txtSeri.Text.Trim)
-        txtSerial.Text = Validating.GetFarsi(txtSerial.Text.Trim)
-        txtBabat.Text = Validating.GetFarsi(txtBabat.Text.Trim)
-        txtRowDesc.Text = Validating.GetFarsi(txtRowDesc.Text.Trim)
+        txtSeri.Text = WelmeviaValidation.Validating.GetFarsi(txtSeri.Text.Trim)
+        txtSerial.Text = WelmeviaValidation.Validating.GetFarsi(txtSerial.Text.Trim)
+        txtBabat.Text = WelmeviaValidation.Validating.GetFarsi(txtBabat.Text.Trim)
+        txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
 
         Select Case FormMode_
             ' Exit Function returns the default False, so a refused insert or edit stops the save
@@ -332,9 +332,9 @@ Public Class TR_FrmNewSafteH
             Dim _GN_Person_ID_To As Int64 = -1
 
             If _Tbl.Rows.Count > 0 Then
-                _TR_Coffer_ID_From = Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Coffer_ID_From"), -1)
-                _TR_Fix_RecPayHType_ID = Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Fix_RecPayHType_ID"), -1)
-                _GN_Person_ID_To = Validating.GetNumericValue(_Tbl.Rows(0).Item("GN_Person_ID_To"), -1)
+                _TR_Coffer_ID_From = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Coffer_ID_From"), -1)
+                _TR_Fix_RecPayHType_ID = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Fix_RecPayHType_ID"), -1)
+                _GN_Person_ID_To = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("GN_Person_ID_To"), -1)
 
             End If
             Select Case _TR_Fix_RecPayHType_ID
@@ -381,7 +381,7 @@ Public Class TR_FrmNewSafteH
             CN.Open()
             Dbtran = CN.BeginTransaction
             'Transaction---------------------------------------------------------------------------------
-            Dim UniqueIdentifier_ As String = General.Functions.Get_UniqueIdentifier.ToString
+            Dim UniqueIdentifier_ As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             'SafteH--------------------------------------------------------------------------------------
             Dim _TR_SafteH As New Treasury.TR_SafteH(Dbtran, CN)
             Dim TR_SafteH_ID As Int64
@@ -407,9 +407,9 @@ Public Class TR_FrmNewSafteH
                                       UniqueIdentifier_) Then Exit Try
             ' Insert_ returns only success, so the new header's RowID is found again through the
             ' unique identifier written with it. TR_SafteD and TR_RecPayD below depend on this id.
-            TR_SafteH_ID = General.Functions.Get_RowID_By_UniqueIdentifier("TR_SafteH", UniqueIdentifier_)
+            TR_SafteH_ID = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_SafteH", UniqueIdentifier_)
             'SafteD--------------------------------------------------------------------------------------
-            Dim UniqueIdentifier_D As String = General.Functions.Get_UniqueIdentifier.ToString
+            Dim UniqueIdentifier_D As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             Dim TR_SafteD_ID As Int64
             Dim SafteD_Desc As String = ""
             Select Case TR_Fix_SafteType_ID_
@@ -425,11 +425,11 @@ Public Class TR_FrmNewSafteH
                                       UniqueIdentifier_D) Then Exit Try
             ' The first movement's RowID is found the same way. The slip detail row in TR_RecPayD
             ' points at this movement, not at the header.
-            TR_SafteD_ID = General.Functions.Get_RowID_By_UniqueIdentifier("TR_SafteD", UniqueIdentifier_D)
+            TR_SafteD_ID = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_SafteD", UniqueIdentifier_D)
             '--------------------------------------------------------------------------------------------
             '--------------------------------------------------------------------------------------------
             If TR_RecPayH_Mode Then
-                Dim UniqueIdentifier_RD As String = General.Functions.Get_UniqueIdentifier.ToString
+                Dim UniqueIdentifier_RD As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
                 Dim _TR_RecPayD As New Treasury.TR_RecPayD(Dbtran, CN)
                 Dim TR_Fix_RecPayDType_ID As Integer = -1
                 Select Case TR_Fix_SafteType_ID_
@@ -441,13 +441,13 @@ Public Class TR_FrmNewSafteH
             '--------------------------------------------------------------------------------------------
             '--------------------------------------------------------------------------------------------
             If WorkflowMode Then
-                Dim _WF_ProcessStep As New Workflow.WF_ProcessStep(Dbtran, CN)
+                Dim _WF_ProcessStep As New ERP_DatabaseLayer.Workflow.WF_ProcessStep(Dbtran, CN)
                 Dim _Tbl As DataTable = _WF_ProcessStep.Select_By_RowID(WF_WorkParams_.WF_ProcessStep_ID)
                 ' A workflow step whose RecordRowID is already set has produced its note before.
                 ' The insert then stops with Err_ text, so each step is linked to at most one
                 ' note.
                 If _Tbl.Rows.Count > 0 Then
-                    Dim _RecordRowID As Int64 = Validating.GetNumericValue(_Tbl.Rows(0).Item("RecordRowID"), -1)
+                    Dim _RecordRowID As Int64 = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("RecordRowID"), -1)
                     If _RecordRowID <> -1 Then
                         Err_.ErrDesc = "این کار قبلآ انجام شده است" & ControlChars.NewLine & "در صورت نیاز از طریق کارتابل کار مورد نظر را ویرایش کنید"
                         Success_ = False
@@ -461,7 +461,7 @@ Public Class TR_FrmNewSafteH
             End If
 
             'AutoDoc--------------------------------------------------------------------------------------
-            Dim _GN_AppSetting As New General.GN_AppSetting
+            Dim _GN_AppSetting As New ERP_DatabaseLayer.General.GN_AppSetting
             Dim _IsAC_AutoDoc_TR As Boolean
             _IsAC_AutoDoc_TR = _GN_AppSetting.Get_IsAC_AutoDoc_TR
 
@@ -534,7 +534,7 @@ Public Class TR_FrmNewSafteH
             If Not _TR_SafteD.Update_(_Min_RowID_TR_SafteD, ucFDate1.Value) Then Exit Try
 
             If WorkflowMode Then
-                Dim _WF_ProcessStep As New Workflow.WF_ProcessStep(Dbtran, CN)
+                Dim _WF_ProcessStep As New ERP_DatabaseLayer.Workflow.WF_ProcessStep(Dbtran, CN)
                 'ApplyRuleAction,SetUpdateRow
                 Dim _WF_Fix_ProcessStepResult_ID As Enums.WF_Fix_ProcessStepResult = Enums.WF_Fix_ProcessStepResult.UpdateRow
                 Select Case WF_WorkParams_.WF_Fix_FunctionType_ID
@@ -546,7 +546,7 @@ Public Class TR_FrmNewSafteH
                 If Not _WF_ProcessStep.Update_WF_Fix_ProcessStepResult_ID(WF_WorkParams_.WF_ProcessStep_ID, _WF_Fix_ProcessStepResult_ID) Then Success_ = False : Exit Try
             End If
 
-            Dim _GN_AppSetting As New General.GN_AppSetting
+            Dim _GN_AppSetting As New ERP_DatabaseLayer.General.GN_AppSetting
             Dim _IsAC_AutoDoc_TR As Boolean
             _IsAC_AutoDoc_TR = _GN_AppSetting.Get_IsAC_AutoDoc_TR
 
@@ -590,23 +590,23 @@ Public Class TR_FrmNewSafteH
 
         _Tbl = _TR_SafteH.Select_By_RowID(RowID_)
         If _Tbl.Rows.Count > 0 Then
-            txtRowDesc.Text = Validating.GetStringValue(_Tbl.Rows(0).Item("RowDesc"), "")
-            txtBabat.Text = Validating.GetStringValue(_Tbl.Rows(0).Item("Babat"), "")
+            txtRowDesc.Text = WelmeviaValidation.Validating.GetStringValue(_Tbl.Rows(0).Item("RowDesc"), "")
+            txtBabat.Text = WelmeviaValidation.Validating.GetStringValue(_Tbl.Rows(0).Item("Babat"), "")
 
-            ucPrice.Value = Validating.GetNumericValue(_Tbl.Rows(0).Item("Price"), 0)
-            ucTot.Value = Validating.GetNumericValue(_Tbl.Rows(0).Item("Tot"), 0)
+            ucPrice.Value = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("Price"), 0)
+            ucTot.Value = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("Tot"), 0)
 
-            ucfGN_Person.ID = Validating.GetNumericValue(_Tbl.Rows(0).Item("GN_Person_ID"), -1)
-            ucfTR_Coffer.ID = Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Coffer_ID"), -1)
-            ucfTR_GuarantyType.ID = Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_GuarantyType_ID"), -1)
-            ucfTR_GuarantyTypeObverse.ID = Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
+            ucfGN_Person.ID = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("GN_Person_ID"), -1)
+            ucfTR_Coffer.ID = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Coffer_ID"), -1)
+            ucfTR_GuarantyType.ID = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_GuarantyType_ID"), -1)
+            ucfTR_GuarantyTypeObverse.ID = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
 
             ' If the row is missing, every field keeps its current value.
-            ucFDate1.Value = Validating.GetStringValue(_Tbl.Rows(0).Item("FDate1"), "")
-            ucFDate2.Value = Validating.GetStringValue(_Tbl.Rows(0).Item("FDate2"), "")
+            ucFDate1.Value = WelmeviaValidation.Validating.GetStringValue(_Tbl.Rows(0).Item("FDate1"), "")
+            ucFDate2.Value = WelmeviaValidation.Validating.GetStringValue(_Tbl.Rows(0).Item("FDate2"), "")
 
-            txtSeri.Text = Validating.GetStringValue(_Tbl.Rows(0).Item("Seri"), "")
-            txtSerial.Text = Validating.GetStringValue(_Tbl.Rows(0).Item("Serial"), "")
+            txtSeri.Text = WelmeviaValidation.Validating.GetStringValue(_Tbl.Rows(0).Item("Seri"), "")
+            txtSerial.Text = WelmeviaValidation.Validating.GetStringValue(_Tbl.Rows(0).Item("Serial"), "")
             '---------------------------------------------------------------------------
         End If
         _Tbl = Nothing
@@ -666,11 +666,11 @@ Public Class TR_FrmNewSafteH
             Dim _GN_Person_ID_To As Int64 = -1
 
             If _Tbl.Rows.Count > 0 Then
-                _DocNo = Validating.GetStringValue(_Tbl.Rows(0).Item("DocNo"), "")
-                _TR_Fix_RecPayType_ID = Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Fix_RecPayType_ID"), -1)
-                _TR_Coffer_ID_From = Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Coffer_ID_From"), -1)
-                _TR_Fix_RecPayHType_ID = Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Fix_RecPayHType_ID"), -1)
-                _GN_Person_ID_To = Validating.GetNumericValue(_Tbl.Rows(0).Item("GN_Person_ID_To"), -1)
+                _DocNo = WelmeviaValidation.Validating.GetStringValue(_Tbl.Rows(0).Item("DocNo"), "")
+                _TR_Fix_RecPayType_ID = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Fix_RecPayType_ID"), -1)
+                _TR_Coffer_ID_From = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Coffer_ID_From"), -1)
+                _TR_Fix_RecPayHType_ID = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Fix_RecPayHType_ID"), -1)
+                _GN_Person_ID_To = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("GN_Person_ID_To"), -1)
             End If
             Select Case _TR_Fix_RecPayType_ID
                 Case 1 : lblTR_RecPayH_Desc.Text = "مربوط به رسید دریافت شماره " & _DocNo
@@ -698,7 +698,7 @@ Public Class TR_FrmNewSafteH
                 Me.Text = "ویرایش " & SafteTitle
                 btnSaveAndNew.Enabled = False
                 SHOW_INFO_()
-                Dim _GN_AppSetting As New General.GN_AppSetting
+                Dim _GN_AppSetting As New ERP_DatabaseLayer.General.GN_AppSetting
                 Dim _IsAC_AutoDoc_TR As Boolean
                 _IsAC_AutoDoc_TR = _GN_AppSetting.Get_IsAC_AutoDoc_TR
                 ' With automatic vouchers off, the grid loads this note's voucher. Accounts are
@@ -748,7 +748,7 @@ Public Class TR_FrmNewSafteH
                 txtSerial.ReadOnly = True : txtSerial.TabStop = False : txtSerial.BackColor = SystemColors.Info
                 SHOW_INFO_()
 
-                Dim _GN_AppSetting As New General.GN_AppSetting
+                Dim _GN_AppSetting As New ERP_DatabaseLayer.General.GN_AppSetting
                 Dim _IsAC_AutoDoc_TR As Boolean
                 _IsAC_AutoDoc_TR = _GN_AppSetting.Get_IsAC_AutoDoc_TR
                 If Not _IsAC_AutoDoc_TR Then
@@ -796,7 +796,7 @@ Public Class TR_FrmNewSafteH
                     Dim _TR_SafteH As New Treasury.TR_SafteH
                     Dim _Tbl As DataTable = _TR_SafteH.Select_By_RowID(RowID_)
                     If _Tbl.Rows.Count > 0 Then
-                        _GN_Person_ID = Validating.GetNumericValue(_Tbl.Rows(0).Item("GN_Person_ID"), -1)
+                        _GN_Person_ID = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("GN_Person_ID"), -1)
                     End If
                     _WhereClause = _WhereClause & "AND ((IsActive=1) OR (RowID = " & _GN_Person_ID & "))" & vbNewLine
 
@@ -822,7 +822,7 @@ Public Class TR_FrmNewSafteH
                     Dim _TR_SafteH As New Treasury.TR_SafteH
                     Dim _Tbl As DataTable = _TR_SafteH.Select_By_RowID(RowID_)
                     If _Tbl.Rows.Count > 0 Then
-                        _TR_coffer_ID = Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Coffer_ID"), -1)
+                        _TR_coffer_ID = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_Coffer_ID"), -1)
                     End If
                     _WhereClause = _WhereClause & "AND ((IsActive=1) OR (RowID = " & _TR_coffer_ID & "))" & vbNewLine
 
@@ -854,7 +854,7 @@ Public Class TR_FrmNewSafteH
                     Dim _TR_SafteH As New Treasury.TR_SafteH
                     Dim _Tbl As DataTable = _TR_SafteH.Select_By_RowID(RowID_)
                     If _Tbl.Rows.Count > 0 Then
-                        _TR_GuarantyType_ID = Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_GuarantyType_ID"), -1)
+                        _TR_GuarantyType_ID = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_GuarantyType_ID"), -1)
                     End If
                     _WhereClause = _WhereClause & "AND ((IsActive=1) OR (RowID = " & _TR_GuarantyType_ID & "))" & vbNewLine
 
@@ -884,7 +884,7 @@ Public Class TR_FrmNewSafteH
                     Dim _TR_SafteH As New Treasury.TR_SafteH
                     Dim _Tbl As DataTable = _TR_SafteH.Select_By_RowID(RowID_)
                     If _Tbl.Rows.Count > 0 Then
-                        _TR_GuarantyTypeObverse_ID = Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
+                        _TR_GuarantyTypeObverse_ID = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("TR_GuarantyTypeObverse_ID"), -1)
                     End If
                     _WhereClause = _WhereClause & "AND ((IsActive=1) OR (RowID = " & _TR_GuarantyTypeObverse_ID & "))" & vbNewLine
 
@@ -949,11 +949,11 @@ Public Class TR_FrmNewSafteH
 
             Dim AC_AccountFloat_ID As Int64 = -1
             Dim _Tbl As DataTable
-            Dim _GN_Person As New General.GN_Person
+            Dim _GN_Person As New ERP_DatabaseLayer.General.GN_Person
             _Tbl = _GN_Person.Select_By_RowID(GN_Person_ID_)
             If _Tbl.Rows.Count > 0 Then
                 ' If the person is not found, the floating account stays -1.
-                AC_AccountFloat_ID = Validating.GetNumericValue(_Tbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
+                AC_AccountFloat_ID = WelmeviaValidation.Validating.GetNumericValue(_Tbl.Rows(0).Item("AC_AccountFloat_ID"), -1)
             End If
 
 

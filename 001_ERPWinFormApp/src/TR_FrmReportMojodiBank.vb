@@ -172,7 +172,7 @@ Public Class TR_FrmReportMojodiBank
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        current_RowID = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -215,9 +215,9 @@ Public Class TR_FrmReportMojodiBank
 
         Dim AffectType As String
         ' A null RowID cell gives -1, which is still passed to the opened form.
-        Dim RowID_ As Long = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
-        Dim TR_Fix_AffectedInBankType_ID As Long = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("TR_Fix_AffectedInBankType_ID").Value, -1D))
-        AffectType = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AffectType").Value, "")
+        Dim RowID_ As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        Dim TR_Fix_AffectedInBankType_ID As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("TR_Fix_AffectedInBankType_ID").Value, -1D))
+        AffectType = WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AffectType").Value, "")
 
         ' Both sides are upper-cased, so the match ignores case. A null cell becomes "" and opens
         ' no form.

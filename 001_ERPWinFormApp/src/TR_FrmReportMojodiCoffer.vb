@@ -193,7 +193,7 @@ Public Class TR_FrmReportMojodiCoffer
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
+        current_RowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -228,9 +228,9 @@ Public Class TR_FrmReportMojodiCoffer
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' An empty cell gives -1, which matches no form below.
-        Dim RowID As Long = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
-        Dim TR_Fix_AffectedInCofferType_ID As Long = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("TR_Fix_AffectedInCofferType_ID").Value, -1D)
-        Dim AffectType As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AffectType").Value, "")
+        Dim RowID As Long = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
+        Dim TR_Fix_AffectedInCofferType_ID As Long = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("TR_Fix_AffectedInCofferType_ID").Value, -1D)
+        Dim AffectType As String = WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AffectType").Value, "")
 
         ' The same type ID opens a different form depending on AffectType. For example, 101 opens
         ' the cash form under the first source but the cheque form under the second. Both sides

@@ -134,7 +134,7 @@ Public Class TR_FrmReturnBankToBank
         If (GridEX1.CurrentRow.RowIndex < 0) Then Exit Sub 'No right row is selected
 
         ' A RowID cell that is not numeric returns -1.
-        ReturnRowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
+        ReturnRowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
 
         ' Callers should check IsSelected. After Exit or Escape it stays False and ReturnRowID
         ' stays -1.
@@ -220,7 +220,7 @@ Public Class TR_FrmReturnBankToBank
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If (GridEX1.CurrentRow.RowIndex < 0) Then Exit Sub 'No right row is selected
 
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
+        current_RowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
     End Sub
 
     Private Sub SetFastReportDataTable()

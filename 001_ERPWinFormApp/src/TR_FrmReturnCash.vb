@@ -158,7 +158,7 @@ Public Class TR_FrmReturnCash
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' -1 is passed as the fallback value when the RowID cell cannot be read as a number.
-        ReturnRowID_ = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        ReturnRowID_ = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
         ' Callers should test IsSelected rather than ReturnRowID, since -1 is both the default and
         ' the fallback for an unreadable RowID cell.
         IsSelected_ = True
@@ -252,7 +252,7 @@ Public Class TR_FrmReturnCash
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        current_RowID = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
     End Sub
 
     Private Sub SetFastReportDataTable()

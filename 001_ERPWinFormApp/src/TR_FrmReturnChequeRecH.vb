@@ -125,7 +125,7 @@ Public Class TR_FrmReturnChequeRecH
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' If the RowID cell is not numeric, ReturnRowID becomes -1.
-        ReturnRowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells.Item("RowID").Value, -1D)
+        ReturnRowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells.Item("RowID").Value, -1D)
 
         ' Only this path sets IsSelected. Escape and Exit close the form with IsSelected left
         ' False, which lets the caller tell a cancel from a choice.
@@ -243,7 +243,7 @@ Public Class TR_FrmReturnChequeRecH
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells.Item("RowID").Value, -1D)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells.Item("RowID").Value, -1D)
     End Sub
 
     Private Sub SetFastReportDataTable()

@@ -215,7 +215,7 @@ Public Class TR_FrmSelectBankAccount
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        current_RowID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -268,7 +268,7 @@ Public Class TR_FrmSelectBankAccount
         With New TR_FrmNewBankAccount
             .CalledFormName_ = Me.Name
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit
-            .RowID_ = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            .RowID_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .Show()
         End With
     End Sub
@@ -279,7 +279,7 @@ Public Class TR_FrmSelectBankAccount
         With New TR_FrmNewBankAccount
             .CalledFormName_ = Me.Name
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View
-            .RowID_ = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            .RowID_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .Show()
         End With
     End Sub
@@ -305,8 +305,8 @@ Public Class TR_FrmSelectBankAccount
 
         Try
             For Each gridRow As GridEXSelectedItem In GridEX1.SelectedItems
-                Dim RowID As Long = CLng(Validating.GetNumericValue(gridRow.GetRow.Cells("RowID").Value, -1))
-                If obj.Delete_(CLng(Validating.GetNumericValue(RowID, -1))) = True Then
+                Dim RowID As Long = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(gridRow.GetRow.Cells("RowID").Value, -1))
+                If obj.Delete_(CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID, -1))) = True Then
                     DeletedRowCount += 1
                 Else
                     IsError_ = True

@@ -213,7 +213,7 @@ Public Class TR_FrmSelectBankBill
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value))
+        current_RowID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value))
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -257,19 +257,19 @@ Public Class TR_FrmSelectBankBill
 
 #Region "Form Calls"
     Private Sub ShowNewForm()
-        If Not (General.Functions.IsAccess(11021)) Then Exit Sub
+        If Not (ERP_DatabaseLayer.General.Functions.IsAccess(11021)) Then Exit Sub
         With New TR_FrmNewBankBill
             .CalledForm_ = Me
             .Show()
         End With
     End Sub
     Private Sub ShowEditForm()
-        If Not (General.Functions.IsAccess(12021)) Then Exit Sub
+        If Not (ERP_DatabaseLayer.General.Functions.IsAccess(12021)) Then Exit Sub
         If GridEX1.RowCount = 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' The id is read before the edit form opens, so it does not depend on later grid changes.
-        Dim selectedID As Int64 = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value))
+        Dim selectedID As Int64 = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value))
 
         With New TR_FrmNewBankBill
             .CalledForm_ = Me
@@ -286,7 +286,7 @@ Public Class TR_FrmSelectBankBill
         With New TR_FrmNewBankBill
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
-            .RowID_ = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value))
+            .RowID_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value))
             .Show()
         End With
     End Sub
@@ -297,7 +297,7 @@ Public Class TR_FrmSelectBankBill
 
     Private Sub DeleteRecord()
 
-        If Not (General.Functions.IsAccess(13021)) Then Exit Sub
+        If Not (ERP_DatabaseLayer.General.Functions.IsAccess(13021)) Then Exit Sub
 
         Dim RowsSelectedCount As Integer = GridEX1.SelectedItems.Count
         If RowsSelectedCount = 0 Then Exit Sub
@@ -328,7 +328,7 @@ Public Class TR_FrmSelectBankBill
             ' returns False stops the loop, the grid moves to that row, and the whole batch is
             ' rolled back, including rows deleted before it.
             For Each gridSelectedItem As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim selected_RowID As Int64 = CLng(Validating.GetNumericValue(gridSelectedItem.GetRow().Cells("RowID").Value))
+                Dim selected_RowID As Int64 = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(gridSelectedItem.GetRow().Cells("RowID").Value))
 
                 If (obj.Delete_(selected_RowID)) Then
                     deleted_row_count = deleted_row_count + 1

@@ -328,7 +328,7 @@ Public Class TR_FrmSelectBankBillContrast_3
     ''' reconciliation row that points to the same treasury documents is loaded and deleted.
     ''' </summary>
     Private Sub DeleteRecord()
-        If Not IsAccess(13022, True) Then Exit Sub
+        If Not Functions.IsAccess(13022, True) Then Exit Sub
 
         Dim TCount As Integer = GridEX1.SelectedItems.Count
         If TCount = 0 Then Exit Sub

@@ -305,7 +305,7 @@ Public Class TR_FrmSelectBankToBank
         With frm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
-            .RowID_ = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1D)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1D)
             .Show()
         End With
     End Sub

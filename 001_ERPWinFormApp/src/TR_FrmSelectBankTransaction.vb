@@ -192,7 +192,7 @@ Public Class TR_FrmSelectBankTransaction
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
     End Sub
     Private Sub SetFastReportDataTable()
@@ -262,7 +262,7 @@ Public Class TR_FrmSelectBankTransaction
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim row_id As Long = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim row_id As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         Dim obj As New ERP_DatabaseLayer.Treasury.TR_BankTransaction
         ' CanEdit is given true and decides whether editing may go ahead. This form stops here
         ' when it returns False.
@@ -291,7 +291,7 @@ Public Class TR_FrmSelectBankTransaction
         With frm
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.ViewMode
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -353,7 +353,7 @@ Public Class TR_FrmSelectBankTransaction
             ' set, and the rollback also restores rows 1 and 2.
             For Each row In GridEX1.SelectedItems
 
-                RowID = Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
+                RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
                 MyAC_DocH_ID = -1
 
                 Select Case TR_Fix_BankTransactionType_ID_
@@ -381,7 +381,7 @@ Public Class TR_FrmSelectBankTransaction
                     ' as not belonging to the current financial period.
                     AC_FinancialYear_ID = -1
                     If dt_DocH.Rows.Count > 0 Then
-                        AC_FinancialYear_ID = Validating.GetNumericValue(dt_DocH.Rows(0).Item("AC_FinancialYear_ID"), -1)
+                        AC_FinancialYear_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_DocH.Rows(0).Item("AC_FinancialYear_ID"), -1)
                     End If
                     If AC_FinancialYear_ID <> ERP_Common.PublicVariables.CurrentFinancialYearInfo_.RowID Then
                         ERP_Common.PublicVariables.Err_.ErrDesc = "سند انتخاب شده مربوط به دوره مالی جاری نمی باشد، امکان حذف وجود ندارد"

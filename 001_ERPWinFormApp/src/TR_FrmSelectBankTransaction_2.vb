@@ -333,7 +333,7 @@ Public Class TR_FrmSelectBankTransaction_2
     ' current_RowID stays -1 when there is no current row. Find then has nothing to match.
     If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-    current_RowID = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+    current_RowID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
 
   End Sub
 
@@ -404,7 +404,7 @@ Public Class TR_FrmSelectBankTransaction_2
     Dim _RowID As Long
 
     ' A non-numeric RowID becomes -1, and CanEdit decides for that value.
-    _RowID = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+    _RowID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
 
     Dim obj As New ERP_DatabaseLayer.Treasury.TR_BankTransaction_2
     ' The edit form opens only after CanEdit passes. The record is checked again at click time,
@@ -431,7 +431,7 @@ Public Class TR_FrmSelectBankTransaction_2
     With frm
       .CalledForm_ = Me
       .FormMode_ = Enums.FrmNewEditModes.ViewMode
-      .RowID_ = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+      .RowID_ = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
       .Show()
     End With
 
@@ -485,7 +485,7 @@ Public Class TR_FrmSelectBankTransaction_2
 
         ' Each row is read from the selection at the moment of deletion. The grid is not refilled
         ' until after the loop.
-        _RowID = Convert.ToInt64(Validating.GetNumericValue(mItem.GetRow.Cells("RowID").Value, -1))
+        _RowID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(mItem.GetRow.Cells("RowID").Value, -1))
         _AC_DocH_ID = -1
 
         Select Case TR_Fix_BankTransactionType_ID_
@@ -512,7 +512,7 @@ Public Class TR_FrmSelectBankTransaction_2
           _FinancialYear = -1
           ' If the voucher header is not found, the period stays -1 and is compared as such.
           If dt.Rows.Count > 0 Then
-            _FinancialYear = Convert.ToInt64(Validating.GetNumericValue(dt.Rows(0).Item("AC_FinancialYear_ID"), -1))
+            _FinancialYear = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("AC_FinancialYear_ID"), -1))
           End If
 
           If _FinancialYear <> CurrentFinancialYearInfo_.RowID Then

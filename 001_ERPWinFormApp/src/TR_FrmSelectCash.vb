@@ -335,9 +335,9 @@ Public Class TR_FrmSelectCash
                 int64_AC_DocH_ID = -1
                 Select Case TR_Fix_CashType_ID_
                     Case Enums.TR_Fix_CashType.TR_RecPayH_Receive
-                        int64_AC_DocH_ID = ac_DocDetail.Get_AC_DocH_ID(AC_Fix_AutoDoc.TR_Cash_Receive, int64_TR_Cash_ID_)
+                        int64_AC_DocH_ID = ac_DocDetail.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.TR_Cash_Receive, int64_TR_Cash_ID_)
                     Case Enums.TR_Fix_CashType.TR_RecPayH_Pay
-                        int64_AC_DocH_ID = ac_DocDetail.Get_AC_DocH_ID(AC_Fix_AutoDoc.TR_Cash_Pay, int64_TR_Cash_ID_)
+                        int64_AC_DocH_ID = ac_DocDetail.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.TR_Cash_Pay, int64_TR_Cash_ID_)
                 End Select
                 ' -1 means no voucher is linked to this entry, so the lock and financial year
                 ' checks are skipped.
@@ -379,9 +379,9 @@ Public Class TR_FrmSelectCash
                 ac_DocNoType = 0
                 Select Case TR_Fix_CashType_ID_
                     Case Enums.TR_Fix_CashType.TR_RecPayH_Receive
-                        ac_DocNoType = AC_Fix_AutoDoc.TR_Cash_Receive
+                        ac_DocNoType = ERP_Common.Enums.AC_Fix_AutoDoc.TR_Cash_Receive
                     Case Enums.TR_Fix_CashType.TR_RecPayH_Pay
-                        ac_DocNoType = AC_Fix_AutoDoc.TR_Cash_Pay
+                        ac_DocNoType = ERP_Common.Enums.AC_Fix_AutoDoc.TR_Cash_Pay
                 End Select
                 ' Voucher lines are removed before the cash row they belong to, inside the same
                 ' transaction.

@@ -141,7 +141,7 @@ Public Class TR_FrmSelectChequeBook
     End Sub
 
     Private Sub btnViewChequeBookPage_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnViewChequeBookPage.Click
-        If General.Functions.IsAccess(General.AccessId.Treasury_SelectChequeBookPage_RecordView, True) = False Then Return
+        If ERP_DatabaseLayer.General.Functions.IsAccess(General.AccessId.Treasury_SelectChequeBookPage_RecordView, True) = False Then Return
 
         If GridEX1.RowCount = 0 Then Return
         If IsNothing(GridEX1.CurrentRow) Then Return
@@ -284,7 +284,7 @@ Public Class TR_FrmSelectChequeBook
 
 
     Private Sub ShowNewForm()
-        If General.Functions.IsAccess(General.AccessId.Treasury_NewChequeBook_RecordAdd, True) = False Then Return
+        If ERP_DatabaseLayer.General.Functions.IsAccess(General.AccessId.Treasury_NewChequeBook_RecordAdd, True) = False Then Return
 
         With New TR_FrmNewChequeBook
             .CalledForm_ = Me
@@ -295,7 +295,7 @@ Public Class TR_FrmSelectChequeBook
     End Sub
 
     Private Sub ShowEditForm()
-        If General.Functions.IsAccess(General.AccessId.Treasury_ChequeBook_RecordEdit, True) = False Then Return
+        If ERP_DatabaseLayer.General.Functions.IsAccess(General.AccessId.Treasury_ChequeBook_RecordEdit, True) = False Then Return
 
         With New TR_FrmNewChequeBook
             .CalledForm_ = Me
@@ -315,7 +315,7 @@ Public Class TR_FrmSelectChequeBook
     End Sub
 
     Private Sub DeleteRecord()
-        If General.Functions.IsAccess(General.AccessId.Treasury_ChequeBook_RecordDelete, True) = False Then Return
+        If ERP_DatabaseLayer.General.Functions.IsAccess(General.AccessId.Treasury_ChequeBook_RecordDelete, True) = False Then Return
 
         If GridEX1.SelectedItems.Count = 0 Then Return
 

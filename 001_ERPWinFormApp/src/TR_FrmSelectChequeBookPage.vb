@@ -181,7 +181,7 @@ Public Class TR_FrmSelectChequeBookPage
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' A null or non-numeric RowID leaves -1.
-        current_RowID = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        current_RowID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -224,7 +224,7 @@ Public Class TR_FrmSelectChequeBookPage
         With NewForm
             .CalledFormName_ = Me.Name
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit
-            .RowID_ = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            .RowID_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .Show()
         End With
     End Sub
@@ -235,7 +235,7 @@ Public Class TR_FrmSelectChequeBookPage
         With NewForm
             .CalledFormName_ = Me.Name
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View
-            .RowID_ = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            .RowID_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .Show()
         End With
     End Sub

@@ -149,15 +149,15 @@ Public Class TR_FrmSelectChequeRecH
         If IsNothing(GridEX2.CurrentRow) = True Then Exit Sub
         If GridEX2.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim current_RowID_D As Long = CLng(Validating.GetNumericValue(GridEX2.CurrentRow.Cells("RowID").Value, -1))
+        Dim current_RowID_D As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX2.CurrentRow.Cells("RowID").Value, -1))
 
         Dim ChequeRecD_ = New Treasury.TR_ChequeRecD
         Dim dt As DataTable = ChequeRecD_.Select_By_RowID(current_RowID_D)
         Dim ChequeRecAction_ID As Integer = -1
         Dim ChequeRecH_ID As Long = -1
         If dt.Rows.Count > 0 Then
-            ChequeRecAction_ID = CInt(Validating.GetNumericValue(dt.Rows(0)("TR_Fix_ChequeRecAction_ID"), -1))
-            ChequeRecH_ID = CLng(Validating.GetNumericValue(dt.Rows(0)("TR_ChequeRecH_ID"), -1))
+            ChequeRecAction_ID = CInt(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("TR_Fix_ChequeRecAction_ID"), -1))
+            ChequeRecH_ID = CLng(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("TR_ChequeRecH_ID"), -1))
         Else
             Msg.Err("عملیات انتخاب شده در پایگاه داده یافت نشد، امکان ویرایش وجود ندارد", "خطا")
             Exit Sub
@@ -197,7 +197,7 @@ Public Class TR_FrmSelectChequeRecH
             Dim dt_ac_docH As DataTable = AC_DocH_.Select_By_RowID(AC_DocH_ID)
             Dim AC_FinancialYear_ID As Long = -1
             If dt_ac_docH.Rows.Count > 0 Then
-                AC_FinancialYear_ID = CLng(Validating.GetNumericValue(dt_ac_docH.Rows(0)("AC_FinancialYear_ID"), -1))
+                AC_FinancialYear_ID = CLng(WelmeviaValidation.Validating.GetNumericValue(dt_ac_docH.Rows(0)("AC_FinancialYear_ID"), -1))
             End If
 
             ' A locked document is being edited elsewhere.
@@ -226,7 +226,7 @@ Public Class TR_FrmSelectChequeRecH
         If GridEX2.RowCount = 0 Then Exit Sub
         If IsNothing(GridEX2.CurrentRow) = True Then Exit Sub
         If GridEX2.CurrentRow.RowIndex < 0 Then Exit Sub
-        Dim current_RowID_D As Long = CLng(Validating.GetNumericValue(GridEX2.CurrentRow.Cells("RowID").Value, -1))
+        Dim current_RowID_D As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX2.CurrentRow.Cells("RowID").Value, -1))
 
         Dim TR_FrmEditChequeRecD_ As New TR_FrmEditChequeRecD
         With TR_FrmEditChequeRecD_
@@ -360,7 +360,7 @@ Public Class TR_FrmSelectChequeRecH
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        current_RowID = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
     End Sub
 
     ''' <summary>
@@ -424,7 +424,7 @@ Public Class TR_FrmSelectChequeRecH
         btnCancelLastOperation.Enabled = False
         Dim ChequeRecH_ID As Long = -1
         If GridEX1.RowCount > 0 AndAlso IsNothing(GridEX1.CurrentRow) = False AndAlso GridEX1.CurrentRow.RowIndex > -1 Then
-            ChequeRecH_ID = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            ChequeRecH_ID = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
         End If
 
         Dim ChequeRecD_ = New Treasury.TR_ChequeRecD
@@ -443,7 +443,7 @@ Public Class TR_FrmSelectChequeRecH
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim current_RowID_H As Long = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        Dim current_RowID_H As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
 
 
         Dim ChequeRecH_ As New Treasury.TR_ChequeRecH
@@ -475,7 +475,7 @@ Public Class TR_FrmSelectChequeRecH
         With TR_FrmNewChequeRecH_
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
-            .RowID_ = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            .RowID_ = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .Show()
         End With
     End Sub
@@ -515,10 +515,10 @@ Public Class TR_FrmSelectChequeRecH
             Dim AC_DocH_ID As Long
             For Each RowSelect As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
 
-                Dim current_ChequeRecH_ID As Long = CLng(Validating.GetNumericValue(RowSelect.GetRow.Cells("RowID").Value, -1))
+                Dim current_ChequeRecH_ID As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(RowSelect.GetRow.Cells("RowID").Value, -1))
                 ' The lowest detail RowID is the row created together with the cheque, and it is
                 ' deleted with it.
-                Dim current_ChequeRecD_ID As Long = CLng(Validating.GetNumericValue(ChequeRecD_.Get_Min_RowID(current_ChequeRecH_ID), -1))
+                Dim current_ChequeRecD_ID As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(ChequeRecD_.Get_Min_RowID(current_ChequeRecH_ID), -1))
 
                 AC_DocH_ID = -1
                 ' Collection documents are keyed by the header ID, not by a detail row ID.
@@ -538,7 +538,7 @@ Public Class TR_FrmSelectChequeRecH
                     Dim dt_AC_DocH As DataTable = AC_DocH__.Select_By_RowID(AC_DocH_ID)
                     Dim AC_FinancialYear_ID As Long = -1
                     If dt_AC_DocH.Rows.Count > 0 Then
-                        AC_FinancialYear_ID = CLng(Validating.GetNumericValue(dt_AC_DocH.Rows(0)("AC_FinancialYear_ID"), -1))
+                        AC_FinancialYear_ID = CLng(WelmeviaValidation.Validating.GetNumericValue(dt_AC_DocH.Rows(0)("AC_FinancialYear_ID"), -1))
                     End If
                     If AC_FinancialYear_ID <> PublicVariables.CurrentFinancialYearInfo_.RowID Then
                         PublicVariables.Err_.ErrDesc = "سند انتخاب شده مربوط به دوره مالی جاری نمی باشد، امکان حذف وجود ندارد"
@@ -559,7 +559,7 @@ Public Class TR_FrmSelectChequeRecH
 
                 ' More than one detail row means operations have been recorded on the cheque, and
                 ' it cannot be deleted until they are undone.
-                If ChequeRecD_.Get_Count_RowID(CLng(Validating.GetNumericValue(current_ChequeRecH_ID, -1))) > 1 Then
+                If ChequeRecD_.Get_Count_RowID(CLng(WelmeviaValidation.Validating.GetNumericValue(current_ChequeRecH_ID, -1))) > 1 Then
                     PublicVariables.Err_.ErrDesc = "بر روی چک انتخاب شده عملیات صورت پذیرفته است، امکان حذف وجود ندارد"
                     Err_ = True
                     GridEX1.MoveTo(RowSelect.GetRow())
@@ -656,7 +656,7 @@ LabelExitDeleteRecord:
         Dim AC_DocD_ = New Accounting.AC_DocD(SqlTransaction_, SqlConnection_)
         Dim AC_DocH_ = New Accounting.AC_DocH(SqlTransaction_, SqlConnection_)
         Try
-            Dim ChequeRecH_ID As Long = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            Dim ChequeRecH_ID As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
             ' A count of one or less means only the cheque's own first row is left, so there is
             ' nothing to undo.
             If ChequeRecD_.Get_Count_RowID(ChequeRecH_ID) <= 1 Then
@@ -666,7 +666,7 @@ LabelExitDeleteRecord:
             End If
 
             ' The newest operation is taken as the detail row with the highest RowID.
-            Dim ChequeRecD_ID As Long = CLng(Validating.GetNumericValue(ChequeRecD_.Get_Max_RowID(ChequeRecH_ID), -1))
+            Dim ChequeRecD_ID As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(ChequeRecD_.Get_Max_RowID(ChequeRecH_ID), -1))
             If ChequeRecD_ID = -1 Then
                 Err_ = True
                 PublicVariables.Err_.ErrDesc = "عملیاتی جهت لغو یافت نشد"
@@ -675,7 +675,7 @@ LabelExitDeleteRecord:
 
             Dim dt As DataTable = ChequeRecD_.Select_By_RowID(ChequeRecD_ID)
             Dim Action_ID As Integer = -1
-            If dt.Rows.Count > 0 Then Action_ID = CInt(Validating.GetNumericValue(dt.Rows(0)("TR_Fix_ChequeRecAction_ID"), -1))
+            If dt.Rows.Count > 0 Then Action_ID = CInt(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("TR_Fix_ChequeRecAction_ID"), -1))
             Dim AutoDoc_ As Enums.AC_Fix_AutoDoc = Nothing
             Select Case Action_ID
                 Case 1
@@ -715,7 +715,7 @@ LabelExitDeleteRecord:
                 Dim dt_AC_DocH As DataTable = AC_DocH_.Select_By_RowID(AC_DocH_ID)
                 Dim AC_FinancialYear_ID As Long = -1
                 If dt_AC_DocH.Rows.Count > 0 Then
-                    AC_FinancialYear_ID = CLng(Validating.GetNumericValue(dt_AC_DocH.Rows(0)("AC_FinancialYear_ID"), -1))
+                    AC_FinancialYear_ID = CLng(WelmeviaValidation.Validating.GetNumericValue(dt_AC_DocH.Rows(0)("AC_FinancialYear_ID"), -1))
                 End If
                 If AC_FinancialYear_ID <> PublicVariables.CurrentFinancialYearInfo_.RowID Then
                     PublicVariables.Err_.ErrDesc = "سند انتخاب شده مربوط به دوره مالی جاری نمی باشد، امکان ویرایش وجود ندارد"
@@ -748,7 +748,7 @@ LabelExitDeleteRecord:
             ' This reads the newest remaining row, which becomes the cheque's current status.
             Dim dt_2 As DataTable = ChequeRecD_.Select_By_RowID(ChequeRecD_.Get_Max_RowID(ChequeRecH_ID))
             Dim TR_Fix_ChequeRecAction_ID As Integer = -1
-            If dt_2.Rows.Count > 0 Then TR_Fix_ChequeRecAction_ID = CInt(Validating.GetNumericValue(dt_2.Rows(0)("TR_Fix_ChequeRecAction_ID"), -1))
+            If dt_2.Rows.Count > 0 Then TR_Fix_ChequeRecAction_ID = CInt(WelmeviaValidation.Validating.GetNumericValue(dt_2.Rows(0)("TR_Fix_ChequeRecAction_ID"), -1))
 
             If ChequeRecH_.Update_(ChequeRecH_ID, CType(TR_Fix_ChequeRecAction_ID, Enums.TR_Fix_ChequeRecAction)) = False Then
                 Err_ = True

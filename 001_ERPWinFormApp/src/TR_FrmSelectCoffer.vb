@@ -200,7 +200,7 @@ Public Class TR_FrmSelectCoffer
         If Me.GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(Me.GridEX1.CurrentRow) Then Exit Sub
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        Me.current_RowID = Convert.ToInt64(Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        Me.current_RowID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1))
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -257,7 +257,7 @@ Public Class TR_FrmSelectCoffer
             .FormMode_ = 1
             ' A non-numeric RowID cell gives -1. The form is opened modeless, so this list is not
             ' refilled here.
-            .RowID_ = Convert.ToInt64(Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            .RowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .Show()
         End With
     End Sub
@@ -266,7 +266,7 @@ Public Class TR_FrmSelectCoffer
         With New TR_FrmNewCoffer
             .CalledFormName_ = Me.Name
             .FormMode_ = 2
-            .RowID_ = Convert.ToInt64(Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            .RowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .Show()
         End With
     End Sub
@@ -303,8 +303,8 @@ Public Class TR_FrmSelectCoffer
             ' transaction. A failure at either step jumps to FINAL, past Commit, so none of the
             ' deletes is committed, and the grid moves to the failing row.
             For Each _row In Me.GridEX1.SelectedItems
-                RowID_ = Convert.ToInt64(Validating.GetNumericValue(_row.GetRow.Cells("RowID").Value, -1))
-                If o.Delete_(Convert.ToInt64(Validating.GetNumericValue(RowID_, -1))) Then
+                RowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_row.GetRow.Cells("RowID").Value, -1))
+                If o.Delete_(Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID_, -1))) Then
                     Deleted += 1
                 Else
                     WasError = True

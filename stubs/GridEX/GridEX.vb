@@ -101,8 +101,7 @@ Namespace Janus.Windows.GridEX
                 Dim table As DataTable = If(TypeOf list Is DataView, DirectCast(list, DataView).Table, TryCast(list, DataTable))
                 If table IsNot Nothing Then RootTable_.FitTo(table)
                 Binding.DataSource = list
-                RootTable_.SyncAll()
-                TotalBar.Invalidate()
+                Rebind()
             End Set
         End Property
 
@@ -287,11 +286,16 @@ Namespace Janus.Windows.GridEX
             End Get
         End Property
 
-        Public ReadOnly Property CurrentColumn As GridEXColumn
+        ''' <summary>The column of the current cell; setting it moves the cursor to that column's cell.</summary>
+        Public Property CurrentColumn As GridEXColumn
             Get
                 If Grid.CurrentCell Is Nothing Then Return Nothing
                 Return TryCast(Grid.Columns(Grid.CurrentCell.ColumnIndex).Tag, GridEXColumn)
             End Get
+            Set(ByVal value As GridEXColumn)
+                If value Is Nothing OrElse value.View Is Nothing OrElse Not value.View.Visible OrElse Binding.Position < 0 Then Exit Property
+                Grid.CurrentCell = Grid.Rows(Binding.Position).Cells(value.View.Index)
+            End Set
         End Property
 
         Public ReadOnly Property SelectedItems As New GridEXSelectedItemCollection(Me)
@@ -324,6 +328,10 @@ Namespace Janus.Windows.GridEX
 
         Public Sub MoveTo(ByVal row As GridEXRow)
             If row IsNot Nothing Then MoveToRowIndex(row.RowIndex)
+        End Sub
+
+        Public Sub MoveTo(ByVal rowIndex As Integer)
+            MoveToRowIndex(rowIndex)
         End Sub
 
         Public Sub MoveToRowIndex(ByVal rowIndex As Integer)
@@ -368,7 +376,7 @@ Namespace Janus.Windows.GridEX
                 Next
                 DataSource_ = Nothing
                 Binding.DataSource = Unbound
-                RootTable_.SyncAll()
+                Rebind()
             End If
             Dim r As DataRow = Unbound.NewRow
             For i As Integer = 0 To Math.Min(values.Length, RootTable_.Columns.Count) - 1
@@ -387,6 +395,16 @@ Namespace Janus.Windows.GridEX
             If c.DataMember <> "" OrElse Unbound Is Nothing OrElse DataSource_ IsNot Nothing Then Return c.DataMember
             Return c.Key
         End Function
+
+        ''' <summary>Binds the inner grid afresh, so that each column finds its field in the list.</summary>
+        Friend Sub Rebind()
+            Dim at As Integer = Binding.Position
+            Grid.DataSource = Nothing
+            RootTable_.SyncAll()
+            Grid.DataSource = Binding
+            If at > 0 AndAlso at < Binding.Count Then Binding.Position = at
+            TotalBar.Invalidate()
+        End Sub
 
         Friend Function BoundTable() As DataTable
             Dim view As DataView = TryCast(Binding.List, DataView)
@@ -478,8 +496,7 @@ Namespace Janus.Windows.GridEX
         Private Sub PaintRowHeader(ByVal sender As Object, ByVal e As DataGridViewRowPostPaintEventArgs)
             If Not Grid.RowHeadersVisible Then Exit Sub
             If RowHeaderContent <> RowHeaderContent.RowIndex AndAlso RowHeaderContent <> RowHeaderContent.RowPosition Then Exit Sub
-            Dim r As New Rectangle(e.RowBounds.X, e.RowBounds.Y, Grid.RowHeadersWidth, e.RowBounds.Height)
-            If Grid.RightToLeft = RightToLeft.Yes Then r.X = e.RowBounds.Right - Grid.RowHeadersWidth
+            Dim r As Rectangle = Grid.GetCellDisplayRectangle(-1, e.RowIndex, False)
             TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString, Grid.Font, r, Grid.RowHeadersDefaultCellStyle.ForeColor)
         End Sub
 

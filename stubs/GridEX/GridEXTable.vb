@@ -289,6 +289,7 @@ Namespace Janus.Windows.GridEX
             End If
             View.Name = Key_
             View.HeaderText = Caption_
+            Dim rebind As Boolean = View.DataPropertyName <> grid.FieldName(Me) AndAlso grid.Binding.DataSource IsNot Nothing AndAlso grid.Grid.DataSource IsNot Nothing
             View.DataPropertyName = grid.FieldName(Me)
             View.Width = Math.Max(Width_, 5)
             View.FillWeight = Math.Max(Width_, 1)
@@ -303,6 +304,7 @@ Namespace Janus.Windows.GridEX
                 DirectCast(View, DataGridViewButtonColumn).Text = ButtonText
                 DirectCast(View, DataGridViewButtonColumn).UseColumnTextForButtonValue = ButtonText <> ""
             End If
+            If rebind Then grid.Rebind()
         End Sub
     End Class
 

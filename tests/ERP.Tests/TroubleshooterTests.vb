@@ -26,6 +26,37 @@ Public Class TroubleshooterTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub DetachAndAttach_ActOnTheDatabaseThroughTheServer()
+        Dim dir = Path.Combine(Path.GetTempPath(), "attach-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(dir, "Database"))
+        File.WriteAllText(Path.Combine(dir, "CnStringMasterDB.txt"), Server.ConnectionString("master"))
+        Dim old = Environment.CurrentDirectory
+        Environment.CurrentDirectory = dir
+        ' Mono's File.Exists reads the program's "Database\ERPDB.mdf" as one file name.
+        Diagnostics.Process.Start("touch", (Troubleshooter.Common.Database_MDF_FilePath & " " & Troubleshooter.Common.Database_LDF_FilePath).Replace("\", "\\")).WaitForExit()
+        Try
+            Server.Open("ERPDB").Dispose()
+            Data.SqlClient.SqlConnection.ClearAllPools()
+            Using frm As New FrmAttachDettach, dlg As New Dialogs(frm)
+                frm.Show()
+                frm.btnDetach.PerformClick()
+                Dim refused = Assert.Throws(Of Data.SqlClient.SqlException)(Sub() Server.Open("ERPDB"))
+                Assert.Equal(4060, refused.Number)
+                Data.SqlClient.SqlConnection.ClearAllPools()
+                frm.btnAttach.PerformClick()
+                Server.Open("ERPDB").Dispose()
+                Data.SqlClient.SqlConnection.ClearAllPools()
+                frm.btnAttach.PerformClick()
+                Assert.Equal(3, dlg.Shown.Count)
+                Assert.Contains("Attaching database file to Sql Server is failed.", dlg.Shown(2))
+            End Using
+        Finally
+            Environment.CurrentDirectory = old
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
     <Theory>
     <InlineData("Data Source=.\sqlexpress;Initial Catalog=ERPDB", ".\SQLEXPRESS")>
     <InlineData("server=127.0.0.1;Database=master", "127.0.0.1")>
