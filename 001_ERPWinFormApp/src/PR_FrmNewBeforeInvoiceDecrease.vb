@@ -159,8 +159,8 @@ Public Class PR_FrmNewBeforeInvoiceDecrease
 
         ' The description is normalised and written back to the box, so the saved text matches
         ' what is shown.
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
-        txtRowDesc.Text = Validating.GetFarsi(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
 
         If Not GN_Validation.CanEdit(True) Then
             Return False
@@ -200,7 +200,7 @@ Public Class PR_FrmNewBeforeInvoiceDecrease
             ' The percent amount is based on the displayed item total. If the stored total has
             ' changed since load, saving is blocked unless the user accepts the new total, which
             ' recomputes the amount first.
-            If PR_BeforeInvoiceH_.Get_SumItemTot(PR_BeforeInvoiceH_ID_) <> Validating.GetNumericValue(txtSumItemTot.Text, 0) Then
+            If PR_BeforeInvoiceH_.Get_SumItemTot(PR_BeforeInvoiceH_ID_) <> WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0) Then
                 If Msg.Question("جمع مبالغ کالاهای فاکتور تغییر یافته است" & vbCrLf & "آیا مبلغ جدید نمایش داده شود", "هشدار") = _
                 MsgBoxResult.Yes Then
                     txtSumItemTot.Text = PR_BeforeInvoiceH_.Get_SumItemTot(PR_BeforeInvoiceH_ID_).ToString("#,##0")
@@ -292,7 +292,7 @@ End_:
 
             If dt.Rows.Count > 0 Then
                 ' A SumItemTot that is not numeric is shown as -1.
-                txtSumItemTot.Text = Validating.GetNumericValue(dt.Rows(0)("SumItemTot"), -1).ToString("#,##0")
+                txtSumItemTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("SumItemTot"), -1).ToString("#,##0")
             End If
 
             result = True
@@ -329,7 +329,7 @@ End_:
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' A RowID cell that is not numeric yields -1, which matches no row in the later Find.
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
 #Region "FormLoad"
@@ -446,9 +446,9 @@ End_:
 
     Private Sub Calc_And_Show_Percent()
         Try
-            Dim Percent As Decimal = Validating.GetNumericValue(txtDecreasePercent.Text, 0)
+            Dim Percent As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDecreasePercent.Text, 0)
             Dim RetTot As Decimal
-            Dim Tot As Decimal = Validating.GetNumericValue(txtSumItemTot.Text, 0)
+            Dim Tot As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
             RetTot = Nothing
             ' For example, 12.5 percent of 2,000,000 gives 250,000. Non-numeric text in either box
             ' counts as 0, so the amount becomes 0.
@@ -521,9 +521,9 @@ End_:
             For Each row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
 
 
-                RowID = Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
+                RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
 
-                If Not PR_BeforeInvoiceDecrease_.Delete_(Validating.GetNumericValue(RowID, -1)) Then
+                If Not PR_BeforeInvoiceDecrease_.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID, -1)) Then
                     GridEX1.MoveTo(row.GetRow)
                     GoTo End_
                 End If

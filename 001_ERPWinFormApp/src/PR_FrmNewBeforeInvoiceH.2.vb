@@ -158,8 +158,8 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
             Case "Count_DocD".ToUpper
                 ' This local RowID_ shadows the form's header RowID_; it holds the ID of the
                 ' clicked detail row, and -1 when the cell has no numeric value.
-                Dim RowID_ As Long = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
-                Dim Count_DocD As Decimal = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Count_DocD").Value, 0)
+                Dim RowID_ As Long = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+                Dim Count_DocD As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Count_DocD").Value, 0)
                 ' A row with no components has nothing to show, so no dialog opens.
                 If Count_DocD <= 0 Then Exit Sub
                 Dim F As New PR_FrmViewBeforeInvoiceD_Components
@@ -251,7 +251,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
         With F
             ' The sum of item totals is passed so the dialog can work from either a percent or an
             ' amount. The summary is refreshed only when the update succeeds.
-            .TotalTot = Validating.GetNumericValue(txtSumItemTot.Text, 0)
+            .TotalTot = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
             .ShowDialog()
             If .IsSelected = True Then
                 If UPDATE_Discount(.PercentValue, .TotValue) = False Then Exit Sub
@@ -266,7 +266,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
         Dim F As New GN_FrmReturnPercentOrTot
 
         With F
-            .TotalTot = Validating.GetNumericValue(txtSumItemTot.Text, 0)
+            .TotalTot = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
             .ShowDialog()
             If .IsSelected = True Then
                 If UPDATE_Tax(.PercentValue, .TotValue) = False Then Exit Sub
@@ -472,13 +472,13 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
 
         ' Blanks and characters are normalised and written back to the text boxes before any
         ' check, so what is saved is exactly what was validated.
-        txtDocNo.Text = Validating.GetRemoveExtraBlank(txtDocNo.Text.Trim)
-        txtConditions.Text = Validating.GetRemoveExtraBlank(txtConditions.Text.Trim)
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtDocNo.Text.Trim)
+        txtConditions.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtConditions.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
-        txtDocNo.Text = Validating.GetFarsi(txtDocNo.Text.Trim)
-        txtConditions.Text = Validating.GetFarsi(txtConditions.Text.Trim)
-        txtRowDesc.Text = Validating.GetFarsi(txtRowDesc.Text.Trim)
+        txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtDocNo.Text.Trim)
+        txtConditions.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtConditions.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
 
         Select Case FormMode_
             Case FrmNewEditModes.New_

@@ -219,12 +219,12 @@ Partial Public Class PR_FrmNewInvoiceH
 
         ' Text is normalised before any check, so the emptiness and uniqueness tests see the same
         ' value that is saved.
-        txtDocNo.Text = Validating.GetRemoveExtraBlank(txtDocNo.Text.Trim)
-        txtConditions.Text = Validating.GetRemoveExtraBlank(txtConditions.Text.Trim)
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
-        txtDocNo.Text = Validating.GetFarsi(txtDocNo.Text.Trim)
-        txtConditions.Text = Validating.GetFarsi(txtConditions.Text.Trim)
-        txtRowDesc.Text = Validating.GetFarsi(txtRowDesc.Text.Trim)
+        txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtDocNo.Text.Trim)
+        txtConditions.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtConditions.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtDocNo.Text.Trim)
+        txtConditions.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtConditions.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text.Trim)
 
         Select Case FormMode_
             Case Enums.FrmNewEditModes.NewMode
@@ -377,7 +377,7 @@ Partial Public Class PR_FrmNewInvoiceH
                 ' A workflow step that already has a RecordRowID has been done before. Stopping
                 ' here prevents a second invoice being created for the same step.
                 If _DT_WF_ProcessStep.Rows.Count > 0 Then
-                    _workstep_RecordRowID = Validating.GetNumericValue(_DT_WF_ProcessStep.Rows(0)("RecordRowID"), -1)
+                    _workstep_RecordRowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DT_WF_ProcessStep.Rows(0)("RecordRowID"), -1)
                     If _workstep_RecordRowID <> -1 Then
                         Err_.ErrDesc = "این کار قبلآ انجام شده است" & vbCrLf & "در صورت نیاز از طریق کارتابل کار مورد نظر را ویرایش کنید"
                         GoTo A1
@@ -512,27 +512,27 @@ A1:
             If _DtPR_InvoiceH.Rows.Count > 0 Then
                 ' A null column becomes -1 through GetNumericValue. For the IDs, -1 is the same
                 ' "not chosen" value that Validating_ rejects.
-                GN_Person_GN_Fix_PersonType_ID_Vendor_ = Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("GN_Person_GN_Fix_PersonType_ID_Vendor"), -1)
-                GN_Person_GN_Fix_PersonType_ID_Supplier_ = Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("GN_Person_GN_Fix_PersonType_ID_Supplier"), -1)
-                ucfPR_AccDocPatternType_InvoiceH.ID = Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("PR_AccDocPatternType_InvoiceH_ID"), -1)
-                ucFDate.Value = Validating.GetStringValue(_DtPR_InvoiceH.Rows(0)("FDate"), "")
-                txtDocNo.Text = Validating.GetStringValue(_DtPR_InvoiceH.Rows(0)("DocNo"), "")
-                txtConditions.Text = Validating.GetStringValue(_DtPR_InvoiceH.Rows(0)("Conditions"), "")
-                txtRowDesc.Text = Validating.GetStringValue(_DtPR_InvoiceH.Rows(0)("RowDesc"), "")
+                GN_Person_GN_Fix_PersonType_ID_Vendor_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("GN_Person_GN_Fix_PersonType_ID_Vendor"), -1)
+                GN_Person_GN_Fix_PersonType_ID_Supplier_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("GN_Person_GN_Fix_PersonType_ID_Supplier"), -1)
+                ucfPR_AccDocPatternType_InvoiceH.ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("PR_AccDocPatternType_InvoiceH_ID"), -1)
+                ucFDate.Value = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(_DtPR_InvoiceH.Rows(0)("FDate"), "")
+                txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(_DtPR_InvoiceH.Rows(0)("DocNo"), "")
+                txtConditions.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(_DtPR_InvoiceH.Rows(0)("Conditions"), "")
+                txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(_DtPR_InvoiceH.Rows(0)("RowDesc"), "")
                 ' The totals are shown with thousands separators, so 1234567 is displayed as
                 ' "1,234,567".
-                txtSumItemTot.Text = Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("SumItemTot"), -1).ToString("#,##0")
-                txtSumDiscountItemTot.Text = Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("SumDiscountItemTot"), -1).ToString("#,##0")
-                txtSumTaxItemTot.Text = Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("SumTaxItemTot"), -1).ToString("#,##0")
-                txtDiscountPercent.Text = Validating.GetStringValue(_DtPR_InvoiceH.Rows(0)("DiscountPercent"), "")
-                txtDiscountTot.Text = Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("DiscountTot"), -1).ToString("#,##0")
-                txtTaxPercent.Text = Validating.GetStringValue(_DtPR_InvoiceH.Rows(0)("TaxPercent"), "")
-                txtTaxTot.Text = Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("TaxTot"), -1).ToString("#,##0")
-                txtSumInvoiceIncreaseTot.Text = Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("SumInvoiceIncreaseTot"), -1).ToString("#,##0")
-                txtSumInvoiceDecreaseTot.Text = Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("SumInvoiceDecreaseTot"), -1).ToString("#,##0")
-                txtPayableTot.Text = Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("PayableTot"), -1).ToString("#,##0")
+                txtSumItemTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("SumItemTot"), -1).ToString("#,##0")
+                txtSumDiscountItemTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("SumDiscountItemTot"), -1).ToString("#,##0")
+                txtSumTaxItemTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("SumTaxItemTot"), -1).ToString("#,##0")
+                txtDiscountPercent.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(_DtPR_InvoiceH.Rows(0)("DiscountPercent"), "")
+                txtDiscountTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("DiscountTot"), -1).ToString("#,##0")
+                txtTaxPercent.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(_DtPR_InvoiceH.Rows(0)("TaxPercent"), "")
+                txtTaxTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("TaxTot"), -1).ToString("#,##0")
+                txtSumInvoiceIncreaseTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("SumInvoiceIncreaseTot"), -1).ToString("#,##0")
+                txtSumInvoiceDecreaseTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("SumInvoiceDecreaseTot"), -1).ToString("#,##0")
+                txtPayableTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("PayableTot"), -1).ToString("#,##0")
 
-                Show_PR_OrderToBuyH_Info(Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("PR_OrderToBuyH_ID"), -1))
+                Show_PR_OrderToBuyH_Info(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DtPR_InvoiceH.Rows(0)("PR_OrderToBuyH_ID"), -1))
             End If
             ' The vendor and supplier codes and names are looked up even when no invoice row was
             ' found, and in that case they use the IDs already held.
@@ -553,13 +553,13 @@ A1:
                 Dim _DT_WH_InputDocH As New DataTable
                 _DT_WH_InputDocH = _WH_InputDocH.Select_By_RowID(_WH_InputDocH_RowID)
                 If _DT_WH_InputDocH.Rows.Count > 0 Then
-                    WH_InputDocH_INFO_.DocNo = Validating.GetNumericValue(_DT_WH_InputDocH.Rows(0)("DocNo"), -1)
-                    WH_InputDocH_INFO_.FDate = Validating.GetStringValue(_DT_WH_InputDocH.Rows(0)("FDate"), "")
-                    WH_InputDocH_INFO_.GN_Person_ID = Validating.GetNumericValue(_DT_WH_InputDocH.Rows(0)("GN_Person_ID"), -1)
-                    WH_InputDocH_INFO_.WH_Fix_InputDocHType_2_ID = Validating.GetNumericValue(_DT_WH_InputDocH.Rows(0)("WH_Fix_InputDocHType_2_ID"), -1)
-                    WH_InputDocH_INFO_.WH_StockClerk_ID = Validating.GetNumericValue(_DT_WH_InputDocH.Rows(0)("WH_StockClerk_ID"), -1)
-                    WH_InputDocH_INFO_.WH_Warehouse_ID = Validating.GetNumericValue(_DT_WH_InputDocH.Rows(0)("WH_Warehouse_ID"), -1)
-                    WH_InputDocH_INFO_.RowDesc = Validating.GetStringValue(_DT_WH_InputDocH.Rows(0)("RowDesc"), "")
+                    WH_InputDocH_INFO_.DocNo = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DT_WH_InputDocH.Rows(0)("DocNo"), -1)
+                    WH_InputDocH_INFO_.FDate = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(_DT_WH_InputDocH.Rows(0)("FDate"), "")
+                    WH_InputDocH_INFO_.GN_Person_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DT_WH_InputDocH.Rows(0)("GN_Person_ID"), -1)
+                    WH_InputDocH_INFO_.WH_Fix_InputDocHType_2_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DT_WH_InputDocH.Rows(0)("WH_Fix_InputDocHType_2_ID"), -1)
+                    WH_InputDocH_INFO_.WH_StockClerk_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DT_WH_InputDocH.Rows(0)("WH_StockClerk_ID"), -1)
+                    WH_InputDocH_INFO_.WH_Warehouse_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(_DT_WH_InputDocH.Rows(0)("WH_Warehouse_ID"), -1)
+                    WH_InputDocH_INFO_.RowDesc = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(_DT_WH_InputDocH.Rows(0)("RowDesc"), "")
 
                 End If
             End If

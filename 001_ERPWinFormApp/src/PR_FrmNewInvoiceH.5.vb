@@ -27,8 +27,8 @@ Partial Public Class PR_FrmNewInvoiceH
             dt = P_oTR_RecPayH.Select_By_RowID(TR_RecPayH_ID)
             If dt.Rows.Count > 0 Then
                 ' Null fields become empty strings, so the label text is still built.
-                Dim FDate As String = Validating.GetStringValue(dt.Rows(0)("FDate"), "")
-                Dim DocNo As String = Validating.GetStringValue(dt.Rows(0)("DocNo"), "")
+                Dim FDate As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FDate"), "")
+                Dim DocNo As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("DocNo"), "")
                 lblTR_RecPayH_Info.Text = "اعلامیه پرداخت شماره " & DocNo & " بتاریخ " & FDate
             End If
             ' Set only when the lookup finishes; the empty Catch leaves it False so the stored
@@ -119,7 +119,7 @@ Partial Public Class PR_FrmNewInvoiceH
 
         Dim SelectedRowID_ As Long
         ' An empty RowID cell gives -1.
-        SelectedRowID_ = Convert.ToInt64(Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells.Item("RowID").Value, -1))
+        SelectedRowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells.Item("RowID").Value, -1))
 
         Dim frm As New PR_FrmNewInvoiceD
         With frm
@@ -149,7 +149,7 @@ Partial Public Class PR_FrmNewInvoiceH
         With frm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.ViewRecord
-            .RowID_ = Convert.ToInt64(Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells.Item("RowID").Value, -1))
+            .RowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells.Item("RowID").Value, -1))
             .ShowDialog()
         End With
 
@@ -209,10 +209,10 @@ Partial Public Class PR_FrmNewInvoiceH
             Dim oWH_InputDocD As New Warehouse.WH_InputDocD(Mytransaction, Cn_)
 
             For Each row As GridEXSelectedItem In Me.GridEX1.SelectedItems
-                Dim RowID_ As Long = Convert.ToInt64(Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1))
+                Dim RowID_ As Long = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1))
 
                 '------------------------------
-                If Not P_oPR_InvoiceD.Delete_(Convert.ToInt64(Validating.GetNumericValue(RowID_, -1))) Then
+                If Not P_oPR_InvoiceD.Delete_(Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID_, -1))) Then
                     Me.GridEX1.MoveTo(row.GetRow)
                     GoTo EndProc
                 End If

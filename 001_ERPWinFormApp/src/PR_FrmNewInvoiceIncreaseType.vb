@@ -103,11 +103,11 @@ Public Class PR_FrmNewInvoiceIncreaseType
         Dim ObjBank As New Purchase.PR_InvoiceIncreaseType()
         ' The cleaned text is written back to the boxes, so the uniqueness check and the save use
         ' exactly what is shown.
-        txtRowName.Text = Validating.GetRemoveExtraBlank(txtRowName.Text.Trim())
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim())
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
 
-        txtRowName.Text = Validating.GetFarsi(txtRowName.Text)
-        txtRowDesc.Text = Validating.GetFarsi(txtRowDesc.Text)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         If txtRowName.Text.Trim() = "" Then
             Msg.Err("نوع اضافات فاکتور خرید را وارد کنید", "خطا")
@@ -145,7 +145,7 @@ Public Class PR_FrmNewInvoiceIncreaseType
             ' Insert_ reports only success, so the new row's id is read back through the unique
             ' identifier made just before it, or -1 if none is found. This local RowID_ hides the
             ' form field, so Me.RowID_ keeps its value.
-            Dim RowID_ As Long = Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("PR_InvoiceIncreaseType", UniqueIdentifier_), -1)
+            Dim RowID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("PR_InvoiceIncreaseType", UniqueIdentifier_), -1)
 
             AC_ucAccountTreeForOtherParts1.OtherParts_RowID = RowID_
             If AC_ucAccountTreeForOtherParts1.Save_Data(Cnn_, Tr_) = False Then GoTo Err_
@@ -212,9 +212,9 @@ Err_:
             DT = Obj_.Select_By_RowID(RowID_)
             ' If no row is found, the fields stay empty and this still counts as success.
             If DT.Rows.Count > 0 Then
-                txtRowName.Text = Validating.GetStringValue(DT.Rows(0).Item("RowName"), "")
-                txtRowDesc.Text = Validating.GetStringValue(DT.Rows(0).Item("RowDesc"), "")
-                chkIsActive.Checked = Validating.GetBooleanValue(DT.Rows(0).Item("IsActive"), False)
+                txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("RowName"), "")
+                txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("RowDesc"), "")
+                chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(DT.Rows(0).Item("IsActive"), False)
             End If
 
             Succeed_ = True

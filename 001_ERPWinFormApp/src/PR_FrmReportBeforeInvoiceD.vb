@@ -284,8 +284,8 @@ Public Class PR_FrmReportBeforeInvoiceD
 
         ' A blank or non-numeric document number becomes -1. Across this form, -1 marks nothing
         ' chosen.
-        Dim DocNo1 As Int64 = Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim DocNo2 As Int64 = Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim DocNo1 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim DocNo2 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
         ' With the filter box unchecked, Both is sent. The date and number values are still passed
         ' as they stand.
         Dim SearchDocs_ As Enums.SearchDocs = Enums.SearchDocs.Both
@@ -312,7 +312,7 @@ Public Class PR_FrmReportBeforeInvoiceD
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' A missing or non-numeric RowID leaves -1, so no row is reselected.
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub SetFastReportDataTable()
         ' The copy keeps RowID in the grid's own table. Find and ShowViewForm still read RowID
@@ -446,7 +446,7 @@ Public Class PR_FrmReportBeforeInvoiceD
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' A missing RowID becomes -1, and that -1 is passed on to the header lookup.
-        Dim BeforeInvoiceD_RowID As Int64 = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim BeforeInvoiceD_RowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         Dim PR_BeforeInvoiceD As New Purchase.PR_BeforeInvoiceD
         Dim BeforeInvoiceH_RowID As Int64 = PR_BeforeInvoiceD.Get_PR_BeforeInvoiceH_ID(BeforeInvoiceD_RowID)
 

@@ -278,8 +278,8 @@ Public Class PR_FrmReportInvoiceReturnD
         Set_current_RowID()
         Dim DbInvoice_Report As New ERP_DatabaseLayer.Purchase.PR_Reports
         ' Empty or non-numeric input becomes -1.
-        Dim DocNo_1 As Int64 = Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim DocNo_2 As Int64 = Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim DocNo_1 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim DocNo_2 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
         ' With the filter unchecked this stays Both. The date and number values are still passed
         ' in either case.
         Dim search_docs_ As Enums.SearchDocs = Enums.SearchDocs.Both
@@ -314,7 +314,7 @@ Public Class PR_FrmReportInvoiceReturnD
         If GridEX1.CurrentRow.RowIndex < 0 Then
             Exit Sub
         End If
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -429,7 +429,7 @@ Public Class PR_FrmReportInvoiceReturnD
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' A missing or non-numeric RowID becomes -1.
-        Dim DocD_ID As Int64 = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim DocD_ID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         Dim dbInvoiceReturn As New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnD
         Dim PR_InvoiceReturnH_ID As Int64 = dbInvoiceReturn.Get_PR_InvoiceReturnH_ID(DocD_ID)
 
@@ -465,7 +465,7 @@ Public Class PR_FrmReportInvoiceReturnD
             Dim dt As DataTable = dbGood.Select_By_RowID(CM_Good_ID_)
             ' If the good is not found, the name box keeps its previous text.
             If dt.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
             End If
         Catch ex As Exception
         End Try

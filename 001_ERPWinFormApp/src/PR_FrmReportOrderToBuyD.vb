@@ -278,8 +278,8 @@ Public Class PR_FrmReportOrderToBuyD
 
         ' Empty or non-numeric text becomes -1. These values are passed even when the search mode
         ' is not by number.
-        Dim DocNo1 As Int64 = Convert.ToInt64(Validating.GetNumericValue(txtDocNo1.Text, -1))
-        Dim DocNo2 As Int64 = Convert.ToInt64(Validating.GetNumericValue(txtDocNo2.Text, -1))
+        Dim DocNo1 As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1))
+        Dim DocNo2 As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1))
         searchMode = SearchDocs.All
         If Me.chkFilter_FDateOrDocNo.Checked Then
             If optDocNo.Checked Then
@@ -304,7 +304,7 @@ Public Class PR_FrmReportOrderToBuyD
         If GridEX1.RowCount < 0 Then Return
         If IsNothing(GridEX1.CurrentRow) Then Return
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
-        current_RowID = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        current_RowID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -398,7 +398,7 @@ Public Class PR_FrmReportOrderToBuyD
         If IsNothing(GridEX1.CurrentRow) Then Return
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
 
-        Dim PR_OrderToBuyD_ID As Int64 = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        Dim PR_OrderToBuyD_ID As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
 
         Dim objclass As New ERP_DatabaseLayer.Purchase.PR_OrderToBuyD()
         ' Grid rows are order lines, but the edit form works on the order header. The line ID is
@@ -442,7 +442,7 @@ Public Class PR_FrmReportOrderToBuyD
             Dim obj_CM_Good As New ERP_DatabaseLayer.CommodityManagement.CM_Good()
             dt = obj_CM_Good.Select_By_RowID(CM_Good_ID_)
             If dt.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
 
             End If
 

@@ -300,8 +300,8 @@ Public Class PR_FrmReportPurchaseOrderD
 
         Dim objR As New ERP_DatabaseLayer.Purchase.PR_Reports()
         ' An empty or non-numeric document number becomes -1.
-        Dim I_DocNo1 As Int64 = Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim I_DocNo2 As Int64 = Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim I_DocNo1 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim I_DocNo2 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
 
         ' Both the date pair and the number pair are always passed. SearchDocs says which pair
         ' applies, and it stays None while the filter checkbox is off.
@@ -341,7 +341,7 @@ Public Class PR_FrmReportPurchaseOrderD
         End If
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        Me.current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Me.current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -461,7 +461,7 @@ Public Class PR_FrmReportPurchaseOrderD
 
         ' The grid rows are order lines, but the view form works on the whole order, so the header
         ' ID is looked up from the line's RowID.
-        Dim PR_PurchaseOrderD_ID As Long = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim PR_PurchaseOrderD_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         Dim obj As New ERP_DatabaseLayer.Purchase.PR_PurchaseOrderD
         Dim PR_PurchaseOrderH_ID As Long = obj.Get_PR_PurchaseOrderH_ID(PR_PurchaseOrderD_ID)
 
@@ -495,7 +495,7 @@ Public Class PR_FrmReportPurchaseOrderD
             Dim obj As New ERP_DatabaseLayer.CommodityManagement.CM_Good
             Dim dt As DataTable = obj.Select_By_RowID(Me.CM_Good_ID_)
             If dt.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = Validating.GetStringValue(dt.Rows(0)("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowName"), "")
             End If
         Catch ex As Exception
 

@@ -146,7 +146,7 @@ Public Class PR_FrmReturnBeforeInvoiceH
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' A blank or non-numeric RowID gives -1, and IsSelected is still set to True.
-        ReturnRowID_ = CType(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
+        ReturnRowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
         IsSelected_ = True
         Me.Close()
 
@@ -195,8 +195,8 @@ Public Class PR_FrmReturnBeforeInvoiceH
 
         Dim obj As New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceH
         ' Empty or non-numeric text becomes -1.
-        DocNo1 = CType(Validating.GetNumericValue(txtDocNo1.Text, -1), Int64)
-        DocNo2 = CType(Validating.GetNumericValue(txtDocNo2.Text, -1), Int64)
+        DocNo1 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1), Int64)
+        DocNo2 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1), Int64)
 
 
         ' With the filter box unchecked, the dates and numbers are still passed but WithoutFilter
@@ -228,7 +228,7 @@ Public Class PR_FrmReturnBeforeInvoiceH
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = CType(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
+        current_RowID = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
     End Sub
     Private Sub SetFastReportDataTable()
 

@@ -208,7 +208,7 @@ Public Class PR_FrmReturnInvoiceH_ForInvoiceReturnH
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' A RowID cell that is not numeric gives -1, yet IsSelected is still set. Callers should
         ' check IsSelected before using ReturnRowID.
-        ReturnRowID_ = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        ReturnRowID_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
         IsSelected_ = True
         Me.Close()
     End Sub
@@ -257,8 +257,8 @@ Public Class PR_FrmReturnInvoiceH_ForInvoiceReturnH
         objInvoiceH = New Purchase.PR_InvoiceH
         ' Empty or non-numeric text becomes -1. Both numbers are passed even when the search is
         ' not by number.
-        DocNo1 = CLng(Validating.GetNumericValue(txtDocNo1.Text, -1))
-        DocNo2 = CLng(Validating.GetNumericValue(txtDocNo2.Text, -1))
+        DocNo1 = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1))
+        DocNo2 = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1))
         ' The result is All unless the filter box is ticked. The date and number ranges are sent
         ' anyway, and SearchType decides which one counts.
         SearchType = ERP_Common.Enums.SearchDocs.All
@@ -282,7 +282,7 @@ Public Class PR_FrmReturnInvoiceH_ForInvoiceReturnH
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        current_RowID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
     End Sub
 
     Private Sub SetFastReportDataTable()

@@ -146,7 +146,7 @@ Public Class PR_FrmReturnOrderToBuyH_ForInvoiceH
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' A missing or non-numeric RowID cell gives -1.
-        ReturnRowID_ = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        ReturnRowID_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
         ' IsSelected becomes True only here. Closing any other way leaves it False and ReturnRowID
         ' at -1, so the caller should check IsSelected first.
         IsSelected_ = True
@@ -197,8 +197,8 @@ Public Class PR_FrmReturnOrderToBuyH_ForInvoiceH
 
         Dim d As New PR_OrderToBuyH
         ' Empty or non-numeric text becomes -1.
-        Dim DocNo1 As Int64 = CLng(Validating.GetNumericValue(txtDocNo1.Text, -1D))
-        Dim DocNo2 As Int64 = CLng(Validating.GetNumericValue(txtDocNo2.Text, -1D))
+        Dim DocNo1 As Int64 = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1D))
+        Dim DocNo2 As Int64 = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1D))
         ' With the filter box unchecked the mode is NoFilter, and the date and number inputs are
         ' still passed. If both options were checked, the number filter would win.
         Dim f As Enums.SearchDocs = Enums.SearchDocs.NoFilter
@@ -228,7 +228,7 @@ Public Class PR_FrmReturnOrderToBuyH_ForInvoiceH
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
+        current_RowID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
     End Sub
 #End Region
     Private Sub SetFastReportDataTable()

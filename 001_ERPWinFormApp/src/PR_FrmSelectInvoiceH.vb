@@ -110,7 +110,7 @@ Public Class PR_FrmSelectInvoiceH
         Select Case e.Column.Key.ToUpper
             Case "RPH_DocNo".ToUpper
 
-                RowID = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+                RowID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
                 Dim o_PR_InvoiceH As New ERP_DatabaseLayer.Purchase.PR_InvoiceH()
                 ' Looks up the payment linked to the invoice. -1 means there is none, and nothing
                 ' opens.
@@ -187,8 +187,8 @@ Public Class PR_FrmSelectInvoiceH
     Private Sub btnGN_Appendix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGN_Appendix.Click
         If GridEX1.RowCount = 0 OrElse IsNothing(GridEX1.CurrentRow) OrElse GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' A row whose RowID is not numeric yields -1, and the attachment form opens with that ID.
-        Dim DocId As Int64 = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
-        Dim DocNo As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("DocNo").Value, "")
+        Dim DocId As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        Dim DocNo As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("DocNo").Value, "")
         '=====================================================================
         Dim Frm As New GN_FrmSelectAppendix()
         With Frm
@@ -315,8 +315,8 @@ Public Class PR_FrmSelectInvoiceH
         Set_current_RowID()
         Dim o_PR_InvoiceH As New ERP_DatabaseLayer.Purchase.PR_InvoiceH
         ' An empty or non-numeric number box becomes -1.
-        Dim DocNo1 As Int64 = Convert.ToInt64(Validating.GetNumericValue(txtDocNo1.Text, -1))
-        Dim DocNo2 As Int64 = Convert.ToInt64(Validating.GetNumericValue(txtDocNo2.Text, -1))
+        Dim DocNo1 As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1))
+        Dim DocNo2 As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1))
         ' Dates and numbers are still passed below, but they apply only if the filter box sets a
         ' search type other than AllDocs.
         Dim SearchType As ERP_Common.Enums.SearchDocs = ERP_Common.Enums.SearchDocs.AllDocs
@@ -345,7 +345,7 @@ Public Class PR_FrmSelectInvoiceH
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        current_RowID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
     End Sub
     ''' <summary>
     ''' Builds the export table. Select_All must return every column named here, because Remove and
@@ -457,7 +457,7 @@ Public Class PR_FrmSelectInvoiceH
 
 
         Dim Edited_RowID As Int64
-        Edited_RowID = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        Edited_RowID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
         Dim o_PR_InvoiceH As New ERP_DatabaseLayer.Purchase.PR_InvoiceH()
         If Not o_PR_InvoiceH.CanEdit(Edited_RowID, True) Then Exit Sub
 
@@ -480,7 +480,7 @@ Public Class PR_FrmSelectInvoiceH
         With FrmView
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View
-            .RowID_ = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            .RowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .Show()
         End With
     End Sub
@@ -498,7 +498,7 @@ Public Class PR_FrmSelectInvoiceH
         ' Every selected invoice is checked before the confirmation is shown. The first one that
         ' cannot be deleted is focused and nothing is removed.
         For Each sel_item In GridEX1.SelectedItems
-            RowID = Convert.ToInt64(Validating.GetNumericValue(sel_item.GetRow().Cells("RowID").Value, -1))
+            RowID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(sel_item.GetRow().Cells("RowID").Value, -1))
             o_PR_InvoiceH = New ERP_DatabaseLayer.Purchase.PR_InvoiceH
             If Not o_PR_InvoiceH.CanDelete(RowID, True) Then
                 GridEX1.MoveTo(sel_item.GetRow())
@@ -538,7 +538,7 @@ Public Class PR_FrmSelectInvoiceH
             Dim PR_InvoiceH As Int64
             Dim WH_InputDocH As Int64
             For Each sel_item In GridEX1.SelectedItems
-                PR_InvoiceH = Convert.ToInt64(Validating.GetNumericValue(sel_item.GetRow().Cells("RowID").Value, -1))
+                PR_InvoiceH = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(sel_item.GetRow().Cells("RowID").Value, -1))
 
                 '--Delete_InputOutPutDoc---------------------------------------------------------------------
                 WH_InputDocH = o_WH_InputDocH.Get_RowID(3, PR_InvoiceH, True)
@@ -558,7 +558,7 @@ Public Class PR_FrmSelectInvoiceH
                     GridEX1.MoveTo(sel_item.GetRow())
                     Exit Try
                 End If
-                If Not o_PR_InvoiceH_Tran.Delete_(Convert.ToInt64(Validating.GetNumericValue(PR_InvoiceH, -1))) Then
+                If Not o_PR_InvoiceH_Tran.Delete_(Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(PR_InvoiceH, -1))) Then
                     GridEX1.MoveTo(sel_item.GetRow())
                     Exit Try
                 End If

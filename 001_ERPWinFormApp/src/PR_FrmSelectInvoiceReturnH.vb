@@ -98,7 +98,7 @@ Public Class PR_FrmSelectInvoiceReturnH
         ' document read-only.
         Select Case e.Column.Key.ToUpper
             Case "RPH_DocNo".ToUpper
-                Dim PR_InvoiceReturnH_ID As Long = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+                Dim PR_InvoiceReturnH_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
                 Dim obj As New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH
                 Dim TR_PR_RecPayH_ID As Long = obj.Get_TR_RecPayH_ID(PR_InvoiceReturnH_ID)
@@ -187,8 +187,8 @@ Public Class PR_FrmSelectInvoiceReturnH
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim RowID As Long = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
-        Dim RowCode As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("DocNo").Value, "")
+        Dim RowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim RowCode As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("DocNo").Value, "")
 
         Dim frm As New GN_FrmSelectAppendix()
 
@@ -328,8 +328,8 @@ Public Class PR_FrmSelectInvoiceReturnH
         Dim obj As New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH
         '-------------------------------
 
-        Dim DocNo1 As Long = Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim DocNo2 As Long = Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim DocNo1 As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim DocNo2 As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
 
         Dim SelectSearchMode_ As SearchDocs = SearchDocs.none
         If chkFilter_FDateOrDocNo.Checked Then
@@ -363,7 +363,7 @@ Public Class PR_FrmSelectInvoiceReturnH
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
 
@@ -497,7 +497,7 @@ Public Class PR_FrmSelectInvoiceReturnH
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
 
-        Dim PR_InvoiceReturnH_ID As Long = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim PR_InvoiceReturnH_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
 
         Dim obj As New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH
@@ -532,7 +532,7 @@ Public Class PR_FrmSelectInvoiceReturnH
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View
             '---------------
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             '---------------
 
             .Show()
@@ -548,7 +548,7 @@ Public Class PR_FrmSelectInvoiceReturnH
         ' row that cannot be deleted and moves the cursor to it, so no partial batch is started.
         For Each SelectedRow As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
             'برگشت ندارد
-            Dim PR_InvoiceReturnH_ID As Long = Validating.GetNumericValue(SelectedRow.GetRow.Cells("RowID").Value, -1)
+            Dim PR_InvoiceReturnH_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(SelectedRow.GetRow.Cells("RowID").Value, -1)
 
             Dim obj As New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH
 
@@ -600,7 +600,7 @@ Public Class PR_FrmSelectInvoiceReturnH
             ' header is deleted only after the documents linked to it are gone.
             For Each SelectedRow As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
                 '---------------------------------------
-                Dim PR_InvoiceReturnH_ID As Long = Validating.GetNumericValue(SelectedRow.GetRow.Cells("RowID").Value, -1)
+                Dim PR_InvoiceReturnH_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(SelectedRow.GetRow.Cells("RowID").Value, -1)
                 '------------------------
                 Dim WH_PR_OutputDocH_ID As Long = objSUS_InvoiceSale.Get_RowID(2, PR_InvoiceReturnH_ID, True)
 
@@ -631,7 +631,7 @@ Public Class PR_FrmSelectInvoiceReturnH
 
 
                 '------------------------
-                If obj.Delete_(Validating.GetNumericValue(PR_InvoiceReturnH_ID, -1)) = False Then
+                If obj.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(PR_InvoiceReturnH_ID, -1)) = False Then
                     GridEX1.MoveTo(SelectedRow.GetRow)
                     Exit Try
                 Else

@@ -238,10 +238,10 @@ Public Class PR_FrmSelectPurchaseOrderH
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Return
 
         ' شماره سفارش
-        Dim PR_PurchaseOrderH_ID As Int64 = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim PR_PurchaseOrderH_ID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
         ' شماره سند برگزیده
-        Dim DocNo_ As String = Validating.GetStringValue(Me.GridEX1.CurrentRow.Cells("DocNo").Value, "")
+        Dim DocNo_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Me.GridEX1.CurrentRow.Cells("DocNo").Value, "")
 
         ' Opened modeless, so the attachment list stays open while this list keeps being used.
         Dim frm As New GN_FrmSelectAppendix
@@ -373,10 +373,10 @@ Public Class PR_FrmSelectPurchaseOrderH
         Dim ObjPOH As New ERP_DatabaseLayer.Purchase.PR_PurchaseOrderH
 
         ' خواندن شماره سند شروع
-        Dim DocNo_1 As Int64 = Validating.GetNumericValue(Me.txtDocNo1.Text, -1)
+        Dim DocNo_1 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.txtDocNo1.Text, -1)
 
         ' خواندن شماره سند پایان
-        Dim DocNo_2 As Int64 = Validating.GetNumericValue(Me.txtDocNo2.Text, -1)
+        Dim DocNo_2 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.txtDocNo2.Text, -1)
 
         ' نوع جستجو
         Dim SearchDocs As ERP_Common.Enums.SearchDocs = ERP_Common.Enums.SearchDocs.All
@@ -419,7 +419,7 @@ Public Class PR_FrmSelectPurchaseOrderH
         If IsNothing(Me.GridEX1.CurrentRow) = True Then Return
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Return
 
-        Me.current_RowID = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Me.current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     ''' <summary>
@@ -570,7 +570,7 @@ Public Class PR_FrmSelectPurchaseOrderH
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' بررسی قفل بودن رکورد انتخاب شده
-        Dim id As Int64 = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim id As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
         ' A locked order is not opened for editing; IsLocked is asked to report the lock itself.
         If Functions.IsLocked(ERP_Common.Enums.GN_Fix_LockedRecordsType.PR_PurchaseOrderH, id, True) = True Then
             Exit Sub
@@ -595,7 +595,7 @@ Public Class PR_FrmSelectPurchaseOrderH
         With frm
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View
-            .RowID_ = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -654,12 +654,12 @@ Public Class PR_FrmSelectPurchaseOrderH
             For Each SelectedRow As Janus.Windows.GridEX.GridEXSelectedItem In Me.GridEX1.SelectedItems
 
                 'شناسه رکورد انتخاب شده
-                Dim PR_PurchaseOrderH_id As Int64 = Validating.GetNumericValue(SelectedRow.GetRow.Cells("RowID").Value, -1)
+                Dim PR_PurchaseOrderH_id As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(SelectedRow.GetRow.Cells("RowID").Value, -1)
 
                 ' The first failed delete moves the cursor to that row and leaves the Try, which
                 ' skips Commit. IsOK then stays False, none of this batch is committed, and the
                 ' stored error is shown.
-                If obj.Delete_(Validating.GetNumericValue(PR_PurchaseOrderH_id, -1)) = True Then
+                If obj.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(PR_PurchaseOrderH_id, -1)) = True Then
                     DeletedCount += 1
 
                 Else

@@ -40,7 +40,8 @@ Public Class AC_AccountFloat
     Public Function Insert_(ByVal AC_AccountFloatGroup_ID_ As Long, _
                             ByVal RowCode_ As String, _
                             ByVal RowName_ As String, _
-                            ByVal RowDesc_ As String _
+                            ByVal RowDesc_ As String, _
+                            Optional ByVal UniqueIdentifierValue_ As String = Nothing _
                             ) As Boolean
         '***************************************
         Dim Result As Boolean = False
@@ -62,7 +63,8 @@ Public Class AC_AccountFloat
                                            RowDesc_, _
                                            InsertedBy_, _
                                            FDateInsert_, _
-                                           FTimeInsert_ _
+                                           FTimeInsert_, _
+                                           UniqueIdentifierValue_ _
                                            }
             '----------------------------------------
             Dim Field_Name_Coma_Separated_For_Insert() = {GN_Company_ID, _
@@ -73,7 +75,8 @@ Public Class AC_AccountFloat
                                                            RowDesc, _
                                                            InsertedBy, _
                                                            FDateInsert, _
-                                                           FTimeInsert _
+                                                           FTimeInsert, _
+                                                           "UniqueIdentifierValue" _
                                                            }
             '----------------------------------------
             Insert_Command = SQL_Builder.Build_Insert_Command(TableName_, Field_Name_Coma_Separated_For_Insert, Key_Value_Pair_Insert)
@@ -184,6 +187,22 @@ Public Class AC_AccountFloat
             Delete_Command.Dispose()
         End Try
         Return Result
+    End Function
+    ''' <summary>The row can be edited while it exists.</summary>
+    Public Function CanEdit(ByVal RowID_ As Long, ByVal IsShowErrMsg_ As Boolean) As Boolean
+        Err_.ClearErr()
+        If Select_By_RowID(RowID_).Rows.Count > 0 Then Return True
+        Err_.ErrDesc = "رکورد انتخاب شده در پایگاه داده یافت نشد، امکان ویرایش وجود ندارد"
+        If IsShowErrMsg_ Then Err_.MsgErr()
+        Return False
+    End Function
+    ''' <summary>The row can be deleted while it exists; the database refuses a row still in use.</summary>
+    Public Function CanDelete(ByVal RowID_ As Long, ByVal IsShowErrMsg_ As Boolean) As Boolean
+        Err_.ClearErr()
+        If Select_By_RowID(RowID_).Rows.Count > 0 Then Return True
+        Err_.ErrDesc = "رکورد انتخاب شده در پایگاه داده یافت نشد، امکان حذف وجود ندارد"
+        If IsShowErrMsg_ Then Err_.MsgErr()
+        Return False
     End Function
     '***************************************
     Public Function Select_By_RowID(ByVal RowID_ As Long) As DataTable

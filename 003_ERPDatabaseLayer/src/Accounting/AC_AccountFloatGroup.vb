@@ -195,6 +195,23 @@ Public Class AC_AccountFloatGroup
 
 #Region " Select  "
 
+    ''' <summary>The row can be edited while it exists.</summary>
+    Public Function CanEdit(ByVal RowID_ As Long, ByVal IsShowErrMsg_ As Boolean) As Boolean
+        Err_.ClearErr()
+        If Select_By_RowID(RowID_).Rows.Count > 0 Then Return True
+        Err_.ErrDesc = "رکورد انتخاب شده در پایگاه داده یافت نشد، امکان ویرایش وجود ندارد"
+        If IsShowErrMsg_ Then Err_.MsgErr()
+        Return False
+    End Function
+    ''' <summary>The row can be deleted while it exists; the database refuses a row still in use.</summary>
+    Public Function CanDelete(ByVal RowID_ As Long, ByVal IsShowErrMsg_ As Boolean) As Boolean
+        Err_.ClearErr()
+        If Select_By_RowID(RowID_).Rows.Count > 0 Then Return True
+        Err_.ErrDesc = "رکورد انتخاب شده در پایگاه داده یافت نشد، امکان حذف وجود ندارد"
+        If IsShowErrMsg_ Then Err_.MsgErr()
+        Return False
+    End Function
+
     Public Function Select_By_RowID(ByVal RowID_ As Long _
             ) As DataTable
 
