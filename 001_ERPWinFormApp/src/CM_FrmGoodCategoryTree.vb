@@ -164,9 +164,9 @@ Public Class CM_FrmGoodCategoryTree
         '----------------------------------
 
         Dim objSelect As New CM_GoodCategory
-        ' AddNodes passes the parent RowID as the second argument, but here it is left out to
-        ' fetch the first level.
-        Dim tblSelect As DataTable = objSelect.Select_All_(0, , "")
+        ' AddNodes passes the parent RowID as the second argument; here -1 fetches the first
+        ' level.
+        Dim tblSelect As DataTable = objSelect.Select_All_(0, -1, "")
 
         ' The bar counts only top-level rows, because descendants added in AddNodes do not advance
         ' it.

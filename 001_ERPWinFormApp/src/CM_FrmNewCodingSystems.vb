@@ -157,7 +157,7 @@ Public Class CM_FrmNewCodingSystems
 
             ' A new GUID is generated for every insert. The active flag is not sent because its
             ' checkbox is hidden in add mode.
-            Dim RowGuid_ As String = General.Functions.Get_UniqueIdentifier.ToString
+            Dim RowGuid_ As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
 
             If CodingSystems_.Insert_(Me.txtRowName.Text, Me.txtRowDesc.Text, RowGuid_) Then
                 tr.Commit()

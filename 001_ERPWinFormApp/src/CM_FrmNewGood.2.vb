@@ -6,7 +6,6 @@ Partial Public Class CM_FrmNewGood
 	Inherits System.Windows.Forms.Form
 
 
-	Public CalledForm_ As Form
 #Region "btn Events"
 
 	Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click

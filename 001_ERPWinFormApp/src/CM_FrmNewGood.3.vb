@@ -197,7 +197,7 @@ Partial Public Class CM_FrmNewGood
                     Dim obj_Good As New CM_Good
                     Dim dt_Good As DataTable = obj_Good.Select_By_RowID(RowID_)
                     If dt_Good.Rows.Count > 0 Then
-                        current_CM_GoodCategory_RowID = CType(Validating.GetNumericValue(dt_Good.Rows(0)("CM_GoodCategory_ID"), -1), Int64)
+                        current_CM_GoodCategory_RowID = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_Good.Rows(0)("CM_GoodCategory_ID"), -1), Int64)
                     End If
 
                     WhereClause = WhereClause & "AND ((IsActive=1) OR (RowID = " & current_CM_GoodCategory_RowID & "))" & vbCrLf
@@ -226,7 +226,7 @@ Partial Public Class CM_FrmNewGood
                     Dim obj_Good As New CM_Good
                     Dim dt_Good As DataTable = obj_Good.Select_By_RowID(RowID_)
                     If dt_Good.Rows.Count > 0 Then
-                        current_CM_MeasureUnit_1_RowID = CType(Validating.GetNumericValue(dt_Good.Rows(0)("CM_MeasureUnit_ID_Main"), -1), Int64)
+                        current_CM_MeasureUnit_1_RowID = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_Good.Rows(0)("CM_MeasureUnit_ID_Main"), -1), Int64)
                     End If
 
                     WhereClause = WhereClause & "AND ((IsActive=1) OR (RowID = " & current_CM_MeasureUnit_1_RowID & "))" & vbCrLf
@@ -266,7 +266,7 @@ Partial Public Class CM_FrmNewGood
                     Dim obj_Good As New CM_Good
                     Dim dt_Good As DataTable = obj_Good.Select_By_RowID(RowID_)
                     If dt_Good.Rows.Count > 0 Then
-                        current_CM_MeasureUnit_2_RowID = CType(Validating.GetNumericValue(dt_Good.Rows(0)("CM_MeasureUnit_ID_Default"), -1), Int64)
+                        current_CM_MeasureUnit_2_RowID = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_Good.Rows(0)("CM_MeasureUnit_ID_Default"), -1), Int64)
                     End If
 
                     WhereClause = WhereClause & "AND ((IsActive=1) OR (RowID = " & current_CM_MeasureUnit_2_RowID & "))" & vbCrLf
@@ -347,7 +347,7 @@ Partial Public Class CM_FrmNewGood
 
         ' Codes rows are identified by CM_CodingSystems_ID rather than RowID, matching the Find
         ' column above.
-        current_RowID_CM_GoodCodes = CType(Validating.GetNumericValue(GridEX_CM_GoodCodes.CurrentRow.Cells("CM_CodingSystems_ID").Value, -1), Int64)
+        current_RowID_CM_GoodCodes = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX_CM_GoodCodes.CurrentRow.Cells("CM_CodingSystems_ID").Value, -1), Int64)
     End Sub
 
 #End Region
@@ -373,7 +373,7 @@ Partial Public Class CM_FrmNewGood
         If IsNothing(GridEX_CM_GoodComponents.CurrentRow) Then Exit Sub
         If GridEX_CM_GoodComponents.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID_CM_GoodComponents = CType(Validating.GetNumericValue(GridEX_CM_GoodComponents.CurrentRow.Cells("RowID").Value, -1), Int64)
+        current_RowID_CM_GoodComponents = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX_CM_GoodComponents.CurrentRow.Cells("RowID").Value, -1), Int64)
     End Sub
 
     ''' <summary>
@@ -399,7 +399,7 @@ Partial Public Class CM_FrmNewGood
             .CalledForm_ = Me
             .FormMode_ = FrmNewEditModes.ModeEdit
 
-            .RowID_ = CType(Validating.GetNumericValue(GridEX_CM_GoodComponents.CurrentRow.Cells("RowID").Value, -1), Int64)
+            .RowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX_CM_GoodComponents.CurrentRow.Cells("RowID").Value, -1), Int64)
 
             .ShowDialog()
         End With
@@ -416,7 +416,7 @@ Partial Public Class CM_FrmNewGood
             .CalledForm_ = Me
             .FormMode_ = FrmNewEditModes.ModeView
 
-            .RowID_ = CType(Validating.GetNumericValue(GridEX_CM_GoodComponents.CurrentRow.Cells("RowID").Value, -1), Int64)
+            .RowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX_CM_GoodComponents.CurrentRow.Cells("RowID").Value, -1), Int64)
 
 
             .ShowDialog()
@@ -463,9 +463,9 @@ Partial Public Class CM_FrmNewGood
             Dim obj As New CM_GoodComponents(Tx, cn)
 
             For Each Row_GridEX As Janus.Windows.GridEX.GridEXSelectedItem In GridEX_CM_GoodComponents.SelectedItems
-                Dim RowID As Int64 = CType(Validating.GetNumericValue(Row_GridEX.GetRow.Cells("RowID").Value, -1), Int64)
+                Dim RowID As Int64 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Row_GridEX.GetRow.Cells("RowID").Value, -1), Int64)
 
-                If obj.Delete_(CType(Validating.GetNumericValue(RowID, -1), Int64)) Then
+                If obj.Delete_(CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID, -1), Int64)) Then
                     Tx_Count += 1
                 Else
                     GridEX_CM_GoodComponents.MoveTo(Row_GridEX.GetRow)
@@ -570,7 +570,7 @@ Partial Public Class CM_FrmNewGood
         If IsNothing(GridEX_CM_GoodMeasureUnits.CurrentRow) Then Exit Sub
         If GridEX_CM_GoodMeasureUnits.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID_CM_GoodMeasureUnits = CType(Validating.GetNumericValue(GridEX_CM_GoodMeasureUnits.CurrentRow.Cells("RowID").Value, -1), Int64)
+        current_RowID_CM_GoodMeasureUnits = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX_CM_GoodMeasureUnits.CurrentRow.Cells("RowID").Value, -1), Int64)
     End Sub
 
     Private Sub ShowNewForm_CM_GoodMeasureUnits()
@@ -591,7 +591,7 @@ Partial Public Class CM_FrmNewGood
             .CalledForm_ = Me
             .FormMode_ = FrmNewEditModes.ModeEdit
 
-            .RowID_ = CType(Validating.GetNumericValue(GridEX_CM_GoodMeasureUnits.CurrentRow.Cells("RowID").Value, -1), Int64)
+            .RowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX_CM_GoodMeasureUnits.CurrentRow.Cells("RowID").Value, -1), Int64)
 
             .ShowDialog()
         End With
@@ -608,7 +608,7 @@ Partial Public Class CM_FrmNewGood
             .CalledForm_ = Me
             .FormMode_ = FrmNewEditModes.ModeView
 
-            .RowID_ = CType(Validating.GetNumericValue(GridEX_CM_GoodMeasureUnits.CurrentRow.Cells("RowID").Value, -1), Int64)
+            .RowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX_CM_GoodMeasureUnits.CurrentRow.Cells("RowID").Value, -1), Int64)
 
 
             .ShowDialog()
@@ -652,9 +652,9 @@ Partial Public Class CM_FrmNewGood
             Dim obj As New CM_GoodMeasureUnits(Tx, cn)
 
             For Each Row_GridEX As Janus.Windows.GridEX.GridEXSelectedItem In GridEX_CM_GoodMeasureUnits.SelectedItems
-                Dim RowID As Int64 = CType(Validating.GetNumericValue(Row_GridEX.GetRow.Cells("RowID").Value, -1), Int64)
+                Dim RowID As Int64 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Row_GridEX.GetRow.Cells("RowID").Value, -1), Int64)
 
-                If obj.Delete_(CType(Validating.GetNumericValue(RowID, -1), Int64)) Then
+                If obj.Delete_(CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID, -1), Int64)) Then
                     Tx_Count += 1
                 Else
                     GridEX_CM_GoodMeasureUnits.MoveTo(Row_GridEX.GetRow)

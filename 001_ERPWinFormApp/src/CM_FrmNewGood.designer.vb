@@ -227,7 +227,7 @@ Partial Class CM_FrmNewGood
         Me.ucfCM_MeasureUnit_2.LostFocusAfterSelect = True
         Me.ucfCM_MeasureUnit_2.Name = "ucfCM_MeasureUnit_2"
         Me.ucfCM_MeasureUnit_2.OrderByField = "RowName"
-        Me.ucfCM_MeasureUnit_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfCM_MeasureUnit_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfCM_MeasureUnit_2.ReturnDesc = ""
         Me.ucfCM_MeasureUnit_2.ReturnId = -1.0R
         Me.ucfCM_MeasureUnit_2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -260,7 +260,7 @@ Partial Class CM_FrmNewGood
         Me.ucfCM_MeasureUnit_1.LostFocusAfterSelect = True
         Me.ucfCM_MeasureUnit_1.Name = "ucfCM_MeasureUnit_1"
         Me.ucfCM_MeasureUnit_1.OrderByField = "RowName"
-        Me.ucfCM_MeasureUnit_1.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfCM_MeasureUnit_1.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfCM_MeasureUnit_1.ReturnDesc = ""
         Me.ucfCM_MeasureUnit_1.ReturnId = -1.0R
         Me.ucfCM_MeasureUnit_1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -295,7 +295,7 @@ Partial Class CM_FrmNewGood
         Me.ucfCM_GoodCategory.LostFocusAfterSelect = True
         Me.ucfCM_GoodCategory.Name = "ucfCM_GoodCategory"
         Me.ucfCM_GoodCategory.OrderByField = "FullRowCode"
-        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfCM_GoodCategory.ReturnCode = ""
         Me.ucfCM_GoodCategory.ReturnDesc = ""
         Me.ucfCM_GoodCategory.ReturnId = -1.0R

@@ -142,7 +142,7 @@ Partial Class CM_FrmNewGoodCategory
         Me.ucfCM_GoodCategory.LostFocusAfterSelect = True
         Me.ucfCM_GoodCategory.Name = "ucfCM_GoodCategory"
         Me.ucfCM_GoodCategory.OrderByField = "RowCodeSort"
-        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code
+        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfCM_GoodCategory.ReturnCode = ""
         Me.ucfCM_GoodCategory.ReturnDesc = ""
         Me.ucfCM_GoodCategory.ReturnId = -1

@@ -139,7 +139,7 @@ Partial Class CM_FrmNewGoodComponents
         Me.ucfCM_MeasureUnit.LostFocusAfterSelect = True
         Me.ucfCM_MeasureUnit.Name = "ucfCM_MeasureUnit"
         Me.ucfCM_MeasureUnit.OrderByField = "RowName"
-        Me.ucfCM_MeasureUnit.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfCM_MeasureUnit.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfCM_MeasureUnit.ReturnDesc = ""
         Me.ucfCM_MeasureUnit.ReturnId = -1.0R
         Me.ucfCM_MeasureUnit.RightToLeft = System.Windows.Forms.RightToLeft.Yes

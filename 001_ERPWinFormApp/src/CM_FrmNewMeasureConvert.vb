@@ -196,7 +196,7 @@ Public Class CM_FrmNewMeasureConvert
             Obj_ = New CommodityManagement.CM_MeasureConvert(tran, cnn)
 
             ' ایجاد مقدار سمت چپ
-            UID1_ = General.Functions.Get_UniqueIdentifier.ToString
+            UID1_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             ' Exit Try skips the Commit, so a failed insert saves nothing from this call.
             If Not Obj_.Insert_(CLng(ucfCM_MeasureUnit_1.ReturnId), CLng(ucfCM_MeasureUnit_2.ReturnId), CDec(Me.txtConvertValue.Text), Me.txtRowDesc.Text, UID1_) Then Exit Try
 
@@ -205,7 +205,7 @@ Public Class CM_FrmNewMeasureConvert
             ' شما کاربر محترم مجبور نباشید که رابطه گرم برابر باشه با دانه را نیز ایجاد کنید
             ' سیستم اینکار را برای شما انجام خواهد داد
             If Not Obj_.IsExist_(CLng(ucfCM_MeasureUnit_2.ReturnId), CLng(ucfCM_MeasureUnit_1.ReturnId)) Then
-                UID2_ = General.Functions.Get_UniqueIdentifier.ToString
+                UID2_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
                 ' Decimal division, for example 1 / 1000 = 0.001. The value cannot be zero because
                 ' validation already rejected it.
                 DVal_ = 1 / CDec(Me.txtConvertValue.Text)

@@ -129,7 +129,7 @@ Public Class CM_FrmNewMeasureGroup
             Dim Tr_ = Cn_.BeginTransaction
             Dim _CM_MeasureGroup As New ERP_DatabaseLayer.CommodityManagement.CM_MeasureGroup(Tr_, Cn_)
 
-            Dim NewID_ As String = General.Functions.Get_UniqueIdentifier.ToString
+            Dim NewID_ As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             ' On False, Exit Try skips Commit, _Res stays False and Err_.MsgErr runs below. The
             ' active flag is not passed because the check box is hidden in new mode.
             If _CM_MeasureGroup.Insert_(txtRowName.Text, txtRowDesc.Text, NewID_) = False Then Exit Try

@@ -13,7 +13,7 @@ Public Class CM_FrmReturnGood
     'datatable for fill grid.
     Private dt_ As New DataTable
 
-    Public FilterGoods_ As CommodityManagement.CM_Good.FilterGoods = CommodityManagement.CM_Good.FilterGoods.All
+    Public FilterGoods_ As CommodityManagement.CM_Good.FilterGoods = CommodityManagement.CM_Good.FilterGoods.نمایش_همه
 
     Private IsShowMaximized_ As Boolean = False
     Public Property IsShowMaximized() As Boolean

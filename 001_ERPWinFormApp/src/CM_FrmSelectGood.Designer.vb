@@ -142,7 +142,7 @@ Partial Class CM_FrmSelectGood
         Me.ucfCM_GoodCategory.LostFocusAfterSelect = True
         Me.ucfCM_GoodCategory.Name = "ucfCM_GoodCategory"
         Me.ucfCM_GoodCategory.OrderByField = "FullRowCode"
-        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code_ASC
+        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfCM_GoodCategory.ReturnCode = ""
         Me.ucfCM_GoodCategory.ReturnDesc = ""
         Me.ucfCM_GoodCategory.ReturnId = -1.0R
@@ -218,7 +218,7 @@ Partial Class CM_FrmSelectGood
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.GridEXDisplayedFields
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

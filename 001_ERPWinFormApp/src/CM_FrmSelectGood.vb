@@ -263,7 +263,7 @@ Public Class CM_FrmSelectGood
         Dim Obj As New ERP_DatabaseLayer.CommodityManagement.CM_Good
         ' The combo index is cast straight to Enums.IsActive, so the item order in the designer
         ' (active, inactive, all) must match that enum's values.
-        dt_ = Obj.Select_All(ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.OnlyIDAndCode, CLng(Me.ucfCM_GoodCategory.ReturnId) _
+        dt_ = Obj.Select_All(ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه, CLng(Me.ucfCM_GoodCategory.ReturnId) _
                      , Enums.BolThreeState.All _
                      , Enums.BolThreeState.All _
                      , CType(cboIsActive_CM_Good.SelectedIndex, Enums.IsActive) _
@@ -287,7 +287,7 @@ Public Class CM_FrmSelectGood
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         'set current RowID
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     ''' <summary>
@@ -388,7 +388,7 @@ Public Class CM_FrmSelectGood
         With New CM_FrmNewGood
             .CalledForm_ = Me
             .FormMode_ = FrmNewEditModes.EditRecord
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -401,7 +401,7 @@ Public Class CM_FrmSelectGood
         With New CM_FrmNewGood
             .CalledForm_ = Me
             .FormMode_ = FrmNewEditModes.ViewRecord
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -438,12 +438,12 @@ Public Class CM_FrmSelectGood
 
             Dim selectedItem As Janus.Windows.GridEX.GridEXSelectedItem
             For Each selectedItem In GridEX1.SelectedItems
-                Dim rowID_ As Long = Validating.GetNumericValue(selectedItem.GetRow.Cells("RowID").Value, -1)
+                Dim rowID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(selectedItem.GetRow.Cells("RowID").Value, -1)
 
                 ' On the first failure, the jump skips Commit. Closing the connection with the
                 ' transaction still open rolls it back, so either all selected goods are deleted
                 ' or none are.
-                If obj.Delete_(CLng(Validating.GetNumericValue(rowID_, -1))) Then
+                If obj.Delete_(CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(rowID_, -1))) Then
                     countDeleted += 1
                 Else
                     ' Moves to the good that failed so the user can see which one stopped the
@@ -524,7 +524,7 @@ jump_:  If cn.State = ConnectionState.Open Then cn.Close()
 
             Dim selectedItem As Janus.Windows.GridEX.GridEXSelectedItem
             For Each selectedItem In GridEX1.SelectedItems
-                Dim rowID_ As Long = Validating.GetNumericValue(selectedItem.GetRow.Cells("RowID").Value, -1)
+                Dim rowID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(selectedItem.GetRow.Cells("RowID").Value, -1)
 
                 If sql.Update_IsActive("CM_Good", rowID_, IsActive__) Then
                     countUpdate += 1

@@ -219,7 +219,7 @@ Partial Class CM_FrmSelectGoodCategory
 		Me.ucfCM_GoodCategory.LostFocusAfterSelect = True
 		Me.ucfCM_GoodCategory.Name = "ucfCM_GoodCategory"
 		Me.ucfCM_GoodCategory.OrderByField = "RowCodeSort"
-		Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+		Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
 		Me.ucfCM_GoodCategory.ReturnCode = ""
 		Me.ucfCM_GoodCategory.ReturnDesc = ""
 		Me.ucfCM_GoodCategory.ReturnId = -1
@@ -245,7 +245,7 @@ Partial Class CM_FrmSelectGoodCategory
 		Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
 		Me.ucWhere1.Name = "ucWhere1"
 		Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-		Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.All
+		Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
 		Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
 		Me.ucWhere1.TabIndex = 13
 		'

@@ -90,7 +90,7 @@ Public Class CM_FrmSelectMeasureGroup
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' -1 when the cell is not numeric.
-        Dim ID As Int64 = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim ID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
         Dim fc As CM_FrmSelectMeasureUnit
         ' Keys are compared in upper case, so the column key's case does not matter.
@@ -233,7 +233,7 @@ Public Class CM_FrmSelectMeasureGroup
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -296,7 +296,7 @@ Public Class CM_FrmSelectMeasureGroup
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.EditMode_
             ' -1 when the RowID cell is not numeric.
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -310,7 +310,7 @@ Public Class CM_FrmSelectMeasureGroup
         With fc
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.ViewMode_
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -342,8 +342,8 @@ Public Class CM_FrmSelectMeasureGroup
             ' moves the grid to that row, so the user sees which record stopped it.
             For Each Row As GridEXSelectedItem In GridEX1.SelectedItems
 
-                Dim RowID As Int64 = Validating.GetNumericValue(Row.GetRow.Cells("RowID").Value, -1)
-                If Obj.Delete_(Validating.GetNumericValue(RowID, -1)) Then
+                Dim RowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Row.GetRow.Cells("RowID").Value, -1)
+                If Obj.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID, -1)) Then
                     Deleted_Record = Deleted_Record + 1
                 Else
                     GridEX1.MoveTo(Row.GetRow)
@@ -409,7 +409,7 @@ Public Class CM_FrmSelectMeasureGroup
             ' and moves to it.
             For Each Row As GridEXSelectedItem In GridEX1.SelectedItems
 
-                Dim RowID As Int64 = Validating.GetNumericValue(Row.GetRow.Cells("RowID").Value, -1)
+                Dim RowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Row.GetRow.Cells("RowID").Value, -1)
                 If Obj.Update_IsActive("CM_MeasureGroup", RowID, IsActive__) Then
                     Updated_Record = Updated_Record + 1
                 Else
@@ -445,7 +445,7 @@ Public Class CM_FrmSelectMeasureGroup
         Try
             ' Restores the filter index saved by SaveSettings when the form closed.
             Me.cboIsActive_CM_MeasureGroup.SelectedIndex = Settings_cboIsActive.Default.cboIsActive_CM_MeasureGroup
-            SetDatagridviewStyle(Me.GridEX1)
+            ClsGeneral.SetDatagridviewStyle(Me.GridEX1)
         Catch ex As Exception
 
         End Try

@@ -136,7 +136,7 @@ Partial Class CM_FrmSelectMeasureUnit
         Me.ucfCM_MeasureGroup.LostFocusAfterSelect = True
         Me.ucfCM_MeasureGroup.Name = "ucfCM_MeasureGroup"
         Me.ucfCM_MeasureGroup.OrderByField = "RowName"
-        Me.ucfCM_MeasureGroup.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.OrderBy_Field
+        Me.ucfCM_MeasureGroup.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfCM_MeasureGroup.ReturnDesc = ""
         Me.ucfCM_MeasureGroup.ReturnId = -1.0R
         Me.ucfCM_MeasureGroup.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -209,7 +209,7 @@ Partial Class CM_FrmSelectMeasureUnit
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.In_GridEX
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

@@ -264,7 +264,7 @@ Public Class CM_FrmSelectMeasureUnit
 #Region "Form CURD Methods---------------------------------------------------------------"
     Private Sub ShowNewForm()
 
-        If General.Functions.IsAccess(67002, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(67002, True) = False Then Exit Sub
 
         Dim obj_Form As New CM_FrmNewMeasureUnit
         With obj_Form
@@ -279,7 +279,7 @@ Public Class CM_FrmSelectMeasureUnit
     End Sub
     Private Sub ShowEditForm()
 
-        If General.Functions.IsAccess(68002, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(68002, True) = False Then Exit Sub
 
         If GridEX1.RowCount = 0 Then
             Exit Sub
@@ -325,7 +325,7 @@ Public Class CM_FrmSelectMeasureUnit
         End With
     End Sub
     Private Sub DeleteRecord()
-        If General.Functions.IsAccess(69002, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(69002, True) = False Then Exit Sub
 
         Dim Count_Selected As Integer = GridEX1.SelectedItems.Count
         If Count_Selected = 0 Then Exit Sub
@@ -388,7 +388,7 @@ ExitPoint:
     End Sub
     Private Sub Update_IsActive(ByVal IsActive__ As Boolean)
         ' Switching rows on or off needs the same permission as editing.
-        If General.Functions.IsAccess(68002, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(68002, True) = False Then Exit Sub
 
         Dim Count_Selected As Integer = GridEX1.SelectedItems.Count
         If Count_Selected = 0 Then Exit Sub

@@ -96,7 +96,7 @@ Partial Public Class GN_FrmMainERP
     ''' call creates a new window and shows it modelessly, so repeated clicks open several
     ''' independent copies.
     ''' </summary>
-    Private Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTest.Click
         Dim frm As New FrmInfoElneLio
         frm.Show()
     End Sub

@@ -183,10 +183,10 @@ Partial Class GN_FrmMainERP
         Me.Timer_NewVersion.Enabled = True
         Me.Timer_NewVersion.Interval = 150000
         '
-        'Timer_InfoRahkar
+        'Timer_InfoFendebex
         '
-        Me.Timer_InfoRahkar.Enabled = True
-        Me.Timer_InfoRahkar.Interval = 120000
+        Me.Timer_InfoFendebex.Enabled = True
+        Me.Timer_InfoFendebex.Interval = 120000
         '
         'Panel_Ads
         '

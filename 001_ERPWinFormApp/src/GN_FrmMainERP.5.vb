@@ -7,7 +7,7 @@ Partial Public Class GN_FrmMainERP
 
 #Region "TR"
     'TR_FrmSelectBankTransaction_Pay
-    Private Sub mnuTR_FrmSelectBankTransaction_Pay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmSelectBankTransaction_Pay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmSelectBankTransaction_Pay.Click
         ' Like every handler in these subsystem regions, this click only forwards to
         ' GN_FormManager. The choice between creating a new window and reusing an open one is
         ' never made here, so changes to how a screen opens belong in the manager method. This
@@ -17,220 +17,220 @@ Partial Public Class GN_FrmMainERP
     End Sub
 
     'TR_FrmNewBankTransaction_Rec
-    Private Sub mnuTR_FrmNewBankTransaction_Rec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmNewBankTransaction_Rec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmNewBankTransaction_Rec.Click
         ' Receive and pay screens go through separate manager methods. Renaming one side therefore
         ' never affects the other.
         General.GN_FormManager.TR_FrmNewBankTransaction_Rec_Show()
     End Sub
 
     'TR_FrmNewBankTransaction_Pay
-    Private Sub mnuTR_FrmNewBankTransaction_Pay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmNewBankTransaction_Pay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmNewBankTransaction_Pay.Click
         General.GN_FormManager.TR_FrmNewBankTransaction_Pay_Show()
     End Sub
 
     'TR_FrmSelectBankToBank
-    Private Sub mnuTR_FrmSelectBankToBank_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmSelectBankToBank_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmSelectBankToBank.Click
         General.GN_FormManager.TR_FrmSelectBankToBank_Show()
     End Sub
 
     'TR_FrmNewBankToBank
-    Private Sub mnuTR_FrmNewBankToBank_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmNewBankToBank_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmNewBankToBank.Click
         General.GN_FormManager.TR_FrmNewBankToBank_Show()
     End Sub
 
     'TR_FrmSelectCofferToCoffer
-    Private Sub mnuTR_FrmSelectCofferToCoffer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmSelectCofferToCoffer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmSelectCofferToCoffer.Click
         General.GN_FormManager.TR_FrmSelectCofferToCoffer_Show()
     End Sub
 
     'TR_FrmNewCofferToCoffer
-    Private Sub mnuTR_FrmNewCofferToCoffer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmNewCofferToCoffer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmNewCofferToCoffer.Click
         General.GN_FormManager.TR_FrmNewCofferToCoffer_Show()
     End Sub
 
     'TR_FrmSelectDraft
-    Private Sub mnuTR_FrmSelectDraft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmSelectDraft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmSelectDraft.Click
         General.GN_FormManager.TR_FrmSelectDraft_Show()
     End Sub
 
     'TR_FrmNewDraft
-    Private Sub mnuTR_FrmNewDraft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmNewDraft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmNewDraft.Click
         General.GN_FormManager.TR_FrmNewDraft_Show()
     End Sub
 
     'TR_FrmNewBankTransaction_2_Pay
-    Private Sub mnuTR_FrmNewBankTransaction_2_Pay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmNewBankTransaction_2_Pay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmNewBankTransaction_2_Pay.Click
         ' The "_2" variants have their own manager methods, apart from the plain bank-transaction
         ' ones above. A change to one set does not carry over to the other.
         General.GN_FormManager.TR_FrmNewBankTransaction_2_Pay_Show()
     End Sub
 
     'TR_FrmNewBankTransaction_2_Rec
-    Private Sub mnuTR_FrmNewBankTransaction_2_Rec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmNewBankTransaction_2_Rec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmNewBankTransaction_2_Rec.Click
         General.GN_FormManager.TR_FrmNewBankTransaction_2_Rec_Show()
     End Sub
 
     'TR_FrmSelectBankTransaction_2_Rec
-    Private Sub mnuTR_FrmSelectBankTransaction_2_Rec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmSelectBankTransaction_2_Rec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmSelectBankTransaction_2_Rec.Click
         General.GN_FormManager.TR_FrmSelectBankTransaction_2_Rec_Show()
     End Sub
 
     'TR_FrmSelectBankTransaction_2_Pay
-    Private Sub mnuTR_FrmSelectBankTransaction_2_Pay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmSelectBankTransaction_2_Pay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmSelectBankTransaction_2_Pay.Click
         General.GN_FormManager.TR_FrmSelectBankTransaction_2_Pay_Show()
     End Sub
 
     'TR_FrmSelectBankBill
-    Private Sub mnuTR_FrmSelectBankBill_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmSelectBankBill_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmSelectBankBill.Click
         ' The bank bill list and its three contrast screens each call a distinct manager method.
         ' Adding a fourth variant means adding both a handler here and a manager method.
         General.GN_FormManager.TR_FrmSelectBankBill_Show()
     End Sub
 
     'TR_FrmSelectBankBillContrast
-    Private Sub mnuTR_FrmSelectBankBillContrast_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmSelectBankBillContrast_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmSelectBankBillContrast.Click
         General.GN_FormManager.TR_FrmSelectBankBillContrast_Show()
     End Sub
 
     'TR_FrmSelectBankBillContrast_2
-    Private Sub mnuTR_FrmSelectBankBillContrast_2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmSelectBankBillContrast_2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmSelectBankBillContrast_2.Click
         General.GN_FormManager.TR_FrmSelectBankBillContrast_2_Show()
     End Sub
 
     'TR_FrmSelectBankBillContrast_3
-    Private Sub mnuTR_FrmSelectBankBillContrast_3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmSelectBankBillContrast_3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmSelectBankBillContrast_3.Click
         General.GN_FormManager.TR_FrmSelectBankBillContrast_3_Show()
     End Sub
 
 #End Region
 #Region "WH"
     'WH_FrmNewInputDocH
-    Private Sub mnuWH_FrmNewInputDocH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuWH_FrmNewInputDocH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWH_FrmNewInputDocH.Click
         ' The warehouse handlers follow the same delegation pattern. None of them passes an
         ' argument, so each screen opens with no context from this window.
         General.GN_FormManager.WH_FrmNewInputDocH_Show()
     End Sub
 
     'WH_FrmSelectInputDocH
-    Private Sub mnuWH_FrmSelectInputDocH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuWH_FrmSelectInputDocH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWH_FrmSelectInputDocH.Click
         General.GN_FormManager.WH_FrmSelectInputDocH_Show()
     End Sub
 
     'WH_FrmNewOutputDocH
-    Private Sub mnuWH_FrmNewOutputDocH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuWH_FrmNewOutputDocH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWH_FrmNewOutputDocH.Click
         General.GN_FormManager.WH_FrmNewOutputDocH_Show()
     End Sub
 
     'WH_FrmSelectOutputDocH
-    Private Sub mnuWH_FrmSelectOutputDocH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuWH_FrmSelectOutputDocH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWH_FrmSelectOutputDocH.Click
         General.GN_FormManager.WH_FrmSelectOutputDocH_Show()
     End Sub
 
     'WH_FrmNewRequestFromWarehouseH
-    Private Sub mnuWH_FrmNewRequestFromWarehouseH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuWH_FrmNewRequestFromWarehouseH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWH_FrmNewRequestFromWarehouseH.Click
         General.GN_FormManager.WH_FrmNewRequestFromWarehouseH_Show()
     End Sub
 
     'WH_FrmSelectRequestFromWarehouseH
-    Private Sub mnuWH_FrmSelectRequestFromWarehouseH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuWH_FrmSelectRequestFromWarehouseH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWH_FrmSelectRequestFromWarehouseH.Click
         General.GN_FormManager.WH_FrmSelectRequestFromWarehouseH_Show()
     End Sub
 
 #End Region
 #Region "PR"
     'PR_FrmNewRequestForPurchaseH
-    Private Sub mnuPR_FrmNewRequestForPurchaseH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPR_FrmNewRequestForPurchaseH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPR_FrmNewRequestForPurchaseH.Click
         ' The purchasing handlers delegate in the same way. The accept screen for request lines
         ' below has its own manager method and is not reached through the request list.
         General.GN_FormManager.PR_FrmNewRequestForPurchaseH_Show()
     End Sub
 
     'PR_FrmSelectRequestForPurchaseH
-    Private Sub mnuPR_FrmSelectRequestForPurchaseH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPR_FrmSelectRequestForPurchaseH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPR_FrmSelectRequestForPurchaseH.Click
         General.GN_FormManager.PR_FrmSelectRequestForPurchaseH_Show()
     End Sub
 
     'PR_FrmNewRequestForPurchaseD_Accept
-    Private Sub mnuPR_FrmNewRequestForPurchaseD_Accept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPR_FrmNewRequestForPurchaseD_Accept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPR_FrmNewRequestForPurchaseD_Accept.Click
         General.GN_FormManager.PR_FrmNewRequestForPurchaseD_Accept_Show()
     End Sub
 
     'PR_FrmNewPurchaseOrderH
-    Private Sub mnuPR_FrmNewPurchaseOrderH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPR_FrmNewPurchaseOrderH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPR_FrmNewPurchaseOrderH.Click
         General.GN_FormManager.PR_FrmNewPurchaseOrderH_Show()
     End Sub
 
     'PR_FrmSelectPurchaseOrderH
-    Private Sub mnuPR_FrmSelectPurchaseOrderH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPR_FrmSelectPurchaseOrderH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPR_FrmSelectPurchaseOrderH.Click
         General.GN_FormManager.PR_FrmSelectPurchaseOrderH_Show()
     End Sub
 
     'PR_FrmNewBeforeInvoiceH
-    Private Sub mnuPR_FrmNewBeforeInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPR_FrmNewBeforeInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPR_FrmNewBeforeInvoiceH.Click
         General.GN_FormManager.PR_FrmNewBeforeInvoiceH_Show()
     End Sub
 
     'PR_FrmSelectBeforeInvoiceH
-    Private Sub mnuPR_FrmSelectBeforeInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPR_FrmSelectBeforeInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPR_FrmSelectBeforeInvoiceH.Click
         General.GN_FormManager.PR_FrmSelectBeforeInvoiceH_Show()
     End Sub
 
     'PR_FrmNewOrderToBuyH
-    Private Sub mnuPR_FrmNewOrderToBuyH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPR_FrmNewOrderToBuyH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPR_FrmNewOrderToBuyH.Click
         General.GN_FormManager.PR_FrmNewOrderToBuyH_Show()
     End Sub
 
     'PR_FrmSelectOrderToBuyH
-    Private Sub mnuPR_FrmSelectOrderToBuyH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPR_FrmSelectOrderToBuyH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPR_FrmSelectOrderToBuyH.Click
         General.GN_FormManager.PR_FrmSelectOrderToBuyH_Show()
     End Sub
 
     'PR_FrmNewInvoiceH
-    Private Sub mnuPR_FrmNewInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPR_FrmNewInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPR_FrmNewInvoiceH.Click
         General.GN_FormManager.PR_FrmNewInvoiceH_Show()
     End Sub
 
     'PR_FrmSelectInvoiceH
-    Private Sub mnuPR_FrmSelectInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPR_FrmSelectInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPR_FrmSelectInvoiceH.Click
         General.GN_FormManager.PR_FrmSelectInvoiceH_Show()
     End Sub
 
     'PR_FrmNewInvoiceReturnH
-    Private Sub mnuPR_FrmNewInvoiceReturnH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPR_FrmNewInvoiceReturnH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPR_FrmNewInvoiceReturnH.Click
         General.GN_FormManager.PR_FrmNewInvoiceReturnH_Show()
     End Sub
 
     'PR_FrmSelectInvoiceReturnH
-    Private Sub mnuPR_FrmSelectInvoiceReturnH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPR_FrmSelectInvoiceReturnH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPR_FrmSelectInvoiceReturnH.Click
         General.GN_FormManager.PR_FrmSelectInvoiceReturnH_Show()
     End Sub
 
 #End Region
 #Region "SL"
     'SL_FrmNewPriceListH
-    Private Sub mnuSL_FrmNewPriceListH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSL_FrmNewPriceListH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSL_FrmNewPriceListH.Click
         ' The sales handlers delegate in the same way as the purchasing ones, with separate
         ' methods for price lists, pre-invoices, invoices and returns.
         General.GN_FormManager.SL_FrmNewPriceListH_Show()
     End Sub
 
     'SL_FrmSelectPriceListH
-    Private Sub mnuSL_FrmSelectPriceListH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSL_FrmSelectPriceListH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSL_FrmSelectPriceListH.Click
         General.GN_FormManager.SL_FrmSelectPriceListH_Show()
     End Sub
 
     'SL_FrmNewBeforeInvoiceH
-    Private Sub mnuSL_FrmNewBeforeInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSL_FrmNewBeforeInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSL_FrmNewBeforeInvoiceH.Click
         General.GN_FormManager.SL_FrmNewBeforeInvoiceH_Show()
     End Sub
 
     'SL_FrmSelectBeforeInvoiceH
-    Private Sub mnuSL_FrmSelectBeforeInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSL_FrmSelectBeforeInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSL_FrmSelectBeforeInvoiceH.Click
         General.GN_FormManager.SL_FrmSelectBeforeInvoiceH_Show()
     End Sub
 
     'SL_FrmNewInvoiceH
-    Private Sub mnuSL_FrmNewInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSL_FrmNewInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSL_FrmNewInvoiceH.Click
         General.GN_FormManager.SL_FrmNewInvoiceH_Show()
     End Sub
 
@@ -395,19 +395,19 @@ Partial Public Class GN_FrmMainERP
 #End Region
 #Region "TR"
     'TR_FrmReportMojodiBank
-    Private Sub mnuTR_FrmReportMojodiBank_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmReportMojodiBank_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmReportMojodiBank.Click
         ' This second TR region holds report entries. Like the first TR region, its handlers have
         ' no Handles clause.
         General.GN_FormManager.TR_FrmReportMojodiBank_Show()
     End Sub
 
     'TR_FrmReportMojodiCoffer
-    Private Sub mnuTR_FrmReportMojodiCoffer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmReportMojodiCoffer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmReportMojodiCoffer.Click
         General.GN_FormManager.TR_FrmReportMojodiCoffer_Show()
     End Sub
 
     'TR_FrmReportBillPerson
-    Private Sub mnuTR_FrmReportBillPerson_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTR_FrmReportBillPerson_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTR_FrmReportBillPerson.Click
         General.GN_FormManager.TR_FrmReportBillPerson_Show()
     End Sub
 #End Region
@@ -537,7 +537,7 @@ Partial Public Class GN_FrmMainERP
     End Sub
 
     'WF_FrmCartable
-    Private Sub mnuWF_FrmCartable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuWF_FrmCartable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWF_FrmCartable.Click
         ' This route opens the form through GN_FormManager, while tolCartable_Click opens the same
         ' form type directly through My.Forms and sets its MDI parent itself. A change to how this
         ' form opens must be made on both paths.
@@ -582,14 +582,14 @@ Partial Public Class GN_FrmMainERP
 #End Region
 #Region "Help"
     'Exit
-    Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExit.Click
         ' Closing this window also closes its MDI children, and each child receives its own
         ' FormClosing first. A child that cancels can keep the main window open.
         Me.Close()
     End Sub
 
     'About
-    Private Sub btnSoftwareName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSoftwareName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSoftwareName.Click
         ' ApplyLanguage runs on every click before the dialog is shown. The About text therefore
         ' follows the current language setting, even if it changed after an earlier opening.
         About.ApplyLanguage()
@@ -597,7 +597,7 @@ Partial Public Class GN_FrmMainERP
     End Sub
 
     'About
-    Private Sub btnSoftwareVersion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSoftwareVersion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSoftwareVersion.Click
         ' Does the same as btnSoftwareName_Click, so both buttons open the same About dialog.
         About.ApplyLanguage()
         About.ShowDialog()
@@ -731,23 +731,23 @@ Partial Public Class GN_FrmMainERP
 #End Region
 #Region "Window Menu"
 
-    Private Sub tolArrangeIcons_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tolArrangeIcons_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tolArrangeIcons.Click
         ' ArrangeIcons only lines up minimized children along the bottom of the MDI area. Open
         ' child windows do not move.
         Me.LayoutMdi(MdiLayout.ArrangeIcons)
     End Sub
 
-    Private Sub tolTileVertical_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tolTileVertical_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tolTileVertical.Click
         ' TileVertical places the child windows side by side, each taking the full height of the
         ' MDI area.
         Me.LayoutMdi(MdiLayout.TileVertical)
     End Sub
-    Private Sub tolTileHorizontal_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tolTileHorizontal_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tolTileHorizontal.Click
         ' TileHorizontal stacks the child windows top to bottom, each taking the full width.
         Me.LayoutMdi(MdiLayout.TileHorizontal)
     End Sub
 
-    Private Sub tolCascade_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tolCascade_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tolCascade.Click
         ' Cascade overlaps the child windows with offset title bars so each one stays reachable.
         Me.LayoutMdi(MdiLayout.Cascade)
     End Sub
@@ -758,7 +758,7 @@ Partial Public Class GN_FrmMainERP
         tolWindows.Expanded = True
     End Sub
 
-    Private Sub tolCloseAll_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tolCloseAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tolCloseAll.Click
         ' MdiChildren returns an array built at the moment of the call. Forms that close during
         ' the loop therefore do not change the sequence being walked.
         Dim ChildForm As Form
@@ -773,7 +773,7 @@ Partial Public Class GN_FrmMainERP
 #End Region
 #Region "Tools Tab"
 
-    Private Sub tolAppGraphicalSetting_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tolAppGraphicalSetting_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tolAppGraphicalSetting.Click
         ' My.Forms returns the project's default instance. Repeated clicks reuse the same window
         ' while it is open, and a new one is created only after the previous one has been closed
         ' and disposed.
@@ -789,7 +789,7 @@ Partial Public Class GN_FrmMainERP
         FRM = Nothing
     End Sub
 
-    Private Sub tolCalculator_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tolCalculator_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tolCalculator.Click
 
         Try
             ' A bare program name is resolved by the shell through its normal search, which
@@ -801,7 +801,7 @@ Partial Public Class GN_FrmMainERP
 
     End Sub
 
-    Private Sub tolOnScreenKeyboard_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tolOnScreenKeyboard_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tolOnScreenKeyboard.Click
         Try
             ' Starts the on-screen keyboard the same way as the calculator, with errors ignored.
             System.Diagnostics.Process.Start("osk.exe")
@@ -809,7 +809,7 @@ Partial Public Class GN_FrmMainERP
         End Try
     End Sub
 
-    Private Sub tolMagnifier_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tolMagnifier_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tolMagnifier.Click
         Try
             ' Starts the magnifier the same way, with errors ignored.
             System.Diagnostics.Process.Start("magnify.exe")
@@ -817,7 +817,7 @@ Partial Public Class GN_FrmMainERP
         End Try
     End Sub
 
-    Private Sub tolCartable_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tolCartable_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tolCartable.Click
         ' Uses the My.Forms default instance, so a second click brings the existing cartable
         ' forward instead of opening another one.
         Dim FRM As WF_FrmCartable = My.Forms.WF_FrmCartable
@@ -850,7 +850,7 @@ Partial Public Class GN_FrmMainERP
     End Sub
 
 
-    Private Sub tolShowDockBar_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tolShowDockBar_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tolShowDockBar.Click
         ' Each click inverts the current visibility, so the result depends only on whether the
         ' panel was visible before the click.
         Panel_TreeView.Visible = Not Panel_TreeView.Visible

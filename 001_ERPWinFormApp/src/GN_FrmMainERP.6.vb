@@ -3,12 +3,10 @@ Imports WelmeviaLibrary
 Partial Public Class GN_FrmMainERP
     Inherits System.Windows.Forms.Form
 
-    Private Const RT As String = "RT"
-    Private Const MN As String = "MN"
 
 #Region "event"
 
-    Private Sub tolMenues_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tolMenues_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolMenues.Click
 
         Dim FormName = "GN_FrmMenu_ERP"
 
@@ -40,7 +38,7 @@ Partial Public Class GN_FrmMainERP
 
     End Sub
 
-    Private Sub tolMenues_AC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tolMenues_AC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolMenues_AC.Click
 
 
         Dim FormName = "GN_FrmMenu_AC"
@@ -76,7 +74,7 @@ Partial Public Class GN_FrmMainERP
 
     End Sub
 
-    Private Sub tolMenues_TR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tolMenues_TR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolMenues_TR.Click
 
         Dim FormName = "GN_FrmMenu_TR"
 
@@ -106,7 +104,7 @@ Partial Public Class GN_FrmMainERP
 
     End Sub
 
-    Private Sub tolMenues_SC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tolMenues_SC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolMenues_SC.Click
 
         Dim FormName = "GN_FrmMenu_SC"
 
@@ -136,7 +134,7 @@ Partial Public Class GN_FrmMainERP
 
     End Sub
 
-    Private Sub tolMenues_GN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tolMenues_GN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolMenues_GN.Click
 
 
         Dim FormName = "GN_FrmMenu_GN"
@@ -167,7 +165,7 @@ Partial Public Class GN_FrmMainERP
 
     End Sub
 
-    Private Sub tolMenues_HO_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tolMenues_HO_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolMenues_HO.Click
 
 
         Dim FormName = "GN_FrmMenu_HO"
@@ -200,7 +198,7 @@ Partial Public Class GN_FrmMainERP
 
     End Sub
 
-    Private Sub tolMenues_WH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tolMenues_WH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolMenues_WH.Click
 
 
         Dim FormName = "GN_FrmMenu_WH"
@@ -233,7 +231,7 @@ Partial Public Class GN_FrmMainERP
 
     End Sub
 
-    Private Sub tolMenues_PR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tolMenues_PR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolMenues_PR.Click
 
 
         Dim FormName = "GN_FrmMenu_PR"
@@ -298,7 +296,7 @@ Partial Public Class GN_FrmMainERP
 
     End Sub
 
-    Private Sub tolMenues_CM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tolMenues_CM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolMenues_CM.Click
 
         Dim FormName = "GN_FrmMenu_CM"
         Dim fm As GN_FrmMenu = Nothing
@@ -328,7 +326,7 @@ Partial Public Class GN_FrmMainERP
     End Sub
 
 
-    Private Sub tolMenues_WF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tolMenues_WF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolMenues_WF.Click
 
 
         Dim FormName = "GN_FrmMenu_WF"
@@ -561,7 +559,7 @@ Partial Public Class GN_FrmMainERP
 
     End Function
 
-    Private Sub TreeView1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TreeView1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TreeView1.KeyDown
 
         Try
 
@@ -591,7 +589,7 @@ Partial Public Class GN_FrmMainERP
 
     End Sub
 
-    Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
 
     End Sub
 
@@ -599,7 +597,7 @@ Partial Public Class GN_FrmMainERP
     End Sub
 
 
-    Private Sub TreeView1_NodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs)
+    Private Sub TreeView1_NodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeView1.NodeMouseDoubleClick
 
         Try
 
@@ -721,6 +719,24 @@ ExitLoop:
 
         Me.Timer_InfoFendebex.Stop()
         Me.Timer_InfoFendebex.Enabled = False
+
+    End Sub
+
+    Private Sub Timer_StartInternetCommunication_Tick(sender As System.Object, e As System.EventArgs) Handles Timer_StartInternetCommunication.Tick
+
+        Me.Timer_StartInternetCommunication.Stop()
+
+        If PublicVariables.CurrentBrand = Enums.Brands.Ixbelia Then Exit Sub
+
+        Me.Timer_SiteView.Start()
+
+    End Sub
+
+    Private Sub Timer_SiteView_Tick(sender As System.Object, e As System.EventArgs) Handles Timer_SiteView.Tick
+
+        Me.Timer_SiteView.Stop()
+
+        ShowAds()
 
     End Sub
 

@@ -37,7 +37,7 @@ Partial Public Class GN_FrmMainERP
         ' When GetSySCode_AC is False the whole block is skipped. Nothing here sets its items to
         ' False, so they keep whatever Visible value they had before this call. The same holds for
         ' every module block below.
-        If GetSysCode.GetSySCode_AC = True Then
+        If ERP_Common.GetSysCode.GetSySCode_AC = True Then
             ' The header code 101100 is the first six digits of every item code in this block. For
             ' example, mnuAccountGroup is 101100 followed by the three-digit index 100, and the
             ' last item, mnuAC_FrmSelectAcceptDocLevel, ends in 109.
@@ -56,7 +56,7 @@ Partial Public Class GN_FrmMainERP
         End If
         ' Treasury setup items run only when GetSySCode_TR is True. Their codes extend the
         ' header's 102100 with indexes 100 to 106.
-        If GetSysCode.GetSySCode_TR = True Then
+        If ERP_Common.GetSysCode.GetSySCode_TR = True Then
             mnuBaseInfo_Treasury.Visible = Functions.IsAccessMenue(102100, False)
             mnuBankAccount.Visible = Functions.IsAccessMenue(102100100, False)
             mnuChequeBook.Visible = Functions.IsAccessMenue(102100101, False)
@@ -77,7 +77,7 @@ Partial Public Class GN_FrmMainERP
         ' The workflow block mixes three code forms under one flag: a two-digit header code 70, a
         ' six-digit list code 700100, and 902, which is numbered like the ungated 900 and 901 but
         ' runs only when GetSySCode_WF is True.
-        If GetSysCode.GetSySCode_WF = True Then
+        If ERP_Common.GetSysCode.GetSySCode_WF = True Then
             mnuBaseInfo_WF.Visible = Functions.IsAccessMenue(70, False)
             mnuWF_FrmSelectWorkflow.Visible = Functions.IsAccessMenue(700100, False)
             mnuWF_FrmCartable.Visible = Functions.IsAccessMenue(902, False)
@@ -112,7 +112,7 @@ Partial Public Class GN_FrmMainERP
 
         ' Warehouse setup runs only under GetSySCode_WH. Its header 202100 prefixes item codes
         ' 202100100 to 202100102.
-        If GetSysCode.GetSySCode_WH = True Then
+        If ERP_Common.GetSysCode.GetSySCode_WH = True Then
             mnuBaseInfo_WH.Visible = Functions.IsAccessMenue(202100, False)
             mnuWH_FrmSelectWarehouseType.Visible = Functions.IsAccessMenue(202100100, False)
             mnuWH_FrmSelectWarehouse.Visible = Functions.IsAccessMenue(202100101, False)
@@ -122,7 +122,7 @@ Partial Public Class GN_FrmMainERP
 
         ' Purchasing setup runs only under GetSySCode_PR. All its item codes start with the
         ' header's 203100.
-        If GetSysCode.GetSySCode_PR = True Then
+        If ERP_Common.GetSysCode.GetSySCode_PR = True Then
             mnuBaseInfo_PR.Visible = Functions.IsAccessMenue(203100, False)
             ' Codes here do not follow line order: this category-type entry uses 203100104 while
             ' the person entry after it uses 203100100. Because each code is bound to its item,
@@ -142,7 +142,7 @@ Partial Public Class GN_FrmMainERP
         ' Sales setup runs only under GetSySCode_SL. Codes 204100100 to 204100109 extend the
         ' header 204100, alternating between category-type and person entries for customers and
         ' marketers.
-        If GetSysCode.GetSySCode_SL = True Then
+        If ERP_Common.GetSysCode.GetSySCode_SL = True Then
             mnuBaseInfo_SL.Visible = Functions.IsAccessMenue(204100, False)
             mnuGN_FrmSelectPersonCategoryType_Customer.Visible = Functions.IsAccessMenue(204100100, False)
             mnuGN_FrmSelectPerson_PersonType_Customer.Visible = Functions.IsAccessMenue(204100101, False)
@@ -157,7 +157,7 @@ Partial Public Class GN_FrmMainERP
 
         End If
 
-        If GetSysCode.GetSySCode_BN = True Then
+        If ERP_Common.GetSysCode.GetSySCode_BN = True Then
 
         End If
 
@@ -166,7 +166,7 @@ Partial Public Class GN_FrmMainERP
         ' Within a module, the middle three digits pick the section. For accounting, setup is
         ' 101100, operations 101101 and reports 101102; treasury follows the same scheme with
         ' 102100, 102101 and 102102.
-        If GetSysCode.GetSySCode_AC = True Then
+        If ERP_Common.GetSysCode.GetSySCode_AC = True Then
             mnuOperation_AC.Visible = Functions.IsAccessMenue(101101, False)
             mnuDocH_New.Visible = Functions.IsAccessMenue(101101100, False)
             mnuDocH_Edit.Visible = Functions.IsAccessMenue(101101101, False)
@@ -177,7 +177,7 @@ Partial Public Class GN_FrmMainERP
         ' Treasury operation items run only when GetSySCode_TR is True. The nine-digit codes
         ' 102101100 to 102101113 cover the entry groups, and twelve-digit codes cover the forms
         ' inside them.
-        If GetSysCode.GetSySCode_TR = True Then
+        If ERP_Common.GetSysCode.GetSySCode_TR = True Then
             mnuOperation_TR.Visible = Functions.IsAccessMenue(102101, False)
             mnuChequePay.Visible = Functions.IsAccessMenue(102101100, False)
             mnuChecqueRec.Visible = Functions.IsAccessMenue(102101101, False)
@@ -267,7 +267,7 @@ Partial Public Class GN_FrmMainERP
         End If
         ' Warehouse operations run only under GetSySCode_WH. Codes 202101100 to 202101105 pair a
         ' new-document entry with a select entry for input, output and request documents.
-        If GetSysCode.GetSySCode_WH = True Then
+        If ERP_Common.GetSysCode.GetSySCode_WH = True Then
             mnuOperation_WH.Visible = Functions.IsAccessMenue(202101, False)
             mnuWH_FrmNewInputDocH.Visible = Functions.IsAccessMenue(202101100, False)
             mnuWH_FrmSelectInputDocH.Visible = Functions.IsAccessMenue(202101101, False)
@@ -278,7 +278,7 @@ Partial Public Class GN_FrmMainERP
         End If
         ' Purchasing operations run only under GetSySCode_PR. Codes 203101100 to 203101112 run in
         ' document order from purchase request to invoice return, mostly as new-then-select pairs.
-        If GetSysCode.GetSySCode_PR = True Then
+        If ERP_Common.GetSysCode.GetSySCode_PR = True Then
             mnuOperation_PR.Visible = Functions.IsAccessMenue(203101, False)
             mnuPR_FrmNewRequestForPurchaseH.Visible = Functions.IsAccessMenue(203101100, False)
             mnuPR_FrmSelectRequestForPurchaseH.Visible = Functions.IsAccessMenue(203101101, False)
@@ -298,7 +298,7 @@ Partial Public Class GN_FrmMainERP
         End If
         ' Sales operations run only under GetSySCode_SL, with new and select pairs for price
         ' lists, pre-invoices, invoices and returns coded 204101100 to 204101107.
-        If GetSysCode.GetSySCode_SL = True Then
+        If ERP_Common.GetSysCode.GetSySCode_SL = True Then
             mnuOperation_SL.Visible = Functions.IsAccessMenue(204101, False)
             mnuSL_FrmNewPriceListH.Visible = Functions.IsAccessMenue(204101100, False)
             mnuSL_FrmSelectPriceListH.Visible = Functions.IsAccessMenue(204101101, False)
@@ -313,7 +313,7 @@ Partial Public Class GN_FrmMainERP
 
         ' This is the third item driven by code 10, together with the setup and operation entries.
         mnuReport_FRM.Visible = Functions.IsAccessMenue(10, False)
-        If GetSysCode.GetSySCode_AC = True Then
+        If ERP_Common.GetSysCode.GetSySCode_AC = True Then
 
             ' The accounting report header 101102 is followed by three group codes, 101102100 to
             ' 101102102. The lines after them use twelve-digit codes under those groups.
@@ -359,7 +359,7 @@ Partial Public Class GN_FrmMainERP
         End If
         ' Treasury reports run only under GetSySCode_TR. The header 102102 prefixes the bank and
         ' coffer balance and person bill reports at 100 to 102.
-        If GetSysCode.GetSySCode_TR = True Then
+        If ERP_Common.GetSysCode.GetSySCode_TR = True Then
             mnuReport_TR.Visible = Functions.IsAccessMenue(102102, False)
             mnuTR_FrmReportMojodiBank.Visible = Functions.IsAccessMenue(102102100, False)
             mnuTR_FrmReportMojodiCoffer.Visible = Functions.IsAccessMenue(102102101, False)
@@ -368,7 +368,7 @@ Partial Public Class GN_FrmMainERP
         End If
         ' Warehouse reports run only under GetSySCode_WH. The header is 202102, and the items
         ' 202102100 to 202102104 each report on one stock or document kind.
-        If GetSysCode.GetSySCode_WH = True Then
+        If ERP_Common.GetSysCode.GetSySCode_WH = True Then
             mnuReport_WH.Visible = Functions.IsAccessMenue(202102, False)
 
             mnuWH_FrmReportStock.Visible = Functions.IsAccessMenue(202102100, False)
@@ -380,7 +380,7 @@ Partial Public Class GN_FrmMainERP
         End If
         ' Purchasing reports run only under GetSySCode_PR. Codes 203102100 to 203102105 follow the
         ' same document order as the purchasing operations above.
-        If GetSysCode.GetSySCode_PR = True Then
+        If ERP_Common.GetSysCode.GetSySCode_PR = True Then
             mnuReport_PR.Visible = Functions.IsAccessMenue(203102, False)
             mnuPR_FrmReportRequestForPurchaseD.Visible = Functions.IsAccessMenue(203102100, False)
             mnuPR_FrmReportPurchaseOrderD.Visible = Functions.IsAccessMenue(203102101, False)
@@ -393,7 +393,7 @@ Partial Public Class GN_FrmMainERP
         ' Sales reports run only under GetSySCode_SL. They use 204102 and its items 100 to 103,
         ' the last module-guarded block, so items of sales, purchasing or any other absent module
         ' keep their prior Visible state.
-        If GetSysCode.GetSySCode_SL = True Then
+        If ERP_Common.GetSysCode.GetSySCode_SL = True Then
             mnuReport_SL.Visible = Functions.IsAccessMenue(204102, False)
             mnuSL_FrmReportPriceListD.Visible = Functions.IsAccessMenue(204102100, False)
             mnuSL_FrmReportBeforeInvoiceD.Visible = Functions.IsAccessMenue(204102101, False)

@@ -225,9 +225,9 @@ Public Class PR_FrmNewInvoiceD
 
         Select Case FormMode_
             Case FrmNewEditModes.Add
-                If CanInsert(True) = False Then Return False
+                If GN_Validation.CanInsert(True) = False Then Return False
             Case FrmNewEditModes.Edit
-                If CanEdit(True) = False Then Return False
+                If GN_Validation.CanEdit(True) = False Then Return False
         End Select
 
         If CM_Good_ID_ = -1 Then
@@ -299,7 +299,7 @@ Public Class PR_FrmNewInvoiceD
                              ucmUnitPrice.Value, txtRowDesc.Text, UniqueIdentifier_) = False Then Exit Try
 
             Dim PR_InvoiceD_RowID_ As Long
-            PR_InvoiceD_RowID_ = Get_RowID_By_UniqueIdentifier("PR_InvoiceD", UniqueIdentifier_)
+            PR_InvoiceD_RowID_ = Functions.Get_RowID_By_UniqueIdentifier("PR_InvoiceD", UniqueIdentifier_)
 
             'INSERT Data In Accounting
             Dim GN_AppSetting As New GN_AppSetting
@@ -311,7 +311,7 @@ Public Class PR_FrmNewInvoiceD
                 ' The accounting entry is dated with the header's date, not with today's date.
                 UpdateHeaderDate = PR_Header.Get_FDate(PR_InvoiceH_ID_)
                 If AC_AutoDoc.Create_AutoDoc(PR_InvoiceH_ID_, UpdateHeaderDate _
-                    , AC_Fix_AutoDoc.Buy_NewLine, GN_Fix_Systems.PR_System) = False Then Exit Try
+                    , ERP_Common.Enums.AC_Fix_AutoDoc.Buy_NewLine, ERP_Common.Enums.GN_Fix_Systems.PR_System) = False Then Exit Try
             End If
 
             Trans.Commit()
@@ -365,7 +365,7 @@ Public Class PR_FrmNewInvoiceD
                 Dim UpdateHeaderDate As String = PR_Header.Get_FDate(PR_InvoiceH_ID_)
                 ' Editing a line rebuilds the header's automatic entry with the same kind used for
                 ' a new line.
-                If AC_AutoDoc.Create_AutoDoc(PR_InvoiceH_ID_, UpdateHeaderDate, AC_Fix_AutoDoc.Buy_NewLine, GN_Fix_Systems.PR_System) = False Then Exit Try
+                If AC_AutoDoc.Create_AutoDoc(PR_InvoiceH_ID_, UpdateHeaderDate, ERP_Common.Enums.AC_Fix_AutoDoc.Buy_NewLine, ERP_Common.Enums.GN_Fix_Systems.PR_System) = False Then Exit Try
             End If
 
             Trans.Commit()

@@ -130,7 +130,7 @@ Partial Public Class PR_FrmNewInvoiceH
         ' The access check runs only for new invoices. Edits are gated by the CanEdit checks in
         ' Validating_.
         If FormMode_ = Enums.FrmNewEditModes.NewMode Then
-            If Not General.Functions.IsAccess(59013, True) Then Exit Sub
+            If Not ERP_DatabaseLayer.General.Functions.IsAccess(59013, True) Then Exit Sub
         End If
         If Not Validating_() Then Exit Sub
 
@@ -330,7 +330,7 @@ Partial Public Class PR_FrmNewInvoiceH
             _Tr = _Cn.BeginTransaction
             ' The new row is found afterwards by this unique identifier, because Insert_ does not
             ' return its RowID.
-            Dim _NewUniqueIdentifier As String = General.Functions.Get_UniqueIdentifier.ToString
+            Dim _NewUniqueIdentifier As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             Dim _PR_InvoiceH As New PR_InvoiceH(_Tr, _Cn)
 
             If _PR_InvoiceH.Insert_(ucfPR_AccDocPatternType_InvoiceH.ReturnId,
@@ -342,7 +342,7 @@ Partial Public Class PR_FrmNewInvoiceH
                                   txtRowDesc.Text,
                                   _NewUniqueIdentifier) = False Then GoTo A1
 
-            Dim _Return_PR_InvoiceH_Id As Long = General.Functions.Get_RowID_By_UniqueIdentifier("PR_InvoiceH", _NewUniqueIdentifier)
+            Dim _Return_PR_InvoiceH_Id As Long = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("PR_InvoiceH", _NewUniqueIdentifier)
             ' RowID_ must be set before the steps below, because the receipt and the accounting
             ' document are linked to it.
             RowID_ = _Return_PR_InvoiceH_Id
@@ -351,7 +351,7 @@ Partial Public Class PR_FrmNewInvoiceH
             Dim _Type_IsWH_AutoDocWith_PR_InvoiceH As Boolean = _GN_AppSetting.Get_IsWH_AutoDocWith_PR_InvoiceH
 
             If _Type_IsWH_AutoDocWith_PR_InvoiceH Then
-                Dim _NewUniqueIdentifier_WH_InputDocH As String = General.Functions.Get_UniqueIdentifier.ToString
+                Dim _NewUniqueIdentifier_WH_InputDocH As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
                 Dim _WH_InputDocH As New WH_InputDocH(_Tr, _Cn)
 
                 If _WH_InputDocH.Insert_(3,

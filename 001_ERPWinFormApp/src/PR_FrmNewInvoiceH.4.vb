@@ -192,7 +192,7 @@ Partial Public Class PR_FrmNewInvoiceH
         If Not IsAC_AutoDoc_ Then
             Dim AC_DocH_ID_ As Long = -1
 
-            Const AC_Fix_AutoDoc_ As AC_Fix_AutoDoc = ERP_Common.Enums.AC_Fix_AutoDoc.PR_Invoice
+            Const AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc = ERP_Common.Enums.AC_Fix_AutoDoc.PR_Invoice
             Dim AC_DocD_DB As New AC_DocD
             AC_DocH_ID_ = AC_DocD_DB.Get_AC_DocH_ID(AC_Fix_AutoDoc_, RowID_)
             If AC_DocH_ID_ <> -1 Then
@@ -455,8 +455,8 @@ Partial Public Class PR_FrmNewInvoiceH
 
 
             If IsAC_AutoDoc_ Then
-                Const AC_Fix_AutoDoc_ As AC_Fix_AutoDoc = ERP_Common.Enums.AC_Fix_AutoDoc.PR_Invoice
-                Const GN_Fix_Systems_ As GN_Fix_Systems = ERP_Common.Enums.GN_Fix_Systems.Purchase
+                Const AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc = ERP_Common.Enums.AC_Fix_AutoDoc.PR_Invoice
+                Const GN_Fix_Systems_ As ERP_Common.Enums.GN_Fix_Systems = ERP_Common.Enums.GN_Fix_Systems.Purchase
                 Dim AC_AutoDoc_DB As New AC_AutoDoc(SqlTrans, SqlConn)
                 ' The voucher date is taken from the on-screen date, not from the stored header.
                 If Not AC_AutoDoc_DB.Create_AutoDoc(RowID_, ucFDate.Value, AC_Fix_AutoDoc_, GN_Fix_Systems_) Then Exit Try
@@ -500,8 +500,8 @@ Partial Public Class PR_FrmNewInvoiceH
 
 
             If IsAC_AutoDoc_ Then
-                Const AC_Fix_AutoDoc_ As AC_Fix_AutoDoc = ERP_Common.Enums.AC_Fix_AutoDoc.PR_Invoice
-                Const GN_Fix_Systems_ As GN_Fix_Systems = ERP_Common.Enums.GN_Fix_Systems.Purchase
+                Const AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc = ERP_Common.Enums.AC_Fix_AutoDoc.PR_Invoice
+                Const GN_Fix_Systems_ As ERP_Common.Enums.GN_Fix_Systems = ERP_Common.Enums.GN_Fix_Systems.Purchase
                 Dim AC_AutoDoc_DB As New AC_AutoDoc(SqlTrans, SqlConn)
                 If Not AC_AutoDoc_DB.Create_AutoDoc(RowID_, ucFDate.Value, AC_Fix_AutoDoc_, GN_Fix_Systems_) Then Exit Try
             End If
@@ -557,8 +557,8 @@ Partial Public Class PR_FrmNewInvoiceH
 
 
             If IsAC_AutoDoc_ Then
-                Const AC_Fix_AutoDoc_ As AC_Fix_AutoDoc = ERP_Common.Enums.AC_Fix_AutoDoc.PR_Invoice
-                Const GN_Fix_Systems_ As GN_Fix_Systems = ERP_Common.Enums.GN_Fix_Systems.Purchase
+                Const AC_Fix_AutoDoc_ As ERP_Common.Enums.AC_Fix_AutoDoc = ERP_Common.Enums.AC_Fix_AutoDoc.PR_Invoice
+                Const GN_Fix_Systems_ As ERP_Common.Enums.GN_Fix_Systems = ERP_Common.Enums.GN_Fix_Systems.Purchase
                 Dim AC_AutoDoc_DB As New AC_AutoDoc(SqlTrans, SqlConn)
                 If Not AC_AutoDoc_DB.Create_AutoDoc(RowID_, ucFDate.Value, AC_Fix_AutoDoc_, GN_Fix_Systems_) Then Exit Try
             End If

@@ -138,14 +138,14 @@ Public Class PR_FrmNewInvoiceIncreaseType
             ' committed together or not at all.
             Dim Obj_ As New Purchase.PR_InvoiceIncreaseType(Tr_, Cnn_)
 
-            Dim UniqueIdentifier_ As String = General.Functions.Get_UniqueIdentifier().ToString()
+            Dim UniqueIdentifier_ As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
             ' A failed step jumps to Err_ past Commit, which leaves the transaction uncommitted
             ' before the connection closes.
             If Obj_.Insert_(txtRowName.Text, txtRowDesc.Text, UniqueIdentifier_) = False Then GoTo Err_
             ' Insert_ reports only success, so the new row's id is read back through the unique
             ' identifier made just before it, or -1 if none is found. This local RowID_ hides the
             ' form field, so Me.RowID_ keeps its value.
-            Dim RowID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("PR_InvoiceIncreaseType", UniqueIdentifier_), -1)
+            Dim RowID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("PR_InvoiceIncreaseType", UniqueIdentifier_), -1)
 
             AC_ucAccountTreeForOtherParts1.OtherParts_RowID = RowID_
             If AC_ucAccountTreeForOtherParts1.Save_Data(Cnn_, Tr_) = False Then GoTo Err_

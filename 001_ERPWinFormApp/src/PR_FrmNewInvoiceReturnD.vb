@@ -306,8 +306,8 @@ Public Class PR_FrmNewInvoiceReturnD
             If IsAC_AutoDoc_PR = True Then
                 Dim AC_AutoDoc_ As New AC_AutoDoc(Tr, Cnn)
                 Dim InvoiceHDate As String = PR_InvoiceReturnH_.Get_FDate(PR_InvoiceReturnH_ID_)
-                If AC_AutoDoc_.Create_AutoDoc(PR_InvoiceReturnH_ID_, InvoiceHDate, AC_Fix_AutoDoc.برگشت_از_خرید,
-                                              GN_Fix_Systems.Purchase) = False Then GoTo Line_End
+                If AC_AutoDoc_.Create_AutoDoc(PR_InvoiceReturnH_ID_, InvoiceHDate, ERP_Common.Enums.AC_Fix_AutoDoc.برگشت_از_خرید,
+                                              ERP_Common.Enums.GN_Fix_Systems.Purchase) = False Then GoTo Line_End
             End If
 
             Tr.Commit()
@@ -360,8 +360,8 @@ Line_End:
             If IsAC_AutoDoc_PR = True Then
                 Dim AC_AutoDoc_ As New AC_AutoDoc(Tr, Cnn)
                 Dim InvoiceHDate As String = PR_InvoiceReturnH_.Get_FDate(PR_InvoiceReturnH_ID_)
-                If AC_AutoDoc_.Create_AutoDoc(PR_InvoiceReturnH_ID_, InvoiceHDate, AC_Fix_AutoDoc.برگشت_از_خرید,
-                                              GN_Fix_Systems.Purchase) = False Then GoTo Line_End
+                If AC_AutoDoc_.Create_AutoDoc(PR_InvoiceReturnH_ID_, InvoiceHDate, ERP_Common.Enums.AC_Fix_AutoDoc.برگشت_از_خرید,
+                                              ERP_Common.Enums.GN_Fix_Systems.Purchase) = False Then GoTo Line_End
             End If
             Tr.Commit()
             RetVal = True

@@ -210,10 +210,10 @@ Public Class PR_FrmNewPurchaseOrderD
         ' Permission is checked before any field, so a user without rights gets no field errors.
         Select Case FormMode_
             Case Enums.FrmNewEditModes.NEW_
-                If CanInsert(True) = False Then Return False
+                If GN_Validation.CanInsert(True) = False Then Return False
                 Exit Select
             Case Enums.FrmNewEditModes.EDIT_
-                If CanEdit(True) = False Then Return False
+                If GN_Validation.CanEdit(True) = False Then Return False
                 Exit Select
         End Select
 

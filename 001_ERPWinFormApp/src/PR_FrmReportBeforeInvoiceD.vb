@@ -183,7 +183,7 @@ Public Class PR_FrmReportBeforeInvoiceD
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID()
-                    Dim GN_Person_GN_Fix_PersonType_ As New General.GN_Person_GN_Fix_PersonType
+                    Dim GN_Person_GN_Fix_PersonType_ As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
                     txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = GN_Person_GN_Fix_PersonType_.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                     txtGN_Person_ID_N_Vendor.Text = GN_Person_GN_Fix_PersonType_.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
@@ -207,7 +207,7 @@ Public Class PR_FrmReportBeforeInvoiceD
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID()
-                    Dim GN_Person_GN_Fix_PersonType_ As New General.GN_Person_GN_Fix_PersonType
+                    Dim GN_Person_GN_Fix_PersonType_ As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
                     txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = GN_Person_GN_Fix_PersonType_.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                     txtGN_Person_ID_N_Supplier.Text = GN_Person_GN_Fix_PersonType_.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If

@@ -160,7 +160,7 @@ Public Class PR_FrmReturnInvoiceH
                 ' cancelling keeps the previous vendor.
                 If .IsSelected = True Then
                     GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
-                    Dim ins_GN_Person_GN_Fix_PersonType As New General.GN_Person_GN_Fix_PersonType
+                    Dim ins_GN_Person_GN_Fix_PersonType As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
                     txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = ins_GN_Person_GN_Fix_PersonType.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                     txtGN_Person_ID_N_Vendor.Text = ins_GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
@@ -187,7 +187,7 @@ Public Class PR_FrmReturnInvoiceH
                 ' Cancelling the picker keeps the previous supplier.
                 If .IsSelected = True Then
                     GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID
-                    Dim ins_GN_Person_GN_Fix_PersonType As New General.GN_Person_GN_Fix_PersonType
+                    Dim ins_GN_Person_GN_Fix_PersonType As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
                     txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = ins_GN_Person_GN_Fix_PersonType.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                     txtGN_Person_ID_N_Supplier.Text = ins_GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If

@@ -161,7 +161,7 @@ Public Class PR_FrmReturnInvoiceH_ForInvoiceReturnH
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
-                    Dim objPersonType As New General.GN_Person_GN_Fix_PersonType
+                    Dim objPersonType As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
                     txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = objPersonType.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                     txtGN_Person_ID_N_Vendor.Text = objPersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
@@ -185,7 +185,7 @@ Public Class PR_FrmReturnInvoiceH_ForInvoiceReturnH
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID
-                    Dim objPersonType As New General.GN_Person_GN_Fix_PersonType
+                    Dim objPersonType As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
                     txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = objPersonType.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                     txtGN_Person_ID_N_Supplier.Text = objPersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If

@@ -164,7 +164,7 @@ Public Class PR_FrmReturnInvoiceH_ForWH_InputDocH
                 ' If the lookup is cancelled, the previous vendor filter is kept.
                 If .IsSelected = True Then
                     GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
-                    Dim clsPer As New General.GN_Person_GN_Fix_PersonType
+                    Dim clsPer As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
                     Me.txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = clsPer.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                     Me.txtGN_Person_ID_N_Vendor.Text = clsPer.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
@@ -187,7 +187,7 @@ Public Class PR_FrmReturnInvoiceH_ForWH_InputDocH
 
                 If .IsSelected = True Then
                     GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID
-                    Dim clsPer As New General.GN_Person_GN_Fix_PersonType
+                    Dim clsPer As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
                     Me.txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = clsPer.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                     Me.txtGN_Person_ID_N_Supplier.Text = clsPer.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If

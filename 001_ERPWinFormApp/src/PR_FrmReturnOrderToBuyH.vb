@@ -169,7 +169,7 @@ Public Class PR_FrmReturnOrderToBuyH
                     ' If the picker closes without a selection, the previous vendor filter is
                     ' kept.
                     GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
-                    Dim n As General.GN_Person_GN_Fix_PersonType = New General.GN_Person_GN_Fix_PersonType()
+                    Dim n As ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType = New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType()
                     txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = n.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                     txtGN_Person_ID_N_Vendor.Text = n.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If

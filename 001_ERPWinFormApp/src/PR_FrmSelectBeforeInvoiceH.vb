@@ -269,9 +269,9 @@ Public Class PR_FrmSelectBeforeInvoiceH
         With Me.UcGridToolBar1
             ' The user's RowID is added to the key, so the grid-settings key differs per user. The
             ' report key is the same for all users.
-            .UniqName = Me.Name & CurrentUserInfo_.RowID.ToString
+            .UniqName = Me.Name & ERP_Common.PublicVariables.CurrentUserInfo_.RowID.ToString
             .UniqNameReport = Me.Name
-            .ConnectionString = CnString
+            .ConnectionString = ERP_Common.PublicVariables.CnString
         End With
 
         ' A neutral clause, so the where condition always starts with "and".
@@ -528,9 +528,9 @@ Public Class PR_FrmSelectBeforeInvoiceH
         Dim IsDone As Boolean = False
         ' The shared error holder is cleared before the run, so the message shown on failure
         ' belongs to this attempt.
-        PublicVariables.Err_.ClearErr()
+        ERP_Common.PublicVariables.Err_.ClearErr()
 
-        Dim cn As New SqlClient.SqlConnection(PublicVariables.CnString)
+        Dim cn As New SqlClient.SqlConnection(ERP_Common.PublicVariables.CnString)
         Dim DelRecCount As Integer = 0
         With Me.ProgressBarItem1
             .Visible = True
@@ -582,7 +582,7 @@ Public Class PR_FrmSelectBeforeInvoiceH
                 WelmeviaLibrary.Msg.Info("تعداد " & DelRecCount.ToString & " رکورد حذف گردید ")
             End If
         Else
-            PublicVariables.Err_.MsgErr()
+            ERP_Common.PublicVariables.Err_.MsgErr()
         End If
         Me.ProgressBarItem1.Visible = False
     End Sub

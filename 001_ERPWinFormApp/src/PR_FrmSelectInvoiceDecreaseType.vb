@@ -148,7 +148,7 @@ Public Class PR_FrmSelectInvoiceDecreaseType
     End Sub
 
     Private Sub btnBatchUpdateAccountTree_ForOtherParts_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBatchUpdateAccountTree_ForOtherParts.Click
-        If IsAccess(62001, True) = False Then Exit Sub
+        If Functions.IsAccess(62001, True) = False Then Exit Sub
         ' Needs at least one selected row and a valid current row before the dialog opens.
         If GridEX1.RowCount = 0 Then Exit Sub
         If GridEX1.SelectedItems.Count = 0 Then Exit Sub
@@ -247,14 +247,14 @@ Public Class PR_FrmSelectInvoiceDecreaseType
         UcGridToolBar1.DataTableChart = dt
     End Sub
     Private Sub ShowNewForm()
-        If IsAccess(59006, True) = False Then Exit Sub
+        If Functions.IsAccess(59006, True) = False Then Exit Sub
         With New PR_FrmNewInvoiceDecreaseType
             .CalledForm_ = Me
             .Show()
         End With
     End Sub
     Private Sub ShowEditForm()
-        If IsAccess(60006, True) = False Then Exit Sub
+        If Functions.IsAccess(60006, True) = False Then Exit Sub
         If GridEX1.RowCount = 0 Then Exit Sub
         If GridEX1.CurrentRow Is Nothing Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
@@ -280,7 +280,7 @@ Public Class PR_FrmSelectInvoiceDecreaseType
         End With
     End Sub
     Private Sub DeleteRecord()
-        If IsAccess(61006, True) = False Then Exit Sub
+        If Functions.IsAccess(61006, True) = False Then Exit Sub
 
         ' Works on the selected rows, not the current row.
         Dim n As Int32 = GridEX1.SelectedItems.Count
@@ -355,7 +355,7 @@ Exit_Try:
     End Sub
     Private Sub Update_IsActive(ByVal IsActive__ As Boolean)
         ' Switching active state needs the same access code as editing.
-        If IsAccess(60006, True) = False Then Exit Sub
+        If Functions.IsAccess(60006, True) = False Then Exit Sub
         Dim n As Int32 = GridEX1.SelectedItems.Count
         If n = 0 Then Exit Sub
         Dim msg_ As String = ""

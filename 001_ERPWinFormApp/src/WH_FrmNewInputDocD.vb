@@ -77,7 +77,7 @@ Public Class WH_FrmNewInputDocD
         Try
             Dim Frm As New CM_FrmReturnGood
             With Frm
-                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.All_Goods
+                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
                 If .IsSelected = True Then
                     CM_Good_ID_ = .ReturnRowID

@@ -189,7 +189,7 @@ Partial Class WH_FrmNewInputDocH
         Me.ucfWH_Fix_InputDocHType_2.LostFocusAfterSelect = True
         Me.ucfWH_Fix_InputDocHType_2.Name = "ucfWH_Fix_InputDocHType_2"
         Me.ucfWH_Fix_InputDocHType_2.OrderByField = "RowID"
-        Me.ucfWH_Fix_InputDocHType_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowID
+        Me.ucfWH_Fix_InputDocHType_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Fix_InputDocHType_2.ReturnDesc = ""
         Me.ucfWH_Fix_InputDocHType_2.ReturnId = -1
         Me.ucfWH_Fix_InputDocHType_2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -233,7 +233,7 @@ Partial Class WH_FrmNewInputDocH
         Me.ucfWH_Fix_InputDocHType.LostFocusAfterSelect = True
         Me.ucfWH_Fix_InputDocHType.Name = "ucfWH_Fix_InputDocHType"
         Me.ucfWH_Fix_InputDocHType.OrderByField = "RowID"
-        Me.ucfWH_Fix_InputDocHType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowID
+        Me.ucfWH_Fix_InputDocHType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Fix_InputDocHType.ReturnDesc = ""
         Me.ucfWH_Fix_InputDocHType.ReturnId = -1
         Me.ucfWH_Fix_InputDocHType.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -277,7 +277,7 @@ Partial Class WH_FrmNewInputDocH
         Me.ucfWH_Warehouse.LostFocusAfterSelect = True
         Me.ucfWH_Warehouse.Name = "ucfWH_Warehouse"
         Me.ucfWH_Warehouse.OrderByField = "RowName"
-        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowID
+        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Warehouse.ReturnDesc = ""
         Me.ucfWH_Warehouse.ReturnId = -1
         Me.ucfWH_Warehouse.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -448,7 +448,7 @@ Partial Class WH_FrmNewInputDocH
         Me.ucfGN_Person.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfGN_Person.Name = "ucfGN_Person"
         Me.ucfGN_Person.OrderByField = "RowCodeSort"
-        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowCode
+        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_Person.ReturnCode = ""
         Me.ucfGN_Person.ReturnDesc = ""
         Me.ucfGN_Person.ReturnId = -1
@@ -734,7 +734,7 @@ Partial Class WH_FrmNewInputDocH
         Me.ucfWH_Warehouse_ID_From.LostFocusAfterSelect = True
         Me.ucfWH_Warehouse_ID_From.Name = "ucfWH_Warehouse_ID_From"
         Me.ucfWH_Warehouse_ID_From.OrderByField = "RowName"
-        Me.ucfWH_Warehouse_ID_From.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowID
+        Me.ucfWH_Warehouse_ID_From.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Warehouse_ID_From.ReturnDesc = ""
         Me.ucfWH_Warehouse_ID_From.ReturnId = -1
         Me.ucfWH_Warehouse_ID_From.RightToLeft = System.Windows.Forms.RightToLeft.Yes

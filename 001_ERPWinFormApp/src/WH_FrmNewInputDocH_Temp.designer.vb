@@ -153,7 +153,7 @@ Partial Class WH_FrmNewInputDocH_Temp
         Me.ucfWH_Fix_InputDocHType_2.LostFocusAfterSelect = True
         Me.ucfWH_Fix_InputDocHType_2.Name = "ucfWH_Fix_InputDocHType_2"
         Me.ucfWH_Fix_InputDocHType_2.OrderByField = "RowID"
-        Me.ucfWH_Fix_InputDocHType_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Field
+        Me.ucfWH_Fix_InputDocHType_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Fix_InputDocHType_2.ReturnDesc = ""
         Me.ucfWH_Fix_InputDocHType_2.ReturnId = -1.0R
         Me.ucfWH_Fix_InputDocHType_2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -197,7 +197,7 @@ Partial Class WH_FrmNewInputDocH_Temp
         Me.ucfWH_Warehouse.LostFocusAfterSelect = True
         Me.ucfWH_Warehouse.Name = "ucfWH_Warehouse"
         Me.ucfWH_Warehouse.OrderByField = "RowName"
-        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Field
+        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Warehouse.ReturnDesc = ""
         Me.ucfWH_Warehouse.ReturnId = -1.0R
         Me.ucfWH_Warehouse.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -342,7 +342,7 @@ Partial Class WH_FrmNewInputDocH_Temp
         Me.ucfGN_Person.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfGN_Person.Name = "ucfGN_Person"
         Me.ucfGN_Person.OrderByField = "RowCodeSort"
-        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code
+        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_Person.ReturnCode = ""
         Me.ucfGN_Person.ReturnDesc = ""
         Me.ucfGN_Person.ReturnId = -1.0R

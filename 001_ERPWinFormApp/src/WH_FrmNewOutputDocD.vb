@@ -84,7 +84,7 @@ Public Class WH_FrmNewOutputDocD
             Dim FrmReturnGood_ As New CM_FrmReturnGood
 
             With FrmReturnGood_
-                .FilterGoods_ = CM_Good.FilterGoods.All
+                .FilterGoods_ = CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
                 ' If the dialog closes without a choice, the current good and its pickers stay as
                 ' they were.

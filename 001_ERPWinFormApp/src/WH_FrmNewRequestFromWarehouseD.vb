@@ -70,7 +70,7 @@ Public Class WH_FrmNewRequestFromWarehouseD
         Try
             Dim Frm As New CM_FrmReturnGood
             With Frm
-                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.ShowGoodsAndService
+                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
                 If .IsSelected Then
                     CM_Good_ID_ = .ReturnRowID

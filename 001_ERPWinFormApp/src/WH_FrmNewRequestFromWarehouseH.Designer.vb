@@ -178,7 +178,7 @@ Partial Class WH_FrmNewRequestFromWarehouseH
 		Me.ucfHO_OrganizationChart.LostFocusAfterSelect = true
 		Me.ucfHO_OrganizationChart.Name = "ucfHO_OrganizationChart"
 		Me.ucfHO_OrganizationChart.OrderByField = "RowCodeSort"
-		Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.None
+		Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
 		Me.ucfHO_OrganizationChart.ReturnCode = ""
 		Me.ucfHO_OrganizationChart.ReturnDesc = ""
 		Me.ucfHO_OrganizationChart.ReturnId = -1R
@@ -254,7 +254,7 @@ Partial Class WH_FrmNewRequestFromWarehouseH
 		Me.ucfWH_Warehouse.LostFocusAfterSelect = true
 		Me.ucfWH_Warehouse.Name = "ucfWH_Warehouse"
 		Me.ucfWH_Warehouse.OrderByField = "RowName"
-		Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.None
+		Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
 		Me.ucfWH_Warehouse.ReturnDesc = ""
 		Me.ucfWH_Warehouse.ReturnId = -1R
 		Me.ucfWH_Warehouse.RightToLeft = System.Windows.Forms.RightToLeft.Yes

@@ -103,7 +103,7 @@ Partial Class WH_FrmNewWarehouse
         Me.ucfWH_WarehouseType.LostFocusAfterSelect = True
         Me.ucfWH_WarehouseType.Name = "ucfWH_WarehouseType"
         Me.ucfWH_WarehouseType.OrderByField = "RowName"
-        Me.ucfWH_WarehouseType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.AZ
+        Me.ucfWH_WarehouseType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_WarehouseType.ReturnDesc = ""
         Me.ucfWH_WarehouseType.ReturnId = -1.0R
         Me.ucfWH_WarehouseType.RightToLeft = System.Windows.Forms.RightToLeft.Yes

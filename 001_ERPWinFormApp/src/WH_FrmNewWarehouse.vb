@@ -102,10 +102,10 @@ Public Class WH_FrmNewWarehouse
         Dim WAR_Obj As New ERP_DatabaseLayer.Warehouse.WH_Warehouse()
         ' The normalized text is written back into the boxes, so the uniqueness check and the save
         ' use the same value.
-        Me.txtRowName.Text = Validating.GetRemoveExtraBlank(Me.txtRowName.Text.Trim)
-        Me.txtRowDesc.Text = Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim)
-        Me.txtRowName.Text = Validating.GetFarsi(Me.txtRowName.Text)
-        Me.txtRowDesc.Text = Validating.GetFarsi(Me.txtRowDesc.Text)
+        Me.txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtRowName.Text.Trim)
+        Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim)
+        Me.txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Me.txtRowName.Text)
+        Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Me.txtRowDesc.Text)
         ' -1 means no type is selected.
         If Me.ucfWH_WarehouseType.ReturnId = -1 Then
             Msg.Err("نوع انبار را انتخاب کنید", "خطا")
@@ -176,10 +176,10 @@ Public Class WH_FrmNewWarehouse
             dT = WAR_Obj.Select_By_RowID(Me.RowID_)
             ' If no row is found, the fields stay empty and no error is shown.
             If dT.Rows.Count > 0 Then
-                Me.txtRowName.Text = Validating.GetStringValue(dT.Rows(0).Item("RowName"), "")
-                Me.txtRowDesc.Text = Validating.GetStringValue(dT.Rows(0).Item("RowDesc"), "")
-                Me.chkIsActive.Checked = Validating.GetBooleanValue(dT.Rows(0).Item("IsActive"), False)
-                Me.ucfWH_WarehouseType.ID = Validating.GetNumericValue(dT.Rows(0).Item("WH_WarehouseType_ID"), -1)
+                Me.txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dT.Rows(0).Item("RowName"), "")
+                Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dT.Rows(0).Item("RowDesc"), "")
+                Me.chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dT.Rows(0).Item("IsActive"), False)
+                Me.ucfWH_WarehouseType.ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dT.Rows(0).Item("WH_WarehouseType_ID"), -1)
             End If
             IsSuccess = True
         Catch ex As Exception
@@ -242,7 +242,7 @@ Public Class WH_FrmNewWarehouse
                     Dim TmpWarhouseSelect As New ERP_DatabaseLayer.Warehouse.WH_Warehouse()
                     Dim dTWarhouse As DataTable
                     dTWarhouse = TmpWarhouseSelect.Select_By_RowID(Me.RowID_)
-                    If dTWarhouse.Rows.Count > 0 Then intWarType_Id = CLng(Validating.GetNumericValue(dTWarhouse.Rows(0).Item("WH_WarehouseType_ID"), -1))
+                    If dTWarhouse.Rows.Count > 0 Then intWarType_Id = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dTWarhouse.Rows(0).Item("WH_WarehouseType_ID"), -1))
                     ' The current type stays selectable even if it is inactive. For example, type
                     ' 7 gives "AND ((IsActive=1) OR (RowID = 7))". If the row is missing, the id
                     ' is -1 and only active types match.

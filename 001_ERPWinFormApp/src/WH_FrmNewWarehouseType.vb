@@ -107,11 +107,11 @@ Public Class WH_FrmNewWarehouseType
 
         ' Text is normalised and written back into the boxes before the empty and uniqueness
         ' checks, so the checked text and the saved text are the same.
-        txtRowName.Text = Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
-        txtRowName.Text = Validating.GetFarsi(txtRowName.Text)
-        txtRowDesc.Text = Validating.GetFarsi(txtRowDesc.Text)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
 
         If (txtRowName.Text.Trim = "") Then
             Msg.Err("نوع انبار را وارد کنید", "خطا")
@@ -145,7 +145,7 @@ Public Class WH_FrmNewWarehouseType
 
             ' Each insert gets a new unique identifier. The active flag is not passed, and its
             ' check box is hidden in new mode.
-            Dim UID_ As String = General.Functions.Get_UniqueIdentifier().ToString
+            Dim UID_ As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString
             ' Exit Try skips Commit and leaves _RESULT False, so the caller stops and the form
             ' stays open.
             If (W_H_WarehouseType.Insert_(txtRowName.Text, txtRowDesc.Text, UID_) = False) Then Exit Try
@@ -208,9 +208,9 @@ Public Class WH_FrmNewWarehouseType
             ' If no row matches RowID_, the fields stay empty and no error is shown.
             If (_dt.Rows.Count > 0) Then
                 With _dt.Rows(0)
-                    Me.txtRowName.Text = Validating.GetStringValue(.Item("RowName"), "")
-                    Me.txtRowDesc.Text = Validating.GetStringValue(.Item("RowDesc"), "")
-                    Me.chkIsActive.Checked = Validating.GetBooleanValue(.Item("IsActive"), False)
+                    Me.txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(.Item("RowName"), "")
+                    Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(.Item("RowDesc"), "")
+                    Me.chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(.Item("IsActive"), False)
                 End With
             End If
 

@@ -236,7 +236,7 @@ Partial Class WH_FrmReportInputDocD
         Me.ucfCM_GoodCategory.LostFocusAfterSelect = True
         Me.ucfCM_GoodCategory.Name = "ucfCM_GoodCategory"
         Me.ucfCM_GoodCategory.OrderByField = "FullRowCode"
-        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfCM_GoodCategory.ReturnCode = ""
         Me.ucfCM_GoodCategory.ReturnDesc = ""
         Me.ucfCM_GoodCategory.ReturnId = -1.0R
@@ -275,7 +275,7 @@ Partial Class WH_FrmReportInputDocD
         Me.ucfGN_Person.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfGN_Person.Name = "ucfGN_Person"
         Me.ucfGN_Person.OrderByField = "RowCodeSort"
-        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_Person.ReturnCode = ""
         Me.ucfGN_Person.ReturnDesc = ""
         Me.ucfGN_Person.ReturnId = -1.0R
@@ -311,7 +311,7 @@ Partial Class WH_FrmReportInputDocD
         Me.ucfWH_Warehouse_ID_From.LostFocusAfterSelect = True
         Me.ucfWH_Warehouse_ID_From.Name = "ucfWH_Warehouse_ID_From"
         Me.ucfWH_Warehouse_ID_From.OrderByField = "RowName"
-        Me.ucfWH_Warehouse_ID_From.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfWH_Warehouse_ID_From.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Warehouse_ID_From.ReturnDesc = ""
         Me.ucfWH_Warehouse_ID_From.ReturnId = -1.0R
         Me.ucfWH_Warehouse_ID_From.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -335,7 +335,7 @@ Partial Class WH_FrmReportInputDocD
         Me.ucfWH_Fix_InputDocHType_2.LostFocusAfterSelect = True
         Me.ucfWH_Fix_InputDocHType_2.Name = "ucfWH_Fix_InputDocHType_2"
         Me.ucfWH_Fix_InputDocHType_2.OrderByField = "RowID"
-        Me.ucfWH_Fix_InputDocHType_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfWH_Fix_InputDocHType_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Fix_InputDocHType_2.ReturnDesc = ""
         Me.ucfWH_Fix_InputDocHType_2.ReturnId = -1.0R
         Me.ucfWH_Fix_InputDocHType_2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -359,7 +359,7 @@ Partial Class WH_FrmReportInputDocD
         Me.ucfWH_Fix_InputDocHType.LostFocusAfterSelect = True
         Me.ucfWH_Fix_InputDocHType.Name = "ucfWH_Fix_InputDocHType"
         Me.ucfWH_Fix_InputDocHType.OrderByField = "RowID"
-        Me.ucfWH_Fix_InputDocHType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfWH_Fix_InputDocHType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Fix_InputDocHType.ReturnDesc = ""
         Me.ucfWH_Fix_InputDocHType.ReturnId = -1.0R
         Me.ucfWH_Fix_InputDocHType.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -410,7 +410,7 @@ Partial Class WH_FrmReportInputDocD
         Me.ucfCM_GoodTechnicalNoH.LostFocusAfterSelect = True
         Me.ucfCM_GoodTechnicalNoH.Name = "ucfCM_GoodTechnicalNoH"
         Me.ucfCM_GoodTechnicalNoH.OrderByField = "RowID"
-        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfCM_GoodTechnicalNoH.ReturnDesc = ""
         Me.ucfCM_GoodTechnicalNoH.ReturnId = -1.0R
         Me.ucfCM_GoodTechnicalNoH.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -510,7 +510,7 @@ Partial Class WH_FrmReportInputDocD
         Me.ucfWH_Warehouse.LostFocusAfterSelect = True
         Me.ucfWH_Warehouse.Name = "ucfWH_Warehouse"
         Me.ucfWH_Warehouse.OrderByField = "RowName"
-        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Warehouse.ReturnDesc = ""
         Me.ucfWH_Warehouse.ReturnId = -1.0R
         Me.ucfWH_Warehouse.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -678,7 +678,7 @@ Partial Class WH_FrmReportInputDocD
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.CustomFields
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

@@ -192,7 +192,7 @@ Public Class WH_FrmReportInputDocD
     Try
       Dim frm = New CM_FrmReturnGood
       With frm
-        .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.All
+        .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
         .ShowDialog()
 
         If .IsSelected Then

@@ -221,7 +221,7 @@ Partial Class WH_FrmReportKardexKala
         Me.ucfCM_GoodTechnicalNoH.LostFocusAfterSelect = True
         Me.ucfCM_GoodTechnicalNoH.Name = "ucfCM_GoodTechnicalNoH"
         Me.ucfCM_GoodTechnicalNoH.OrderByField = "RowID"
-        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.CodeASC
+        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfCM_GoodTechnicalNoH.ReturnDesc = ""
         Me.ucfCM_GoodTechnicalNoH.ReturnId = -1
         Me.ucfCM_GoodTechnicalNoH.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -321,7 +321,7 @@ Partial Class WH_FrmReportKardexKala
         Me.ucfWH_Warehouse.LostFocusAfterSelect = True
         Me.ucfWH_Warehouse.Name = "ucfWH_Warehouse"
         Me.ucfWH_Warehouse.OrderByField = "RowName"
-        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.CodeASC
+        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Warehouse.ReturnDesc = ""
         Me.ucfWH_Warehouse.ReturnId = -1
         Me.ucfWH_Warehouse.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -533,7 +533,7 @@ Partial Class WH_FrmReportKardexKala
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.GridExSearchAllFields
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

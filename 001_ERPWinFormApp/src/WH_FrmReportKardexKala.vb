@@ -150,7 +150,7 @@ Public Class WH_FrmReportKardexKala
         Try
             Dim frm As New CM_FrmReturnGood
             With frm
-                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.All
+                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
                 ' CM_Good_ID_ changes only when the dialog reports a selection. Cancelling keeps
                 ' the previous good.
@@ -234,10 +234,10 @@ Public Class WH_FrmReportKardexKala
         Dim objWH As New ERP_DatabaseLayer.Warehouse.WH_Reports
 
         ' -1 is the fallback when the box text is not a number, including when it is blank.
-        DocNo1 = Convert.ToInt64(Validating.GetNumericValue(txtDocNo1.Text, -1))
-        DocNo2 = Convert.ToInt64(Validating.GetNumericValue(txtDocNo2.Text, -1))
-        DocNo3 = Convert.ToInt64(Validating.GetNumericValue(txtDocNo3.Text, -1))
-        DocNo4 = Convert.ToInt64(Validating.GetNumericValue(txtDocNo4.Text, -1))
+        DocNo1 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1))
+        DocNo2 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1))
+        DocNo3 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo3.Text, -1))
+        DocNo4 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo4.Text, -1))
 
         ' All six range values are always passed. SearchDoc decides which of them apply, and it
         ' stays All while the filter box is unchecked.
@@ -273,7 +273,7 @@ Public Class WH_FrmReportKardexKala
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' If the RowID cell is not numeric, current_RowID falls back to -1.
-        current_RowID = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        current_RowID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
     End Sub
     Private Sub SetFastReportDataTable()
         ' Works on a copy so that removing columns for the report leaves the grid's own table
@@ -401,7 +401,7 @@ Public Class WH_FrmReportKardexKala
             dt = obj.Select_By_RowID(CM_Good_ID_)
             ' If no row comes back, the name box keeps whatever text it had before.
             If (dt.Rows.Count > 0) Then
-                txtCM_Good_ID_N.Text = Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
             End If
         Catch ex As Exception
 

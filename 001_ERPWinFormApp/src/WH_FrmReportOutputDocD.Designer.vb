@@ -311,7 +311,7 @@ Partial Class WH_FrmReportOutputDocD
         Me.ucfHO_OrganizationChart.LostFocusAfterSelect = True
         Me.ucfHO_OrganizationChart.Name = "ucfHO_OrganizationChart"
         Me.ucfHO_OrganizationChart.OrderByField = "RowCodeSort"
-        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowCodeSort
+        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfHO_OrganizationChart.ReturnCode = ""
         Me.ucfHO_OrganizationChart.ReturnDesc = ""
         Me.ucfHO_OrganizationChart.ReturnId = -1
@@ -349,7 +349,7 @@ Partial Class WH_FrmReportOutputDocD
         Me.ucfCM_GoodCategory.LostFocusAfterSelect = True
         Me.ucfCM_GoodCategory.Name = "ucfCM_GoodCategory"
         Me.ucfCM_GoodCategory.OrderByField = "FullRowCode"
-        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowCodeSort
+        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfCM_GoodCategory.ReturnCode = ""
         Me.ucfCM_GoodCategory.ReturnDesc = ""
         Me.ucfCM_GoodCategory.ReturnId = -1
@@ -388,7 +388,7 @@ Partial Class WH_FrmReportOutputDocD
         Me.ucfGN_Person.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfGN_Person.Name = "ucfGN_Person"
         Me.ucfGN_Person.OrderByField = "RowCodeSort"
-        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowCodeSort
+        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_Person.ReturnCode = ""
         Me.ucfGN_Person.ReturnDesc = ""
         Me.ucfGN_Person.ReturnId = -1
@@ -424,7 +424,7 @@ Partial Class WH_FrmReportOutputDocD
         Me.ucfWH_Warehouse_ID_To.LostFocusAfterSelect = True
         Me.ucfWH_Warehouse_ID_To.Name = "ucfWH_Warehouse_ID_To"
         Me.ucfWH_Warehouse_ID_To.OrderByField = "RowName"
-        Me.ucfWH_Warehouse_ID_To.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowID
+        Me.ucfWH_Warehouse_ID_To.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Warehouse_ID_To.ReturnDesc = ""
         Me.ucfWH_Warehouse_ID_To.ReturnId = -1
         Me.ucfWH_Warehouse_ID_To.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -448,7 +448,7 @@ Partial Class WH_FrmReportOutputDocD
         Me.ucfWH_Fix_OutputDocHDestination.LostFocusAfterSelect = True
         Me.ucfWH_Fix_OutputDocHDestination.Name = "ucfWH_Fix_OutputDocHDestination"
         Me.ucfWH_Fix_OutputDocHDestination.OrderByField = "RowID"
-        Me.ucfWH_Fix_OutputDocHDestination.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowID
+        Me.ucfWH_Fix_OutputDocHDestination.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Fix_OutputDocHDestination.ReturnDesc = ""
         Me.ucfWH_Fix_OutputDocHDestination.ReturnId = -1
         Me.ucfWH_Fix_OutputDocHDestination.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -472,7 +472,7 @@ Partial Class WH_FrmReportOutputDocD
         Me.ucfWH_Fix_OutputDocHType.LostFocusAfterSelect = True
         Me.ucfWH_Fix_OutputDocHType.Name = "ucfWH_Fix_OutputDocHType"
         Me.ucfWH_Fix_OutputDocHType.OrderByField = "RowID"
-        Me.ucfWH_Fix_OutputDocHType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowID
+        Me.ucfWH_Fix_OutputDocHType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Fix_OutputDocHType.ReturnDesc = ""
         Me.ucfWH_Fix_OutputDocHType.ReturnId = -1
         Me.ucfWH_Fix_OutputDocHType.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -523,7 +523,7 @@ Partial Class WH_FrmReportOutputDocD
         Me.ucfCM_GoodTechnicalNoH.LostFocusAfterSelect = True
         Me.ucfCM_GoodTechnicalNoH.Name = "ucfCM_GoodTechnicalNoH"
         Me.ucfCM_GoodTechnicalNoH.OrderByField = "RowID"
-        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowID
+        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfCM_GoodTechnicalNoH.ReturnDesc = ""
         Me.ucfCM_GoodTechnicalNoH.ReturnId = -1
         Me.ucfCM_GoodTechnicalNoH.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -623,7 +623,7 @@ Partial Class WH_FrmReportOutputDocD
         Me.ucfWH_Warehouse.LostFocusAfterSelect = True
         Me.ucfWH_Warehouse.Name = "ucfWH_Warehouse"
         Me.ucfWH_Warehouse.OrderByField = "RowName"
-        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowID
+        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Warehouse.ReturnDesc = ""
         Me.ucfWH_Warehouse.ReturnId = -1
         Me.ucfWH_Warehouse.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -788,7 +788,7 @@ Partial Class WH_FrmReportOutputDocD
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.OnlyShownFields
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

@@ -179,7 +179,7 @@ Public Class WH_FrmReportOutputDocD
             Dim Frm As New CM_FrmReturnGood
             ' Any error while picking is swallowed and leaves the current selection unchanged.
             With Frm
-                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.All
+                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
                 ' The chosen good is kept only when the dialog reports a selection. Cancelling
                 ' leaves the previous good in place.

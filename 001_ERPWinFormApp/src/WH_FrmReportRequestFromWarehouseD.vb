@@ -138,7 +138,7 @@ Public Class WH_FrmReportRequestFromWarehouseD
         Try
             Dim frm As New CM_FrmReturnGood
             With frm
-                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.All
+                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
                 If .IsSelected = True Then
                     Me.CM_Good_ID_ = .ReturnRowID

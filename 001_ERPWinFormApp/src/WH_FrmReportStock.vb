@@ -120,7 +120,7 @@ Public Class WH_FrmReportStock
         Try
             Dim frm As New CM_FrmReturnGood
             With frm
-                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.All
+                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
                 If .IsSelected Then
                     ' The item filter changes only when a good is confirmed in the dialog.

@@ -171,7 +171,7 @@ Public Class WH_FrmReturnInputDocH
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' A non-numeric RowID cell gives -1.
-        ReturnRowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        ReturnRowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
         ' Callers should check IsSelected, because closing through Exit or Escape leaves it False
         ' and ReturnRowID at -1.
@@ -268,8 +268,8 @@ Public Class WH_FrmReturnInputDocH
         Set_current_RowID()
         Dim wh As New Warehouse.WH_InputDocH
         ' Empty or non-numeric text becomes -1.
-        Dim DocFrom As Long = Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim DocTo As Long = Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim DocFrom As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim DocTo As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
 
         ' errDocs stays in effect when the filter checkbox is off, or when neither option is
         ' checked.
@@ -309,7 +309,7 @@ Public Class WH_FrmReturnInputDocH
 
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
     End Sub
 

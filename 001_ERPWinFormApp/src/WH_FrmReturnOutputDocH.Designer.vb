@@ -206,7 +206,7 @@ Partial Class WH_FrmReturnOutputDocH
         Me.ucfWH_Fix_OutputDocHType.LostFocusAfterSelect = True
         Me.ucfWH_Fix_OutputDocHType.Name = "ucfWH_Fix_OutputDocHType"
         Me.ucfWH_Fix_OutputDocHType.OrderByField = "RowID"
-        Me.ucfWH_Fix_OutputDocHType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.FixedOrder
+        Me.ucfWH_Fix_OutputDocHType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Fix_OutputDocHType.ReturnDesc = ""
         Me.ucfWH_Fix_OutputDocHType.ReturnId = -1.0R
         Me.ucfWH_Fix_OutputDocHType.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -239,7 +239,7 @@ Partial Class WH_FrmReturnOutputDocH
         Me.ucfWH_Warehouse.LostFocusAfterSelect = True
         Me.ucfWH_Warehouse.Name = "ucfWH_Warehouse"
         Me.ucfWH_Warehouse.OrderByField = "RowName"
-        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.FixedOrder
+        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Warehouse.ReturnDesc = ""
         Me.ucfWH_Warehouse.ReturnId = -1.0R
         Me.ucfWH_Warehouse.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -404,7 +404,7 @@ Partial Class WH_FrmReturnOutputDocH
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.kFullGrid
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

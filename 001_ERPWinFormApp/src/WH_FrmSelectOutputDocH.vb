@@ -190,8 +190,8 @@ Public Class WH_FrmSelectOutputDocH
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         Dim DocNo As String
-        Dim SelectedRowID As Int64 = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
-        DocNo = Validating.GetStringValue(GridEX1.CurrentRow.Cells("DocNo").Value, "")
+        Dim SelectedRowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        DocNo = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("DocNo").Value, "")
 
 
         ' The appendix form is tied to this document by its type and RowID. It is shown
@@ -311,8 +311,8 @@ Public Class WH_FrmSelectOutputDocH
 
 
         ' Text that is not numeric becomes -1.
-        Inner_DocNo_1 = Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Inner_DocNo_2 = Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Inner_DocNo_1 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Inner_DocNo_2 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
 
         ' With the filter box unchecked the search type stays FDate_DocNo. The date and number
         ' values are still passed but the type tells Select_All which to apply.
@@ -354,7 +354,7 @@ Public Class WH_FrmSelectOutputDocH
 
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub SetFastReportDataTable()
 
@@ -458,7 +458,7 @@ Public Class WH_FrmSelectOutputDocH
 
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim SelectedRowID As Int64 = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim SelectedRowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
         Dim Obj As New ERP_DatabaseLayer.Warehouse.WH_OutputDocH
         If Not Obj.CanEdit(SelectedRowID, True) Then Exit Sub
@@ -487,7 +487,7 @@ Public Class WH_FrmSelectOutputDocH
         With frm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
 
@@ -507,7 +507,7 @@ Public Class WH_FrmSelectOutputDocH
         ' the first row that fails and moves the grid to it, so nothing is deleted and no
         ' confirmation is asked.
         For Each item As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-            i = Validating.GetNumericValue(item.GetRow.Cells("RowID").Value, -1)
+            i = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(item.GetRow.Cells("RowID").Value, -1)
             Dim Obj = New ERP_DatabaseLayer.Warehouse.WH_OutputDocH
             If Not Obj.CanDelete(i, True) Then
                 GridEX1.MoveTo(item.GetRow)
@@ -554,9 +554,9 @@ Public Class WH_FrmSelectOutputDocH
             For Each item As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
 
 
-                SelectedRowID = Validating.GetNumericValue(item.GetRow.Cells("RowID").Value, -1)
+                SelectedRowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(item.GetRow.Cells("RowID").Value, -1)
 
-                If Obj.Delete_(Validating.GetNumericValue(SelectedRowID, -1)) Then
+                If Obj.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(SelectedRowID, -1)) Then
                     DeletedCounts += 1
                 Else
                     'اگر یکي از ردیفها حذف نشود باقي ردیف ها نیز حذف نخواهند شد

@@ -528,9 +528,14 @@ Public Module Enums
     End Enum
 
     Public Enum Accesses
-        TR_DL_CHEQUE_CASH_NEW = 0
+        TR_DL_CHEQUE_CASH_NEW = 14005
     End Enum
 
+    Public Enum AccessRoll
+        Ins_AcceptDocLevel = 1007
+        Upd_AcceptDocLevel = 2007
+        Del_AcceptDocLevel = 3007
+    End Enum
     Public Enum BN_Fix_AccountBookType
         JariActivity = 1
         Sepordegozari = 2
