@@ -125,7 +125,7 @@ Partial Class AC_FrmNewAccountFloat
         Me.ucfAC_AccountFloatGroup.LostFocusAfterSelect = True
         Me.ucfAC_AccountFloatGroup.Name = "ucfAC_AccountFloatGroup"
         Me.ucfAC_AccountFloatGroup.OrderByField = "RowCodeSort"
-        Me.ucfAC_AccountFloatGroup.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code
+        Me.ucfAC_AccountFloatGroup.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfAC_AccountFloatGroup.ReturnCode = ""
         Me.ucfAC_AccountFloatGroup.ReturnDesc = ""
         Me.ucfAC_AccountFloatGroup.ReturnId = -1.0R

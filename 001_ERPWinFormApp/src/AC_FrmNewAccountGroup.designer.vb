@@ -154,7 +154,7 @@ Partial Class AC_FrmNewAccountGroup
         Me.ucfAC_Fix_AccountType_ID.LostFocusAfterSelect = True
         Me.ucfAC_Fix_AccountType_ID.Name = "ucfAC_Fix_AccountType_ID"
         Me.ucfAC_Fix_AccountType_ID.OrderByField = "RowID"
-        Me.ucfAC_Fix_AccountType_ID.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfAC_Fix_AccountType_ID.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfAC_Fix_AccountType_ID.ReturnDesc = ""
         Me.ucfAC_Fix_AccountType_ID.ReturnId = -1.0R
         Me.ucfAC_Fix_AccountType_ID.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -293,7 +293,7 @@ Partial Class AC_FrmNewAccountGroup
         Me.ucfAC_Fix_AccountGroupType.LostFocusAfterSelect = True
         Me.ucfAC_Fix_AccountGroupType.Name = "ucfAC_Fix_AccountGroupType"
         Me.ucfAC_Fix_AccountGroupType.OrderByField = "RowID"
-        Me.ucfAC_Fix_AccountGroupType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfAC_Fix_AccountGroupType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfAC_Fix_AccountGroupType.ReturnDesc = ""
         Me.ucfAC_Fix_AccountGroupType.ReturnId = -1.0R
         Me.ucfAC_Fix_AccountGroupType.RightToLeft = System.Windows.Forms.RightToLeft.Yes

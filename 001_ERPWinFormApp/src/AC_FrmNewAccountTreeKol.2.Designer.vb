@@ -90,7 +90,7 @@ Partial Class AC_FrmNewAccountTreeKol
         Me.ucfAC_AccountGroup.LostFocusAfterSelect = True
         Me.ucfAC_AccountGroup.Name = "ucfAC_AccountGroup"
         Me.ucfAC_AccountGroup.OrderByField = "RowCodeSort"
-        Me.ucfAC_AccountGroup.OrderByMode = MelriRia.ucFKSelector.OrderByClause.NumberAsc
+        Me.ucfAC_AccountGroup.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfAC_AccountGroup.ReturnCode = ""
         Me.ucfAC_AccountGroup.ReturnDesc = ""
         Me.ucfAC_AccountGroup.ReturnId = -1.0!

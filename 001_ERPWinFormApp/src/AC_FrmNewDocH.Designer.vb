@@ -608,7 +608,7 @@ Partial Class AC_FrmNewDocH
         Me.ucfAC_AccountFloat.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfAC_AccountFloat.Name = "ucfAC_AccountFloat"
         Me.ucfAC_AccountFloat.OrderByField = "RowCodeSort"
-        Me.ucfAC_AccountFloat.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowCodeSort
+        Me.ucfAC_AccountFloat.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfAC_AccountFloat.ReturnCode = ""
         Me.ucfAC_AccountFloat.ReturnDesc = ""
         Me.ucfAC_AccountFloat.ReturnId = -1
@@ -919,7 +919,7 @@ Partial Class AC_FrmNewDocH
         Me.ucfAC_Fix_DocHType_ID.LostFocusAfterSelect = True
         Me.ucfAC_Fix_DocHType_ID.Name = "ucfAC_Fix_DocHType_ID"
         Me.ucfAC_Fix_DocHType_ID.OrderByField = "RowID"
-        Me.ucfAC_Fix_DocHType_ID.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowID
+        Me.ucfAC_Fix_DocHType_ID.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfAC_Fix_DocHType_ID.ReturnDesc = ""
         Me.ucfAC_Fix_DocHType_ID.ReturnId = -1
         Me.ucfAC_Fix_DocHType_ID.RightToLeft = System.Windows.Forms.RightToLeft.Yes

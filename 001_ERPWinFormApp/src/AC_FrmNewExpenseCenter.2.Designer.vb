@@ -141,7 +141,7 @@ Partial Class AC_FrmNewExpenseCenter
         Me.ucfAC_ExpenseCenter.LostFocusAfterSelect = True
         Me.ucfAC_ExpenseCenter.Name = "ucfAC_ExpenseCenter"
         Me.ucfAC_ExpenseCenter.OrderByField = "RowCodeSort"
-        Me.ucfAC_ExpenseCenter.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfAC_ExpenseCenter.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfAC_ExpenseCenter.ReturnCode = ""
         Me.ucfAC_ExpenseCenter.ReturnDesc = ""
         Me.ucfAC_ExpenseCenter.ReturnId = -1.0R

@@ -144,7 +144,7 @@ Partial Class AC_FrmNewProject
         Me.ucfAC_Project.LostFocusAfterSelect = True
         Me.ucfAC_Project.Name = "ucfAC_Project"
         Me.ucfAC_Project.OrderByField = "RowCodeSort"
-        Me.ucfAC_Project.OrderByMode = MelriRia.ucFKSelector.OrderByClause.ByCode
+        Me.ucfAC_Project.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfAC_Project.ReturnCode = ""
         Me.ucfAC_Project.ReturnDesc = ""
         Me.ucfAC_Project.ReturnId = -1.0R

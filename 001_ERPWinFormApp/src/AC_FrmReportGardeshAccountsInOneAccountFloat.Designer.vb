@@ -263,7 +263,7 @@ Partial Class AC_FrmReportGardeshAccountsInOneAccountFloat
         Me.ucfAC_AccountFloat.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfAC_AccountFloat.Name = "ucfAC_AccountFloat"
         Me.ucfAC_AccountFloat.OrderByField = "RowCodeSort"
-        Me.ucfAC_AccountFloat.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code
+        Me.ucfAC_AccountFloat.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfAC_AccountFloat.ReturnCode = ""
         Me.ucfAC_AccountFloat.ReturnDesc = ""
         Me.ucfAC_AccountFloat.ReturnId = -1.0R
@@ -402,7 +402,7 @@ Partial Class AC_FrmReportGardeshAccountsInOneAccountFloat
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.UseDefaultField
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

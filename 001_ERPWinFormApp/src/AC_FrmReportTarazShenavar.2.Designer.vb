@@ -291,7 +291,7 @@ Partial Class AC_FrmReportTarazShenavar
         Me.ucfAC_AccountFloatGroup.LostFocusAfterSelect = True
         Me.ucfAC_AccountFloatGroup.Name = "ucfAC_AccountFloatGroup"
         Me.ucfAC_AccountFloatGroup.OrderByField = "RowCodeSort"
-        Me.ucfAC_AccountFloatGroup.OrderByMode = MelriRia.ucFKSelector.OrderByClause.code
+        Me.ucfAC_AccountFloatGroup.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfAC_AccountFloatGroup.ReturnCode = ""
         Me.ucfAC_AccountFloatGroup.ReturnDesc = ""
         Me.ucfAC_AccountFloatGroup.ReturnId = -1
@@ -429,7 +429,7 @@ Partial Class AC_FrmReportTarazShenavar
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.nothing
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

@@ -152,7 +152,7 @@
         Me.ucfAC_AccountFloatGroup.LostFocusAfterSelect = True
         Me.ucfAC_AccountFloatGroup.Name = "ucfAC_AccountFloatGroup"
         Me.ucfAC_AccountFloatGroup.OrderByField = "RowCodeSort"
-        Me.ucfAC_AccountFloatGroup.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Field
+        Me.ucfAC_AccountFloatGroup.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfAC_AccountFloatGroup.ReturnCode = ""
         Me.ucfAC_AccountFloatGroup.ReturnDesc = ""
         Me.ucfAC_AccountFloatGroup.ReturnId = -1
@@ -178,7 +178,7 @@
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.Disabled
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

@@ -194,7 +194,7 @@ Partial Class AC_FrmSelectAccountTree
         Me.ucfAC_AccountTree.LostFocusAfterSelect = True
         Me.ucfAC_AccountTree.Name = "ucfAC_AccountTree"
         Me.ucfAC_AccountTree.OrderByField = "RowCodeSort"
-        Me.ucfAC_AccountTree.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfAC_AccountTree.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfAC_AccountTree.ReturnCode = ""
         Me.ucfAC_AccountTree.ReturnDesc = ""
         Me.ucfAC_AccountTree.ReturnId = -1.0R
@@ -220,7 +220,7 @@ Partial Class AC_FrmSelectAccountTree
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.None
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

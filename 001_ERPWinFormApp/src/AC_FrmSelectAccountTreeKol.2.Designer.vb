@@ -183,7 +183,7 @@ Partial Class AC_FrmSelectAccountTreeKol
         Me.ucfAC_AccountGroup.LostFocusAfterSelect = True
         Me.ucfAC_AccountGroup.Name = "ucfAC_AccountGroup"
         Me.ucfAC_AccountGroup.OrderByField = "RowCodeSort"
-        Me.ucfAC_AccountGroup.OrderByMode = MelriRia.ucFKSelector.OrderByClause.ByCode
+        Me.ucfAC_AccountGroup.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfAC_AccountGroup.ReturnCode = ""
         Me.ucfAC_AccountGroup.ReturnDesc = ""
         Me.ucfAC_AccountGroup.ReturnId = -1
@@ -249,7 +249,7 @@ Partial Class AC_FrmSelectAccountTreeKol
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.All
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

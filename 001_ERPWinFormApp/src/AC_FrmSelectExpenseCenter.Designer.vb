@@ -230,7 +230,7 @@ Partial Class AC_FrmSelectExpenseCenter
     Me.ucfAC_ExpenseCenter.LostFocusAfterSelect = True
     Me.ucfAC_ExpenseCenter.Name = "ucfAC_ExpenseCenter"
     Me.ucfAC_ExpenseCenter.OrderByField = "RowCodeSort"
-    Me.ucfAC_ExpenseCenter.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code_Asc
+    Me.ucfAC_ExpenseCenter.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
     Me.ucfAC_ExpenseCenter.ReturnCode = ""
     Me.ucfAC_ExpenseCenter.ReturnDesc = ""
     Me.ucfAC_ExpenseCenter.ReturnId = -1
@@ -257,7 +257,7 @@ Partial Class AC_FrmSelectExpenseCenter
     Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
     Me.ucWhere1.Name = "ucWhere1"
     Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-    Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.GridEX_ColumnCaption
+    Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
     Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
     Me.ucWhere1.TabIndex = 13
     '

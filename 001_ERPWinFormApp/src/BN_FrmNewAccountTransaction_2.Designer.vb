@@ -662,7 +662,7 @@ Partial Class BN_FrmNewAccountTransaction_2
         Me.ucfBN_Fix_AccountTransactionType2.LostFocusAfterSelect = True
         Me.ucfBN_Fix_AccountTransactionType2.Name = "ucfBN_Fix_AccountTransactionType2"
         Me.ucfBN_Fix_AccountTransactionType2.OrderByField = "RowID"
-        Me.ucfBN_Fix_AccountTransactionType2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfBN_Fix_AccountTransactionType2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfBN_Fix_AccountTransactionType2.ReturnDesc = ""
         Me.ucfBN_Fix_AccountTransactionType2.ReturnId = -1.0R
         Me.ucfBN_Fix_AccountTransactionType2.RightToLeft = System.Windows.Forms.RightToLeft.Yes

@@ -270,7 +270,7 @@ Partial Class BN_FrmNewAccountTransaction_Draft_Temp
         Me.ucfTR_BankAccount.LostFocusAfterSelect = True
         Me.ucfTR_BankAccount.Name = "ucfTR_BankAccount"
         Me.ucfTR_BankAccount.OrderByField = "RowID"
-        Me.ucfTR_BankAccount.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfTR_BankAccount.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_BankAccount.ReturnDesc = ""
         Me.ucfTR_BankAccount.ReturnId = -1
         Me.ucfTR_BankAccount.RightToLeft = System.Windows.Forms.RightToLeft.Yes

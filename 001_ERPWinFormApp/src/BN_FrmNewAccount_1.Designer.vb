@@ -834,7 +834,7 @@ Partial Class BN_FrmNewAccount_1
         Me.ucfBN_Fix_AccountType1.LostFocusAfterSelect = True
         Me.ucfBN_Fix_AccountType1.Name = "ucfBN_Fix_AccountType1"
         Me.ucfBN_Fix_AccountType1.OrderByField = "RowID"
-        Me.ucfBN_Fix_AccountType1.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfBN_Fix_AccountType1.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfBN_Fix_AccountType1.ReturnDesc = ""
         Me.ucfBN_Fix_AccountType1.ReturnId = -1
         Me.ucfBN_Fix_AccountType1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -859,7 +859,7 @@ Partial Class BN_FrmNewAccount_1
         Me.ucfBN_Fix_AccountType2.LostFocusAfterSelect = True
         Me.ucfBN_Fix_AccountType2.Name = "ucfBN_Fix_AccountType2"
         Me.ucfBN_Fix_AccountType2.OrderByField = "RowID"
-        Me.ucfBN_Fix_AccountType2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfBN_Fix_AccountType2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfBN_Fix_AccountType2.ReturnDesc = ""
         Me.ucfBN_Fix_AccountType2.ReturnId = -1
         Me.ucfBN_Fix_AccountType2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -902,7 +902,7 @@ Partial Class BN_FrmNewAccount_1
         Me.ucfBN_Fix_AccountPaymentType.LostFocusAfterSelect = True
         Me.ucfBN_Fix_AccountPaymentType.Name = "ucfBN_Fix_AccountPaymentType"
         Me.ucfBN_Fix_AccountPaymentType.OrderByField = "RowID"
-        Me.ucfBN_Fix_AccountPaymentType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfBN_Fix_AccountPaymentType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfBN_Fix_AccountPaymentType.ReturnDesc = ""
         Me.ucfBN_Fix_AccountPaymentType.ReturnId = -1
         Me.ucfBN_Fix_AccountPaymentType.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -1172,7 +1172,7 @@ Partial Class BN_FrmNewAccount_1
         Me.ucfBN_Fix_LegalAccountType.LostFocusAfterSelect = True
         Me.ucfBN_Fix_LegalAccountType.Name = "ucfBN_Fix_LegalAccountType"
         Me.ucfBN_Fix_LegalAccountType.OrderByField = "RowID"
-        Me.ucfBN_Fix_LegalAccountType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfBN_Fix_LegalAccountType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfBN_Fix_LegalAccountType.ReturnDesc = ""
         Me.ucfBN_Fix_LegalAccountType.ReturnId = -1
         Me.ucfBN_Fix_LegalAccountType.RightToLeft = System.Windows.Forms.RightToLeft.Yes

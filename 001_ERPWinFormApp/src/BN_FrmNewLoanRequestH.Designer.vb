@@ -615,7 +615,7 @@ Partial Class BN_FrmNewLoanRequestH
         Me.ucfBN_Fix_LoanRequestTo.LostFocusAfterSelect = True
         Me.ucfBN_Fix_LoanRequestTo.Name = "ucfBN_Fix_LoanRequestTo"
         Me.ucfBN_Fix_LoanRequestTo.OrderByField = "RowID"
-        Me.ucfBN_Fix_LoanRequestTo.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.ID
+        Me.ucfBN_Fix_LoanRequestTo.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfBN_Fix_LoanRequestTo.ReturnDesc = ""
         Me.ucfBN_Fix_LoanRequestTo.ReturnId = -1
         Me.ucfBN_Fix_LoanRequestTo.RightToLeft = System.Windows.Forms.RightToLeft.Yes

@@ -97,7 +97,7 @@ Partial Class BN_FrmSelectLoanRequestH
         Me.ucfBN_Fix_LoanRequestTo.LostFocusAfterSelect = True
         Me.ucfBN_Fix_LoanRequestTo.Name = "ucfBN_Fix_LoanRequestTo"
         Me.ucfBN_Fix_LoanRequestTo.OrderByField = "RowID"
-        Me.ucfBN_Fix_LoanRequestTo.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.None
+        Me.ucfBN_Fix_LoanRequestTo.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfBN_Fix_LoanRequestTo.ReturnDesc = ""
         Me.ucfBN_Fix_LoanRequestTo.ReturnId = -1.0R
         Me.ucfBN_Fix_LoanRequestTo.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -131,7 +131,7 @@ Partial Class BN_FrmSelectLoanRequestH
         Me.ucfBN_Fix_LoanRequestDType.LostFocusAfterSelect = True
         Me.ucfBN_Fix_LoanRequestDType.Name = "ucfBN_Fix_LoanRequestDType"
         Me.ucfBN_Fix_LoanRequestDType.OrderByField = "RowID"
-        Me.ucfBN_Fix_LoanRequestDType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.None
+        Me.ucfBN_Fix_LoanRequestDType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfBN_Fix_LoanRequestDType.ReturnDesc = ""
         Me.ucfBN_Fix_LoanRequestDType.ReturnId = -1.0R
         Me.ucfBN_Fix_LoanRequestDType.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -352,7 +352,7 @@ Partial Class BN_FrmSelectLoanRequestH
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.None
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

@@ -121,7 +121,7 @@ Partial Class GN_FrmNewPerson
         Me.ucfAC_AccountFloat.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfAC_AccountFloat.Name = "ucfAC_AccountFloat"
         Me.ucfAC_AccountFloat.OrderByField = "RowCodeSort"
-        Me.ucfAC_AccountFloat.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfAC_AccountFloat.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfAC_AccountFloat.ReturnCode = ""
         Me.ucfAC_AccountFloat.ReturnDesc = ""
         Me.ucfAC_AccountFloat.ReturnId = -1

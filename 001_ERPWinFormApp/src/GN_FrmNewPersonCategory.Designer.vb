@@ -155,7 +155,7 @@ Partial Class GN_FrmNewPersonCategory
         Me.ucfGN_PersonCategory.LostFocusAfterSelect = True
         Me.ucfGN_PersonCategory.Name = "ucfGN_PersonCategory"
         Me.ucfGN_PersonCategory.OrderByField = "RowCodeSort"
-        Me.ucfGN_PersonCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfGN_PersonCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_PersonCategory.ReturnCode = ""
         Me.ucfGN_PersonCategory.ReturnDesc = ""
         Me.ucfGN_PersonCategory.ReturnId = -1.0R

@@ -124,7 +124,7 @@ Partial Class GN_FrmNewPerson_PersonType
         Me.ucfGN_Person.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfGN_Person.Name = "ucfGN_Person"
         Me.ucfGN_Person.OrderByField = "RowCodeSort"
-        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.SortByCode
+        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_Person.ReturnCode = ""
         Me.ucfGN_Person.ReturnDesc = ""
         Me.ucfGN_Person.ReturnId = -1

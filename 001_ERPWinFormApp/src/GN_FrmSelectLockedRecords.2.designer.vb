@@ -80,7 +80,7 @@ Partial Class GN_FrmSelectLockedRecords
         Me.ucfGN_Fix_LockedRecordsType.LostFocusAfterSelect = True
         Me.ucfGN_Fix_LockedRecordsType.Name = "ucfGN_Fix_LockedRecordsType"
         Me.ucfGN_Fix_LockedRecordsType.OrderByField = "RowID"
-        Me.ucfGN_Fix_LockedRecordsType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.ByID
+        Me.ucfGN_Fix_LockedRecordsType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfGN_Fix_LockedRecordsType.ReturnDesc = ""
         Me.ucfGN_Fix_LockedRecordsType.ReturnId = -1
         Me.ucfGN_Fix_LockedRecordsType.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -195,7 +195,7 @@ Partial Class GN_FrmSelectLockedRecords
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.All
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

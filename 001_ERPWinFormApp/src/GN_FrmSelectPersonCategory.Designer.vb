@@ -221,7 +221,7 @@ Partial Class GN_FrmSelectPersonCategory
         Me.ucfGN_PersonCategory.LostFocusAfterSelect = True
         Me.ucfGN_PersonCategory.Name = "ucfGN_PersonCategory"
         Me.ucfGN_PersonCategory.OrderByField = "RowCodeSort"
-        Me.ucfGN_PersonCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.NONE
+        Me.ucfGN_PersonCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_PersonCategory.ReturnCode = ""
         Me.ucfGN_PersonCategory.ReturnDesc = ""
         Me.ucfGN_PersonCategory.ReturnId = -1
@@ -247,7 +247,7 @@ Partial Class GN_FrmSelectPersonCategory
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.GridEXFieldNamesAndValues
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

@@ -142,7 +142,7 @@ Partial Class HO_FrmNewOrganizationChart
         Me.ucfHO_OrganizationChart.LostFocusAfterSelect = True
         Me.ucfHO_OrganizationChart.Name = "ucfHO_OrganizationChart"
         Me.ucfHO_OrganizationChart.OrderByField = "RowCodeSort"
-        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.CodeSort
+        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfHO_OrganizationChart.ReturnCode = ""
         Me.ucfHO_OrganizationChart.ReturnDesc = ""
         Me.ucfHO_OrganizationChart.ReturnId = -1.0R

@@ -157,7 +157,7 @@ Partial Class HO_FrmNewPersonnelPost
         Me.ucfHO_Post.LostFocusAfterSelect = True
         Me.ucfHO_Post.Name = "ucfHO_Post"
         Me.ucfHO_Post.OrderByField = "RowCodeSort"
-        Me.ucfHO_Post.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowCodeSort_
+        Me.ucfHO_Post.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfHO_Post.ReturnCode = ""
         Me.ucfHO_Post.ReturnDesc = ""
         Me.ucfHO_Post.ReturnId = -1.0R

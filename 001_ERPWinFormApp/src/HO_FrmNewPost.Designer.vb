@@ -140,7 +140,7 @@ Partial Class HO_FrmNewPost
         Me.ucfHO_OrganizationChart.LostFocusAfterSelect = True
         Me.ucfHO_OrganizationChart.Name = "ucfHO_OrganizationChart"
         Me.ucfHO_OrganizationChart.OrderByField = "RowCodeSort"
-        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfHO_OrganizationChart.ReturnCode = ""
         Me.ucfHO_OrganizationChart.ReturnDesc = ""
         Me.ucfHO_OrganizationChart.ReturnId = -1

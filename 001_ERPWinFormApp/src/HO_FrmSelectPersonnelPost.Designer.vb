@@ -141,7 +141,7 @@ Partial Class HO_FrmSelectPersonnelPost
         Me.ucfHO_Post.LostFocusAfterSelect = True
         Me.ucfHO_Post.Name = "ucfHO_Post"
         Me.ucfHO_Post.OrderByField = "RowCodeSort"
-        Me.ucfHO_Post.OrderByMode = MelriRia.ucFKSelector.OrderByClause.BY_CODE
+        Me.ucfHO_Post.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfHO_Post.ReturnCode = ""
         Me.ucfHO_Post.ReturnDesc = ""
         Me.ucfHO_Post.ReturnId = -1
@@ -218,7 +218,7 @@ Partial Class HO_FrmSelectPersonnelPost
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.SearchByOneField
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

@@ -142,7 +142,7 @@ Partial Class HO_FrmSelectPost
         Me.ucfHO_OrganizationChart.LostFocusAfterSelect = True
         Me.ucfHO_OrganizationChart.Name = "ucfHO_OrganizationChart"
         Me.ucfHO_OrganizationChart.OrderByField = "FullRowCode"
-        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.FieldName
+        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfHO_OrganizationChart.ReturnCode = ""
         Me.ucfHO_OrganizationChart.ReturnDesc = ""
         Me.ucfHO_OrganizationChart.ReturnId = -1.0R
@@ -191,7 +191,7 @@ Partial Class HO_FrmSelectPost
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.IncludeTheseFields
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

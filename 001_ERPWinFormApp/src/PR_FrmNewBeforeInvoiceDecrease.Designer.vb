@@ -101,7 +101,7 @@ Partial Class PR_FrmNewBeforeInvoiceDecrease
         Me.ucfPR_InvoiceDecreaseType.LostFocusAfterSelect = True
         Me.ucfPR_InvoiceDecreaseType.Name = "ucfPR_InvoiceDecreaseType"
         Me.ucfPR_InvoiceDecreaseType.OrderByField = "RowID"
-        Me.ucfPR_InvoiceDecreaseType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Column_Name
+        Me.ucfPR_InvoiceDecreaseType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfPR_InvoiceDecreaseType.ReturnDesc = ""
         Me.ucfPR_InvoiceDecreaseType.ReturnId = -1
         Me.ucfPR_InvoiceDecreaseType.RightToLeft = System.Windows.Forms.RightToLeft.Yes

@@ -101,7 +101,7 @@ Partial Class PR_FrmNewBeforeInvoiceIncrease
         Me.ucfPR_InvoiceIncreaseType.LostFocusAfterSelect = True
         Me.ucfPR_InvoiceIncreaseType.Name = "ucfPR_InvoiceIncreaseType"
         Me.ucfPR_InvoiceIncreaseType.OrderByField = "RowID"
-        Me.ucfPR_InvoiceIncreaseType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.ddcAscending
+        Me.ucfPR_InvoiceIncreaseType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfPR_InvoiceIncreaseType.ReturnDesc = ""
         Me.ucfPR_InvoiceIncreaseType.ReturnId = -1
         Me.ucfPR_InvoiceIncreaseType.RightToLeft = System.Windows.Forms.RightToLeft.Yes

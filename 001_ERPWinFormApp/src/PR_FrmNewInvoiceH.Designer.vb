@@ -209,7 +209,7 @@ Partial Class PR_FrmNewInvoiceH
         Me.ucfPR_AccDocPatternType_InvoiceH.LostFocusAfterSelect = True
         Me.ucfPR_AccDocPatternType_InvoiceH.Name = "ucfPR_AccDocPatternType_InvoiceH"
         Me.ucfPR_AccDocPatternType_InvoiceH.OrderByField = "RowID"
-        Me.ucfPR_AccDocPatternType_InvoiceH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.ID
+        Me.ucfPR_AccDocPatternType_InvoiceH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfPR_AccDocPatternType_InvoiceH.ReturnDesc = ""
         Me.ucfPR_AccDocPatternType_InvoiceH.ReturnId = -1
         Me.ucfPR_AccDocPatternType_InvoiceH.RightToLeft = System.Windows.Forms.RightToLeft.Yes

@@ -170,7 +170,7 @@ Partial Class PR_FrmNewInvoiceReturnH
         Me.ucfPR_AccDocPatternType_InvoiceReturnH.LostFocusAfterSelect = True
         Me.ucfPR_AccDocPatternType_InvoiceReturnH.Name = "ucfPR_AccDocPatternType_InvoiceReturnH"
         Me.ucfPR_AccDocPatternType_InvoiceReturnH.OrderByField = "RowID"
-        Me.ucfPR_AccDocPatternType_InvoiceReturnH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfPR_AccDocPatternType_InvoiceReturnH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfPR_AccDocPatternType_InvoiceReturnH.ReturnDesc = ""
         Me.ucfPR_AccDocPatternType_InvoiceReturnH.ReturnId = -1.0R
         Me.ucfPR_AccDocPatternType_InvoiceReturnH.RightToLeft = System.Windows.Forms.RightToLeft.Yes

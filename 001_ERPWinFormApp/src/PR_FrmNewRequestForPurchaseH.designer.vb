@@ -119,7 +119,7 @@ Partial Class PR_FrmNewRequestForPurchaseH
         Me.ucfHO_OrganizationChart.LostFocusAfterSelect = True
         Me.ucfHO_OrganizationChart.Name = "ucfHO_OrganizationChart"
         Me.ucfHO_OrganizationChart.OrderByField = "RowCodeSort"
-        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code
+        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfHO_OrganizationChart.ReturnCode = ""
         Me.ucfHO_OrganizationChart.ReturnDesc = ""
         Me.ucfHO_OrganizationChart.ReturnId = -1
@@ -207,7 +207,7 @@ Partial Class PR_FrmNewRequestForPurchaseH
         Me.ucfWH_Warehouse.LostFocusAfterSelect = True
         Me.ucfWH_Warehouse.Name = "ucfWH_Warehouse"
         Me.ucfWH_Warehouse.OrderByField = "RowName"
-        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Code
+        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Warehouse.ReturnDesc = ""
         Me.ucfWH_Warehouse.ReturnId = -1
         Me.ucfWH_Warehouse.RightToLeft = System.Windows.Forms.RightToLeft.Yes

@@ -365,7 +365,7 @@ Partial Class PR_FrmReportInvoiceD
         Me.ucfCM_GoodCategory.LostFocusAfterSelect = True
         Me.ucfCM_GoodCategory.Name = "ucfCM_GoodCategory"
         Me.ucfCM_GoodCategory.OrderByField = "FullRowCode"
-        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfCM_GoodCategory.ReturnCode = ""
         Me.ucfCM_GoodCategory.ReturnDesc = ""
         Me.ucfCM_GoodCategory.ReturnId = -1.0R
@@ -401,7 +401,7 @@ Partial Class PR_FrmReportInvoiceD
         Me.ucfCM_GoodTechnicalNoH.LostFocusAfterSelect = True
         Me.ucfCM_GoodTechnicalNoH.Name = "ucfCM_GoodTechnicalNoH"
         Me.ucfCM_GoodTechnicalNoH.OrderByField = "RowID"
-        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfCM_GoodTechnicalNoH.ReturnDesc = ""
         Me.ucfCM_GoodTechnicalNoH.ReturnId = -1.0R
         Me.ucfCM_GoodTechnicalNoH.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -633,7 +633,7 @@ Partial Class PR_FrmReportInvoiceD
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.DefaultField
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

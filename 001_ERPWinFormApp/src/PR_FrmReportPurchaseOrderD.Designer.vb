@@ -358,7 +358,7 @@ Partial Class PR_FrmReportPurchaseOrderD
         Me.ucfCM_GoodCategory.LostFocusAfterSelect = True
         Me.ucfCM_GoodCategory.Name = "ucfCM_GoodCategory"
         Me.ucfCM_GoodCategory.OrderByField = "FullRowCode"
-        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code
+        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfCM_GoodCategory.ReturnCode = ""
         Me.ucfCM_GoodCategory.ReturnDesc = ""
         Me.ucfCM_GoodCategory.ReturnId = -1.0R
@@ -394,7 +394,7 @@ Partial Class PR_FrmReportPurchaseOrderD
         Me.ucfCM_GoodTechnicalNoH.LostFocusAfterSelect = True
         Me.ucfCM_GoodTechnicalNoH.Name = "ucfCM_GoodTechnicalNoH"
         Me.ucfCM_GoodTechnicalNoH.OrderByField = "RowID"
-        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Code
+        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfCM_GoodTechnicalNoH.ReturnDesc = ""
         Me.ucfCM_GoodTechnicalNoH.ReturnId = -1.0R
         Me.ucfCM_GoodTechnicalNoH.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -629,7 +629,7 @@ Partial Class PR_FrmReportPurchaseOrderD
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.Free
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

@@ -224,7 +224,7 @@ Partial Class PR_FrmReportRequestForPurchaseD
         Me.ucfHO_OrganizationChart.LostFocusAfterSelect = True
         Me.ucfHO_OrganizationChart.Name = "ucfHO_OrganizationChart"
         Me.ucfHO_OrganizationChart.OrderByField = "RowCodeSort"
-        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code
+        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfHO_OrganizationChart.ReturnCode = ""
         Me.ucfHO_OrganizationChart.ReturnDesc = ""
         Me.ucfHO_OrganizationChart.ReturnId = -1
@@ -262,7 +262,7 @@ Partial Class PR_FrmReportRequestForPurchaseD
         Me.ucfCM_GoodCategory.LostFocusAfterSelect = True
         Me.ucfCM_GoodCategory.Name = "ucfCM_GoodCategory"
         Me.ucfCM_GoodCategory.OrderByField = "FullRowCode"
-        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code
+        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfCM_GoodCategory.ReturnCode = ""
         Me.ucfCM_GoodCategory.ReturnDesc = ""
         Me.ucfCM_GoodCategory.ReturnId = -1
@@ -298,7 +298,7 @@ Partial Class PR_FrmReportRequestForPurchaseD
         Me.ucfCM_GoodTechnicalNoH.LostFocusAfterSelect = True
         Me.ucfCM_GoodTechnicalNoH.Name = "ucfCM_GoodTechnicalNoH"
         Me.ucfCM_GoodTechnicalNoH.OrderByField = "RowID"
-        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.id
+        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfCM_GoodTechnicalNoH.ReturnDesc = ""
         Me.ucfCM_GoodTechnicalNoH.ReturnId = -1
         Me.ucfCM_GoodTechnicalNoH.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -392,7 +392,7 @@ Partial Class PR_FrmReportRequestForPurchaseD
         Me.ucfWH_Warehouse.LostFocusAfterSelect = True
         Me.ucfWH_Warehouse.Name = "ucfWH_Warehouse"
         Me.ucfWH_Warehouse.OrderByField = "RowName"
-        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.id
+        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Warehouse.ReturnDesc = ""
         Me.ucfWH_Warehouse.ReturnId = -1
         Me.ucfWH_Warehouse.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -560,7 +560,7 @@ Partial Class PR_FrmReportRequestForPurchaseD
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.All
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

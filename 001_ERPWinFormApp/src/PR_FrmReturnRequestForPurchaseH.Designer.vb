@@ -198,7 +198,7 @@ Partial Class PR_FrmReturnRequestForPurchaseH
         Me.ucfHO_OrganizationChart.LostFocusAfterSelect = True
         Me.ucfHO_OrganizationChart.Name = "ucfHO_OrganizationChart"
         Me.ucfHO_OrganizationChart.OrderByField = "RowCodeSort"
-        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfHO_OrganizationChart.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfHO_OrganizationChart.ReturnCode = ""
         Me.ucfHO_OrganizationChart.ReturnDesc = ""
         Me.ucfHO_OrganizationChart.ReturnId = -1
@@ -243,7 +243,7 @@ Partial Class PR_FrmReturnRequestForPurchaseH
         Me.ucfWH_Warehouse.LostFocusAfterSelect = True
         Me.ucfWH_Warehouse.Name = "ucfWH_Warehouse"
         Me.ucfWH_Warehouse.OrderByField = "RowName"
-        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfWH_Warehouse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWH_Warehouse.ReturnDesc = ""
         Me.ucfWH_Warehouse.ReturnId = -1
         Me.ucfWH_Warehouse.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -408,7 +408,7 @@ Partial Class PR_FrmReturnRequestForPurchaseH
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.SearchEngine
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

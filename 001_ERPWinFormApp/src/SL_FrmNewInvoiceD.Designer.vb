@@ -527,7 +527,7 @@ Partial Class SL_FrmNewInvoiceD
         Me.ucfCM_MeasureUnit.LostFocusAfterSelect = True
         Me.ucfCM_MeasureUnit.Name = "ucfCM_MeasureUnit"
         Me.ucfCM_MeasureUnit.OrderByField = "RowName"
-        Me.ucfCM_MeasureUnit.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.None
+        Me.ucfCM_MeasureUnit.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfCM_MeasureUnit.ReturnDesc = ""
         Me.ucfCM_MeasureUnit.ReturnId = -1.0R
         Me.ucfCM_MeasureUnit.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -551,7 +551,7 @@ Partial Class SL_FrmNewInvoiceD
         Me.ucfCM_GoodTechnicalNoH.LostFocusAfterSelect = True
         Me.ucfCM_GoodTechnicalNoH.Name = "ucfCM_GoodTechnicalNoH"
         Me.ucfCM_GoodTechnicalNoH.OrderByField = "RowID"
-        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.None
+        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfCM_GoodTechnicalNoH.ReturnDesc = ""
         Me.ucfCM_GoodTechnicalNoH.ReturnId = -1.0R
         Me.ucfCM_GoodTechnicalNoH.RightToLeft = System.Windows.Forms.RightToLeft.Yes

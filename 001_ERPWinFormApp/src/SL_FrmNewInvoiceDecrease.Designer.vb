@@ -101,7 +101,7 @@ Partial Class SL_FrmNewInvoiceDecrease
         Me.ucfSL_InvoiceDecreaseType.LostFocusAfterSelect = True
         Me.ucfSL_InvoiceDecreaseType.Name = "ucfSL_InvoiceDecreaseType"
         Me.ucfSL_InvoiceDecreaseType.OrderByField = "RowID"
-        Me.ucfSL_InvoiceDecreaseType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.ASCending
+        Me.ucfSL_InvoiceDecreaseType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfSL_InvoiceDecreaseType.ReturnDesc = ""
         Me.ucfSL_InvoiceDecreaseType.ReturnId = -1
         Me.ucfSL_InvoiceDecreaseType.RightToLeft = System.Windows.Forms.RightToLeft.Yes

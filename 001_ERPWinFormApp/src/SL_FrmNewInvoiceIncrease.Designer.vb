@@ -101,7 +101,7 @@ Partial Class SL_FrmNewInvoiceIncrease
         Me.ucfSL_InvoiceIncreaseType.LostFocusAfterSelect = True
         Me.ucfSL_InvoiceIncreaseType.Name = "ucfSL_InvoiceIncreaseType"
         Me.ucfSL_InvoiceIncreaseType.OrderByField = "RowID"
-        Me.ucfSL_InvoiceIncreaseType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.None
+        Me.ucfSL_InvoiceIncreaseType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfSL_InvoiceIncreaseType.ReturnDesc = ""
         Me.ucfSL_InvoiceIncreaseType.ReturnId = -1
         Me.ucfSL_InvoiceIncreaseType.RightToLeft = System.Windows.Forms.RightToLeft.Yes

@@ -134,7 +134,7 @@ Partial Class SL_FrmNewPriceListH
         Me.ucfSL_SaleCenter.LostFocusAfterSelect = True
         Me.ucfSL_SaleCenter.Name = "ucfSL_SaleCenter"
         Me.ucfSL_SaleCenter.OrderByField = "RowCodeSort"
-        Me.ucfSL_SaleCenter.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code
+        Me.ucfSL_SaleCenter.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfSL_SaleCenter.ReturnCode = ""
         Me.ucfSL_SaleCenter.ReturnDesc = ""
         Me.ucfSL_SaleCenter.ReturnId = -1

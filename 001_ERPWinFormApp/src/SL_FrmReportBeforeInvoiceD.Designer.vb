@@ -371,7 +371,7 @@ Partial Class SL_FrmReportBeforeInvoiceD
         Me.ucfSL_DeliveryPlace.LostFocusAfterSelect = True
         Me.ucfSL_DeliveryPlace.Name = "ucfSL_DeliveryPlace"
         Me.ucfSL_DeliveryPlace.OrderByField = "RowName"
-        Me.ucfSL_DeliveryPlace.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowCodeSort
+        Me.ucfSL_DeliveryPlace.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfSL_DeliveryPlace.ReturnDesc = ""
         Me.ucfSL_DeliveryPlace.ReturnId = -1.0R
         Me.ucfSL_DeliveryPlace.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -406,7 +406,7 @@ Partial Class SL_FrmReportBeforeInvoiceD
         Me.ucfSL_SaleCenter.LostFocusAfterSelect = True
         Me.ucfSL_SaleCenter.Name = "ucfSL_SaleCenter"
         Me.ucfSL_SaleCenter.OrderByField = "RowCodeSort"
-        Me.ucfSL_SaleCenter.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowCode
+        Me.ucfSL_SaleCenter.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfSL_SaleCenter.ReturnCode = ""
         Me.ucfSL_SaleCenter.ReturnDesc = ""
         Me.ucfSL_SaleCenter.ReturnId = -1.0R
@@ -444,7 +444,7 @@ Partial Class SL_FrmReportBeforeInvoiceD
         Me.ucfCM_GoodCategory.LostFocusAfterSelect = True
         Me.ucfCM_GoodCategory.Name = "ucfCM_GoodCategory"
         Me.ucfCM_GoodCategory.OrderByField = "FullRowCode"
-        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowCode
+        Me.ucfCM_GoodCategory.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfCM_GoodCategory.ReturnCode = ""
         Me.ucfCM_GoodCategory.ReturnDesc = ""
         Me.ucfCM_GoodCategory.ReturnId = -1.0R
@@ -480,7 +480,7 @@ Partial Class SL_FrmReportBeforeInvoiceD
         Me.ucfCM_GoodTechnicalNoH.LostFocusAfterSelect = True
         Me.ucfCM_GoodTechnicalNoH.Name = "ucfCM_GoodTechnicalNoH"
         Me.ucfCM_GoodTechnicalNoH.OrderByField = "RowID"
-        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowCodeSort
+        Me.ucfCM_GoodTechnicalNoH.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfCM_GoodTechnicalNoH.ReturnDesc = ""
         Me.ucfCM_GoodTechnicalNoH.ReturnId = -1.0R
         Me.ucfCM_GoodTechnicalNoH.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -712,7 +712,7 @@ Partial Class SL_FrmReportBeforeInvoiceD
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.NormalFields
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

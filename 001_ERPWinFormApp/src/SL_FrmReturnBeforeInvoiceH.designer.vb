@@ -225,7 +225,7 @@ Partial Class SL_FrmReturnBeforeInvoiceH
         Me.ucfSL_DeliveryPlace.LostFocusAfterSelect = True
         Me.ucfSL_DeliveryPlace.Name = "ucfSL_DeliveryPlace"
         Me.ucfSL_DeliveryPlace.OrderByField = "RowName"
-        Me.ucfSL_DeliveryPlace.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.SortFromLittleToBig
+        Me.ucfSL_DeliveryPlace.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfSL_DeliveryPlace.ReturnDesc = ""
         Me.ucfSL_DeliveryPlace.ReturnId = -1.0R
         Me.ucfSL_DeliveryPlace.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -260,7 +260,7 @@ Partial Class SL_FrmReturnBeforeInvoiceH
         Me.ucfSL_SaleCenter.LostFocusAfterSelect = True
         Me.ucfSL_SaleCenter.Name = "ucfSL_SaleCenter"
         Me.ucfSL_SaleCenter.OrderByField = "RowCodeSort"
-        Me.ucfSL_SaleCenter.OrderByMode = MelriRia.ucFKSelector.OrderByClause.SortFromLittleToBig
+        Me.ucfSL_SaleCenter.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfSL_SaleCenter.ReturnCode = ""
         Me.ucfSL_SaleCenter.ReturnDesc = ""
         Me.ucfSL_SaleCenter.ReturnId = -1.0R
@@ -564,7 +564,7 @@ Partial Class SL_FrmReturnBeforeInvoiceH
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.SelectedColumns
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

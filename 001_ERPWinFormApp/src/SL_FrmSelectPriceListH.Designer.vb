@@ -384,7 +384,7 @@ Partial Class SL_FrmSelectPriceListH
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.GridEX_Fields
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '
@@ -502,7 +502,7 @@ Partial Class SL_FrmSelectPriceListH
         Me.ucfSL_SaleCenter.LostFocusAfterSelect = True
         Me.ucfSL_SaleCenter.Name = "ucfSL_SaleCenter"
         Me.ucfSL_SaleCenter.OrderByField = "RowCodeSort"
-        Me.ucfSL_SaleCenter.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code
+        Me.ucfSL_SaleCenter.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfSL_SaleCenter.ReturnCode = ""
         Me.ucfSL_SaleCenter.ReturnDesc = ""
         Me.ucfSL_SaleCenter.ReturnId = -1

@@ -225,7 +225,7 @@ Partial Class TR_FrmNewBankBill
         Me.ucfTR_BankAccount.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfTR_BankAccount.Name = "ucfTR_BankAccount"
         Me.ucfTR_BankAccount.OrderByField = "RowID"
-        Me.ucfTR_BankAccount.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code
+        Me.ucfTR_BankAccount.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfTR_BankAccount.ReturnCode = ""
         Me.ucfTR_BankAccount.ReturnDesc = ""
         Me.ucfTR_BankAccount.ReturnId = -1.0R

@@ -217,7 +217,7 @@ Partial Class TR_FrmNewBankTransaction
         Me.ucfTR_Coffer.LostFocusAfterSelect = True
         Me.ucfTR_Coffer.Name = "ucfTR_Coffer"
         Me.ucfTR_Coffer.OrderByField = "RowName"
-        Me.ucfTR_Coffer.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfTR_Coffer.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_Coffer.ReturnDesc = ""
         Me.ucfTR_Coffer.ReturnId = -1
         Me.ucfTR_Coffer.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -262,7 +262,7 @@ Partial Class TR_FrmNewBankTransaction
         Me.ucfTR_BankAccount.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfTR_BankAccount.Name = "ucfTR_BankAccount"
         Me.ucfTR_BankAccount.OrderByField = "RowID"
-        Me.ucfTR_BankAccount.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfTR_BankAccount.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfTR_BankAccount.ReturnCode = ""
         Me.ucfTR_BankAccount.ReturnDesc = ""
         Me.ucfTR_BankAccount.ReturnId = -1

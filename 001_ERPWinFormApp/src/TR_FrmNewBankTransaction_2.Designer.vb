@@ -208,7 +208,7 @@ Partial Class TR_FrmNewBankTransaction_2
         Me.ucfTR_BankTransactionType.LostFocusAfterSelect = True
         Me.ucfTR_BankTransactionType.Name = "ucfTR_BankTransactionType"
         Me.ucfTR_BankTransactionType.OrderByField = "RowName"
-        Me.ucfTR_BankTransactionType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfTR_BankTransactionType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_BankTransactionType.ReturnDesc = ""
         Me.ucfTR_BankTransactionType.ReturnId = -1.0R
         Me.ucfTR_BankTransactionType.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -253,7 +253,7 @@ Partial Class TR_FrmNewBankTransaction_2
         Me.ucfTR_BankAccount.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfTR_BankAccount.Name = "ucfTR_BankAccount"
         Me.ucfTR_BankAccount.OrderByField = "RowID"
-        Me.ucfTR_BankAccount.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfTR_BankAccount.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfTR_BankAccount.ReturnCode = ""
         Me.ucfTR_BankAccount.ReturnDesc = ""
         Me.ucfTR_BankAccount.ReturnId = -1.0R

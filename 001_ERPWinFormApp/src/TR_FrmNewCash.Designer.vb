@@ -158,7 +158,7 @@ Partial Class TR_FrmNewCash
         Me.ucfTR_Coffer.LostFocusAfterSelect = True
         Me.ucfTR_Coffer.Name = "ucfTR_Coffer"
         Me.ucfTR_Coffer.OrderByField = "RowName"
-        Me.ucfTR_Coffer.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowName_Asc
+        Me.ucfTR_Coffer.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_Coffer.ReturnDesc = ""
         Me.ucfTR_Coffer.ReturnId = CType(-1, Double)
         Me.ucfTR_Coffer.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -203,7 +203,7 @@ Partial Class TR_FrmNewCash
         Me.ucfGN_Person.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfGN_Person.Name = "ucfGN_Person"
         Me.ucfGN_Person.OrderByField = "RowCodeSort"
-        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowCodeSort_Asc
+        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_Person.ReturnCode = ""
         Me.ucfGN_Person.ReturnDesc = ""
         Me.ucfGN_Person.ReturnId = CType(-1, Double)

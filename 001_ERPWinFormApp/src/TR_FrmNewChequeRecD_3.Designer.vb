@@ -117,7 +117,7 @@ Partial Class TR_FrmNewChequeRecD_3
         Me.ucfGN_Person.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfGN_Person.Name = "ucfGN_Person"
         Me.ucfGN_Person.OrderByField = "RowCodeSort"
-        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code
+        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_Person.ReturnCode = ""
         Me.ucfGN_Person.ReturnDesc = ""
         Me.ucfGN_Person.ReturnId = -1.0R

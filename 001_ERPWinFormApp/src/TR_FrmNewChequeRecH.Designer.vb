@@ -134,7 +134,7 @@ Partial Class TR_FrmNewChequeRecH
         Me.ucfTR_GuarantyTypeObverse.LostFocusAfterSelect = True
         Me.ucfTR_GuarantyTypeObverse.Name = "ucfTR_GuarantyTypeObverse"
         Me.ucfTR_GuarantyTypeObverse.OrderByField = "RowName"
-        Me.ucfTR_GuarantyTypeObverse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowName
+        Me.ucfTR_GuarantyTypeObverse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_GuarantyTypeObverse.ReturnDesc = ""
         Me.ucfTR_GuarantyTypeObverse.ReturnId = -1
         Me.ucfTR_GuarantyTypeObverse.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -158,7 +158,7 @@ Partial Class TR_FrmNewChequeRecH
         Me.ucfTR_GuarantyType.LostFocusAfterSelect = True
         Me.ucfTR_GuarantyType.Name = "ucfTR_GuarantyType"
         Me.ucfTR_GuarantyType.OrderByField = "RowName"
-        Me.ucfTR_GuarantyType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowName
+        Me.ucfTR_GuarantyType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_GuarantyType.ReturnDesc = ""
         Me.ucfTR_GuarantyType.ReturnId = -1
         Me.ucfTR_GuarantyType.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -320,7 +320,7 @@ Partial Class TR_FrmNewChequeRecH
         Me.ucfTR_Coffer.LostFocusAfterSelect = True
         Me.ucfTR_Coffer.Name = "ucfTR_Coffer"
         Me.ucfTR_Coffer.OrderByField = "RowName"
-        Me.ucfTR_Coffer.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowName
+        Me.ucfTR_Coffer.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_Coffer.ReturnDesc = ""
         Me.ucfTR_Coffer.ReturnId = -1
         Me.ucfTR_Coffer.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -365,7 +365,7 @@ Partial Class TR_FrmNewChequeRecH
         Me.ucfGN_Person.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfGN_Person.Name = "ucfGN_Person"
         Me.ucfGN_Person.OrderByField = "RowCodeSort"
-        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowCode
+        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_Person.ReturnCode = ""
         Me.ucfGN_Person.ReturnDesc = ""
         Me.ucfGN_Person.ReturnId = -1

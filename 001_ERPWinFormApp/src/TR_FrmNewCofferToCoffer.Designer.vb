@@ -312,7 +312,7 @@ Partial Class TR_FrmNewCofferToCoffer
         Me.ucfTR_Coffer_ID_1.LostFocusAfterSelect = True
         Me.ucfTR_Coffer_ID_1.Name = "ucfTR_Coffer_ID_1"
         Me.ucfTR_Coffer_ID_1.OrderByField = "RowName"
-        Me.ucfTR_Coffer_ID_1.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowName
+        Me.ucfTR_Coffer_ID_1.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_Coffer_ID_1.ReturnDesc = ""
         Me.ucfTR_Coffer_ID_1.ReturnId = -1.0R
         Me.ucfTR_Coffer_ID_1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -336,7 +336,7 @@ Partial Class TR_FrmNewCofferToCoffer
         Me.ucfTR_Coffer_ID_2.LostFocusAfterSelect = True
         Me.ucfTR_Coffer_ID_2.Name = "ucfTR_Coffer_ID_2"
         Me.ucfTR_Coffer_ID_2.OrderByField = "RowName"
-        Me.ucfTR_Coffer_ID_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowName
+        Me.ucfTR_Coffer_ID_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_Coffer_ID_2.ReturnDesc = ""
         Me.ucfTR_Coffer_ID_2.ReturnId = -1.0R
         Me.ucfTR_Coffer_ID_2.RightToLeft = System.Windows.Forms.RightToLeft.Yes

@@ -128,7 +128,7 @@ Partial Class TR_FrmNewDraft
         Me.ucfTR_BankAccount.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfTR_BankAccount.Name = "ucfTR_BankAccount"
         Me.ucfTR_BankAccount.OrderByField = "RowID"
-        Me.ucfTR_BankAccount.OrderByMode = MelriRia.ucFKSelector.OrderByClause.None
+        Me.ucfTR_BankAccount.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfTR_BankAccount.ReturnCode = ""
         Me.ucfTR_BankAccount.ReturnDesc = ""
         Me.ucfTR_BankAccount.ReturnId = CType(-1, Double)
@@ -235,7 +235,7 @@ Partial Class TR_FrmNewDraft
         Me.ucfGN_Person.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfGN_Person.Name = "ucfGN_Person"
         Me.ucfGN_Person.OrderByField = "RowID"
-        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.None
+        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_Person.ReturnCode = ""
         Me.ucfGN_Person.ReturnDesc = ""
         Me.ucfGN_Person.ReturnId = CType(-1, Double)

@@ -198,7 +198,7 @@ Partial Class TR_FrmNewRecPayH
         Me.ucfTR_Coffer_ID_From.LostFocusAfterSelect = True
         Me.ucfTR_Coffer_ID_From.Name = "ucfTR_Coffer_ID_From"
         Me.ucfTR_Coffer_ID_From.OrderByField = "RowName"
-        Me.ucfTR_Coffer_ID_From.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowName
+        Me.ucfTR_Coffer_ID_From.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_Coffer_ID_From.ReturnDesc = ""
         Me.ucfTR_Coffer_ID_From.ReturnId = -1
         Me.ucfTR_Coffer_ID_From.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -324,7 +324,7 @@ Partial Class TR_FrmNewRecPayH
         Me.ucfGN_Person_ID_To.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfGN_Person_ID_To.Name = "ucfGN_Person_ID_To"
         Me.ucfGN_Person_ID_To.OrderByField = "RowCodeSort"
-        Me.ucfGN_Person_ID_To.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowID
+        Me.ucfGN_Person_ID_To.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_Person_ID_To.ReturnCode = ""
         Me.ucfGN_Person_ID_To.ReturnDesc = ""
         Me.ucfGN_Person_ID_To.ReturnId = -1
@@ -502,7 +502,7 @@ Partial Class TR_FrmNewRecPayH
         Me.ucfTR_BankAccount_ID_From.LostFocusAfterSelect = True
         Me.ucfTR_BankAccount_ID_From.Name = "ucfTR_BankAccount_ID_From"
         Me.ucfTR_BankAccount_ID_From.OrderByField = "RowID"
-        Me.ucfTR_BankAccount_ID_From.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowID
+        Me.ucfTR_BankAccount_ID_From.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfTR_BankAccount_ID_From.ReturnCode = ""
         Me.ucfTR_BankAccount_ID_From.ReturnDesc = ""
         Me.ucfTR_BankAccount_ID_From.ReturnId = -1
@@ -530,7 +530,7 @@ Partial Class TR_FrmNewRecPayH
         Me.ucfTR_Coffer_ID_To.LostFocusAfterSelect = True
         Me.ucfTR_Coffer_ID_To.Name = "ucfTR_Coffer_ID_To"
         Me.ucfTR_Coffer_ID_To.OrderByField = "RowName"
-        Me.ucfTR_Coffer_ID_To.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowName
+        Me.ucfTR_Coffer_ID_To.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_Coffer_ID_To.ReturnDesc = ""
         Me.ucfTR_Coffer_ID_To.ReturnId = -1
         Me.ucfTR_Coffer_ID_To.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -557,7 +557,7 @@ Partial Class TR_FrmNewRecPayH
         Me.ucfTR_BankAccount_ID_To.LostFocusAfterSelect = True
         Me.ucfTR_BankAccount_ID_To.Name = "ucfTR_BankAccount_ID_To"
         Me.ucfTR_BankAccount_ID_To.OrderByField = "RowID"
-        Me.ucfTR_BankAccount_ID_To.OrderByMode = MelriRia.ucFKSelector.OrderByClause.RowID
+        Me.ucfTR_BankAccount_ID_To.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfTR_BankAccount_ID_To.ReturnCode = ""
         Me.ucfTR_BankAccount_ID_To.ReturnDesc = ""
         Me.ucfTR_BankAccount_ID_To.ReturnId = -1

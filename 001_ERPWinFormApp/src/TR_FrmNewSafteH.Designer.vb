@@ -129,7 +129,7 @@ Partial Class TR_FrmNewSafteH
         Me.ucfTR_GuarantyTypeObverse.LostFocusAfterSelect = True
         Me.ucfTR_GuarantyTypeObverse.Name = "ucfTR_GuarantyTypeObverse"
         Me.ucfTR_GuarantyTypeObverse.OrderByField = "RowName"
-        Me.ucfTR_GuarantyTypeObverse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfTR_GuarantyTypeObverse.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_GuarantyTypeObverse.ReturnDesc = ""
         Me.ucfTR_GuarantyTypeObverse.ReturnId = -1.0R
         Me.ucfTR_GuarantyTypeObverse.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -153,7 +153,7 @@ Partial Class TR_FrmNewSafteH
         Me.ucfTR_GuarantyType.LostFocusAfterSelect = True
         Me.ucfTR_GuarantyType.Name = "ucfTR_GuarantyType"
         Me.ucfTR_GuarantyType.OrderByField = "RowName"
-        Me.ucfTR_GuarantyType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfTR_GuarantyType.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_GuarantyType.ReturnDesc = ""
         Me.ucfTR_GuarantyType.ReturnId = -1.0R
         Me.ucfTR_GuarantyType.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -282,7 +282,7 @@ Partial Class TR_FrmNewSafteH
         Me.ucfTR_Coffer.LostFocusAfterSelect = True
         Me.ucfTR_Coffer.Name = "ucfTR_Coffer"
         Me.ucfTR_Coffer.OrderByField = "RowName"
-        Me.ucfTR_Coffer.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfTR_Coffer.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_Coffer.ReturnDesc = ""
         Me.ucfTR_Coffer.ReturnId = -1.0R
         Me.ucfTR_Coffer.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -327,7 +327,7 @@ Partial Class TR_FrmNewSafteH
         Me.ucfGN_Person.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucfGN_Person.Name = "ucfGN_Person"
         Me.ucfGN_Person.OrderByField = "RowCodeSort"
-        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Ascending
+        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_Person.ReturnCode = ""
         Me.ucfGN_Person.ReturnDesc = ""
         Me.ucfGN_Person.ReturnId = -1.0R

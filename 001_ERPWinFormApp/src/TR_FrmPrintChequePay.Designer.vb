@@ -237,7 +237,7 @@ Partial Class TR_FrmPrintChequePay
         Me.ucfTR_ChequePrintPattern.LostFocusAfterSelect = True
         Me.ucfTR_ChequePrintPattern.Name = "ucfTR_ChequePrintPattern"
         Me.ucfTR_ChequePrintPattern.OrderByField = "RowName"
-        Me.ucfTR_ChequePrintPattern.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.None
+        Me.ucfTR_ChequePrintPattern.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_ChequePrintPattern.ReturnDesc = ""
         Me.ucfTR_ChequePrintPattern.ReturnId = -1.0R
         Me.ucfTR_ChequePrintPattern.RightToLeft = System.Windows.Forms.RightToLeft.Yes

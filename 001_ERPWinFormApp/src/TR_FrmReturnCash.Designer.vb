@@ -229,7 +229,7 @@ Partial Class TR_FrmReturnCash
         Me.ucfGN_Person.LostFocusAfterSelect = True
         Me.ucfGN_Person.Name = "ucfGN_Person"
         Me.ucfGN_Person.OrderByField = "RowID"
-        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.FieldId
+        Me.ucfGN_Person.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfGN_Person.ReturnCode = ""
         Me.ucfGN_Person.ReturnDesc = ""
         Me.ucfGN_Person.ReturnId = -1.0R
@@ -254,7 +254,7 @@ Partial Class TR_FrmReturnCash
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.Disabled
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

@@ -309,7 +309,7 @@ Partial Class TR_FrmSelectBankBillContrast
         Me.ucWhere1_A.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1_A.Name = "ucWhere1_A"
         Me.ucWhere1_A.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1_A.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.All
+        Me.ucWhere1_A.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1_A.Size = New System.Drawing.Size(486, 26)
         Me.ucWhere1_A.TabIndex = 13
         '
@@ -464,7 +464,7 @@ Partial Class TR_FrmSelectBankBillContrast
         Me.ucWhere1_B.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1_B.Name = "ucWhere1_B"
         Me.ucWhere1_B.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1_B.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.All
+        Me.ucWhere1_B.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1_B.Size = New System.Drawing.Size(486, 26)
         Me.ucWhere1_B.TabIndex = 17
         '

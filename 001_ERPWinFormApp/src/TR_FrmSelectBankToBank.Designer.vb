@@ -107,7 +107,7 @@ Partial Class TR_FrmSelectBankToBank
         Me.ucfTR_BankAccount_2.LostFocusAfterSelect = True
         Me.ucfTR_BankAccount_2.Name = "ucfTR_BankAccount_2"
         Me.ucfTR_BankAccount_2.OrderByField = "RowID"
-        Me.ucfTR_BankAccount_2.OrderByMode = MelriRia.ucFKSelector.OrderByClause.None
+        Me.ucfTR_BankAccount_2.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfTR_BankAccount_2.ReturnCode = ""
         Me.ucfTR_BankAccount_2.ReturnDesc = ""
         Me.ucfTR_BankAccount_2.ReturnId = -1
@@ -284,7 +284,7 @@ Partial Class TR_FrmSelectBankToBank
         Me.ucfTR_BankAccount_1.LostFocusAfterSelect = True
         Me.ucfTR_BankAccount_1.Name = "ucfTR_BankAccount_1"
         Me.ucfTR_BankAccount_1.OrderByField = "RowID"
-        Me.ucfTR_BankAccount_1.OrderByMode = MelriRia.ucFKSelector.OrderByClause.None
+        Me.ucfTR_BankAccount_1.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
         Me.ucfTR_BankAccount_1.ReturnCode = ""
         Me.ucfTR_BankAccount_1.ReturnDesc = ""
         Me.ucfTR_BankAccount_1.ReturnId = -1
@@ -309,7 +309,7 @@ Partial Class TR_FrmSelectBankToBank
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.None
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

@@ -239,7 +239,7 @@ Partial Class TR_FrmSelectBankTransaction_2
       Me.ucfTR_BankAccount.LostFocusAfterSelect = True
       Me.ucfTR_BankAccount.Name = "ucfTR_BankAccount"
       Me.ucfTR_BankAccount.OrderByField = "RowID"
-      Me.ucfTR_BankAccount.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Code
+      Me.ucfTR_BankAccount.OrderByMode = MelriRia.ucFKSelector.OrderByClause.Asc
       Me.ucfTR_BankAccount.ReturnCode = ""
       Me.ucfTR_BankAccount.ReturnDesc = ""
       Me.ucfTR_BankAccount.ReturnId = -1
@@ -264,7 +264,7 @@ Partial Class TR_FrmSelectBankTransaction_2
       Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
       Me.ucWhere1.Name = "ucWhere1"
       Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-      Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.Auto
+      Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
       Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
       Me.ucWhere1.TabIndex = 13
       '

@@ -80,7 +80,7 @@ Partial Class TR_FrmSelectChequeBookPage
         Me.ucfTR_ChequeBook.LostFocusAfterSelect = True
         Me.ucfTR_ChequeBook.Name = "ucfTR_ChequeBook"
         Me.ucfTR_ChequeBook.OrderByField = "RowID"
-        Me.ucfTR_ChequeBook.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.None
+        Me.ucfTR_ChequeBook.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_ChequeBook.ReturnDesc = ""
         Me.ucfTR_ChequeBook.ReturnId = -1
         Me.ucfTR_ChequeBook.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -190,7 +190,7 @@ Partial Class TR_FrmSelectChequeBookPage
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.All_Fields
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '

@@ -235,7 +235,7 @@ Partial Class TR_FrmSelectCofferToCoffer
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.All_Data_Sources
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '
@@ -305,7 +305,7 @@ Partial Class TR_FrmSelectCofferToCoffer
         Me.ucfTR_Coffer_ID_1.LostFocusAfterSelect = True
         Me.ucfTR_Coffer_ID_1.Name = "ucfTR_Coffer_ID_1"
         Me.ucfTR_Coffer_ID_1.OrderByField = "RowName"
-        Me.ucfTR_Coffer_ID_1.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.None
+        Me.ucfTR_Coffer_ID_1.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_Coffer_ID_1.ReturnDesc = ""
         Me.ucfTR_Coffer_ID_1.ReturnId = -1
         Me.ucfTR_Coffer_ID_1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -329,7 +329,7 @@ Partial Class TR_FrmSelectCofferToCoffer
         Me.ucfTR_Coffer_ID_2.LostFocusAfterSelect = True
         Me.ucfTR_Coffer_ID_2.Name = "ucfTR_Coffer_ID_2"
         Me.ucfTR_Coffer_ID_2.OrderByField = "RowName"
-        Me.ucfTR_Coffer_ID_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.None
+        Me.ucfTR_Coffer_ID_2.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfTR_Coffer_ID_2.ReturnDesc = ""
         Me.ucfTR_Coffer_ID_2.ReturnId = -1
         Me.ucfTR_Coffer_ID_2.RightToLeft = System.Windows.Forms.RightToLeft.Yes

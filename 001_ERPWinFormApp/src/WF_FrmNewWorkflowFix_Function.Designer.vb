@@ -90,7 +90,7 @@ Partial Class WF_FrmNewWorkflowFix_Function
         Me.ucfWF_Fix_Function.LostFocusAfterSelect = True
         Me.ucfWF_Fix_Function.Name = "ucfWF_Fix_Function"
         Me.ucfWF_Fix_Function.OrderByField = "RowID"
-        Me.ucfWF_Fix_Function.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfWF_Fix_Function.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWF_Fix_Function.ReturnDesc = ""
         Me.ucfWF_Fix_Function.ReturnId = -1
         Me.ucfWF_Fix_Function.RightToLeft = System.Windows.Forms.RightToLeft.Yes
@@ -114,7 +114,7 @@ Partial Class WF_FrmNewWorkflowFix_Function
         Me.ucfWF_Workflow.LostFocusAfterSelect = True
         Me.ucfWF_Workflow.Name = "ucfWF_Workflow"
         Me.ucfWF_Workflow.OrderByField = "RowID"
-        Me.ucfWF_Workflow.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Ascending
+        Me.ucfWF_Workflow.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWF_Workflow.ReturnDesc = ""
         Me.ucfWF_Workflow.ReturnId = -1
         Me.ucfWF_Workflow.RightToLeft = System.Windows.Forms.RightToLeft.Yes

@@ -160,7 +160,7 @@ Partial Class WF_FrmSelectWorkflowFix_Function
         Me.ucWhere1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
         Me.ucWhere1.Name = "ucWhere1"
         Me.ucWhere1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.Grid
+        Me.ucWhere1.SearchAllFieldsSource = MelriRia.ucWhereBuilder.SearchAllFieldsMode.FromGridEX
         Me.ucWhere1.Size = New System.Drawing.Size(520, 26)
         Me.ucWhere1.TabIndex = 13
         '
@@ -230,7 +230,7 @@ Partial Class WF_FrmSelectWorkflowFix_Function
         Me.ucfWF_Workflow.LostFocusAfterSelect = True
         Me.ucfWF_Workflow.Name = "ucfWF_Workflow"
         Me.ucfWF_Workflow.OrderByField = "RowID"
-        Me.ucfWF_Workflow.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.RowID
+        Me.ucfWF_Workflow.OrderByMode = MelriRia.ucFKSelector2.OrderByClause.Asc
         Me.ucfWF_Workflow.ReturnDesc = ""
         Me.ucfWF_Workflow.ReturnId = -1
         Me.ucfWF_Workflow.RightToLeft = System.Windows.Forms.RightToLeft.Yes

@@ -109,9 +109,9 @@ Partial Public Class WH_FrmNewOutputDocH
                 Dim _Fix_ProcessStepResult_ID As WF_Fix_ProcessStepResult = WF_Fix_ProcessStepResult.ErrorInExecution
 
                 Select Case WF_WorkParams_.WF_Fix_FunctionType_ID
-                    Case WF_Fix_FunctionType.Accept
+                    Case ERP_Common.Enums.WF_Fix_FunctionType.Accept
                         _Fix_ProcessStepResult_ID = WF_Fix_ProcessStepResult.Persisted
-                    Case WF_Fix_FunctionType.Reject
+                    Case ERP_Common.Enums.WF_Fix_FunctionType.Reject
                         _Fix_ProcessStepResult_ID = WF_Fix_ProcessStepResult.ErrorInExecution
                     Case Else
                 End Select

@@ -105,7 +105,7 @@ Public Class FrmFarsiCalendar
     ''' remaining label is hidden. Hidden labels get the text "0".
     ''' </summary>
     Public Sub Set_Date()
-        Dim strDate As String
+        Dim strDate As Date
         ' Converts the 1st of the shown month in "YYYY/MM/01" form. For example, year 1385 and
         ' list index 9 give "1385/10/01".
         strDate = WelmeviaLibrary.FarsiDate.En_Date(txtYear.Text & "/" & Format(ListBox1.SelectedIndex + 1, "00") & "/01")
@@ -121,9 +121,7 @@ Public Class FrmFarsiCalendar
                 ' CInt drops the leading zero, so labels show "5" rather than "05". Load depends
                 ' on this when it looks for the preset day.
                 lblDay0.Text = CInt(Mid(WelmeviaLibrary.FarsiDate.Fa_Date(strDate), 9, 2))
-                ' DateAdd takes a Date, so on each step the string is converted to Date and the
-                ' result back to String using the current culture. Fa_Date and Fa_Day then receive
-                ' the date as that culture writes it.
+                ' The cursor is a Date, so DateAdd steps it without a round trip through text.
                 strDate = DateAdd(DateInterval.Day, 1, strDate)
                 lblDay0.Visible = True
             Else

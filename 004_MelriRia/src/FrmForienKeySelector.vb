@@ -154,7 +154,7 @@ Public Class FrmForienKeySelector
         InitializeComponent()
         Select Case Skin.DefaultSkin.ActiveSkinName
             Case Skin.DefaultSkin.SkinName.DefaultSkin
-            Case Skin.DefaultSkin.SkinName.MelvetiaSkin
+            Case Skin.DefaultSkin.SkinName.ChortkehSkin
                 PanelMain.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2003
                 btnReturn.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2003
                 btnExit.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2003

@@ -378,7 +378,7 @@ Public Class FrmSummorizeDataTable
         Select Case Skin.DefaultSkin.ActiveSkinName
             ' The default skin keeps the designer styles.
             Case Skin.DefaultSkin.SkinName.DefaultSkin
-            Case Skin.DefaultSkin.SkinName.MelvetiaSkin
+            Case Skin.DefaultSkin.SkinName.ChortkehSkin
                 PanelChart.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2003
                 PanelFields.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2003
                 PanelEx1.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2003

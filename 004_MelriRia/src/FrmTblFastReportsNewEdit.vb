@@ -49,7 +49,7 @@ Public Class FrmTblFastReportsNewEdit
         Select Case Skin.DefaultSkin.ActiveSkinName
             Case Skin.DefaultSkin.SkinName.DefaultSkin
 
-            Case Skin.DefaultSkin.SkinName.MelvetiaSkin
+            Case Skin.DefaultSkin.SkinName.ChortkehSkin
                 PanelBackGround.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2003
                 LabelX1.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2003
                 LabelX14.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2003

@@ -24,6 +24,7 @@ Public Class ucFKSelector
         End Set
     End Property
 
+    Public Property CurrentLanguage As Enums.Language
     Private ConnectionStringValue As String = ""
     Public Property ConnectionString() As String
         Get

@@ -41,6 +41,7 @@ Public Class ucFKSelector2
             TableNameValue = Value
         End Set
     End Property
+    Public Property CurrentLanguage As Enums.Language
     Public Property ConnectionString() As String
         Get
             Return ConnectionStringValue

@@ -64,18 +64,18 @@ Public Class ucGridToolBar
             ' in here throws, the exception is swallowed and the images set so far are kept.
             Select Case Skin.DefaultSkin.ActiveSkinName
                 Case Skin.DefaultSkin.SkinName.DefaultSkin
-                Case Skin.DefaultSkin.SkinName.MelvetiaSkin
-                    btnNewImage = My.Resources.MelvetiaSkin_btnNewImage
-                    btnEditImage = My.Resources.MelvetiaSkin_btnEditImage
-                    btnDeleteImage = My.Resources.MelvetiaSkin_btnDeleteImage
-                    btnViewImage = My.Resources.MelvetiaSkin_btnViewImage
-                    btnSearchImage = My.Resources.MelvetiaSkin_btnSearchImage
-                    btnGridSettingsImage = My.Resources.MelvetiaSkin_btnGridSettingImage
-                    btnSaveXLSImage = My.Resources.MelvetiaSkin_btnSaveXLSImage
-                    btnChartImage = My.Resources.MelvetiaSkin_btnChartImage
-                    btnPrintGridImage = My.Resources.MelvetiaSkin_btnPrintGridImage
-                    btnFastReportsImage = My.Resources.MelvetiaSkin_btnFastReportImage
-                    btnExitImage = My.Resources.MelvetiaSkin_btnExitImage
+                Case Skin.DefaultSkin.SkinName.ChortkehSkin
+                    btnNewImage = My.Resources.ChortkehSkin_btnNewImage
+                    btnEditImage = My.Resources.ChortkehSkin_btnEditImage
+                    btnDeleteImage = My.Resources.ChortkehSkin_btnDeleteImage
+                    btnViewImage = My.Resources.ChortkehSkin_btnViewImage
+                    btnSearchImage = My.Resources.ChortkehSkin_btnSearchImage
+                    btnGridSettingsImage = My.Resources.ChortkehSkin_btnGridSettingImage
+                    btnSaveXLSImage = My.Resources.ChortkehSkin_btnSaveXLSImage
+                    btnChartImage = My.Resources.ChortkehSkin_btnChartImage
+                    btnPrintGridImage = My.Resources.ChortkehSkin_btnPrintGridImage
+                    btnFastReportsImage = My.Resources.ChortkehSkin_btnFastReportImage
+                    btnExitImage = My.Resources.ChortkehSkin_btnExitImage
 
             End Select
         Catch ex As Exception
@@ -122,6 +122,7 @@ Public Class ucGridToolBar
         End Set
     End Property
 
+    Public Property CurrentLanguage As Enums.Language
     Public Property ConnectionString() As String
         Get
             Return ConnectionStringValue

@@ -30,6 +30,7 @@ Public Class ucWhereBuilder
     ''' with "and", ready to append.
     ''' </summary>
     Public Event Search_Click(ByVal WhereClasue As String)
+    Public Property CurrentLanguage As Enums.Language
     Private GridEX_Source_ As Janus.Windows.GridEX.GridEX
     Public Property GridEX_Source() As Janus.Windows.GridEX.GridEX
         Get
@@ -428,6 +429,7 @@ Public Class ucWhereBuilder
     ''' DefaultSearchField.
     ''' </summary>
     Public Sub UserControl_Load()
+        txtSearch1_DefaultSize = txtSearch1.Size
         Me.Fill_cboFields_And_Arrays()
     End Sub
     ''' <summary>

@@ -12,6 +12,7 @@ Public Class ucWhereBuilder2
     ''''''''''''''''''''''''''''''''''''''''''
 #Region "Properties"
 
+    Public Property CurrentLanguage As Enums.Language
     Private GridEX_Source_ As GridEX
     Public Property GridEX_Source() As GridEX
         Get

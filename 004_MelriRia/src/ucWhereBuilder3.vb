@@ -1,6 +1,6 @@
 Imports Janus.Windows.GridEX
 
-<System.ComponentModel.ToolboxBitmapAttribute(GetType(ucWhereBuilder), "ucWhereBuilder.bmp")> _
+<System.Drawing.ToolboxBitmapAttribute(GetType(ucWhereBuilder), "ucWhereBuilder.bmp")> _
 Public Class ucWhereBuilder3
 
     Private DataMembers() As String
