@@ -6,10 +6,10 @@ Public Class AC_FrmReportDaftarRozname
     Private dt_ As DataTable
     Public FarsiDate_1 As String
     Public FarsiDate_2 As String
-    Public AC_AccountTree_ID_C_Filter_ As String
-    Public AC_AccountFloat_ID_C_Filter_ As String
-    Public AC_Project_ID_C_Filter_ As String
-    Public AC_ExpenseCenter_ID_C_Filter_ As String
+    Public AC_AccountTree_ID_C_Filter_ As String = ""
+    Public AC_AccountFloat_ID_C_Filter_ As String = ""
+    Public AC_Project_ID_C_Filter_ As String = ""
+    Public AC_ExpenseCenter_ID_C_Filter_ As String = ""
     Public IsLoadData_On_FormLoad_ As Boolean
 
 #Region "Properties :"

@@ -78,8 +78,8 @@ Public Class AC_FrmReportGardeshAccountFloatsInOneExpenseCenter
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If (GridEX1.CurrentRow.RowIndex < 0) Then Exit Sub
 
-        Dim AC_AccountFloat_ID_C As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountFloat_ID_C").Value, "")
-        Dim AC_ExpenseCenter_ID_C As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_ExpenseCenter_ID_C").Value, "")
+        Dim AC_AccountFloat_ID_C As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountFloat_ID_C").Value, "")
+        Dim AC_ExpenseCenter_ID_C As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_ExpenseCenter_ID_C").Value, "")
 
         ' The journal form gets the same date, document-number and filter-mode settings as this
         ' report, so its totals match the selected row. IsLoadData_On_FormLoad_ makes it query at
@@ -253,8 +253,8 @@ Public Class AC_FrmReportGardeshAccountFloatsInOneExpenseCenter
     Public Sub Fill_Grid()
         Dim obj As New AC_Reports
         ' Text that is not a number becomes -1.
-        Dim DocNo_1 As Int64 = Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim DocNo_2 As Int64 = Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim DocNo_1 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim DocNo_2 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
         ' Date and number ranges are ignored unless the filter box is checked. In that case all
         ' documents are searched.
         Dim SearchDocs As ERP_Common.Enums.SearchDocs = ERP_Common.Enums.SearchDocs.All

@@ -89,8 +89,8 @@ Public Class AC_FrmReportGardeshAccountFloatsInOneProject
 
         ' Null cells become "". The journal form gets the current row's codes plus this form's
         ' filter state, so it opens on the same range.
-        Dim AC_AccountFloat_ID_C_ As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountFloat_ID_C").Value, "")
-        Dim AC_Project_ID_C_ As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_Project_ID_C").Value, "")
+        Dim AC_AccountFloat_ID_C_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountFloat_ID_C").Value, "")
+        Dim AC_Project_ID_C_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_Project_ID_C").Value, "")
 
         Dim frm As New AC_FrmReportDaftarRozname
         With frm
@@ -206,8 +206,8 @@ Public Class AC_FrmReportGardeshAccountFloatsInOneProject
         'در این روال داده های گردش حساب ها بر اساس محدوده شماره سند و محدوده تاریخ فیلتر میشوند
         Dim RC As New AC_Reports
         ' Text that is not numeric becomes -1.
-        Dim DocNo_1 As Long = Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim DocNo_2 As Long = Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim DocNo_1 As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim DocNo_2 As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
 
         ' A checked filter with neither option set still searches all documents.
         Dim searchdocs_ As SearchDocs = SearchDocs.All ' همه اسناد

@@ -89,8 +89,8 @@ Public Class AC_FrmReportGardeshAccountsInOneAccountFloat
         If GridEX1.RowCount = 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        Dim AC_AccountTree_ID_C As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountTree_ID_C").Value, "")
-        Dim AC_AccountFloat_ID_C As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountFloat_ID_C").Value, "")
+        Dim AC_AccountTree_ID_C As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountTree_ID_C").Value, "")
+        Dim AC_AccountFloat_ID_C As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountFloat_ID_C").Value, "")
 
         Dim Frm As New AC_FrmReportDaftarRozname
         With Frm
@@ -201,8 +201,8 @@ Public Class AC_FrmReportGardeshAccountsInOneAccountFloat
     Public Sub Fill_Grid()
         Dim dbTree As New AC_Reports
 
-        Dim DocNo1 As Long = CLng(Validating.GetNumericValue(txtDocNo1.Text, -1))
-        Dim DocNo2 As Long = CLng(Validating.GetNumericValue(txtDocNo2.Text, -1))
+        Dim DocNo1 As Long = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1))
+        Dim DocNo2 As Long = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1))
         Dim SearchDocs_ As Enums.SearchDocs = Enums.SearchDocs.All
 
         If chkFilter_FDateOrDocNo.Checked Then

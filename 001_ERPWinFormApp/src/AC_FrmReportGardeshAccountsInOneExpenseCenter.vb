@@ -106,8 +106,8 @@ Public Class AC_FrmReportGardeshAccountsInOneExpenseCenter
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' Empty cell values come through as "".
-        Dim AC_AccountTree_ID_C As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountTree_ID_C").Value, "")
-        Dim AC_ExpenseCenter_ID_C As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_ExpenseCenter_ID_C").Value, "")
+        Dim AC_AccountTree_ID_C As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountTree_ID_C").Value, "")
+        Dim AC_ExpenseCenter_ID_C As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_ExpenseCenter_ID_C").Value, "")
 
         ' The current filter state is copied so the journal report uses the same range as this
         ' screen.
@@ -225,8 +225,8 @@ Public Class AC_FrmReportGardeshAccountsInOneExpenseCenter
         Dim AC_Reports_DB As New ERP_DatabaseLayer.Accounting.AC_Reports
 
         ' A blank or non-numeric entry becomes -1.
-        Dim DocNo_1 As Long = CLng(Validating.GetNumericValue(txtDocNo1.Text, -1D))
-        Dim DocNo_2 As Long = CLng(Validating.GetNumericValue(txtDocNo2.Text, -1D))
+        Dim DocNo_1 As Long = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1D))
+        Dim DocNo_2 As Long = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1D))
 
 
         Dim SearchDocValue As ERP_Common.Enums.SearchDocs = ERP_Common.Enums.SearchDocs.None

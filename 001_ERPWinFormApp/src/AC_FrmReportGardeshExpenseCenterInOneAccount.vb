@@ -118,8 +118,8 @@ Public Class AC_FrmReportGardeshExpenseCenterInOneAccount
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
 
         ' A null cell gives an empty string.
-        Dim AC_AccountTree_ID_C_Filter_ As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountTree_ID_C").Value, "")
-        Dim AC_ExpenseCenter_ID_C_Filter_ As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_ExpenseCenter_ID_C").Value, "")
+        Dim AC_AccountTree_ID_C_Filter_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountTree_ID_C").Value, "")
+        Dim AC_ExpenseCenter_ID_C_Filter_ As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_ExpenseCenter_ID_C").Value, "")
 
         ' The journal form gets this form's date, number and filter settings, plus the selected
         ' row's account and expense center codes. It is loaded on open and shown non-maximized.
@@ -264,8 +264,8 @@ Public Class AC_FrmReportGardeshExpenseCenterInOneAccount
     Sub Fill_Grid()
         Dim objReport As New AC_Reports
         ' Non-numeric or empty text gives -1.
-        Dim DocNo_1 As Long = Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim DocNo_2 As Long = Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim DocNo_1 As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim DocNo_2 As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
         ' Stays All when the filter box is unchecked, or when it is checked but neither option is
         ' selected.
         Dim SearchDocs_ As SearchDocs = SearchDocs.All

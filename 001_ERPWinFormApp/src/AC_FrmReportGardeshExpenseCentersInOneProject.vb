@@ -105,8 +105,8 @@ Public Class AC_FrmReportGardeshExpenseCentersInOneProject
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' An empty cell becomes an empty string.
-        Dim AC_ExpenseCenter_ID_C_Curr As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_ExpenseCenter_ID_C").Value, "")
-        Dim AC_Project_ID_C_Curr As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_Project_ID_C").Value, "")
+        Dim AC_ExpenseCenter_ID_C_Curr As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_ExpenseCenter_ID_C").Value, "")
+        Dim AC_Project_ID_C_Curr As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_Project_ID_C").Value, "")
 
         Dim Frm As AC_FrmReportDaftarRozname
 
@@ -248,8 +248,8 @@ Public Class AC_FrmReportGardeshExpenseCentersInOneProject
         Dim SearchDocs1 As ERP_Common.Enums.SearchDocs
 
         ' Blank or non-numeric number boxes pass the -1 default.
-        DocNumber_1 = Validating.GetNumericValue(txtDocNo1.Text, -1)
-        DocNumber_2 = Validating.GetNumericValue(txtDocNo2.Text, -1)
+        DocNumber_1 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        DocNumber_2 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
         ' With the filter box unchecked, every document is included whatever the date and number
         ' boxes hold. If both options were checked, the document number would win.
         SearchDocs1 = ERP_Common.Enums.SearchDocs.AllDocs

@@ -105,8 +105,8 @@ Public Class AC_FrmReportGardeshProjectInOneAccount
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim AC_AccountTree_ID_C As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountTree_ID_C").Value, "")
-        Dim AC_Project_ID_C As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_Project_ID_C").Value, "")
+        Dim AC_AccountTree_ID_C As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountTree_ID_C").Value, "")
+        Dim AC_Project_ID_C As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_Project_ID_C").Value, "")
 
         Dim Report_Form As AC_FrmReportDaftarRozname = New AC_FrmReportDaftarRozname
         With Report_Form
@@ -234,8 +234,8 @@ Public Class AC_FrmReportGardeshProjectInOneAccount
         Dim Ac_Reports As New ERP_DatabaseLayer.Accounting.AC_Reports
         Dim stDocNo_1, stDocNo_2 As Int64
         ' Blank or non-numeric document numbers become -1.
-        stDocNo_1 = CLng(Validating.GetNumericValue(txtDocNo1.Text, -1))
-        stDocNo_2 = CLng(Validating.GetNumericValue(txtDocNo2.Text, -1))
+        stDocNo_1 = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1))
+        stDocNo_2 = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1))
 
         ' This stays All when the filter box is unchecked, whatever the date or number fields
         ' hold.

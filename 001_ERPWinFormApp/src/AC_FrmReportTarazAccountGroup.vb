@@ -184,8 +184,8 @@ Public Class AC_FrmReportTarazAccountGroup
 
         Dim Obj1 As ERP_DatabaseLayer.Accounting.AC_Reports = New ERP_DatabaseLayer.Accounting.AC_Reports
         ' Empty or non-numeric text becomes -1.
-        Dim doctonum_d1 As Int64 = CLng(Validating.GetNumericValue(txtDocNo1.Text, -1))
-        Dim doctonum_D2 As Int64 = CLng(Validating.GetNumericValue(txtDocNo2.Text, -1))
+        Dim doctonum_d1 As Int64 = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1))
+        Dim doctonum_D2 As Int64 = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1))
         ' Dates and document numbers are always passed. The search mode alone says which range
         ' applies, and it is None when the filter box is off.
         Dim SearchFDateOrDocNo As Enums.SearchDocs = Enums.SearchDocs.None
@@ -213,7 +213,7 @@ Public Class AC_FrmReportTarazAccountGroup
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = CLng(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+        current_RowID = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
 
     End Sub
     Private Sub SetFastReportDataTable()

@@ -120,11 +120,11 @@ Public Class SL_FrmNewAccDocPatternType_InvoiceH
 
         ' Text is normalised in the boxes themselves before the empty check, so the check and the
         ' save see the same value.
-        Me.txtRowName.Text = Validating.GetRemoveExtraBlank(Me.txtRowName.Text.Trim)
-        Me.txtRowDesc.Text = Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim)
+        Me.txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtRowName.Text.Trim)
+        Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(Me.txtRowDesc.Text.Trim)
 
-        Me.txtRowName.Text = Validating.GetFarsi(Me.txtRowName.Text)
-        Me.txtRowDesc.Text = Validating.GetFarsi(Me.txtRowDesc.Text)
+        Me.txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Me.txtRowName.Text)
+        Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(Me.txtRowDesc.Text)
 
         If Me.txtRowName.Text.Trim = "" Then
             Msg.Err("نوع فاکتور فروش را وارد کنید", "خطا")
@@ -160,7 +160,7 @@ Public Class SL_FrmNewAccDocPatternType_InvoiceH
 
             ' The new header's RowID is looked up by the GUID passed to Insert_, because Insert_
             ' does not return it; a non-numeric result becomes -1.
-            Dim parts_rowid_ As Long = Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("SL_AccDocPatternType_InvoiceH", new_guid_), -1)
+            Dim parts_rowid_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("SL_AccDocPatternType_InvoiceH", new_guid_), -1)
 
             ' The account tree must get the new RowID before Save_Data, or its account links would
             ' not point to the inserted header.
@@ -240,9 +240,9 @@ Line_ExitFunction:
             Dim dt_ As New DataTable
             dt_ = y_.Select_By_RowID(RowID_)
             If dt_.Rows.Count > 0 Then
-                Me.txtRowName.Text = Validating.GetStringValue(dt_.Rows(0)("RowName"), "")
-                Me.txtRowDesc.Text = Validating.GetStringValue(dt_.Rows(0)("RowDesc"), "")
-                Me.chkIsActive.Checked = Validating.GetBooleanValue(dt_.Rows(0)("IsActive"), False)
+                Me.txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0)("RowName"), "")
+                Me.txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_.Rows(0)("RowDesc"), "")
+                Me.chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt_.Rows(0)("IsActive"), False)
 
             End If
             ReturnValue = True

@@ -164,7 +164,7 @@ Public Class SL_FrmNewAccDocPatternType_InvoiceReturnH
 
             'ذخیره سازی در جدول اتصال
 
-            Dim OtherParts_RowID As Long = CLng(Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("SL_AccDocPatternType_InvoiceReturnH", Row_UniqueIdentifier), -1))
+            Dim OtherParts_RowID As Long = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("SL_AccDocPatternType_InvoiceReturnH", Row_UniqueIdentifier), -1))
             ' Insert_ does not return the new key, so it is read back through the unique
             ' identifier generated above. The account links are then saved under that key in the
             ' same transaction. A non-numeric result becomes -1.

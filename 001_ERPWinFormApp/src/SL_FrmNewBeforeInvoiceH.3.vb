@@ -52,11 +52,11 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
                 txtPayableTot.Text = WelmeviaValidation.Validating.GetNumericValue(_dtHeader.Rows(0)("PayableTot"), -1).ToString("#,##0")
             End If
 
-            Dim _objCustomer As New General.GN_Person_GN_Fix_PersonType
+            Dim _objCustomer As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
             txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = _objCustomer.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Customer_)
             txtGN_Person_ID_N_Customer.Text = _objCustomer.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
 
-            Dim _objMarketer As New General.GN_Person_GN_Fix_PersonType
+            Dim _objMarketer As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
             txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = _objMarketer.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Marketer_)
             txtGN_Person_ID_N_Marketer.Text = _objMarketer.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
 

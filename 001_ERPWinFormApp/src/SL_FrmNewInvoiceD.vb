@@ -291,7 +291,7 @@ Public Class SL_FrmNewInvoiceD
             Dim SL_InvoiceH_ As New Sale.SL_InvoiceH(SqlTrans, CN)
 
             ' A fresh identifier is passed with every insert.
-            Dim Uid As String = General.Functions.Get_UniqueIdentifier().ToString()
+            Dim Uid As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
 
             Dim DiscountTotType As ERP_Common.Enums.SL_Fix_PercentOrPrice = SL_Fix_PercentOrPrice.Empty
             Dim TaxTotType As ERP_Common.Enums.SL_Fix_PercentOrPrice = SL_Fix_PercentOrPrice.Empty
@@ -322,7 +322,7 @@ Public Class SL_FrmNewInvoiceD
             End If
 
             'Calc Ac_AutoDoc
-            Dim GnAppSetting As New General.GN_AppSetting
+            Dim GnAppSetting As New ERP_DatabaseLayer.General.GN_AppSetting
             ' The accounting voucher is created on the same connection and transaction as the
             ' line. Commit is reached only after every step succeeds. On any earlier exit nothing
             ' is committed, and closing the connection discards the open transaction.
@@ -403,7 +403,7 @@ Public Class SL_FrmNewInvoiceD
                 End If
             End If
             'Calc Ac_AutoDoc
-            Dim GnAppSetting As New General.GN_AppSetting
+            Dim GnAppSetting As New ERP_DatabaseLayer.General.GN_AppSetting
             Dim AC_AutoDoc_GN As Boolean = GnAppSetting.Get_IsAC_AutoDoc_SL()
             If AC_AutoDoc_GN Then
                 Dim AC_AutoDoc_ As New Accounting.AC_AutoDoc(SqlTrans, CN)

@@ -57,11 +57,11 @@ Partial Public Class SL_FrmNewInvoiceH
             End If
             ' These lookups run even when no invoice row was found, using whatever the customer
             ' and marketer fields already hold.
-            Dim oGN_Person_GN_Fix_PersonType_ As New General.GN_Person_GN_Fix_PersonType
+            Dim oGN_Person_GN_Fix_PersonType_ As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
             txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = oGN_Person_GN_Fix_PersonType_.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Customer_)
             txtGN_Person_ID_N_Customer.Text = oGN_Person_GN_Fix_PersonType_.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
 
-            Dim oGN_Person_GN_Fix_PersonType_2_ As New General.GN_Person_GN_Fix_PersonType
+            Dim oGN_Person_GN_Fix_PersonType_2_ As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
             txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = oGN_Person_GN_Fix_PersonType_2_.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Marketer_)
             txtGN_Person_ID_N_Marketer.Text = oGN_Person_GN_Fix_PersonType_2_.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
 
@@ -266,7 +266,7 @@ Partial Public Class SL_FrmNewInvoiceH
         End Select
 
         Dim _IsAC_AutoDoc_SL As Boolean
-        Dim oGN_AppSetting_ As New General.GN_AppSetting
+        Dim oGN_AppSetting_ As New ERP_DatabaseLayer.General.GN_AppSetting
         _IsAC_AutoDoc_SL = oGN_AppSetting_.Get_IsAC_AutoDoc_SL()
 
         ' The accounting document button is shown only when automatic sale documents are turned

@@ -218,7 +218,7 @@ Public Class SL_FrmNewInvoiceIncrease
             ' INSERT
             If Not Db.Insert_(SL_InvoiceH_ID_, CLng(ucfSL_InvoiceIncreaseType.ReturnId), InvoiceIncreaseType, CDec(txtIncreasePercent.Text), ucmIncreaseTot.Value, txtRowDesc.Text, RowUniqueId) Then GoTo Line_Exit
 
-            Dim AppSetting As New General.GN_AppSetting
+            Dim AppSetting As New ERP_DatabaseLayer.General.GN_AppSetting
             Dim IsAC_AutoDoc_SL As Boolean = AppSetting.Get_IsAC_AutoDoc_SL()
 
             ' The voucher is regenerated for the whole invoice inside the same transaction, so a
@@ -502,7 +502,7 @@ Line_Exit:
 
             Next
 
-            Dim AppSetting As New General.GN_AppSetting
+            Dim AppSetting As New ERP_DatabaseLayer.General.GN_AppSetting
             Dim IsAC_AutoDoc_SL As Boolean = AppSetting.Get_IsAC_AutoDoc_SL()
 
             If IsAC_AutoDoc_SL Then

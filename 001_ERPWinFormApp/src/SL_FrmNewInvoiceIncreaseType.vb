@@ -130,11 +130,11 @@ Public Class SL_FrmNewInvoiceIncreaseType
             Dim Tr As Data.SqlClient.SqlTransaction = Cn.BeginTransaction
             Dim sl_InvoiceIncreaseType_DL As New Sale.SL_InvoiceIncreaseType(Tr, Cn)
 
-            Dim uniqueId As String = General.Functions.Get_UniqueIdentifier().ToString
+            Dim uniqueId As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString
             If Not sl_InvoiceIncreaseType_DL.Insert_(txtRowName.Text, txtRowDesc.Text, uniqueId) Then Exit Try
             ' The new row is found again through the unique identifier stored with it. A
             ' non-numeric result gives -1.
-            Dim R_ID As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(General.Functions.Get_RowID_By_UniqueIdentifier("SL_InvoiceIncreaseType", uniqueId), -1D))
+            Dim R_ID As Int64 = CLng(WelmeviaValidation.Validating.GetNumericValue(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("SL_InvoiceIncreaseType", uniqueId), -1D))
 
             ' The accounts must be linked to the new row id before Save_Data runs.
             AC_ucAccountTreeForOtherParts1.OtherParts_RowID = R_ID

@@ -297,7 +297,7 @@ Public Class SL_FrmNewInvoiceReturnD
             ' back everything done inside it.
             If InsertOK = False Then GoTo EndOfFunction
 
-            Dim RowID_ As Long = General.Functions.Get_RowID_By_UniqueIdentifier("SL_InvoiceReturnD", GN_UniqueTempValue)
+            Dim RowID_ As Long = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("SL_InvoiceReturnD", GN_UniqueTempValue)
 
             Dim GN_AppSetting_ As New GN_AppSetting
             Dim IsAC_AutoDoc_SL As Boolean = GN_AppSetting_.Get_IsAC_AutoDoc_SL

@@ -218,8 +218,8 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
         If ColumnKey = "Count_DocD".ToUpper Then
             '=============================
-            RowID_ = CType(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
-            SL_CountD = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Count_DocD").Value, 0)
+            RowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
+            SL_CountD = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Count_DocD").Value, 0)
             '=============================
             If SL_CountD <= 0 Then Exit Sub
             '=============================

@@ -49,11 +49,11 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
             ' These lookups run even when no header row was found. The ids then keep their
             ' previous values, which is 0 on first load.
-            Dim GN_Person_GN_Fix_PersonType_ As New General.GN_Person_GN_Fix_PersonType
+            Dim GN_Person_GN_Fix_PersonType_ As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
             txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = GN_Person_GN_Fix_PersonType_.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Customer_)
             txtGN_Person_ID_N_Customer.Text = GN_Person_GN_Fix_PersonType_.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
 
-            Dim GN_Person_GN_F As New General.GN_Person_GN_Fix_PersonType
+            Dim GN_Person_GN_F As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
             txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = GN_Person_GN_F.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Marketer_)
             txtGN_Person_ID_N_Marketer.Text = GN_Person_GN_F.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
 
@@ -242,7 +242,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                 btnRemoveSL_InvoiceH.Enabled = False
         End Select
 
-        Dim GN_AppSetting_ As New General.GN_AppSetting
+        Dim GN_AppSetting_ As New ERP_DatabaseLayer.General.GN_AppSetting
         ' The link to the accounting document appears only when automatic accounting documents are
         ' off for sales and a sale-return document exists for this return. -1 means none exists.
         Dim bIsAC_AutoDoc = GN_AppSetting_.Get_IsAC_AutoDoc_SL

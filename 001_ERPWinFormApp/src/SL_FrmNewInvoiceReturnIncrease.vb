@@ -165,8 +165,8 @@ Public Class SL_FrmNewInvoiceReturnIncrease
         Dim InvoiceH_Obj As New SL_InvoiceReturnH
         ' The description is normalised in the box itself, so the saved text is the text the user
         ' sees.
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
-        txtRowDesc.Text = Validating.GetFarsi(txtRowDesc.Text.Trim())
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim())
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text.Trim())
 
         ' -1 is the selector's empty value set in the designer, meaning no charge type is chosen.
         If ucfSL_InvoiceIncreaseType.ReturnId = -1 Then
@@ -192,7 +192,7 @@ Public Class SL_FrmNewInvoiceReturnIncrease
             ' If the invoice items changed since the form opened, the stored total differs from
             ' the shown one. Accepting reloads it and recalculates the amount. Declining cancels
             ' the save.
-            If InvoiceH_Obj.Get_SumItemTot(SL_InvoiceReturnH_ID_) <> Validating.GetNumericValue(txtSumItemTot.Text, 0) Then
+            If InvoiceH_Obj.Get_SumItemTot(SL_InvoiceReturnH_ID_) <> WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0) Then
                 If Msg.Question("جمع مبالغ کالاهای فاکتور تغییر یافته است" + ControlChars.NewLine + _
                                 "آیا مبلغ جدید نمایش داده شود", "هشدار") = MsgBoxResult.Yes Then
                     txtSumItemTot.Text = InvoiceH_Obj.Get_SumItemTot(SL_InvoiceReturnH_ID_).ToString("#,##0")
@@ -292,7 +292,7 @@ Public Class SL_FrmNewInvoiceReturnIncrease
             If dt.Rows.Count > 0 Then
                 ' When SumItemTot is missing, the box shows -1. The "#,##0" format shows no
                 ' decimals.
-                txtSumItemTot.Text = Validating.GetNumericValue(dt.Rows(0).Item("SumItemTot"), -1).ToString("#,##0")
+                txtSumItemTot.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("SumItemTot"), -1).ToString("#,##0")
             End If
 
             result = True
@@ -329,7 +329,7 @@ Public Class SL_FrmNewInvoiceReturnIncrease
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
     End Sub
 
@@ -446,8 +446,8 @@ Public Class SL_FrmNewInvoiceReturnIncrease
     ''' </summary>
     Private Sub Calc_And_Show_Percent()
         Try
-            Dim Percent As Decimal = Validating.GetNumericValue(txtIncreasePercent.Text, 0)
-            Dim SumItemTot As Decimal = Validating.GetNumericValue(txtSumItemTot.Text, 0)
+            Dim Percent As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtIncreasePercent.Text, 0)
+            Dim SumItemTot As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
             Dim IncreaseTot As Decimal = 0
             IncreaseTot = (Percent * SumItemTot) / 100
             ucmIncreaseTot.Value = IncreaseTot
@@ -520,9 +520,9 @@ Public Class SL_FrmNewInvoiceReturnIncrease
             ' and leaves the loop, so none of the deletions are committed.
             For Each Row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
 
-                Dim RowID As Int64 = Validating.GetNumericValue(Row.GetRow.Cells("RowID").Value, -1)
+                Dim RowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Row.GetRow.Cells("RowID").Value, -1)
 
-                If InvoiceIncrease_Obj.Delete_(Validating.GetNumericValue(RowID, -1)) = False Then
+                If InvoiceIncrease_Obj.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID, -1)) = False Then
                     GridEX1.MoveTo(Row.GetRow)
                     Exit Try
                 End If

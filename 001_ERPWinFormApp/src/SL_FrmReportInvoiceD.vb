@@ -325,8 +325,8 @@ Public Class SL_FrmReportInvoiceD
         Dim rpt As New ERP_DatabaseLayer.Sale.SL_Reports
         ' Empty or non-numeric text becomes -1. Both numbers are always passed, and SearchDocs
         ' decides whether the range is used.
-        Dim DocNo1 As Int64 = Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim DocNo2 As Int64 = Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim DocNo1 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim DocNo2 As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
         ' Stays All when the filter box is unchecked, so both the dates and the numbers are then
         ' passed but not selected as the search mode.
         Dim SearchDocs As Enums.SearchDocs = ERP_Common.Enums.SearchDocs.All
@@ -357,7 +357,7 @@ Public Class SL_FrmReportInvoiceD
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' A null or non-numeric RowID cell gives -1.
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub SetFastReportDataTable()
         ' Works on a copy so that removing RowID and renaming captions leave the grid's bound
@@ -489,7 +489,7 @@ Public Class SL_FrmReportInvoiceD
 
         ' A grid row is an invoice line, so its RowID is mapped to the owning invoice header
         ' before the invoice form is opened.
-        Dim RowID_ As Int64 = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim RowID_ As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         Dim SL_InvoiceD As New ERP_DatabaseLayer.Sale.SL_InvoiceD
         Dim SL_InvoiceH_ID As Int64 = SL_InvoiceD.Get_SL_InvoiceH_ID(RowID_)
 
@@ -526,7 +526,7 @@ Public Class SL_FrmReportInvoiceD
             Dim dt As DataTable = CM_Good.Select_By_RowID(CM_Good_ID_)
             ' If no row comes back for the ID, the good's name box keeps its previous text.
             If dt.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
             End If
 
         Catch ex As Exception

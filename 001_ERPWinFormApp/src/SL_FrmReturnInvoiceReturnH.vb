@@ -285,7 +285,7 @@ Public Class SL_FrmReturnInvoiceReturnH
 
         ' -1 is passed as the fallback if RowID is missing. IsSelected is still set, so callers
         ' should check both values.
-        ReturnRowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        ReturnRowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         IsSelected_ = True
         Me.Close()
 
@@ -381,8 +381,8 @@ Public Class SL_FrmReturnInvoiceReturnH
 
         ' Empty or non-numeric text passes -1 as the fallback, which is the same value used for an
         ' unset customer or marketer.
-        Dim FromDocNo As Long = Validating.GetNumericValue(txtDocNo1.Text, -1)
-        Dim UpToDocNo As Long = Validating.GetNumericValue(txtDocNo2.Text, -1)
+        Dim FromDocNo As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
+        Dim UpToDocNo As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
         Dim FilterField_FDate As Enums.SearchDocs = Enums.SearchDocs.None
 
         ' FilterField_FDate stays None unless the filter box is ticked. The dates and numbers are
@@ -428,7 +428,7 @@ Public Class SL_FrmReturnInvoiceReturnH
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
 
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
     End Sub
 

@@ -217,7 +217,7 @@ Public Class SL_FrmSelectSaleCenter
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' A cell that is not numeric gives -1, which never matches a row.
-        current_RowID = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -281,7 +281,7 @@ Public Class SL_FrmSelectSaleCenter
                 .CalledForm_ = Me
                 .FormMode_ = ERP_Common.Enums.FrmNewEditModes.EditMode
                 ' A non-numeric RowID is passed to the edit form as -1.
-                .RowID_ = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+                .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
                 .Show()
             End With
     End Sub
@@ -293,7 +293,7 @@ Public Class SL_FrmSelectSaleCenter
         With (New SL_FrmNewSaleCenter)
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.ViewMode
-            .RowID_ = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -327,9 +327,9 @@ Public Class SL_FrmSelectSaleCenter
             Dim Obj As New Sale.SL_SaleCenter(tr, cn)
 
             For Each sel As Janus.Windows.GridEX.GridEXSelectedItem In Me.GridEX1.SelectedItems()
-                Dim RowID_ As Int64 = Validating.GetNumericValue(sel.GetRow.Cells("RowID").Value, -1)
+                Dim RowID_ As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(sel.GetRow.Cells("RowID").Value, -1)
 
-                If Obj.Delete_(Validating.GetNumericValue(RowID_, -1)) Then
+                If Obj.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID_, -1)) Then
                     Count_delete += 1
                 Else
                     ' The failing row becomes the current row so the user can see which record
@@ -410,7 +410,7 @@ Roolback:
             Dim Obj As New SharedSQL.SharedSQL(tr, cn)
 
             For Each sel As Janus.Windows.GridEX.GridEXSelectedItem In Me.GridEX1.SelectedItems()
-                Dim RowID_ As Int64 = Validating.GetNumericValue(sel.GetRow.Cells("RowID").Value, -1)
+                Dim RowID_ As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(sel.GetRow.Cells("RowID").Value, -1)
 
                 If Obj.Update_IsActive("SL_SaleCenter", RowID_, IsActive__) Then
                     Count_Update += 1

@@ -76,10 +76,10 @@ Public Class SL_FrmViewInvoiceD_Components
             If Dt_.Rows.Count > 0 Then
                 ' If the invoice line is not found, CM_Good_ID_ and fieldID stay -1 and the
                 ' lookups below run with -1.
-                CM_Good_ID_ = Validating.GetNumericValue(Dt_.Rows(0)("CM_Good_ID"), -1)
+                CM_Good_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dt_.Rows(0)("CM_Good_ID"), -1)
                 ShowBarcode()
 
-                fieldID = Validating.GetNumericValue(Dt_.Rows(0)("CM_GoodTechnicalNoH_ID"), -1)
+                fieldID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dt_.Rows(0)("CM_GoodTechnicalNoH_ID"), -1)
             End If
 
 
@@ -89,7 +89,7 @@ Public Class SL_FrmViewInvoiceD_Components
             DtAls_ = ObjAls_.Select_By_RowID(CM_Good_ID_)
 
             If DtAls_.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = Validating.GetStringValue(DtAls_.Rows(0)("RowName"), "")
+                txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DtAls_.Rows(0)("RowName"), "")
             End If
 
 
@@ -99,7 +99,7 @@ Public Class SL_FrmViewInvoiceD_Components
             DtAls2_ = ObjAls2_.Select_By_RowID(fieldID)
 
             If DtAls2_.Rows.Count > 0 Then
-                txtTechnicalNo.Text = Validating.GetStringValue(DtAls2_.Rows(0)("TechnicalNo"), "")
+                txtTechnicalNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DtAls2_.Rows(0)("TechnicalNo"), "")
             End If
 
             ' Reaching here means every lookup finished, so Err_.MsgErr below runs only when an
@@ -137,7 +137,7 @@ Public Class SL_FrmViewInvoiceD_Components
         If IsNothing(Me.GridEX1.CurrentRow) Then Exit Sub
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        current_RowID = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
     End Sub
 

@@ -500,6 +500,7 @@ Exit_:
                     If Not TR_ChequeRecD_1(RowID_, AC_DocH_ID_, AutoDocMode.INSERT) Then GoTo Exit_
 
                 Case ERP_Common.Enums.AC_Fix_AutoDoc.TR_ChequeRecH_3
+                    If Not TR_ChequeRecD_2(RowID_, AC_DocH_ID_, AutoDocMode.INSERT) Then GoTo Exit_
 
                 Case ERP_Common.Enums.AC_Fix_AutoDoc.TR_ChequeRecH_6
                     If Not TR_ChequeRecD_3(RowID_, AC_DocH_ID_, AutoDocMode.INSERT, False, -1) Then GoTo Exit_
