@@ -27,10 +27,10 @@ Public Class AC_FrmReportTarazExpenseCenter
     Dim RowLevel_Array(0) As Integer
     ''' <summary>
     ''' Parent cost centre whose sub-levels are listed. It is passed to Taraz_ExpenseCenter only
-    ''' when a numbered level is selected, and it stays 0 unless a caller such as
+    ''' when a numbered level is selected, and it stays -1 (all) unless a caller such as
     ''' ShowTaraz_SubAccounts sets it before Show.
     ''' </summary>
-    Public AC_ExpenseCenter_ID_ As Long
+    Public AC_ExpenseCenter_ID_ As Long = -1
     ''' <summary>
     ''' Combo index to select once Fill_Combo has filled the levels; 0 picks the last-level entry. A
     ''' caller must set it before the form loads.

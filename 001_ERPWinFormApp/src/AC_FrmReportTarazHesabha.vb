@@ -627,4 +627,77 @@ Public Class AC_FrmReportTarazHesabha
 
     End Sub
 
+#Region "Apply Language"
+    ''' <summary>
+    ''' Texts and direction of the form in the current language; GN_FormManager calls it before Show.
+    ''' </summary>
+    Public Sub ApplyLanguage()
+        Try
+            Select Case PublicVariables.CurrentLanguage
+                Case Enums.Language.Persian
+                    UcGridToolBar1.CurrentLanguage = MelriRia.Enums.Language.Pharsi
+                    ucWhere1.CurrentLanguage = MelriRia.Enums.Language.Pharsi
+                    ucWhere2.CurrentLanguage = MelriRia.Enums.Language.Pharsi
+                    Me.RightToLeft = Windows.Forms.RightToLeft.Yes
+                    Me.Text = "تراز حسابها"
+                    chkFilter_FDateOrDocNo.Text = "فیلتر"
+                    optFDate.Text = "تاریخ"
+                    optDocNo.Text = "شماره"
+                    lblFDate1.Text = "از تاریخ"
+                    lblFDate2.Text = "تا تاریخ"
+                    lblDocNo1.Text = "از شماره"
+                    lblDocNo2.Text = "تا شماره"
+                    lblAC_AccountTree_ID_C.Text = "کد حساب"
+                    lblAC_AccountTree_ID_N.Text = "نام حساب"
+                    LabelX1.Text = "سطح حساب"
+
+                    AC_ucFarsiDateAccounting1.ApplyLanguage()
+                    AC_ucDocNumberAccounting1.ApplyLanguage()
+
+                Case Enums.Language.English
+                    UcGridToolBar1.CurrentLanguage = MelriRia.Enums.Language.English
+                    ucWhere1.CurrentLanguage = MelriRia.Enums.Language.English
+                    ucWhere2.CurrentLanguage = MelriRia.Enums.Language.English
+                    Me.RightToLeft = Windows.Forms.RightToLeft.No
+                    Me.Text = "Trial Balance of Accounts"
+                    chkFilter_FDateOrDocNo.Text = "Filter"
+                    optFDate.Text = "Date"
+                    optDocNo.Text = "No."
+                    lblFDate1.Text = "From"
+                    lblFDate2.Text = "To"
+                    lblDocNo1.Text = "From"
+                    lblDocNo2.Text = "To"
+                    lblAC_AccountTree_ID_C.Text = "Account code"
+                    lblAC_AccountTree_ID_N.Text = "Account name"
+                    LabelX1.Text = "Account level"
+
+                    AC_ucFarsiDateAccounting1.ApplyLanguage()
+                    AC_ucDocNumberAccounting1.ApplyLanguage()
+
+                Case Enums.Language.Arabic
+                    UcGridToolBar1.CurrentLanguage = MelriRia.Enums.Language.Arabic
+                    ucWhere1.CurrentLanguage = MelriRia.Enums.Language.Arabic
+                    ucWhere2.CurrentLanguage = MelriRia.Enums.Language.Arabic
+                    Me.RightToLeft = Windows.Forms.RightToLeft.Yes
+                    Me.Text = "ميزان الحسابات"
+                    chkFilter_FDateOrDocNo.Text = "فلتر"
+                    optFDate.Text = "موعد"
+                    optDocNo.Text = "رقم"
+                    lblFDate1.Text = "من"
+                    lblFDate2.Text = "إلى"
+                    lblDocNo1.Text = "من"
+                    lblDocNo2.Text = "إلى"
+                    lblAC_AccountTree_ID_C.Text = "رمز الحساب"
+                    lblAC_AccountTree_ID_N.Text = "اسم الحساب"
+                    LabelX1.Text = "مستوى الحساب"
+
+                    AC_ucFarsiDateAccounting1.ApplyLanguage()
+                    AC_ucDocNumberAccounting1.ApplyLanguage()
+            End Select
+        Catch ex As Exception
+
+        End Try
+    End Sub
+#End Region
+
 End Class

@@ -34,10 +34,10 @@ Public Class AC_FrmReportTarazHesabha8Sotoni
     ''' </summary>
     Dim AccountLevel_Array(0) As Integer
     ''' <summary>
-    ''' Parent account RowID passed to Taraz_Azmayeshi_Accounts. It stays at the Long default of 0
-    ''' unless a drill-down sets it before Show.
+    ''' Parent account RowID passed to Taraz_Azmayeshi_Accounts. It stays -1 (all accounts of the
+    ''' level) unless a drill-down sets it before Show.
     ''' </summary>
-    Public AC_AccountTree_ID_ As Long
+    Public AC_AccountTree_ID_ As Long = -1
     ''' <summary>
     ''' Combo index applied in Fill_Combo. The default 0 selects "last level". ShowTaraz_SubAccounts
     ''' sets it to a deeper level before showing the child form.
@@ -451,7 +451,7 @@ Public Class AC_FrmReportTarazHesabha8Sotoni
         ''------------------------
         Select Case AccountLevel_Array(cboAccountLevel.SelectedIndex)
             ' Combo index 0 maps to level 0, which queries the last level without a parent
-            ' account. Any other index passes its level number and AC_AccountTree_ID_, which is 0
+            ' account. Any other index passes its level number and AC_AccountTree_ID_, which is -1
             ' on a top-level form and the drilled-into account on a child form.
             Case 0  'Last Level
                 dt_ = AC_Reports.Taraz_Azmayeshi_LastLevel( _

@@ -35,9 +35,9 @@ Public Class AC_FrmReportTarazProject
 
     ''' <summary>
     ''' RowID of the parent project passed to Taraz_Project. A drill-down caller sets it before
-    ''' Show; a form opened directly keeps 0.
+    ''' Show; a form opened directly keeps -1 (all).
     ''' </summary>
-    Public AC_Project_ID_ As Int64
+    Public AC_Project_ID_ As Int64 = -1
     ''' <summary>
     ''' Combo index that Fill_Combo selects during load, so it must be set before Show. The default
     ''' 0 selects the last level. A value beyond the item count makes the SelectedIndex assignment

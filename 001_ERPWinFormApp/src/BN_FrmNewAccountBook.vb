@@ -142,7 +142,7 @@ Public Class BN_FrmNewAccountBook
     ''' back into the boxes first, so what is saved matches what the user sees.
     ''' </summary>
     Private Function Validating_() As Boolean
-        Dim AccountBook As New Banking.BN_AccountBook
+        Dim AccountBook As New ERP_DatabaseLayer.Banking.BN_AccountBook
 
         txtVoidReason.Text = GetRemoveExtraBlank(txtVoidReason.Text.Trim)
         txtRowDesc.Text = GetRemoveExtraBlank(txtRowDesc.Text.Trim)
@@ -209,11 +209,11 @@ Public Class BN_FrmNewAccountBook
             Tr = Cn.BeginTransaction
             Dim constAccountGUID As String = Get_UniqueIdentifier.ToString
 
-            Dim AccountBook As New Banking.BN_AccountBook(Tr, Cn)
+            Dim AccountBook As New ERP_DatabaseLayer.Banking.BN_AccountBook(Tr, Cn)
             Dim TBL_BN_AccountBook_ID As Long
             Dim FBN_AccountBook_ID As Integer = -1
 
-            Dim BN_Account As New Banking.BN_Account(Tr, Cn)
+            Dim BN_Account As New ERP_DatabaseLayer.Banking.BN_Account(Tr, Cn)
             ' An account type of 2 gives book type 2; every other value, including an unknown one,
             ' gives type 1.
             Dim AccountType As Integer = BN_Account.Get_BN_Fix_AccountType1_ID(BN_Account_ID_)
@@ -241,7 +241,7 @@ Public Class BN_FrmNewAccountBook
             ' GUID stored with it.
             TBL_BN_AccountBook_ID = Get_RowID_By_UniqueIdentifier("BN_AccountBook", constAccountGUID)
 
-            Dim AccountBookPage As New Banking.BN_AccountBookPage(Tr, Cn)
+            Dim AccountBookPage As New ERP_DatabaseLayer.Banking.BN_AccountBookPage(Tr, Cn)
             ' The first serial and the count give consecutive page serials: a first serial of 1001
             ' with 3 pages gives pages 1001, 1002 and 1003, each with its own GUID.
             Dim Serial As Double = txtFirstSerial.Text
@@ -282,7 +282,7 @@ Public Class BN_FrmNewAccountBook
 
             Cn.Open()
             Tr = Cn.BeginTransaction
-            Dim AccountBook As New Banking.BN_AccountBook(Tr, Cn)
+            Dim AccountBook As New ERP_DatabaseLayer.Banking.BN_AccountBook(Tr, Cn)
             If Not AccountBook.Update_( _
                                         RowID_, _
                                         txtFirstSerial.Text, _
@@ -322,7 +322,7 @@ Public Class BN_FrmNewAccountBook
     ''' </summary>
     Private Sub SHOW_INFO_()
 
-        Dim AccountBook As New Banking.BN_AccountBook
+        Dim AccountBook As New ERP_DatabaseLayer.Banking.BN_AccountBook
         Dim Dt_ As New DataTable
         Dt_ = AccountBook.Select_By_RowID(RowID_)
 

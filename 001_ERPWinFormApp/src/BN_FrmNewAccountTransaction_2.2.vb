@@ -201,7 +201,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                 .CalledForm_ = Me
                 .ShowDialog()
                 If .IsSelected = True Then
-                    Dim RemainedSanad As Decimal = Validating.GetNumericValue(FORM_.GridEX1.GetTotalRow.Cells("Total").Value, Decimal.Zero)
+                    Dim RemainedSanad As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(FORM_.GridEX1.GetTotalRow.Cells("Total").Value, Decimal.Zero)
 
                     ' Assigning the Decimal converts it to text, which fires txtPrice_TextChanged
                     ' and formats it. Focus goes back to the price on zero, moves on to the type
@@ -292,7 +292,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                     Dim dt As DataTable = BN_AccountBookPage.Get_Next_Serial(BN_Account_ID_, 1)
 
                     If (dt.Rows.Count > 0) Then
-                        Me.txtDocSerial.Text = Validating.GetStringValue(dt.Rows(0).Item("Serial"), "")
+                        Me.txtDocSerial.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("Serial"), "")
                     End If
                 Case 4
             End Select
@@ -363,7 +363,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
 
         ' The date and time come from the server values, not the local clock.
         Me.txtFDate.Text = PublicVariables.FDate_Server
-        Me.txtFTime.Text = General.Functions.Get_ServerTime_Hour_Minute
+        Me.txtFTime.Text = ERP_DatabaseLayer.General.Functions.Get_ServerTime_Hour_Minute
 
         Show_TR_Coffer_Info()
         SetUserAccess()

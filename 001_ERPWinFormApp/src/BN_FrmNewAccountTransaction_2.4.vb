@@ -131,7 +131,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
         ' The book page must exist and must not be banned only for these two slip types. Other
         ' types accept any non-empty serial.
         Select Case Me.ucfBN_Fix_AccountTransactionType2.ReturnId
-            Case BN_Fix_AccountTransactionType.واریز, BN_Fix_AccountTransactionType.برداشت_نقدی
+            Case ERP_Common.Enums.BN_Fix_AccountTransactionType.واریز, ERP_Common.Enums.BN_Fix_AccountTransactionType.برداشت_نقدی
 
                 If BN_AccountBookPage_ID_ = -1 Then
                     Msg.Err("سریال برگه معتبر نمی باشد", "خطا")
@@ -171,9 +171,9 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                 ' The blocked total is enforced only for these three transaction types. For
                 ' example, a blocked total of 5,000,000 with a new balance of 3,000,000 fails,
                 ' while a new balance of 5,000,000 passes because the test is strictly greater.
-                If Me.BN_Fix_AccountTransactionType_ID_ = BN_Fix_AccountTransactionType.سپرده_تضمین_وام Or _
-                Me.BN_Fix_AccountTransactionType_ID_ = BN_Fix_AccountTransactionType.واریز_به_حساب_دیگر Or _
-                Me.BN_Fix_AccountTransactionType_ID_ = BN_Fix_AccountTransactionType.چک_پرداختی Then
+                If Me.BN_Fix_AccountTransactionType_ID_ = ERP_Common.Enums.BN_Fix_AccountTransactionType.سپرده_تضمین_وام Or _
+                Me.BN_Fix_AccountTransactionType_ID_ = ERP_Common.Enums.BN_Fix_AccountTransactionType.واریز_به_حساب_دیگر Or _
+                Me.BN_Fix_AccountTransactionType_ID_ = ERP_Common.Enums.BN_Fix_AccountTransactionType.چک_پرداختی Then
                     TmpDec = Obj.Get_BannedTot(BN_Account_ID_)
                     If TmpDec > CDec(Me.txtRemainedPrice_New.Text) Then
                         Msg.Err("بدلیل مسدودی حساب حق برداشت این مقدار وجه را ندارد" & vbCrLf & "ادامه عملیات ممکن نیست", "خطا")
@@ -208,9 +208,9 @@ Partial Public Class BN_FrmNewAccountTransaction_2
         ' The payment detail checks switch on the BN_Fix_AccountTransactionType_ID_ field, not on
         ' the selector's ReturnId used above. Types with empty cases need no extra details.
         Select Case BN_Fix_AccountTransactionType_ID_
-            Case BN_Fix_AccountTransactionType.برداشت_بانک
+            Case ERP_Common.Enums.BN_Fix_AccountTransactionType.برداشت_بانک
 
-            Case BN_Fix_AccountTransactionType.پرداخت_پوز
+            Case ERP_Common.Enums.BN_Fix_AccountTransactionType.پرداخت_پوز
                 Dim ErrMsg As String = "اطلاعات مربوط به پوز بانکی ناقص می باشد" & vbCrLf & vbCrLf
                 ' POS_INFO_ must name a POS terminal. -1 is the value CLEAR_DATA_ leaves when none
                 ' was picked.
@@ -220,7 +220,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                     Return False
                 End If
 
-            Case BN_Fix_AccountTransactionType.برداشت_حواله_کاغذی
+            Case ERP_Common.Enums.BN_Fix_AccountTransactionType.برداشت_حواله_کاغذی
                 Dim ErrMsg As String = "اطلاعات مربوط به حواله بانکی ناقص می باشد" & vbCrLf & vbCrLf
                 If Draft_INFO_.TR_BankAccount_ID = -1 Then
                     Msg.Err(ErrMsg & "حساب بانکی انتخاب نشده است", "خطا")
@@ -229,11 +229,11 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                 End If
 
 
-            Case BN_Fix_AccountTransactionType.چک_دریافتی
+            Case ERP_Common.Enums.BN_Fix_AccountTransactionType.چک_دریافتی
 
-            Case BN_Fix_AccountTransactionType.سپرده_تضمین_وام
+            Case ERP_Common.Enums.BN_Fix_AccountTransactionType.سپرده_تضمین_وام
 
-            Case BN_Fix_AccountTransactionType.واریز_به_حساب_دیگر
+            Case ERP_Common.Enums.BN_Fix_AccountTransactionType.واریز_به_حساب_دیگر
 
                 Dim ErrMsg As String = "اطلاعات مربوط به حساب بانکی دریافت کننده وجه ناقص می باشد" & vbCrLf & vbCrLf
                 ' A blank destination account number is treated as missing transfer details. Trim
@@ -245,7 +245,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                 End If
 
 
-            Case BN_Fix_AccountTransactionType.چک_پرداختی
+            Case ERP_Common.Enums.BN_Fix_AccountTransactionType.چک_پرداختی
                 Dim ErrMsg As String = "اطلاعات مربوط به چک پرداختی ناقص می باشد" & vbCrLf & vbCrLf
                 ' The cheque check runs in three steps: a bank account must be chosen, the cheque
                 ' page must not already be used by another cheque payment, and the page must not

@@ -283,7 +283,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                         ' The header row for the cheque withdrawal points at the page in
                         ' ChequePay_INFO_ and back to the movement through
                         ' BN_AccountTransaction_ID.
-                        If TR_ChequePayH.Insert_(1, -1, -1, ChequePay_INFO_.TR_ChequeBookPage_ID, TR_Fix_ChequePayAction.برداشت,
+                        If TR_ChequePayH.Insert_(1, -1, -1, ChequePay_INFO_.TR_ChequeBookPage_ID, ERP_Common.Enums.TR_Fix_ChequePayAction.برداشت,
                                              TR_Coffer_ID_,
                                              GN_Person_ID,
                                              Description,
@@ -304,7 +304,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                         ' the same dates, amount and description as the header.
                         Dim UniqueIdentifier_TR_ChequePayD As String = Functions.Get_UniqueIdentifier.ToString
 
-                        If TR_ChequePayD.Insert_(1, -1, -1, RowID, TR_Fix_ChequePayAction.برداشت, GN_Person_ID, txtFDate.Text,
+                        If TR_ChequePayD.Insert_(1, -1, -1, RowID, ERP_Common.Enums.TR_Fix_ChequePayAction.برداشت, GN_Person_ID, txtFDate.Text,
                                                  ChequePay_INFO_.FDate2,
                                                  txtPrice.Text,
                                                  Description,

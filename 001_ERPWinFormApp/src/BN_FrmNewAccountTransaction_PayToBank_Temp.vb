@@ -163,7 +163,7 @@ Public Class BN_FrmNewAccountTransaction_PayToBank_Temp
     ''' </summary>
     Private Sub SHOW_INFO_()
         Dim Success As Boolean = False
-        ClearErr()
+        Err_.ClearErr()
         Try
             txtPayToPersonName.Text = Return_INFO_.PayToPersonName
             txtPayToBank.Text = Return_INFO_.PayToBank
@@ -173,7 +173,7 @@ Public Class BN_FrmNewAccountTransaction_PayToBank_Temp
         Catch ex As Exception
         End Try
         If Success = False Then
-            MsgErr()
+            Err_.MsgErr()
         End If
     End Sub
 

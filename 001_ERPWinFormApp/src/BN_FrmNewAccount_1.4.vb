@@ -26,9 +26,9 @@ Partial Public Class BN_FrmNewAccount_1
             tr = con.BeginTransaction
             ' Every data object gets the same transaction and connection, so all of their writes
             ' commit or roll back together.
-            Dim BN_AcctObj As New Banking.BN_Account(tr, con)
-            Dim BN_AcctOwnerObj As New Banking.BN_AccountOwner(tr, con)
-            Dim BN_AcctSignatureObj As New Banking.BN_AccountSignatureHolder(tr, con)
+            Dim BN_AcctObj As New ERP_DatabaseLayer.Banking.BN_Account(tr, con)
+            Dim BN_AcctOwnerObj As New ERP_DatabaseLayer.Banking.BN_AccountOwner(tr, con)
+            Dim BN_AcctSignatureObj As New ERP_DatabaseLayer.Banking.BN_AccountSignatureHolder(tr, con)
             Dim AC_AccountFloat_ID_ As Long
             Dim AC_AccountFloatObj As New Accounting.AC_AccountFloat(tr, con)
             ' The sub-ledger entry id is read from the account row before anything is changed, and
@@ -140,7 +140,7 @@ L0:
         Dim result As Boolean = False
         Err_.ClearErr()
         Try
-            Dim BN_AcctObj As New Banking.BN_Account
+            Dim BN_AcctObj As New ERP_DatabaseLayer.Banking.BN_Account
             Dim BN_AcctDT As New DataTable
             BN_AcctDT = BN_AcctObj.Select_By_RowID(RowID_)
             If BN_AcctDT.Rows.Count > 0 Then
@@ -193,7 +193,7 @@ L0:
 
             End If
 
-            Dim BN_AcctOwnerObj As New Banking.BN_AccountOwner
+            Dim BN_AcctOwnerObj As New ERP_DatabaseLayer.Banking.BN_AccountOwner
             Dim BN_AcctOwnerDT As New DataTable
             ' Passes IsActive.All and an empty string, filtering only by this account's id.
             BN_AcctOwnerDT = BN_AcctOwnerObj.Select_All(IsActive.All, RowID_, "")
@@ -214,7 +214,7 @@ L0:
                 Show_BN_Customer_ID_Info_In_Grid(I)
             Next
 
-            Dim BN_AcctSignatureObj As New Banking.BN_AccountSignatureHolder
+            Dim BN_AcctSignatureObj As New ERP_DatabaseLayer.Banking.BN_AccountSignatureHolder
             Dim BN_AcctSignatureDT As New DataTable
             BN_AcctSignatureDT = BN_AcctSignatureObj.Select_All(IsActive.All, RowID_, "")
             For I = 0 To BN_AcctSignatureDT.Rows.Count - 1
@@ -269,13 +269,13 @@ L0:
         Try
             Dim GN_Person_ID As Long = -1
 
-            Dim BN_CustomerObj As New Banking.BN_Customer
+            Dim BN_CustomerObj As New ERP_DatabaseLayer.Banking.BN_Customer
             Dim BN_CustomerDT As New DataTable
             BN_CustomerDT = BN_CustomerObj.Select_By_RowID(BN_Customer_ID_)
             If BN_CustomerDT.Rows.Count > 0 Then
                 GN_Person_ID = GetNumericValue(BN_CustomerDT.Rows(0).Item("GN_Person_ID"), -1)
             End If
-            Dim GN_PersonObj As New General.GN_Person
+            Dim GN_PersonObj As New ERP_DatabaseLayer.General.GN_Person
             Dim GN_PersonDT As New DataTable
             GN_PersonDT = GN_PersonObj.Select_By_RowID(GN_Person_ID)
             If GN_PersonDT.Rows.Count > 0 Then
@@ -295,13 +295,13 @@ L0:
         Try
             Dim GN_Person_ID As Long = -1
 
-            Dim BN_CustomerObj As New Banking.BN_Customer
+            Dim BN_CustomerObj As New ERP_DatabaseLayer.Banking.BN_Customer
             Dim BN_CustomerDT As New DataTable
             BN_CustomerDT = BN_CustomerObj.Select_By_RowID(CLng(GetStringValue(GridEX1.GetRow(RowIndex_).Cells("BN_Customer_ID").Value, "")))
             If BN_CustomerDT.Rows.Count > 0 Then
                 GN_Person_ID = GetNumericValue(BN_CustomerDT.Rows(0).Item("GN_Person_ID"), -1)
             End If
-            Dim GN_PersonObj As New General.GN_Person
+            Dim GN_PersonObj As New ERP_DatabaseLayer.General.GN_Person
             Dim GN_PersonDT As New DataTable
             GN_PersonDT = GN_PersonObj.Select_By_RowID(GN_Person_ID)
             If GN_PersonDT.Rows.Count > 0 Then
@@ -331,13 +331,13 @@ L0:
         Try
             Dim GN_Person_ID As Long = -1
 
-            Dim BN_CustomerObj As New Banking.BN_Customer
+            Dim BN_CustomerObj As New ERP_DatabaseLayer.Banking.BN_Customer
             Dim BN_CustomerDT As New DataTable
             BN_CustomerDT = BN_CustomerObj.Select_By_RowID(CLng(GetStringValue(GridEX2.GetRow(RowIndex_).Cells("BN_Customer_ID").Value, "")))
             If BN_CustomerDT.Rows.Count > 0 Then
                 GN_Person_ID = GetNumericValue(BN_CustomerDT.Rows(0).Item("GN_Person_ID"), -1)
             End If
-            Dim GN_PersonObj As New General.GN_Person
+            Dim GN_PersonObj As New ERP_DatabaseLayer.General.GN_Person
             Dim GN_PersonDT As New DataTable
             GN_PersonDT = GN_PersonObj.Select_By_RowID(GN_Person_ID)
             If GN_PersonDT.Rows.Count > 0 Then
@@ -404,7 +404,7 @@ L0:
     Private Sub Show_BN_LegalAccountType_Info()
         Try
 
-            Dim BN_LegalAccountTypeObj As New Banking.BN_LegalAccountType
+            Dim BN_LegalAccountTypeObj As New ERP_DatabaseLayer.Banking.BN_LegalAccountType
             Dim BN_LegalAccountTypeDT As New DataTable
             BN_LegalAccountTypeDT = BN_LegalAccountTypeObj.Select_By_RowID(BN_LegalAccountType_ID_)
             If BN_LegalAccountTypeDT.Rows.Count > 0 Then
@@ -424,7 +424,7 @@ L0:
     Private Sub Show_BankMellatID()
 
         Try
-            Dim GS As New General.GN_AppSetting
+            Dim GS As New ERP_DatabaseLayer.General.GN_AppSetting
 
             Dim str_ As String = GS.Get_BN_Account_BankMellatID_Prefix.Trim & txtAccountNo.Text
             txtBankMellatID.Text = ERP_Common.Common.Common.Create_Shenase_Mellat(CDbl(str_))

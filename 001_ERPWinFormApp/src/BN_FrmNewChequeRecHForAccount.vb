@@ -230,7 +230,7 @@ Public Class BN_FrmNewChequeRecHForAccount
 
     Private Sub Set_BN_Fix_AccountTransactionType_ID_MODE()
         Try
-            Dim tmpBN_Fix_AccountTransactionType As New Banking.BN_Fix_AccountTransactionType
+            Dim tmpBN_Fix_AccountTransactionType As New ERP_DatabaseLayer.Banking.BN_Fix_AccountTransactionType
 
             ' Shows the row code followed by the caption of the configured operation type. If the
             ' lookup fails, the designer's placeholder text stays.
@@ -257,15 +257,15 @@ Public Class BN_FrmNewChequeRecHForAccount
         Try
             CLEAR_DATA_()
 
-            Dim tmpBN_Account As New Banking.BN_Account
-            Dim tmpBN_AccountTransaction As New Banking.BN_AccountTransaction
-            Dim tmpBN_Fix_AccountPaymentType As Banking.BN_Fix_AccountPaymentType
-            Dim tmpBN_Fix_AccountType1 As New Banking.BN_Fix_AccountType1
-            Dim tmpBN_Fix_AccountType2 As New Banking.BN_Fix_AccountType2
-            Dim tmpBN_Fix_LegalAccountType As New Banking.BN_Fix_LegalAccountType
-            Dim tmpBN_LegalAccountType As New Banking.BN_LegalAccountType
+            Dim tmpBN_Account As New ERP_DatabaseLayer.Banking.BN_Account
+            Dim tmpBN_AccountTransaction As New ERP_DatabaseLayer.Banking.BN_AccountTransaction
+            Dim tmpBN_Fix_AccountPaymentType As ERP_DatabaseLayer.Banking.BN_Fix_AccountPaymentType
+            Dim tmpBN_Fix_AccountType1 As New ERP_DatabaseLayer.Banking.BN_Fix_AccountType1
+            Dim tmpBN_Fix_AccountType2 As New ERP_DatabaseLayer.Banking.BN_Fix_AccountType2
+            Dim tmpBN_Fix_LegalAccountType As New ERP_DatabaseLayer.Banking.BN_Fix_LegalAccountType
+            Dim tmpBN_LegalAccountType As New ERP_DatabaseLayer.Banking.BN_LegalAccountType
 
-            tmpBN_Fix_AccountPaymentType = New Banking.BN_Fix_AccountPaymentType
+            tmpBN_Fix_AccountPaymentType = New ERP_DatabaseLayer.Banking.BN_Fix_AccountPaymentType
 
             ' Validating_ treats -1 here as "account not found".
             BN_Account_ID_ = tmpBN_Account.Get_RowID_By_AccountNo(txtAccountNo.Text)
@@ -310,7 +310,7 @@ Public Class BN_FrmNewChequeRecHForAccount
     ''' </summary>
     Sub Fill_Grid_1()
         Dim dt_ As DataTable
-        Dim tmpBN_AccountOwner As New Banking.BN_AccountOwner()
+        Dim tmpBN_AccountOwner As New ERP_DatabaseLayer.Banking.BN_AccountOwner()
         dt_ = tmpBN_AccountOwner.Select_All(Enums.IsActive.All, BN_Account_ID_, "")
         GridEX1.DataSource = dt_
     End Sub
@@ -320,7 +320,7 @@ Public Class BN_FrmNewChequeRecHForAccount
     ''' </summary>
     Sub Fill_Grid_2()
         Dim dt_ As DataTable
-        Dim tmpBN_AccountSignatureHolder As New Banking.BN_AccountSignatureHolder()
+        Dim tmpBN_AccountSignatureHolder As New ERP_DatabaseLayer.Banking.BN_AccountSignatureHolder()
         dt_ = tmpBN_AccountSignatureHolder.Select_All(Enums.IsActive.All, BN_Account_ID_, "")
         GridEX2.DataSource = dt_
     End Sub
@@ -672,7 +672,7 @@ Public Class BN_FrmNewChequeRecHForAccount
 
             'TR_ChequeRecH
             Dim TR_ChequeRecH As New Treasury.TR_ChequeRecH(Tn, Cn)
-            Dim BN_AccountOwner As New Banking.BN_AccountOwner(Tn, Cn)
+            Dim BN_AccountOwner As New ERP_DatabaseLayer.Banking.BN_AccountOwner(Tn, Cn)
             ' The person stored on the cheque comes from the account's owners, not from the grid
             ' selection.
             Dim GN_Person_ID As Long = BN_AccountOwner.Get_GN_Person_ID(BN_Account_ID_)

@@ -60,7 +60,7 @@ Partial Public Class BN_FrmNewCustomer_2
                 ' propose a customer code. txtRowCode stays editable in this mode, so the proposal
                 ' can be overwritten, and Validating_ still checks it for format and uniqueness at
                 ' save time.
-                Dim GN_Person_ As New General.GN_Person
+                Dim GN_Person_ As New ERP_DatabaseLayer.General.GN_Person
 
                 Me.Text = "افزودن مشتری جدید"
 
@@ -314,7 +314,7 @@ Partial Public Class BN_FrmNewCustomer_2
     ''' even when validation fails.
     ''' </summary>
     Private Function Validating_() As Boolean
-        Dim GN_Person_ As New General.GN_Person
+        Dim GN_Person_ As New ERP_DatabaseLayer.General.GN_Person
 
         ' First pass: trim each field and collapse extra blanks. The second pass below runs
         ' GetFarsi over the same fields, so every field has been through both passes before the
@@ -528,12 +528,12 @@ Partial Public Class BN_FrmNewCustomer_2
 
             Dim Tr_ As SqlTransaction = Cn_.BeginTransaction
 
-            Dim BN_Customer_ As New Banking.BN_Customer(Tr_, Cn_)
-            Dim GN_Person_ As New General.GN_Person(Tr_, Cn_)
+            Dim BN_Customer_ As New ERP_DatabaseLayer.Banking.BN_Customer(Tr_, Cn_)
+            Dim GN_Person_ As New ERP_DatabaseLayer.General.GN_Person(Tr_, Cn_)
 
             ' This tag is written with the person row and used right after the insert to find that
             ' row's RowID.
-            Dim UniqueIdentifier_Temp As String = General.Functions.Get_UniqueIdentifier.ToString
+            Dim UniqueIdentifier_Temp As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
 
             ' Both data-layer objects were built with the same Tr_ and Cn_, so this insert and the
             ' customer insert share the transaction. A False result jumps to the end via Exit Try
@@ -551,15 +551,15 @@ Partial Public Class BN_FrmNewCustomer_2
 
             ' The new person's RowID is read back by the tag generated above. It becomes the link
             ' written into the customer row.
-            Dim GN_Person_ID As Long = CLng(General.Functions.Get_RowID_By_UniqueIdentifier("GN_Person", UniqueIdentifier_Temp))
-            Dim UniqueIdentifier_of_Banking_Customer As String = General.Functions.Get_UniqueIdentifier.ToString
+            Dim GN_Person_ID As Long = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("GN_Person", UniqueIdentifier_Temp))
+            Dim UniqueIdentifier_of_Banking_Customer As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
 
             ' The customer row gets its own separate tag. Its only stored link shown here is the
             ' person's RowID.
             If BN_Customer_.Insert_(GN_Person_ID, UniqueIdentifier_of_Banking_Customer) = False Then Exit Try
             ' The new customer's RowID is kept in BN_Customer_ID__Inserted, read back by the
             ' customer tag.
-            Me.BN_Customer_ID__Inserted = CLng(General.Functions.Get_RowID_By_UniqueIdentifier("BN_Customer", UniqueIdentifier_of_Banking_Customer))
+            Me.BN_Customer_ID__Inserted = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("BN_Customer", UniqueIdentifier_of_Banking_Customer))
 
             ' The commit happens only after both inserts succeed and both RowIDs have been read
             ' back. Any earlier Exit Try or exception reaches the code below without committing.

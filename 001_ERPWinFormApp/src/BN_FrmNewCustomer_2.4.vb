@@ -32,9 +32,9 @@ Partial Public Class BN_FrmNewCustomer_2
             objTran = objConnection.BeginTransaction
 
 
-            Dim objBN_Customer As New Banking.BN_Customer(objTran, objConnection)
+            Dim objBN_Customer As New ERP_DatabaseLayer.Banking.BN_Customer(objTran, objConnection)
 
-            Dim objGN_Person As New General.GN_Person(objTran, objConnection)
+            Dim objGN_Person As New ERP_DatabaseLayer.General.GN_Person(objTran, objConnection)
             ' The person fields come from the text boxes, and the lookups come from the selectors'
             ' ReturnId. The job and referrer ids come from the form fields, not from any box, so
             ' they must already hold valid ids or -1.
@@ -56,13 +56,13 @@ Partial Public Class BN_FrmNewCustomer_2
             If BN_Customer_ID_ = -1 Then
                 ' A fresh unique identifier is stored with the new row so that the row's id can be
                 ' found again right after the insert.
-                Dim mUniqueIdentifier As String = General.Functions.Get_UniqueIdentifier.ToString
+                Dim mUniqueIdentifier As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
 
 
                 If objBN_Customer.Insert_(GN_Person_ID_, mUniqueIdentifier) = False Then
                     Exit Try
                 End If
-                BN_Customer_ID_ = General.Functions.Get_RowID_By_UniqueIdentifier("BN_Customer", mUniqueIdentifier)
+                BN_Customer_ID_ = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("BN_Customer", mUniqueIdentifier)
             End If
             ' This runs for both an existing customer and a freshly inserted one.
             If objBN_Customer.Update_(BN_Customer_ID_) = False Then
@@ -72,14 +72,14 @@ Partial Public Class BN_FrmNewCustomer_2
             'تصحیح تدوین مشتری روی حساب ها
             'ابتدا
             'دریافت لیست حساب های این مشتری
-            Dim objBN_AccountOwner As New Banking.BN_AccountOwner(objTran, objConnection)
+            Dim objBN_AccountOwner As New ERP_DatabaseLayer.Banking.BN_AccountOwner(objTran, objConnection)
             Dim tblBN_Account As DataTable
             ' Enums.IsActive.All returns the customer's inactive accounts as well, so every one of
             ' them is renamed.
-            tblBN_Account = objBN_AccountOwner.Select_All_By_BN_Customer_ID(Enums.IsActive.All, BN_Customer_ID_)
+            tblBN_Account = objBN_AccountOwner.Select_All_By_BN_Customer_ID(Enums.IsActive.All, BN_Customer_ID_, "")
 
             Dim objAC_AccountFloat As New Accounting.AC_AccountFloat(objTran, objConnection)
-            Dim objBN_Account As New Banking.BN_Account(objTran, objConnection)
+            Dim objBN_Account As New ERP_DatabaseLayer.Banking.BN_Account(objTran, objConnection)
 
             ' For each account, the display name of its float account is rebuilt from the account
             ' number, the account type name and the names of all its owners.
@@ -98,7 +98,7 @@ Partial Public Class BN_FrmNewCustomer_2
                 Dim tblCust As DataTable
                 ' This lists every owner of the account, not only this customer, so the name of a
                 ' jointly held account lists all its co-owners.
-                tblCust = objBN_AccountOwner.Select_All(Enums.IsActive.All, BN_Account_ID_)
+                tblCust = objBN_AccountOwner.Select_All(Enums.IsActive.All, BN_Account_ID_, "")
                 Dim GN_Person_ID_N As String = ""
                 For J As Integer = 0 To tblCust.Rows.Count - 1
                     Dim RowName As String = GetStringValue(tblCust.Rows(J)("GN_Person_ID_N"))
@@ -159,7 +159,7 @@ Partial Public Class BN_FrmNewCustomer_2
         Try
 
             'نمایش اطلاعات پایه
-            Dim objGN_Person As New General.GN_Person
+            Dim objGN_Person As New ERP_DatabaseLayer.General.GN_Person
             Dim tblGN_Person As New DataTable
 
             tblGN_Person = objGN_Person.Select_By_RowID(GN_Person_ID_)
@@ -200,7 +200,7 @@ Partial Public Class BN_FrmNewCustomer_2
             End If
 
             'نمایش اطلاعات معرف
-            Dim objGN_Person_Reagent As New General.GN_Person
+            Dim objGN_Person_Reagent As New ERP_DatabaseLayer.General.GN_Person
             Dim tblGN_Person_Reagent As New DataTable
 
             ' With an id of -1, or one that matches no row, the referrer boxes are left as they
@@ -213,7 +213,7 @@ Partial Public Class BN_FrmNewCustomer_2
 
 
             'نمایش اطلاعات شغل
-            Dim objGN_Jobs As New General.GN_Jobs
+            Dim objGN_Jobs As New ERP_DatabaseLayer.General.GN_Jobs
             Dim tblGN_Jobs As New DataTable
 
             ' The job name box is filled only when a job row is found for GN_Jobs_ID_.
@@ -241,7 +241,7 @@ Partial Public Class BN_FrmNewCustomer_2
     ''' </summary>
     Private Sub Show_GN_Jobs_Info()
         Try
-            Dim objGN_Jobs As New General.GN_Jobs
+            Dim objGN_Jobs As New ERP_DatabaseLayer.General.GN_Jobs
             Dim tblGN_Jobs As New DataTable
 
             tblGN_Jobs = objGN_Jobs.Select_By_RowID(GN_Jobs_ID_)
@@ -262,7 +262,7 @@ Partial Public Class BN_FrmNewCustomer_2
     Private Sub Show_GN_Person_ID_Reagent_Info()
         Try
 
-            Dim objGN_Person As New General.GN_Person
+            Dim objGN_Person As New ERP_DatabaseLayer.General.GN_Person
             Dim tblGN_Person As New DataTable
 
             tblGN_Person = objGN_Person.Select_By_RowID(GN_Person_ID_Reagent_)

@@ -262,8 +262,8 @@ Public Class BN_FrmNewReturnLegalAccountType
 
         ' The text is normalized in the box itself, so the name that is checked and inserted is
         ' the one the user sees; if this changes the text, TextChanged refills the grid.
-        txtSearch.Text = Validating.GetRemoveExtraBlank(txtSearch.Text.Trim)
-        txtSearch.Text = Validating.GetFarsi(txtSearch.Text)
+        txtSearch.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtSearch.Text.Trim)
+        txtSearch.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(txtSearch.Text)
 
         If txtSearch.Text.Trim = "" Then
             Msg.Err("نوع حساب حقوقی را وارد کنید", "خطا")
@@ -293,7 +293,7 @@ Public Class BN_FrmNewReturnLegalAccountType
             tr = cnDesktop.BeginTransaction
             Dim lbl As New BN_LegalAccountType(tr, cnDesktop)
             ' Each new row gets a freshly generated unique identifier string along with its name.
-            Dim NewUniqu As String = Get_UniqueIdentifier().ToString()
+            Dim NewUniqu As String = Functions.Get_UniqueIdentifier().ToString()
             If lbl.Insert_(txtSearch.Text, "", NewUniqu) = False Then
                 GoTo jump
             End If

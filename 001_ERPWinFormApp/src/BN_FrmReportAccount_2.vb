@@ -189,7 +189,7 @@ Public Class BN_FrmReportAccount_2
                 ' is the year followed by "/07/03".
                 strFDate = Year_.ToString & "/" & Month_.ToString("00") & "/" & i.ToString("00")
                 ' A new BN_Account is created for each day, and each one runs its own count query.
-                Account = New Banking.BN_Account
+                Account = New ERP_DatabaseLayer.Banking.BN_Account
                 Count = Account.Get_COUNT_FDateOpen_OneDay(strFDate)
 
                 ' The X value is the unpadded day number as a string, so day 3 is labelled "3" and
@@ -216,7 +216,7 @@ Public Class BN_FrmReportAccount_2
                 ' Only a month prefix ending in a slash is built, for example the year followed by
                 ' "/09/" for month 9. It is passed to the one-month count.
                 strFDate = Year_.ToString & "/" & i.ToString("00") & "/"
-                Account = New Banking.BN_Account
+                Account = New ERP_DatabaseLayer.Banking.BN_Account
                 Count = Account.Get_COUNT_FDateOpen_OneMonth(strFDate)
 
                 ' All twelve months are always plotted, and a month with no accounts gets a point
@@ -249,7 +249,7 @@ Public Class BN_FrmReportAccount_2
                 strDayOfMonth = i.ToString
                 Count = 0
                 strFDate = Year_.ToString & "/" & Month_.ToString("00") & "/" & i.ToString("00")
-                Account = New Banking.BN_Account
+                Account = New ERP_DatabaseLayer.Banking.BN_Account
                 Count = Account.Get_COUNT_ClosedAccounts_OneDay(strFDate)
 
                 Me.Chart1.Series.Item(1).Points.AddXY(strDayOfMonth, Count)
@@ -276,7 +276,7 @@ Public Class BN_FrmReportAccount_2
                 strMonth = i.ToString
                 Count = 0
                 strFDate = Year_.ToString & "/" & i.ToString("00") & "/"
-                Account = New Banking.BN_Account
+                Account = New ERP_DatabaseLayer.Banking.BN_Account
                 Count = Account.Get_COUNT_ClosedAccounts_OneMonth(strFDate)
 
                 Me.Chart1.Series.Item(1).Points.AddXY(strMonth, Count)

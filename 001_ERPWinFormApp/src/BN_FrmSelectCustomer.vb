@@ -272,7 +272,7 @@ Public Class BN_FrmSelectCustomer
         If IsNothing(Me.GridEX1.CurrentRow) Then Return
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Return
         ' --
-        current_RowID = Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
         ' --
     End Sub
 

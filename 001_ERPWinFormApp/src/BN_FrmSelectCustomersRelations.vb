@@ -108,7 +108,7 @@ Public Class BN_FrmSelectCustomersRelations
             End If
             ' Related customer of the current row; a non-numeric cell gives -1, which is passed on
             ' unchecked to either target.
-            Dim LocalBN_Customer_ID_2_ As Int64 = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("BN_Customer_ID_2").Value, -1))
+            Dim LocalBN_Customer_ID_2_ As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("BN_Customer_ID_2").Value, -1))
             Dim SelfClass As BN_FrmSelectCustomersRelations
             Select Case e.Column.Key.ToUpper
                   ' Opens another instance of this same form scoped to the related customer and
@@ -269,7 +269,7 @@ Public Class BN_FrmSelectCustomersRelations
             If GridEX1.RowCount < 0 Then Exit Sub
             If IsNothing(GridEX1.CurrentRow) Then Exit Sub
             If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-            current_RowID = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            current_RowID = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
       End Sub
       ''' <summary>
       ''' The copy drops internal columns and gives the rest Persian captions for reports and
@@ -328,7 +328,7 @@ Public Class BN_FrmSelectCustomersRelations
             If GridEX1.RowCount = 0 Then Exit Sub
             If IsNothing(GridEX1.CurrentRow) Then Exit Sub
             If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-            Dim RowID As Int64 = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            Dim RowID As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
             Dim NewFrm As BN_FrmNewCustomersRelations
             NewFrm = New BN_FrmNewCustomersRelations()
             With NewFrm
@@ -345,7 +345,7 @@ Public Class BN_FrmSelectCustomersRelations
             If GridEX1.RowCount = 0 Then Exit Sub
             If IsNothing(GridEX1.CurrentRow) Then Exit Sub
             If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-            Dim RowID As Int64 = Convert.ToInt64(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
+            Dim RowID As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
             Dim NewFrm As BN_FrmNewCustomersRelations
             NewFrm = New BN_FrmNewCustomersRelations()
             With NewFrm
@@ -380,8 +380,8 @@ Public Class BN_FrmSelectCustomersRelations
                   ' The first Delete_ that returns False marks the transaction for rollback, moves
                   ' the cursor to that row and stops the loop.
                   For Each sItemSelected As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                        Dim RowID As Int64 = Convert.ToInt64(Validating.GetNumericValue(sItemSelected.GetRow.Cells("RowID").Value, -1))
-                        If _BN_CustomersRelations.Delete_(Convert.ToInt64(Validating.GetNumericValue(RowID, -1))) Then
+                        Dim RowID As Int64 = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(sItemSelected.GetRow.Cells("RowID").Value, -1))
+                        If _BN_CustomersRelations.Delete_(Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID, -1))) Then
                               iSuccessedCout += 1
                         Else
                               RollBack = True

@@ -182,7 +182,7 @@ Public Class BN_FrmSelectLoanRequestH
             ' computed over the span from the account's open date to the server's current date.
             ' That makes one round of database calls per row.
             For i As Integer = 0 To dtRowsCount
-                Dim BN_LoanRequestH_ID As Long = Validating.GetNumericValue(dt_.Rows(i)("RowID"), -1)
+                Dim BN_LoanRequestH_ID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt_.Rows(i)("RowID"), -1)
                 Dim AllocatedLoan As Decimal = 0
                 Dim BN_Account_ID As Long = O_BN_LoanRequestH.Get_BN_Account_ID(BN_LoanRequestH_ID)
                 Dim FDateOpen As String = ""
@@ -220,7 +220,7 @@ Public Class BN_FrmSelectLoanRequestH
         If GridEX1.RowCount = 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        Dim RowID As Long = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim RowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
         Dim O_BN_LoanRequestH As New BN_LoanRequestH
         Dim BN_Account_ID As Long = O_BN_LoanRequestH.Get_BN_Account_ID(RowID)
@@ -244,10 +244,10 @@ Public Class BN_FrmSelectLoanRequestH
         If GridEX1.RowCount = 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        Dim RowID As Long = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim RowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         ' The last history ID as loaded into the grid, compared below with the value now in the
         ' database.
-        Dim BN_LoanRequestD_ID_Last As Long = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("BN_LoanRequestD_ID_Last").Value, -1)
+        Dim BN_LoanRequestD_ID_Last As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("BN_LoanRequestD_ID_Last").Value, -1)
 
         Dim O_BN_LoanRequestH As New BN_LoanRequestH
         Dim BN_LoanRequestD_ID_Last2 As Long = O_BN_LoanRequestH.Get_BN_LoanRequestD_ID_Last(RowID)
@@ -364,7 +364,7 @@ Public Class BN_FrmSelectLoanRequestH
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -409,7 +409,7 @@ Public Class BN_FrmSelectLoanRequestH
         Dim BN_LoanRequestH_ID As Long = -1
         ' Without a valid current row the history query is run with -1 as the request ID.
         If GridEX1.RowCount > 0 AndAlso IsNothing(GridEX1.CurrentRow) = False AndAlso GridEX1.CurrentRow.RowIndex > -1 Then
-            BN_LoanRequestH_ID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            BN_LoanRequestH_ID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         End If
 
         ' This local dt_ hides the field of the same name, so loading history never touches the

@@ -357,10 +357,10 @@ Public Class GN_FrmCompanySelect
     Private Sub FormLoadEvents()
         Select Case CurrentLanguage
             Case Language.Farsi
-                Common.Set_Application_CurrentLanguageToFarsi()
+                WelmeviaLibrary.Common.Common.Set_Application_CurrentLanguageToFarsi()
 
             Case Language.English
-                Common.Set_Application_CurrentLanguageToEnglish()
+                WelmeviaLibrary.Common.Common.Set_Application_CurrentLanguageToEnglish()
 
             Case Language.Arabic
 
@@ -516,8 +516,8 @@ Public Class GN_FrmCompanySelect
             Me.GridEX1.Find(Me.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, My.Settings.LastLogin_Company_RowID, -1, 1)
             Me.GridEX2.Find(Me.GridEX2.CurrentTable.Columns("RowID"), ConditionOperator.Equal, My.Settings.LastLogin_FinancialYear_RowID, -1, 1)
 
-            SetDatagridviewStyle(Me.GridEX1)
-            SetDatagridviewStyle(Me.GridEX2)
+            ClsGeneral.SetDatagridviewStyle(Me.GridEX1)
+            ClsGeneral.SetDatagridviewStyle(Me.GridEX2)
 
         Catch exp As Exception
 

@@ -203,12 +203,12 @@ Public Class GN_FrmNewCompany
     ''' </summary>
     Private Function Validating_() As Boolean
 
-        Dim objGN_Company As New General.GN_Company()
+        Dim objGN_Company As New ERP_DatabaseLayer.General.GN_Company()
 
         ' Writing the cleaned text back means INSERT_ and UPDATE_ save exactly the values that
         ' were checked here.
-        txtRowName.Text = Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
-        txtRowDesc.Text = Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
+        txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowName.Text.Trim)
+        txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetRemoveExtraBlank(txtRowDesc.Text.Trim)
 
         ' *************************************************************************** RowName
         If txtRowName.Text.Trim = "" Then
@@ -269,7 +269,7 @@ Public Class GN_FrmNewCompany
             ' The company object receives both the transaction and its connection, so its insert
             ' runs inside this transaction.
             TR = CN.BeginTransaction()
-            Dim Obj As New General.GN_Company(TR, CN)
+            Dim Obj As New ERP_DatabaseLayer.General.GN_Company(TR, CN)
 
             ' Only the name and description are sent, not the active flag, which fits chkIsActive
             ' being hidden in AddNew mode.
@@ -308,7 +308,7 @@ Public Class GN_FrmNewCompany
         Try
             CN.Open()
             TR = CN.BeginTransaction()
-            Dim Obj As New General.GN_Company(TR, CN)
+            Dim Obj As New ERP_DatabaseLayer.General.GN_Company(TR, CN)
 
             ' Update_ returning False rolls the transaction back, and SaveData then leaves the
             ' form open.
@@ -337,7 +337,7 @@ Public Class GN_FrmNewCompany
     Private Sub SHOW_INFO_()
 
         ' ****************************************************************************************
-        Dim Obj As New General.GN_Company()
+        Dim Obj As New ERP_DatabaseLayer.General.GN_Company()
         Dim DT As New DataTable
 
         ' ****************************************************************************************
@@ -346,9 +346,9 @@ Public Class GN_FrmNewCompany
         If DT.Rows.Count > 0 Then
             ' Only the first returned row is read. GetStringValue and GetBooleanValue are each
             ' given a default for their field.
-            txtRowName.Text = Validating.GetStringValue(DT.Rows(0).Item("RowName"), "")
-            txtRowDesc.Text = Validating.GetStringValue(DT.Rows(0).Item("RowDesc"), "")
-            chkIsActive.Checked = Validating.GetBooleanValue(DT.Rows(0).Item("IsActive"), False)
+            txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("RowName"), "")
+            txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("RowDesc"), "")
+            chkIsActive.Checked = WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(DT.Rows(0).Item("IsActive"), False)
         End If
 
         ' ****************************************************************************************

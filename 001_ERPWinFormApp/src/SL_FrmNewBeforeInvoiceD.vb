@@ -64,7 +64,7 @@ Public Class SL_FrmNewBeforeInvoiceD
         Try
             Dim Frm As New CM_FrmReturnGood
             With Frm
-                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.None
+                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .CanSale = ERP_Common.Enums.BolThreeState.True
                 .ShowDialog()
                 If .IsSelected Then

@@ -77,7 +77,7 @@ Public Class SL_FrmNewInvoiceD
             ' Leaving the picker without a choice keeps the current good. After a choice, focus
             ' goes to the technical number when its selector is enabled, otherwise to quantity.
             With frmReturnGood
-                .FilterGoods_ = CommodityManagement.CM_Good.FilterGoods.All
+                .FilterGoods_ = CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .CanSale = ERP_Common.Enums.BolThreeState.StateTrue
                 .ShowDialog()
                 If Not .IsSelected Then

@@ -288,7 +288,7 @@ Public Class SL_FrmNewInvoiceDecrease
 
         Call Set_current_RowID()
         Dim O_SL_InvoiceDecrease As New Sale.SL_InvoiceDecrease
-        tbl = O_SL_InvoiceDecrease.Select_All(SL_InvoiceH_ID_)
+        tbl = O_SL_InvoiceDecrease.Select_All(SL_InvoiceH_ID_, "")
 
         GridEX1.DataSource = tbl
         GridEX1.Find(GridEX1.CurrentTable.Columns("RowID"), Janus.Windows.GridEX.ConditionOperator.Equal, current_RowID)

@@ -226,7 +226,7 @@ Public Class SL_FrmNewInvoiceIncrease
             If IsAC_AutoDoc_SL Then
                 Dim Db2 As New Accounting.AC_AutoDoc(Tr, cn)
                 Dim InvoiceDate As String = dbH.Get_FDate(SL_InvoiceH_ID_)
-                If Not Db2.Create_AutoDoc(SL_InvoiceH_ID_, InvoiceDate, AC_Fix_AutoDoc.SLDoc, GN_Fix_Systems.SL) Then GoTo Line_Exit
+                If Not Db2.Create_AutoDoc(SL_InvoiceH_ID_, InvoiceDate, AC_Fix_AutoDoc.SLDoc, ERP_Common.Enums.GN_Fix_Systems.SL) Then GoTo Line_Exit
             End If
 
             Tr.Commit()
@@ -508,7 +508,7 @@ Line_Exit:
             If IsAC_AutoDoc_SL Then
                 Dim Db2 As New Accounting.AC_AutoDoc(tr, cn)
                 Dim InvoiceDate As String = dbH.Get_FDate(SL_InvoiceH_ID_)
-                If Not Db2.Create_AutoDoc(SL_InvoiceH_ID_, InvoiceDate, AC_Fix_AutoDoc.SLDoc, GN_Fix_Systems.SL) Then GoTo Line_Exit
+                If Not Db2.Create_AutoDoc(SL_InvoiceH_ID_, InvoiceDate, AC_Fix_AutoDoc.SLDoc, ERP_Common.Enums.GN_Fix_Systems.SL) Then GoTo Line_Exit
             End If
 
             tr.Commit()

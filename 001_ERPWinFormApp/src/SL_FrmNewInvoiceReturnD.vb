@@ -70,7 +70,7 @@ Public Class SL_FrmNewInvoiceReturnD
         Try
             Dim SelectForm As New ERP_WinFormApp.CM_FrmReturnGood
             With SelectForm
-                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.None
+                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .CanSale = Enums.BolThreeState.True
                 .ShowDialog()
                 ' If the dialog is cancelled, the current good and fields are left unchanged.

@@ -79,7 +79,7 @@ Public Class SL_FrmNewPriceListD
             Dim CM_FrmReturnGood As New CM_FrmReturnGood
             With CM_FrmReturnGood
                 ' Only goods that can be sold are offered, matching the barcode search filter.
-                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.All
+                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .CanSale = ERP_Common.Enums.BolThreeState.IsTrue
                 .ShowDialog()
                 If .IsSelected Then

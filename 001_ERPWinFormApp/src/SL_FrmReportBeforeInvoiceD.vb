@@ -200,7 +200,7 @@ Public Class SL_FrmReportBeforeInvoiceD
         Try
             Dim frm As New CM_FrmReturnGood
             With frm
-                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.[Nothing]
+                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
                 If .IsSelected Then
                     CM_Good_ID_ = .ReturnRowID
@@ -393,7 +393,7 @@ Public Class SL_FrmReportBeforeInvoiceD
         ' SearchDocs_ stays Nothing when the filter box is unchecked. The date and number values
         ' are passed either way, and only the mode says which range applies.
         Dim SearchDocs_ As SearchDocs
-        SearchDocs_ = SearchDocs.[Nothing]
+        SearchDocs_ = SearchDocs.None
         If chkFilter_FDateOrDocNo.Checked = True Then
             If optDocNo.Checked = True Then
                 SearchDocs_ = SearchDocs.DocNo

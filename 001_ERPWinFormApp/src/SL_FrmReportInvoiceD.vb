@@ -162,7 +162,7 @@ Public Class SL_FrmReportInvoiceD
             ' IsSelected.
             Dim frm As New CM_FrmReturnGood
             With frm
-                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.ALL
+                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
                 If .IsSelected Then
                     CM_Good_ID_ = .ReturnRowID

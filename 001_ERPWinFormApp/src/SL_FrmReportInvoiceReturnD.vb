@@ -145,7 +145,7 @@ Public Class SL_FrmReportInvoiceReturnD
         Try
             Dim ShowForm As New CM_FrmReturnGood
             With ShowForm
-                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.None
+                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
                 ' If the dialog is cancelled, the previous selection and its texts are kept.
                 If .IsSelected Then

@@ -145,7 +145,7 @@ Public Class SL_FrmReportPriceListD
         Try
             Dim RetForm As New CM_FrmReturnGood()
             With RetForm
-                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.FreeType
+                .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
                 ' Cancelling the dialog leaves the earlier good and its filters in place.
                 If .IsSelected Then

@@ -47,12 +47,12 @@ Public Class SL_FrmReturnInvoiceReturnH
             WhereCondition_ = Value
         End Set
     End Property
-    Public Property ReturnRowID() As [Long]
+    Public Property ReturnRowID() As Long
         Get
             Return ReturnRowID_
         End Get
 
-        Set(ByVal Value As [Long])
+        Set(ByVal Value As Long)
             ReturnRowID_ = Value
         End Set
     End Property
@@ -438,7 +438,7 @@ Public Class SL_FrmReturnInvoiceReturnH
     Private Sub LoadSettings()
 
         Try
-            Call SetDatagridviewStyle(Me.GridEX1)
+            Call ClsGeneral.SetDatagridviewStyle(Me.GridEX1)
 
         Catch ex As Exception
         End Try
