@@ -632,10 +632,10 @@ Public Module Enums
         None = -1
         NoneMode = -1
         NothingMode = -1
-        NotSet = -1
-        Undefined = -1
         Unknown = -1
         _New_ = 0
+        NotSet = _New_
+        Undefined = _New_
         ADD = 0
         Add_ = 0
         Add_New = 0
@@ -901,21 +901,21 @@ Public Module Enums
     End Enum
 
     Public Enum GN_Fix_PersonType
-        Customer = 1
-        Customer_ = 1
-        Customer_Sale = 1
-        SanadFroshande_Kharid = 2
-        Supplier = 2
-        Supplier_ = 2
-        Tamin_Konande_Kala_Khadamat = 2
-        Vendor = 2
-        Vendor_ = 2
-        Marketer = 3
-        Marketer_ = 3
-        HO_Personel = 4
+        Customer = 2
+        Customer_ = Customer
+        Customer_Sale = Customer
+        Vendor = 3
+        SanadFroshande_Kharid = Vendor
+        Vendor_ = Vendor
         Personal = 4
-        Personal_ = 4
-        Personel = 4
+        HO_Personel = Personal
+        Personal_ = Personal
+        Personel = Personal
+        Supplier = 5
+        Supplier_ = Supplier
+        Tamin_Konande_Kala_Khadamat = Supplier
+        Marketer = 6
+        Marketer_ = Marketer
     End Enum
 
     Public Enum GN_Fix_RecPayDType
@@ -979,9 +979,13 @@ Public Module Enums
         BN_AccountTransaction = 5
     End Enum
 
+    Public Enum DbFieldsMaxLen
+        RowDesc_500 = 500
+    End Enum
+
     Public Enum GN_PersonType
-        Customer = 1
-        Marketer = 3
+        Customer = 2
+        Marketer = 6
     End Enum
 
     ''' <summary>Yes/No as the database stores it in bit columns such as AC_DocD.AutoDoc_Recognition (1 = yes).</summary>

@@ -410,6 +410,15 @@ Namespace CommodityManagement
             نمایش_همه = 0
             فقط_کالا = 1
             فقط_مجموعه_کالا = 2
+            All = نمایش_همه
+            NoFilter = نمایش_همه
+            None = نمایش_همه
+            PurchasedGoods = نمایش_همه
+            ReturnAllGoods = نمایش_همه
+            GoodsAndServices = نمایش_همه
+            Hide = نمایش_همه
+            FreeType = نمایش_همه
+            [Nothing] = نمایش_همه
         End Enum
         Public Function Select_All( _
                         ByVal FilterGoods_ As FilterGoods, _

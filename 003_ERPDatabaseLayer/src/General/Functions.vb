@@ -65,6 +65,28 @@ Public Class Functions
 
     '==============================================================================================
     '==============================================================================================
+    ''' <summary>The server's date as MM/dd/yyyy; "" when it can't be read (the error is in Err_).</summary>
+    Public Shared Function Get_ServerDate_MMDDYYYY() As String
+        Dim Result As String = ""
+        Dim Cn As SqlConnection = New SqlConnection(PublicVariables.CnString)
+        Dim Cmd As SqlCommand = New SqlCommand("SELECT GETDATE()", Cn)
+        Try
+            Cn.Open()
+            Result = CDate(Cmd.ExecuteScalar()).ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture)
+        Catch ex As Exception
+            With PublicVariables.Err_
+                .ErrDesc = ex.Message
+                .ErrRutine = ClassFullName_ & "Get_ServerDate_MMDDYYYY"
+            End With
+        Finally
+            Cmd = Nothing
+            If Cn.State = ConnectionState.Open Then Cn.Close()
+        End Try
+        Return Result
+    End Function
+
+    '==============================================================================================
+    '==============================================================================================
     Public Shared Function Get_RowID_By_UniqueIdentifier(ByVal TableName_ As String, ByVal UniqueIdentifierValue_ As String) As Double
         ' This initial value is what is returned when the lookup throws before the assignment
         ' below.

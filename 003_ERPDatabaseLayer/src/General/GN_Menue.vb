@@ -101,7 +101,8 @@ Namespace General
         End Function
 
         Public Function Select_All(ByVal IsActive_ As Enums.IsActive, ByVal GN_Menue_ID_ As Object _
-                                  , ByVal CheckUserAccess_ As Boolean, ByVal Where_ As String) As DataTable
+                                  , ByVal CheckUserAccess_ As Boolean, ByVal Where_ As String _
+                                  , Optional ByVal OnlyChildren_ As Boolean = True) As DataTable
             Dim Cmd_ As SqlCommand
             Dim Connection_ As SqlConnection
             Dim DataAdapter_ As SqlDataAdapter
@@ -129,7 +130,8 @@ Namespace General
                 FinalQuery_ += "SELECT A.RowID, A.GN_Menue_ID, A.RowName, A.IsLeaf, A.LeafNodeFunctionType, A.IsActive, A.RowDesc" & vbNewLine
                 FinalQuery_ += "FROM GN_Menue A " & vbNewLine
                 FinalQuery_ += "WHERE (1=1)" & vbNewLine
-                If GN_Menue_ID_ = -1 Then
+                If Not OnlyChildren_ Then
+                ElseIf GN_Menue_ID_ = -1 Then
                     FinalQuery_ += "AND (A.GN_Menue_ID IS NULL)" & vbNewLine
                 Else
                     FinalQuery_ += "AND (A.GN_Menue_ID = @GN_Menue_ID)" & vbNewLine
