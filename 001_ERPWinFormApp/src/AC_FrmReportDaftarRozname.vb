@@ -4,8 +4,8 @@ Public Class AC_FrmReportDaftarRozname
 
     Private current_RowID As Long
     Private dt_ As DataTable
-    Public FarsiDate_1 As String
-    Public FarsiDate_2 As String
+    Public FarsiDate_1 As String = WelmeviaLibrary.FarsiDate.strFarsiDate
+    Public FarsiDate_2 As String = WelmeviaLibrary.FarsiDate.strFarsiDate
     Public AC_AccountTree_ID_C_Filter_ As String = ""
     Public AC_AccountFloat_ID_C_Filter_ As String = ""
     Public AC_Project_ID_C_Filter_ As String = ""

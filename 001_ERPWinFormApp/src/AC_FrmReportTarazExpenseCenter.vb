@@ -40,8 +40,8 @@ Public Class AC_FrmReportTarazExpenseCenter
     ''' Date range copied into UcFarsiDate1 and UcFarsiDate2 during load, before the first query
     ''' runs.
     ''' </summary>
-    Public FarsiDate_1 As String
-    Public FarsiDate_2 As String
+    Public FarsiDate_1 As String = WelmeviaLibrary.FarsiDate.strFarsiDate
+    Public FarsiDate_2 As String = WelmeviaLibrary.FarsiDate.strFarsiDate
     ''' <summary>
     ''' When False, the first query at load runs with an always-false condition, so the grid opens
     ''' empty until the user searches or changes a filter.

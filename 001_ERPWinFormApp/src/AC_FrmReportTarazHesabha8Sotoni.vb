@@ -49,8 +49,8 @@ Public Class AC_FrmReportTarazHesabha8Sotoni
     ''' The two date bounds are copied into UcFarsiDate1/2 during load, so they must be set before
     ''' Show.
     ''' </summary>
-    Public FarsiDate_1 As String
-    Public FarsiDate_2 As String
+    Public FarsiDate_1 As String = WelmeviaLibrary.FarsiDate.strFarsiDate
+    Public FarsiDate_2 As String = WelmeviaLibrary.FarsiDate.strFarsiDate
     ''' <summary>
     ''' When False, the first query at load runs with "and (0=1)" and the grid opens empty until the
     ''' user searches.

@@ -48,8 +48,8 @@ Public Class AC_FrmReportTarazProject
     ''' <summary>
     ''' Initial range dates, copied into UcFarsiDate1 and UcFarsiDate2 during load.
     ''' </summary>
-    Public FarsiDate_1 As String
-    Public FarsiDate_2 As String
+    Public FarsiDate_1 As String = WelmeviaLibrary.FarsiDate.strFarsiDate
+    Public FarsiDate_2 As String = WelmeviaLibrary.FarsiDate.strFarsiDate
     ''' <summary>
     ''' When False, the first Fill_Grid runs with "and (0=1)", so the grid is bound with no rows
     ''' until the user searches or refreshes.

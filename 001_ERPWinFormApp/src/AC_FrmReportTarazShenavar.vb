@@ -25,8 +25,8 @@ Public Class AC_FrmReportTarazShenavar
     ''' UcFarsiDate1/UcFarsiDate2 before the first Fill_Grid, so that first fill uses the caller's
     ''' range.
     ''' </summary>
-    Public FarsiDate_1 As String
-    Public FarsiDate_2 As String
+    Public FarsiDate_1 As String = WelmeviaLibrary.FarsiDate.strFarsiDate
+    Public FarsiDate_2 As String = WelmeviaLibrary.FarsiDate.strFarsiDate
     ''' <summary>
     ''' Read only in FormLoadEvents. It picks whether the first fill runs with "and (1=1)" or "and
     ''' (0=1)" as the extra condition.

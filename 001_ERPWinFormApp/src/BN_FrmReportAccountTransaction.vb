@@ -609,7 +609,7 @@ Public Class BN_FrmReportAccountTransaction
                         If TR_Cash_.Delete_(RowID) = False Then
                             Exit Try
                         End If
-                        If AC_DocD_.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.TR_CashPayD, BN_AccountTransaction_ID) = False Then
+                        If AC_DocD_.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.BN_AccountTransaction_4, BN_AccountTransaction_ID) = False Then
                             Exit Try
                         End If
                     Case ERP_Common.Enums.BN_Fix_AccountTransactionType.PayTo_POS
@@ -618,7 +618,7 @@ Public Class BN_FrmReportAccountTransaction
                         If TR_POSTransaction_.Delete_(RowID) = False Then
                             Exit Try
                         End If
-                        If AC_DocD_.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.TR_POSPayD, BN_AccountTransaction_ID) = False Then
+                        If AC_DocD_.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.BN_AccountTransaction_2, BN_AccountTransaction_ID) = False Then
                             Exit Try
                         End If
                     Case ERP_Common.Enums.BN_Fix_AccountTransactionType.PayTo_Draft
@@ -627,7 +627,7 @@ Public Class BN_FrmReportAccountTransaction
                         If TR_Draft_.Delete_(RowID) = False Then
                             Exit Try
                         End If
-                        If AC_DocD_.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.TR_DraftPayD, BN_AccountTransaction_ID) = False Then
+                        If AC_DocD_.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.BN_AccountTransaction_3, BN_AccountTransaction_ID) = False Then
                             Exit Try
                         End If
                     Case ERP_Common.Enums.BN_Fix_AccountTransactionType.ReceiveFrom_Other
@@ -636,7 +636,7 @@ Public Class BN_FrmReportAccountTransaction
                         If TR_Cash_.Delete_(RowID) = False Then
                             Exit Try
                         End If
-                        If AC_DocD_.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.TR_CashRecD, BN_AccountTransaction_ID) = False Then
+                        If AC_DocD_.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.BN_AccountTransaction_1, BN_AccountTransaction_ID) = False Then
                             Exit Try
                         End If
                     ' The cheque branch must keep its order. The cheque detail id is read before
@@ -656,7 +656,7 @@ Public Class BN_FrmReportAccountTransaction
                         If TR_ChequePayH_.Delete_(TR_ChequePayH_ID) = False Then
                             Exit Try
                         End If
-                        If AC_DocD_.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.TR_ChequePayD, BN_AccountTransaction_ID) = False Then
+                        If AC_DocD_.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.BN_AccountTransaction_5, BN_AccountTransaction_ID) = False Then
                             Exit Try
                         End If
 
@@ -686,7 +686,7 @@ Public Class BN_FrmReportAccountTransaction
                         If BN_AccountTransaction_.Delete_(_BN_AccountTransaction_ID_PayToWage1) = False Then
                             Exit Try
                         End If
-                        If AC_DocD_.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.BN_AccountTransfer, BN_AccountTransaction_ID) = False Then
+                        If AC_DocD_.Delete_2(ERP_Common.Enums.AC_Fix_AutoDoc.BN_AccountTransaction_7, BN_AccountTransaction_ID) = False Then
                             Exit Try
                         End If
                 End Select

@@ -41,7 +41,7 @@ Public Class BN_FrmReportAccount_1
 
 #Region " Methods "
     Public Sub Fill_Grid()
-        Dim Account_ As New Banking.BN_Account()
+        Dim Account_ As New ERP_DatabaseLayer.Banking.BN_Account()
         dt_ = Account_.AccountReport_1(IsActive.All, WhereCondition_)
         GridEX1.DataSource = dt_
 

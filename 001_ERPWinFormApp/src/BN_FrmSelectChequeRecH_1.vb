@@ -42,7 +42,7 @@ Public Class BN_FrmSelectChequeRecH_1
 
 #Region " Methods "
     Public Sub Fill_Grid()
-        Dim ChequeRecH_ As New Treasury.TR_ChequeRecH()
+        Dim ChequeRecH_ As New ERP_DatabaseLayer.Treasury.TR_ChequeRecH()
         dt_ = ChequeRecH_.Select_All(Enums.TR_Fix_ChequeType.Cheque_Recieved, -1, "", "FDate1", PublicVariables.CurrentFinancialYearInfo_.FDateStart, PublicVariables.CurrentFinancialYearInfo_.FDateEnd, "AND (BN_Account_ID IS NOT NULL) " & WhereCondition_)
         GridEX1.DataSource = dt_
 

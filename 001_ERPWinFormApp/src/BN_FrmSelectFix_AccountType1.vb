@@ -41,7 +41,7 @@ Public Class BN_FrmSelectFix_AccountType1
 
 #Region " Methods "
     Public Sub Fill_Grid()
-        Dim AccountType1_ As New Banking.BN_Fix_AccountType1()
+        Dim AccountType1_ As New ERP_DatabaseLayer.Banking.BN_Fix_AccountType1()
         dt_ = AccountType1_.Select_All(WhereCondition_)
         GridEX1.DataSource = dt_
 

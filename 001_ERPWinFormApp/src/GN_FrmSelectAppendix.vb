@@ -167,7 +167,7 @@ Public Class GN_FrmSelectAppendix
         If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         ' Stays -1 when there is no current data row, so the Find in Fill_Grid gets an id of -1.
-        current_RowID = CType(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D), Int64)
+        current_RowID = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D), Int64)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -233,7 +233,7 @@ Public Class GN_FrmSelectAppendix
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.EditMode
             ' The edit form gets only the RowID; type and document are passed only when adding.
-            .RowID_ = CType(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D), Int64)
+            .RowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D), Int64)
             .Show()
         End With
     End Sub
@@ -242,7 +242,7 @@ Public Class GN_FrmSelectAppendix
         With New GN_FrmNewAppendix()
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.ViewMode
-            .RowID_ = CType(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D), Int64)
+            .RowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D), Int64)
             .Show()
         End With
     End Sub
@@ -266,7 +266,7 @@ Public Class GN_FrmSelectAppendix
             ' Otherwise the delete is rolled back.
             Dim sqltr As SqlClient.SqlTransaction = sqlcn.BeginTransaction
             Dim ap As New ERP_DatabaseLayer.General.GN_Appendix(sqltr, sqlcn)
-            If ap.Delete_(CType(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D), Int64)) Then
+            If ap.Delete_(CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D), Int64)) Then
                 sqltr.Commit()
                 Fill_Grid()
             Else
@@ -286,8 +286,8 @@ Public Class GN_FrmSelectAppendix
         Dim ms As New MemoryStream
         With New ERP_DatabaseLayer.General.GN_Appendix
             Try
-                Dim ID As Int64 = CType(Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D), Int64)
-                Dim ext As String = Validating.GetStringValue(GridEX1.CurrentRow.Cells("FileExtension").Value, "")
+                Dim ID As Int64 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D), Int64)
+                Dim ext As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("FileExtension").Value, "")
                 ms = .GetImage(ID)
                 Dim dic_Temp As String = My.Computer.FileSystem.SpecialDirectories.Temp
                 ' The name is fixed and only the stored extension changes, so each open writes

@@ -176,7 +176,7 @@ Public Class GN_FrmSelectLockedRecords
         ' Must run before DataSource is replaced, because afterwards the current row belongs to
         ' the new table.
         Set_current_RowID()
-        Dim obj As New General.GN_LockedRecords
+        Dim obj As New ERP_DatabaseLayer.General.GN_LockedRecords
         ' ReturnId starts at -1 until a section is chosen, and that value is passed through as is.
         dt_ = obj.Select_All(CInt(ucfGN_Fix_LockedRecordsType.ReturnId), WhereCondition_)
         GridEX1.DataSource = dt_
@@ -229,7 +229,7 @@ Public Class GN_FrmSelectLockedRecords
     End Sub
     Private Sub DeleteRecord()
         ' Access is checked before anything else, so a denied user never opens a connection.
-        If Not General.Functions.IsAccess(34002, True) Then Exit Sub
+        If Not ERP_DatabaseLayer.General.Functions.IsAccess(34002, True) Then Exit Sub
         Dim i_CheckedCount As Integer = GridEX1.SelectedItems.Count
         ' With nothing selected the method leaves before a connection is opened.
         If i_CheckedCount = 0 Then Exit Sub
@@ -243,7 +243,7 @@ Public Class GN_FrmSelectLockedRecords
         sqlTransACtion = sqlConnection.BeginTransaction
         ' Binding the data object to this transaction makes all Delete_ calls commit or roll back
         ' together.
-        Dim obj As New General.GN_LockedRecords(sqlTransACtion, sqlConnection)
+        Dim obj As New ERP_DatabaseLayer.General.GN_LockedRecords(sqlTransACtion, sqlConnection)
         With ProgressBarItem1
             .Visible = True
             .Maximum = i_CheckedCount

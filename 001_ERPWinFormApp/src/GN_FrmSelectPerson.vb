@@ -166,7 +166,7 @@ Public Class GN_FrmSelectPerson
     End Sub
 
     Private Sub btnBatchUpdateAccountTree_ForOtherParts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBatchUpdateAccountTree_ForOtherParts.Click
-        If Not IsAccess(34001, True) Then
+        If Not ERP_DatabaseLayer.General.Functions.IsAccess(34001, True) Then
             Exit Sub
         End If
 
@@ -308,7 +308,7 @@ Public Class GN_FrmSelectPerson
     End Sub
 
     Private Sub ShowNewForm()
-        If Not IsAccess(31001, True) Then
+        If Not ERP_DatabaseLayer.General.Functions.IsAccess(31001, True) Then
             Exit Sub
         End If
         'اگر فقط با دسترسی مجاز باشد	
@@ -319,7 +319,7 @@ Public Class GN_FrmSelectPerson
     End Sub
 
     Private Sub ShowEditForm()
-        If Not IsAccess(32001, True) Then
+        If Not ERP_DatabaseLayer.General.Functions.IsAccess(32001, True) Then
             Exit Sub
         End If
         'اگر فقط با دسترسی مجاز باشد	
@@ -346,7 +346,7 @@ Public Class GN_FrmSelectPerson
     ''' the loop stops, the grid moves to that row and the whole batch is rolled back.
     ''' </summary>
     Private Sub DeleteRecord()
-        If Not IsAccess(33001, True) Then
+        If Not ERP_DatabaseLayer.General.Functions.IsAccess(33001, True) Then
             Exit Sub
         End If
         'اگر فقط با دسترسی مجاز باشد	

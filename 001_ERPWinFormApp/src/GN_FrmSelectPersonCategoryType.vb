@@ -225,7 +225,7 @@ Public Class GN_FrmSelectPersonCategoryType
         ' Remembers the current RowID before rebinding, so the Find after binding can return the
         ' cursor to the same record. A value of -1 matches no row.
         Set_current_RowID()
-        Dim dbl As New General.GN_PersonCategoryType
+        Dim dbl As New ERP_DatabaseLayer.General.GN_PersonCategoryType
         ' The combo's SelectedIndex is cast directly to IsActive, so the order of ComboItem1 to
         ' ComboItem3 (active, inactive, all) must stay aligned with that enum. On the first load
         ' no item is selected yet, so -1 is passed.
@@ -331,10 +331,10 @@ Public Class GN_FrmSelectPersonCategoryType
         ' already deleted, so the selection is removed entirely or not at all.
         Try
             Dim tr As SqlClient.SqlTransaction
-            Dim d As General.GN_PersonCategoryType
+            Dim d As ERP_DatabaseLayer.General.GN_PersonCategoryType
             cn.Open()
             tr = cn.BeginTransaction
-            d = New General.GN_PersonCategoryType(tr, cn)
+            d = New ERP_DatabaseLayer.General.GN_PersonCategoryType(tr, cn)
             For Each item As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
                 ' This local hides the form-level current_RowID, so the row that Fill_Grid
                 ' restores afterwards is not changed by the loop.

@@ -225,7 +225,7 @@ Public Class HO_FrmNewOrganizationChart
             Dim UniqueIdentifier_ As String
 
             ' Each inserted row gets a new identifier.
-            UniqueIdentifier_ = General.Functions.Get_UniqueIdentifier.ToString
+            UniqueIdentifier_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
 
             ' IsActive is not passed on insert, because the check box is hidden in new mode.
             If objBs.Insert_(ucfHO_OrganizationChart.ReturnId, _

@@ -104,7 +104,7 @@ Public Class HO_FrmSelectOrganizationChart
 
         ' btnViewDetails drills into a new window; btnViewDetails2 drills in place. Column keys
         ' are compared case-insensitively.
-        Dim RowID_ As Long = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        Dim RowID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         Select Case e.Column.Key.ToUpper
             Case "btnViewDetails".ToUpper
                 DrillDown(RowID_, True)
@@ -179,7 +179,7 @@ Public Class HO_FrmSelectOrganizationChart
         ' لذا جهت کپی کردن می بایست چارت سازمانی سطح یک را انتخاب نماییم تا چارت های زیرمجموعه نمایش داده شوند
         ' بعد از نمایش چارت سازمانی های زیرمجموعه آژانس انتخاب شده، می توانیم از داخل لیست نمایش داده شده، چارت سازمانی های دلخواه را انتخاب کنیم
 
-        If IsAccess(71001, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(71001, True) = False Then Exit Sub
         If Me.GridEX1.SelectedItems.Count = 0 Then Exit Sub
 
         If Me.ucfHO_OrganizationChart.ReturnId = -1 Then
@@ -202,14 +202,14 @@ Public Class HO_FrmSelectOrganizationChart
 
             ' The copy list lives in ClsGeneral rather than on the form, so a copy made in one
             ' window can be pasted in another. Each copy replaces the previous list.
-            ReDim HO_Copy_Paste_OrganizationChart_(0 To Me.GridEX1.SelectedItems.Count - 1)
+            ReDim ClsGeneral.HO_Copy_Paste_OrganizationChart_(0 To Me.GridEX1.SelectedItems.Count - 1)
 
             index_ = 0
             For Each GridEXSelectedItem_ In Me.GridEX1.SelectedItems
-                HO_OrganizationChart_ID_ = Validating.GetNumericValue(GridEXSelectedItem_.GetRow.Cells("RowID").Value, -1)
+                HO_OrganizationChart_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXSelectedItem_.GetRow.Cells("RowID").Value, -1)
 
-                HO_Copy_Paste_OrganizationChart_(index_) = New HumanAndOrganization.HO_Copy_Paste_OrganizationChart
-                With HO_Copy_Paste_OrganizationChart_(index_)
+                ClsGeneral.HO_Copy_Paste_OrganizationChart_(index_) = New HumanAndOrganization.HO_Copy_Paste_OrganizationChart
+                With ClsGeneral.HO_Copy_Paste_OrganizationChart_(index_)
                     .RowID = HO_OrganizationChart_ID_
                 End With
 
@@ -228,7 +228,7 @@ Public Class HO_FrmSelectOrganizationChart
         End Try
     End Sub
     Private Sub btnPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPaste.Click
-        If IsAccess(71001, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(71001, True) = False Then Exit Sub
 
         If Me.ucfHO_OrganizationChart.ReturnId = -1 Then
             Msg.Err("امکان کپی کردن چارت سازمانی های سطح یک وجود ندارد", "خطا")
@@ -322,7 +322,7 @@ Public Class HO_FrmSelectOrganizationChart
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(Me.GridEX1.CurrentRow) Then Exit Sub
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
     Private Sub SetFastReportDataTable()
         ' Works on a copy so that removing columns and setting captions does not touch the table
@@ -369,7 +369,7 @@ Public Class HO_FrmSelectOrganizationChart
     End Sub
 
     Private Sub ShowNewForm()
-        If IsAccess(71001, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(71001, True) = False Then Exit Sub
         Dim frm As New HO_FrmNewOrganizationChart
         With frm
             .CalledForm_ = Me
@@ -379,7 +379,7 @@ Public Class HO_FrmSelectOrganizationChart
         End With
     End Sub
     Private Sub ShowEditForm()
-        If IsAccess(72001, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(72001, True) = False Then Exit Sub
 
         If Me.GridEX1.RowCount = 0 Then Exit Sub
         If (Me.GridEX1.CurrentRow Is Nothing) Then Exit Sub
@@ -389,7 +389,7 @@ Public Class HO_FrmSelectOrganizationChart
         With frm
             .CalledForm_ = Me
             .FormMode_ = FrmNewEditModes.Edit
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .ShowDialog()
         End With
     End Sub
@@ -401,14 +401,14 @@ Public Class HO_FrmSelectOrganizationChart
         With frm
             .CalledForm_ = Me
             .FormMode_ = FrmNewEditModes.View
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             ' View opens non-modally; edit uses ShowDialog.
             .Show()
         End With
     End Sub
 
     Private Sub DeleteRecord()
-        If IsAccess(73001, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(73001, True) = False Then Exit Sub
         Dim TotalRows_ As Integer = GridEX1.SelectedItems.Count
 
         '------------------------------------------ 
@@ -432,12 +432,12 @@ Public Class HO_FrmSelectOrganizationChart
             Dim HO_OrganizationChart_ As New HumanAndOrganization.HO_OrganizationChart(tran, cn)
 
             For Each GridEXSelectedItem_ As GridEXSelectedItem In Me.GridEX1.SelectedItems
-                Dim RowID_ As Long = Validating.GetNumericValue(GridEXSelectedItem_.GetRow.Cells("RowID").Value, -1)
+                Dim RowID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXSelectedItem_.GetRow.Cells("RowID").Value, -1)
 
                 ' On the first failure the loop jumps past Commit. The connection is then closed
                 ' with the transaction uncommitted, so SqlClient rolls back the whole batch.
                 ' MoveTo leaves the failing row current.
-                If HO_OrganizationChart_.Delete_(Validating.GetNumericValue(RowID_, -1)) = True Then
+                If HO_OrganizationChart_.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID_, -1)) = True Then
                     row_affected_ += 1
                 Else
                     GridEX1.MoveTo(GridEXSelectedItem_.GetRow)
@@ -501,20 +501,20 @@ Line1:
             Dim OrganizationChart_ID_, New_RowID As Long
             Dim RowCode_, RowDesc_, RowName_, UniqueIdentifierTemp_ As String
 
-            For i = LBound(HO_Copy_Paste_OrganizationChart_) To UBound(HO_Copy_Paste_OrganizationChart_)
-                OrganizationChart_ID_ = HO_Copy_Paste_OrganizationChart_(i).RowID
+            For i = LBound(ClsGeneral.HO_Copy_Paste_OrganizationChart_) To UBound(ClsGeneral.HO_Copy_Paste_OrganizationChart_)
+                OrganizationChart_ID_ = ClsGeneral.HO_Copy_Paste_OrganizationChart_(i).RowID
 
                 dt = HO_OrganizationChart_.Select_By_RowID(OrganizationChart_ID_)
                 ' Only RowIDs were stored at copy time. The row is re-read here, so edits made
                 ' after copying are picked up and rows deleted since then are skipped.
                 If dt.Rows.Count > 0 Then
-                    RowCode_ = Validating.GetStringValue(dt.Rows(0).Item("RowCode"), "")
-                    RowName_ = Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
-                    RowDesc_ = Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
+                    RowCode_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowCode"), "")
+                    RowName_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+                    RowDesc_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
 
                     ' The new RowID is not returned by Insert_, so a fresh identifier is written
                     ' with the row and then used to look that row up again.
-                    UniqueIdentifierTemp_ = Get_UniqueIdentifier.ToString
+                    UniqueIdentifierTemp_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
                     ' A unit whose trimmed code or name already exists under the target parent is
                     ' skipped. Its whole subtree is skipped with it, and no message is shown.
                     If HO_OrganizationChart_.IsUnique_RowCode(RowCode_.Trim, -1, New_OrganizationChart_ID_) = True Then
@@ -525,7 +525,7 @@ Line1:
                                 Exit Function
                             End If
 
-                            New_RowID = Get_RowID_By_UniqueIdentifier("HO_OrganizationChart", UniqueIdentifierTemp_)
+                            New_RowID = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("HO_OrganizationChart", UniqueIdentifierTemp_)
 
                             If Inserted_RowIds.Length > 1 Then
                                 ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
@@ -588,7 +588,7 @@ Line1:
             Dim i As Integer
 
             For Each dr In dt.Rows
-                OrganizationChart_ID_ = Validating.GetNumericValue(dr.Item("RowID"), -1)
+                OrganizationChart_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dr.Item("RowID"), -1)
 
                 flag_ = False
 
@@ -602,11 +602,11 @@ Line1:
                 Next
 
                 If flag_ = False Then
-                    RowCode_ = Validating.GetStringValue(dr.Item("RowCode"), "")
-                    RowName_ = Validating.GetStringValue(dr.Item("RowName"), "")
-                    RowDesc_ = Validating.GetStringValue(dr.Item("RowDesc"), "")
+                    RowCode_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr.Item("RowCode"), "")
+                    RowName_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr.Item("RowName"), "")
+                    RowDesc_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr.Item("RowDesc"), "")
 
-                    UniqueIdentifierTemp_ = Get_UniqueIdentifier.ToString
+                    UniqueIdentifierTemp_ = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
                     If HO_OrganizationChart_.IsUnique_RowCode(RowCode_.Trim, -1, New_HO_OrganizationChart_ID_) = True Then
                         If HO_OrganizationChart_.IsUnique_RowName(RowName_.Trim, -1, New_HO_OrganizationChart_ID_) = True Then
                             '' Insert Record 
@@ -617,7 +617,7 @@ Line1:
                         End If
                     End If
 
-                    New_OrganizationChart_ID_ = Get_RowID_By_UniqueIdentifier("HO_OrganizationChart", UniqueIdentifierTemp_)
+                    New_OrganizationChart_ID_ = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("HO_OrganizationChart", UniqueIdentifierTemp_)
                     ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
                     Inserted_RowIds(UBound(Inserted_RowIds)) = New_OrganizationChart_ID_
 
@@ -685,7 +685,7 @@ Line1:
         If dt.Rows.Count > 0 Then
             ' Moves to the parent of the current unit. A null parent yields -1, which returns to
             ' the top level, and the check below then disables the buttons.
-            HO_OrganizationChart_ID_ = Validating.GetNumericValue(dt.Rows(0).Item("HO_OrganizationChart_ID"), -1)
+            HO_OrganizationChart_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("HO_OrganizationChart_ID"), -1)
             Me.HO_OrganizationChart_ID_ = HO_OrganizationChart_ID_
 
             Me.ucfHO_OrganizationChart.ID = HO_OrganizationChart_ID_
@@ -700,7 +700,7 @@ Line1:
     End Sub
 
     Private Sub Update_IsActive(ByVal IsActive__ As Boolean)
-        If IsAccess(72001, True) = False Then Exit Sub
+        If ERP_DatabaseLayer.General.Functions.IsAccess(72001, True) = False Then Exit Sub
 
         Dim TotalRows_ As Integer = GridEX1.SelectedItems.Count
         '------------------------------------------
@@ -731,7 +731,7 @@ Line1:
             Dim SharedSQL_ As SharedSQL.SharedSQL = New SharedSQL.SharedSQL(tran, cn)
 
             For Each GridEXSelectedItem_ As GridEXSelectedItem In Me.GridEX1.SelectedItems
-                Dim RowID_ As Long = Validating.GetNumericValue(GridEXSelectedItem_.GetRow.Cells("RowID").Value, -1)
+                Dim RowID_ As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEXSelectedItem_.GetRow.Cells("RowID").Value, -1)
 
                 ' Same pattern as delete: one failure skips Commit, so none of the selected rows
                 ' change.

@@ -116,7 +116,7 @@ Public Class SC_FrmEditAppUserSettings
 
             ' -1 means the user has no settings row yet.
             If SC_AppUserSettings_ID_ = -1 Then
-                Dim GU_ As Guid = General.Functions.Get_UniqueIdentifier()
+                Dim GU_ As Guid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier()
                 If Not AppSet.Insert_(SC_UserInfo_ID_, GU_) Then
                     GoTo Ends
                 End If

@@ -174,7 +174,7 @@ Public Class SC_FrmNewRoles
             SQLCn_.Open()
             SQLTrans_ = SQLCn_.BeginTransaction
             Dim DBCode_T As ERP_DatabaseLayer.Security.SC_Roles
-            Dim RowGuid_ As Guid = General.Functions.Get_UniqueIdentifier
+            Dim RowGuid_ As Guid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier
             '-------------------------------
             DBCode_T = New ERP_DatabaseLayer.Security.SC_Roles(SQLTrans_, SQLCn_)
             ' Insert_ takes no active flag, which is why chkIsActive is hidden in NEW mode.

@@ -161,7 +161,7 @@ Public Class SC_FrmSelectRoles
         Dim frm As New SC_FrmSelectRolesFix_AppObject
         With frm
             .IsShowMaximized = False
-            .Roles_ID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .Roles_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
             .Focus()
         End With
@@ -177,7 +177,7 @@ Public Class SC_FrmSelectRoles
         Dim frm As New SC_FrmSelectRolesWorkflowFix_Function
         With frm
             .IsShowMaximized = False
-            .Roles_ID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .Roles_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
             .Focus()
         End With
@@ -193,7 +193,7 @@ Public Class SC_FrmSelectRoles
         Dim frm As New SC_FrmSelectRolesMenue
         With frm
             .IsShowMaximized = False
-            .Roles_ID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .Roles_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
             .Focus()
         End With
@@ -247,7 +247,7 @@ Public Class SC_FrmSelectRoles
         If GridEX1.RowCount < 0 Then Exit Sub
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        current_RowID = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        current_RowID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
     End Sub
 
     Private Sub SetFastReportDataTable()
@@ -288,7 +288,7 @@ Public Class SC_FrmSelectRoles
         With frm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.Edit
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -302,7 +302,7 @@ Public Class SC_FrmSelectRoles
         With frm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
-            .RowID_ = Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+            .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .Show()
         End With
     End Sub
@@ -335,7 +335,7 @@ Public Class SC_FrmSelectRoles
             If Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
 
             For Each row As GridEXSelectedItem In GridEX1.SelectedItems
-                Dim lng_ As Int64 = Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
+                Dim lng_ As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(row.GetRow.Cells("RowID").Value, -1)
 
                 If clsObj.Delete_(lng_) = True Then
                     DeleteCounter += 1

@@ -274,7 +274,7 @@ Success:
         mn.Name = RootNode
         mn.Text = "منوهای برنامه"
         mn.Tag = RT
-        Dim obj As New General.GN_Menue
+        Dim obj As New ERP_DatabaseLayer.General.GN_Menue
         ' The second argument is the parent menu id, as in AddNodes, so the tree starts from the
         ' children of menu 1. IsActive.All lists inactive menus too.
         Dim dt As DataTable = obj.Select_All(Enums.IsActive.All, 1, False, "")
@@ -325,7 +325,7 @@ Success:
 
 
         Dim obj_Security_Roles_App As New Security.SC_RolesFix_AppObject
-        Dim obj As New General.GN_Menue
+        Dim obj As New ERP_DatabaseLayer.General.GN_Menue
         Dim dt As DataTable = obj.Select_All(Enums.IsActive.All, GN_Menue_ID_, False, "")
 
         For Each dr As DataRow In dt.Rows

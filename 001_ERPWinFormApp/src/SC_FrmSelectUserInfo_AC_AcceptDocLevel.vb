@@ -106,7 +106,7 @@ Public Class SC_FrmSelectUserInfo_AC_AcceptDocLevel
             For Each ROW As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
                 If IsValid Then
                     ' A cell that does not hold a number yields -1.
-                    Dim RowID As Int64 = Validating.GetNumericValue(ROW.GetRow.Cells("RowID").Value, -1D)
+                    Dim RowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ROW.GetRow.Cells("RowID").Value, -1D)
 
                     ' A level already linked to this user is skipped rather than treated as a
                     ' failure, so no duplicate link is inserted.
@@ -156,7 +156,7 @@ Public Class SC_FrmSelectUserInfo_AC_AcceptDocLevel
 
             For Each ROW As Janus.Windows.GridEX.GridEXSelectedItem In GridEX2.SelectedItems
                 If IsValid Then
-                    Dim RowID As Int64 = Validating.GetNumericValue(ROW.GetRow.Cells("RowID").Value, -1D)
+                    Dim RowID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ROW.GetRow.Cells("RowID").Value, -1D)
                     ' One failed delete stops the loop and rolls back every delete made before it.
                     If Not Upobj.Delete_(RowID) Then
                         IsValid = False
@@ -258,8 +258,8 @@ Public Class SC_FrmSelectUserInfo_AC_AcceptDocLevel
             dt = Dobj.Select_By_RowID(Me.UserInfo_ID_)
 
             If dt.Rows.Count > 0 Then
-                Me.txtUserInfo_ID_N.Text = Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
-                Me.txtUserLoginName.Text = Validating.GetStringValue(dt.Rows(0).Item("UserLoginName"), "")
+                Me.txtUserInfo_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+                Me.txtUserLoginName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("UserLoginName"), "")
             End If
             dt.Dispose()
             Dobj = Nothing

@@ -172,7 +172,7 @@ Public Class WF_FrmCartableDisjunct
                                        UniqueIdentifier) = False Then Exit Try
 
             ' This must use the same identifier passed to Insert_ above.
-            WF_ProcessStep_ID_ = Get_RowID_By_UniqueIdentifier("WF_ProcessStep", UniqueIdentifier)
+            WF_ProcessStep_ID_ = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("WF_ProcessStep", UniqueIdentifier)
 
             ' An empty cell gives -1 and falls to Case Else, so the new step stays Started.
             Select Case Convert.ToInt32(WelmeviaValidation.GetNumericValue(GridEX2.CurrentRow.Cells("WF_Fix_FunctionType_ID_To").Value, -1))

@@ -196,7 +196,7 @@ Public Class WF_FrmSelectWorkflow
 
         Dim WF_Workflow_ID As Int64 = GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
-        Dim WF_WorkflowRelations As New Workflow.WF_WorkflowRelations
+        Dim WF_WorkflowRelations As New ERP_DatabaseLayer.Workflow.WF_WorkflowRelations
         ' The graph starts from the workflow's start relation. When there is none, dt is empty and
         ' the graph gets -1.
         Dim WorkflowRelation_RowID As Int64 = WF_WorkflowRelations.Get_RowID_StartRelation(WF_Workflow_ID)
@@ -259,7 +259,7 @@ Public Class WF_FrmSelectWorkflow
         ' of the one the user had.
         Set_current_RowID()
 
-        Dim OBJ As New Workflow.WF_Workflow
+        Dim OBJ As New ERP_DatabaseLayer.Workflow.WF_Workflow
         ' The combo index is passed as the active-state filter, so the designer's item order
         ' (active, inactive, all) sets what is queried. On the first load the index is still -1.
         dt_ = OBJ.Select_All(cboIsActive_WF_Workflow.SelectedIndex, WhereCondition_)
@@ -379,7 +379,7 @@ Public Class WF_FrmSelectWorkflow
         ' selection succeeds. Leaving early skips Commit, and closing the connection in Finally
         ' rolls back the rows already deleted in this batch.
         Dim tr As SqlTransaction = cn.BeginTransaction
-        Dim OBJ As New Workflow.WF_Workflow(tr, cn)
+        Dim OBJ As New ERP_DatabaseLayer.Workflow.WF_Workflow(tr, cn)
         With ProgressBarItem1
             .Visible = True
             ' One step per selected row. For 5 selected rows the bar runs 0 to 5.

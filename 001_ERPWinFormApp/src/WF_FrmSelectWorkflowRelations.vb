@@ -371,7 +371,7 @@ Public Class WF_FrmSelectWorkflowRelations
 #Region "Add New Record"
     Private Sub ShowNewForm()
         ' ----------------------------------------------- آیا دسترسی لازم را دارد؟
-        If (General.Functions.IsAccess(41003, True)) = False Then
+        If (ERP_DatabaseLayer.General.Functions.IsAccess(41003, True)) = False Then
             Exit Sub
         End If
 
@@ -395,7 +395,7 @@ Public Class WF_FrmSelectWorkflowRelations
 #Region "Edit Selected Record"
     Private Sub ShowEditForm()
         ' ----------------------------------------------- آیا دسترسی لازم را دارد؟
-        If (General.Functions.IsAccess(42003, True)) = False Then
+        If (ERP_DatabaseLayer.General.Functions.IsAccess(42003, True)) = False Then
             Exit Sub
         End If
 
@@ -446,7 +446,7 @@ Public Class WF_FrmSelectWorkflowRelations
 #Region "Del Selected Record"
     Private Sub DeleteRecord()
         ' ----------------------------------------------- آیا دسترسی لازم را دارد؟
-        If (General.Functions.IsAccess(43003, True)) = False Then
+        If (ERP_DatabaseLayer.General.Functions.IsAccess(43003, True)) = False Then
             Exit Sub
         End If
 

@@ -225,8 +225,8 @@ Public Class WF_FrmStartNewProcess
             tr = cn.BeginTransaction()
 
             ' Each insert gets its own identifier so that its RowID can be found afterwards.
-            Dim WF_Process_UniID As String = General.Functions.Get_UniqueIdentifier.ToString
-            Dim obj_WF_Process As New Workflow.WF_Process(tr, cn)
+            Dim WF_Process_UniID As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
+            Dim obj_WF_Process As New ERP_DatabaseLayer.Workflow.WF_Process(tr, cn)
             Dim WF_Workflow_ID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("WF_Workflow_ID").Value, -1)
             'نکته مهم*****
             ' مبدا فرآیند قبل یا ابتدائا بعد از ایجاد ناخدا در زمان تعریف سیر گردش کار به دست می آید
@@ -248,23 +248,23 @@ Public Class WF_FrmStartNewProcess
             ' The process row is inserted with a fresh unique identifier, and its RowID is then
             ' looked up by that identifier. Both steps below need this RowID.
             If obj_WF_Process.Insert_(WF_Workflow_ID, Enums.WF_Fix_ProcessStatus.InProgress, "", WF_Process_UniID) = False Then Exit Try
-            WF_Process_ID = General.Functions.Get_RowID_By_UniqueIdentifier("WF_Process", WF_Process_UniID)
+            WF_Process_ID = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("WF_Process", WF_Process_UniID)
 
-            Dim WF_ProcessStep_UniID As String = General.Functions.Get_UniqueIdentifier.ToString
+            Dim WF_ProcessStep_UniID As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             Dim WF_WorkflowRelations_ID As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             Dim SC_Roles_ID_From As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("SC_Roles_ID").Value, -1)
-            Dim obj_WF_ProcessStep As New Workflow.WF_ProcessStep(tr, cn)
+            Dim obj_WF_ProcessStep As New ERP_DatabaseLayer.Workflow.WF_ProcessStep(tr, cn)
             ' The start step has no previous step (DBNull). It is recorded under the selected
             ' start relation, the start role and the current user.
             If obj_WF_ProcessStep.Insert_(WF_Process_ID, Enums.WF_Fix_ProcessStepStatus.Start, DBNull.Value, WF_WorkflowRelations_ID, SC_Roles_ID_From, PublicVariables.CurrentUserInfo_.RowID, DBNull.Value, "", WF_ProcessStep_UniID) = False Then Exit Try
-            Dim WF_ProcessStep_ID_From As Int64 = General.Functions.Get_RowID_By_UniqueIdentifier("WF_ProcessStep", WF_ProcessStep_UniID)
+            Dim WF_ProcessStep_ID_From As Int64 = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("WF_ProcessStep", WF_ProcessStep_UniID)
 
             'وضعیت گام شروع را به شروع موفق در می اوریم
             If obj_WF_ProcessStep.Update_WF_Fix_ProcessStepResult_ID(WF_ProcessStep_ID_From, Enums.WF_Fix_ProcessStepResult.Success) = False Then Exit Try
 
 
             'ثبت گام بعدی
-            Dim WF_ProcessStep_UniID_2 As String = General.Functions.Get_UniqueIdentifier.ToString
+            Dim WF_ProcessStep_UniID_2 As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
             ' The GridEX2 row supplies the target relation, role and user. A missing value becomes
             ' -1.
             Dim WF_WorkflowRelations_ID_To As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX2.CurrentRow.Cells("RowID").Value, -1)

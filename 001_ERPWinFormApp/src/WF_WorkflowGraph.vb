@@ -83,7 +83,7 @@ Public Class WF_WorkflowGraph
                 txtFunctionTypeName.Text = Nodes(index).FunctionTypeName
 
                 ' The dtNodes row index equals the Nodes index here.
-                Node_RowID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dtNodes(index).Item("Node_RowID"), -1))
+                Node_RowID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dtNodes.Rows(index).Item("Node_RowID"), -1))
                 Exit For
 
             End If
@@ -275,7 +275,7 @@ Public Class WF_WorkflowGraph
 
             ' The hidden txtSelectedNodeRowID holds the selection. A matching node gets a tomato
             ' outline and underline.
-            If WelmeviaValidation.Validating.GetNumericValue(dtNodes(index).Item("Node_RowID"), -1) = WelmeviaValidation.Validating.GetNumericValue(txtSelectedNodeRowID.Text, -1) Then
+            If WelmeviaValidation.Validating.GetNumericValue(dtNodes.Rows(index).Item("Node_RowID"), -1) = WelmeviaValidation.Validating.GetNumericValue(txtSelectedNodeRowID.Text, -1) Then
 
                 e.Graphics.DrawLine(Pens.Tomato, New Point(Nodes(index).Get_Rectangle.X, Nodes(index).Get_Rectangle.Bottom + 6), New Point(Nodes(index).Get_Rectangle.Right, Nodes(index).Get_Rectangle.Bottom + 6))
 
@@ -706,7 +706,7 @@ Public Class WF_WorkflowGraph
 
         For index = 0 To dtNodes.Rows.Count - 1
 
-            Dim Node_RowID_ As Long = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dtNodes(index).Item("Node_RowID"), -1))
+            Dim Node_RowID_ As Long = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dtNodes.Rows(index).Item("Node_RowID"), -1))
             Dim WF_WorkflowFix_Function_ID_ As Long = -1
 
             Dim RowName_Function_ As String = ""

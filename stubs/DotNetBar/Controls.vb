@@ -23,6 +23,17 @@ Namespace DevComponents.DotNetBar.Controls
         Public ReadOnly Property Border As New ElementStyle
         Public Property FocusHighlightEnabled As Boolean
 
+        ' Setting the text it already holds changes nothing and raises no TextChanged, as on .NET
+        ' (Mono's TextBox raises it again).
+        Public Overrides Property Text As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(value As String)
+                If If(value, "") <> MyBase.Text Then MyBase.Text = value
+            End Set
+        End Property
+
         Public Property WatermarkText As String
             Get
                 Return _watermark.Text

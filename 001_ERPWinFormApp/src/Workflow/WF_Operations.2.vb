@@ -22,7 +22,7 @@ Namespace Workflow
                     ' The step ID in the name allows one insert form per step. A repeated call
                     ' while that form is open is ignored.
                     _FormName = "TR_FrmNewSafteH_PayINSERT_" & _WF_WorkParams.WF_ProcessStep_ID
-                    If IsFormOpen(_FormName) Then Exit Sub
+                    If ClsGeneral.IsFormOpen(_FormName) Then Exit Sub
 
                     Dim _Form As New TR_FrmNewSafteH
                     With _Form
@@ -55,7 +55,7 @@ Namespace Workflow
                 ' Named apart from the insert and view forms, so those windows of one step do not
                 ' block each other.
                 _FormName = "TR_FrmNewSafteH_PayUPDATE_" & _WF_WorkParams.WF_ProcessStep_ID
-                If IsFormOpen(_FormName) Then Exit Sub
+                If ClsGeneral.IsFormOpen(_FormName) Then Exit Sub
 
                 Dim _Form As New TR_FrmNewSafteH
                 With _Form
@@ -78,7 +78,7 @@ Namespace Workflow
                 If Not _WF_WorkParams.RecordRowID = -1 Then
                     Dim _FormName As String = ""
                     _FormName = "TR_FrmNewSafteH_PayVIEW_" & _WF_WorkParams.WF_ProcessStep_ID
-                    If IsFormOpen(_FormName) Then Exit Sub
+                    If ClsGeneral.IsFormOpen(_FormName) Then Exit Sub
 
                     Dim _Form As New TR_FrmNewSafteH
                     With _Form
@@ -179,7 +179,7 @@ Namespace Workflow
 
                 If Not _AC_DocH_RowID = -1 Then
                     ' A voucher open for editing must not lose lines underneath its editor.
-                    If General.Functions.IsLocked(1, _AC_DocH_RowID, False) Then
+                    If ERP_DatabaseLayer.General.Functions.IsLocked(1, _AC_DocH_RowID, False) Then
                         Err_.ErrDesc = "سند حسابداری انتخاب شده در دست ویرایش می باشد، امکان حذف وجود ندارد"
                         Exit Function
                     End If
@@ -250,7 +250,7 @@ Namespace Workflow
                 Dim _FormName As String = ""
                 If _WF_WorkParams.RecordRowID = -1 Then
                     _FormName = "TR_FrmNewSafteH_RecINSERT_" & _WF_WorkParams.WF_ProcessStep_ID
-                    If IsFormOpen(_FormName) Then Exit Sub
+                    If ClsGeneral.IsFormOpen(_FormName) Then Exit Sub
 
                     Dim _Form As New TR_FrmNewSafteH
                     With _Form
@@ -278,7 +278,7 @@ Namespace Workflow
             Try
                 Dim _FormName As String = ""
                 _FormName = "TR_FrmNewSafteH_RecUPDATE_" & _WF_WorkParams.WF_ProcessStep_ID
-                If IsFormOpen(_FormName) Then Exit Sub
+                If ClsGeneral.IsFormOpen(_FormName) Then Exit Sub
 
                 Dim _Form As New TR_FrmNewSafteH
                 With _Form
@@ -300,7 +300,7 @@ Namespace Workflow
                 If Not _WF_WorkParams.RecordRowID = -1 Then
                     Dim _FormName As String = ""
                     _FormName = "TR_FrmNewSafteH_RecVIEW_" & _WF_WorkParams.WF_ProcessStep_ID
-                    If IsFormOpen(_FormName) Then Exit Sub
+                    If ClsGeneral.IsFormOpen(_FormName) Then Exit Sub
 
                     Dim _Form As New TR_FrmNewSafteH
                     With _Form
@@ -387,7 +387,7 @@ Namespace Workflow
 
                 If Not _AC_DocH_RowID = -1 Then
                     ' A voucher being edited blocks the delete.
-                    If General.Functions.IsLocked(1, _AC_DocH_RowID, False) Then
+                    If ERP_DatabaseLayer.General.Functions.IsLocked(1, _AC_DocH_RowID, False) Then
                         Err_.ErrDesc = "سند حسابداری انتخاب شده در دست ویرایش می باشد، امکان حذف وجود ندارد"
                         Exit Function
                     End If
@@ -449,7 +449,7 @@ Namespace Workflow
                 Dim _FormName As String = ""
                 If _WF_WorkParams.RecordRowID = -1 Then
                     _FormName = "TR_FrmNewCash_PayINSERT_" & _WF_WorkParams.WF_ProcessStep_ID
-                    If IsFormOpen(_FormName) Then Exit Sub
+                    If ClsGeneral.IsFormOpen(_FormName) Then Exit Sub
 
                     Dim _Form As New TR_FrmNewCash
                     With _Form
@@ -478,7 +478,7 @@ Namespace Workflow
             Try
                 Dim _FormName As String = ""
                 _FormName = "TR_FrmNewCash_PayUPDATE_" & _WF_WorkParams.WF_ProcessStep_ID
-                If IsFormOpen(_FormName) Then Exit Sub
+                If ClsGeneral.IsFormOpen(_FormName) Then Exit Sub
 
                 Dim _Form As New TR_FrmNewCash
                 With _Form
@@ -499,7 +499,7 @@ Namespace Workflow
                 If Not _WF_WorkParams.RecordRowID = -1 Then
                     Dim _FormName As String = ""
                     _FormName = "TR_FrmNewCash_PayVIEW_" & _WF_WorkParams.WF_ProcessStep_ID
-                    If IsFormOpen(_FormName) Then Exit Sub
+                    If ClsGeneral.IsFormOpen(_FormName) Then Exit Sub
 
                     Dim _Form As New TR_FrmNewCash
                     With _Form
@@ -578,7 +578,7 @@ Namespace Workflow
 
                 ' The lock and year checks apply only when an automatic voucher exists.
                 If Not _AC_DocH_RowID = -1 Then
-                    If General.Functions.IsLocked(1, _AC_DocH_RowID, False) Then
+                    If ERP_DatabaseLayer.General.Functions.IsLocked(1, _AC_DocH_RowID, False) Then
                         Err_.ErrDesc = "سند حسابداری انتخاب شده در دست ویرایش می باشد، امکان حذف وجود ندارد"
                         Exit Function
                     End If
@@ -638,7 +638,7 @@ Namespace Workflow
                 Dim _FormName As String = ""
                 If _WF_WorkParams.RecordRowID = -1 Then
                     _FormName = "TR_FrmNewCash_RecINSERT_" & _WF_WorkParams.WF_ProcessStep_ID
-                    If IsFormOpen(_FormName) Then Exit Sub
+                    If ClsGeneral.IsFormOpen(_FormName) Then Exit Sub
 
                     Dim _Form As New TR_FrmNewCash
                     With _Form
@@ -666,7 +666,7 @@ Namespace Workflow
             Try
                 Dim _FormName As String = ""
                 _FormName = "TR_FrmNewCash_RecUPDATE_" & _WF_WorkParams.WF_ProcessStep_ID
-                If IsFormOpen(_FormName) Then Exit Sub
+                If ClsGeneral.IsFormOpen(_FormName) Then Exit Sub
 
                 Dim _Form As New TR_FrmNewCash
                 With _Form
@@ -688,7 +688,7 @@ Namespace Workflow
                 If Not _WF_WorkParams.RecordRowID = -1 Then
                     Dim _FormName As String = ""
                     _FormName = "TR_FrmNewCash_RecVIEW_" & _WF_WorkParams.WF_ProcessStep_ID
-                    If IsFormOpen(_FormName) Then Exit Sub
+                    If ClsGeneral.IsFormOpen(_FormName) Then Exit Sub
 
                     Dim _Form As New TR_FrmNewCash
                     With _Form

@@ -171,7 +171,7 @@ Namespace Workflow
                 If AC_DocH_ID <> -1 Then
                     ' A voucher held in the locked-records list, meaning someone is editing it,
                     ' blocks deletion.
-                    If General.Functions.IsLocked(GN_Fix_LockedRecordsType.AC_DocH, AC_DocH_ID, False) Then
+                    If ERP_DatabaseLayer.General.Functions.IsLocked(GN_Fix_LockedRecordsType.AC_DocH, AC_DocH_ID, False) Then
                         Err_.ErrDesc = "سند حسابداری انتخاب شده در دست ویرایش می باشد، امکان حذف وجود ندارد"
 
                         GoTo ByeBye
@@ -386,7 +386,7 @@ ByeBye:
                 ' With no voucher (-1), the lock and year checks are skipped.
                 AC_DocH_ID = AC_DocD_OBJ.Get_AC_DocH_ID(AC_Fix_AutoDoc.TR_Draft, _WF_WorkParams.RecordRowID)
                 If AC_DocH_ID <> -1 Then
-                    If General.Functions.IsLocked(GN_Fix_LockedRecordsType.AC_DocH, AC_DocH_ID, False) Then
+                    If ERP_DatabaseLayer.General.Functions.IsLocked(GN_Fix_LockedRecordsType.AC_DocH, AC_DocH_ID, False) Then
                         Err_.ErrDesc = "سند حسابداری انتخاب شده در دست ویرایش می باشد، امکان حذف وجود ندارد"
 
                         GoTo ByeBye
@@ -596,7 +596,7 @@ ByeBye:
                 ' are skipped.
                 AC_DocH_ID = AC_DocD_OBJ.Get_AC_DocH_ID(AC_Fix_AutoDoc.TR_RecPayHPayment, _WF_WorkParams.RecordRowID)
                 If AC_DocH_ID <> -1 Then
-                    If General.Functions.IsLocked(GN_Fix_LockedRecordsType.AC_DocH, AC_DocH_ID, False) Then
+                    If ERP_DatabaseLayer.General.Functions.IsLocked(GN_Fix_LockedRecordsType.AC_DocH, AC_DocH_ID, False) Then
                         Err_.ErrDesc = "سند حسابداری انتخاب شده در دست ویرایش می باشد، امکان حذف وجود ندارد"
 
                         GoTo ByeBye

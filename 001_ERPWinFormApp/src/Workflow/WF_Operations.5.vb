@@ -52,7 +52,7 @@ Namespace Workflow
                     ' Deleting is refused while the accounting document is locked for editing
                     ' elsewhere. These two checks are the only places here that set ErrDesc for
                     ' the caller.
-                    If General.Functions.IsLocked(Enums.GN_Fix_LockedRecordsType.AcDocH, _LastAccDocID) = True Then
+                    If ERP_DatabaseLayer.General.Functions.IsLocked(Enums.GN_Fix_LockedRecordsType.AcDocH, _LastAccDocID) = True Then
                         PublicVariables.Err_.ErrDesc = "سند حسابداری انتخاب شده در دست ویرایش می باشد، امکان حذف وجود ندارد"
                         GoTo ERR_
                     End If
@@ -132,7 +132,7 @@ ERR_:
 
                     ' If a form with this name is already open, nothing new is shown and the
                     ' existing form is not brought forward.
-                    If IsFormOpen(frmName_) = True Then : Exit Sub : End If
+                    If ClsGeneral.IsFormOpen(frmName_) = True Then : Exit Sub : End If
 
                     Dim frm As New TR_FrmNewBankTransaction_2
                     With frm
@@ -167,7 +167,7 @@ ERR_:
 
                 frmName_ = "TR_FrmNewBankTransaction_2_RecUPDATE_" & CStr(_WF_WorkParams.WF_ProcessStep_ID)
 
-                If IsFormOpen(frmName_) = True Then : Exit Sub : End If
+                If ClsGeneral.IsFormOpen(frmName_) = True Then : Exit Sub : End If
 
                 Dim frm As New TR_FrmNewBankTransaction_2
                 With frm
@@ -194,7 +194,7 @@ ERR_:
 
                     frmName_ = "TR_FrmNewBankTransaction_2_RecVIEW_" & CStr(_WF_WorkParams.WF_ProcessStep_ID)
 
-                    If IsFormOpen(frmName_) = True Then : Exit Sub : End If
+                    If ClsGeneral.IsFormOpen(frmName_) = True Then : Exit Sub : End If
 
                     Dim frm As New TR_FrmNewBankTransaction_2
                     With frm
@@ -273,7 +273,7 @@ ERR_:
                 _LastAccDocID = _AC_DocD.Get_AC_DocH_ID(Enums.AC_Fix_AutoDoc.TR_BankTransaction_Rec, _WF_WorkParams.RecordRowID)
 
                 If _LastAccDocID <> -1 Then
-                    If General.Functions.IsLocked(Enums.GN_Fix_LockedRecordsType.AcDocH, _LastAccDocID) = True Then
+                    If ERP_DatabaseLayer.General.Functions.IsLocked(Enums.GN_Fix_LockedRecordsType.AcDocH, _LastAccDocID) = True Then
                         PublicVariables.Err_.ErrDesc = "سند حسابداری انتخاب شده در دست ویرایش می باشد، امکان حذف وجود ندارد"
                         GoTo ERR_
                     End If
@@ -338,7 +338,7 @@ ERR_:
                     ' for the same step id.
                     frmName_ = "TR_FrmNewBankTransaction_2_PayINSERT_" & CStr(_WF_WorkParams.WF_ProcessStep_ID)
 
-                    If IsFormOpen(frmName_) = True Then : Exit Sub : End If
+                    If ClsGeneral.IsFormOpen(frmName_) = True Then : Exit Sub : End If
 
                     Dim frm As New TR_FrmNewBankTransaction_2
                     With frm
@@ -368,7 +368,7 @@ ERR_:
 
                 frmName_ = "TR_FrmNewBankTransaction_2_PayUPDATE_" & CStr(_WF_WorkParams.WF_ProcessStep_ID)
 
-                If IsFormOpen(frmName_) = True Then : Exit Sub : End If
+                If ClsGeneral.IsFormOpen(frmName_) = True Then : Exit Sub : End If
 
                 Dim frm As New TR_FrmNewBankTransaction_2
                 With frm
@@ -394,7 +394,7 @@ ERR_:
 
                     frmName_ = "TR_FrmNewBankTransaction_2_PayVIEW_" & CStr(_WF_WorkParams.WF_ProcessStep_ID)
 
-                    If IsFormOpen(frmName_) = True Then : Exit Sub : End If
+                    If ClsGeneral.IsFormOpen(frmName_) = True Then : Exit Sub : End If
 
                     Dim frm As New TR_FrmNewBankTransaction_2
                     With frm
@@ -467,7 +467,7 @@ ERR_:
                 _LastAccDocID = _AC_DocD.Get_AC_DocH_ID(Enums.AC_Fix_AutoDoc.TR_BankTransaction_Pay, _WF_WorkParams.RecordRowID)
 
                 If _LastAccDocID <> -1 Then
-                    If General.Functions.IsLocked(Enums.GN_Fix_LockedRecordsType.AcDocH, _LastAccDocID) = True Then
+                    If ERP_DatabaseLayer.General.Functions.IsLocked(Enums.GN_Fix_LockedRecordsType.AcDocH, _LastAccDocID) = True Then
                         PublicVariables.Err_.ErrDesc = "سند حسابداری انتخاب شده در دست ویرایش می باشد، امکان حذف وجود ندارد"
                         GoTo ERR_
                     End If
@@ -528,7 +528,7 @@ ERR_:
 
                     frmName_ = "WH_FrmNewInputDocHINSERT_" & CStr(_WF_WorkParams.WF_ProcessStep_ID)
 
-                    If IsFormOpen(frmName_) = True Then : Exit Sub : End If
+                    If ClsGeneral.IsFormOpen(frmName_) = True Then : Exit Sub : End If
 
                     Dim frm As New WH_FrmNewInputDocH
                     With frm
@@ -554,7 +554,7 @@ ERR_:
 
                 frmName_ = "WH_FrmNewInputDocHUPDATE_" & CStr(_WF_WorkParams.WF_ProcessStep_ID)
 
-                If IsFormOpen(frmName_) = True Then : Exit Sub : End If
+                If ClsGeneral.IsFormOpen(frmName_) = True Then : Exit Sub : End If
 
                 Dim frm As New WH_FrmNewInputDocH
                 With frm
@@ -577,7 +577,7 @@ ERR_:
 
                     frmName_ = "WH_FrmNewInputDocHVIEW_" & CStr(_WF_WorkParams.WF_ProcessStep_ID)
 
-                    If IsFormOpen(frmName_) = True Then : Exit Sub : End If
+                    If ClsGeneral.IsFormOpen(frmName_) = True Then : Exit Sub : End If
 
                     Dim frm As New WH_FrmNewInputDocH
                     With frm
@@ -680,7 +680,7 @@ ERR_:
 
                     frmName_ = "WH_FrmNewOutputDocHINSERT_" & CStr(_WF_WorkParams.WF_ProcessStep_ID)
 
-                    If IsFormOpen(frmName_) = True Then : Exit Sub : End If
+                    If ClsGeneral.IsFormOpen(frmName_) = True Then : Exit Sub : End If
 
                     Dim frm As New WH_FrmNewOutputDocH
                     With frm
@@ -710,7 +710,7 @@ ERR_:
 
                 frmName_ = "WH_FrmNewOutputDocHUPDATE_" & CStr(_WF_WorkParams.WF_ProcessStep_ID)
 
-                If IsFormOpen(frmName_) = True Then : Exit Sub : End If
+                If ClsGeneral.IsFormOpen(frmName_) = True Then : Exit Sub : End If
 
                 Dim frm As New WH_FrmNewOutputDocH
                 With frm
@@ -736,7 +736,7 @@ ERR_:
 
                     frmName_ = "WH_FrmNewOutputDocHVIEW_" & CStr(_WF_WorkParams.WF_ProcessStep_ID)
 
-                    If IsFormOpen(frmName_) = True Then : Exit Sub : End If
+                    If ClsGeneral.IsFormOpen(frmName_) = True Then : Exit Sub : End If
 
                     Dim frm As New WH_FrmNewOutputDocH
                     With frm

@@ -81,7 +81,7 @@ Namespace Workflow
 
                     ' IsFormOpen is given the same string that is assigned to Name below, so the
                     ' two must stay in step.
-                    If IsFormOpen(FrmName) = True Then Exit Sub
+                    If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                     With New PR_FrmNewOrderToBuyH
                         .Name = FrmName
@@ -115,7 +115,7 @@ Namespace Workflow
                 ' the same step can be open side by side.
                 FrmName = "PR_FrmNewOrderToBuyHUPDATE_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                If IsFormOpen(FrmName) = True Then Exit Sub
+                If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                 With New PR_FrmNewOrderToBuyH
                     .Name = FrmName
@@ -144,7 +144,7 @@ Namespace Workflow
                     Dim FrmName = ""
                     FrmName = "PR_FrmNewOrderToBuyHVIEW_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                    If IsFormOpen(FrmName) = True Then Exit Sub
+                    If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                     With New PR_FrmNewOrderToBuyH
                         .Name = FrmName
@@ -244,7 +244,7 @@ Namespace Workflow
                 If _WF_WorkParams.RecordRowID = -1 Then
                     FrmName = "PR_FrmNewInvoiceHINSERT_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                    If IsFormOpen(FrmName) = True Then Exit Sub
+                    If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                     With New PR_FrmNewInvoiceH
                         .Name = FrmName
@@ -273,7 +273,7 @@ Namespace Workflow
                 Dim FrmName = ""
                 FrmName = "PR_FrmNewInvoiceHUPDATE_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                If IsFormOpen(FrmName) = True Then Exit Sub
+                If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                 With New PR_FrmNewInvoiceH
                     .Name = FrmName
@@ -302,7 +302,7 @@ Namespace Workflow
                     Dim FrmName = ""
                     FrmName = "PR_FrmNewInvoiceHVIEW_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                    If IsFormOpen(FrmName) = True Then Exit Sub
+                    If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                     With New PR_FrmNewInvoiceH
                         .Name = FrmName
@@ -393,7 +393,7 @@ Namespace Workflow
                 If _WF_WorkParams.RecordRowID = -1 Then
                     FrmName = "PR_FrmNewInvoiceReturnHINSERT_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                    If IsFormOpen(FrmName) = True Then Exit Sub
+                    If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                     With New PR_FrmNewInvoiceReturnH
                         .Name = FrmName
@@ -422,7 +422,7 @@ Namespace Workflow
                 Dim FrmName = ""
                 FrmName = "PR_FrmNewInvoiceReturnHUPDATE_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                If IsFormOpen(FrmName) = True Then Exit Sub
+                If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                 With New PR_FrmNewInvoiceReturnH
                     .Name = FrmName
@@ -451,7 +451,7 @@ Namespace Workflow
                     Dim FrmName = ""
                     FrmName = "PR_FrmNewInvoiceReturnHVIEW_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                    If IsFormOpen(FrmName) = True Then Exit Sub
+                    If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                     With New PR_FrmNewInvoiceReturnH
                         .Name = FrmName
@@ -544,7 +544,7 @@ Namespace Workflow
                 If _WF_WorkParams.RecordRowID = -1 Then
                     FrmName = "SL_FrmNewBeforeInvoiceHINSERT_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                    If IsFormOpen(FrmName) = True Then Exit Sub
+                    If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                     With New SL_FrmNewBeforeInvoiceH
                         .Name = FrmName
@@ -572,7 +572,7 @@ Namespace Workflow
                 Dim FrmName = ""
                 FrmName = "SL_FrmNewBeforeInvoiceHUPDATE_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                If IsFormOpen(FrmName) = True Then Exit Sub
+                If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                 With New SL_FrmNewBeforeInvoiceH
                     .Name = FrmName
@@ -597,7 +597,7 @@ Namespace Workflow
                     Dim FrmName = ""
                     FrmName = "SL_FrmNewBeforeInvoiceHVIEW_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                    If IsFormOpen(FrmName) = True Then Exit Sub
+                    If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                     With New SL_FrmNewBeforeInvoiceH
                         .Name = FrmName
@@ -685,7 +685,7 @@ Namespace Workflow
                 If _WF_WorkParams.RecordRowID = -1 Then
                     FrmName = "SL_FrmNewInvoiceHINSERT_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                    If IsFormOpen(FrmName) = True Then Exit Sub
+                    If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                     With New SL_FrmNewInvoiceH
                         .Name = FrmName
@@ -713,7 +713,7 @@ Namespace Workflow
                 Dim FrmName = ""
                 FrmName = "SL_FrmNewInvoiceHUPDATE_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                If IsFormOpen(FrmName) = True Then Exit Sub
+                If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                 With New SL_FrmNewInvoiceH
                     .Name = FrmName
@@ -738,7 +738,7 @@ Namespace Workflow
                     Dim FrmName = ""
                     FrmName = "SL_FrmNewInvoiceHVIEW_" & _WF_WorkParams.WF_ProcessStep_ID
 
-                    If IsFormOpen(FrmName) = True Then Exit Sub
+                    If ClsGeneral.IsFormOpen(FrmName) = True Then Exit Sub
 
                     With New SL_FrmNewInvoiceH
                         .Name = FrmName

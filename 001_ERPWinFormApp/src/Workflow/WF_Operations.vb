@@ -331,7 +331,7 @@ Namespace Workflow
                 Dim chFormName As String = ""
                 '------------ New
                 If _WF_WorkParams.RecordRowID = -1 Then
-                    chFormName = TR_FrmNewChequePayH.MyFormName & INSERT_ & _WF_WorkParams.WF_ProcessStep_ID
+                    chFormName = NameOf(TR_FrmNewChequePayH) & INSERT_ & _WF_WorkParams.WF_ProcessStep_ID
                     If ClsGeneral.IsFormOpen(chFormName) Then Exit Sub
                     With New TR_FrmNewChequePayH()
                         .Name = chFormName
@@ -355,7 +355,7 @@ Namespace Workflow
         Private Sub EDIT_TR_ChequePayH(ByVal _WF_WorkParams As WF_WorkParams)
             Try
                 Dim chFormName As String = ""
-                chFormName = TR_FrmNewChequePayH.MyFormName & UPDATE_ & _WF_WorkParams.WF_ProcessStep_ID
+                chFormName = NameOf(TR_FrmNewChequePayH) & UPDATE_ & _WF_WorkParams.WF_ProcessStep_ID
                 '------------ Check for Open
                 If ClsGeneral.IsFormOpen(chFormName) Then Exit Sub
                 '------------ Edit
@@ -377,7 +377,7 @@ Namespace Workflow
                 Dim chFormName As String = ""
                 '------------ View
                 If _WF_WorkParams.RecordRowID <> -1 Then
-                    chFormName = TR_FrmNewChequePayH.MyFormName & VIEW_ & _WF_WorkParams.WF_ProcessStep_ID
+                    chFormName = NameOf(TR_FrmNewChequePayH) & VIEW_ & _WF_WorkParams.WF_ProcessStep_ID
                     If ClsGeneral.IsFormOpen(chFormName) Then Exit Sub
                     With New TR_FrmNewChequePayH()
                         .Name = chFormName
@@ -532,7 +532,7 @@ Namespace Workflow
                 Dim chFormName As String = ""
                 '------------ New
                 If _WF_WorkParams.RecordRowID = -1 Then
-                    chFormName = TR_FrmNewChequeRecH.MyFormName & INSERT_ & _WF_WorkParams.WF_ProcessStep_ID
+                    chFormName = NameOf(TR_FrmNewChequeRecH) & INSERT_ & _WF_WorkParams.WF_ProcessStep_ID
                     If ClsGeneral.IsFormOpen(chFormName) Then Exit Sub
                     With New TR_FrmNewChequeRecH()
                         .Name = chFormName
@@ -556,7 +556,7 @@ Namespace Workflow
         Private Sub EDIT_TR_ChequeRecH(ByVal _WF_WorkParams As WF_WorkParams)
             Try
                 Dim chFormName As String = ""
-                chFormName = TR_FrmNewChequeRecH.MyFormName & UPDATE_ & _WF_WorkParams.WF_ProcessStep_ID
+                chFormName = NameOf(TR_FrmNewChequeRecH) & UPDATE_ & _WF_WorkParams.WF_ProcessStep_ID
                 '------------ Check for Open
                 If ClsGeneral.IsFormOpen(chFormName) Then Exit Sub
                 '------------ Edit
@@ -578,7 +578,7 @@ Namespace Workflow
                 Dim chFormName As String = ""
                 '------------ View
                 If _WF_WorkParams.RecordRowID <> -1 Then
-                    chFormName = TR_FrmNewChequeRecH.MyFormName & VIEW_ & _WF_WorkParams.WF_ProcessStep_ID
+                    chFormName = NameOf(TR_FrmNewChequeRecH) & VIEW_ & _WF_WorkParams.WF_ProcessStep_ID
                     If ClsGeneral.IsFormOpen(chFormName) Then Exit Sub
                     With New TR_FrmNewChequeRecH()
                         .Name = chFormName

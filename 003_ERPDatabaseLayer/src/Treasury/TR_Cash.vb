@@ -11,6 +11,7 @@ Public Class TR_Cash
     Public Const TR_Fix_CashType_ID As String = "TR_Fix_CashType_ID"
     Public Const GN_Person_ID As String = "GN_Person_ID"
     Public Const TR_RecPayH_ID As String = "TR_RecPayH_ID"
+    Public Const BN_AccountTransaction_ID As String = "BN_AccountTransaction_ID"
     Public Const DocNo As String = "DocNo"
     Public Const Tot As String = "Tot"
     Public Const FDate As String = "FDate"
@@ -76,18 +77,23 @@ Public Class TR_Cash
                ByVal TR_RecPayH_ID_ As Object, _
                ByVal UniqueIdentifierValue_ As String _
               ) As Boolean
+        Return Insert_(TR_Fix_CashType_ID_, GN_Person_ID_, TR_Coffer_ID_, Tot_, Babat_, FDate_, DocNo_, RowDesc_, TR_RecPayH_ID_, -1, UniqueIdentifierValue_)
+    End Function
+
+    Public Function Insert_(ByVal TR_Fix_CashType_ID_ As ERP_Common.Enums.TR_Fix_CashType, ByVal GN_Person_ID_ As Long, ByVal TR_Coffer_ID_ As Long, ByVal Tot_ As Decimal, ByVal Babat_ As String, ByVal FDate_ As String, ByVal DocNo_ As Long, ByVal RowDesc_ As String, ByVal TR_RecPayH_ID_ As Object, ByVal BN_AccountTransaction_ID_ As Object, ByVal UniqueIdentifierValue_ As String) As Boolean
         Dim InsertCommand_ As New SqlClient.SqlCommand
         Dim InsertReturn_ As Boolean = False
 
         Try
             If TR_RecPayH_ID_ = -1 Then TR_RecPayH_ID_ = DBNull.Value
+            If BN_AccountTransaction_ID_ = -1 Then BN_AccountTransaction_ID_ = DBNull.Value
 
             Dim GN_Company_ID_ As Integer = ERP_Common.PublicVariables.CurrentCompanyInfo_.RowID
             Dim InsertedBy_ As Integer = ERP_Common.PublicVariables.CurrentUserInfo_.RowID
             Dim FDateInsert_ As String = WelmeviaLibrary.FarsiDate.strFarsiDate
             Dim FTimeInsert_ As String = WelmeviaLibrary.Common.Common.MyFormatTime
-            Dim ColumnNames_() As Object = {GN_Company_ID, GN_Person_ID, TR_Coffer_ID, TR_Fix_CashType_ID, Tot, Babat, FDate, DocNo, RowDesc, UniqueIdentifierValue, TR_RecPayH_ID, InsertedBy, FDateInsert, FTimeInsert}
-            Dim ColumnValues_() As Object = {GN_Company_ID_, GN_Person_ID_, TR_Coffer_ID_, TR_Fix_CashType_ID_, Tot_, Babat_, FDate_, DocNo_, RowDesc_, UniqueIdentifierValue_, TR_RecPayH_ID_, InsertedBy_, FDateInsert_, FTimeInsert_}
+            Dim ColumnNames_() As Object = {GN_Company_ID, GN_Person_ID, TR_Coffer_ID, TR_Fix_CashType_ID, Tot, Babat, FDate, DocNo, RowDesc, UniqueIdentifierValue, TR_RecPayH_ID, BN_AccountTransaction_ID, InsertedBy, FDateInsert, FTimeInsert}
+            Dim ColumnValues_() As Object = {GN_Company_ID_, GN_Person_ID_, TR_Coffer_ID_, TR_Fix_CashType_ID_, Tot_, Babat_, FDate_, DocNo_, RowDesc_, UniqueIdentifierValue_, TR_RecPayH_ID_, BN_AccountTransaction_ID_, InsertedBy_, FDateInsert_, FTimeInsert_}
             InsertCommand_ = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_Insert_Command(TableName_, ColumnNames_, ColumnValues_)
 
             With InsertCommand_
@@ -569,6 +575,60 @@ Public Class TR_Cash
     End Function
 
 #End Region
+
+    Public Function Get_RowID_By_BN_AccountTransaction_ID(ByVal BN_AccountTransaction_ID_ As Long) As Long
+        Dim SelectCommand_ As New SqlClient.SqlCommand
+        Dim SelectConnection_ As New SqlClient.SqlConnection(ERP_Common.PublicVariables.CnString)
+        Dim RowID_ As Long = -1
+
+        Try
+            SelectConnection_.Open()
+            With SelectCommand_
+                .Connection = SelectConnection_
+                .CommandText = " SET TRANSACTION ISOLATION LEVEL READ UNCOMMITTED; SELECT TOP 1 A.RowID FROM TR_Cash A WHERE (A.GN_Company_ID = @GN_Company_ID) AND (A.BN_AccountTransaction_ID = @BN_AccountTransaction_ID)"
+                .Parameters.AddWithValue("@GN_Company_ID", ERP_Common.PublicVariables.CurrentCompanyInfo_.RowID)
+                .Parameters.AddWithValue("@BN_AccountTransaction_ID", BN_AccountTransaction_ID_)
+            End With
+            RowID_ = System.Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(SelectCommand_.ExecuteScalar(), -1))
+
+        Catch Ex_ As Exception
+            Dim ErrObj_ As ERP_Common.AppErrors = ERP_Common.PublicVariables.Err_
+            ErrObj_.ErrDesc = Ex_.Message
+            ErrObj_.ErrNumber = Err.Number
+            ErrObj_.ErrRutine = ClassFullName_ & "Get_RowID_By_BN_AccountTransaction_ID"
+        Finally
+            SelectCommand_.Dispose()
+            If SelectConnection_.State = ConnectionState.Open Then SelectConnection_.Close()
+        End Try
+
+        Return RowID_
+    End Function
+
+    ' Removes every cash row written for the bank account transaction; none is no fault.
+    Public Function Delete_By_BN_AccountTransaction_ID(ByVal BN_AccountTransaction_ID_ As Long) As Boolean
+        Dim DeleteCommand_ As New SqlClient.SqlCommand
+        Dim DeleteReturn_ As Boolean = False
+
+        Try
+            Dim ColumnNames_() As Object = {BN_AccountTransaction_ID}
+            Dim ColumnValues_() As Object = {BN_AccountTransaction_ID_}
+            DeleteCommand_ = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_Delete_Command(TableName_, ColumnNames_, ColumnValues_)
+            DeleteCommand_.Connection = Connection_
+            DeleteCommand_.Transaction = Transaction_
+            DeleteCommand_.ExecuteNonQuery()
+            DeleteReturn_ = True
+
+        Catch Ex_ As Exception
+            Dim ErrObj_ As ERP_Common.AppErrors = ERP_Common.PublicVariables.Err_
+            ErrObj_.ErrDesc = Ex_.Message
+            ErrObj_.ErrNumber = Err.Number
+            ErrObj_.ErrRutine = ClassFullName_ & "Delete_By_BN_AccountTransaction_ID"
+        Finally
+            DeleteCommand_.Dispose()
+        End Try
+
+        Return DeleteReturn_
+    End Function
 
     Public Function Get_TR_RecPayH(ByVal RowID_ As Long) As Long
         Dim DataTable_ As DataTable = Select_By_RowID(RowID_)

@@ -50,6 +50,7 @@ Namespace Treasury
         Public Const FDate2 As String = "FDate2"
         Public Const Babat As String = "Babat"
         Public Const RowDesc As String = "RowDesc"
+        Public Const BN_AccountTransaction_ID As String = "BN_AccountTransaction_ID"
         Public Const InsertedBy As String = "InsertedBy"
         Public Const UpdatedBy As String = "UpdatedBy"
         Public Const FDateInsert As String = "FDateInsert"
@@ -92,16 +93,21 @@ Namespace Treasury
 #Region " Database Access Methods "
 
         Public Function Insert_(ByVal TR_BankAccount_ID_ As Int64, ByVal GN_Person_ID_ As Int64, ByVal Tot_ As Decimal, ByVal Babat_ As String, ByVal FDate1_ As String, ByVal FDate2_ As String, ByVal Serial_ As String, ByVal RowDesc_ As String, ByVal UniqueIdentifierValue_ As String) As Boolean
+            Return Insert_(TR_BankAccount_ID_, GN_Person_ID_, Tot_, Babat_, FDate1_, FDate2_, Serial_, RowDesc_, -1, UniqueIdentifierValue_)
+        End Function
+
+        Public Function Insert_(ByVal TR_BankAccount_ID_ As Int64, ByVal GN_Person_ID_ As Int64, ByVal Tot_ As Decimal, ByVal Babat_ As String, ByVal FDate1_ As String, ByVal FDate2_ As String, ByVal Serial_ As String, ByVal RowDesc_ As String, ByVal BN_AccountTransaction_ID_ As Object, ByVal UniqueIdentifierValue_ As String) As Boolean
             Dim Insert_Cmd As New SqlCommand
             Dim Succeeded As Boolean = False
             Try
+                If BN_AccountTransaction_ID_ = -1 Then BN_AccountTransaction_ID_ = DBNull.Value
                 Dim GN_Company_ID_ As Integer = CInt(PublicVariables.CurrentCompanyInfo_.RowID)
                 Dim InsertedBy_ As Integer = CInt(PublicVariables.CurrentUserInfo_.RowID)
                 Dim StrFDateInsert As String = FarsiDate.strFarsiDate
                 Dim StrFTimeInsert As String = MyFormatTime()
 
-                Dim FieldsArray As Object() = {GN_Company_ID, TR_BankAccount_ID, GN_Person_ID, Tot, Babat, FDate1, FDate2, Serial, RowDesc, UniqueIdentifierValue, InsertedBy, FDateInsert, FTimeInsert}
-                Dim ValuesArray As Object() = {GN_Company_ID_, TR_BankAccount_ID_, GN_Person_ID_, Tot_, Babat_, FDate1_, FDate2_, Serial_, RowDesc_, UniqueIdentifierValue_, InsertedBy_, StrFDateInsert, StrFTimeInsert}
+                Dim FieldsArray As Object() = {GN_Company_ID, TR_BankAccount_ID, GN_Person_ID, Tot, Babat, FDate1, FDate2, Serial, RowDesc, BN_AccountTransaction_ID, UniqueIdentifierValue, InsertedBy, FDateInsert, FTimeInsert}
+                Dim ValuesArray As Object() = {GN_Company_ID_, TR_BankAccount_ID_, GN_Person_ID_, Tot_, Babat_, FDate1_, FDate2_, Serial_, RowDesc_, BN_AccountTransaction_ID_, UniqueIdentifierValue_, InsertedBy_, StrFDateInsert, StrFTimeInsert}
                 Insert_Cmd = SQL_Builder.Build_Insert_Command(TableName_, FieldsArray, ValuesArray)
 
                 With Insert_Cmd
@@ -414,6 +420,32 @@ Namespace Treasury
             End Try
 
             Return Ds_.Tables(0)
+        End Function
+
+        Public Function Get_RowID_By_BN_AccountTransaction_ID(ByVal BN_AccountTransaction_ID_ As Int64) As Int64
+            Dim Select_Cmd As New SqlCommand
+            Dim Select_Cn As New SqlConnection(PublicVariables.CnString)
+            Dim RowID_ As Int64 = -1
+            Try
+                Select_Cn.Open()
+                With Select_Cmd
+                    .Connection = Select_Cn
+                    .CommandText = " SET TRANSACTION ISOLATION LEVEL READ UNCOMMITTED; SELECT TOP 1 A.RowID FROM TR_Draft A WHERE (A.GN_Company_ID = @GN_Company_ID) AND (A.BN_AccountTransaction_ID = @BN_AccountTransaction_ID)"
+                    .Parameters.AddWithValue("@GN_Company_ID", PublicVariables.CurrentCompanyInfo_.RowID)
+                    .Parameters.AddWithValue("@BN_AccountTransaction_ID", BN_AccountTransaction_ID_)
+                End With
+                RowID_ = CLng(Validating.GetNumericValue(Select_Cmd.ExecuteScalar(), -1))
+            Catch ex As Exception
+                With PublicVariables.Err_
+                    .ErrDesc = ex.Message
+                    .ErrNumber = CStr(Err.Number)
+                    .ErrRutine = ClassFullName_ & "Get_RowID_By_BN_AccountTransaction_ID"
+                End With
+            Finally
+                Select_Cmd.Dispose()
+                If Select_Cn.State = ConnectionState.Open Then Select_Cn.Close()
+            End Try
+            Return RowID_
         End Function
 
 #End Region
