@@ -7,6 +7,7 @@
 --    name the text of the main window's menu item that opens the same screen; the parents follow
 --    the codes' three-digit groups (module, then 100 base data / 101 operations / 102 reports) and
 --    the roots the main window opens (1 all, 101, 102, 201, 202, 203, 204, 401, 60, 70, 90);
+--  * the banking rows whose RowIDs the screens test, and the rows the code finds by FixRecordID;
 --  * the first user, who can log in and create the rest (name and password: see the README).
 
 SET IDENTITY_INSERT AC_Fix_AccountType ON
@@ -1034,6 +1035,38 @@ SET IDENTITY_INSERT WH_Fix_OutputDocHType ON
 INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (2, N'WH InputDocH VirtaulOutputDocH', N'WH InputDocH VirtaulOutputDocH')
 INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (13, N'Sell', N'Sell')
 SET IDENTITY_INSERT WH_Fix_OutputDocHType OFF
+GO
+
+SET IDENTITY_INSERT BN_Fix_AccountType2 ON
+INSERT INTO BN_Fix_AccountType2 (RowID, RowName, Caption) VALUES (1, N'Personal', N'Personal')
+INSERT INTO BN_Fix_AccountType2 (RowID, RowName, Caption) VALUES (2, N'Legal', N'Legal')
+INSERT INTO BN_Fix_AccountType2 (RowID, RowName, Caption) VALUES (3, N'OtherIncome', N'OtherIncome')
+SET IDENTITY_INSERT BN_Fix_AccountType2 OFF
+GO
+
+SET IDENTITY_INSERT BN_Fix_LegalAccountType ON
+INSERT INTO BN_Fix_LegalAccountType (RowID, RowName, Caption) VALUES (1, N'Company', N'Company')
+INSERT INTO BN_Fix_LegalAccountType (RowID, RowName, Caption) VALUES (2, N'Noncompany', N'Noncompany')
+SET IDENTITY_INSERT BN_Fix_LegalAccountType OFF
+GO
+
+SET IDENTITY_INSERT BN_Fix_LoanRequestDType ON
+INSERT INTO BN_Fix_LoanRequestDType (RowID, RowName, Caption) VALUES (1, N'درخواست جدید', N'درخواست جدید')
+INSERT INTO BN_Fix_LoanRequestDType (RowID, RowName, Caption) VALUES (2, N'تایید شده', N'تایید شده')
+INSERT INTO BN_Fix_LoanRequestDType (RowID, RowName, Caption) VALUES (3, N'رد شده-لغو شده', N'رد شده-لغو شده')
+INSERT INTO BN_Fix_LoanRequestDType (RowID, RowName, Caption) VALUES (4, N'لغو شده', N'لغو شده')
+INSERT INTO BN_Fix_LoanRequestDType (RowID, RowName, Caption) VALUES (5, N'درخواست تمدید', N'درخواست تمدید')
+SET IDENTITY_INSERT BN_Fix_LoanRequestDType OFF
+GO
+
+SET IDENTITY_INSERT AC_AccountFloatGroup ON
+INSERT INTO AC_AccountFloatGroup (RowID, RowCode, RowName, FixRecordID) VALUES (1, N'1', N'مشتریان بانک', N'Bank_Customers')
+SET IDENTITY_INSERT AC_AccountFloatGroup OFF
+GO
+
+SET IDENTITY_INSERT TR_BankTransactionType ON
+INSERT INTO TR_BankTransactionType (RowID, TR_Fix_BankTransactionType_ID, RowName, FixRecordID) VALUES (1, 2, N'پرداخت به مشتریان بانک', N'Pay_To_Bank_Customers')
+SET IDENTITY_INSERT TR_BankTransactionType OFF
 GO
 
 SET IDENTITY_INSERT GN_Menue ON

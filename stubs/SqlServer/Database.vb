@@ -27,7 +27,10 @@ CREATE OR REPLACE FUNCTION tds_datediff(text, timestamp, timestamp) RETURNS inte
  WHEN 'second' THEN floor(extract(epoch FROM date_trunc('second', $3) - date_trunc('second', $2)))
  ELSE floor(extract(epoch FROM $3 - $2) * 1000) END)::integer$f$;
 CREATE OR REPLACE FUNCTION tds_object_id(text) RETURNS integer LANGUAGE sql STABLE AS
- $f$SELECT to_regclass(lower(replace(replace(replace($1, 'dbo.', ''), '[', ''), ']', '')))::oid::integer$f$;
+ $f$SELECT to_regclass(lower(replace(replace(replace($1, '[', ''), ']', ''), 'dbo.', '')))::oid::integer$f$;
+CREATE OR REPLACE FUNCTION tds_object_id(text, text) RETURNS integer LANGUAGE sql STABLE AS
+ $f$SELECT c.oid::integer FROM pg_class c WHERE c.oid = to_regclass(lower(replace(replace(replace($1, '[', ''), ']', ''), 'dbo.', '')))
+ AND (upper($2) NOT IN ('U', 'V') OR c.relkind = CASE upper($2) WHEN 'U' THEN 'r' ELSE 'v' END)$f$;
 CREATE OR REPLACE FUNCTION tds_booleq(boolean, integer) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT $1 = ($2 <> 0)';
 CREATE OR REPLACE FUNCTION tds_boolne(boolean, integer) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT $1 <> ($2 <> 0)';
 CREATE OR REPLACE FUNCTION tds_intbooleq(integer, boolean) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT ($1 <> 0) = $2';
@@ -47,6 +50,7 @@ UPDATE pg_cast SET castcontext = 'a' WHERE castsource = 'integer'::regtype AND c
 "
 
     Private ReadOnly Ready As New Dictionary(Of String, Dictionary(Of String, String))
+    Private ReadOnly ReadyOid As New Dictionary(Of String, Object)
 
     ''' <summary>The PostgreSQL database that stands for a SQL Server database name.</summary>
     Public Function PgName(sqlName As String) As String
@@ -98,8 +102,10 @@ UPDATE pg_cast SET castcontext = 'a' WHERE castsource = 'integer'::regtype AND c
     End Function
 
     Private Sub EnsureCompat(conn As NpgsqlConnection, pgDb As String)
+        ' a database dropped and made again (SqlServer --script --fresh from another process) is prepared again
+        Dim oid = Exec(conn, "SELECT oid FROM pg_database WHERE datname = current_database()")
         SyncLock Ready
-            If Ready.ContainsKey(pgDb) Then Return
+            If Ready.ContainsKey(pgDb) AndAlso Equals(ReadyOid(pgDb), oid) Then Return
             Using tx = conn.BeginTransaction()
                 For Each part In Regex.Split(Compat.Trim(), ";\r?\n(?=\S)")
                     Using cmd As New NpgsqlCommand(part, conn, tx)
@@ -117,6 +123,7 @@ UPDATE pg_cast SET castcontext = 'a' WHERE castsource = 'integer'::regtype AND c
                 End Using
             End Using
             Ready(pgDb) = names
+            ReadyOid(pgDb) = oid
         End SyncLock
     End Sub
 
@@ -172,6 +179,18 @@ UPDATE pg_cast SET castcontext = 'a' WHERE castsource = 'integer'::regtype AND c
                 Throw New TdsException(3703, "Cannot detach the database '" & sqlName & "' because it is currently in use.")
             End If
             Exec(admin, "ALTER DATABASE " & Translator.QuoteIdent(pgDb) & " ALLOW_CONNECTIONS false")
+        End Using
+        SyncLock Ready
+            Ready.Remove(pgDb)
+        End SyncLock
+    End Sub
+
+    ''' <summary>Drops the database if it exists, whoever is connected to it (SqlServer --script --fresh).</summary>
+    Public Sub Drop(sqlName As String)
+        Dim pgDb = PgName(sqlName)
+        If pgDb = "postgres" Then Throw New TdsException(3708, "Cannot drop the database '" & sqlName & "' because it is a system database.")
+        Using admin = OpenAdmin()
+            Exec(admin, "DROP DATABASE IF EXISTS " & Translator.QuoteIdent(pgDb) & " WITH (FORCE)")
         End Using
         SyncLock Ready
             Ready.Remove(pgDb)

@@ -44,6 +44,23 @@ Friend Class TdsSession
         Me.Client = client
     End Sub
 
+    ''' <summary>A session without a client, for SqlServer --script: batches run in the database named.</summary>
+    Public Sub New(dbName As String)
+        Pg = Database.Open(dbName)
+        LoginDb = dbName
+        Me.DbName = dbName
+    End Sub
+
+    ''' <summary>Runs one batch as a SQL batch request runs it; the first error is thrown.</summary>
+    Public Sub RunBatch(text As String)
+        RunText(text, New Dictionary(Of String, SqlVar)(StringComparer.OrdinalIgnoreCase))
+        Out.Clear()
+    End Sub
+
+    Public Sub Close()
+        Pg.Dispose()
+    End Sub
+
     Private ReadOnly Property PgDb As String
         Get
             Return Database.PgName(DbName)
@@ -182,7 +199,7 @@ Friend Class TdsSession
         End Try
         SessionNames.Clear()
         NoCount = False
-        ReadUncommitted = False
+        ' the isolation level stays: SQL Server's reset of a pooled connection keeps it too
     End Sub
 
     Private Sub UseDatabase(name As String)
