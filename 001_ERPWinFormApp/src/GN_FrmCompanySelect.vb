@@ -80,7 +80,7 @@ Public Class GN_FrmCompanySelect
     ''' Saves the filter combos first, so they are persisted whether or not the application then
     ''' exits.
     ''' </summary>
-    Private Sub Me_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub Me_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         SaveSettings()
         If IsApplicationExit_ = True Then Application.Exit()
     End Sub
@@ -88,7 +88,7 @@ Public Class GN_FrmCompanySelect
     ''' <summary>
     ''' All load-time work is kept in FormLoadEvents.
     ''' </summary>
-    Private Sub Me_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Me_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         FormLoadEvents()
     End Sub
 

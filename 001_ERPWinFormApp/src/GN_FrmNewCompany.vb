@@ -93,7 +93,7 @@ Public Class GN_FrmNewCompany
         Call SaveData(True)
     End Sub
 
-    Private Sub ThisForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub ThisForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Call SaveSettings()
     End Sub
 
@@ -102,7 +102,7 @@ Public Class GN_FrmNewCompany
     ''' click handlers and checks as the mouse. KeyPreview is set in the designer, so these keys
     ''' reach the form even while a text box has focus.
     ''' </summary>
-    Private Sub ThisForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ThisForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case System.Windows.Forms.Keys.Escape
                 btnExit.PerformClick()
@@ -113,7 +113,7 @@ Public Class GN_FrmNewCompany
         End Select
     End Sub
 
-    Private Sub ThisForm_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ThisForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call FormLoadEvents()
     End Sub
 
