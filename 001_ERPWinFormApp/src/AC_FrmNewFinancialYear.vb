@@ -516,6 +516,7 @@ Public Class AC_FrmNewFinancialYear
     ''' anchoring. Any exception is swallowed, leaving the layout partly applied.
     ''' </summary>
     Public Sub ApplyLanguage()
+        ClsGeneral.Save_Control_Locations(Me)
         Try
             Select Case ERP_Common.PublicVariables.CurrentLanguage
                 Case ERP_Common.Enums.Language.Farsi

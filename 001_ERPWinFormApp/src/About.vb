@@ -134,6 +134,7 @@ Public Class About
     ''' swallowed.
     ''' </summary>
     Public Sub ApplyLanguage()
+        ClsGeneral.Save_Control_Locations(Me)
         Try
 
             Select Case CurrentLanguage

@@ -19,6 +19,25 @@ Public Class ClsGeneral
     Public Shared HO_Copy_Paste_OrganizationChart_() As HO_Copy_Paste_OrganizationChart
     Public Shared GN_Copy_Paste_PersonCategory_() As GN_Copy_Paste_PersonCategory
 
+    ''' <summary>
+    ''' Fills a form's X_Right_Location and X_Left_Location fields, which its ApplyLanguage reads,
+    ''' from control X the first time: the designer's place for right-to-left, and that place
+    ''' mirrored in the control's parent for left-to-right.
+    ''' </summary>
+    Public Shared Sub Save_Control_Locations(ByVal Form_ As Form)
+        Const Flags_ As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public
+        For Each Field_ In Form_.GetType().GetFields(Flags_)
+            If Not Field_.Name.EndsWith("_Right_Location") OrElse Not CType(Field_.GetValue(Form_), Point).IsEmpty Then Continue For
+            Dim Name_ As String = Field_.Name.Substring(0, Field_.Name.Length - "_Right_Location".Length)
+            Dim Property_ = Form_.GetType().GetProperty(Name_, Flags_)
+            Dim ControlField_ = Form_.GetType().GetField(Name_, Flags_)
+            Dim Control_ As Control = TryCast(If(Property_ IsNot Nothing, Property_.GetValue(Form_, Nothing), ControlField_?.GetValue(Form_)), Control)
+            If Control_ Is Nothing OrElse Control_.Parent Is Nothing Then Continue For
+            Field_.SetValue(Form_, Control_.Location)
+            Dim Left_ = Form_.GetType().GetField(Name_ & "_Left_Location", Flags_)
+            If Left_ IsNot Nothing Then Left_.SetValue(Form_, New Point(Control_.Parent.ClientSize.Width - Control_.Right, Control_.Top))
+        Next
+    End Sub
 
     ''' <summary>
     ''' Any exception is caught and ignored. If the image file cannot be loaded, the main window

@@ -275,6 +275,7 @@ Public Class GN_FrmAppGraphicalSettings
 
     ' #Region "Multilanguaging the .Text Property of All the Form Controls"
     Public Sub ApplyLanguage()
+        ClsGeneral.Save_Control_Locations(Me)
         ' Switches captions, reading direction, positions and anchors together for the current
         ' language. Any exception is absorbed by the empty Catch, leaving the controls as far as
         ' the switch had got.

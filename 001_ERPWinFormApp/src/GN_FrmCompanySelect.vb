@@ -550,6 +550,7 @@ Public Class GN_FrmCompanySelect
     ''' key, stops the remaining changes without a message.
     ''' </summary>
     Public Sub ApplyLanguage()
+        ClsGeneral.Save_Control_Locations(Me)
         Try
             Select Case CurrentLanguage
                 Case Language.Farsi

@@ -487,6 +487,7 @@ Public Class GN_FrmNewCompany
     ''' out.
     ''' </summary>
     Sub ApplyLanguage()
+        ClsGeneral.Save_Control_Locations(Me)
         Try
             Select Case PublicVariables.CurrentLanguage
 

@@ -330,6 +330,7 @@ Public Class GN_FrmSelectLockedRecords
 
     End Sub
     Public Sub ApplyLanguage()
+        ClsGeneral.Save_Control_Locations(Me)
         Try
             Select Case PublicVariables.CurrentLanguage
                 Case ERP_Common.Enums.Language.Parsi

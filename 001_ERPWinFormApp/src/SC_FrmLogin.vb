@@ -319,6 +319,7 @@ Public Class SC_FrmLogin
     ''' the three cases leaves the form untouched.
     ''' </summary>
     Private Sub ApplyLanguage()
+        ClsGeneral.Save_Control_Locations(Me)
         Try
 
             Select Case ERP_Common.PublicVariables.CurrentLanguage

@@ -1292,3 +1292,10 @@ SET IDENTITY_INSERT SC_UserInfo ON
 INSERT INTO SC_UserInfo (RowID, RowName, UserLoginName, UserLoginPassword, IsActive, IsAdmin) VALUES (1, N'مدیر سیستم', N'admin', N'admin', 1, 1)
 SET IDENTITY_INSERT SC_UserInfo OFF
 GO
+
+-- The company choice has no New button for companies (it is hidden in its designer), so the
+-- database holds the first company; its financial years are made on that screen.
+SET IDENTITY_INSERT GN_Company ON
+INSERT INTO GN_Company (RowID, RowName, IsActive) VALUES (1, N'شرکت', 1)
+SET IDENTITY_INSERT GN_Company OFF
+GO

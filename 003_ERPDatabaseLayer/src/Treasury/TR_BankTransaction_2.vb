@@ -25,6 +25,7 @@ Namespace Treasury
         Public Const FishNo As String = "FishNo"
         Public Const Babat As String = "Babat"
         Public Const RowDesc As String = "RowDesc"
+        Public Const BN_AccountTransaction_ID As String = "BN_AccountTransaction_ID"
         Public Const InsertedBy As String = "InsertedBy"
         Public Const UpdatedBy As String = "UpdatedBy"
         Public Const FDateInsert As String = "FDateInsert"
@@ -81,11 +82,16 @@ Namespace Treasury
         ByVal RowDesc_ As String, _
         ByVal UniqueIdentifierValue_ As String _
         ) As Boolean
+            Return Insert_(TR_BankTransactionType_ID_, TR_BankAccount_ID_, Tot_, Babat_, FDate_, DocNo_, FDate2_, FishNo_, RowDesc_, -1, UniqueIdentifierValue_)
+        End Function
+
+        Public Function Insert_(ByVal TR_BankTransactionType_ID_ As Long, ByVal TR_BankAccount_ID_ As Long, ByVal Tot_ As Decimal, ByVal Babat_ As String, ByVal FDate_ As String, ByVal DocNo_ As Long, ByVal FDate2_ As String, ByVal FishNo_ As String, ByVal RowDesc_ As String, ByVal BN_AccountTransaction_ID_ As Object, ByVal UniqueIdentifierValue_ As String) As Boolean
 
             Dim RetBool As Boolean = False 'S970107L5204
             Dim Comm As New SqlClient.SqlCommand
 
             Try
+                If BN_AccountTransaction_ID_ = -1 Then BN_AccountTransaction_ID_ = DBNull.Value
                 'S970107L5204
                 'It Must Be Fill From GN_UserInfo
                 Dim GN_Company_ID_ As Integer = CurrentCompanyInfo_.RowID
@@ -93,9 +99,9 @@ Namespace Treasury
                 Dim FDateInsert_ As String = strFarsiDate
                 Dim FTimeInsert_ As String = MyFormatTime()
 
-                Dim _ColumnsName() As Object = {GN_Company_ID, TR_BankAccount_ID, TR_BankTransactionType_ID, Tot, Babat, FDate, DocNo, RowDesc, UniqueIdentifierValue, FDate2, FishNo, _
+                Dim _ColumnsName() As Object = {GN_Company_ID, TR_BankAccount_ID, TR_BankTransactionType_ID, Tot, Babat, FDate, DocNo, RowDesc, UniqueIdentifierValue, FDate2, FishNo, BN_AccountTransaction_ID, _
                         InsertedBy, FDateInsert, FTimeInsert}
-                Dim _Values() As Object = {GN_Company_ID_, TR_BankAccount_ID_, TR_BankTransactionType_ID_, Tot_, Babat_, FDate_, DocNo_, RowDesc_, UniqueIdentifierValue_, FDate2_, FishNo_, _
+                Dim _Values() As Object = {GN_Company_ID_, TR_BankAccount_ID_, TR_BankTransactionType_ID_, Tot_, Babat_, FDate_, DocNo_, RowDesc_, UniqueIdentifierValue_, FDate2_, FishNo_, BN_AccountTransaction_ID_, _
                         InsertedBy_, FDateInsert_, FTimeInsert_}
                 Comm = Build_Insert_Command(TableName_, _ColumnsName, _Values)
                 With Comm
@@ -217,6 +223,28 @@ Namespace Treasury
                 Comm.Dispose()
             End Try
 
+            Return RetBool
+        End Function
+
+        ' Removes every bank row written for the bank account transaction; none is no fault.
+        Public Function Delete_By_BN_AccountTransaction_ID(ByVal BN_AccountTransaction_ID_ As Long) As Boolean
+            Dim RetBool As Boolean = False
+            Dim Comm As New SqlClient.SqlCommand
+            Try
+                Comm = Build_Delete_Command(TableName_, New Object() {BN_AccountTransaction_ID}, New Object() {BN_AccountTransaction_ID_})
+                Comm.Connection = Connection_
+                Comm.Transaction = Transaction_
+                Comm.ExecuteNonQuery()
+                RetBool = True
+            Catch ex As Exception
+                With Err_
+                    .ErrDesc = ex.Message
+                    .ErrNumber = Err.Number
+                    .ErrRutine = ClassFullName_ & "Delete_By_BN_AccountTransaction_ID"
+                End With
+            Finally
+                Comm.Dispose()
+            End Try
             Return RetBool
         End Function
 

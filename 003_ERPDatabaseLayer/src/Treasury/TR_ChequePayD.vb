@@ -739,6 +739,18 @@ Namespace Treasury
         End Function
 
         ''' <summary>
+        ''' سرگروه چک پرداختنی که این جزئیات از آن است؛ اگر یافت نشود -1
+        ''' </summary>
+        Public Function Get_TR_ChequePayH_ID(ByVal RowID_ As Long) As Long
+            Dim Rtn As Long = -1
+            Dim Tbl As DataTable = Select_By_RowID(RowID_)
+            If Tbl.Rows.Count > 0 Then
+                Rtn = WelmeviaLibrary.WelmeviaValidation.GetNumericValue(Tbl.Rows(0)(TR_ChequePayH_ID), -1)
+            End If
+            Return Rtn
+        End Function
+
+        ''' <summary>
         ''' حساب بانکی دسته چکی که برگه چک پرداختی از آن است؛ اگر یافت نشود -1
         ''' </summary>
         Public Function Get_TR_BankAccount_ID(ByVal RowID_ As Long) As Long

@@ -22,6 +22,7 @@ Namespace Treasury
         Public Const FDate2 As String = "FDate2"
         Public Const Babat As String = "Babat"
         Public Const IsTodayCheque As String = "IsTodayCheque"
+        Public Const BN_AccountTransaction_ID As String = "BN_AccountTransaction_ID"
         Public Const RowDesc As String = "RowDesc"
         Public Const InsertedBy As String = "InsertedBy"
         Public Const UpdatedBy As String = "UpdatedBy"
@@ -78,9 +79,14 @@ Namespace Treasury
                                 ByVal IsTodayCheque_ As Boolean, _
                                 ByVal UniqueIdentifierValue_ As String _
                                 ) As Boolean
+            Return Insert_(TR_Fix_ChequeType_ID_, TR_GuarantyType_ID_, TR_GuarantyTypeObverse_ID_, TR_ChequeBookPage_ID_, TR_Fix_ChequePayAction_ID_, TR_Coffer_ID_, GN_Person_ID_, RowDesc_, Tot_, FDate1_, FDate2_, Babat_, IsTodayCheque_, -1, UniqueIdentifierValue_)
+        End Function
+
+        Public Function Insert_(ByVal TR_Fix_ChequeType_ID_ As Integer, ByVal TR_GuarantyType_ID_ As Object, ByVal TR_GuarantyTypeObverse_ID_ As Object, ByVal TR_ChequeBookPage_ID_ As Long, ByVal TR_Fix_ChequePayAction_ID_ As ERP_Common.Enums.TR_Fix_ChequePayAction, ByVal TR_Coffer_ID_ As Long, ByVal GN_Person_ID_ As Long, ByVal RowDesc_ As String, ByVal Tot_ As Decimal, ByVal FDate1_ As String, ByVal FDate2_ As String, ByVal Babat_ As String, ByVal IsTodayCheque_ As Boolean, ByVal BN_AccountTransaction_ID_ As Object, ByVal UniqueIdentifierValue_ As String) As Boolean
             Dim Ret_ As Boolean = False
             Dim Insert_Cmd_ As New SqlClient.SqlCommand
             Try
+                If BN_AccountTransaction_ID_ = -1 Then BN_AccountTransaction_ID_ = System.DBNull.Value
                 If TR_GuarantyType_ID_ = -1 Then
                     TR_GuarantyType_ID_ = System.DBNull.Value
                 End If
@@ -106,6 +112,7 @@ Namespace Treasury
                                                 GN_Person_ID, _
                                                 TR_Fix_ChequePayAction_ID, _
                                                 RowDesc, _
+                                                BN_AccountTransaction_ID, _
                                                 UniqueIdentifierValue, _
                                                 InsertedBy, _
                                                 FDateInsert, _
@@ -125,6 +132,7 @@ Namespace Treasury
                                            GN_Person_ID_, _
                                            TR_Fix_ChequePayAction_ID_, _
                                            RowDesc_, _
+                                           BN_AccountTransaction_ID_, _
                                            UniqueIdentifierValue_, _
                                            InsertedBy_, _
                                            FDateInsert_, _

@@ -32,6 +32,7 @@ Namespace Treasury
     Public Const BankAccountNo As String = "BankAccountNo"
 
     Public Const Serial As String = "Serial"
+    Public Const BN_Account_ID As String = "BN_Account_ID"
 
     Public Const RowDesc As String = "RowDesc"
     Public Const InsertedBy As String = "InsertedBy"
@@ -105,6 +106,10 @@ Namespace Treasury
                             ByVal Serial_ As String, _
                             ByVal RowDesc_ As String, _
                             ByVal UniqueIdentifierValue_ As String) As Boolean
+        Return Insert_(TR_Fix_ChequeType_ID_, TR_GuarantyType_ID_, TR_GuarantyTypeObverse_ID_, GN_Person_ID_, TR_Coffer_ID_, TR_Fix_ChequeRecAction_ID_, Tot_, Babat_, FDate1_, FDate2_, BankName_, ShobeName_, BankAccountNo_, Serial_, -1, RowDesc_, UniqueIdentifierValue_)
+    End Function
+
+    Public Function Insert_(ByVal TR_Fix_ChequeType_ID_ As Integer, ByVal TR_GuarantyType_ID_ As Object, ByVal TR_GuarantyTypeObverse_ID_ As Object, ByVal GN_Person_ID_ As Long, ByVal TR_Coffer_ID_ As Long, ByVal TR_Fix_ChequeRecAction_ID_ As Enums.TR_Fix_ChequeRecAction, ByVal Tot_ As Decimal, ByVal Babat_ As String, ByVal FDate1_ As String, ByVal FDate2_ As String, ByVal BankName_ As String, ByVal ShobeName_ As String, ByVal BankAccountNo_ As String, ByVal Serial_ As String, ByVal BN_Account_ID_ As Object, ByVal RowDesc_ As String, ByVal UniqueIdentifierValue_ As String) As Boolean
 
         Dim dbCommand As New SqlClient.SqlCommand
         Dim InsertCount As Integer
@@ -118,6 +123,7 @@ Namespace Treasury
 
             If TR_GuarantyType_ID_ = -1 Then TR_GuarantyType_ID_ = DBNull.Value
             If TR_GuarantyTypeObverse_ID_ = -1 Then TR_GuarantyTypeObverse_ID_ = DBNull.Value
+            If BN_Account_ID_ = -1 Then BN_Account_ID_ = DBNull.Value
 
             Dim GN_Company_ID_ As Integer = PublicVariables.CurrentCompanyInfo_.RowID
             Dim InsertedBy_ As Integer = PublicVariables.CurrentUserInfo_.RowID
@@ -140,13 +146,14 @@ Namespace Treasury
                                       ShobeName, _
                                       BankAccountNo, _
                                       Serial, _
+                                      BN_Account_ID, _
                                       RowDesc, _
                                       UniqueIdentifierValue, _
                                       InsertedBy, _
                                       FDateInsert, _
                                       FTimeInsert}
 
-            ValuesArr = New Object() {GN_Company_ID_, GN_Person_ID_, TR_Coffer_ID_, TR_Fix_ChequeRecAction_ID_, Tot_, Babat_, FDate1_, FDate2_, TR_Fix_ChequeType_ID_, TR_GuarantyType_ID_, TR_GuarantyTypeObverse_ID_, BankName_, ShobeName_, BankAccountNo_, Serial_, RowDesc_, UniqueIdentifierValue_, InsertedBy_, CurrentFDate, CurrentTime}
+            ValuesArr = New Object() {GN_Company_ID_, GN_Person_ID_, TR_Coffer_ID_, TR_Fix_ChequeRecAction_ID_, Tot_, Babat_, FDate1_, FDate2_, TR_Fix_ChequeType_ID_, TR_GuarantyType_ID_, TR_GuarantyTypeObverse_ID_, BankName_, ShobeName_, BankAccountNo_, Serial_, BN_Account_ID_, RowDesc_, UniqueIdentifierValue_, InsertedBy_, CurrentFDate, CurrentTime}
 
             dbCommand = WelmeviaLibrary.WelmeviaSQL.SQL_Builder.Build_Insert_Command(TableName_, FieldsArr, ValuesArr)
 
