@@ -26,6 +26,8 @@ Partial Class BN_FrmReturnAccountOwner
         'ucWhere1
         '
         Me.ucWhere1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ucWhere1.DefaultSearchField = ""
+        Me.ucWhere1.FieldNamesCommaSeprated = ""
         Me.ucWhere1.GridEX_Source = Me.GridEX1
         Me.ucWhere1.Location = New System.Drawing.Point(176, 5)
         Me.ucWhere1.Name = "ucWhere1"

@@ -13,7 +13,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
     ''' <summary>
     ''' These public fields keep their defaults unless code holding the form sets them.
     ''' </summary>
-    Public FormMode_ As ERP_Common.Enums.FrmNewEditModes = ERP_Common.Enums.FrmNewEditModes.Empty
+    Public FormMode_ As ERP_Common.Enums.FrmNewEditModes = ERP_Common.Enums.FrmNewEditModes.NewMOD
     ''' <summary>
     ''' -1 is the default before any row is assigned. Int64 and Long are the same type, so this
     ''' compares directly with current_RowID.

@@ -43,9 +43,9 @@ Partial Public Class SL_FrmNewInvoiceH
     Friend WithEvents btnWH_OutputDocH As DevComponents.DotNetBar.ButtonX
 
     ''' <summary>
-    ''' Browse is the mode the form keeps if no caller assigns another one.
+    ''' New_ is the mode the form keeps if no caller assigns another one (the menu's new invoice).
     ''' </summary>
-    Public FormMode_ As Enums.FrmNewEditModes = Enums.FrmNewEditModes.Browse 'تعریف متغییر برای نگهداری مود فرم
+    Public FormMode_ As Enums.FrmNewEditModes = Enums.FrmNewEditModes.New_ 'تعریف متغییر برای نگهداری مود فرم
     ''' <summary>
     ''' This starts at -1 and keeps that value until a caller supplies a row.
     ''' </summary>

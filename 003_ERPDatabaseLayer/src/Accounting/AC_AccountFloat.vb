@@ -160,6 +160,28 @@ Public Class AC_AccountFloat
         Return Result
     End Function
     '***************************************
+    ' Renames a floating account (code and name) and keeps its other columns.
+    Public Function Update_2(ByVal RowID_ As Long, ByVal RowCode_ As String, ByVal RowName_ As String) As Boolean
+        Dim Result As Boolean = False
+        Dim Update_Command As New SqlClient.SqlCommand
+        Try
+            Dim Field_Names_() As Object = {RowCode, RowCodeSort, RowName, UpdatedBy, FDateUpdate, FTimeUpdate, UpdateServerDateTime, RowUpdateVersion}
+            Dim Values_() As Object = {RowCode_, ERP_Common.Common.Common.GetRowCodeSort(RowCode_, 10), RowName_, CurrentUserInfo_.RowID, FarsiDate.strFarsiDate, WelmeviaLibrary.Common.Common.MyFormatTime(), "<<Sql_Keyword>> GETDATE() ", "<<Sql_Keyword>> (RowUpdateVersion + 1) "}
+            Update_Command = SQL_Builder.Build_Update_Command(TableName_, Field_Names_, Values_, "(RowID = @RowID)")
+            With Update_Command
+                .Connection = Connection_
+                .Transaction = Transaction_
+                .Parameters.AddWithValue("@RowID", RowID_)
+                If Update_Command.ExecuteNonQuery > 0 Then Result = True
+            End With
+        Catch SqlExc As SqlClient.SqlException
+            ErrSql(GetFarsiException(SqlExc))
+        Finally
+            Update_Command.Dispose()
+        End Try
+        Return Result
+    End Function
+    '***************************************
     Public Function Delete_(ByVal RowID_ As Long _
                             ) As Boolean
         '***************************************

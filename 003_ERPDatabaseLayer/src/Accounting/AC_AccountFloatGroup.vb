@@ -574,6 +574,41 @@ Public Class AC_AccountFloatGroup
 
 #End Region
 
+#Region " Get_RowID_By_FixRecordID "
+
+    ' The fixed group the code finds by its FixRecordID (e.g. "Bank_Customers"); -1 if none.
+    Public Function Get_RowID_By_FixRecordID(ByVal FixRecordID_ As String) As Long
+
+        Dim Result_ As Long = -1
+        Dim SqlConnection_ As New SqlConnection(PublicVariables.CnString)
+        Dim Command_ As New SqlCommand
+
+        Try
+            SqlConnection_.Open()
+            With Command_
+                .Connection = SqlConnection_
+                .CommandText = " SET TRANSACTION ISOLATION LEVEL READ UNCOMMITTED; SELECT TOP 1 A.RowID FROM AC_AccountFloatGroup A WHERE (A.FixRecordID = @FixRecordID) ORDER BY A.RowID"
+                .Parameters.AddWithValue("@FixRecordID", FixRecordID_)
+            End With
+            Result_ = CLng(Validating.GetNumericValue(Command_.ExecuteScalar, -1))
+
+        Catch exp As Exception
+            With PublicVariables.Err_
+                .ErrDesc = exp.Message
+                .ErrNumber = CStr(Err.Number)
+                .ErrRutine = ClassFullName_ & "Get_RowID_By_FixRecordID"
+            End With
+        Finally
+            Command_.Dispose()
+            If SqlConnection_.State = ConnectionState.Open Then SqlConnection_.Close()
+        End Try
+
+        Return Result_
+
+    End Function
+
+#End Region
+
 #Region " Get_New "
 
     Public Function Get_New_RowCode() As String

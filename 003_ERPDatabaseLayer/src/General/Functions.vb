@@ -86,6 +86,27 @@ Public Class Functions
     End Function
 
     '==============================================================================================
+    ''' <summary>The server's time as HH:mm; "" when it can't be read (the error is in Err_).</summary>
+    Public Shared Function Get_ServerTime_Hour_Minute() As String
+        Dim Result As String = ""
+        Dim Cn As SqlConnection = New SqlConnection(PublicVariables.CnString)
+        Dim Cmd As SqlCommand = New SqlCommand("SELECT GETDATE()", Cn)
+        Try
+            Cn.Open()
+            Result = CDate(Cmd.ExecuteScalar()).ToString("HH:mm", Globalization.CultureInfo.InvariantCulture)
+        Catch ex As Exception
+            With PublicVariables.Err_
+                .ErrDesc = ex.Message
+                .ErrRutine = ClassFullName_ & "Get_ServerTime_Hour_Minute"
+            End With
+        Finally
+            Cmd = Nothing
+            If Cn.State = ConnectionState.Open Then Cn.Close()
+        End Try
+        Return Result
+    End Function
+
+    '==============================================================================================
     '==============================================================================================
     Public Shared Function Get_RowID_By_UniqueIdentifier(ByVal TableName_ As String, ByVal UniqueIdentifierValue_ As String) As Double
         ' This initial value is what is returned when the lookup throws before the assignment

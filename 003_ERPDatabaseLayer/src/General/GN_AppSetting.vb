@@ -35,6 +35,9 @@ Public Class GN_AppSetting
     Public Const IsAC_AutoDoc_SL As String = "IsAC_AutoDoc_SL"
     Public Const CanInsertNotBalancedAccountingDoc As String = "CanInsertNotBalancedAccountingDoc"
     Public Const IsAC_DocHMustAcceptedToLastLevelBeforeFixing As String = "IsAC_DocHMustAcceptedToLastLevelBeforeFixing"
+    Public Const BankingImagePath As String = "BankingImagePath"
+    Public Const MinimumBalance As String = "MinimumBalance"
+    Public Const BN_Account_BankMellatID_Prefix As String = "BN_Account_BankMellatID_Prefix"
     Public Const RowDesc As String = "RowDesc"
     Public Const InsertedBy As String = "InsertedBy"
     Public Const UpdatedBy As String = "UpdatedBy"
@@ -652,6 +655,42 @@ Public Class GN_AppSetting
             Err_.ErrRutine = ClassFullName_ + "Get_IsAC_DocHMustAcceptedToLastLevelBeforeFixing"
         Finally
             Command = Nothing
+            If cn.State = ConnectionState.Open Then cn.Close()
+        End Try
+        Return Res
+    End Function
+    ''' <summary>
+    ''' The banking settings of the current company: the folder of the banking images (account
+    ''' signatures, customer pictures), the minimum balance an account may keep, and the prefix of
+    ''' the Mellat bank identifier of an account. Unset, they read as "" and 0.
+    ''' </summary>
+    Public Function Get_BankingImagePath() As String
+        Return Validating.GetStringValue(Get_Setting(BankingImagePath), "")
+    End Function
+    Public Function Get_MinimumBalance() As Decimal
+        Return Validating.GetNumericValue(Get_Setting(MinimumBalance), 0D)
+    End Function
+    Public Function Get_BN_Account_BankMellatID_Prefix() As String
+        Return Validating.GetStringValue(Get_Setting(BN_Account_BankMellatID_Prefix), "")
+    End Function
+    Private Function Get_Setting(ByVal Column_ As String) As Object
+        Dim Res As Object = Nothing
+        Dim cn As SqlConnection = New SqlConnection(CnString)
+        Dim Command As SqlCommand = New SqlCommand
+        Try
+            cn.Open()
+            With Command
+                .Connection = cn
+                .CommandText = " SET TRANSACTION ISOLATION LEVEL READ UNCOMMITTED; SELECT A." & Column_ & " FROM " & TableName_ & " A WHERE (A." & GN_Company_ID & " = @" & GN_Company_ID & ")"
+                .Parameters.AddWithValue("@" + GN_Company_ID, CurrentCompanyInfo_.RowID)
+            End With
+            Res = Command.ExecuteScalar
+        Catch ex As Exception
+            Err_.ErrDesc = ex.Message
+            Err_.ErrNumber = Err().Number
+            Err_.ErrRutine = ClassFullName_ + "Get_" + Column_
+        Finally
+            Command.Dispose()
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
         Return Res

@@ -115,6 +115,12 @@ Public Class SC_UserInfo
         End Try
         Return Ds.Tables(0)
     End Function
+    ' The user's name; "" when no user has this RowID.
+    Public Function Get_RowName(ByVal RowID_ As Int64) As String
+        Dim Dt As DataTable = Select_By_RowID(RowID_)
+        If Dt.Rows.Count = 0 Then Return ""
+        Return GetStringValue(Dt.Rows(0)(RowName), "")
+    End Function
     Public Function Insert_(ByVal RowName_ As String, ByVal UserLoginName_ As String, ByVal UserLoginPassword_ As String, _
                            ByVal RowDesc_ As String, ByVal IsAdmin_ As Boolean, ByVal UniqueIdentifierValue_ As System.Guid) As Boolean
         Dim Result As Boolean = False

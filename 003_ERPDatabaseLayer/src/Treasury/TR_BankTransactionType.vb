@@ -286,6 +286,29 @@ Public Class TR_BankTransactionType
         End Try
         Return Ok
     End Function
+    ' The fixed row the code finds by its FixRecordID (e.g. "Pay_To_Bank_Customers"); -1 if none.
+    Public Function Get_RowID_By_FixRecordID(ByVal FixRecordID_ As String) As Long
+        Dim Result As Long = -1
+        Dim Cn As New SqlConnection(PublicVariables.CnString)
+        Dim C As New SqlCommand
+        Try
+            Cn.Open()
+            With C
+                .Connection = Cn
+                .CommandText = " SET TRANSACTION ISOLATION LEVEL READ UNCOMMITTED; SELECT TOP 1 A.RowID FROM TR_BankTransactionType A WHERE (A.FixRecordID = @FixRecordID) ORDER BY A.RowID"
+                .Parameters.AddWithValue("@FixRecordID", FixRecordID_)
+            End With
+            Result = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(C.ExecuteScalar, -1))
+        Catch ex As Exception
+            With PublicVariables.Err_
+                .ErrDesc = ex.Message : .ErrNumber = Err.Number : .ErrRutine = ClassFullName_ & "Get_RowID_By_FixRecordID"
+            End With
+        Finally
+            C.Dispose()
+            If Cn.State = ConnectionState.Open Then Cn.Close()
+        End Try
+        Return Result
+    End Function
     Public Function Get_TR_Fix_BankTransactionType_ID(ByVal RowID_ As Long) As Long
         Dim Result As Long = -1
         Dim T As DataTable = Select_By_RowID(RowID_)
