@@ -60,7 +60,7 @@ Public Class ucWhereBuilder
             btnSearch.Enabled = btnSearch_Enabled_
         End Set
     End Property
-    Private DefaultSearchField_ As String
+    Private DefaultSearchField_ As String = ""
     Public Property DefaultSearchField() As String
         Get
             Return DefaultSearchField_

@@ -190,6 +190,8 @@ Namespace DevComponents.DotNetBar
         Public Event SelectedTabChanged As TabStripTabChangedEventHandler
 
         Public Sub New()
+            ' The designers give it a transparent background.
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
             _tabs = New TabsCollection(Me)
             _header = New TabHeader(Me)
             Controls.Add(_header)
