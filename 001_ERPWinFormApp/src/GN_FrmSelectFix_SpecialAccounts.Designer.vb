@@ -54,6 +54,7 @@ Partial Class GN_FrmSelectFix_SpecialAccounts
         '
         Me.ucWhere1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.ucWhere1.BackColor = System.Drawing.Color.Transparent
+        Me.ucWhere1.DefaultSearchField = ""
         Me.ucWhere1.GridEX_Source = Me.GridEX1
         Me.ucWhere1.Location = New System.Drawing.Point(260, 36)
         Me.ucWhere1.Name = "ucWhere1"

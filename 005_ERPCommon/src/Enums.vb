@@ -222,7 +222,7 @@ Public Module Enums
         AC_AutoDoc_31 = 31
         AC_AutoDoc_PR_InvoiceReturnH = AC_AutoDoc_31
         AutoPurchaseInvoiceBack_31 = AC_AutoDoc_31
-        InvoiceReturnH = AC_AutoDoc_31
+        InvoiceReturnH = SL_ReturnInvoiceH_1
         PR_InvoiceReturnH = AC_AutoDoc_31
         PR_InvoiceReturnIncrease = AC_AutoDoc_31
         PR_ReturnInvoiceH_1 = AC_AutoDoc_31
@@ -260,7 +260,7 @@ Public Module Enums
         BN_AccountTransaction_7 = 40
         AC_AutoDoc_43 = 43
         AC_AutoDoc_48 = 48
-        _8_فاکتور_فروش_تنزیلات_مبلغی_یا_درصدی = 100
+        _8_فاکتور_فروش_تنزیلات_مبلغی_یا_درصدی = 32
         AC_ChequeD_8 = 101
         AC_ChequeD_9 = 102
         AC_SafteH_1 = 103
@@ -320,7 +320,7 @@ Public Module Enums
         Pay_F = 157
         PayDoc_Edit = 158
         PaymentRefund = 159
-        PayToBankAfterConfirm = 160
+        PayToBankAfterConfirm = 40
         Rec_F = 161
         receipt = 162
         ReceiptFromAnotherCoffer = 163
@@ -414,13 +414,13 @@ Public Module Enums
         انتقال_وجه_بین_صندوق_ها = 251
         حواله_های_انتقال_وجه_بین_حساهای_بانکی = 252
         ریالی_دریافت_پرداخت = 253
-        سند_برداشت_چک = 254
-        سند_دریافت_حواله = 255
-        سند_دریافت_نقدی = 256
-        سند_دریافت_پوز = 257
+        سند_برداشت_چک = 38
+        سند_دریافت_حواله = 36
+        سند_دریافت_نقدی = 34
+        سند_دریافت_پوز = 35
         سند_نقدی_دریافت = 258
         سند_نقدی_پرداخت = 259
-        سند_پرداخت_نقدی = 260
+        سند_پرداخت_نقدی = 37
         صدور_سفته_وئ = 261
         صدور_چک_حساب_سپرده = 262
         عودت_سفته_لمی = 263
@@ -549,42 +549,42 @@ Public Module Enums
     End Enum
 
     Public Enum BN_Fix_AccountTransactionType
-        PayTo_Draft = 1
-        PayTo_Other = 2
-        PayTo_POS = 3
-        PayToWageOnly = 4
-        PayToWageWithPayTransfer = 5
-        PayToWithPayMakePaid_Cheque = 6
-        ReceiveFrom_Other = 7
-        اینترنتی = 8
-        بانک_سپرده_بلند_مدت = 9
-        بانک_سپرده_کوتاه_مدت = 10
-        برداشت_بانک = 11
+        PayTo_Draft = 12
+        PayTo_Other = 20
+        PayTo_POS = 11
+        PayToWageOnly = 60
+        PayToWageWithPayTransfer = 21
+        PayToWithPayMakePaid_Cheque = 22
+        ReceiveFrom_Other = 10
+        اینترنتی = 61
+        بانک_سپرده_بلند_مدت = 62
+        بانک_سپرده_کوتاه_مدت = 63
+        برداشت_بانک = 64
         برداشت_حواله_کاغذی = 12
-        برداشت_نقدی = 13
-        برداشت_چک = 14
-        حواله_کاغذی = 15
-        دستگاه_کارت_خوان = 16
-        دستگاه_کارت_خوان_شتاب = 17
-        سپرده_تضمین_وام = 18
-        مانده_اول_دوره = 19
-        واریز = 20
+        برداشت_نقدی = 20
+        برداشت_چک = 22
+        حواله_کاغذی = 12
+        دستگاه_کارت_خوان = 65
+        دستگاه_کارت_خوان_شتاب = 11
+        سپرده_تضمین_وام = 66
+        مانده_اول_دوره = 67
+        واریز = 68
         واریز_به_حساب_دیگر = 21
-        واریز_حواله = 22
-        واریز_سایر = 23
-        واریز_نقدی = 24
-        واریز_پوز = 25
-        واریز_چک = 26
-        پرداخت_با_چک = 27
-        پرداخت_به_بانک = 28
-        پرداخت_سایر = 29
-        پرداخت_نقدی = 30
-        پرداخت_پوز = 31
-        چک_دریافتی = 32
-        چک_پرداخت_شده = 33
-        چک_پرداختی = 34
-        کارت_عابر_بانک = 35
-        کارمزد = 36
+        واریز_حواله = 12
+        واریز_سایر = 10
+        واریز_نقدی = 10
+        واریز_پوز = 11
+        واریز_چک = 13
+        پرداخت_با_چک = 22
+        پرداخت_به_بانک = 21
+        پرداخت_سایر = 20
+        پرداخت_نقدی = 20
+        پرداخت_پوز = 11
+        چک_دریافتی = 30
+        چک_پرداخت_شده = 69
+        چک_پرداختی = 22
+        کارت_عابر_بانک = 70
+        کارمزد = 60
     End Enum
 
     Public Enum BolThreeState
@@ -2070,7 +2070,7 @@ Public Module Enums
     End Enum
 
     Public Enum WH_Fix_DocumentsType
-        OutputDocH = 1
+        OutputDocH = 13
     End Enum
 
     Public Enum WH_Fix_InputDocHType
