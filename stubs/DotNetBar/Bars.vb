@@ -23,11 +23,14 @@ Namespace DevComponents.DotNetBar
 
         Friend ReadOnly Strip As New ItemStrip()
         Private ReadOnly _items As SubItemsCollection
+        Private ReadOnly _more As New ToolStripDropDownButton("»")
         Private _menuBar As Boolean
         Private _mdiForm As Form
 
         Public Sub New()
             _items = New SubItemsCollection(Me)
+            Strip.CanOverflow = False
+            _more.ShowDropDownArrow = False
             Controls.Add(Strip)
         End Sub
 
@@ -75,8 +78,42 @@ Namespace DevComponents.DotNetBar
 
         Friend Sub ItemsChanged() Implements IItemOwner.ItemsChanged
             Strip.SuspendLayout()
+            _more.DropDownItems.Clear()
             BaseItem.FillViews(Strip.Items, _items, Place)
+            MoveOverflow()
             Strip.ResumeLayout()
+        End Sub
+
+        ''' <summary>Items that don't fit in the bar's width go into the drop-down of a » button at its end.</summary>
+        Private Sub MoveOverflow()
+            Dim room As Integer = ClientSize.Width - Strip.Padding.Horizontal
+            If room <= 0 Then Return
+            Dim widths As New List(Of Integer)
+            Dim total As Integer = 0
+            For Each v As ToolStripItem In Strip.Items
+                Dim w As Integer = If(v.Available, v.GetPreferredSize(Size.Empty).Width + v.Margin.Horizontal, 0)
+                widths.Add(w)
+                total += w
+            Next
+            If total <= room Then Return
+            room -= _more.GetPreferredSize(Size.Empty).Width + _more.Margin.Horizontal
+            Dim used As Integer = 0
+            Dim first As Integer = 0
+            While first < widths.Count AndAlso used + widths(first) <= room
+                used += widths(first)
+                first += 1
+            End While
+            While Strip.Items.Count > first
+                Dim v As ToolStripItem = Strip.Items(first)
+                Strip.Items.RemoveAt(first)
+                If Not (TypeOf v Is ToolStripSeparator AndAlso _more.DropDownItems.Count = 0) Then _more.DropDownItems.Add(v)
+            End While
+            Strip.Items.Add(_more)
+        End Sub
+
+        Protected Overrides Sub OnSizeChanged(e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            If _items IsNot Nothing AndAlso IsHandleCreated Then ItemsChanged()
         End Sub
 
         Friend ReadOnly Property HostControl As Control Implements IItemOwner.HostControl
@@ -88,6 +125,7 @@ Namespace DevComponents.DotNetBar
         Protected Overrides Sub OnFontChanged(e As EventArgs)
             MyBase.OnFontChanged(e)
             If Strip IsNot Nothing Then Strip.Font = Font
+            If _more IsNot Nothing Then _more.DropDown.Font = Font
         End Sub
 
         Protected Overrides Sub OnBackColorChanged(e As EventArgs)

@@ -106,7 +106,7 @@ Namespace DevComponents.DotNetBar
             End Get
             Set(value As String)
                 _text = If(value, "")
-                If View IsNot Nothing Then View.Text = _text
+                If View IsNot Nothing Then View.Text = Caption()
             End Set
         End Property
 
@@ -116,11 +116,8 @@ Namespace DevComponents.DotNetBar
             End Get
             Set(value As Boolean)
                 _visible = value
-                If View IsNot Nothing Then
-                    View.Available = value
-                ElseIf ItemParent IsNot Nothing Then
-                    ItemParent.ItemsChanged()
-                End If
+                If View IsNot Nothing Then View.Available = value
+                If ItemParent IsNot Nothing Then ItemParent.ItemsChanged()
             End Set
         End Property
 
@@ -140,9 +137,17 @@ Namespace DevComponents.DotNetBar
             End Get
             Set(value As String)
                 _tooltip = If(value, "")
-                If View IsNot Nothing Then View.ToolTipText = _tooltip
+                If View IsNot Nothing Then
+                    View.ToolTipText = _tooltip
+                    View.Text = Caption()
+                End If
             End Set
         End Property
+
+        ''' <summary>The text the view shows: an item with no text of its own shows its tooltip, since its image here is a blank placeholder.</summary>
+        Friend Function Caption() As String
+            Return If(_text <> "", _text, _tooltip)
+        End Function
 
         ''' <summary>A separator line goes before the item.</summary>
         Public Property BeginGroup As Boolean
@@ -177,7 +182,7 @@ Namespace DevComponents.DotNetBar
 
         ''' <summary>Sets up a freshly made view with the values given so far.</summary>
         Protected Sub InitView(v As ToolStripItem)
-            v.Text = _text
+            v.Text = Caption()
             v.Available = _visible
             v.Enabled = _enabled
             v.ToolTipText = _tooltip
@@ -375,13 +380,17 @@ Namespace DevComponents.DotNetBar
             _view.Font = New Font(_view.Font, style)
         End Sub
 
-        ''' <summary>Shows text, image or both as a DotNetBar button does where it stands.</summary>
+        ''' <summary>Shows text, image or both as a DotNetBar button does where it stands, save that on a toolbar
+        ''' a plain button shows its text in place of its image, as the images here are blank placeholders.</summary>
         Private Sub ApplyPlace(place As ItemPlace)
             _place = place
             Select Case place
                 Case ItemPlace.Toolbar
-                    _view.DisplayStyle = If(_image Is Nothing OrElse _buttonStyle <> eButtonStyle.Default,
-                                            ToolStripItemDisplayStyle.ImageAndText, ToolStripItemDisplayStyle.Image)
+                    If _buttonStyle <> eButtonStyle.Default Then
+                        _view.DisplayStyle = ToolStripItemDisplayStyle.ImageAndText
+                    Else
+                        _view.DisplayStyle = If(_image IsNot Nothing AndAlso Caption() = "", ToolStripItemDisplayStyle.Image, ToolStripItemDisplayStyle.Text)
+                    End If
                     _view.ImageScaling = ToolStripItemImageScaling.None
                 Case ItemPlace.Ribbon
                     _view.DisplayStyle = ToolStripItemDisplayStyle.ImageAndText

@@ -254,15 +254,25 @@ Namespace DevComponents.DotNetBar
             If old IsNot tab AndAlso Not _initializing Then RaiseEvent SelectedTabChanged(Me, New TabStripTabChangedEventArgs(old, tab, source))
         End Sub
 
+        ''' <summary>A hidden tab gives up the selection to the first visible tab.</summary>
         Friend Sub TabsChanged()
             If _selectedIndex < 0 AndAlso _tabs.Count > 0 Then _selectedIndex = 0
+            Dim sel As TabItem = SelectedTab
+            If sel IsNot Nothing AndAlso Not sel.Visible Then
+                For Each t As TabItem In _tabs
+                    If t.Visible Then
+                        [Select](t, eEventSource.Code)
+                        Return
+                    End If
+                Next
+            End If
             ShowSelectedPanel()
         End Sub
 
         Private Sub ShowSelectedPanel()
             Dim sel As TabItem = SelectedTab
             For Each t As TabItem In _tabs
-                If t.AttachedControl IsNot Nothing Then t.AttachedControl.Visible = (t Is sel)
+                If t.AttachedControl IsNot Nothing Then t.AttachedControl.Visible = (t Is sel AndAlso t.Visible)
             Next
             If sel IsNot Nothing AndAlso sel.AttachedControl IsNot Nothing Then sel.AttachedControl.BringToFront()
             _header.Invalidate()
