@@ -1299,3 +1299,11 @@ SET IDENTITY_INSERT GN_Company ON
 INSERT INTO GN_Company (RowID, RowName, IsActive) VALUES (1, N'شرکت', 1)
 SET IDENTITY_INSERT GN_Company OFF
 GO
+
+-- Account group types: year closing (AC_DocD.Select_Mondeh_Fore_CloseFinancialYear) closes the
+-- temporary accounts (1) and carries the permanent ones (2) forward.
+SET IDENTITY_INSERT AC_Fix_AccountGroupType ON
+INSERT INTO AC_Fix_AccountGroupType (RowID, RowName) VALUES (1, N'موقت')
+INSERT INTO AC_Fix_AccountGroupType (RowID, RowName) VALUES (2, N'دائم')
+SET IDENTITY_INSERT AC_Fix_AccountGroupType OFF
+GO

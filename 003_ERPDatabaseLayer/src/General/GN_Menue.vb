@@ -249,6 +249,17 @@ Cont:
                 Next
             End If
 
+            ' The search (OnlyChildren_ = False) lists leaves at any depth, so the leaves under a
+            ' module that GetSysCode closes are taken out too, as the module's own row is above.
+            If CheckUserAccess_ AndAlso Not OnlyChildren_ Then
+                For Each Row_ As DataRow In DataTable_.Rows
+                    If Row_.RowState = DataRowState.Deleted Then Continue For
+                    Dim Code_ As String = CStr(Row_(GN_Menue.RowID))
+                    If (Not GetSySCode_AC() AndAlso Code_.StartsWith("101")) OrElse (Not GetSySCode_TR() AndAlso Code_.StartsWith("102")) _
+                       OrElse (Not GetSySCode_WF() AndAlso Code_.StartsWith("70")) OrElse (Not GetSySCode_WH() AndAlso Code_.StartsWith("202")) _
+                       OrElse (Not GetSySCode_PR() AndAlso Code_.StartsWith("203")) OrElse (Not GetSySCode_SL() AndAlso Code_.StartsWith("204")) Then Row_.Delete()
+                Next
+            End If
 
             DataTable_.AcceptChanges()
             Return DataTable_
