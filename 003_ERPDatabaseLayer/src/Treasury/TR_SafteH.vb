@@ -622,9 +622,9 @@ Namespace Treasury
                 Sql_Main &= "LEFT JOIN TR_Fix_SafteAction FSA ON A.TR_Fix_SafteAction_ID = FSA.RowID" & vbCrLf
 
                 Select Case TR_Fix_SafteType_ID_
-                    Case TR_Fix_SafteType.Pardakhtani
-                        Sql_Main &= "LEFT JOIN TR_SafteD SD ON A.RowID = SD.TR_SafteH_ID AND SD.TR_Fix_SafteAction_ID = 1 " & vbCrLf
                     Case TR_Fix_SafteType.Daryaftani
+                        Sql_Main &= "LEFT JOIN TR_SafteD SD ON A.RowID = SD.TR_SafteH_ID AND SD.TR_Fix_SafteAction_ID = 1 " & vbCrLf
+                    Case TR_Fix_SafteType.Pardakhtani
                         Sql_Main &= "LEFT JOIN TR_SafteD SD ON A.RowID = SD.TR_SafteH_ID AND SD.TR_Fix_SafteAction_ID = 3 " & vbCrLf
                 End Select
 
@@ -632,9 +632,9 @@ Namespace Treasury
                 Sql_Main &= "LEFT JOIN SC_UserInfo U2 ON A.UpdatedBy = U2.RowID" & vbCrLf
 
                 Select Case TR_Fix_SafteType_ID_
-                    Case TR_Fix_SafteType.Pardakhtani
-                        Sql_Main &= "LEFT JOIN AC_DocD DD ON A.RowID = DD.AutoDocID AND DD.AC_Fix_AutoDoc_ID = 15 AND DD.AutoDoc_Recognition = 1" & vbCrLf
                     Case TR_Fix_SafteType.Daryaftani
+                        Sql_Main &= "LEFT JOIN AC_DocD DD ON A.RowID = DD.AutoDocID AND DD.AC_Fix_AutoDoc_ID = 15 AND DD.AutoDoc_Recognition = 1" & vbCrLf
+                    Case TR_Fix_SafteType.Pardakhtani
                         Sql_Main &= "LEFT JOIN AC_DocD DD ON A.RowID = DD.AutoDocID AND DD.AC_Fix_AutoDoc_ID = 16 AND DD.AutoDoc_Recognition = 1" & vbCrLf
                 End Select
 
