@@ -454,44 +454,44 @@ Public Module Enums
     End Enum
 
     Public Enum AC_Fix_AutoDocAccountTypeCategory
-        AmalBank = 1
-        BankTransactionType_Report_Limb_Deposit = 2
-        BankTransactionType_Report_Limb_Withdrawal = 3
+        AmalBank = 26
+        BankTransactionType_Report_Limb_Deposit = 27
+        BankTransactionType_Report_Limb_Withdrawal = 28
         CofferForm = 4
         DarainDaryaftaniHayeOtherParts = 5
         Empty = 6
         GN_AC_Fix_AutoDocAccountTypeCategory_NONE = 7
         GN_AC_Fix_AutoDocAccountTypeCategory_SpecialAccounts = 8
-        InvoiceDecrease = 9
+        InvoiceDecrease = 25
         IsNothing = 10
-        IsSpecial_IsConstTafsili_IsCurrency = 11
+        IsSpecial_IsConstTafsili_IsCurrency = 18
         None = 12
         NothingNormal = 13
         Person = 14
         PR_AccDocPatternType_InvoiceReturnH = 15
         PR_InvoiceDecreaseType = 16
-        PR_InvoiceH_Type = 17
+        PR_InvoiceH_Type = 20
         PR_InvoiceIncreaseType = 18
-        PR_InvoiceReturn = 19
+        PR_InvoiceReturn = 15
         PRInvoiceHRow = 20
         SL_AccDocPatternType_InvoiceH = 21
         SL_AccDocPatternType_InvoiceReturnH = 22
-        SL_Increase_RowID = 23
+        SL_Increase_RowID = 24
         SL_InvoiceIncreaseType = 24
         SL_NewInvoiceDecreaseType = 25
         TR_BankAccount_ID = 26
         TR_BankTransactionType_Deposit = 27
         TR_BankTransactionType_Withdrawals = 28
-        TR_Coffer = 29
+        TR_Coffer = 4
         TR_FrmSelectGuarantyTypeObverse = 30
-        TR_Guaranty = 31
+        TR_Guaranty = 32
         TR_GuarantyType = 32
         Undefined = 33
         Unknown = 34
-        اشخاص = 35
+        اشخاص = 14
         بدون_تعریف = 36
         سایر = 37
-        نوع_فاکتور_مرجوعی_فروش = 38
+        نوع_فاکتور_مرجوعی_فروش = 22
     End Enum
 
     Public Enum AC_Fix_DocDType
