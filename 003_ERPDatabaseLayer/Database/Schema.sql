@@ -1507,7 +1507,14 @@ GO
 
 CREATE TABLE GN_Jobs (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    RowName nvarchar(400) NULL
+    GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
+    RowName nvarchar(400) NULL,
+    IsActive bit NOT NULL DEFAULT 1,
+    RowDesc nvarchar(max) NULL,
+    InsertedBy bigint NULL,
+    FDateInsert nvarchar(10) NULL,
+    FTimeInsert nvarchar(8) NULL,
+    UniqueIdentifierValue uniqueidentifier NULL DEFAULT NEWID()
 )
 GO
 
@@ -3860,6 +3867,14 @@ CREATE TABLE _WelmeviaUcSelectOtherReports (
     Des nvarchar(400) NULL,
     ReportFile varbinary(max) NULL,
     ReportData varbinary(max) NULL
+)
+GO
+
+CREATE TABLE WelmeviaGridEXSchema (
+    RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    UniqName nvarchar(400) NOT NULL,
+    SchemaType nvarchar(20) NOT NULL,
+    SchemaValue nvarchar(max) NOT NULL
 )
 GO
 

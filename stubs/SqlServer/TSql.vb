@@ -127,6 +127,52 @@ Friend Module TSql
         Return res
     End Function
 
+    ''' <summary>Rewrites each select-list item written as name = expression into expression AS name.</summary>
+    Public Function SelectAliases(toks As List(Of Tok)) As List(Of Tok)
+        Dim res As New List(Of Tok)(toks)
+        For i = 0 To res.Count - 1
+            If Not res(i).IsWord("SELECT") Then Continue For
+            Dim j = i + 1
+            If j < res.Count AndAlso res(j).IsWord("DISTINCT", "ALL") Then j += 1
+            If j < res.Count AndAlso res(j).IsWord("TOP") Then
+                j += 1
+                If j < res.Count AndAlso res(j).Kind = TK.LParen Then
+                    Dim d = 0
+                    Do
+                        If res(j).Kind = TK.LParen Then d += 1
+                        If res(j).Kind = TK.RParen Then d -= 1
+                        j += 1
+                    Loop While d > 0 AndAlso j < res.Count
+                Else
+                    j += 1
+                End If
+                If j < res.Count AndAlso res(j).IsWord("PERCENT") Then j += 1
+                If j + 1 < res.Count AndAlso res(j).IsWord("WITH") AndAlso res(j + 1).IsWord("TIES") Then j += 2
+            End If
+            Dim depth = 0
+            Dim start = j
+            While j <= res.Count
+                Dim t = If(j < res.Count, res(j), New Tok(TK.Semi, ";"))
+                If t.Kind = TK.LParen Then depth += 1
+                If t.Kind = TK.RParen Then depth -= 1
+                Dim ends = depth < 0 OrElse t.Kind = TK.Semi OrElse (depth = 0 AndAlso t.IsWord("FROM", "INTO", "WHERE", "GROUP", "HAVING", "ORDER", "UNION", "EXCEPT", "INTERSECT", "OPTION", "FOR", "SELECT", "INSERT", "UPDATE", "DELETE"))
+                If ends OrElse (depth = 0 AndAlso t.Kind = TK.Comma) Then
+                    ' name = expression (same token count): expression AS name
+                    If j - start > 2 AndAlso {TK.Word, TK.QIdent, TK.Str}.Contains(res(start).Kind) AndAlso res(start + 1).Kind = TK.Op AndAlso res(start + 1).Text = "=" Then
+                        Dim name = res(start)
+                        res.RemoveRange(start, 2)
+                        res.Insert(j - 2, New Tok(TK.Word, "AS"))
+                        res.Insert(j - 1, name)
+                    End If
+                    If ends Then Exit While
+                    start = j + 1
+                End If
+                j += 1
+            End While
+        Next
+        Return res
+    End Function
+
     ''' <summary>Splits a script at lines that hold GO alone.</summary>
     Public Function SplitGo(sql As String) As List(Of String)
         Return Regex.Split(sql, "^\s*GO\s*;?\s*$", RegexOptions.Multiline Or RegexOptions.IgnoreCase).Where(Function(s) s.Trim() <> "").ToList()

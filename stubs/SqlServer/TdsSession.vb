@@ -591,6 +591,7 @@ Friend Class TdsSession
         ' SELECT @v = expr, ... assigns from the last row and sends nothing
         Dim targets As New List(Of String)
         If verb = "SELECT" AndAlso toks(0).IsWord("SELECT") Then toks = TakeAssignments(toks, targets)
+        toks = TSql.SelectAliases(toks)
         Dim isDdl = verb = "CREATE" OrElse verb = "ALTER"
         Dim res = Query(toks, verb)
         If res Is Nothing Then Return

@@ -121,7 +121,7 @@ Friend Class TdsWriter
                 Case ColKind.Int2 : U8(&H26) : U8(2)
                 Case ColKind.Int4 : U8(&H26) : U8(4)
                 Case ColKind.Int8 : U8(&H26) : U8(8)
-                Case ColKind.Dec : U8(&H6A) : U8(17) : U8(c.Precision) : U8(c.Scale)
+                Case ColKind.Dec : U8(&H6A) : U8(DecimalSize(c.Precision)) : U8(c.Precision) : U8(c.Scale)
                 Case ColKind.Real4 : U8(&H6D) : U8(4)
                 Case ColKind.Float8 : U8(&H6D) : U8(8)
                 Case ColKind.DateTime : U8(&H6F) : U8(8)
@@ -153,7 +153,7 @@ Friend Class TdsWriter
                 Case ColKind.Float8
                     If isNull Then U8(0) Else U8(8) : Bytes(BitConverter.GetBytes(CDbl(v)))
                 Case ColKind.Dec
-                    If isNull Then U8(0) Else WriteDecimal(CDec(v), c.Scale)
+                    If isNull Then U8(0) Else WriteDecimal(CDec(v), c.Precision, c.Scale)
                 Case ColKind.DateTime
                     If isNull Then U8(0) Else WriteDateTime(CDate(v))
                 Case ColKind.Guid
@@ -177,11 +177,19 @@ Friend Class TdsWriter
         I32(0)
     End Sub
 
-    Private Sub WriteDecimal(d As Decimal, scale As Integer)
+    ''' <summary>Bytes of a decimal value (sign byte included) for its precision, as TDS sizes it.</summary>
+    Private Shared Function DecimalSize(precision As Integer) As Integer
+        If precision <= 9 Then Return 5
+        If precision <= 19 Then Return 9
+        If precision <= 28 Then Return 13
+        Return 17
+    End Function
+
+    Private Sub WriteDecimal(d As Decimal, precision As Integer, scale As Integer)
         Dim bits = Decimal.GetBits(d)
         Dim negative = bits(3) < 0
         Dim exp = (bits(3) >> 16) And &HFF
-        Dim mag = (New BigInteger(CUInt(bits(2))) << 64) + (New BigInteger(CUInt(bits(1))) << 32) + New BigInteger(CUInt(bits(0)))
+        Dim mag = (New BigInteger(CUInt(bits(2) And &HFFFFFFFFL)) << 64) + (New BigInteger(CUInt(bits(1) And &HFFFFFFFFL)) << 32) + New BigInteger(CUInt(bits(0) And &HFFFFFFFFL))
         If exp < scale Then
             mag *= BigInteger.Pow(10, scale - exp)
         ElseIf exp > scale Then
@@ -190,10 +198,11 @@ Friend Class TdsWriter
             mag = BigInteger.DivRem(mag, div, remainder)
             If remainder * 2 >= div Then mag += 1
         End If
+        Dim size = DecimalSize(precision)
         Dim raw = mag.ToByteArray()
-        Dim bytes16(15) As Byte
-        Array.Copy(raw, bytes16, Math.Min(16, raw.Length))
-        U8(17) : U8(If(negative AndAlso Not mag.IsZero, 0, 1)) : Bytes(bytes16)
+        Dim magnitude(size - 2) As Byte
+        Array.Copy(raw, magnitude, Math.Min(magnitude.Length, raw.Length))
+        U8(size) : U8(If(negative AndAlso Not mag.IsZero, 0, 1)) : Bytes(magnitude)
     End Sub
 
     Private Sub WriteDateTime(d As Date)
