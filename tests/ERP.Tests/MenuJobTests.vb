@@ -49,7 +49,7 @@ Public Class MenuJobTests
     End Sub
 
     ''' <summary>Codes whose screen fails now: runtime faults, see the skipped cases below.</summary>
-    Private Shared ReadOnly KnownFaults As Long() = {901, 401102}
+    Private Shared ReadOnly KnownFaults As Long() = {901}
 
     ''' <summary>The codes of Do_Functions that open a screen, read from its source (four Cases are empty).</summary>
     Public Shared Iterator Function MenuCodes() As IEnumerable(Of Object())
@@ -83,7 +83,6 @@ Public Class MenuJobTests
     <Theory>
     <MemberData(NameOf(MenuCodes))>
     <InlineData(901L, Skip:="runtime fault: GN_LockedRecords.Select_All finds no table on a stand-in that has run the other tests (notes/runtime-faults.md)")>
-    <InlineData(401102L, Skip:="runtime fault: GN_FrmSelectPerson_PersonType Load, NullReferenceException in SET_FormMode_GN_Fix_PersonType_ID (notes/runtime-faults.md)")>
     Public Sub MenuCode_OpensItsScreenFromTheTree_OrIsLeftOutByTheLicence(ByVal Code As Long)
         ' The code's row in the menu table and its ancestors up to the tree's module root.
         Dim chain As New List(Of Long)
