@@ -117,6 +117,8 @@ Public Class StartChainTests
             Dim leaves = AllNodes(main.TreeView1.Nodes).Where(Function(n) n.Nodes.Count = 0).Select(Function(n) CLng(n.Name)).ToList()
             Assert.Contains(600100L, leaves)
             Assert.DoesNotContain(101100100L, leaves)
+            ' Banking's tab and menus are left out by its licence check too.
+            Assert.False(main.TabItem_Banking.Visible OrElse main.mnuBaseInfo_Banking.Visible OrElse main.mnuBaseInfo_Accounting.Visible)
 
             ' A double click on a leaf of the tree opens its screen.
             Dim users = AllNodes(main.TreeView1.Nodes).Single(Function(n) n.Name = "600100")
