@@ -180,7 +180,7 @@ Public Class GN_FrmNewPerson
                 If GN_FrmSelectPerson.Visible = True Then
                     GN_FrmSelectPerson.Fill_Grid()
                     If FormMode_ = Enums.FrmNewEditModes.EditMode Then
-                        TR_FrmSelectBankAccount.GridEX1.Find(TR_FrmSelectBankAccount.GridEX1.CurrentTable.Columns.Item("RowID"), Janus.Windows.GridEX.ConditionOperator.Equal, RowID_, -1, 1)
+                        GN_FrmSelectPerson.GridEX1.Find(GN_FrmSelectPerson.GridEX1.CurrentTable.Columns.Item("RowID"), Janus.Windows.GridEX.ConditionOperator.Equal, RowID_, -1, 1)
                     End If
                 End If
         End Select

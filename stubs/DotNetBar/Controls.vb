@@ -157,6 +157,27 @@ Namespace DevComponents.DotNetBar.Controls
 
         Public Property Style As eDotNetBarStyle
 
+        ''' <summary>
+        ''' A value is looked for with the type of the value column, as .NET's ListControl does
+        ''' through DataView.Find (an enum or a Double finds its Int64 row); Mono's compares with
+        ''' Equals and selects nothing.
+        ''' </summary>
+        Public Shadows Property SelectedValue As Object
+            Get
+                Return MyBase.SelectedValue
+            End Get
+            Set(value As Object)
+                Dim pd = If(DataManager Is Nothing OrElse String.IsNullOrEmpty(ValueMember), Nothing, DataManager.GetItemProperties().Find(ValueMember, True))
+                If pd IsNot Nothing AndAlso TypeOf value Is IConvertible AndAlso Not pd.PropertyType.IsInstanceOfType(value) Then
+                    Try
+                        value = Convert.ChangeType(value, pd.PropertyType)
+                    Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is FormatException OrElse TypeOf ex Is OverflowException
+                    End Try
+                End If
+                MyBase.SelectedValue = value
+            End Set
+        End Property
+
         Protected Overrides Sub OnDrawItem(e As DrawItemEventArgs)
             e.DrawBackground()
             If e.Index >= 0 AndAlso e.Index < Items.Count Then

@@ -100,6 +100,8 @@ Namespace Janus.Windows.GridEX
                 End If
                 Dim table As DataTable = If(TypeOf list Is DataView, DirectCast(list, DataView).Table, TryCast(list, DataTable))
                 If table IsNot Nothing Then RootTable_.FitTo(table)
+                ' Unbound first: Mono's DataGridView would move to the old position in a shorter list and throw.
+                Grid.DataSource = Nothing
                 Binding.DataSource = list
                 Rebind()
             End Set

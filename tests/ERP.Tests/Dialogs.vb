@@ -6,6 +6,9 @@ Public Class Dialogs
     Implements IDisposable
 
     Public ReadOnly Shown As New List(Of String)
+    ''' <summary>Modal screens that the test fills itself, by type: the next one of each type is handed to its action and left open.</summary>
+    Public ReadOnly Screens As New Dictionary(Of Type, Action(Of Form))
+    Private ReadOnly Filled As New HashSet(Of Form)
     Private ReadOnly Owner As Form
     Private WithEvents Tick As New Timer With {.Interval = 100}
 
@@ -16,7 +19,14 @@ Public Class Dialogs
 
     Private Sub Tick_Tick(sender As Object, e As EventArgs) Handles Tick.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If f Is Owner OrElse Not f.Modal Then Continue For
+            If f Is Owner OrElse Not f.Modal OrElse Filled.Contains(f) Then Continue For
+            Dim fill As Action(Of Form) = Nothing
+            If Screens.TryGetValue(f.GetType(), fill) Then
+                Screens.Remove(f.GetType())
+                Filled.Add(f)
+                fill(f)
+                Continue For
+            End If
             Dim textField = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Shown.Add(f.Text & ": " & If(textField Is Nothing, "", CStr(textField.GetValue(f))))
             f.DialogResult = DialogResult.OK

@@ -48,8 +48,8 @@ Public Class MenuJobTests
         Errors.Clear()
     End Sub
 
-    ''' <summary>Codes whose screen fails now: runtime faults, see the skipped cases below.</summary>
-    Private Shared ReadOnly KnownFaults As Long() = {901}
+    ''' <summary>Codes whose screen fails now: runtime faults (none at present).</summary>
+    Private Shared ReadOnly KnownFaults As Long() = {}
 
     ''' <summary>The codes of Do_Functions that open a screen, read from its source (four Cases are empty).</summary>
     Public Shared Iterator Function MenuCodes() As IEnumerable(Of Object())
@@ -82,7 +82,6 @@ Public Class MenuJobTests
 
     <Theory>
     <MemberData(NameOf(MenuCodes))>
-    <InlineData(901L, Skip:="runtime fault: GN_LockedRecords.Select_All finds no table on a stand-in that has run the other tests (notes/runtime-faults.md)")>
     Public Sub MenuCode_OpensItsScreenFromTheTree_OrIsLeftOutByTheLicence(ByVal Code As Long)
         ' The code's row in the menu table and its ancestors up to the tree's module root.
         Dim chain As New List(Of Long)

@@ -1,0 +1,404 @@
+Imports ERP_Common
+Imports ERP_WinFormApp
+Imports Janus.Windows.GridEX
+Imports F = ERP.Tests.DatabaseFixture
+
+''' <summary>
+''' The general jobs with the main window up: persons (menu 900), the staff list (401102), the
+''' person category types (401104) with their categories, the locked records (901) and the
+''' graphical settings, each driven through its screens as a user types and clicks.
+''' </summary>
+Public Class GeneralJobTests
+    Implements IClassFixture(Of MainWindowFixture)
+
+    Private ReadOnly Main As GN_FrmMainERP
+    Private ReadOnly Errors As List(Of Exception)
+
+    Public Sub New(ByVal Fixture As MainWindowFixture)
+        Main = Fixture.Main
+        Errors = Fixture.Errors
+        Errors.Clear()
+    End Sub
+
+#Region "A user's steps"
+    ''' <summary>Runs a menu code as the tree does and returns the screen it opened.</summary>
+    Private Shared Function Menu(Of T As Form)(ByVal Code As Long) As T
+        ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(Code)
+        Application.DoEvents()
+        Return OpenForms(Of T)().Last()
+    End Function
+
+    ''' <summary>Clicks a button and returns the screen of type T that it opened.</summary>
+    Private Shared Function Click(Of T As Form)(ByVal Button As DevComponents.DotNetBar.ButtonItem) As T
+        Dim before = OpenForms(Of T)()
+        Button.RaiseClick()
+        Application.DoEvents()
+        Return Assert.Single(OpenForms(Of T)().Except(before))
+    End Function
+
+    ''' <summary>Makes the grid's row with this RowID the current and only selected one, as a click does.</summary>
+    Private Shared Sub SelectRow(ByVal Grid As GridEX, ByVal RowID As Long, Optional ByVal Key As String = "RowID")
+        Assert.True(Grid.Find(Grid.CurrentTable.Columns(Key), ConditionOperator.Equal, RowID, -1, 1), Key & " " & RowID & " is not in the list")
+        Grid.SelectedItems.Clear()
+        Grid.SelectedItems.Add(Grid.CurrentRow.RowIndex)
+    End Sub
+
+    ''' <summary>Clicks the button cell of the column in the grid's current row.</summary>
+    Private Shared Sub ClickCell(ByVal Grid As GridEX, ByVal Column As String)
+        Dim inner = Grid.Controls.OfType(Of DataGridView)().Single()
+        Dim col = inner.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) CType(c.Tag, GridEXColumn).Key = Column)
+        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(inner, {New DataGridViewCellEventArgs(col.Index, Grid.CurrentRow.RowIndex)})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Save(ByVal Button As Button)
+        Button.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Sub AssertNoErrors()
+        Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
+    End Sub
+
+    ''' <summary>Types a person into the entry screen of the list's New button and saves it, leaving the person/company choice as the screen sets it.</summary>
+    Private Shared Function NewPerson(ByVal List As GN_FrmSelectPerson, ByVal Code As String, ByVal First As String, ByVal Last As String) As GN_FrmNewPerson
+        Dim frm = Click(Of GN_FrmNewPerson)(List.UcGridToolBar1.btnNew)
+        frm.txtRowCode.Text = Code
+        frm.txtFirstName.Text = First
+        frm.txtLastName.Text = Last
+        Save(frm.btnSaveAndClose)
+        Return frm
+    End Function
+
+    ''' <summary>Adds a staff category type on 401104's list.</summary>
+    Private Shared Function NewCategoryType(ByVal Name As String) As GN_FrmSelectPersonCategoryType
+        Dim list = Menu(Of GN_FrmSelectPersonCategoryType)(401104)
+        Dim frm = Click(Of GN_FrmNewPersonCategoryType)(list.UcGridToolBar1.btnNew)
+        frm.txtRowName.Text = Name
+        Save(frm.btnSaveAndClose)
+        Return list
+    End Function
+
+    ''' <summary>Adds a category of the type through the type list's categories button; its entry screen is modal.</summary>
+    Private Shared Function NewCategory(ByVal Dlg As Dialogs, ByVal Types As GN_FrmSelectPersonCategoryType, ByVal TypeID As Long, ByVal Code As String, ByVal Name As String) As GN_FrmSelectPersonCategory
+        SelectRow(Types.GridEX1, TypeID)
+        Dim before = OpenForms(Of GN_FrmSelectPersonCategory)()
+        ClickCell(Types.GridEX1, "btnViewDetails")
+        Dim list = Assert.Single(OpenForms(Of GN_FrmSelectPersonCategory)().Except(before))
+        Dlg.Screens(GetType(GN_FrmNewPersonCategory)) = Sub(f)
+                                                            Dim frm = CType(f, GN_FrmNewPersonCategory)
+                                                            frm.txtRowCode.Text = Code
+                                                            frm.txtRowName.Text = Name
+                                                            frm.btnSaveAndClose.PerformClick()
+                                                            If frm.Visible Then frm.Close()
+                                                        End Sub
+        list.UcGridToolBar1.btnNew.RaiseClick()
+        Application.DoEvents()
+        Return list
+    End Function
+
+    Private Shared Function IdOf(ByVal Table As String, ByVal Where As String) As Long
+        Return CLng(F.Scalar("SELECT RowID FROM " & Table & " WHERE " & Where))
+    End Function
+#End Region
+
+#Region "Jobs"
+    <Fact>
+    Public Sub Person_IsAdded_Edited_FoundAndDeleted_ThroughMenu900sList()
+        Using dlg As New Dialogs(Main)
+            Dim list = Menu(Of GN_FrmSelectPerson)(900)
+            NewPerson(list, "8000", "Reza", "Amini")
+            Dim frm = NewPerson(list, "8001", "Sara", "Karimi")
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.True(frm.IsDisposed, "the person screen stays open after save")
+            Dim id = IdOf("GN_Person", "RowCode = '8001'")
+            Assert.Equal("Sara Karimi", F.Scalar("SELECT RowName FROM GN_Person WHERE RowID = " & id))
+            Assert.Equal(CLng(Enums.GN_Fix_PersonOrCompany.شخص), CLng(F.Scalar("SELECT GN_Fix_PersonOrCompany_ID FROM GN_Person WHERE RowID = " & id)))
+
+            ' Edit from the list; the list comes back to the edited row though the user moved on.
+            SelectRow(list.GridEX1, id)
+            Dim edit = Click(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal("8001", edit.txtRowCode.Text)
+            edit.txtLastName.Text = "Karimi Nia"
+            SelectRow(list.GridEX1, IdOf("GN_Person", "RowCode = '8000'"))
+            Save(edit.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal("Sara Karimi Nia", F.Scalar("SELECT RowName FROM GN_Person WHERE RowID = " & id))
+            Assert.Equal(id, CLng(list.GridEX1.CurrentRow.Cells("RowID").Value))
+            Assert.Equal("Sara Karimi Nia", list.GridEX1.CurrentRow.Cells("RowName").Value)
+
+            ' Find: search all columns for a word of the name.
+            list.ucWhere1.cboFields.SelectedIndex = 1
+            list.ucWhere1.txtSearch1.Text = "Nia"
+            list.ucWhere1.btnSearch.PerformClick()
+            Application.DoEvents()
+            Assert.Equal(1, list.GridEX1.RowCount)
+
+            SelectRow(list.GridEX1, id)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM GN_Person WHERE RowID = " & id)))
+            Assert.Equal(0, list.GridEX1.RowCount)
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub PersonsMoreInfo_IsSavedWithThePerson_AndShownOnEdit()
+        Using dlg As New Dialogs(Main)
+            Dim list = Menu(Of GN_FrmSelectPerson)(900)
+            Dim frm = Click(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnNew)
+            frm.txtRowCode.Text = "8501"
+            frm.txtFirstName.Text = "Neda"
+            frm.txtLastName.Text = "Ahmadi"
+            dlg.Screens(GetType(GN_FrmEditPerson_Temp)) = Sub(f)
+                                                               Dim more = CType(f, GN_FrmEditPerson_Temp)
+                                                               more.txtFatherName.Text = "Hasan"
+                                                               more.txtNationalNumber.Text = "0012345678"
+                                                               more.btnOK.PerformClick()
+                                                           End Sub
+            frm.btnMoreInfo.PerformClick()
+            Save(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim row = F.Rows("SELECT FatherName, NationalNumber FROM GN_Person WHERE RowCode = '8501'").Rows(0)
+            Assert.Equal({"Hasan", "0012345678"}, {row(0), row(1)})
+
+            SelectRow(list.GridEX1, IdOf("GN_Person", "RowCode = '8501'"))
+            Dim edit = Click(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnEdit)
+            dlg.Screens(GetType(GN_FrmEditPerson_Temp)) = Sub(f)
+                                                               Assert.Equal("Hasan", CType(f, GN_FrmEditPerson_Temp).txtFatherName.Text)
+                                                               f.Close()
+                                                           End Sub
+            edit.btnMoreInfo.PerformClick()
+            Assert.Empty(dlg.Screens)
+            AssertNoErrors()
+            edit.Close()
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CategoryType_AndItsCategory_AreAdded_Through401104()
+        Using dlg As New Dialogs(Main)
+            Dim types = NewCategoryType("Skill")
+            Dim typeID = IdOf("GN_PersonCategoryType", "RowName = N'Skill'")
+            Assert.Equal(CLng(Enums.GN_Fix_PersonType.Personal), CLng(F.Scalar("SELECT GN_Fix_PersonType_ID FROM GN_PersonCategoryType WHERE RowID = " & typeID)))
+            Assert.True(types.GridEX1.Find(types.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, typeID, -1, 1), "the new type is not in the list")
+
+            Dim categories = NewCategory(dlg, types, typeID, "10", "Welder")
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim row = F.Rows("SELECT RowCode, GN_PersonCategory_ID FROM GN_PersonCategory WHERE GN_PersonCategoryType_ID = " & typeID & " AND RowName = N'Welder'").Rows(0)
+            Assert.Equal("10", row("RowCode"))
+            Assert.True(IsDBNull(row("GN_PersonCategory_ID")))
+            Assert.Equal(1, categories.GridEX1.RowCount)
+
+            ' A sub-category: drill into the category, then New.
+            Dim welderID = IdOf("GN_PersonCategory", "RowName = N'Welder'")
+            SelectRow(categories.GridEX1, welderID)
+            ClickCell(categories.GridEX1, "btnViewDetails2")
+            Assert.Equal(0, categories.GridEX1.RowCount)
+            dlg.Screens(GetType(GN_FrmNewPersonCategory)) = Sub(f)
+                                                                Dim frm = CType(f, GN_FrmNewPersonCategory)
+                                                                frm.txtRowCode.Text = "1"
+                                                                frm.txtRowName.Text = "TIG welder"
+                                                                frm.btnSaveAndClose.PerformClick()
+                                                            End Sub
+            categories.UcGridToolBar1.btnNew.RaiseClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(welderID, CLng(F.Scalar("SELECT GN_PersonCategory_ID FROM GN_PersonCategory WHERE RowName = N'TIG welder'")))
+            Assert.Equal(1, categories.GridEX1.RowCount)
+            categories.Close()
+            types.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StaffMember_IsAddedWithACategory_Through401102()
+        Using dlg As New Dialogs(Main)
+            Dim persons = Menu(Of GN_FrmSelectPerson)(900)
+            NewPerson(persons, "8101", "Ali", "Moradi")
+            Dim personID = IdOf("GN_Person", "RowCode = '8101'")
+            Dim types = NewCategoryType("Shift")
+            Dim typeID = IdOf("GN_PersonCategoryType", "RowName = N'Shift'")
+            NewCategory(dlg, types, typeID, "1", "Night").Close()
+            Dim categoryID = IdOf("GN_PersonCategory", "RowName = N'Night'")
+
+            Dim list = Menu(Of GN_FrmSelectPerson_PersonType)(401102)
+            Dim frm = Click(Of GN_FrmNewPerson_PersonType)(list.UcGridToolBar1.btnNew)
+            frm.ucfGN_Person.ID = personID
+            frm.txtRowCode.Text = "501"
+            ' The category: its cell's button opens the selector, where the user picks the row.
+            SelectRow(frm.GridEX1, typeID)
+            dlg.Screens(GetType(MelriRia.FrmForienKeySelector)) = Sub(f)
+                                                                      Dim sel = CType(f, MelriRia.FrmForienKeySelector)
+                                                                      SelectRow(sel.GridEX1, categoryID)
+                                                                      sel.btnReturn.PerformClick()
+                                                                  End Sub
+            ClickCell(frm.GridEX1, "GN_PersonCategory_ID_N")
+            Assert.Equal("Night", frm.GridEX1.CurrentRow.Cells("GN_PersonCategory_ID_N").Value)
+            Save(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.True(frm.IsDisposed, "the staff screen stays open after save")
+
+            Dim staffID = IdOf("GN_Person_GN_Fix_PersonType", "GN_Person_ID = " & personID)
+            Assert.Equal(CLng(Enums.GN_Fix_PersonType.Personal), CLng(F.Scalar("SELECT GN_Fix_PersonType_ID FROM GN_Person_GN_Fix_PersonType WHERE RowID = " & staffID)))
+            Assert.Equal(categoryID, CLng(F.Scalar("SELECT GN_PersonCategory_ID FROM GN_PFPT_PC WHERE GN_Person_GN_Fix_PersonType_ID = " & staffID)))
+            SelectRow(list.GridEX1, staffID)
+            Assert.Equal("501", list.GridEX1.CurrentRow.Cells("RowCode").Value)
+
+            ' Its view shows the saved category.
+            Dim view = Click(Of GN_FrmNewPerson_PersonType)(list.UcGridToolBar1.btnView)
+            SelectRow(view.GridEX1, typeID)
+            Assert.Equal("Night", view.GridEX1.CurrentRow.Cells("GN_PersonCategory_ID_N").Value)
+            AssertNoErrors()
+            view.Close()
+            list.Close()
+            types.Close()
+            persons.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LockedRecord_IsListedAndUnlocked_Through901()
+        ' A lock as the accounting document screen leaves it (its module is not licensed here).
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.General.GN_LockedRecords(tr, cn).Insert_(Enums.GN_Fix_LockedRecordsType.AC_DocH, 77)))
+        Dim lockID = IdOf("GN_LockedRecords", "Record_RowID = 77")
+        Using dlg As New Dialogs(Main)
+            Dim list = Menu(Of GN_FrmSelectLockedRecords)(901)
+            Assert.Equal(0, list.GridEX1.RowCount)
+            list.ucfGN_Fix_LockedRecordsType.ID = Enums.GN_Fix_LockedRecordsType.AC_DocH
+            list.ucWhere1.btnSearch.PerformClick()
+            Application.DoEvents()
+            SelectRow(list.GridEX1, lockID)
+            list.btnUnLockRecords.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تایید حذف: آیا از حذف قفل رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM GN_LockedRecords")))
+            Assert.Equal(0, list.GridEX1.RowCount)
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub GraphicalSettings_AreSavedAndApplied_FromTheMainToolbar()
+        Dim before = ERP_WinFormApp.My.Settings.Office2007Colortable
+        Try
+            Using dlg As New Dialogs(Main)
+                Dim frm = Click(Of GN_FrmAppGraphicalSettings)(Main.tolAppGraphicalSetting)
+                frm.cboOffice2007colorTable.SelectedIndex = 1
+                frm.btnSave.PerformClick()
+                Application.DoEvents()
+                Assert.Empty(dlg.Shown)
+                Assert.True(frm.IsDisposed, "the settings screen stays open after save")
+            End Using
+            AssertNoErrors()
+            Assert.Equal(DevComponents.DotNetBar.Rendering.eOffice2007ColorScheme.Black, ERP_WinFormApp.My.Settings.Office2007Colortable)
+            Assert.Equal(DevComponents.DotNetBar.Rendering.eOffice2007ColorScheme.Black, Main.RibbonControl1.Office2007ColorTable)
+        Finally
+            ERP_WinFormApp.My.Settings.Office2007Colortable = before
+            ERP_WinFormApp.My.Settings.Save()
+        End Try
+    End Sub
+#End Region
+
+#Region "Rules"
+    <Theory>
+    <InlineData("8201", "Ali", "", "خطا: نام خانوادگی شخص را وارد کنید")>
+    <InlineData("82x1", "Ali", "Rahimi", "خطا: کد صحیح نمی باشد")>
+    <InlineData("82.5", "Ali", "Rahimi", "خطا: کد صحیح نمی باشد")>
+    <InlineData("8200", "Ali", "Rahimi", "خطا: کد تکراری می باشد")>
+    Public Sub PersonScreen_RefusesAMissingName_ABadCode_AndATakenCode(ByVal Code As String, ByVal First As String, ByVal Last As String, ByVal Refusal As String)
+        Using dlg As New Dialogs(Main)
+            Dim list = Menu(Of GN_FrmSelectPerson)(900)
+            If F.Scalar("SELECT RowID FROM GN_Person WHERE RowCode = '8200'") Is Nothing Then NewPerson(list, "8200", "Taken", "Code")
+            Dim count = CLng(F.Scalar("SELECT COUNT(*) FROM GN_Person"))
+            Dim frm = NewPerson(list, Code, First, Last)
+            Assert.Equal(Refusal, Assert.Single(dlg.Shown))
+            Assert.False(frm.IsDisposed, "the refused screen closed")
+            Assert.Equal(count, CLng(F.Scalar("SELECT COUNT(*) FROM GN_Person")))
+            frm.Close()
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CompanyEntry_AsksForTheCompanyName_AndSavesIt()
+        Using dlg As New Dialogs(Main)
+            Dim list = Menu(Of GN_FrmSelectPerson)(900)
+            Dim frm = Click(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnNew)
+            frm.cboGN_Fix_PersonOrCompany_ID.SelectedValue = Enums.GN_Fix_PersonOrCompany.شرکت
+            Assert.True(frm.txtFirstName.ReadOnly AndAlso Not frm.txtRowName.ReadOnly, "the company choice leaves the person fields open")
+            frm.txtRowCode.Text = "8301"
+            Save(frm.btnSaveAndNew)
+            Assert.Equal("خطا: نام شرکت را وارد کنید", Assert.Single(dlg.Shown))
+            frm.txtRowName.Text = "Pars Steel"
+            Save(frm.btnSaveAndClose)
+            Assert.Single(dlg.Shown)
+            Assert.Equal("Pars Steel", F.Scalar("SELECT RowName FROM GN_Person WHERE RowCode = '8301'"))
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PersonOnTheStaffList_IsNotDeleted_AndIsRefusedASecondStaffEntry()
+        Using dlg As New Dialogs(Main)
+            Dim persons = Menu(Of GN_FrmSelectPerson)(900)
+            NewPerson(persons, "8401", "Mina", "Sadeghi")
+            Dim personID = IdOf("GN_Person", "RowCode = '8401'")
+            Dim list = Menu(Of GN_FrmSelectPerson_PersonType)(401102)
+            For Each code In {"601", "602"}
+                Dim frm = Click(Of GN_FrmNewPerson_PersonType)(list.UcGridToolBar1.btnNew)
+                frm.ucfGN_Person.ID = personID
+                frm.txtRowCode.Text = code
+                Save(frm.btnSaveAndClose)
+                If Not frm.IsDisposed Then frm.Close()
+            Next
+            Assert.Equal("خطا: شخص تکراری می باشد", Assert.Single(dlg.Shown))
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM GN_Person_GN_Fix_PersonType WHERE GN_Person_ID = " & personID)))
+
+            persons.Fill_Grid()
+            SelectRow(persons.GridEX1, personID)
+            persons.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal("تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", dlg.Shown.Last())
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM GN_Person WHERE RowID = " & personID)))
+            list.Close()
+            persons.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub CategoryTypeName_IsRefusedTwice()
+        Using dlg As New Dialogs(Main)
+            NewCategoryType("Grade").Close()
+            Dim types = NewCategoryType("Grade")
+            Assert.Equal("خطا: نام تکراری می باشد", Assert.Single(dlg.Shown))
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM GN_PersonCategoryType WHERE RowName = N'Grade'")))
+            For Each frm In OpenForms(Of GN_FrmNewPersonCategoryType)()
+                frm.Close()
+            Next
+            types.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PersonTypeLists_OfUnlicensedModulesStayHidden_WhileTheStaffListsShow()
+        Assert.True(Main.mnuBaseInfo_HO.Visible AndAlso Main.mnuGN_FrmSelectPerson_PersonType_Personal.Visible AndAlso Main.mnuGN_FrmSelectPersonCategoryType_Personal.Visible)
+        ' Customers and marketers sit in the sale menu, vendors and suppliers in the purchase menu.
+        Assert.False(GetSysCode.GetSySCode_SL() OrElse GetSysCode.GetSySCode_PR())
+        Assert.False(Main.mnuBaseInfo_SL.Visible OrElse Main.mnuBaseInfo_PR.Visible)
+        Assert.False(Main.mnuBaseInfo_Banking.Visible, "the banking menu with its special accounts shows")
+    End Sub
+#End Region
+End Class
