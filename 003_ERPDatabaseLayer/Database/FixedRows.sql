@@ -1208,3 +1208,17 @@ INSERT INTO AC_Fix_AccountGroupType (RowID, RowName) VALUES (1, N'موقت')
 INSERT INTO AC_Fix_AccountGroupType (RowID, RowName) VALUES (2, N'دائم')
 SET IDENTITY_INSERT AC_Fix_AccountGroupType OFF
 GO
+
+-- Sex and marital status, chosen on the person's "more info" window (GN_FrmEditPerson_Temp);
+-- no enumeration names them.
+SET IDENTITY_INSERT GN_Fix_Sex ON
+INSERT INTO GN_Fix_Sex (RowID, RowName) VALUES (1, N'مرد')
+INSERT INTO GN_Fix_Sex (RowID, RowName) VALUES (2, N'زن')
+SET IDENTITY_INSERT GN_Fix_Sex OFF
+GO
+
+SET IDENTITY_INSERT GN_Fix_MaritalStatus ON
+INSERT INTO GN_Fix_MaritalStatus (RowID, RowName) VALUES (1, N'مجرد')
+INSERT INTO GN_Fix_MaritalStatus (RowID, RowName) VALUES (2, N'متاهل')
+SET IDENTITY_INSERT GN_Fix_MaritalStatus OFF
+GO

@@ -160,14 +160,15 @@ Public Class GeneralJobTests
                                                                Dim more = CType(f, GN_FrmEditPerson_Temp)
                                                                more.txtFatherName.Text = "Hasan"
                                                                more.txtNationalNumber.Text = "0012345678"
+                                                               more.ucfGN_Fix_Sex.ID = 2
                                                                more.btnOK.PerformClick()
                                                            End Sub
             frm.btnMoreInfo.PerformClick()
             Save(frm.btnSaveAndClose)
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
-            Dim row = F.Rows("SELECT FatherName, NationalNumber FROM GN_Person WHERE RowCode = '8501'").Rows(0)
-            Assert.Equal({"Hasan", "0012345678"}, {row(0), row(1)})
+            Dim row = F.Rows("SELECT FatherName, NationalNumber, GN_Fix_Sex_ID FROM GN_Person WHERE RowCode = '8501'").Rows(0)
+            Assert.Equal({"Hasan", "0012345678", "2"}, {row(0), row(1), row(2).ToString()})
 
             SelectRow(list.GridEX1, IdOf("GN_Person", "RowCode = '8501'"))
             Dim edit = Click(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnEdit)
