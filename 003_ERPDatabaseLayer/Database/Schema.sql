@@ -1279,7 +1279,7 @@ GO
 
 CREATE TABLE CM_GoodCategoryPath (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    CM_GoodCategory_ID bigint NULL REFERENCES CM_GoodCategory (RowID),
+    CM_GoodCategory_ID bigint NULL REFERENCES CM_GoodCategory (RowID) ON DELETE CASCADE,
     RowLevel int NULL,
     CM_GoodCategory_ID_RowLevel bigint NULL,
     UniqueIdentifierValue uniqueidentifier NULL DEFAULT NEWID()
@@ -1289,7 +1289,7 @@ GO
 CREATE TABLE CM_GoodCodes (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    CM_Good_ID bigint NULL REFERENCES CM_Good (RowID),
+    CM_Good_ID bigint NULL REFERENCES CM_Good (RowID) ON DELETE CASCADE,
     CM_CodingSystems_ID bigint NULL REFERENCES CM_CodingSystems (RowID),
     Barcode nvarchar(400) NULL,
     RowDesc nvarchar(max) NULL,

@@ -100,6 +100,8 @@ Namespace Janus.Windows.GridEX
                 End If
                 Dim table As DataTable = If(TypeOf list Is DataView, DirectCast(list, DataView).Table, TryCast(list, DataTable))
                 If table IsNot Nothing Then RootTable_.FitTo(table)
+                ' Detached first: Mono's DataGridView moves to the old position in the new list, which may hold fewer rows.
+                Grid.DataSource = Nothing
                 Binding.DataSource = list
                 Rebind()
             End Set

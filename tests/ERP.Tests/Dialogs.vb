@@ -6,6 +6,8 @@ Public Class Dialogs
     Implements IDisposable
 
     Public ReadOnly Shown As New List(Of String)
+    ''' <summary>Modal entry screens (opened with ShowDialog) that the test fills itself and that are left open.</summary>
+    Public ReadOnly Keep As New List(Of Type)
     Private ReadOnly Owner As Form
     Private WithEvents Tick As New Timer With {.Interval = 100}
 
@@ -16,7 +18,7 @@ Public Class Dialogs
 
     Private Sub Tick_Tick(sender As Object, e As EventArgs) Handles Tick.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If f Is Owner OrElse Not f.Modal Then Continue For
+            If f Is Owner OrElse Not f.Modal OrElse Keep.Contains(f.GetType()) Then Continue For
             Dim textField = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Shown.Add(f.Text & ": " & If(textField Is Nothing, "", CStr(textField.GetValue(f))))
             f.DialogResult = DialogResult.OK
