@@ -24,7 +24,10 @@ Public Class Dialogs
             If Screens.TryGetValue(f.GetType(), fill) Then
                 Screens.Remove(f.GetType())
                 Filled.Add(f)
-                fill(f)
+                ' Filled after this tick returns: the timer does not tick again while its handler
+                ' runs, and the screen may show a message box.
+                Dim screen = f
+                f.BeginInvoke(New MethodInvoker(Sub() fill(screen)))
                 Continue For
             End If
             Dim textField = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
