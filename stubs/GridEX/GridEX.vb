@@ -100,6 +100,8 @@ Namespace Janus.Windows.GridEX
                 End If
                 Dim table As DataTable = If(TypeOf list Is DataView, DirectCast(list, DataView).Table, TryCast(list, DataTable))
                 If table IsNot Nothing Then RootTable_.FitTo(table)
+                ' Mono's DataGridView rebuilds its rows at the old position, past the end of a shorter list.
+                If Binding.Position > 0 Then Binding.Position = 0
                 Binding.DataSource = list
                 Rebind()
             End Set

@@ -1,0 +1,435 @@
+Imports ERP_Common
+Imports ERP_WinFormApp
+Imports Janus.Windows.GridEX
+Imports F = ERP.Tests.DatabaseFixture
+
+''' <summary>
+''' Security jobs (menu 600100 users, 600101 roles and their rights, the main window's password
+''' change), the cartable (902) and the rule that a user who is not an administrator sees only the
+''' menu rows his roles grant, each driven through the program's own screens with the main window up.
+''' </summary>
+Public Class SecurityJobTests
+    Implements IClassFixture(Of MainWindowFixture)
+
+    Private ReadOnly Errors As List(Of Exception)
+
+    Public Sub New(ByVal Fixture As MainWindowFixture)
+        Errors = Fixture.Errors
+        Errors.Clear()
+    End Sub
+
+    ''' <summary>The main window that is up now (the restricted user's test brings up a new one).</summary>
+    Private Shared ReadOnly Property Main As GN_FrmMainERP
+        Get
+            Return Forms.GN_FrmMainERP
+        End Get
+    End Property
+
+    Private Sub AssertNoErrors()
+        Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
+    End Sub
+
+    ''' <summary>Runs a menu code as the tree does and returns its single open screen of type T.</summary>
+    Private Shared Function OpenMenu(Of T As Form)(ByVal Code As Long) As T
+        ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(Code)
+        Application.DoEvents()
+        Return Assert.Single(OpenForms(Of T)())
+    End Function
+
+    ''' <summary>Makes the grid's row whose Column holds Value the current and only selected one.</summary>
+    Private Shared Sub PickRow(ByVal Grid As GridEX, ByVal Column As String, ByVal Value As Object)
+        Assert.True(Grid.Find(Grid.CurrentTable.Columns(Column), ConditionOperator.Equal, Value, -1, 1), Column & " = " & Value.ToString() & " is not in the grid")
+        Grid.SelectedItems.Clear()
+        Grid.SelectedItems.Add(Grid.CurrentRow.RowIndex)
+    End Sub
+
+    Private Shared Sub Click(ByVal Item As DevComponents.DotNetBar.BaseItem)
+        Item.RaiseClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Runs Open, which shows a modal screen of type T; Act drives that screen once it shows, and
+    ''' the message boxes shown meanwhile are answered as Dialogs does. Returns their texts.
+    ''' </summary>
+    Private Shared Function WithModal(Of T As Form)(ByVal Open As Action, ByVal Act As Action(Of T)) As List(Of String)
+        Dim shown As New List(Of String)
+        Dim acted As Boolean = False
+        Dim failure As Exception = Nothing
+        Using tick As New Timer With {.Interval = 100}
+            AddHandler tick.Tick,
+                Sub()
+                    For Each box In Application.OpenForms.Cast(Of Form)().ToList()
+                        If Not box.Modal OrElse Not box.Visible Then Continue For
+                        If TypeOf box Is T Then
+                            If acted Then Continue For
+                            acted = True
+                            ' Driven after this tick returns: the timer does not tick again while
+                            ' its handler runs, and the screen may show a message box.
+                            Dim screen = DirectCast(box, T)
+                            screen.BeginInvoke(New MethodInvoker(
+                                Sub()
+                                    Try
+                                        Act(screen)
+                                    Catch ex As Exception
+                                        failure = ex
+                                    End Try
+                                    If Not screen.IsDisposed AndAlso screen.Visible Then screen.Close()
+                                End Sub))
+                        Else
+                            Dim textField = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                            shown.Add(box.Text & ": " & If(textField Is Nothing, "", CStr(textField.GetValue(box))))
+                            box.DialogResult = DialogResult.OK
+                            box.Close()
+                        End If
+                    Next
+                End Sub
+            tick.Start()
+            Open()
+        End Using
+        Assert.True(acted, GetType(T).Name & " did not show")
+        If failure IsNot Nothing Then Throw New Exception(GetType(T).Name, failure)
+        Return shown
+    End Function
+
+    ''' <summary>Types a new user into the user list's New screen and saves it; returns the messages shown.</summary>
+    Private Shared Function NewUser(ByVal List As SC_FrmSelectUserInfo, ByVal Name As String, ByVal Login As String,
+                                    ByVal Password As String, ByVal Repeat As String) As List(Of String)
+        Using dlg As New Dialogs(Main)
+            Click(List.UcGridToolBar1.btnNew)
+            Dim frm = Assert.Single(OpenForms(Of SC_FrmNewUserInfo)())
+            frm.txtRowName.Text = Name
+            frm.txtUserLoginName.Text = Login
+            frm.txtUserLoginPassword.Text = Password
+            frm.txtUserLoginPasswordRepeat.Text = Repeat
+            frm.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            If Not frm.IsDisposed Then frm.Dispose()
+            Return dlg.Shown
+        End Using
+    End Function
+
+    ''' <summary>Types a new role into the role list's New screen and saves it; returns its RowID.</summary>
+    Private Shared Function NewRole(ByVal List As SC_FrmSelectRoles, ByVal Name As String) As Long
+        Using dlg As New Dialogs(Main)
+            Click(List.UcGridToolBar1.btnNew)
+            Dim frm = Assert.Single(OpenForms(Of SC_FrmNewRoles)())
+            frm.txtRowName.Text = Name
+            frm.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            Assert.True(frm.IsDisposed, "the role screen stays open after save")
+        End Using
+        Return CLng(F.Scalar("SELECT RowID FROM SC_Roles WHERE RowName = N'" & Name & "'"))
+    End Function
+
+    ''' <summary>On the role's menu-rights screen (the role list's button), checks the given codes and saves.</summary>
+    Private Shared Function GrantMenus(ByVal List As SC_FrmSelectRoles, ByVal Role As Long, ByVal ParamArray Codes As Long()) As List(Of String)
+        Using dlg As New Dialogs(Main)
+            PickRow(List.GridEX1, "RowID", Role)
+            Click(List.btnRolesMenues)
+            Dim frm = Assert.Single(OpenForms(Of SC_FrmSelectRolesMenue)())
+            For Each n In AllNodes(frm.TreeView1.Nodes)
+                If n.Name <> "RootNode" AndAlso Codes.Contains(CLng(n.Name)) Then n.Checked = True
+            Next
+            frm.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            frm.Close()
+            frm.Dispose()
+            Return dlg.Shown
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' On the role's object-rights screen (the role list's button), gives the role the object.
+    ''' The object list is SC_Fix_AppObject, which the fixed rows leave empty (no enumeration names
+    ''' its rows): the object, its type and its system are inserted here as those rows would be.
+    ''' </summary>
+    Private Shared Sub GrantObject(ByVal List As SC_FrmSelectRoles, ByVal Role As Long, ByVal AppObject As Long)
+        If CInt(F.Scalar("SELECT COUNT(*) FROM SC_Fix_AppObject WHERE RowID = " & AppObject)) = 0 Then
+            F.Scalar("SET IDENTITY_INSERT SC_Fix_Systems ON; INSERT INTO SC_Fix_Systems (RowID, RowName) VALUES (60, N'امنیت'); SET IDENTITY_INSERT SC_Fix_Systems OFF; " &
+                     "SET IDENTITY_INSERT SC_Fix_AppObjectType ON; INSERT INTO SC_Fix_AppObjectType (RowID, SC_Fix_Systems_ID, RowName) VALUES (21, 60, N'افزودن'); SET IDENTITY_INSERT SC_Fix_AppObjectType OFF; " &
+                     "SET IDENTITY_INSERT SC_Fix_AppObject ON; INSERT INTO SC_Fix_AppObject (RowID, SC_Fix_AppObjectType_ID, RowName) VALUES (" & AppObject & ", 21, N'افزودن کاربر'); SET IDENTITY_INSERT SC_Fix_AppObject OFF")
+        End If
+        Using dlg As New Dialogs(Main)
+            PickRow(List.GridEX1, "RowID", Role)
+            Click(List.btnRolesFix_AppObject)
+            Dim frm = Assert.Single(OpenForms(Of SC_FrmSelectRolesFix_AppObject)())
+            PickRow(frm.GridEX1, "RowID", AppObject)
+            frm.btnAdd.PerformClick()
+            Application.DoEvents()
+            Assert.Equal(1, frm.GridEX2.RowCount)
+            Assert.Empty(dlg.Shown)
+            frm.Close()
+        End Using
+        Assert.Equal(AppObject, CLng(F.Scalar("SELECT SC_Fix_AppObject_ID FROM SC_RolesFix_AppObject WHERE SC_Roles_ID = " & Role & " AND SC_Fix_AppObject_ID IS NOT NULL")))
+    End Sub
+
+    ''' <summary>The program's start as that user, with company 1 and an existing financial year.</summary>
+    Private Shared Sub StartAs(ByVal User As String, ByVal Password As String, ByVal Year As Long)
+        Using dlg As New Dialogs()
+            LogIn(User, Password)
+            Dim sel = Forms.GN_FrmCompanySelect
+            Assert.True(sel.GridEX1.Find(sel.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, 1L, -1, 1))
+            Assert.True(sel.GridEX2.Find(sel.GridEX2.CurrentTable.Columns("RowID"), ConditionOperator.Equal, Year, -1, 1))
+            sel.btnLogin.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewUser_IsSaved_Edited_AndDeleted_FromTheUserList()
+        Dim list = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
+        Assert.Empty(NewUser(list, "Sara Ahmadi", "sara", "pw1", "pw1"))
+        AssertNoErrors()
+        Dim row = Assert.Single(F.Rows("SELECT RowID, UserLoginPassword, IsAdmin, IsActive FROM SC_UserInfo WHERE UserLoginName = 'sara'").Rows)
+        Assert.Equal("pw1", row("UserLoginPassword"))
+        Assert.False(CBool(row("IsAdmin")))
+        Assert.True(CBool(row("IsActive")))
+        Dim id = CLng(row("RowID"))
+
+        Using dlg As New Dialogs(Main)
+            ' Edit: the list's Edit opens the row; the password boxes are read-only there.
+            PickRow(list.GridEX1, "RowID", id)
+            Click(list.UcGridToolBar1.btnEdit)
+            Dim frm = Assert.Single(OpenForms(Of SC_FrmNewUserInfo)())
+            Assert.Equal("sara", frm.txtUserLoginName.Text)
+            frm.txtRowName.Text = "Sara Karimi"
+            frm.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal("Sara Karimi", F.Scalar("SELECT RowName FROM SC_UserInfo WHERE RowID = " & id))
+            Assert.Equal("pw1", F.Scalar("SELECT UserLoginPassword FROM SC_UserInfo WHERE RowID = " & id))
+            Assert.True(list.GridEX1.Find(list.GridEX1.CurrentTable.Columns("RowName"), ConditionOperator.Equal, "Sara Karimi", -1, 1), "the list does not show the edited name")
+
+            ' Delete: the question is answered yes, the count is shown.
+            PickRow(list.GridEX1, "RowID", id)
+            Click(list.UcGridToolBar1.btnDelete)
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0, CInt(F.Scalar("SELECT COUNT(*) FROM SC_UserInfo WHERE RowID = " & id)))
+        End Using
+        AssertNoErrors()
+        list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NewUser_IsRefused_WithoutName_WithATakenLogin_OrAMistypedRepeat()
+        Dim list = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
+        Assert.Equal({"خطا: نام را وارد کنید"}, NewUser(list, "", "nobody", "a", "a"))
+        Assert.Equal({"خطا: نام کاربری تکراری می باشد"}, NewUser(list, "Another admin", "admin", "a", "a"))
+        Assert.Equal({"خطا: کلمه عبور را وارد کنید"}, NewUser(list, "Reza", "reza", "", ""))
+        Assert.Single(NewUser(list, "Reza", "reza", "a", "b"), Function(s) s.StartsWith("خطا: تکرار کلمه عبور صحیح نمی باشد"))
+        Assert.Equal(0, CInt(F.Scalar("SELECT COUNT(*) FROM SC_UserInfo WHERE UserLoginName IN ('nobody', 'reza') OR RowName = N'Another admin'")))
+        AssertNoErrors()
+        list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NewRole_IsSaved_Edited_GetsMenuRights_AndItsDeleteIsRefusedWhileItHasThem()
+        Dim list = OpenMenu(Of SC_FrmSelectRoles)(600101)
+        Dim role = NewRole(list, "Storekeepers")
+        Using dlg As New Dialogs(Main)
+            PickRow(list.GridEX1, "RowID", role)
+            Click(list.UcGridToolBar1.btnEdit)
+            Dim frm = Assert.Single(OpenForms(Of SC_FrmNewRoles)())
+            Assert.Equal("Storekeepers", frm.txtRowName.Text)
+            frm.txtRowDesc.Text = "keeps the stores"
+            frm.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+        End Using
+        Assert.Equal("keeps the stores", F.Scalar("SELECT RowDesc FROM SC_Roles WHERE RowID = " & role))
+
+        Assert.Equal({"توجه: عملیات با موفقیت انجام شد"}, GrantMenus(list, role, 90, 900))
+        Dim menus = F.Rows("SELECT GN_Menue_ID FROM SC_RolesFix_AppObject WHERE SC_Roles_ID = " & role & " ORDER BY GN_Menue_ID").Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0)))
+        Assert.Equal({90L, 900L}, menus)
+
+        ' The rights' rows use the role, so its delete is refused (rolled back) and the role stays.
+        Using dlg As New Dialogs(Main)
+            PickRow(list.GridEX1, "RowID", role)
+            Click(list.UcGridToolBar1.btnDelete)
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید"}, dlg.Shown)
+        End Using
+        Assert.Equal(1, CInt(F.Scalar("SELECT COUNT(*) FROM SC_Roles WHERE RowID = " & role)))
+        AssertNoErrors()
+        list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NewRole_IsRefused_WithoutName_OrWithATakenName()
+        Dim list = OpenMenu(Of SC_FrmSelectRoles)(600101)
+        NewRole(list, "Auditors")
+        For Each name In {"", "Auditors"}
+            Using dlg As New Dialogs(Main)
+                Click(list.UcGridToolBar1.btnNew)
+                Dim frm = Assert.Single(OpenForms(Of SC_FrmNewRoles)())
+                frm.txtRowName.Text = name
+                frm.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+                Assert.Equal({If(name = "", "خطا: نام نقش را وارد کنید", "خطا: نام نقش تکراری می باشد")}, dlg.Shown)
+                frm.Dispose()
+            End Using
+        Next
+        Assert.Equal(1, CInt(F.Scalar("SELECT COUNT(*) FROM SC_Roles WHERE RowName = N'Auditors'")))
+        list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub UsersRoles_AreAddedAndRemoved_FromTheUserList()
+        Dim roles = OpenMenu(Of SC_FrmSelectRoles)(600101)
+        Dim role = NewRole(roles, "Cashiers")
+        roles.Close()
+        Dim list = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
+        Assert.Empty(NewUser(list, "Nima Rahimi", "nima", "pw", "pw"))
+        Dim user = CLng(F.Scalar("SELECT RowID FROM SC_UserInfo WHERE UserLoginName = 'nima'"))
+
+        PickRow(list.GridEX1, "RowID", user)
+        Click(list.btnUserInfoRoles)
+        Dim frm = Assert.Single(OpenForms(Of SC_FrmSelectUserInfoRoles)())
+        Assert.Equal("nima", frm.txtUserLoginName.Text)
+        PickRow(frm.GridEX1, "RowID", role)
+        frm.btnAdd.PerformClick()
+        Application.DoEvents()
+        Assert.Equal(role, CLng(F.Scalar("SELECT SC_Roles_ID FROM SC_UserInfoRoles WHERE SC_UserInfo_ID = " & user)))
+        Assert.False(frm.GridEX1.Find(frm.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, role, -1, 1), "a given role stays in the list of roles to give")
+        Assert.Equal(1, frm.GridEX2.RowCount)
+
+        frm.GridEX2.SelectedItems.Clear()
+        frm.GridEX2.SelectedItems.Add(0)
+        frm.btnDelete.PerformClick()
+        Application.DoEvents()
+        Assert.Equal(0, CInt(F.Scalar("SELECT COUNT(*) FROM SC_UserInfoRoles WHERE SC_UserInfo_ID = " & user)))
+        AssertNoErrors()
+        frm.Close()
+        list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ChangePassword_FromTheMainWindowsMenu_ChangesTheCurrentUsersPassword()
+        Dim admin = PublicVariables.CurrentUserInfo_.RowID
+        Try
+            Dim shown = WithModal(Of SC_FrmChangePassword)(
+                Sub() Click(Main.mnuChangePassword),
+                Sub(frm)
+                    Assert.Equal("admin", frm.txtUserLoginName.Text)
+                    frm.txtUserLoginPassword.Text = "s3cret"
+                    frm.txtUserLoginPasswordRepeat.Text = "s3cret"
+                    frm.btnSaveAndClose.PerformClick()
+                End Sub)
+            Assert.Empty(shown)
+            Assert.Equal("s3cret", F.Scalar("SELECT UserLoginPassword FROM SC_UserInfo WHERE RowID = " & admin))
+            Assert.Equal(admin, New ERP_DatabaseLayer.Security.SC_UserInfo().Get_RowID("admin", "s3cret"))
+
+            ' A mistyped repeat is refused and leaves the password as it is.
+            shown = WithModal(Of SC_FrmChangePassword)(
+                Sub() Click(Main.mnuChangePassword),
+                Sub(frm)
+                    frm.txtUserLoginPassword.Text = "other"
+                    frm.txtUserLoginPasswordRepeat.Text = "othr"
+                    frm.btnSaveAndClose.PerformClick()
+                End Sub)
+            Assert.Single(shown, Function(s) s.StartsWith("خطا: تکرار کلمه عبور صحیح نمی باشد"))
+            Assert.Equal("s3cret", F.Scalar("SELECT UserLoginPassword FROM SC_UserInfo WHERE RowID = " & admin))
+        Finally
+            F.InTransaction(Sub(tr, cn) Call New ERP_DatabaseLayer.Security.SC_UserInfo(tr, cn).Update_Password(admin, "admin"))
+        End Try
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub Cartable_OpensFromItsGeneralCode_WithTheStepsSentToTheCurrentUser()
+        ' Workflows are defined on the workflow module's screens, which the unlicensed edition
+        ' hides: a process with a step sent to the current user and one sent to another user are
+        ' inserted as a running workflow would leave them.
+        Dim company = PublicVariables.CurrentCompanyInfo_.RowID
+        F.Scalar("INSERT INTO WF_Workflow (GN_Company_ID, RowName) VALUES (" & company & ", N'Purchase approval')")
+        Dim workflow = CLng(F.Scalar("SELECT MAX(RowID) FROM WF_Workflow"))
+        F.Scalar("INSERT INTO WF_Process (GN_Company_ID, WF_Workflow_ID, WF_Fix_ProcessStatus_ID) VALUES (" & company & ", " & workflow & ", 1)")
+        Dim process = CLng(F.Scalar("SELECT MAX(RowID) FROM WF_Process"))
+        For Each receiver In {PublicVariables.CurrentUserInfo_.RowID, 0L}
+            F.Scalar("INSERT INTO WF_ProcessStep (GN_Company_ID, WF_Process_ID, WF_Fix_ProcessStepStatus_ID, SC_UserInfo_ID_Reciver) VALUES (" & company & ", " & process & ", 1, " & receiver & ")")
+        Next
+
+        Dim frm = OpenMenu(Of WF_FrmCartable)(902)
+        AssertNoErrors()
+        Assert.Equal(1, frm.GridEX1.RowCount)
+        Assert.Equal(PublicVariables.CurrentUserInfo_.RowID, CLng(frm.GridEX1.GetRow(0).Cells("SC_UserInfo_ID_Reciver").Value))
+        Assert.Equal("Purchase approval", frm.GridEX1.GetRow(0).Cells("WF_Workflow_N_Main").Value)
+        frm.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The lock screen: nothing in the program opens it (the main window has no lock tool), so it is
+    ''' shown here as a caller would; it stays until the current user's password is typed.
+    ''' </summary>
+    <Fact>
+    Public Sub LockScreen_StaysUntilTheCurrentUsersPasswordIsTyped()
+        Dim frm As New SC_FrmLock
+        frm.Show()
+        Application.DoEvents()
+        For Each typed In {"", "wrong"}
+            frm.txtUserLoginPassword.Text = typed
+            frm.btnLogin.PerformClick()
+            Application.DoEvents()
+            Assert.True(frm.Visible, "the lock screen closed with the password '" & typed & "'")
+            Assert.Equal(If(typed = "", "کلمه عبور را وارد کنید", "کلمه عبور صحیح نمی باشد"), frm.lblMsg.Text)
+        Next
+        frm.Close()
+        Application.DoEvents()
+        Assert.True(frm.Visible, "the lock screen closed without the password")
+        frm.txtUserLoginPassword.Text = "admin"
+        frm.btnLogin.PerformClick()
+        Application.DoEvents()
+        Assert.True(frm.IsDisposed, "the lock screen stays after the right password")
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub UserWhoIsNotAdmin_SeesOnlyTheMenuRows_AndUsesOnlyTheObjects_HisRoleGrants()
+        Dim roles = OpenMenu(Of SC_FrmSelectRoles)(600101)
+        Dim role = NewRole(roles, "User keepers")
+        Assert.Equal({"توجه: عملیات با موفقیت انجام شد"}, GrantMenus(roles, role, 60, 600100))
+        GrantObject(roles, role, 21001)
+        roles.Close()
+        Dim list = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
+        Assert.Empty(NewUser(list, "Mina Sadeghi", "mina", "pw", "pw"))
+        Dim user = CLng(F.Scalar("SELECT RowID FROM SC_UserInfo WHERE UserLoginName = 'mina'"))
+        PickRow(list.GridEX1, "RowID", user)
+        Click(list.btnUserInfoRoles)
+        Dim userRoles = Assert.Single(OpenForms(Of SC_FrmSelectUserInfoRoles)())
+        PickRow(userRoles.GridEX1, "RowID", role)
+        userRoles.btnAdd.PerformClick()
+        Application.DoEvents()
+        Dim year = PublicVariables.CurrentFinancialYearInfo_.RowID
+
+        ' The program's start again, as that user.
+        DisposeMainWindow()
+        Try
+            StartAs("mina", "pw", year)
+            Assert.False(PublicVariables.CurrentUserInfo_.IsAdmin)
+            Assert.Equal(user, PublicVariables.CurrentUserInfo_.RowID)
+            Dim nodes = AllNodes(Main.TreeView1.Nodes).Select(Function(n) n.Name).ToList()
+            Assert.Equal({"RootNode", "60", "600100"}, nodes)
+            Assert.True(Main.mnuSC_FrmSelectUserInfo.Visible)
+            Assert.False(Main.mnuSC_FrmSelectRoles.Visible)
+            Assert.False(Main.mnuGN_FrmSelectPerson.Visible)
+
+            ' The user list opens; its New button checks the object right the role has (21001),
+            ' its Edit button one the role lacks (22001).
+            Using dlg As New Dialogs(Main)
+                Dim users = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
+                Click(users.UcGridToolBar1.btnNew)
+                Assert.Single(OpenForms(Of SC_FrmNewUserInfo)()).Close()
+                PickRow(users.GridEX1, "RowID", user)
+                Click(users.UcGridToolBar1.btnEdit)
+                Assert.Equal({"عدم مجوز دسترسی: کاربر گرامی شما مجوز استفاده از این قسمت را ندارید"}, dlg.Shown)
+                Assert.Empty(OpenForms(Of SC_FrmNewUserInfo)())
+            End Using
+            AssertNoErrors()
+        Finally
+            DisposeMainWindow()
+            StartAs("admin", "admin", year)
+        End Try
+    End Sub
+End Class
