@@ -141,20 +141,18 @@ Public Class SecurityJobTests
     End Function
 
     ''' <summary>
-    ''' On the role's object-rights screen (the role list's button), gives the role the object.
-    ''' The object list is SC_Fix_AppObject, which the fixed rows leave empty (no enumeration names
-    ''' its rows): the object, its type and its system are inserted here as those rows would be.
+    ''' On the role's object-rights screen (the role list's button), picks the object's system and
+    ''' type as the fixed rows give them (code div 1000 is the type) and moves the object over.
     ''' </summary>
-    Private Shared Sub GrantObject(ByVal List As SC_FrmSelectRoles, ByVal Role As Long, ByVal AppObject As Long)
-        If CInt(F.Scalar("SELECT COUNT(*) FROM SC_Fix_AppObject WHERE RowID = " & AppObject)) = 0 Then
-            F.Scalar("SET IDENTITY_INSERT SC_Fix_Systems ON; INSERT INTO SC_Fix_Systems (RowID, RowName) VALUES (60, N'امنیت'); SET IDENTITY_INSERT SC_Fix_Systems OFF; " &
-                     "SET IDENTITY_INSERT SC_Fix_AppObjectType ON; INSERT INTO SC_Fix_AppObjectType (RowID, SC_Fix_Systems_ID, RowName) VALUES (21, 60, N'افزودن'); SET IDENTITY_INSERT SC_Fix_AppObjectType OFF; " &
-                     "SET IDENTITY_INSERT SC_Fix_AppObject ON; INSERT INTO SC_Fix_AppObject (RowID, SC_Fix_AppObjectType_ID, RowName) VALUES (" & AppObject & ", 21, N'افزودن کاربر'); SET IDENTITY_INSERT SC_Fix_AppObject OFF")
-        End If
+    Private Shared Sub GrantObject(ByVal List As SC_FrmSelectRoles, ByVal Role As Long, ByVal System As Long, ByVal AppObject As Long)
         Using dlg As New Dialogs(Main)
             PickRow(List.GridEX1, "RowID", Role)
             Click(List.btnRolesFix_AppObject)
             Dim frm = Assert.Single(OpenForms(Of SC_FrmSelectRolesFix_AppObject)())
+            frm.cboSC_Fix_Systems.SelectedIndex = frm.cboSC_Fix_Systems.FindStringExact(CStr(F.Scalar("SELECT RowName FROM SC_Fix_Systems WHERE RowID = " & System)))
+            frm.cboFix_AppObjectType.SelectedIndex = frm.cboFix_AppObjectType.FindStringExact(CStr(F.Scalar("SELECT RowName FROM SC_Fix_AppObjectType WHERE RowID = " & AppObject \ 1000)))
+            Application.DoEvents()
+            Assert.Equal(CInt(F.Scalar("SELECT COUNT(*) FROM SC_Fix_AppObject WHERE SC_Fix_AppObjectType_ID = " & AppObject \ 1000)), frm.GridEX1.RowCount)
             PickRow(frm.GridEX1, "RowID", AppObject)
             frm.btnAdd.PerformClick()
             Application.DoEvents()
@@ -390,7 +388,7 @@ Public Class SecurityJobTests
         Dim roles = OpenMenu(Of SC_FrmSelectRoles)(600101)
         Dim role = NewRole(roles, "User keepers")
         Assert.Equal({"توجه: عملیات با موفقیت انجام شد"}, GrantMenus(roles, role, 60, 600100))
-        GrantObject(roles, role, 21001)
+        GrantObject(roles, role, 60, 21001)
         roles.Close()
         Dim list = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
         Assert.Empty(NewUser(list, "Mina Sadeghi", "mina", "pw", "pw"))
