@@ -92,7 +92,7 @@ Partial Public Class GN_FrmMainERP
     End Sub
 
     ''' <summary>
-    ''' This handler has no Handles clause, so it runs only if it is attached with AddHandler. Each
+    ''' btnTest is hidden (Visible False in the designer), so only a click raised in code runs this. Each
     ''' call creates a new window and shows it modelessly, so repeated clicks open several
     ''' independent copies.
     ''' </summary>
