@@ -329,6 +329,13 @@ INSERT INTO GN_Fix_PersonType (RowID, RowName) VALUES (6, N'واسطه های ف
 SET IDENTITY_INSERT GN_Fix_PersonType OFF
 GO
 
+-- The fixed reports (menu 800): one row for each number of GN_Fix_Report.FixedReports of the main
+-- program, whose layout GN_Fix_Report.Print_AC_Doc_1 loads by that number.
+SET IDENTITY_INSERT GN_Fix_Report ON
+INSERT INTO GN_Fix_Report (RowID, RowName) VALUES (1, N'سند حسابداری معمولی')
+SET IDENTITY_INSERT GN_Fix_Report OFF
+GO
+
 SET IDENTITY_INSERT GN_Fix_Systems ON
 INSERT INTO GN_Fix_Systems (RowID, RowName) VALUES (1, N'حسابداری')
 INSERT INTO GN_Fix_Systems (RowID, RowName) VALUES (2, N'خزانه داری')

@@ -44,6 +44,7 @@ CREATE TABLE AC_DocH (
     GN_Fix_Systems_ID bigint NULL,
     DocNo bigint NULL,
     FDate nvarchar(10) NULL,
+    IsLocked bit NOT NULL DEFAULT 0,
     Fixed bit NOT NULL DEFAULT 0,
     FixedBy bigint NULL,
     AC_AcceptDocHRowID_Last bigint NULL,
@@ -1674,7 +1675,7 @@ GO
 
 CREATE TABLE HO_OrganizationChartPath (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    HO_OrganizationChart_ID bigint NULL REFERENCES HO_OrganizationChart (RowID),
+    HO_OrganizationChart_ID bigint NULL REFERENCES HO_OrganizationChart (RowID) ON DELETE CASCADE,
     RowLevel int NULL,
     HO_OrganizationChart_ID_RowLevel bigint NULL,
     UniqueIdentifierValue uniqueidentifier NULL DEFAULT NEWID()
@@ -3866,7 +3867,9 @@ CREATE TABLE _WelmeviaUcSelectOtherReports (
     RowName nvarchar(400) NULL,
     Des nvarchar(400) NULL,
     ReportFile varbinary(max) NULL,
-    ReportData varbinary(max) NULL
+    ReportData varbinary(max) NULL,
+    IsSys bit NULL,
+    SysID bigint NULL
 )
 GO
 

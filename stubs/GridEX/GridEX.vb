@@ -100,6 +100,8 @@ Namespace Janus.Windows.GridEX
                 End If
                 Dim table As DataTable = If(TypeOf list Is DataView, DirectCast(list, DataView).Table, TryCast(list, DataTable))
                 If table IsNot Nothing Then RootTable_.FitTo(table)
+                ' unbound first: Mono's grid would move to the old position in a shorter new list
+                Grid.DataSource = Nothing
                 Binding.DataSource = list
                 Rebind()
             End Set
