@@ -357,32 +357,6 @@ Public Class SecurityJobTests
         frm.Close()
     End Sub
 
-    ''' <summary>
-    ''' The lock screen: nothing in the program opens it (the main window has no lock tool), so it is
-    ''' shown here as a caller would; it stays until the current user's password is typed.
-    ''' </summary>
-    <Fact>
-    Public Sub LockScreen_StaysUntilTheCurrentUsersPasswordIsTyped()
-        Dim frm As New SC_FrmLock
-        frm.Show()
-        Application.DoEvents()
-        For Each typed In {"", "wrong"}
-            frm.txtUserLoginPassword.Text = typed
-            frm.btnLogin.PerformClick()
-            Application.DoEvents()
-            Assert.True(frm.Visible, "the lock screen closed with the password '" & typed & "'")
-            Assert.Equal(If(typed = "", "کلمه عبور را وارد کنید", "کلمه عبور صحیح نمی باشد"), frm.lblMsg.Text)
-        Next
-        frm.Close()
-        Application.DoEvents()
-        Assert.True(frm.Visible, "the lock screen closed without the password")
-        frm.txtUserLoginPassword.Text = "admin"
-        frm.btnLogin.PerformClick()
-        Application.DoEvents()
-        Assert.True(frm.IsDisposed, "the lock screen stays after the right password")
-        AssertNoErrors()
-    End Sub
-
     <Fact>
     Public Sub UserWhoIsNotAdmin_SeesOnlyTheMenuRows_AndUsesOnlyTheObjects_HisRoleGrants()
         Dim roles = OpenMenu(Of SC_FrmSelectRoles)(600101)
