@@ -297,7 +297,7 @@ GO
 
 SET IDENTITY_INSERT CM_Fix_GoodType1 ON
 INSERT INTO CM_Fix_GoodType1 (RowID, RowName, Caption) VALUES (1, N'Commodity', N'Commodity')
-INSERT INTO CM_Fix_GoodType1 (RowID, RowName, Caption) VALUES (2, N'فرآورده', N'فرآورده')
+INSERT INTO CM_Fix_GoodType1 (RowID, RowName, Caption) VALUES (2, N'مجموعه_کالا', N'مجموعه_کالا')
 SET IDENTITY_INSERT CM_Fix_GoodType1 OFF
 GO
 

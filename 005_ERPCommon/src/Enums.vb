@@ -615,8 +615,8 @@ Public Module Enums
 
     Public Enum CM_Fix_GoodType1
         Commodity = 1
+        فرآورده = 1
         Product = 2
-        فرآورده = 2
         مجموعه_کالا = 2
     End Enum
 

@@ -538,4 +538,146 @@ Public Class CommodityJobTests
             list.Close()
         End Using
     End Sub
+    ''' <summary>A good of the second type (a set of goods); the screen puts in the unit "عدد" that its checks ask for.</summary>
+    Private Shared Function NewProduct(ByVal Name As String, ByVal Coding As String, ByVal Barcode As String) As Long
+        Return Saved(New CM_FrmNewGood,
+                     Sub(f)
+                         f.cboCM_Fix_GoodType1.SelectedIndex = 1
+                         f.txtRowName.Text = Name
+                         SetBarcode(f, Coding, Barcode)
+                     End Sub, "CM_Good", "RowName = N'" & Name & "'")
+    End Function
+
+    ''' <summary>Adds a component on the good screen's components tab: picks the good in its selector, then the unit and quantity.</summary>
+    Private Shared Sub AddComponent(ByVal Dlg As Dialogs, ByVal Frm As CM_FrmNewGood, ByVal Good As Long, ByVal Unit As Long, ByVal Quantity As String)
+        Modal(Of CM_FrmNewGoodComponents)(Dlg, AddressOf Frm.btnAdd_CM_GoodComponents.PerformClick,
+                                          Sub(c)
+                                              Modal(Of CM_FrmReturnGood)(Dlg, AddressOf c.btnSelect_CM_Good.PerformClick,
+                                                                         Sub(sel)
+                                                                             sel.ucWhere1.btnSearch.PerformClick()
+                                                                             Application.DoEvents()
+                                                                             PickRow(sel.GridEX1, "RowID", Good)
+                                                                             sel.btnSelect.PerformClick()
+                                                                         End Sub)
+                                              c.ucfCM_MeasureUnit.ID = Unit
+                                              c.txtComponentQuantity.Text = Quantity
+                                              c.btnSaveAndClose.PerformClick()
+                                          End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Product_ComponentsTab_AddsAComponent_AndRefusesItTwiceOrWithoutAQuantity()
+        Using dlg As New Dialogs(Main)
+            Saved(New CM_FrmNewCodingSystems, Sub(f) f.txtRowName.Text = "Set code", "CM_CodingSystems", "1=1")
+            Dim group = NewGroup("Numbers")
+            Dim piece = NewUnit(group, "عدد")
+            Dim screw = NewGood("Screw", piece, piece, "Set code", "6260500")
+            Dim kit = NewProduct("Tool kit", "Set code", "6260501")
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(piece, CLng(F.Scalar("SELECT CM_MeasureUnit_ID_Main FROM CM_Good WHERE RowID = " & kit)))
+
+            Dim list = OpenList(Of CM_FrmSelectGood)(201106)
+            PickRow(list.GridEX1, "RowName", "Tool kit")
+            Dim frm = Clicked(Of CM_FrmNewGood)(list.UcGridToolBar1.btnEdit)
+            Assert.True(frm.TabItem_CM_GoodComponents.Visible AndAlso Not frm.TabItem_CM_GoodMeasureUnits.Visible)
+            frm.TabControl1.SelectedTab = frm.TabItem_CM_GoodComponents
+            AddComponent(dlg, frm, screw, piece, "12")
+            AssertNoErrors()
+            Assert.Empty(dlg.Shown)
+            Dim row = F.Rows("SELECT CM_Good_ID_Component, CM_MeasureUnit_ID, ComponentQuantity FROM CM_GoodComponents WHERE CM_Good_ID = " & kit).Rows(0)
+            Assert.Equal({screw, piece}, {CLng(row(0)), CLng(row(1))})
+            Assert.Equal(12D, CDec(row(2)))
+            Assert.Equal(1, frm.GridEX_CM_GoodComponents.RowCount)
+
+            AddComponent(dlg, frm, screw, piece, "3")
+            AddComponent(dlg, frm, screw, piece, "0")
+            Assert.Equal({"خطا: کالای انتخاب شده تکراری می باشد", "خطا: مقدار صحیح نمی باشد"}, dlg.Shown)
+            Assert.Equal(1L, Count("CM_GoodComponents", "CM_Good_ID = " & kit))
+
+            ' The kit with its component is saved again.
+            dlg.Shown.Clear()
+            frm.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            Assert.True(frm.IsDisposed, "the good screen stays open")
+            list.Close()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub ListToolbar_SetsSelectedRowsInactiveAndActive_AndTheActiveFilterFollows()
+        Using dlg As New Dialogs(Main)
+            Dim colour = NewGroup("Colour")
+            Dim shape = NewGroup("Shape")
+            Dim list = OpenList(Of CM_FrmSelectMeasureGroup)(201100)
+            Try
+                Assert.Equal(0, list.cboIsActive_CM_MeasureGroup.SelectedIndex)
+                PickRow(list.GridEX1, "RowID", colour)
+                list.btnUpdate_IsActive_2.RaiseClick()
+                Application.DoEvents()
+                AssertNoErrors()
+                Assert.Equal({"تغییر وضعیت فعال: آیا از غیر فعال کردن رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد بروزرسانی گردید "}, dlg.Shown)
+                Assert.False(CBool(F.Scalar("SELECT IsActive FROM CM_MeasureGroup WHERE RowID = " & colour)))
+                Assert.True(CBool(F.Scalar("SELECT IsActive FROM CM_MeasureGroup WHERE RowID = " & shape)))
+                Assert.DoesNotContain("Colour", ListValues(list.GridEX1, "RowName"))
+
+                ' The filter: 1 inactive rows, 2 all of them.
+                list.cboIsActive_CM_MeasureGroup.SelectedIndex = 1
+                Application.DoEvents()
+                Assert.Equal({"Colour"}, ListValues(list.GridEX1, "RowName").ToArray())
+                list.cboIsActive_CM_MeasureGroup.SelectedIndex = 2
+                Application.DoEvents()
+                Assert.Contains("Colour", ListValues(list.GridEX1, "RowName"))
+                Assert.Contains("Shape", ListValues(list.GridEX1, "RowName"))
+
+                PickRow(list.GridEX1, "RowID", colour)
+                list.btnUpdate_IsActive_1.RaiseClick()
+                Application.DoEvents()
+                Assert.True(CBool(F.Scalar("SELECT IsActive FROM CM_MeasureGroup WHERE RowID = " & colour)))
+                list.cboIsActive_CM_MeasureGroup.SelectedIndex = 1
+                Application.DoEvents()
+                Assert.DoesNotContain("Colour", ListValues(list.GridEX1, "RowName"))
+            Finally
+                list.cboIsActive_CM_MeasureGroup.SelectedIndex = 0
+                list.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GoodCategory_CopiedUnderOneParentIsPastedUnderAnother_WithItsSubCategories()
+        Using dlg As New Dialogs(Main)
+            Dim office = NewCategory(-1, "81", "Office")
+            Dim pens = NewCategory(office, "1", "Pens")
+            NewCategory(pens, "2", "Ink pens")
+            Dim school = NewCategory(-1, "82", "School")
+            Dim list = OpenList(Of CM_FrmSelectGoodCategory)(201104)
+            Try
+                PickRow(list.GridEX1, "RowID", office)
+                ClickButtonCell(list.GridEX1, "btnViewDetails2")
+                PickRow(list.GridEX1, "RowID", pens)
+                list.btnCopy.RaiseClick()
+                list.btnDrillBack.RaiseClick()
+                Application.DoEvents()
+                PickRow(list.GridEX1, "RowID", school)
+                ClickButtonCell(list.GridEX1, "btnViewDetails2")
+                list.btnPaste.RaiseClick()
+                Application.DoEvents()
+                AssertNoErrors()
+                Assert.Empty(dlg.Shown)
+
+                Dim copy = CLng(F.Scalar("SELECT RowID FROM CM_GoodCategory WHERE RowName = N'Pens' AND CM_GoodCategory_ID = " & school))
+                Assert.Equal("82-1", F.Scalar("SELECT FullRowCode FROM CM_GoodCategory WHERE RowID = " & copy))
+                Assert.Equal("82-1-2", F.Scalar("SELECT FullRowCode FROM CM_GoodCategory WHERE RowName = N'Ink pens' AND CM_GoodCategory_ID = " & copy))
+                Assert.Equal(1L, Count("CM_GoodCategory", "RowName = N'Pens' AND CM_GoodCategory_ID = " & office))
+                Assert.Equal({"Pens"}, ListValues(list.GridEX1, "RowName").ToArray())
+
+                ' Pasted again under the same parent, the copy with its code already there is skipped.
+                list.btnPaste.RaiseClick()
+                Application.DoEvents()
+                Assert.Equal(1L, Count("CM_GoodCategory", "RowName = N'Pens' AND CM_GoodCategory_ID = " & school))
+            Finally
+                list.Close()
+            End Try
+        End Using
+    End Sub
 End Class

@@ -310,6 +310,65 @@ Public Class GeneralJobTests
             ERP_WinFormApp.My.Settings.Save()
         End Try
     End Sub
+    <Fact>
+    Public Sub PersonList_BatchAccountingHeadings_GivesEachSelectedPersonTheChosenAccounts()
+        ' The person category's account types are fixed rows that FixedRows.sql does not hold yet,
+        ' and the account tree is typed in the accounting module (not licensed here): both inserted.
+        For i = 1 To 2
+            F.Scalar("INSERT INTO AC_Fix_AutoDocAccountType (AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (" & CLng(Enums.AC_Fix_AutoDocAccountTypeCategory.Person) & ")")
+        Next
+        Dim types = F.Rows("SELECT RowID FROM AC_Fix_AutoDocAccountType WHERE AC_Fix_AutoDocAccountTypeCategory_ID = " & CLng(Enums.AC_Fix_AutoDocAccountTypeCategory.Person)).Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray()
+        Dim uid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree(tr, cn).Insert_(-1, -1, "91", "Debtors", "", uid)))
+        Dim account = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", uid))
+
+        Using dlg As New Dialogs(Main)
+            Dim list = Menu(Of GN_FrmSelectPerson)(900)
+            NewPerson(list, "8601", "Omid", "Rostami")
+            NewPerson(list, "8602", "Leila", "Navabi")
+            Dim persons = {IdOf("GN_Person", "RowCode = '8601'"), IdOf("GN_Person", "RowCode = '8602'")}
+            SelectRow(list.GridEX1, persons(0))
+            Dim first = list.GridEX1.CurrentRow.RowIndex
+            SelectRow(list.GridEX1, persons(1))
+            list.GridEX1.SelectedItems.Add(first)
+
+            Dim rowsShown = -1
+            dlg.Screens(GetType(AC_FrmBatchUpdateAccountTree_ForOtherParts)) =
+                Sub(f)
+                    Dim frm = CType(f, AC_FrmBatchUpdateAccountTree_ForOtherParts)
+                    Dim grid = frm.AC_ucAccountTreeForOtherParts1.GridEX1
+                    rowsShown = grid.RowCount
+                    ' Each type row gets the account as the last-level account selector returns it.
+                    For r = 0 To grid.RowCount - 1
+                        Dim row = grid.GetRow(r)
+                        row.BeginEdit()
+                        row.Cells("AC_AccountTree_ID").Value = account
+                        row.EndEdit()
+                    Next
+                    frm.btnSaveAndClose.PerformClick()
+                    Application.DoEvents()
+                    frm.Close()
+                End Sub
+            list.btnBatchUpdateAccountTree_ForOtherParts.RaiseClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Screens)
+            AssertNoErrors()
+            Assert.Equal(types.Length, rowsShown)
+            Assert.Equal({"توجه: تعداد 2 رکورد با موفقیت بروزرسانی گردید "}, dlg.Shown)
+            For Each person In persons
+                Dim saved = F.Rows("SELECT AC_Fix_AutoDocAccountType_ID, AC_AccountTree_ID FROM AC_AccountTree_ForOtherParts WHERE OtherParts_RowID = " & person & " ORDER BY AC_Fix_AutoDocAccountType_ID")
+                Assert.Equal(types, saved.Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray())
+                Assert.All(saved.Rows.Cast(Of DataRow)(), Sub(r) Assert.Equal(account, CLng(r(1))))
+            Next
+
+            ' With no row selected the button opens nothing.
+            list.GridEX1.SelectedItems.Clear()
+            list.btnBatchUpdateAccountTree_ForOtherParts.RaiseClick()
+            Application.DoEvents()
+            Assert.Empty(OpenForms(Of AC_FrmBatchUpdateAccountTree_ForOtherParts)())
+            list.Close()
+        End Using
+    End Sub
 #End Region
 
 #Region "Rules"
