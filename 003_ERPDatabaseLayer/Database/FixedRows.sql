@@ -1565,3 +1565,14 @@ INSERT INTO SC_Fix_AppObject (RowID, SC_Fix_AppObjectType_ID, RowName) VALUES (7
 INSERT INTO SC_Fix_AppObject (RowID, SC_Fix_AppObjectType_ID, RowName) VALUES (73004, 73, N'پرسنل متصدی پست - حذف')
 SET IDENTITY_INSERT SC_Fix_AppObject OFF
 GO
+
+-- Posting-account types per category (AC_ucAccountTreeForOtherParts lists a category's rows); the
+-- treasury postings (AC_AutoDoc.8.vb) read them as GN_Fix_AC_AccountTreeType: a person's payable (1)
+-- and receivable (2) accounts, a bank account's (3), a coffer's (4).
+SET IDENTITY_INSERT AC_Fix_AutoDocAccountType ON
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (1, 14)
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (2, 14)
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (3, 26)
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (4, 4)
+SET IDENTITY_INSERT AC_Fix_AutoDocAccountType OFF
+GO

@@ -312,12 +312,10 @@ Public Class GeneralJobTests
     End Sub
     <Fact>
     Public Sub PersonList_BatchAccountingHeadings_GivesEachSelectedPersonTheChosenAccounts()
-        ' The person category's account types are fixed rows that FixedRows.sql does not hold yet,
-        ' and the account tree is typed in the accounting module (not licensed here): both inserted.
-        For i = 1 To 2
-            F.Scalar("INSERT INTO AC_Fix_AutoDocAccountType (AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (" & CLng(Enums.AC_Fix_AutoDocAccountTypeCategory.Person) & ")")
-        Next
+        ' The person category's account types are fixed rows (payable, receivable); the account tree
+        ' is typed in the accounting module (not licensed here), so the account is inserted.
         Dim types = F.Rows("SELECT RowID FROM AC_Fix_AutoDocAccountType WHERE AC_Fix_AutoDocAccountTypeCategory_ID = " & CLng(Enums.AC_Fix_AutoDocAccountTypeCategory.Person)).Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray()
+        Assert.Equal({CLng(Enums.GN_Fix_AC_AccountTreeType.AccountPayable), CLng(Enums.GN_Fix_AC_AccountTreeType.AccountsReceivable)}, types)
         Dim uid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
         F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree(tr, cn).Insert_(-1, -1, "91", "Debtors", "", uid)))
         Dim account = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", uid))
@@ -338,12 +336,19 @@ Public Class GeneralJobTests
                     Dim frm = CType(f, AC_FrmBatchUpdateAccountTree_ForOtherParts)
                     Dim grid = frm.AC_ucAccountTreeForOtherParts1.GridEX1
                     rowsShown = grid.RowCount
-                    ' Each type row gets the account as the last-level account selector returns it.
+                    ' Each type row gets its account through the row's chooser button and the
+                    ' last-level account selector it opens.
                     For r = 0 To grid.RowCount - 1
-                        Dim row = grid.GetRow(r)
-                        row.BeginEdit()
-                        row.Cells("AC_AccountTree_ID").Value = account
-                        row.EndEdit()
+                        grid.MoveTo(r)
+                        dlg.Screens(GetType(AC_FrmReturnAccountLastLevel)) =
+                            Sub(s)
+                                Dim sel = CType(s, AC_FrmReturnAccountLastLevel)
+                                sel.txtSearch.Text = "91"
+                                SelectRow(sel.GridEX1, account)
+                                sel.btnSelect.PerformClick()
+                            End Sub
+                        ClickCell(grid, "btnAC_AccountTree_ID")
+                        Assert.Equal("91", grid.GetRow(r).Cells("AC_AccountTree_ID_C").Value)
                     Next
                     frm.btnSaveAndClose.PerformClick()
                     Application.DoEvents()
