@@ -19,21 +19,6 @@ Public Class CommodityJobTests
         Errors.Clear()
     End Sub
 
-    ''' <summary>Opens the list screen of a menu code as the menu tree does.</summary>
-    Private Shared Function OpenList(Of T As Form)(ByVal Code As Long) As T
-        ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(Code)
-        Application.DoEvents()
-        Return OpenForms(Of T)().Last()
-    End Function
-
-    ''' <summary>The entry screen that the list's toolbar button opened.</summary>
-    Private Shared Function Clicked(Of T As Form)(ByVal Button As DevComponents.DotNetBar.ButtonItem) As T
-        Dim before = OpenForms(Of T)()
-        Button.RaiseClick()
-        Application.DoEvents()
-        Return Assert.Single(OpenForms(Of T)().Except(before))
-    End Function
-
     ''' <summary>
     ''' Clicks a button that shows an entry screen with ShowDialog, and fills that screen with Fill
     ''' while it is up; closes it if Fill leaves it open (a check refused the input).
@@ -47,22 +32,6 @@ Public Class CommodityJobTests
         Click()
         Application.DoEvents()
         Assert.False(Dlg.Screens.ContainsKey(GetType(T)), GetType(T).Name & " was not shown")
-    End Sub
-
-    ''' <summary>Clicks a row of a list, as a user does before Edit or Delete.</summary>
-    Private Shared Sub PickRow(ByVal Grid As Janus.Windows.GridEX.GridEX, ByVal Column As String, ByVal Value As Object)
-        Assert.True(Grid.Find(Grid.CurrentTable.Columns(Column), Janus.Windows.GridEX.ConditionOperator.Equal, Value, -1, 1), Value & " is not in the list")
-        Grid.SelectedItems.Clear()
-        Grid.SelectedItems.Add(Grid.CurrentRow.RowIndex)
-    End Sub
-
-    ''' <summary>Clicks the button cell of a column in the current row of a list, as a user does.</summary>
-    Private Shared Sub ClickButtonCell(ByVal Grid As Janus.Windows.GridEX.GridEX, ByVal Key As String)
-        Dim inner = Grid.Controls.OfType(Of DataGridView)().Single()
-        Dim col = inner.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) TypeOf c Is DataGridViewButtonColumn AndAlso CType(c.Tag, Janus.Windows.GridEX.GridEXColumn).Key = Key)
-        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-            Invoke(inner, {New DataGridViewCellEventArgs(col.Index, Grid.CurrentRow.RowIndex)})
-        Application.DoEvents()
     End Sub
 
     Private Shared Function ListValues(ByVal Grid As Janus.Windows.GridEX.GridEX, ByVal Column As String) As List(Of String)
@@ -142,8 +111,8 @@ Public Class CommodityJobTests
     <Fact>
     Public Sub MeasureGroup_NewEditDelete_FromTheMenu()
         Using dlg As New Dialogs(Main)
-            Dim list = OpenList(Of CM_FrmSelectMeasureGroup)(201100)
-            Dim frm = Clicked(Of CM_FrmNewMeasureGroup)(list.UcGridToolBar1.btnNew)
+            Dim list = OpenMenu(Of CM_FrmSelectMeasureGroup)(201100)
+            Dim frm = OpenedBy(Of CM_FrmNewMeasureGroup)(list.UcGridToolBar1.btnNew)
             frm.txtRowName.Text = "Weight"
             frm.txtRowDesc.Text = "mass"
             frm.btnSaveAndClose.PerformClick()
@@ -151,8 +120,8 @@ Public Class CommodityJobTests
             Assert.Empty(dlg.Shown)
             Assert.Contains("Weight", ListValues(list.GridEX1, "RowName"))
 
-            PickRow(list.GridEX1, "RowName", "Weight")
-            frm = Clicked(Of CM_FrmNewMeasureGroup)(list.UcGridToolBar1.btnEdit)
+            SelectRow(list.GridEX1, "RowName", "Weight")
+            frm = OpenedBy(Of CM_FrmNewMeasureGroup)(list.UcGridToolBar1.btnEdit)
             Assert.Equal("Weight", frm.txtRowName.Text)
             frm.txtRowName.Text = "Mass"
             frm.btnSaveAndClose.PerformClick()
@@ -160,7 +129,7 @@ Public Class CommodityJobTests
             Assert.Empty(dlg.Shown)
             Assert.Equal(1L, Count("CM_MeasureGroup", "RowName = N'Mass' AND RowDesc = N'mass'"))
 
-            PickRow(list.GridEX1, "RowName", "Mass")
+            SelectRow(list.GridEX1, "RowName", "Mass")
             list.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             AssertNoErrors()
@@ -174,8 +143,8 @@ Public Class CommodityJobTests
     Public Sub MeasureUnit_NewEditDelete_FromTheMenu()
         Using dlg As New Dialogs(Main)
             Dim group = NewGroup("Length")
-            Dim list = OpenList(Of CM_FrmSelectMeasureUnit)(201101)
-            Dim frm = Clicked(Of CM_FrmNewMeasureUnit)(list.UcGridToolBar1.btnNew)
+            Dim list = OpenMenu(Of CM_FrmSelectMeasureUnit)(201101)
+            Dim frm = OpenedBy(Of CM_FrmNewMeasureUnit)(list.UcGridToolBar1.btnNew)
             frm.ucfCM_MeasureGroup.ID = group
             frm.txtRowName.Text = "Metre"
             frm.btnSaveAndClose.PerformClick()
@@ -184,8 +153,8 @@ Public Class CommodityJobTests
             Assert.Equal(group, CLng(F.Scalar("SELECT CM_MeasureGroup_ID FROM CM_MeasureUnit WHERE RowName = N'Metre'")))
             Assert.Contains("Metre", ListValues(list.GridEX1, "RowName"))
 
-            PickRow(list.GridEX1, "RowName", "Metre")
-            frm = Clicked(Of CM_FrmNewMeasureUnit)(list.UcGridToolBar1.btnEdit)
+            SelectRow(list.GridEX1, "RowName", "Metre")
+            frm = OpenedBy(Of CM_FrmNewMeasureUnit)(list.UcGridToolBar1.btnEdit)
             Assert.Equal(group, CLng(frm.ucfCM_MeasureGroup.ReturnId))
             frm.txtRowName.Text = "Meter"
             frm.btnSaveAndClose.PerformClick()
@@ -193,7 +162,7 @@ Public Class CommodityJobTests
             Assert.Empty(dlg.Shown)
             Assert.Contains("Meter", ListValues(list.GridEX1, "RowName"))
 
-            PickRow(list.GridEX1, "RowName", "Meter")
+            SelectRow(list.GridEX1, "RowName", "Meter")
             list.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             AssertNoErrors()
@@ -208,8 +177,8 @@ Public Class CommodityJobTests
             Dim group = NewGroup("Weight units")
             Dim kg = NewUnit(group, "Kilogram")
             Dim g = NewUnit(group, "Gram")
-            Dim list = OpenList(Of CM_FrmSelectMeasureConvert)(201102)
-            Dim frm = Clicked(Of CM_FrmNewMeasureConvert)(list.UcGridToolBar1.btnNew)
+            Dim list = OpenMenu(Of CM_FrmSelectMeasureConvert)(201102)
+            Dim frm = OpenedBy(Of CM_FrmNewMeasureConvert)(list.UcGridToolBar1.btnNew)
             frm.ucfCM_MeasureGroup.ID = group
             frm.ucfCM_MeasureUnit_1.ID = kg
             frm.ucfCM_MeasureUnit_2.ID = g
@@ -228,28 +197,28 @@ Public Class CommodityJobTests
     <Fact>
     Public Sub CodingSystem_NewEditDelete_AndMadeTheDefault()
         Using dlg As New Dialogs(Main)
-            Dim list = OpenList(Of CM_FrmSelectCodingSystems)(201103)
+            Dim list = OpenMenu(Of CM_FrmSelectCodingSystems)(201103)
             For Each name In {"EAN", "Shop code"}
-                Dim frm = Clicked(Of CM_FrmNewCodingSystems)(list.UcGridToolBar1.btnNew)
+                Dim frm = OpenedBy(Of CM_FrmNewCodingSystems)(list.UcGridToolBar1.btnNew)
                 frm.txtRowName.Text = name
                 frm.btnSaveAndClose.PerformClick()
                 Application.DoEvents()
             Next
             Assert.Empty(dlg.Shown)
-            PickRow(list.GridEX1, "RowName", "Shop code")
-            Dim edit = Clicked(Of CM_FrmNewCodingSystems)(list.UcGridToolBar1.btnEdit)
+            SelectRow(list.GridEX1, "RowName", "Shop code")
+            Dim edit = OpenedBy(Of CM_FrmNewCodingSystems)(list.UcGridToolBar1.btnEdit)
             edit.txtRowName.Text = "Store code"
             edit.btnSaveAndClose.PerformClick()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
 
-            PickRow(list.GridEX1, "RowName", "Store code")
+            SelectRow(list.GridEX1, "RowName", "Store code")
             list.btnUpdateIsDefault.RaiseClick()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal("Store code", F.Scalar("SELECT RowName FROM CM_CodingSystems WHERE IsDefault = 1"))
 
-            PickRow(list.GridEX1, "RowName", "Store code")
+            SelectRow(list.GridEX1, "RowName", "Store code")
             list.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             Assert.Equal(0L, Count("CM_CodingSystems", "RowName = N'Store code'"))
@@ -262,7 +231,7 @@ Public Class CommodityJobTests
     <Fact>
     Public Sub GoodCategory_NewUnderANodeOfTheTree_ShowsInTheTreeWithItsFullCode()
         Using dlg As New Dialogs(Main)
-            Dim list = OpenList(Of CM_FrmSelectGoodCategory)(201104)
+            Dim list = OpenMenu(Of CM_FrmSelectGoodCategory)(201104)
             Modal(Of CM_FrmNewGoodCategory)(dlg, AddressOf list.UcGridToolBar1.btnNew.RaiseClick,
                                             Sub(frm)
                                                 frm.txtRowCode.Text = "1"
@@ -273,7 +242,7 @@ Public Class CommodityJobTests
             Assert.Contains("Food", ListValues(list.GridEX1, "RowName"))
             list.Close()
 
-            Dim tree = OpenList(Of CM_FrmGoodCategoryTree)(201105)
+            Dim tree = OpenMenu(Of CM_FrmGoodCategoryTree)(201105)
             tree.TreeView1.SelectedNode = AllNodes(tree.TreeView1.Nodes).Single(Function(n) n.Text = "Food")
             tree.btnShowAccountTreeForm.RaiseClick()
             Application.DoEvents()
@@ -307,8 +276,8 @@ Public Class CommodityJobTests
             Dim unit = NewUnit(NewGroup("Count"), "Piece")
             Dim category = NewCategory(-1, "7", "Tools")
 
-            Dim list = OpenList(Of CM_FrmSelectGood)(201106)
-            Dim frm = Clicked(Of CM_FrmNewGood)(list.UcGridToolBar1.btnNew)
+            Dim list = OpenMenu(Of CM_FrmSelectGood)(201106)
+            Dim frm = OpenedBy(Of CM_FrmNewGood)(list.UcGridToolBar1.btnNew)
             frm.cboCM_Fix_GoodType1.SelectedIndex = 0
             frm.txtRowName.Text = "Hammer"
             frm.ucfCM_GoodCategory.ID = category
@@ -328,8 +297,8 @@ Public Class CommodityJobTests
             Assert.Equal("6260001", F.Scalar("SELECT Barcode FROM CM_GoodCodes WHERE CM_Good_ID = " & CLng(good("RowID"))))
             Assert.Contains("Hammer", ListValues(list.GridEX1, "RowName"))
 
-            PickRow(list.GridEX1, "RowName", "Hammer")
-            frm = Clicked(Of CM_FrmNewGood)(list.UcGridToolBar1.btnEdit)
+            SelectRow(list.GridEX1, "RowName", "Hammer")
+            frm = OpenedBy(Of CM_FrmNewGood)(list.UcGridToolBar1.btnEdit)
             Assert.Equal(category, CLng(frm.ucfCM_GoodCategory.ReturnId))
             frm.txtRowName.Text = "Claw hammer"
             SetBarcode(frm, "Barcode", "6260002")
@@ -339,7 +308,7 @@ Public Class CommodityJobTests
             Assert.Equal("6260002", F.Scalar("SELECT Barcode FROM CM_GoodCodes WHERE CM_Good_ID = " & CLng(good("RowID"))))
             Assert.Equal("Claw hammer", F.Scalar("SELECT RowName FROM CM_Good WHERE RowID = " & CLng(good("RowID"))))
 
-            PickRow(list.GridEX1, "RowName", "Claw hammer")
+            SelectRow(list.GridEX1, "RowName", "Claw hammer")
             list.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             AssertNoErrors()
@@ -360,9 +329,9 @@ Public Class CommodityJobTests
             NewConvert(group, box, can, "24")
             Dim good = NewGood("Cola", can, can, "Tab code", "6260100")
 
-            Dim list = OpenList(Of CM_FrmSelectGood)(201106)
-            PickRow(list.GridEX1, "RowName", "Cola")
-            Dim frm = Clicked(Of CM_FrmNewGood)(list.UcGridToolBar1.btnEdit)
+            Dim list = OpenMenu(Of CM_FrmSelectGood)(201106)
+            SelectRow(list.GridEX1, "RowName", "Cola")
+            Dim frm = OpenedBy(Of CM_FrmNewGood)(list.UcGridToolBar1.btnEdit)
             Assert.True(frm.TabItem_CM_GoodMeasureUnits.Visible)
             frm.TabControl1.SelectedTab = frm.TabItem_CM_GoodMeasureUnits
             For Each unit In {box, crate}
@@ -389,9 +358,9 @@ Public Class CommodityJobTests
             Dim unit = NewUnit(NewGroup("Sets"), "Set")
             Dim good = NewGood("Drill", unit, unit, "Tech code", "6260400")
 
-            Dim list = OpenList(Of CM_FrmSelectGood)(201106)
-            PickRow(list.GridEX1, "RowName", "Drill")
-            Dim frm = Clicked(Of CM_FrmNewGood)(list.UcGridToolBar1.btnEdit)
+            Dim list = OpenMenu(Of CM_FrmSelectGood)(201106)
+            SelectRow(list.GridEX1, "RowName", "Drill")
+            Dim frm = OpenedBy(Of CM_FrmNewGood)(list.UcGridToolBar1.btnEdit)
             frm.TabControl1.SelectedTab = frm.TabItem_CM_GoodTechnicalNoH
             For Each i In {1, 2}
                 Modal(Of CM_FrmNewGoodTechnicalNoH)(dlg, AddressOf frm.btnAdd_CM_GoodTechnicalNoH.PerformClick,
@@ -414,10 +383,10 @@ Public Class CommodityJobTests
         Using dlg As New Dialogs(Main)
             NewUnit(NewGroup("Time"), "Second")
             NewUnit(NewGroup("Heat"), "Joule")
-            Dim list = OpenList(Of CM_FrmSelectMeasureGroup)(201100)
-            PickRow(list.GridEX1, "RowName", "Time")
+            Dim list = OpenMenu(Of CM_FrmSelectMeasureGroup)(201100)
+            SelectRow(list.GridEX1, "RowName", "Time")
             Dim before = OpenForms(Of CM_FrmSelectMeasureUnit)()
-            ClickButtonCell(list.GridEX1, "btnViewDetails")
+            ClickCell(list.GridEX1, "btnViewDetails")
             Dim units = Assert.Single(OpenForms(Of CM_FrmSelectMeasureUnit)().Except(before))
             Assert.Equal({"Second"}, ListValues(units.GridEX1, "RowName").ToArray())
             AssertNoErrors()
@@ -431,9 +400,9 @@ Public Class CommodityJobTests
         Using dlg As New Dialogs(Main)
             Dim paper = NewCategory(-1, "5", "Paper")
             NewCategory(paper, "1", "Notebooks")
-            Dim list = OpenList(Of CM_FrmSelectGoodCategory)(201104)
-            PickRow(list.GridEX1, "RowName", "Paper")
-            ClickButtonCell(list.GridEX1, "btnViewDetails2")
+            Dim list = OpenMenu(Of CM_FrmSelectGoodCategory)(201104)
+            SelectRow(list.GridEX1, "RowName", "Paper")
+            ClickCell(list.GridEX1, "btnViewDetails2")
             Assert.Equal({"Notebooks"}, ListValues(list.GridEX1, "RowName").ToArray())
             Assert.True(list.btnDrillBack.Enabled)
             list.btnDrillBack.RaiseClick()
@@ -456,8 +425,8 @@ Public Class CommodityJobTests
             NewUnit(group, "Litre")
 
             dlg.Shown.Clear()
-            Dim list = OpenList(Of CM_FrmSelectMeasureGroup)(201100)
-            PickRow(list.GridEX1, "RowName", "Volume")
+            Dim list = OpenMenu(Of CM_FrmSelectMeasureGroup)(201100)
+            SelectRow(list.GridEX1, "RowName", "Volume")
             list.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             ' The screen stops at the refused row and commits nothing else (it shows no message then).
@@ -480,8 +449,8 @@ Public Class CommodityJobTests
 
             ' Without the rule its inverse stays, and a new rule must agree with it.
             dlg.Shown.Clear()
-            Dim list = OpenList(Of CM_FrmSelectMeasureConvert)(201102)
-            PickRow(list.GridEX1, "RowID", rule)
+            Dim list = OpenMenu(Of CM_FrmSelectMeasureConvert)(201102)
+            SelectRow(list.GridEX1, "RowID", rule)
             list.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             Assert.Equal(0L, Count("CM_MeasureConvert", "RowID = " & rule))
@@ -503,8 +472,8 @@ Public Class CommodityJobTests
             Assert.Equal(drinks, CLng(F.Scalar("SELECT CM_GoodCategory_ID FROM CM_GoodCategory WHERE RowID = " & tea)))
 
             dlg.Shown.Clear()
-            Dim list = OpenList(Of CM_FrmSelectGoodCategory)(201104)
-            PickRow(list.GridEX1, "RowName", "Drinks")
+            Dim list = OpenMenu(Of CM_FrmSelectGoodCategory)(201104)
+            SelectRow(list.GridEX1, "RowName", "Drinks")
             list.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             Assert.StartsWith("خطا: ", dlg.Shown.Last())
@@ -529,8 +498,8 @@ Public Class CommodityJobTests
             Assert.StartsWith("خطا: در قسمت تبدیل اندازه ها", dlg.Shown(2))
 
             dlg.Shown.Clear()
-            Dim list = OpenList(Of CM_FrmSelectCodingSystems)(201103)
-            PickRow(list.GridEX1, "RowName", "Rule code")
+            Dim list = OpenMenu(Of CM_FrmSelectCodingSystems)(201103)
+            SelectRow(list.GridEX1, "RowName", "Rule code")
             list.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             Assert.StartsWith("خطا: ", dlg.Shown.Last())
@@ -556,7 +525,7 @@ Public Class CommodityJobTests
                                                                          Sub(sel)
                                                                              sel.ucWhere1.btnSearch.PerformClick()
                                                                              Application.DoEvents()
-                                                                             PickRow(sel.GridEX1, "RowID", Good)
+                                                                             SelectRow(sel.GridEX1, "RowID", Good)
                                                                              sel.btnSelect.PerformClick()
                                                                          End Sub)
                                               c.ucfCM_MeasureUnit.ID = Unit
@@ -576,9 +545,9 @@ Public Class CommodityJobTests
             Assert.Empty(dlg.Shown)
             Assert.Equal(piece, CLng(F.Scalar("SELECT CM_MeasureUnit_ID_Main FROM CM_Good WHERE RowID = " & kit)))
 
-            Dim list = OpenList(Of CM_FrmSelectGood)(201106)
-            PickRow(list.GridEX1, "RowName", "Tool kit")
-            Dim frm = Clicked(Of CM_FrmNewGood)(list.UcGridToolBar1.btnEdit)
+            Dim list = OpenMenu(Of CM_FrmSelectGood)(201106)
+            SelectRow(list.GridEX1, "RowName", "Tool kit")
+            Dim frm = OpenedBy(Of CM_FrmNewGood)(list.UcGridToolBar1.btnEdit)
             Assert.True(frm.TabItem_CM_GoodComponents.Visible AndAlso Not frm.TabItem_CM_GoodMeasureUnits.Visible)
             frm.TabControl1.SelectedTab = frm.TabItem_CM_GoodComponents
             AddComponent(dlg, frm, screw, piece, "12")
@@ -608,10 +577,10 @@ Public Class CommodityJobTests
         Using dlg As New Dialogs(Main)
             Dim colour = NewGroup("Colour")
             Dim shape = NewGroup("Shape")
-            Dim list = OpenList(Of CM_FrmSelectMeasureGroup)(201100)
+            Dim list = OpenMenu(Of CM_FrmSelectMeasureGroup)(201100)
             Try
                 Assert.Equal(0, list.cboIsActive_CM_MeasureGroup.SelectedIndex)
-                PickRow(list.GridEX1, "RowID", colour)
+                SelectRow(list.GridEX1, "RowID", colour)
                 list.btnUpdate_IsActive_2.RaiseClick()
                 Application.DoEvents()
                 AssertNoErrors()
@@ -629,7 +598,7 @@ Public Class CommodityJobTests
                 Assert.Contains("Colour", ListValues(list.GridEX1, "RowName"))
                 Assert.Contains("Shape", ListValues(list.GridEX1, "RowName"))
 
-                PickRow(list.GridEX1, "RowID", colour)
+                SelectRow(list.GridEX1, "RowID", colour)
                 list.btnUpdate_IsActive_1.RaiseClick()
                 Application.DoEvents()
                 Assert.True(CBool(F.Scalar("SELECT IsActive FROM CM_MeasureGroup WHERE RowID = " & colour)))
@@ -650,16 +619,16 @@ Public Class CommodityJobTests
             Dim pens = NewCategory(office, "1", "Pens")
             NewCategory(pens, "2", "Ink pens")
             Dim school = NewCategory(-1, "82", "School")
-            Dim list = OpenList(Of CM_FrmSelectGoodCategory)(201104)
+            Dim list = OpenMenu(Of CM_FrmSelectGoodCategory)(201104)
             Try
-                PickRow(list.GridEX1, "RowID", office)
-                ClickButtonCell(list.GridEX1, "btnViewDetails2")
-                PickRow(list.GridEX1, "RowID", pens)
+                SelectRow(list.GridEX1, "RowID", office)
+                ClickCell(list.GridEX1, "btnViewDetails2")
+                SelectRow(list.GridEX1, "RowID", pens)
                 list.btnCopy.RaiseClick()
                 list.btnDrillBack.RaiseClick()
                 Application.DoEvents()
-                PickRow(list.GridEX1, "RowID", school)
-                ClickButtonCell(list.GridEX1, "btnViewDetails2")
+                SelectRow(list.GridEX1, "RowID", school)
+                ClickCell(list.GridEX1, "btnViewDetails2")
                 list.btnPaste.RaiseClick()
                 Application.DoEvents()
                 AssertNoErrors()

@@ -21,37 +21,6 @@ Public Class GeneralJobTests
     End Sub
 
 #Region "A user's steps"
-    ''' <summary>Runs a menu code as the tree does and returns the screen it opened.</summary>
-    Private Shared Function Menu(Of T As Form)(ByVal Code As Long) As T
-        ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(Code)
-        Application.DoEvents()
-        Return OpenForms(Of T)().Last()
-    End Function
-
-    ''' <summary>Clicks a button and returns the screen of type T that it opened.</summary>
-    Private Shared Function Click(Of T As Form)(ByVal Button As DevComponents.DotNetBar.ButtonItem) As T
-        Dim before = OpenForms(Of T)()
-        Button.RaiseClick()
-        Application.DoEvents()
-        Return Assert.Single(OpenForms(Of T)().Except(before))
-    End Function
-
-    ''' <summary>Makes the grid's row with this RowID the current and only selected one, as a click does.</summary>
-    Private Shared Sub SelectRow(ByVal Grid As GridEX, ByVal RowID As Long, Optional ByVal Key As String = "RowID")
-        Assert.True(Grid.Find(Grid.CurrentTable.Columns(Key), ConditionOperator.Equal, RowID, -1, 1), Key & " " & RowID & " is not in the list")
-        Grid.SelectedItems.Clear()
-        Grid.SelectedItems.Add(Grid.CurrentRow.RowIndex)
-    End Sub
-
-    ''' <summary>Clicks the button cell of the column in the grid's current row.</summary>
-    Private Shared Sub ClickCell(ByVal Grid As GridEX, ByVal Column As String)
-        Dim inner = Grid.Controls.OfType(Of DataGridView)().Single()
-        Dim col = inner.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) CType(c.Tag, GridEXColumn).Key = Column)
-        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(inner, {New DataGridViewCellEventArgs(col.Index, Grid.CurrentRow.RowIndex)})
-        Application.DoEvents()
-    End Sub
-
     Private Shared Sub Save(ByVal Button As Button)
         Button.PerformClick()
         Application.DoEvents()
@@ -61,20 +30,10 @@ Public Class GeneralJobTests
         Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
     End Sub
 
-    ''' <summary>Types a person into the entry screen of the list's New button and saves it, leaving the person/company choice as the screen sets it.</summary>
-    Private Shared Function NewPerson(ByVal List As GN_FrmSelectPerson, ByVal Code As String, ByVal First As String, ByVal Last As String) As GN_FrmNewPerson
-        Dim frm = Click(Of GN_FrmNewPerson)(List.UcGridToolBar1.btnNew)
-        frm.txtRowCode.Text = Code
-        frm.txtFirstName.Text = First
-        frm.txtLastName.Text = Last
-        Save(frm.btnSaveAndClose)
-        Return frm
-    End Function
-
     ''' <summary>Adds a staff category type on 401104's list.</summary>
     Private Shared Function NewCategoryType(ByVal Name As String) As GN_FrmSelectPersonCategoryType
-        Dim list = Menu(Of GN_FrmSelectPersonCategoryType)(401104)
-        Dim frm = Click(Of GN_FrmNewPersonCategoryType)(list.UcGridToolBar1.btnNew)
+        Dim list = OpenMenu(Of GN_FrmSelectPersonCategoryType)(401104)
+        Dim frm = OpenedBy(Of GN_FrmNewPersonCategoryType)(list.UcGridToolBar1.btnNew)
         frm.txtRowName.Text = Name
         Save(frm.btnSaveAndClose)
         Return list
@@ -82,7 +41,7 @@ Public Class GeneralJobTests
 
     ''' <summary>Adds a category of the type through the type list's categories button; its entry screen is modal.</summary>
     Private Shared Function NewCategory(ByVal Dlg As Dialogs, ByVal Types As GN_FrmSelectPersonCategoryType, ByVal TypeID As Long, ByVal Code As String, ByVal Name As String) As GN_FrmSelectPersonCategory
-        SelectRow(Types.GridEX1, TypeID)
+        SelectRow(Types.GridEX1, "RowID", TypeID)
         Dim before = OpenForms(Of GN_FrmSelectPersonCategory)()
         ClickCell(Types.GridEX1, "btnViewDetails")
         Dim list = Assert.Single(OpenForms(Of GN_FrmSelectPersonCategory)().Except(before))
@@ -107,7 +66,7 @@ Public Class GeneralJobTests
     <Fact>
     Public Sub Person_IsAdded_Edited_FoundAndDeleted_ThroughMenu900sList()
         Using dlg As New Dialogs(Main)
-            Dim list = Menu(Of GN_FrmSelectPerson)(900)
+            Dim list = OpenMenu(Of GN_FrmSelectPerson)(900)
             NewPerson(list, "8000", "Reza", "Amini")
             Dim frm = NewPerson(list, "8001", "Sara", "Karimi")
             Assert.Empty(dlg.Shown)
@@ -118,11 +77,11 @@ Public Class GeneralJobTests
             Assert.Equal(CLng(Enums.GN_Fix_PersonOrCompany.شخص), CLng(F.Scalar("SELECT GN_Fix_PersonOrCompany_ID FROM GN_Person WHERE RowID = " & id)))
 
             ' Edit from the list; the list comes back to the edited row though the user moved on.
-            SelectRow(list.GridEX1, id)
-            Dim edit = Click(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnEdit)
+            SelectRow(list.GridEX1, "RowID", id)
+            Dim edit = OpenedBy(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnEdit)
             Assert.Equal("8001", edit.txtRowCode.Text)
             edit.txtLastName.Text = "Karimi Nia"
-            SelectRow(list.GridEX1, IdOf("GN_Person", "RowCode = '8000'"))
+            SelectRow(list.GridEX1, "RowID", IdOf("GN_Person", "RowCode = '8000'"))
             Save(edit.btnSaveAndClose)
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
@@ -137,7 +96,7 @@ Public Class GeneralJobTests
             Application.DoEvents()
             Assert.Equal(1, list.GridEX1.RowCount)
 
-            SelectRow(list.GridEX1, id)
+            SelectRow(list.GridEX1, "RowID", id)
             list.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
@@ -151,8 +110,8 @@ Public Class GeneralJobTests
     <Fact>
     Public Sub PersonsMoreInfo_IsSavedWithThePerson_AndShownOnEdit()
         Using dlg As New Dialogs(Main)
-            Dim list = Menu(Of GN_FrmSelectPerson)(900)
-            Dim frm = Click(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnNew)
+            Dim list = OpenMenu(Of GN_FrmSelectPerson)(900)
+            Dim frm = OpenedBy(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnNew)
             frm.txtRowCode.Text = "8501"
             frm.txtFirstName.Text = "Neda"
             frm.txtLastName.Text = "Ahmadi"
@@ -170,8 +129,8 @@ Public Class GeneralJobTests
             Dim row = F.Rows("SELECT FatherName, NationalNumber, GN_Fix_Sex_ID FROM GN_Person WHERE RowCode = '8501'").Rows(0)
             Assert.Equal({"Hasan", "0012345678", "2"}, {row(0), row(1), row(2).ToString()})
 
-            SelectRow(list.GridEX1, IdOf("GN_Person", "RowCode = '8501'"))
-            Dim edit = Click(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnEdit)
+            SelectRow(list.GridEX1, "RowID", IdOf("GN_Person", "RowCode = '8501'"))
+            Dim edit = OpenedBy(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnEdit)
             dlg.Screens(GetType(GN_FrmEditPerson_Temp)) = Sub(f)
                                                                Assert.Equal("Hasan", CType(f, GN_FrmEditPerson_Temp).txtFatherName.Text)
                                                                f.Close()
@@ -202,7 +161,7 @@ Public Class GeneralJobTests
 
             ' A sub-category: drill into the category, then New.
             Dim welderID = IdOf("GN_PersonCategory", "RowName = N'Welder'")
-            SelectRow(categories.GridEX1, welderID)
+            SelectRow(categories.GridEX1, "RowID", welderID)
             ClickCell(categories.GridEX1, "btnViewDetails2")
             Assert.Equal(0, categories.GridEX1.RowCount)
             dlg.Screens(GetType(GN_FrmNewPersonCategory)) = Sub(f)
@@ -224,7 +183,7 @@ Public Class GeneralJobTests
     <Fact>
     Public Sub StaffMember_IsAddedWithACategory_Through401102()
         Using dlg As New Dialogs(Main)
-            Dim persons = Menu(Of GN_FrmSelectPerson)(900)
+            Dim persons = OpenMenu(Of GN_FrmSelectPerson)(900)
             NewPerson(persons, "8101", "Ali", "Moradi")
             Dim personID = IdOf("GN_Person", "RowCode = '8101'")
             Dim types = NewCategoryType("Shift")
@@ -232,15 +191,15 @@ Public Class GeneralJobTests
             NewCategory(dlg, types, typeID, "1", "Night").Close()
             Dim categoryID = IdOf("GN_PersonCategory", "RowName = N'Night'")
 
-            Dim list = Menu(Of GN_FrmSelectPerson_PersonType)(401102)
-            Dim frm = Click(Of GN_FrmNewPerson_PersonType)(list.UcGridToolBar1.btnNew)
+            Dim list = OpenMenu(Of GN_FrmSelectPerson_PersonType)(401102)
+            Dim frm = OpenedBy(Of GN_FrmNewPerson_PersonType)(list.UcGridToolBar1.btnNew)
             frm.ucfGN_Person.ID = personID
             frm.txtRowCode.Text = "501"
             ' The category: its cell's button opens the selector, where the user picks the row.
-            SelectRow(frm.GridEX1, typeID)
+            SelectRow(frm.GridEX1, "RowID", typeID)
             dlg.Screens(GetType(MelriRia.FrmForienKeySelector)) = Sub(f)
                                                                       Dim sel = CType(f, MelriRia.FrmForienKeySelector)
-                                                                      SelectRow(sel.GridEX1, categoryID)
+                                                                      SelectRow(sel.GridEX1, "RowID", categoryID)
                                                                       sel.btnReturn.PerformClick()
                                                                   End Sub
             ClickCell(frm.GridEX1, "GN_PersonCategory_ID_N")
@@ -253,12 +212,12 @@ Public Class GeneralJobTests
             Dim staffID = IdOf("GN_Person_GN_Fix_PersonType", "GN_Person_ID = " & personID)
             Assert.Equal(CLng(Enums.GN_Fix_PersonType.Personal), CLng(F.Scalar("SELECT GN_Fix_PersonType_ID FROM GN_Person_GN_Fix_PersonType WHERE RowID = " & staffID)))
             Assert.Equal(categoryID, CLng(F.Scalar("SELECT GN_PersonCategory_ID FROM GN_PFPT_PC WHERE GN_Person_GN_Fix_PersonType_ID = " & staffID)))
-            SelectRow(list.GridEX1, staffID)
+            SelectRow(list.GridEX1, "RowID", staffID)
             Assert.Equal("501", list.GridEX1.CurrentRow.Cells("RowCode").Value)
 
             ' Its view shows the saved category.
-            Dim view = Click(Of GN_FrmNewPerson_PersonType)(list.UcGridToolBar1.btnView)
-            SelectRow(view.GridEX1, typeID)
+            Dim view = OpenedBy(Of GN_FrmNewPerson_PersonType)(list.UcGridToolBar1.btnView)
+            SelectRow(view.GridEX1, "RowID", typeID)
             Assert.Equal("Night", view.GridEX1.CurrentRow.Cells("GN_PersonCategory_ID_N").Value)
             AssertNoErrors()
             view.Close()
@@ -274,12 +233,12 @@ Public Class GeneralJobTests
         F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.General.GN_LockedRecords(tr, cn).Insert_(Enums.GN_Fix_LockedRecordsType.AC_DocH, 77)))
         Dim lockID = IdOf("GN_LockedRecords", "Record_RowID = 77")
         Using dlg As New Dialogs(Main)
-            Dim list = Menu(Of GN_FrmSelectLockedRecords)(901)
+            Dim list = OpenMenu(Of GN_FrmSelectLockedRecords)(901)
             Assert.Equal(0, list.GridEX1.RowCount)
             list.ucfGN_Fix_LockedRecordsType.ID = Enums.GN_Fix_LockedRecordsType.AC_DocH
             list.ucWhere1.btnSearch.PerformClick()
             Application.DoEvents()
-            SelectRow(list.GridEX1, lockID)
+            SelectRow(list.GridEX1, "RowID", lockID)
             list.btnUnLockRecords.RaiseClick()
             Application.DoEvents()
             Assert.Equal({"تایید حذف: آیا از حذف قفل رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
@@ -295,7 +254,7 @@ Public Class GeneralJobTests
         Dim before = ERP_WinFormApp.My.Settings.Office2007Colortable
         Try
             Using dlg As New Dialogs(Main)
-                Dim frm = Click(Of GN_FrmAppGraphicalSettings)(Main.tolAppGraphicalSetting)
+                Dim frm = OpenedBy(Of GN_FrmAppGraphicalSettings)(Main.tolAppGraphicalSetting)
                 frm.cboOffice2007colorTable.SelectedIndex = 1
                 frm.btnSave.PerformClick()
                 Application.DoEvents()
@@ -321,13 +280,13 @@ Public Class GeneralJobTests
         Dim account = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", uid))
 
         Using dlg As New Dialogs(Main)
-            Dim list = Menu(Of GN_FrmSelectPerson)(900)
+            Dim list = OpenMenu(Of GN_FrmSelectPerson)(900)
             NewPerson(list, "8601", "Omid", "Rostami")
             NewPerson(list, "8602", "Leila", "Navabi")
             Dim persons = {IdOf("GN_Person", "RowCode = '8601'"), IdOf("GN_Person", "RowCode = '8602'")}
-            SelectRow(list.GridEX1, persons(0))
+            SelectRow(list.GridEX1, "RowID", persons(0))
             Dim first = list.GridEX1.CurrentRow.RowIndex
-            SelectRow(list.GridEX1, persons(1))
+            SelectRow(list.GridEX1, "RowID", persons(1))
             list.GridEX1.SelectedItems.Add(first)
 
             Dim rowsShown = -1
@@ -344,7 +303,7 @@ Public Class GeneralJobTests
                             Sub(s)
                                 Dim sel = CType(s, AC_FrmReturnAccountLastLevel)
                                 sel.txtSearch.Text = "91"
-                                SelectRow(sel.GridEX1, account)
+                                SelectRow(sel.GridEX1, "RowID", account)
                                 sel.btnSelect.PerformClick()
                             End Sub
                         ClickCell(grid, "btnAC_AccountTree_ID")
@@ -384,7 +343,7 @@ Public Class GeneralJobTests
     <InlineData("8200", "Ali", "Rahimi", "خطا: کد تکراری می باشد")>
     Public Sub PersonScreen_RefusesAMissingName_ABadCode_AndATakenCode(ByVal Code As String, ByVal First As String, ByVal Last As String, ByVal Refusal As String)
         Using dlg As New Dialogs(Main)
-            Dim list = Menu(Of GN_FrmSelectPerson)(900)
+            Dim list = OpenMenu(Of GN_FrmSelectPerson)(900)
             If F.Scalar("SELECT RowID FROM GN_Person WHERE RowCode = '8200'") Is Nothing Then NewPerson(list, "8200", "Taken", "Code")
             Dim count = CLng(F.Scalar("SELECT COUNT(*) FROM GN_Person"))
             Dim frm = NewPerson(list, Code, First, Last)
@@ -399,8 +358,8 @@ Public Class GeneralJobTests
     <Fact>
     Public Sub CompanyEntry_AsksForTheCompanyName_AndSavesIt()
         Using dlg As New Dialogs(Main)
-            Dim list = Menu(Of GN_FrmSelectPerson)(900)
-            Dim frm = Click(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnNew)
+            Dim list = OpenMenu(Of GN_FrmSelectPerson)(900)
+            Dim frm = OpenedBy(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnNew)
             frm.cboGN_Fix_PersonOrCompany_ID.SelectedValue = Enums.GN_Fix_PersonOrCompany.شرکت
             Assert.True(frm.txtFirstName.ReadOnly AndAlso Not frm.txtRowName.ReadOnly, "the company choice leaves the person fields open")
             frm.txtRowCode.Text = "8301"
@@ -417,12 +376,12 @@ Public Class GeneralJobTests
     <Fact>
     Public Sub PersonOnTheStaffList_IsNotDeleted_AndIsRefusedASecondStaffEntry()
         Using dlg As New Dialogs(Main)
-            Dim persons = Menu(Of GN_FrmSelectPerson)(900)
+            Dim persons = OpenMenu(Of GN_FrmSelectPerson)(900)
             NewPerson(persons, "8401", "Mina", "Sadeghi")
             Dim personID = IdOf("GN_Person", "RowCode = '8401'")
-            Dim list = Menu(Of GN_FrmSelectPerson_PersonType)(401102)
+            Dim list = OpenMenu(Of GN_FrmSelectPerson_PersonType)(401102)
             For Each code In {"601", "602"}
-                Dim frm = Click(Of GN_FrmNewPerson_PersonType)(list.UcGridToolBar1.btnNew)
+                Dim frm = OpenedBy(Of GN_FrmNewPerson_PersonType)(list.UcGridToolBar1.btnNew)
                 frm.ucfGN_Person.ID = personID
                 frm.txtRowCode.Text = code
                 Save(frm.btnSaveAndClose)
@@ -432,7 +391,7 @@ Public Class GeneralJobTests
             Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM GN_Person_GN_Fix_PersonType WHERE GN_Person_ID = " & personID)))
 
             persons.Fill_Grid()
-            SelectRow(persons.GridEX1, personID)
+            SelectRow(persons.GridEX1, "RowID", personID)
             persons.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             Assert.Equal("تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", dlg.Shown.Last())

@@ -21,39 +21,10 @@ Public Class OrganisationJobTests
         Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
     End Sub
 
-    ''' <summary>Opens a menu code's screen as the tree does.</summary>
-    Private Shared Function OpenMenu(Of T As Form)(ByVal Code As Long) As T
-        ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(Code)
-        Application.DoEvents()
-        Return Assert.Single(OpenForms(Of T)())
-    End Function
-
-    ''' <summary>
-    ''' Clicks a button that opens an entry screen of type T with ShowDialog, and while it waits
-    ''' runs Fill on that screen; message boxes shown meanwhile are answered and returned. A screen
-    ''' that stays open (its checks refused the save) is closed.
-    ''' </summary>
-    Private Shared Function OnDialog(Of T As Form)(ByVal Click As Action, ByVal Fill As Action(Of T)) As List(Of String)
-        Dim shown As New List(Of String)
-        Using WhenOpen(Of T)(Sub(f)
-                                 Dim closing = False
-                                 AddHandler f.FormClosing, Sub() closing = True
-                                 Using dlg As New Dialogs(f)
-                                     Fill(f)
-                                     shown.AddRange(dlg.Shown)
-                                 End Using
-                                 If Not closing Then f.Close()
-                             End Sub)
-            Click()
-        End Using
-        Application.DoEvents()
-        Return shown
-    End Function
-
     ''' <summary>Adds a unit of the chart under Parent (-1: the top) through the list's New button.</summary>
     Private Function NewUnit(ByVal List As HO_FrmSelectOrganizationChart, ByVal Parent As Long, ByVal Code As String, ByVal Name As String) As List(Of String)
         List.ucfHO_OrganizationChart.ID = Parent
-        Return OnDialog(Of HO_FrmNewOrganizationChart)(
+        Return WithModal(Of HO_FrmNewOrganizationChart)(
             Sub() List.UcGridToolBar1.btnNew.RaiseClick(),
             Sub(f)
                 f.txtRowCode.Text = Code
@@ -87,13 +58,6 @@ Public Class OrganisationJobTests
             list.Close()
         End Try
     End Sub
-    ''' <summary>Makes the row with that RowID the grid's current and only selected row, as a click on it does.</summary>
-    Private Shared Sub SelectRow(ByVal Grid As Janus.Windows.GridEX.GridEX, ByVal RowID As Long)
-        Assert.True(Grid.Find(Grid.CurrentTable.Columns("RowID"), Janus.Windows.GridEX.ConditionOperator.Equal, RowID, -1, 1), "row " & RowID & " is not in the list")
-        Grid.SelectedItems.Clear()
-        Grid.SelectedItems.Add(Grid.CurrentRow.Position)
-    End Sub
-
     <Fact>
     Public Sub Menu401100_AUnitIsEditedThenDeleted()
         Dim list = OpenMenu(Of HO_FrmSelectOrganizationChart)(401100)
@@ -101,8 +65,8 @@ Public Class OrganisationJobTests
             Assert.Empty(NewUnit(list, -1, "10", "Store"))
             Dim id = UnitID("Store")
             list.Fill_Grid()
-            SelectRow(list.GridEX1, id)
-            Assert.Empty(OnDialog(Of HO_FrmNewOrganizationChart)(
+            SelectRow(list.GridEX1, "RowID", id)
+            Assert.Empty(WithModal(Of HO_FrmNewOrganizationChart)(
                 Sub() list.UcGridToolBar1.btnEdit.RaiseClick(),
                 Sub(f)
                     Assert.Equal("10", f.txtRowCode.Text)
@@ -111,7 +75,7 @@ Public Class OrganisationJobTests
                 End Sub))
             Assert.Equal("Stores", F.Scalar("SELECT FullRowName FROM HO_OrganizationChart WHERE RowID = " & id))
 
-            SelectRow(list.GridEX1, id)
+            SelectRow(list.GridEX1, "RowID", id)
             Using dlg As New Dialogs(Main)
                 list.UcGridToolBar1.btnDelete.RaiseClick()
                 Application.DoEvents()
@@ -138,7 +102,7 @@ Public Class OrganisationJobTests
 
             list.ucfHO_OrganizationChart.ID = -1
             list.Fill_Grid()
-            SelectRow(list.GridEX1, plant)
+            SelectRow(list.GridEX1, "RowID", plant)
             Using dlg As New Dialogs(Main)
                 list.UcGridToolBar1.btnDelete.RaiseClick()
                 Application.DoEvents()
@@ -173,14 +137,6 @@ Public Class OrganisationJobTests
         End Try
     End Sub
 
-    ''' <summary>Clicks the button cell of the current row in the grid's column Key, as a user does.</summary>
-    Private Shared Sub ClickCellButton(ByVal Grid As Janus.Windows.GridEX.GridEX, ByVal Key As String)
-        Dim inner = Grid.Controls.OfType(Of DataGridView)().Single()
-        Dim e As New DataGridViewCellEventArgs(inner.Columns(Key).Index, Grid.CurrentRow.RowIndex)
-        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(inner, {e})
-        Application.DoEvents()
-    End Sub
-
     <Fact>
     Public Sub Menu401100_ASubUnitCopiedUnderOneUnitIsPastedUnderAnother_WithItsNewFullCode()
         Dim list = OpenMenu(Of HO_FrmSelectOrganizationChart)(401100)
@@ -191,14 +147,14 @@ Public Class OrganisationJobTests
             list.ucfHO_OrganizationChart.ID = -1
             list.Fill_Grid()
 
-            SelectRow(list.GridEX1, UnitID("Dept A"))
-            ClickCellButton(list.GridEX1, "btnViewDetails2")
+            SelectRow(list.GridEX1, "RowID", UnitID("Dept A"))
+            ClickCell(list.GridEX1, "btnViewDetails2")
             Assert.Equal(1, list.GridEX1.RowCount)
-            SelectRow(list.GridEX1, UnitID("Team"))
+            SelectRow(list.GridEX1, "RowID", UnitID("Team"))
             list.btnCopy.RaiseClick()
             list.btnDrillBack.RaiseClick()
-            SelectRow(list.GridEX1, UnitID("Dept B"))
-            ClickCellButton(list.GridEX1, "btnViewDetails2")
+            SelectRow(list.GridEX1, "RowID", UnitID("Dept B"))
+            ClickCell(list.GridEX1, "btnViewDetails2")
             list.btnPaste.RaiseClick()
             Application.DoEvents()
             AssertNoErrors()
@@ -245,7 +201,7 @@ Public Class OrganisationJobTests
             Assert.Equal("Duties of Foreman", row("DutiesOfPost"))
             Dim id = CLng(row("RowID"))
 
-            SelectRow(list.GridEX1, id)
+            SelectRow(list.GridEX1, "RowID", id)
             list.UcGridToolBar1.btnEdit.RaiseClick()
             Application.DoEvents()
             Dim frm = OpenForms(Of HO_FrmNewPost)().Last()
@@ -255,7 +211,7 @@ Public Class OrganisationJobTests
             Application.DoEvents()
             Assert.Equal("Head foreman", F.Scalar("SELECT RowName FROM HO_Post WHERE RowID = " & id))
 
-            SelectRow(list.GridEX1, id)
+            SelectRow(list.GridEX1, "RowID", id)
             Using dlg As New Dialogs(Main)
                 list.UcGridToolBar1.btnDelete.RaiseClick()
                 Application.DoEvents()
@@ -281,7 +237,7 @@ Public Class OrganisationJobTests
 
             units.ucfHO_OrganizationChart.ID = -1
             units.Fill_Grid()
-            SelectRow(units.GridEX1, unit)
+            SelectRow(units.GridEX1, "RowID", unit)
             Using dlg As New Dialogs(Main)
                 units.UcGridToolBar1.btnDelete.RaiseClick()
                 Application.DoEvents()

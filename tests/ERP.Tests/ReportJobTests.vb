@@ -115,19 +115,6 @@ Public Class ReportJobTests
         End Try
     End Sub
 
-    ''' <summary>Adds a person through the person list's New button, as a user types it.</summary>
-    Private Shared Sub NewPerson(ByVal List As GN_FrmSelectPerson, ByVal Code As String, ByVal First As String, ByVal Last As String)
-        List.UcGridToolBar1.btnNew.RaiseClick()
-        Application.DoEvents()
-        Dim frm = Assert.Single(OpenForms(Of GN_FrmNewPerson)())
-        frm.cboGN_Fix_PersonOrCompany_ID.SelectedIndex = frm.cboGN_Fix_PersonOrCompany_ID.FindStringExact("شخص")
-        frm.txtRowCode.Text = Code
-        frm.txtFirstName.Text = First
-        frm.txtLastName.Text = Last
-        frm.btnSaveAndClose.PerformClick()
-        Application.DoEvents()
-    End Sub
-
     <Fact>
     Public Sub PersonListPrintButton_AReportIsAddedDesignedSavedAndShownWithTheListsRows()
         Main.mnuGN_FrmSelectPerson.RaiseClick()

@@ -29,68 +29,10 @@ Public Class SecurityJobTests
         Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
     End Sub
 
-    ''' <summary>Runs a menu code as the tree does and returns its single open screen of type T.</summary>
-    Private Shared Function OpenMenu(Of T As Form)(ByVal Code As Long) As T
-        ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(Code)
-        Application.DoEvents()
-        Return Assert.Single(OpenForms(Of T)())
-    End Function
-
-    ''' <summary>Makes the grid's row whose Column holds Value the current and only selected one.</summary>
-    Private Shared Sub PickRow(ByVal Grid As GridEX, ByVal Column As String, ByVal Value As Object)
-        Assert.True(Grid.Find(Grid.CurrentTable.Columns(Column), ConditionOperator.Equal, Value, -1, 1), Column & " = " & Value.ToString() & " is not in the grid")
-        Grid.SelectedItems.Clear()
-        Grid.SelectedItems.Add(Grid.CurrentRow.RowIndex)
-    End Sub
-
     Private Shared Sub Click(ByVal Item As DevComponents.DotNetBar.BaseItem)
         Item.RaiseClick()
         Application.DoEvents()
     End Sub
-
-    ''' <summary>
-    ''' Runs Open, which shows a modal screen of type T; Act drives that screen once it shows, and
-    ''' the message boxes shown meanwhile are answered as Dialogs does. Returns their texts.
-    ''' </summary>
-    Private Shared Function WithModal(Of T As Form)(ByVal Open As Action, ByVal Act As Action(Of T)) As List(Of String)
-        Dim shown As New List(Of String)
-        Dim acted As Boolean = False
-        Dim failure As Exception = Nothing
-        Using tick As New Timer With {.Interval = 100}
-            AddHandler tick.Tick,
-                Sub()
-                    For Each box In Application.OpenForms.Cast(Of Form)().ToList()
-                        If Not box.Modal OrElse Not box.Visible Then Continue For
-                        If TypeOf box Is T Then
-                            If acted Then Continue For
-                            acted = True
-                            ' Driven after this tick returns: the timer does not tick again while
-                            ' its handler runs, and the screen may show a message box.
-                            Dim screen = DirectCast(box, T)
-                            screen.BeginInvoke(New MethodInvoker(
-                                Sub()
-                                    Try
-                                        Act(screen)
-                                    Catch ex As Exception
-                                        failure = ex
-                                    End Try
-                                    If Not screen.IsDisposed AndAlso screen.Visible Then screen.Close()
-                                End Sub))
-                        Else
-                            Dim textField = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                            shown.Add(box.Text & ": " & If(textField Is Nothing, "", CStr(textField.GetValue(box))))
-                            box.DialogResult = DialogResult.OK
-                            box.Close()
-                        End If
-                    Next
-                End Sub
-            tick.Start()
-            Open()
-        End Using
-        Assert.True(acted, GetType(T).Name & " did not show")
-        If failure IsNot Nothing Then Throw New Exception(GetType(T).Name, failure)
-        Return shown
-    End Function
 
     ''' <summary>Types a new user into the user list's New screen and saves it; returns the messages shown.</summary>
     Private Shared Function NewUser(ByVal List As SC_FrmSelectUserInfo, ByVal Name As String, ByVal Login As String,
@@ -126,7 +68,7 @@ Public Class SecurityJobTests
     ''' <summary>On the role's menu-rights screen (the role list's button), checks the given codes and saves.</summary>
     Private Shared Function GrantMenus(ByVal List As SC_FrmSelectRoles, ByVal Role As Long, ByVal ParamArray Codes As Long()) As List(Of String)
         Using dlg As New Dialogs(Main)
-            PickRow(List.GridEX1, "RowID", Role)
+            SelectRow(List.GridEX1, "RowID", Role)
             Click(List.btnRolesMenues)
             Dim frm = Assert.Single(OpenForms(Of SC_FrmSelectRolesMenue)())
             For Each n In AllNodes(frm.TreeView1.Nodes)
@@ -146,14 +88,14 @@ Public Class SecurityJobTests
     ''' </summary>
     Private Shared Sub GrantObject(ByVal List As SC_FrmSelectRoles, ByVal Role As Long, ByVal System As Long, ByVal AppObject As Long)
         Using dlg As New Dialogs(Main)
-            PickRow(List.GridEX1, "RowID", Role)
+            SelectRow(List.GridEX1, "RowID", Role)
             Click(List.btnRolesFix_AppObject)
             Dim frm = Assert.Single(OpenForms(Of SC_FrmSelectRolesFix_AppObject)())
             frm.cboSC_Fix_Systems.SelectedIndex = frm.cboSC_Fix_Systems.FindStringExact(CStr(F.Scalar("SELECT RowName FROM SC_Fix_Systems WHERE RowID = " & System)))
             frm.cboFix_AppObjectType.SelectedIndex = frm.cboFix_AppObjectType.FindStringExact(CStr(F.Scalar("SELECT RowName FROM SC_Fix_AppObjectType WHERE RowID = " & AppObject \ 1000)))
             Application.DoEvents()
             Assert.Equal(CInt(F.Scalar("SELECT COUNT(*) FROM SC_Fix_AppObject WHERE SC_Fix_AppObjectType_ID = " & AppObject \ 1000)), frm.GridEX1.RowCount)
-            PickRow(frm.GridEX1, "RowID", AppObject)
+            SelectRow(frm.GridEX1, "RowID", AppObject)
             frm.btnAdd.PerformClick()
             Application.DoEvents()
             Assert.Equal(1, frm.GridEX2.RowCount)
@@ -189,7 +131,7 @@ Public Class SecurityJobTests
 
         Using dlg As New Dialogs(Main)
             ' Edit: the list's Edit opens the row; the password boxes are read-only there.
-            PickRow(list.GridEX1, "RowID", id)
+            SelectRow(list.GridEX1, "RowID", id)
             Click(list.UcGridToolBar1.btnEdit)
             Dim frm = Assert.Single(OpenForms(Of SC_FrmNewUserInfo)())
             Assert.Equal("sara", frm.txtUserLoginName.Text)
@@ -202,7 +144,7 @@ Public Class SecurityJobTests
             Assert.True(list.GridEX1.Find(list.GridEX1.CurrentTable.Columns("RowName"), ConditionOperator.Equal, "Sara Karimi", -1, 1), "the list does not show the edited name")
 
             ' Delete: the question is answered yes, the count is shown.
-            PickRow(list.GridEX1, "RowID", id)
+            SelectRow(list.GridEX1, "RowID", id)
             Click(list.UcGridToolBar1.btnDelete)
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal(0, CInt(F.Scalar("SELECT COUNT(*) FROM SC_UserInfo WHERE RowID = " & id)))
@@ -228,7 +170,7 @@ Public Class SecurityJobTests
         Dim list = OpenMenu(Of SC_FrmSelectRoles)(600101)
         Dim role = NewRole(list, "Storekeepers")
         Using dlg As New Dialogs(Main)
-            PickRow(list.GridEX1, "RowID", role)
+            SelectRow(list.GridEX1, "RowID", role)
             Click(list.UcGridToolBar1.btnEdit)
             Dim frm = Assert.Single(OpenForms(Of SC_FrmNewRoles)())
             Assert.Equal("Storekeepers", frm.txtRowName.Text)
@@ -245,7 +187,7 @@ Public Class SecurityJobTests
 
         ' The rights' rows use the role, so its delete is refused (rolled back) and the role stays.
         Using dlg As New Dialogs(Main)
-            PickRow(list.GridEX1, "RowID", role)
+            SelectRow(list.GridEX1, "RowID", role)
             Click(list.UcGridToolBar1.btnDelete)
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید"}, dlg.Shown)
         End Using
@@ -282,11 +224,11 @@ Public Class SecurityJobTests
         Assert.Empty(NewUser(list, "Nima Rahimi", "nima", "pw", "pw"))
         Dim user = CLng(F.Scalar("SELECT RowID FROM SC_UserInfo WHERE UserLoginName = 'nima'"))
 
-        PickRow(list.GridEX1, "RowID", user)
+        SelectRow(list.GridEX1, "RowID", user)
         Click(list.btnUserInfoRoles)
         Dim frm = Assert.Single(OpenForms(Of SC_FrmSelectUserInfoRoles)())
         Assert.Equal("nima", frm.txtUserLoginName.Text)
-        PickRow(frm.GridEX1, "RowID", role)
+        SelectRow(frm.GridEX1, "RowID", role)
         frm.btnAdd.PerformClick()
         Application.DoEvents()
         Assert.Equal(role, CLng(F.Scalar("SELECT SC_Roles_ID FROM SC_UserInfoRoles WHERE SC_UserInfo_ID = " & user)))
@@ -367,10 +309,10 @@ Public Class SecurityJobTests
         Dim list = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
         Assert.Empty(NewUser(list, "Mina Sadeghi", "mina", "pw", "pw"))
         Dim user = CLng(F.Scalar("SELECT RowID FROM SC_UserInfo WHERE UserLoginName = 'mina'"))
-        PickRow(list.GridEX1, "RowID", user)
+        SelectRow(list.GridEX1, "RowID", user)
         Click(list.btnUserInfoRoles)
         Dim userRoles = Assert.Single(OpenForms(Of SC_FrmSelectUserInfoRoles)())
-        PickRow(userRoles.GridEX1, "RowID", role)
+        SelectRow(userRoles.GridEX1, "RowID", role)
         userRoles.btnAdd.PerformClick()
         Application.DoEvents()
         Dim year = PublicVariables.CurrentFinancialYearInfo_.RowID
@@ -393,7 +335,7 @@ Public Class SecurityJobTests
                 Dim users = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
                 Click(users.UcGridToolBar1.btnNew)
                 Assert.Single(OpenForms(Of SC_FrmNewUserInfo)()).Close()
-                PickRow(users.GridEX1, "RowID", user)
+                SelectRow(users.GridEX1, "RowID", user)
                 Click(users.UcGridToolBar1.btnEdit)
                 Assert.Equal({"عدم مجوز دسترسی: کاربر گرامی شما مجوز استفاده از این قسمت را ندارید"}, dlg.Shown)
                 Assert.Empty(OpenForms(Of SC_FrmNewUserInfo)())
