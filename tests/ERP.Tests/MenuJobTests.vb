@@ -34,7 +34,8 @@ End Class
 ''' <summary>
 ''' Each job of the menu (a Case of GN_MenuClickEvent.Do_Functions) with the main window up: a leaf
 ''' of the menu tree opens its screen without an error; a code the tree leaves out is left out by
-''' the licence check of its module, which the unlicensed edition answers no.
+''' the licence check of its module, which the unlicensed edition answers no, and opens its screen
+''' behind that check (Do_Functions, the call the tree makes once the check has passed).
 ''' </summary>
 Public Class MenuJobTests
     Implements IClassFixture(Of MainWindowFixture)
@@ -48,8 +49,9 @@ Public Class MenuJobTests
         Errors.Clear()
     End Sub
 
-    ''' <summary>Codes whose screen fails now: runtime faults (none at present).</summary>
-    Private Shared ReadOnly KnownFaults As Long() = {}
+    ''' <summary>Codes whose screen fails now: runtime faults, each mended by the job's own work.</summary>
+    Private Shared ReadOnly KnownFaults As Long() = {101101102, 102100105, 102100106, 102101100101, 102101101101, 102101102101, 102101103101,
+                                                     102101104101, 102101105101, 102101110101, 102101110103, 102101111101, 102101112101}
 
     ''' <summary>The codes of Do_Functions that open a screen, read from its source (four Cases are empty).</summary>
     Public Shared Iterator Function MenuCodes() As IEnumerable(Of Object())
@@ -82,7 +84,7 @@ Public Class MenuJobTests
 
     <Theory>
     <MemberData(NameOf(MenuCodes))>
-    Public Sub MenuCode_OpensItsScreenFromTheTree_OrIsLeftOutByTheLicence(ByVal Code As Long)
+    Public Sub MenuCode_OpensItsScreen_TheTreeHidingThoseOfUnlicensedModules(ByVal Code As Long)
         ' The code's row in the menu table and its ancestors up to the tree's module root.
         Dim chain As New List(Of Long)
         Dim id As Object = Code
@@ -96,15 +98,14 @@ Public Class MenuJobTests
 
         Dim node = AllNodes(Main.TreeView1.Nodes).FirstOrDefault(Function(n) n.Name = Code.ToString())
         If licence IsNot Nothing AndAlso Not licence() Then
+            ' The tree hides it; the job begins behind the check, where Do_Functions takes it.
             Assert.True(node Is Nothing, "code " & Code & " shows although its module's licence check answers no")
-            Return
-        End If
-        If Code = 900 OrElse Code = 902 Then
+        ElseIf Code = 900 OrElse Code = 902 Then
             ' The tree always leaves these two out (GN_Menue.Select_All); the main window's menus open them.
             Assert.True(node Is Nothing)
-            Return
+        Else
+            Assert.True(node IsNot Nothing, "code " & Code & " is not in the menu tree")
         End If
-        Assert.True(node IsNot Nothing, "code " & Code & " is not in the menu tree")
 
         Dim before = Application.OpenForms.Cast(Of Form)().ToList()
         Dim opened As List(Of Form)
