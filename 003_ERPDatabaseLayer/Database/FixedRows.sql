@@ -1566,13 +1566,49 @@ INSERT INTO SC_Fix_AppObject (RowID, SC_Fix_AppObjectType_ID, RowName) VALUES (7
 SET IDENTITY_INSERT SC_Fix_AppObject OFF
 GO
 
--- Posting-account types per category (AC_ucAccountTreeForOtherParts lists a category's rows); the
--- treasury postings (AC_AutoDoc.8.vb) read them as GN_Fix_AC_AccountTreeType: a person's payable (1)
--- and receivable (2) accounts, a bank account's (3), a coffer's (4).
+-- Posting-account types (AC_Fix_AutoDocAccountType): the first number that each automatic posting
+-- (003 AC_AutoDoc*.vb) passes to AC_AccountTree_ForOtherParts.Get_AC_AccountTree_ID, either as a
+-- number or through an enumeration of ERP_Common, with the record whose account it is (a bank
+-- account 1, 2, 7; a person 3, 4; a coffer 5, 6; a guaranty type 8 and its obverse 9; a bank
+-- transaction type 10, 11; purchase and sale patterns, increase and decrease types 12-31; a
+-- banking account type 32; a special account 33). The name is the posting's own message for it.
+-- The category is the one that the record's screens give AC_ucAccountTreeForOtherParts, which lists
+-- the category's types for the user to pick each one's account (AC_Fix_AutoDocAccountTypeCategory
+-- of ERP_Common; 5 is the guaranty obverse's, as TR_FrmNewGuarantyTypeObverse sets it). No screen
+-- lists category 9 (the banking account types) yet.
 SET IDENTITY_INSERT AC_Fix_AutoDocAccountType ON
-INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (1, 14)
-INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (2, 14)
-INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (3, 26)
-INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (4, 4)
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (1, 26, N'موجودی حساب بانکی')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (2, 26, N'اسناد پرداختنی حساب بانکی')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (3, 14, N'حسابهای دریافتنی اشخاص یا شرکتها')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (4, 14, N'حسابهای پرداختنی اشخاص یا شرکتها')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (5, 4, N'موجودی صندوق')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (6, 4, N'اسناد دریافتنی نزد صندوق')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (7, 26, N'اسناد دریافتنی در جریان وصول حساب بانکی')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (8, 32, N'اسناد انتظامی نوع تضمین')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (9, 5, N'طرف حساب انتظامی نوع طرف تضمین')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (10, 27, N'نوع واریز')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (11, 28, N'نوع برداشت')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (12, 20, N'خرید')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (13, 20, N'مالیات خرید')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (14, 20, N'تخفیفات خرید')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (15, 18, N'اضافات خرید')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (16, 16, N'کسورات خرید')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (17, 15, N'برگشت از خرید')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (18, 15, N'مالیات برگشت از خرید')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (19, 15, N'تخفیفات برگشت از خرید')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (20, 18, N'اضافات برگشت از خرید')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (21, 16, N'کسورات برگشت از خرید')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (22, 21, N'فروش')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (23, 21, N'مالیات فروش')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (24, 21, N'تخفیفات فروش')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (25, 24, N'اضافات فروش')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (26, 25, N'کسورات فروش')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (27, 22, N'برگشت از فروش')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (28, 22, N'مالیات برگشت از فروش')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (29, 22, N'تخفیفات برگشت از فروش')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (30, 24, N'اضافات برگشت از فروش')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (31, 25, N'کسورات برگشت از فروش')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (32, 9, N'نوع حساب بانکی')
+INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (33, 8, N'کارمزد')
 SET IDENTITY_INSERT AC_Fix_AutoDocAccountType OFF
 GO

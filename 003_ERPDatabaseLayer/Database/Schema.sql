@@ -319,7 +319,8 @@ GO
 
 CREATE TABLE AC_Fix_AutoDocAccountType (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    AC_Fix_AutoDocAccountTypeCategory_ID bigint NULL
+    AC_Fix_AutoDocAccountTypeCategory_ID bigint NULL,
+    RowName nvarchar(400) NULL
 )
 GO
 

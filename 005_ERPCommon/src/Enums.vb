@@ -10,10 +10,10 @@ Public Module Enums
     End Enum
 
     Public Enum AC_ChartMode
-        Daryaftani_X = 0
+        Daryaftani_X = 2
         Daryaftani_Y = 1
-        GardeshHesab_X = 2
-        GardeshHesab_Y = 3
+        GardeshHesab_X = 8
+        GardeshHesab_Y = 9
         Pardaxtani_X = 4
     End Enum
 
@@ -26,23 +26,23 @@ Public Module Enums
     End Enum
 
     Public Enum AC_Fix_AccountTree
-        Decreases = 1
-        Increases = 2
-        Purchase = 3
-        PurchaseDiscount = 4
-        PurchaseTax = 5
-        Vendor = 6
-        اسناد_دریافتنی_نزد_صندوق = 7
-        اسناد_دریافتی_دستور_واریز_بانکی = 8
-        اسناد_پرداختنی = 9
-        صندوق = 10
-        موجودی_صندوق_ها = 11
+        Decreases = 16
+        Increases = 15
+        Purchase = 12
+        PurchaseDiscount = 14
+        PurchaseTax = 13
+        Vendor = 4
+        اسناد_دریافتنی_نزد_صندوق = 6
+        اسناد_دریافتی_دستور_واریز_بانکی = 32
+        اسناد_پرداختنی = 2
+        صندوق = 5
+        موجودی_صندوق_ها = 1
     End Enum
 
     Public Enum AC_Fix_AccountTreeMode
-        BANK_PAYABLE = 1
-        GUARANTEE = 2
-        GUARANTEE_OBVERSE = 3
+        BANK_PAYABLE = 2
+        GUARANTEE = 8
+        GUARANTEE_OBVERSE = 9
         PEOPLE_OR_COMPANY_PAYABLE = 4
     End Enum
 
@@ -53,15 +53,15 @@ Public Module Enums
     End Enum
 
     Public Enum AC_Fix_AccountType
-        AC_Fix_FreeType = 1
-        BN_Fix_Account = 2
-        BN_Fix_AccountType1 = 3
-        GN_Person = 4
-        TR_Bank = 5
-        TR_BankTransactionType = 6
-        TR_BankTransactionType_2 = 7
-        TR_Coffer = 8
-        TR_Fix_Place = 9
+        AC_Fix_FreeType = 33
+        BN_Fix_Account = 1
+        BN_Fix_AccountType1 = 32
+        GN_Person = 3
+        TR_Bank = 1
+        TR_BankTransactionType = 10
+        TR_BankTransactionType_2 = 11
+        TR_Coffer = 5
+        TR_Fix_Place = 5
     End Enum
 
     Public Enum AC_Fix_AutoDoc
@@ -483,7 +483,7 @@ Public Module Enums
         TR_BankTransactionType_Deposit = 27
         TR_BankTransactionType_Withdrawals = 28
         TR_Coffer = 4
-        TR_FrmSelectGuarantyTypeObverse = 30
+        TR_FrmSelectGuarantyTypeObverse = 5
         TR_Guaranty = 32
         TR_GuarantyType = 32
         Undefined = 33
@@ -792,10 +792,10 @@ Public Module Enums
     End Enum
 
     Public Enum GN_Fix_AC_AccountTreeType
-        AccountPayable = 1
-        AccountsReceivable = 2
-        Machin_Bank = 3
-        Machin_Cash = 4
+        AccountPayable = 4
+        AccountsReceivable = 3
+        Machin_Bank = 1
+        Machin_Cash = 5
     End Enum
 
     Public Enum GN_Fix_Access_Items
@@ -886,12 +886,12 @@ Public Module Enums
     End Enum
 
     Public Enum GN_Fix_OtherParts
-        AccountType = 1
-        Coffer = 2
-        Guarantee = 3
-        People = 4
-        People_Advanc_Payments = 5
-        SideGuar = 6
+        AccountType = 32
+        Coffer = 6
+        Guarantee = 8
+        People = 3
+        People_Advanc_Payments = 4
+        SideGuar = 9
     End Enum
 
     Public Enum GN_Fix_PersonOrCompany

@@ -274,7 +274,7 @@ Public Class GeneralJobTests
         ' The person category's account types are fixed rows (payable, receivable); the account tree
         ' is typed in the accounting module (not licensed here), so the account is inserted.
         Dim types = F.Rows("SELECT RowID FROM AC_Fix_AutoDocAccountType WHERE AC_Fix_AutoDocAccountTypeCategory_ID = " & CLng(Enums.AC_Fix_AutoDocAccountTypeCategory.Person)).Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray()
-        Assert.Equal({CLng(Enums.GN_Fix_AC_AccountTreeType.AccountPayable), CLng(Enums.GN_Fix_AC_AccountTreeType.AccountsReceivable)}, types)
+        Assert.Equal({CLng(Enums.GN_Fix_AC_AccountTreeType.AccountsReceivable), CLng(Enums.GN_Fix_AC_AccountTreeType.AccountPayable)}, types)
         Dim uid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
         F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree(tr, cn).Insert_(-1, -1, "91", "Debtors", "", uid)))
         Dim account = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", uid))
