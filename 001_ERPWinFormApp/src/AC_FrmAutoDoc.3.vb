@@ -85,7 +85,7 @@ Partial Public Class AC_FrmAutoDoc
                 Dim obj As New Treasury.TR_SafteH
                 _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_SafteType.Receipt, "")
 
-            Case Enums.AC_Fix_AutoDoc.Pay
+            Case Enums.AC_Fix_AutoDoc.SafteH_Pay
                 Dim obj As New Treasury.TR_SafteH
                 _Dt = obj.Select_For_AutoDoc(Enums.TR_Fix_SafteType.Pay, "")
 
@@ -218,7 +218,7 @@ Partial Public Class AC_FrmAutoDoc
             Case Enums.AC_Fix_AutoDoc.SafteReceipt
                 CreateGridColumns_Treasury_4()
 
-            Case Enums.AC_Fix_AutoDoc.Pay
+            Case Enums.AC_Fix_AutoDoc.SafteH_Pay
                 CreateGridColumns_Treasury_5()
 
             Case Enums.AC_Fix_AutoDoc.Transfer

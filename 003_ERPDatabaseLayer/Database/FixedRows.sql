@@ -1612,3 +1612,12 @@ INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_
 INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (33, 8, N'کارمزد')
 SET IDENTITY_INSERT AC_Fix_AutoDocAccountType OFF
 GO
+
+-- Accounting (issue 25).
+-- The automatic postings' module (AC_Fix_AutoDoc.Select_All lists a module's postings on the
+-- automatic-document screen, AC_FrmAutoDoc): treasury 1-29, purchase 30-31, sale 32-33, banking 34-39.
+UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 2 WHERE RowID BETWEEN 1 AND 29
+UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 3 WHERE RowID BETWEEN 30 AND 31
+UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 4 WHERE RowID BETWEEN 32 AND 33
+UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 5 WHERE RowID BETWEEN 34 AND 39
+GO
