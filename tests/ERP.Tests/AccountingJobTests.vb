@@ -123,13 +123,100 @@ Public Class AccountingJobTests
         AssertNoErrors()
     End Sub
 
+    ''' <summary>
+    ''' Selects the list's rows whose RowID is in Rows, clicks its batch accounting headings button
+    ''' and gives every account type of the batch screen the account through its chooser; returns
+    ''' the number of type rows the screen showed.
+    ''' </summary>
+    Private Shared Function Headings(ByVal Dlg As Dialogs, ByVal Grid As Janus.Windows.GridEX.GridEX, ByVal Button As DevComponents.DotNetBar.ButtonItem, ByVal Rows As Long(), ByVal Account As Long) As Integer
+        Dim indexes = Rows.Select(Function(r)
+                                      SelectRow(Grid, "RowID", r)
+                                      Return Grid.CurrentRow.RowIndex
+                                  End Function).ToList()
+        For Each i In indexes.Take(indexes.Count - 1)
+            Grid.SelectedItems.Add(i)
+        Next
+        Dim shown = -1
+        Dlg.Screens(GetType(AC_FrmBatchUpdateAccountTree_ForOtherParts)) =
+            Sub(f)
+                Dim frm = CType(f, AC_FrmBatchUpdateAccountTree_ForOtherParts)
+                Dim types = frm.AC_ucAccountTreeForOtherParts1.GridEX1
+                shown = types.RowCount
+                For i = 0 To types.RowCount - 1
+                    types.MoveTo(i)
+                    Dlg.Screens(GetType(AC_FrmReturnAccountLastLevel)) =
+                        Sub(s)
+                            Dim sel = CType(s, AC_FrmReturnAccountLastLevel)
+                            SelectRow(sel.GridEX1, "RowID", Account)
+                            sel.btnSelect.PerformClick()
+                        End Sub
+                    ClickCell(types, "btnAC_AccountTree_ID")
+                Next
+                frm.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+                frm.Close()
+            End Sub
+        Button.RaiseClick()
+        Application.DoEvents()
+        Return shown
+    End Function
+
     <Fact>
-    Public Sub AutoDoc_Opens()
+    Public Sub PersonAndCofferHeadings_OnTreeAccounts_PostACashReceipt_ThroughTheAutomaticDocumentScreen()
         Using dlg As New Dialogs(Main)
-            ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(101101102)
+            Dim cash = NewAccount(dlg, "2", "21", "01", "001")
+            Dim debtors = NewAccount(dlg, "3", "31", "01", "001")
+            dlg.Shown.Clear()
+
+            ' The person list's batch headings: the person category's two types (receivable,
+            ' payable) get the debtors' account for both persons.
+            Dim persons = OpenMenu(Of GN_FrmSelectPerson)(900)
+            NewPerson(persons, "8701", "Omid", "Rostami")
+            NewPerson(persons, "8702", "Leila", "Navabi")
+            Dim ids = {IdOf("GN_Person", "RowCode = '8701'"), IdOf("GN_Person", "RowCode = '8702'")}
+            Assert.Equal(2, Headings(dlg, persons.GridEX1, persons.btnBatchUpdateAccountTree_ForOtherParts, ids, debtors))
+            Assert.Equal({"توجه: تعداد 2 رکورد با موفقیت بروزرسانی گردید "}, dlg.Shown)
+            Assert.Equal(4L, Count("AC_AccountTree_ForOtherParts", "AC_AccountTree_ID = " & debtors & " AND AC_Fix_AutoDocAccountType_ID IN (3, 4) AND OtherParts_RowID IN (" & ids(0) & ", " & ids(1) & ")"))
+            persons.Close()
+
+            ' A coffer, its cash heading through the coffer list's batch button, and a cash receipt
+            ' from the first person (the treasury's data, typed in through the layer).
+            Dim sheet = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
+            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Main box", 1, 0D, "", ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString())))
+            Dim coffer = IdOf("TR_Coffer", "RowName = N'Main box'")
+            Dim coffers = OpenMenu(Of TR_FrmSelectCoffer)(102100102)
+            dlg.Shown.Clear()
+            Assert.Equal(2, Headings(dlg, coffers.GridEX1, coffers.btnBatchUpdateAccountTree_ForOtherParts, {coffer}, cash))
+            coffers.Close()
+            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Treasury.TR_Cash(tr, cn).Insert_(Enums.TR_Fix_CashType.Cash_Receipt, ids(0), coffer, 750000D, "", "1404/06/10", 1, "", -1, sheet)))
+            Dim cashId = IdOf("TR_Cash", "UniqueIdentifierValue = '" & sheet & "'")
+
+            dlg.Shown.Clear()
+            Dim auto = OpenMenu(Of AC_FrmAutoDoc)(101101102)
+            auto.cboGN_Fix_Systems.SelectedValue = CLng(Enums.GN_Fix_Systems.TR)
+            auto.cboAC_Fix_AutoDoc.SelectedValue = CLng(Enums.AC_Fix_AutoDoc.TR_Cash_1)
             Application.DoEvents()
-            Assert.Empty(dlg.Shown)
+            SelectRow(auto.GridEX1, "RowID", cashId)
+            ' Today lies outside the financial year, so a document of today is refused.
+            auto.ucDocHSelector1.cboDocH_SelectedIndex = 2
+            auto.btnSaveAndNew.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"خطا: تاریخ روز جاری در محدوده تاریخ دوره مالی نمی باشد"}, dlg.Shown)
+            Assert.Equal(0L, Count("AC_DocD", "AutoDocID = " & cashId))
+
+            dlg.Shown.Clear()
+            auto.ucDocHSelector1.cboDocH_SelectedIndex = 0
+            auto.ucDocHSelector1.FDate = "1404/06/10"
+            auto.btnSaveAndNew.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"توجه: عملیات صدور سند برای  1 رکورد انتخاب شده با موفقیت انجام شد "}, dlg.Shown)
+            Dim lines = F.Rows("SELECT AC_AccountTree_ID, BedTot, BesTot FROM AC_DocD WHERE AutoDocID = " & cashId & " AND AC_Fix_AutoDoc_ID = 19 ORDER BY BesTot")
+            Assert.Equal({cash, 750000L, 0L, debtors, 0L, 750000L}, lines.Rows.Cast(Of DataRow)().SelectMany(Function(r) {CLng(r(0)), CLng(r(1)), CLng(r(2))}).ToArray())
+            ' The posted receipt leaves the list of what is still to post.
+            Assert.Equal(0, auto.GridEX1.RowCount)
+            auto.Close()
         End Using
         AssertNoErrors()
     End Sub
+
 End Class
