@@ -219,4 +219,51 @@ Public Class AccountingJobTests
         AssertNoErrors()
     End Sub
 
+    ''' <summary>Types an article into the document screen's line editor and adds it with the line's save button.</summary>
+    Private Shared Sub Article(ByVal Doc As AC_FrmNewDocH, ByVal Account As Long, ByVal Bed As Decimal, ByVal Bes As Decimal, ByVal Desc As String)
+        Doc.AC_ucAccLastLevelSearch1.ID = Account
+        Doc.ucBedTot.Value = Bed
+        Doc.ucBesTot.Value = Bes
+        Doc.txtRowDesc_DocD.Text = Desc
+        Doc.btnSaveTempDocD.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub NewDocument_ArticlesBalanceAndSave_AndAnArticleWithoutAmountIsRefused()
+        Using dlg As New Dialogs(Main)
+            Dim cash = NewAccount(dlg, "4", "41", "01", "001")
+            Dim capital = NewAccount(dlg, "5", "51", "01", "001")
+            dlg.Shown.Clear()
+            Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+            Dim docNo = doc.txtDocNo.Text
+            doc.UcFarsiDate1.Value = "1404/07/01"
+            doc.txtRowDesc.Text = "Opening capital"
+            Article(doc, cash, 0D, 0D, "none")
+            Assert.Equal({"خطا: مبلغ بدهکار یا بستانکار مشخص نیست"}, dlg.Shown)
+            dlg.Shown.Clear()
+            Article(doc, cash, 1200000D, 0D, "cash in")
+            Article(doc, capital, 0D, 1000000D, "capital")
+            Assert.Equal(2, doc.GridEX1.RowCount)
+            Assert.Equal("200,000", doc.txtBedAndBesVariance.Text)
+            Assert.Equal("جمع بدهکار از جمع بستانکار بیشتر میباشد", doc.lblBedAndBesVariance.Text)
+            doc.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"خطا: سند تراز نیست"}, dlg.Shown)
+            Assert.Equal(0L, Count("AC_DocH", "DocNo = " & docNo))
+
+            dlg.Shown.Clear()
+            Article(doc, capital, 0D, 200000D, "capital 2")
+            Assert.Equal("0", doc.txtBedAndBesVariance.Text)
+            Assert.Equal({1200000D, 1200000D}, {CDec(doc.GridEX1.GetTotalRow().Cells("BedTot").Value), CDec(doc.GridEX1.GetTotalRow().Cells("BesTot").Value)})
+            doc.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            Assert.True(doc.IsDisposed, "the document screen stays open after save")
+            Dim lines = F.Rows("SELECT D.AC_AccountTree_ID, D.BedTot, D.BesTot, D.RowDesc FROM AC_DocH H JOIN AC_DocD D ON D.AC_DocH_ID = H.RowID WHERE H.DocNo = " & docNo & " AND H.FDate = '1404/07/01' AND H.RowDesc = N'Opening capital' ORDER BY D.BedTot DESC, D.BesTot DESC")
+            Assert.Equal({cash & " 1200000 0 cash in", capital & " 0 1000000 capital", capital & " 0 200000 capital 2"},
+                         lines.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & " " & CLng(r(1)) & " " & CLng(r(2)) & " " & CStr(r(3))).ToArray())
+        End Using
+        AssertNoErrors()
+    End Sub
 End Class
