@@ -1621,3 +1621,9 @@ UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 3 WHERE RowID BETWEEN 30 AND 31
 UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 4 WHERE RowID BETWEEN 32 AND 33
 UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 5 WHERE RowID BETWEEN 34 AND 39
 GO
+
+-- Document types as the code reads them: a new document is of type 1 (AC_FrmNewDocH), the opening
+-- document 2 (AC_Reports' opening columns), the closing one 3 (AC_DocH.Get_RowID_Ekhtetamieh).
+UPDATE AC_Fix_DocHType SET RowName = N'عادی' WHERE RowID = 1
+UPDATE AC_Fix_DocHType SET RowName = N'افتتاحیه' WHERE RowID = 2
+GO

@@ -500,11 +500,11 @@ Public Module Enums
 
     Public Enum AC_Fix_DocHType
         Basic = 1
-        Eftetahieh = 1
-        Opening = 1
-        افتتاحیه = 1
-        Automatic = 2
-        AutomaticDoc = 2
+        Eftetahieh = 2
+        Opening = 2
+        افتتاحیه = 2
+        Automatic = 7
+        AutomaticDoc = 7
         Closing = 3
         Ekhtetamieh = 3
         اختتامیه = 3
@@ -847,8 +847,8 @@ Public Module Enums
     End Enum
 
     Public Enum GN_Fix_DocHType
-        Openning = 1
-        Other = 2
+        Openning = 2
+        Other = 4
         Closing = 3
     End Enum
 
