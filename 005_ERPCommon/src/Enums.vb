@@ -500,11 +500,11 @@ Public Module Enums
 
     Public Enum AC_Fix_DocHType
         Basic = 1
-        Eftetahieh = 1
-        Opening = 1
-        افتتاحیه = 1
-        Automatic = 2
-        AutomaticDoc = 2
+        Eftetahieh = 2
+        Opening = 2
+        افتتاحیه = 2
+        Automatic = 1
+        AutomaticDoc = 1
         Closing = 3
         Ekhtetamieh = 3
         اختتامیه = 3
@@ -1129,10 +1129,10 @@ Public Module Enums
         ALL_ = 0
         ALL_Dates_Docs = 0
         All_Docs = 0
-        AllDate = 0
+        AllDate = 1
         AllDoc = 0
         AllDocs = 0
-        AllNumber = 0
+        AllNumber = 2
         Both = 0
         ByAll = 0
         DocNoSearch = 0
@@ -1161,8 +1161,8 @@ Public Module Enums
         svAll = 0
         WithoutFilter = 0
         Yes = 0
-        تاریخ = 0
-        شماره_سند = 0
+        تاریخ = 1
+        شماره_سند = 2
         همه = 0
         BasedOnDateRange = 1
         BetweenDates = 1
@@ -1234,7 +1234,7 @@ Public Module Enums
         SearchDocNo = 2
         SearchInDocNo = 2
         svOnlyDocNo = 2
-        TemporaryDocs = 2
+        TemporaryDocs = 1
         ByFDateOrByDocNo = 3
         Date_And_No = 3
         FDate_DocNo = 3
