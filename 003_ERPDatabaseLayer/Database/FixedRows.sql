@@ -248,7 +248,7 @@ SET IDENTITY_INSERT AC_Fix_AutoDoc OFF
 GO
 
 SET IDENTITY_INSERT AC_Fix_DocHType ON
-INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (1, N'Automatic')
+INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (1, N'عادی')
 INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (2, N'افتتاحیه')
 INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (3, N'اختتامیه')
 INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (4, N'Bastan')
