@@ -248,8 +248,8 @@ SET IDENTITY_INSERT AC_Fix_AutoDoc OFF
 GO
 
 SET IDENTITY_INSERT AC_Fix_DocHType ON
-INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (1, N'افتتاحیه')
-INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (2, N'Automatic')
+INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (1, N'عادی')
+INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (2, N'افتتاحیه')
 INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (3, N'اختتامیه')
 INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (4, N'Bastan')
 INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (5, N'Bastan2')
@@ -1620,10 +1620,4 @@ UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 2 WHERE RowID BETWEEN 1 AND 29
 UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 3 WHERE RowID BETWEEN 30 AND 31
 UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 4 WHERE RowID BETWEEN 32 AND 33
 UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 5 WHERE RowID BETWEEN 34 AND 39
-GO
-
--- Document types as the code reads them: a new document is of type 1 (AC_FrmNewDocH), the opening
--- document 2 (AC_Reports' opening columns), the closing one 3 (AC_DocH.Get_RowID_Ekhtetamieh).
-UPDATE AC_Fix_DocHType SET RowName = N'عادی' WHERE RowID = 1
-UPDATE AC_Fix_DocHType SET RowName = N'افتتاحیه' WHERE RowID = 2
 GO
