@@ -703,7 +703,7 @@ GO
 CREATE TABLE TR_ChequeBookPage (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    TR_ChequeBook_ID bigint NULL REFERENCES TR_ChequeBook (RowID),
+    TR_ChequeBook_ID bigint NULL REFERENCES TR_ChequeBook (RowID) ON DELETE CASCADE,
     Serial float NULL,
     IsVoid bit NOT NULL DEFAULT 0,
     RowDesc nvarchar(max) NULL,
@@ -715,7 +715,8 @@ CREATE TABLE TR_ChequeBookPage (
     FTimeUpdate nvarchar(8) NULL,
     InsertServerDateTime datetime NOT NULL DEFAULT GETDATE(),
     UpdateServerDateTime datetime NULL,
-    RowUpdateVersion int NOT NULL DEFAULT 1
+    RowUpdateVersion int NOT NULL DEFAULT 1,
+    UniqueIdentifierValue uniqueidentifier NULL DEFAULT NEWID()
 )
 GO
 

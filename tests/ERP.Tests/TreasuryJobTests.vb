@@ -1,0 +1,193 @@
+Imports ERP_Common
+Imports ERP_WinFormApp
+Imports Janus.Windows.GridEX
+Imports F = ERP.Tests.DatabaseFixture
+
+''' <summary>
+''' The treasury's base data, cheques and reports (menu 1021xx) behind the module's licence check:
+''' each screen opened through Do_Functions with the main window up, driven as a user types and
+''' clicks, its rows checked on screen and in the database, and the accounting documents the cheque
+''' operations post read back.
+''' </summary>
+Public Class TreasuryJobTests
+    Implements IClassFixture(Of MainWindowFixture)
+
+    Private ReadOnly Main As GN_FrmMainERP
+    Private ReadOnly Errors As List(Of Exception)
+
+    Public Sub New(ByVal Fixture As MainWindowFixture)
+        Main = Fixture.Main
+        Errors = Fixture.Errors
+        Errors.Clear()
+    End Sub
+
+#Region "A user's steps"
+    Private Sub AssertNoErrors()
+        Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
+    End Sub
+
+    Private Shared Sub Click(ByVal Button As Button)
+        Button.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Values(ByVal Grid As GridEX, ByVal Column As String) As List(Of String)
+        Return Enumerable.Range(0, Grid.RowCount).Select(Function(i) CStr(Grid.GetRow(i).Cells(Column).Value)).ToList()
+    End Function
+
+    Private Shared Function Count(ByVal Table As String, ByVal Where As String) As Long
+        Return CLng(F.Scalar("SELECT COUNT(*) FROM " & Table & " WHERE " & Where))
+    End Function
+
+    Private Shared Function IdOf(ByVal Table As String, ByVal Where As String) As Long
+        Return CLng(F.Scalar("SELECT MAX(RowID) FROM " & Table & " WHERE " & Where))
+    End Function
+
+    ''' <summary>A last-level account of the chart (typed in the accounting module), inserted through the layer.</summary>
+    Private Shared Function NewAccount(ByVal Code As String, ByVal Name As String) As Long
+        Dim uid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree(tr, cn).Insert_(-1, -1, Code, Name, "", uid)))
+        Return CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", uid))
+    End Function
+
+    ''' <summary>Gives every posting-account type that an entry screen's grid lists the account, through the row's chooser.</summary>
+    Private Shared Sub PickAccounts(ByVal Dlg As Dialogs, ByVal Grid As GridEX, ByVal Account As Long)
+        For r = 0 To Grid.RowCount - 1
+            Grid.MoveTo(r)
+            Dlg.Screens(GetType(AC_FrmReturnAccountLastLevel)) =
+                Sub(s)
+                    Dim sel = CType(s, AC_FrmReturnAccountLastLevel)
+                    SelectRow(sel.GridEX1, "RowID", Account)
+                    sel.btnSelect.PerformClick()
+                End Sub
+            ClickCell(Grid, "btnAC_AccountTree_ID")
+            Assert.Equal(Account, CLng(Grid.GetRow(r).Cells("AC_AccountTree_ID").Value))
+        Next
+    End Sub
+
+    ''' <summary>Inserts a row through the layer class's Insert_ (data the job under test reads) and returns its RowID.</summary>
+    Private Shared Function Inserted(ByVal Table As String, ByVal Insert As Func(Of SqlClient.SqlTransaction, SqlClient.SqlConnection, String, Boolean)) As Long
+        Dim uid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
+        F.InTransaction(Sub(tr, cn) Assert.True(Insert(tr, cn, uid)))
+        Return CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier(Table, uid))
+    End Function
+
+    Private Shared Function NewBank(ByVal Code As String, ByVal Name As String) As Long
+        Return Inserted("TR_BankAccount", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_BankAccount(tr, cn).Insert_(Code, Name, Enums.AC_Fix_RemainedType.None, 0, "", uid))
+    End Function
+#End Region
+
+#Region "Base data"
+    <Fact>
+    Public Sub BankAccount_NewEditDelete_WithItsPostingAccounts()
+        Dim account = NewAccount("1101", "Bank Melli")
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectBankAccount)(102100100)
+            Dim frm = OpenedBy(Of TR_FrmNewBankAccount)(list.UcGridToolBar1.btnNew)
+            frm.txtRowName.Text = "Melli central"
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: شماره حساب را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+
+            frm.txtRowCode.Text = "1001-1"
+            frm.ucmRemainedTot.Value = 5000000
+            frm.cboAC_Fix_RemainedType.SelectedValue = CInt(Enums.AC_Fix_RemainedType.بدهکار)
+            Assert.True(frm.AC_ucAccountTreeForOtherParts1.GridEX1.RowCount > 0, "the bank account lists no posting-account types")
+            PickAccounts(dlg, frm.AC_ucAccountTreeForOtherParts1.GridEX1, account)
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.True(frm.IsDisposed, "the bank account screen stays open after save")
+            frm = OpenedBy(Of TR_FrmNewBankAccount)(list.UcGridToolBar1.btnNew)
+            frm.txtRowCode.Text = "2002-2"
+            frm.txtRowName.Text = "Saderat"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim melli = IdOf("TR_BankAccount", "RowCode = N'1001-1'")
+            Assert.Equal(5000000D, CDec(F.Scalar("SELECT RemainedTot FROM TR_BankAccount WHERE RowID = " & melli)))
+            Assert.Equal(CLng(Enums.AC_Fix_RemainedType.بدهکار), CLng(F.Scalar("SELECT AC_Fix_RemainedType_ID FROM TR_BankAccount WHERE RowID = " & melli)))
+            Assert.True(Count("AC_AccountTree_ForOtherParts", "OtherParts_RowID = " & melli & " AND AC_AccountTree_ID = " & account) > 0)
+            Assert.Equal({"Melli central", "Saderat"}, Values(list.GridEX1, "RowName").OrderBy(Function(n) n).ToArray())
+
+            SelectRow(list.GridEX1, "RowCode", "2002-2")
+            frm = OpenedBy(Of TR_FrmNewBankAccount)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal("Saderat", frm.txtRowName.Text)
+            frm.txtRowName.Text = "Saderat branch"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(1L, Count("TR_BankAccount", "RowName = N'Saderat branch'"))
+            Assert.Contains("Saderat branch", Values(list.GridEX1, "RowName"))
+
+            SelectRow(list.GridEX1, "RowCode", "2002-2")
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0L, Count("TR_BankAccount", "RowCode = N'2002-2'"))
+            Assert.Equal({"Melli central"}, Values(list.GridEX1, "RowName").ToArray())
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub ChequeBook_NewEditDelete_MakesItsPages_AndAPageIsVoided()
+        Dim bank = NewBank("3003-3", "Tejarat")
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectChequeBook)(102100101)
+            Dim frm = OpenedBy(Of TR_FrmNewChequeBook)(list.UcGridToolBar1.btnNew)
+            frm.txtSerialFixPart.Text = "AB"
+            frm.txtFirstSerial.Text = "1001"
+            frm.txtSerialCount.Text = "5"
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: حساب بانکی را انتخاب کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.ucfTR_BankAccount.ID = bank
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim book = IdOf("TR_ChequeBook", "TR_BankAccount_ID = " & bank)
+            Assert.Equal("Tejarat از شماره 1001 تا شماره 1005", F.Scalar("SELECT RowName FROM TR_ChequeBook WHERE RowID = " & book))
+            Assert.Equal({"1001", "1002", "1003", "1004", "1005"}, F.Rows("SELECT Serial FROM TR_ChequeBookPage WHERE TR_ChequeBook_ID = " & book & " ORDER BY Serial").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+
+            frm = OpenedBy(Of TR_FrmNewChequeBook)(list.UcGridToolBar1.btnNew)
+            frm.ucfTR_BankAccount.ID = bank
+            frm.txtSerialFixPart.Text = "CD"
+            frm.txtFirstSerial.Text = "2001"
+            frm.txtSerialCount.Text = "3"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(2, list.GridEX1.RowCount)
+
+            ' Edit: one more page; the pages are made again from the first serial.
+            SelectRow(list.GridEX1, "RowID", book)
+            frm = OpenedBy(Of TR_FrmNewChequeBook)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal("1001", frm.txtFirstSerial.Text)
+            frm.txtSerialCount.Text = "6"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(6L, Count("TR_ChequeBookPage", "TR_ChequeBook_ID = " & book))
+
+            ' The book's pages: page 1003 is voided.
+            SelectRow(list.GridEX1, "RowID", book)
+            Dim pages = OpenedBy(Of TR_FrmSelectChequeBookPage)(list.btnViewChequeBookPage)
+            Assert.Equal(6, pages.GridEX1.RowCount)
+            SelectRow(pages.GridEX1, "Serial", "1003")
+            Dim page = OpenedBy(Of TR_FrmNewChequeBookPage)(pages.UcGridToolBar1.btnEdit)
+            page.chkIsVoid.Checked = True
+            Click(page.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(1L, Count("TR_ChequeBookPage", "TR_ChequeBook_ID = " & book & " AND IsVoid = 1 AND Serial = '1003'"))
+            pages.Close()
+
+            SelectRow(list.GridEX1, "RowID", IdOf("TR_ChequeBook", "FirstSerial = '2001'"))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0L, Count("TR_ChequeBook", "FirstSerial = '2001'"))
+            Assert.Equal(1, list.GridEX1.RowCount)
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+#End Region
+End Class
