@@ -189,5 +189,142 @@ Public Class TreasuryJobTests
         End Using
         AssertNoErrors()
     End Sub
+
+    <Fact>
+    Public Sub Coffer_NewEditDelete()
+        Dim account = NewAccount("1201", "Cash on hand")
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectCoffer)(102100102)
+            Dim frm = OpenedBy(Of TR_FrmNewCoffer)(list.UcGridToolBar1.btnNew)
+            frm.ucmRemainedTot.Value = 1000
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: نام صندوق را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtRowName.Text = "Main coffer"
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: نوع مانده اول دوره را مشخص سازید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.cboAC_Fix_RemainedType.SelectedValue = CInt(Enums.AC_Fix_RemainedType.بدهکار)
+            PickAccounts(dlg, frm.AC_ucAccountTreeForOtherParts1.GridEX1, account)
+            Click(frm.btnSaveAndClose)
+            frm = OpenedBy(Of TR_FrmNewCoffer)(list.UcGridToolBar1.btnNew)
+            frm.txtRowName.Text = "Branch coffer"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim main = IdOf("TR_Coffer", "RowName = N'Main coffer'")
+            Assert.Equal(1000D, CDec(F.Scalar("SELECT RemainedTot FROM TR_Coffer WHERE RowID = " & main)))
+            Assert.Equal(CLng(frm.AC_ucAccountTreeForOtherParts1.GridEX1.RowCount), Count("AC_AccountTree_ForOtherParts", "OtherParts_RowID = " & main & " AND AC_AccountTree_ID = " & account))
+            Assert.Equal({"Branch coffer", "Main coffer"}, Values(list.GridEX1, "RowName").OrderBy(Function(n) n).ToArray())
+
+            SelectRow(list.GridEX1, "RowName", "Branch coffer")
+            frm = OpenedBy(Of TR_FrmNewCoffer)(list.UcGridToolBar1.btnEdit)
+            frm.txtRowName.Text = "Second coffer"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Contains("Second coffer", Values(list.GridEX1, "RowName"))
+
+            SelectRow(list.GridEX1, "RowName", "Second coffer")
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal({"Main coffer"}, Values(list.GridEX1, "RowName").ToArray())
+            Assert.Equal(0L, Count("TR_Coffer", "RowName = N'Second coffer'"))
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub GuarantyTypes_AndTheirObverseTypes_NewEditDelete()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectGuarantyType)(102100103)
+            Dim frm = OpenedBy(Of TR_FrmNewGuarantyType)(list.UcGridToolBar1.btnNew)
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: نوع تضمین را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtRowName.Text = "Contract performance"
+            Click(frm.btnSaveAndClose)
+            frm = OpenedBy(Of TR_FrmNewGuarantyType)(list.UcGridToolBar1.btnNew)
+            frm.txtRowName.Text = "Contract performance"
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: نوع تضمین تکراری می باشد"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtRowName.Text = "Tender"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"Contract performance", "Tender"}, Values(list.GridEX1, "RowName").OrderBy(Function(n) n).ToArray())
+            SelectRow(list.GridEX1, "RowName", "Tender")
+            frm = OpenedBy(Of TR_FrmNewGuarantyType)(list.UcGridToolBar1.btnEdit)
+            frm.txtRowName.Text = "Tender bond"
+            Click(frm.btnSaveAndClose)
+            SelectRow(list.GridEX1, "RowName", "Tender bond")
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal({"Contract performance"}, F.Rows("SELECT RowName FROM TR_GuarantyType").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+            list.Close()
+            dlg.Shown.Clear()
+
+            Dim obverses = OpenMenu(Of TR_FrmSelectGuarantyTypeObverse)(102100104)
+            Dim ob = OpenedBy(Of TR_FrmNewGuarantyTypeObverse)(obverses.UcGridToolBar1.btnNew)
+            Click(ob.btnSaveAndClose)
+            Assert.Equal({"خطا: نوع طرف تضمین را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            ob.txtRowName.Text = "Employer"
+            Click(ob.btnSaveAndClose)
+            ob = OpenedBy(Of TR_FrmNewGuarantyTypeObverse)(obverses.UcGridToolBar1.btnNew)
+            ob.txtRowName.Text = "Bank"
+            Click(ob.btnSaveAndClose)
+            SelectRow(obverses.GridEX1, "RowName", "Bank")
+            ob = OpenedBy(Of TR_FrmNewGuarantyTypeObverse)(obverses.UcGridToolBar1.btnEdit)
+            ob.txtRowName.Text = "Issuing bank"
+            Click(ob.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"Employer", "Issuing bank"}, Values(obverses.GridEX1, "RowName").OrderBy(Function(n) n).ToArray())
+            SelectRow(obverses.GridEX1, "RowName", "Employer")
+            obverses.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal({"Issuing bank"}, F.Rows("SELECT RowName FROM TR_GuarantyTypeObverse").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+            obverses.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Theory>
+    <InlineData(102100105, 1, "نوع واریز به بانک", "خطا: نوع واریز را وارد کنید")>
+    <InlineData(102100106, 2, "نوع برداشت از بانک", "خطا: نوع برداشت را وارد کنید")>
+    Public Sub BankTransactionTypes_NewEditDelete_EachListItsOwn(ByVal Code As Long, ByVal Kind As Integer, ByVal Caption As String, ByVal Missing As String)
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectBankTransactionType)(Code)
+            AssertNoErrors()
+            Assert.Equal(Caption, list.Text)
+            Dim frm = OpenedBy(Of TR_FrmNewBankTransactionType)(list.UcGridToolBar1.btnNew)
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({Missing}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtRowName.Text = "Type A" & Kind
+            Click(frm.btnSaveAndClose)
+            frm = OpenedBy(Of TR_FrmNewBankTransactionType)(list.UcGridToolBar1.btnNew)
+            frm.txtRowName.Text = "Type B" & Kind
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"Type A" & Kind, "Type B" & Kind}, Values(list.GridEX1, "RowName").OrderBy(Function(n) n).ToArray())
+            Assert.Equal(2L, Count("TR_BankTransactionType", "TR_Fix_BankTransactionType_ID = " & Kind & " AND RowName LIKE N'Type%'"))
+
+            SelectRow(list.GridEX1, "RowName", "Type B" & Kind)
+            frm = OpenedBy(Of TR_FrmNewBankTransactionType)(list.UcGridToolBar1.btnEdit)
+            frm.txtRowName.Text = "Type C" & Kind
+            Click(frm.btnSaveAndClose)
+            SelectRow(list.GridEX1, "RowName", "Type C" & Kind)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal({"Type A" & Kind}, Values(list.GridEX1, "RowName").ToArray())
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
 #End Region
 End Class
