@@ -326,5 +326,59 @@ Public Class TreasuryJobTests
         End Using
         AssertNoErrors()
     End Sub
+
+    ''' <summary>Control_Left, Control_Top and Control_TextPrifix of a pattern's control, by its name.</summary>
+    Private Shared Function PatternControl(ByVal Pattern As Long, ByVal Name As String) As DataRow
+        Return F.Rows("SELECT P.Control_Left, P.Control_Top, P.Control_TextPrifix FROM TR_ChequePrintControlsProperty P JOIN TR_ChequePrintControls C ON P.TR_ChequePrintControls_ID = C.RowID WHERE C.TR_ChequePrintPattern_ID = " & Pattern & " AND C.RowName = N'" & Name & "'").Rows(0)
+    End Function
+
+    <Fact>
+    Public Sub ChequePrintPattern_IsMade_AndLaidOutInItsEditor()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectChequePrintPattern)(102100107)
+            Dim frm = OpenedBy(Of TR_FrmNewChequePrintPattern)(list.UcGridToolBar1.btnNew)
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: نام الگو را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtRowName.Text = "Melli cheque"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim pattern = IdOf("TR_ChequePrintPattern", "RowName = N'Melli cheque'")
+            Assert.Equal(10L, Count("TR_ChequePrintControls", "TR_ChequePrintPattern_ID = " & pattern))
+            Assert.Equal({"Melli cheque"}, Values(list.GridEX1, "RowName").ToArray())
+
+            ' The editor shows each control as a label on the cheque's face; the amount is moved
+            ' and its properties window gives it a prefix.
+            SelectRow(list.GridEX1, "RowID", pattern)
+            Dim editor = OpenedBy(Of TR_FrmEditChequePrintPattern)(list.btnEditPattern)
+            AssertNoErrors()
+            Assert.Equal(10, editor.Panel_Design.Controls.OfType(Of Label)().Count())
+            Dim price = editor.Panel_Design.Controls.OfType(Of Label)().Single(Function(l) l.Name = "Price")
+            price.Location = New Drawing.Point(300, 40)
+            editor.cboObjects.SelectedIndex = editor.cboObjects.Items.IndexOf("مبلغ چک")
+            Dim left = -1D
+            dlg.Screens(GetType(TR_FrmEditChequePrintCotrolProperty)) =
+                Sub(f)
+                    Dim props = CType(f, TR_FrmEditChequePrintCotrolProperty)
+                    left = props.nudLeft.Value
+                    props.txtTextPrifix.Text = "#"
+                    props.btnSaveAndClose.PerformClick()
+                    If props.Visible Then props.Close()
+                End Sub
+            Click(editor.btnProperties)
+            Assert.Empty(dlg.Screens)
+            Assert.Equal(300D, left)
+            Assert.Equal("#1,000,000", price.Text)
+            Click(editor.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim row = PatternControl(pattern, "Price")
+            Assert.Equal({300L, 40L}, {CLng(row("Control_Left")), CLng(row("Control_Top"))})
+            Assert.Equal("#", row("Control_TextPrifix"))
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
 #End Region
 End Class
