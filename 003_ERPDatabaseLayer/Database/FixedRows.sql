@@ -1612,3 +1612,15 @@ INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_
 INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (33, 8, N'کارمزد')
 SET IDENTITY_INSERT AC_Fix_AutoDocAccountType OFF
 GO
+
+-- Treasury base data and cheques (issue 27): the categories of guaranty types and their obverse
+-- types, which their entry screens offer in a list and the cheque and surety screens filter by
+-- number (1 the received ones, 2 the paid ones: TR_FrmNewSafteH's received and paid sureties).
+SET IDENTITY_INSERT TR_Fix_GuarantyTypeCategory ON
+INSERT INTO TR_Fix_GuarantyTypeCategory (RowID, RowName) VALUES (1, N'دریافتی')
+INSERT INTO TR_Fix_GuarantyTypeCategory (RowID, RowName) VALUES (2, N'پرداختی')
+SET IDENTITY_INSERT TR_Fix_GuarantyTypeCategory OFF
+GO
+-- The first company posts the treasury's automatic documents (the same row as issue 28's block).
+INSERT INTO GN_AppSetting (GN_Company_ID, IsAC_AutoDoc_TR) VALUES (1, 1)
+GO

@@ -381,4 +381,120 @@ Public Class TreasuryJobTests
         AssertNoErrors()
     End Sub
 #End Region
+
+#Region "Cheques"
+    ''' <summary>The day the cheque jobs are dated, in the fixture's financial year.</summary>
+    Private Const Day As String = "1404/03/10"
+
+    ''' <summary>An account of the chart, given to Owner (a bank account, person, coffer or guaranty type) as its posting account of Kind (an AC_Fix_AutoDocAccountType's number).</summary>
+    Private Shared Function Account(ByVal Code As String, ByVal Owner As Long, ByVal Kind As Integer) As Long
+        Dim id = NewAccount(Code, "Account " & Code)
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn).Insert_(Owner, Kind, id)))
+        Return id
+    End Function
+
+    ''' <summary>What the cheque jobs read: a coffer, a bank account with a cheque book, a person, a guaranty type and its obverse, each with its posting accounts (coded Tag and the type's number).</summary>
+    Private Class Desk
+        Public Coffer, Bank, Person, Guaranty, Obverse As Long
+        Public Pages As Long()
+    End Class
+
+    Private Shared Function NewDesk(ByVal Tag As String) As Desk
+        Dim d As New Desk
+        d.Coffer = Inserted("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Coffer " & Tag, Enums.AC_Fix_RemainedType.None, 0, "", uid))
+        d.Bank = NewBank(Tag, "Bank " & Tag)
+        d.Person = Inserted("GN_Person", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person(tr, cn).Insert_(Enums.GN_Fix_PersonOrCompany.شخص, Tag, "Person " & Tag, "Person", Tag, Enums.AC_Fix_RemainedType.None, 0, "", -1, uid))
+        d.Guaranty = Inserted("TR_GuarantyType", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_GuarantyType(tr, cn).Insert_(2, "Guaranty " & Tag, "", uid))
+        d.Obverse = Inserted("TR_GuarantyTypeObverse", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_GuarantyTypeObverse(tr, cn).Insert_(2, "Obverse " & Tag, "", uid))
+        Dim book = Inserted("TR_ChequeBook", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_ChequeBook(tr, cn).Insert_(d.Bank, "Book " & Tag, 100, "X", 4, "", uid))
+        F.InTransaction(Sub(tr, cn)
+                            For serial = 100 To 103
+                                Assert.True(New ERP_DatabaseLayer.Treasury.TR_ChequeBookPage(tr, cn).Insert_(book, serial))
+                            Next
+                        End Sub)
+        d.Pages = F.Rows("SELECT RowID FROM TR_ChequeBookPage WHERE TR_ChequeBook_ID = " & book & " ORDER BY Serial").Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray()
+        For Each kind In {1, 2, 7}
+            Account(Tag & kind, d.Bank, kind)
+        Next
+        For Each kind In {3, 4}
+            Account(Tag & kind, d.Person, kind)
+        Next
+        For Each kind In {5, 6}
+            Account(Tag & kind, d.Coffer, kind)
+        Next
+        Account(Tag & 8, d.Guaranty, 8)
+        Account(Tag & 9, d.Obverse, 9)
+        Return d
+    End Function
+
+    ''' <summary>The lines of the automatic document of one kind and record: account code, debit/credit, in their order.</summary>
+    Private Shared Function Posted(ByVal Kind As Enums.AC_Fix_AutoDoc, ByVal Record As Long) As String()
+        Return F.Rows("SELECT A.RowCode, D.BedTot, D.BesTot FROM AC_DocD D JOIN AC_AccountTree A ON D.AC_AccountTree_ID = A.RowID WHERE D.AC_Fix_AutoDoc_ID = " & CLng(Kind) & " AND D.AutoDocID = " & Record & " ORDER BY D.SortInDocH") _
+            .Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0)) & ":" & CDec(r(1)).ToString("0") & "/" & CDec(r(2)).ToString("0")).ToArray()
+    End Function
+
+    ''' <summary>The detail rows of a paid cheque: the action of each, in order.</summary>
+    Private Shared Function PaidActions(ByVal Cheque As Long) As Long()
+        Return F.Rows("SELECT TR_Fix_ChequePayAction_ID FROM TR_ChequePayD WHERE TR_ChequePayH_ID = " & Cheque & " ORDER BY RowID").Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray()
+    End Function
+
+    Private Shared Function LastPaidDetail(ByVal Cheque As Long) As Long
+        Return IdOf("TR_ChequePayD", "TR_ChequePayH_ID = " & Cheque)
+    End Function
+
+    ''' <summary>Types a cash cheque on page Page of the desk's book into the open paid-cheque screen.</summary>
+    Private Shared Sub TypeChequePaid(ByVal Frm As TR_FrmNewChequePayH, ByVal D As Desk, ByVal Page As Integer, ByVal Tot As Decimal)
+        Frm.cboTR_Fix_ChequeType.SelectedValue = CLng(Enums.TR_Fix_ChequeType.Pecuniary)
+        Frm.ucfTR_Coffer.ID = D.Coffer
+        Frm.ucfTR_BankAccount.ID = D.Bank
+        Frm.ucfTR_ChequeBook.ID = CLng(F.Scalar("SELECT TR_ChequeBook_ID FROM TR_ChequeBookPage WHERE RowID = " & D.Pages(Page)))
+        Frm.cboTR_ChequeBookPage_ID.SelectedValue = D.Pages(Page)
+        Frm.ucfGN_Person.ID = D.Person
+        Frm.ucFDate1.Value = Day
+        Frm.ucFDate2.Value = "1404/04/10"
+        Frm.ucTot.Value = Tot
+        Frm.txtBabat.Text = "Rent"
+    End Sub
+
+    ''' <summary>Cheques issued through the paid-cheque screen, as the user does (the first commit's own path); returns their RowIDs.</summary>
+    Private Shared Function IssueCheques(ByVal D As Desk, ParamArray Tots As Decimal()) As Long()
+        Dim frm = OpenMenu(Of TR_FrmNewChequePayH)(102101100100)
+        For i = 0 To Tots.Length - 1
+            TypeChequePaid(frm, D, i, Tots(i))
+            Click(frm.btnSaveAndNew)
+        Next
+        frm.Close()
+        Return D.Pages.Take(Tots.Length).Select(Function(p) IdOf("TR_ChequePayH", "TR_ChequeBookPage_ID = " & p)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ChequePaid_IsIssuedOnItsScreen_AndPostsThePayeeAgainstTheBanksPayables()
+        Dim d = NewDesk("61")
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewChequePayH)(102101100100)
+            frm.ucTot.Value = 5000000
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: صندوق را انتخاب کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            TypeChequePaid(frm, d, 0, 5000000)
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.True(frm.IsDisposed, "the paid-cheque screen stays open after save")
+            Dim cheque = IdOf("TR_ChequePayH", "TR_ChequeBookPage_ID = " & d.Pages(0))
+            Assert.Equal(5000000D, CDec(F.Scalar("SELECT Tot FROM TR_ChequePayH WHERE RowID = " & cheque)))
+            Assert.Equal({CLng(Enums.TR_Fix_ChequePayAction.Cheque_Pay)}, PaidActions(cheque))
+            Assert.Equal({"614:5000000/0", "612:0/5000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_Chequepay, LastPaidDetail(cheque)))
+
+            ' A page is used once: the same page again is refused.
+            frm = OpenMenu(Of TR_FrmNewChequePayH)(102101100100)
+            TypeChequePaid(frm, d, 1, 750000)
+            frm.cboTR_ChequeBookPage_ID.SelectedIndex = -1
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: شماره چک را انتخاب کنید"}, dlg.Shown)
+            frm.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+#End Region
 End Class

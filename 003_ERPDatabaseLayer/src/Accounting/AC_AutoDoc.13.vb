@@ -179,7 +179,7 @@ Namespace Accounting
                 ' A missing person row does not abort. The float account stays -1 and is passed to
                 ' Insert_ as -1.
                 If dt_GN_Person.Rows.Count > 0 Then
-                    AC_AccountFloat_ID_ = Validating.GetNumericValue(dt_GN_Person.Rows(0)("AC_AccountFloat_ID"))
+                    AC_AccountFloat_ID_ = Validating.GetNumericValue(dt_GN_Person.Rows(0)("AC_AccountFloat_ID"), -1)
                 End If
 
                 ' As an enum, Nothing gives the zero value. Only the RecPayH branch or the
@@ -446,7 +446,7 @@ FAILED_TRANSMIT:
                 Dim GN_Person As New GN_Person
                 Dim dt_GN_Person As DataTable = GN_Person.Select_By_RowID(GN_Person_ID_)
                 If dt_GN_Person.Rows.Count > 0 Then
-                    AC_AccountFloat_ID_ = Validating.GetNumericValue(dt_GN_Person.Rows(0)("AC_AccountFloat_ID"))
+                    AC_AccountFloat_ID_ = Validating.GetNumericValue(dt_GN_Person.Rows(0)("AC_AccountFloat_ID"), -1)
                 End If
 
                 Dim AC_DocD As New AC_DocD(Transaction_, Connection_)
