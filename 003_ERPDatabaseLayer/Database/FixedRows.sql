@@ -1621,6 +1621,24 @@ INSERT INTO TR_Fix_GuarantyTypeCategory (RowID, RowName) VALUES (1, N'دریاف
 INSERT INTO TR_Fix_GuarantyTypeCategory (RowID, RowName) VALUES (2, N'پرداختی')
 SET IDENTITY_INSERT TR_Fix_GuarantyTypeCategory OFF
 GO
+-- A cheque's status as the cheque lists show it (StatusName), in the words of the screens' own
+-- refusals for each action (TR_FrmNewChequePayD_1..4, TR_FrmNewChequeRecD_6).
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'پاس نشده' WHERE RowID = 1
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'پاس شده' WHERE RowID IN (2, 3)
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'استرداد شده' WHERE RowID = 4
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'واگذار شده' WHERE RowID = 5
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'ابطال شده' WHERE RowID = 6
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'وصول نشده' WHERE RowID = 1
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'وصول شده' WHERE RowID = 2
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'برگشت خورده' WHERE RowID = 3
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'واگذار شده' WHERE RowID = 4
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'در جریان وصول' WHERE RowID = 5
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'استرداد شده' WHERE RowID = 6
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'وصول شده در حساب بانکی' WHERE RowID = 7
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'برگشت خورده در حساب بانکی' WHERE RowID = 8
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'عودت داده شده' WHERE RowID = 9
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'سوخت شده' WHERE RowID = 10
+GO
 -- The first company posts the treasury's automatic documents (the same row as issue 28's block).
 INSERT INTO GN_AppSetting (GN_Company_ID, IsAC_AutoDoc_TR) VALUES (1, 1)
 GO

@@ -156,7 +156,7 @@ Public Class TreasuryJobTests
             frm.txtSerialCount.Text = "3"
             Click(frm.btnSaveAndClose)
             Assert.Empty(dlg.Shown)
-            Assert.Equal(2, list.GridEX1.RowCount)
+            Assert.Equal(2, Values(list.GridEX1, "TR_BankAccount_ID_N").Where(Function(n) n = "Tejarat").Count())
 
             ' Edit: one more page; the pages are made again from the first serial.
             SelectRow(list.GridEX1, "RowID", book)
@@ -184,7 +184,7 @@ Public Class TreasuryJobTests
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal(0L, Count("TR_ChequeBook", "FirstSerial = '2001'"))
-            Assert.Equal(1, list.GridEX1.RowCount)
+            Assert.Equal(1, Values(list.GridEX1, "TR_BankAccount_ID_N").Where(Function(n) n = "Tejarat").Count())
             list.Close()
         End Using
         AssertNoErrors()
@@ -493,6 +493,73 @@ Public Class TreasuryJobTests
             Click(frm.btnSaveAndClose)
             Assert.Equal({"خطا: شماره چک را انتخاب کنید"}, dlg.Shown)
             frm.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>Shows a list's rows dated in the fixture's year, as the user sets its two dates and searches.</summary>
+    Private Shared Sub ListTheYear(ByVal List As Form)
+        CType(List.Controls.Find("UcFarsiDate1", True).Single(), MelriRia.ucFarsiDate).Value = "1404/01/01"
+        CType(List.Controls.Find("UcFarsiDate2", True).Single(), MelriRia.ucFarsiDate).Value = "1404/12/29"
+        CType(List.Controls.Find("ucWhere1", True).Single(), MelriRia.ucWhereBuilder).btnSearch.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function PaidStatus(ByVal Cheque As Long) As Long
+        Return CLng(F.Scalar("SELECT TR_Fix_ChequePayAction_ID FROM TR_ChequePayH WHERE RowID = " & Cheque))
+    End Function
+
+    ''' <summary>Opens a paid-cheque operation's screen, selects the cheques in its grid, dates it and saves; returns the message boxes' texts.</summary>
+    Private Shared Function Operate(Of T As Form)(ByVal Dlg As Dialogs, ByVal Code As Long, ByVal Cheques As Long(), ByVal Prepare As Action(Of T)) As List(Of String)
+        Dim frm = OpenMenu(Of T)(Code)
+        Dim grid = CType(frm.Controls.Find("GridEX1", True).Single(), GridEX)
+        SelectRows(grid, Cheques)
+        CType(frm.Controls.Find("ucFDate", True).Single(), MelriRia.ucFarsiDate).Value = "1404/05/01"
+        If Prepare IsNot Nothing Then Prepare(frm)
+        Dlg.Shown.Clear()
+        Click(CType(frm.Controls.Find("btnSaveAndNew", True).Single(), Button))
+        Dim shown = Dlg.Shown.ToList()
+        Dlg.Shown.Clear()
+        frm.Close()
+        Return shown
+    End Function
+
+    ''' <summary>Selects the grid's rows of these RowIDs, as control-clicks do.</summary>
+    Private Shared Sub SelectRows(ByVal Grid As GridEX, ByVal RowIDs As Long())
+        Dim rows = RowIDs.Select(Function(id)
+                                     Assert.True(Grid.Find(Grid.CurrentTable.Columns("RowID"), ConditionOperator.Equal, id, -1, 1), "row " & id & " is not in the list")
+                                     Return Grid.CurrentRow.RowIndex
+                                 End Function).ToList()
+        Grid.SelectedItems.Clear()
+        rows.ForEach(Sub(r) Grid.SelectedItems.Add(r))
+    End Sub
+
+    <Fact>
+    Public Sub ChequesPaid_ArePassedRefundedHandedOverAndVoided_EachPostingItsDocument()
+        Dim d = NewDesk("62")
+        Using dlg As New Dialogs(Main)
+            Dim c = IssueCheques(d, 1000000, 2000000, 3000000, 4000000)
+            Assert.Empty(dlg.Shown)
+
+            ' Passed: the bank's payables are debited, its balance credited.
+            Assert.Equal({"توجه: تعداد 2 چک با موفقیت پاس شد "}, Operate(Of TR_FrmNewChequePayD_1)(dlg, 102101100102, {c(0), c(1)}, Nothing))
+            Assert.Equal({2L, 2L}, {PaidStatus(c(0)), PaidStatus(c(1))})
+            Assert.Equal({"622:1000000/0", "621:0/1000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_ChequePayD_VosoolCheque, LastPaidDetail(c(0))))
+
+            ' Refunded: the issue is reversed.
+            Assert.Equal({"توجه: تعداد 2 چک با موفقیت استرداد شد "}, Operate(Of TR_FrmNewChequePayD_2)(dlg, 102101100103, {c(2), c(3)}, Nothing))
+            Assert.Equal(4L, PaidStatus(c(2)))
+            Assert.Equal({"622:3000000/0", "624:0/3000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_ChequePayD_OkalatBankGarar, LastPaidDetail(c(2))))
+
+            ' A refunded cheque is handed over to a person again, and another is voided.
+            Dim other = NewDesk("63")
+            Dim shown = Operate(Of TR_FrmNewChequePayD_3)(dlg, 102101100104, {c(2)}, Sub(f) f.ucfGN_Person.ID = other.Person)
+            Assert.Equal(5L, PaidStatus(c(2)))
+            Assert.Equal({"634:3000000/0", "622:0/3000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_ChequePayD_EbtalCheque, LastPaidDetail(c(2))))
+            shown = Operate(Of TR_FrmNewChequePayD_4)(dlg, 102101100105, {c(3)}, Nothing)
+            Assert.Equal({"توجه: تعداد 1 چک با موفقیت ابطال شد "}, shown)
+            Assert.Equal({1L, 4L, 6L}, PaidActions(c(3)))
+            Assert.Equal(0L, Count("AC_DocD", "AutoDocID = " & LastPaidDetail(c(3)) & " AND AC_Fix_AutoDoc_ID IN (1, 2, 10, 11)"))
         End Using
         AssertNoErrors()
     End Sub
