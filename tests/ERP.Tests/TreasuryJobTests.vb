@@ -563,5 +563,63 @@ Public Class TreasuryJobTests
         End Using
         AssertNoErrors()
     End Sub
+
+    <Fact>
+    Public Sub ChequesPaidList_ListsEditsAndDeletes_AndUndoesAChequesLastOperation()
+        Dim d = NewDesk("64")
+        Using dlg As New Dialogs(Main)
+            Dim c = IssueCheques(d, 1000000, 2000000)
+            Operate(Of TR_FrmNewChequePayD_1)(dlg, 102101100102, {c(0)}, Nothing)
+            Dim list = OpenMenu(Of TR_FrmSelectChequePayH)(102101100101)
+            AssertNoErrors()
+            list.ucfTR_BankAccount.ID = d.Bank
+            ListTheYear(list)
+            ' Not passed yet (the list's first filter): the second cheque only, with its one operation.
+            Assert.Equal({"101"}, Values(list.GridEX1, "Serial").ToArray())
+            SelectRow(list.GridEX1, "RowID", c(1))
+            list.GridEX2.DataSource = Nothing
+            list.Fill_Grid_2()
+            Assert.Equal(1, list.GridEX2.RowCount)
+            Assert.Equal("پاس نشده", list.GridEX1.CurrentRow.Cells("StatusName").Value)
+
+            ' Edit: a new amount, posted again in place of the old lines.
+            Dim frm = OpenedBy(Of TR_FrmNewChequePayH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal(2000000D, frm.ucTot.Value)
+            frm.ucTot.Value = 2500000
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"644:2500000/0", "642:0/2500000"}, Posted(Enums.AC_Fix_AutoDoc.TR_Chequepay, LastPaidDetail(c(1))))
+
+            ' The passed cheque: it cannot be deleted while it has an operation; its last one is undone.
+            list.cboFilterTR_Fix_ChequePayAction_ID.SelectedIndex = 1
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", c(0))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "خطا: بر روی چک انتخاب شده عملیات صورت پذیرفته است، امکان حذف وجود ندارد"}, dlg.Shown)
+            dlg.Shown.Clear()
+            list.Fill_Grid_2()
+            Assert.Equal(2, list.GridEX2.RowCount)
+            Click(list.btnCancelLastOperation)
+            Assert.Equal({"تائید حذف: آیا از لغو آخرین عملیات انجام گرفته بر روی چک انتخاب شده مطمئن هستید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            Assert.Equal({1L}, PaidActions(c(0)))
+            Assert.Equal(1L, PaidStatus(c(0)))
+            Assert.Equal(0L, Count("AC_DocD", "AC_Fix_AutoDoc_ID = " & CLng(Enums.AC_Fix_AutoDoc.TR_ChequePayD_VosoolCheque) & " AND AutoDocID IN (SELECT RowID FROM TR_ChequePayD WHERE TR_ChequePayH_ID = " & c(0) & ")"))
+
+            ' Now it is deleted, with its document's lines.
+            list.cboFilterTR_Fix_ChequePayAction_ID.SelectedIndex = 0
+            ListTheYear(list)
+            Dim first = LastPaidDetail(c(0))
+            SelectRow(list.GridEX1, "RowID", c(0))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0L, Count("TR_ChequePayH", "RowID = " & c(0)))
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_Chequepay, first))
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
 #End Region
 End Class
