@@ -333,7 +333,7 @@ Public Class TreasuryJobTests
     End Function
 
     <Fact>
-    Public Sub ChequePrintPattern_IsMade_AndLaidOutInItsEditor()
+    Public Sub ChequePrintPattern_IsMadeAndLaidOut_AndAPaidChequeIsPrintedWithIt()
         Using dlg As New Dialogs(Main)
             Dim list = OpenMenu(Of TR_FrmSelectChequePrintPattern)(102100107)
             Dim frm = OpenedBy(Of TR_FrmNewChequePrintPattern)(list.UcGridToolBar1.btnNew)
@@ -377,6 +377,41 @@ Public Class TreasuryJobTests
             Assert.Equal({300L, 40L}, {CLng(row("Control_Left")), CLng(row("Control_Top"))})
             Assert.Equal("#", row("Control_TextPrifix"))
             list.Close()
+
+            ' A paid cheque is printed with it from the paid-cheque list: the preview puts the
+            ' cheque's amount, due date and payee where the pattern has them.
+            Dim d = NewDesk("65")
+            Dim cheque = IssueCheques(d, 5000000).Single()
+            Dim cheques = OpenMenu(Of TR_FrmSelectChequePayH)(102101100101)
+            cheques.ucfTR_BankAccount.ID = d.Bank
+            ListTheYear(cheques)
+            SelectRow(cheques.GridEX1, "RowID", cheque)
+            Dim print = OpenedBy(Of TR_FrmPrintChequePay)(cheques.btnPrintCheque)
+            Assert.Equal("Person 65", print.txtDarVajh_Print.Text)
+            Click(print.btnPrint)
+            Assert.Equal({"خطا: الگویی انتخاب نشده است"}, dlg.Shown)
+            dlg.Shown.Clear()
+            print.ucfTR_ChequePrintPattern.ID = pattern
+            Dim before = OpenForms(Of TR_FrmChequePrintPreview)()
+            Click(print.btnPrint)
+            Dim preview = Assert.Single(OpenForms(Of TR_FrmChequePrintPreview)().Except(before))
+            Dim face = preview.Controls.OfType(Of Label)().ToDictionary(Function(l) l.Name)
+            Assert.Equal("#5,000,000", face("Price").Text)
+            Assert.Equal(New Drawing.Point(300, 40), face("Price").Location)
+            Assert.Equal("1404/04/10", face("FDate").Text)
+            Assert.Contains("Person 65", face("DarVajh").Text)
+            Assert.EndsWith(" ریال ", face("PriceHorofRial").Text)
+            Dim previewed = False
+            dlg.Screens(GetType(PrintPreviewDialog)) = Sub(f)
+                                                           previewed = CType(f, PrintPreviewDialog).Document IsNot Nothing
+                                                           f.Close()
+                                                       End Sub
+            Click(preview.btnPrintPreview)
+            Assert.True(previewed, "the cheque's print preview did not show")
+            Assert.True(preview.btnPrint.Visible)
+            preview.Close()
+            print.Close()
+            cheques.Close()
         End Using
         AssertNoErrors()
     End Sub
