@@ -1422,7 +1422,7 @@ Public Module Enums
     End Enum
 
     Public Enum TR_Fix_ChequeType
-        None = 0
+        None = 1
         Cash = 1
         Check = 1
         Cheque_Recieved = 1

@@ -35,6 +35,11 @@ Public Class TreasuryJobTests
         Return Enumerable.Range(0, Grid.RowCount).Select(Function(i) CStr(Grid.GetRow(i).Cells(Column).Value)).ToList()
     End Function
 
+    ''' <summary>The names in a list that the test typed, in order (the rows the cheque jobs read end with their desk's number).</summary>
+    Private Shared Function Typed(ByVal Grid As GridEX) As String()
+        Return Values(Grid, "RowName").Where(Function(n) Not Char.IsDigit(n.Last())).OrderBy(Function(n) n).ToArray()
+    End Function
+
     Private Shared Function Count(ByVal Table As String, ByVal Where As String) As Long
         Return CLng(F.Scalar("SELECT COUNT(*) FROM " & Table & " WHERE " & Where))
     End Function
@@ -107,7 +112,7 @@ Public Class TreasuryJobTests
             Assert.Equal(5000000D, CDec(F.Scalar("SELECT RemainedTot FROM TR_BankAccount WHERE RowID = " & melli)))
             Assert.Equal(CLng(Enums.AC_Fix_RemainedType.بدهکار), CLng(F.Scalar("SELECT AC_Fix_RemainedType_ID FROM TR_BankAccount WHERE RowID = " & melli)))
             Assert.True(Count("AC_AccountTree_ForOtherParts", "OtherParts_RowID = " & melli & " AND AC_AccountTree_ID = " & account) > 0)
-            Assert.Equal({"Melli central", "Saderat"}, Values(list.GridEX1, "RowName").OrderBy(Function(n) n).ToArray())
+            Assert.Equal({"Melli central", "Saderat"}, Typed(list.GridEX1))
 
             SelectRow(list.GridEX1, "RowCode", "2002-2")
             frm = OpenedBy(Of TR_FrmNewBankAccount)(list.UcGridToolBar1.btnEdit)
@@ -123,7 +128,7 @@ Public Class TreasuryJobTests
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal(0L, Count("TR_BankAccount", "RowCode = N'2002-2'"))
-            Assert.Equal({"Melli central"}, Values(list.GridEX1, "RowName").ToArray())
+            Assert.Equal({"Melli central"}, Typed(list.GridEX1))
             list.Close()
         End Using
         AssertNoErrors()
@@ -215,7 +220,7 @@ Public Class TreasuryJobTests
             Dim main = IdOf("TR_Coffer", "RowName = N'Main coffer'")
             Assert.Equal(1000D, CDec(F.Scalar("SELECT RemainedTot FROM TR_Coffer WHERE RowID = " & main)))
             Assert.Equal(CLng(frm.AC_ucAccountTreeForOtherParts1.GridEX1.RowCount), Count("AC_AccountTree_ForOtherParts", "OtherParts_RowID = " & main & " AND AC_AccountTree_ID = " & account))
-            Assert.Equal({"Branch coffer", "Main coffer"}, Values(list.GridEX1, "RowName").OrderBy(Function(n) n).ToArray())
+            Assert.Equal({"Branch coffer", "Main coffer"}, Typed(list.GridEX1))
 
             SelectRow(list.GridEX1, "RowName", "Branch coffer")
             frm = OpenedBy(Of TR_FrmNewCoffer)(list.UcGridToolBar1.btnEdit)
@@ -228,7 +233,7 @@ Public Class TreasuryJobTests
             list.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
-            Assert.Equal({"Main coffer"}, Values(list.GridEX1, "RowName").ToArray())
+            Assert.Equal({"Main coffer"}, Typed(list.GridEX1))
             Assert.Equal(0L, Count("TR_Coffer", "RowName = N'Second coffer'"))
             list.Close()
         End Using
@@ -253,7 +258,7 @@ Public Class TreasuryJobTests
             frm.txtRowName.Text = "Tender"
             Click(frm.btnSaveAndClose)
             Assert.Empty(dlg.Shown)
-            Assert.Equal({"Contract performance", "Tender"}, Values(list.GridEX1, "RowName").OrderBy(Function(n) n).ToArray())
+            Assert.Equal({"Contract performance", "Tender"}, Typed(list.GridEX1))
             SelectRow(list.GridEX1, "RowName", "Tender")
             frm = OpenedBy(Of TR_FrmNewGuarantyType)(list.UcGridToolBar1.btnEdit)
             frm.txtRowName.Text = "Tender bond"
@@ -262,7 +267,7 @@ Public Class TreasuryJobTests
             list.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
-            Assert.Equal({"Contract performance"}, F.Rows("SELECT RowName FROM TR_GuarantyType").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+            Assert.Equal({"Contract performance"}, F.Rows("SELECT RowName FROM TR_GuarantyType WHERE RowName NOT LIKE N'Guaranty %'").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
             list.Close()
             dlg.Shown.Clear()
 
@@ -281,12 +286,12 @@ Public Class TreasuryJobTests
             ob.txtRowName.Text = "Issuing bank"
             Click(ob.btnSaveAndClose)
             Assert.Empty(dlg.Shown)
-            Assert.Equal({"Employer", "Issuing bank"}, Values(obverses.GridEX1, "RowName").OrderBy(Function(n) n).ToArray())
+            Assert.Equal({"Employer", "Issuing bank"}, Typed(obverses.GridEX1))
             SelectRow(obverses.GridEX1, "RowName", "Employer")
             obverses.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
-            Assert.Equal({"Issuing bank"}, F.Rows("SELECT RowName FROM TR_GuarantyTypeObverse").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+            Assert.Equal({"Issuing bank"}, F.Rows("SELECT RowName FROM TR_GuarantyTypeObverse WHERE RowName NOT LIKE N'Obverse %'").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
             obverses.Close()
         End Using
         AssertNoErrors()
@@ -653,6 +658,63 @@ Public Class TreasuryJobTests
             Assert.Equal(0L, Count("TR_ChequePayH", "RowID = " & c(0)))
             Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_Chequepay, first))
             list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>Types a cash cheque received from the desk's person into the open received-cheque screen.</summary>
+    Private Shared Sub TypeChequeReceived(ByVal Frm As TR_FrmNewChequeRecH, ByVal D As Desk, ByVal Serial As String, ByVal Tot As Decimal)
+        Frm.cboTR_Fix_ChequeType.SelectedValue = CLng(Enums.TR_Fix_ChequeType.Pecuniary)
+        Frm.ucfTR_Coffer.ID = D.Coffer
+        Frm.ucfGN_Person.ID = D.Person
+        Frm.txtBankName.Text = "Mellat"
+        Frm.txtShobeName.Text = "Central"
+        Frm.txtBankAccountNo.Text = "55-1"
+        Frm.txtSerial.Text = Serial
+        Frm.ucFDate1.Value = Day
+        Frm.ucFDate2.Value = "1404/04/20"
+        Frm.ucTot.Value = Tot
+        Frm.txtBabat.Text = "Sale"
+    End Sub
+
+    ''' <summary>Cheques received through the received-cheque screen, as the user types them; returns their RowIDs.</summary>
+    Private Shared Function ReceiveCheques(ByVal D As Desk, ParamArray Tots As Decimal()) As Long()
+        Dim frm = OpenMenu(Of TR_FrmNewChequeRecH)(102101101100)
+        Dim serials = Tots.Select(Function(t, i) D.Bank & "-" & i).ToArray()
+        For i = 0 To Tots.Length - 1
+            TypeChequeReceived(frm, D, serials(i), Tots(i))
+            Click(frm.btnSaveAndNew)
+        Next
+        frm.Close()
+        Return serials.Select(Function(s) IdOf("TR_ChequeRecH", "Serial = N'" & s & "'")).ToArray()
+    End Function
+
+    Private Shared Function ReceivedStatus(ByVal Cheque As Long) As Long
+        Return CLng(F.Scalar("SELECT TR_Fix_ChequeRecAction_ID FROM TR_ChequeRecH WHERE RowID = " & Cheque))
+    End Function
+
+    Private Shared Function LastReceivedDetail(ByVal Cheque As Long) As Long
+        Return IdOf("TR_ChequeRecD", "TR_ChequeRecH_ID = " & Cheque)
+    End Function
+
+    <Fact>
+    Public Sub ChequeReceived_IsTypedOnItsScreen_AndPostsTheCoffersNotesAgainstThePayer()
+        Dim d = NewDesk("71")
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewChequeRecH)(102101101100)
+            TypeChequeReceived(frm, d, "", 3000000)
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: شماره چک را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtSerial.Text = "778899"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.True(frm.IsDisposed, "the received-cheque screen stays open after save")
+            Dim cheque = IdOf("TR_ChequeRecH", "Serial = N'778899'")
+            Assert.Equal(1L, ReceivedStatus(cheque))
+            Assert.Equal(1L, Count("TR_ChequeRecD", "TR_ChequeRecH_ID = " & cheque & " AND TR_Fix_ChequeRecAction_ID = 1"))
+            Assert.Equal({"716:3000000/0", "713:0/3000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_RecCheque, cheque))
         End Using
         AssertNoErrors()
     End Sub
