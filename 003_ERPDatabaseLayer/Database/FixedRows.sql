@@ -1621,3 +1621,33 @@ UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 3 WHERE RowID BETWEEN 30 AND 31
 UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 4 WHERE RowID BETWEEN 32 AND 33
 UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 5 WHERE RowID BETWEEN 34 AND 39
 GO
+
+-- Treasury base data and cheques (issue 27): the categories of guaranty types and their obverse
+-- types, which their entry screens offer in a list and the cheque and surety screens filter by
+-- number (1 the received ones, 2 the paid ones: TR_FrmNewSafteH's received and paid sureties).
+SET IDENTITY_INSERT TR_Fix_GuarantyTypeCategory ON
+INSERT INTO TR_Fix_GuarantyTypeCategory (RowID, RowName) VALUES (1, N'دریافتی')
+INSERT INTO TR_Fix_GuarantyTypeCategory (RowID, RowName) VALUES (2, N'پرداختی')
+SET IDENTITY_INSERT TR_Fix_GuarantyTypeCategory OFF
+GO
+-- A cheque's status as the cheque lists show it (StatusName), in the words of the screens' own
+-- refusals for each action (TR_FrmNewChequePayD_1..4, TR_FrmNewChequeRecD_6).
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'پاس نشده' WHERE RowID = 1
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'پاس شده' WHERE RowID IN (2, 3)
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'استرداد شده' WHERE RowID = 4
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'واگذار شده' WHERE RowID = 5
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'ابطال شده' WHERE RowID = 6
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'وصول نشده' WHERE RowID = 1
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'وصول شده' WHERE RowID = 2
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'برگشت خورده' WHERE RowID = 3
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'واگذار شده' WHERE RowID = 4
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'در جریان وصول' WHERE RowID = 5
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'استرداد شده' WHERE RowID = 6
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'وصول شده در حساب بانکی' WHERE RowID = 7
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'برگشت خورده در حساب بانکی' WHERE RowID = 8
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'عودت داده شده' WHERE RowID = 9
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'سوخت شده' WHERE RowID = 10
+GO
+-- The first company posts the treasury's automatic documents (the same row as issue 28's block).
+INSERT INTO GN_AppSetting (GN_Company_ID, IsAC_AutoDoc_TR) VALUES (1, 1)
+GO

@@ -365,21 +365,21 @@ Public Module Enums
         TR_CashPayD = 202
         TR_CashRecD = 203
         TR_ChequePayD = 204
-        TR_ChequePayD_EbtalCheque = 205
-        TR_ChequePayD_New = 206
-        TR_ChequePayD_OkalatBankGarar = 207
-        TR_ChequePayD_VosoolCheque = 208
+        TR_ChequePayD_EbtalCheque = ChequePay_Out_Bank_11
+        TR_ChequePayD_New = ChequePay_1
+        TR_ChequePayD_OkalatBankGarar = ChequePay_Pay_In_OtherBank_10
+        TR_ChequePayD_VosoolCheque = ChequePay_2
         TR_ChequePayH = 209
-        TR_ChequeRec_Collection = 210
-        TR_ChequeRecD_2ndAgainSupply = 211
-        TR_ChequeRecD_AgainSupply = 212
-        TR_ChequeRecD_Blocking = 213
-        TR_ChequeRecD_ConvertToCash = 214
-        TR_ChequeRecD_Redemption = 215
-        TR_ChequeRecD_Reserve = 216
-        TR_ChequeRecD_ReturnCheque = 217
-        TR_ChequeRecD_Transfer = 218
-        TR_ChequeRecD_WorkingInCollection = 219
+        TR_ChequeRec_Collection = TR_ChequeRecH_1
+        TR_ChequeRecD_2ndAgainSupply = TR_ChequeRecH_14
+        TR_ChequeRecD_AgainSupply = TR_ChequeRecH_7
+        TR_ChequeRecD_Blocking = TR_ChequeRecH_9
+        TR_ChequeRecD_ConvertToCash = TR_ChequeRecH_8
+        TR_ChequeRecD_Redemption = TR_ChequeRecH_6
+        TR_ChequeRecD_Reserve = TR_ChequeRecH_13
+        TR_ChequeRecD_ReturnCheque = TR_ChequeRecH_3
+        TR_ChequeRecD_Transfer = TR_ChequeRecH_2
+        TR_ChequeRecD_WorkingInCollection = TR_ChequeRecH_12
         TR_CofferToCoffer = 220
         TR_CofferToCoffer_ = 221
         TR_CofferToCoffer_Change = 222
@@ -1422,7 +1422,7 @@ Public Module Enums
     End Enum
 
     Public Enum TR_Fix_ChequeType
-        None = 0
+        None = 1
         Cash = 1
         Check = 1
         Cheque_Recieved = 1
@@ -1433,12 +1433,12 @@ Public Module Enums
         Payable = 1
         Pecuniary = 1
         Physical = 1
+        Safteh = 1
+        Sefidameh = 1
         Collateral = 2
         GuaranteeCheque = 2
         Guaranty = 2
         GuarrantyCheque = 2
-        Safteh = 2
-        Sefidameh = 2
         Zemanati = 2
     End Enum
 
