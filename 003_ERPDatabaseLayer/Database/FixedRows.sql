@@ -1576,3 +1576,9 @@ INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_
 INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (4, 4)
 SET IDENTITY_INSERT AC_Fix_AutoDocAccountType OFF
 GO
+
+-- Treasury documents (issue 28): the first company posts the treasury's automatic accounting
+-- documents (GN_AppSetting.IsAC_AutoDoc_TR, which every treasury entry screen reads; no screen
+-- writes the settings row).
+INSERT INTO GN_AppSetting (GN_Company_ID, IsAC_AutoDoc_TR) VALUES (1, 1)
+GO

@@ -360,8 +360,8 @@ Public Module Enums
         TR_ByBankDeposit = 197
         TR_ByBankWithdraw = 198
         TR_Cash = 199
-        TR_Cash_Pay = 200
-        TR_Cash_Receive = 201
+        TR_Cash_Pay = TR_Cash_2
+        TR_Cash_Receive = TR_Cash_1
         TR_CashPayD = 202
         TR_CashRecD = 203
         TR_ChequePayD = 204

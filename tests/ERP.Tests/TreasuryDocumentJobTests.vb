@@ -1,0 +1,169 @@
+Imports ERP_Common
+Imports ERP_WinFormApp
+Imports Janus.Windows.GridEX
+Imports F = ERP.Tests.DatabaseFixture
+
+''' <summary>
+''' The treasury documents (menu 102101102100 .. 102101113103) behind the licence check: each entry
+''' screen and list opened through Do_Functions with the main window up, typed into and saved, the
+''' rows and their automatic accounting documents read back from the database and the lists.
+''' Coffers, bank accounts, persons and their posting accounts are the input, made through the layer.
+''' </summary>
+Public Class TreasuryDocumentJobTests
+    Implements IClassFixture(Of MainWindowFixture)
+
+    Private ReadOnly Main As GN_FrmMainERP
+    Private ReadOnly Errors As List(Of Exception)
+    ''' <summary>A date inside the fixture's financial year (1404), which the postings require.</summary>
+    Private Const Day As String = "1404/05/10"
+
+    Public Sub New(ByVal Fixture As MainWindowFixture)
+        Main = Fixture.Main
+        Errors = Fixture.Errors
+        Errors.Clear()
+    End Sub
+
+#Region "A user's steps and the input"
+    Private Sub AssertNoErrors()
+        Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
+    End Sub
+
+    Private Shared Function Inserted(ByVal Table As String, ByVal Insert As Func(Of SqlClient.SqlTransaction, SqlClient.SqlConnection, String, Boolean)) As Long
+        Dim uid = Guid.NewGuid().ToString()
+        F.InTransaction(Sub(tr, cn) Assert.True(Insert(tr, cn, uid), PublicVariables.Err_.ErrDesc))
+        Return ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier(Table, uid)
+    End Function
+
+    ''' <summary>An account of the chart, and the posting account of a coffer, bank account or person (Kind a GN_Fix_AC_AccountTreeType) on it.</summary>
+    Private Shared Function Account(ByVal Code As String, ByVal Owner As Long, ByVal Kind As Enums.GN_Fix_AC_AccountTreeType) As Long
+        Dim id = Inserted("AC_AccountTree", Function(tr, cn, uid) New ERP_DatabaseLayer.Accounting.AC_AccountTree(tr, cn).Insert_(-1, -1, Code, "Account " & Code, "", uid))
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn).Insert_(Owner, Kind, id)))
+        Return id
+    End Function
+
+    Private Shared Function Coffer(ByVal Name As String) As Long
+        Return Inserted("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_(Name, Enums.AC_Fix_RemainedType.None, 0, "", uid))
+    End Function
+
+    Private Shared Function Person(ByVal Code As String, ByVal Name As String) As Long
+        Return Inserted("GN_Person", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person(tr, cn).Insert_(Enums.GN_Fix_PersonOrCompany.شخص, Code, Name, Name, "", Enums.AC_Fix_RemainedType.None, 0, "", -1, uid))
+    End Function
+
+    ''' <summary>Shows the list's rows dated in the fixture's year, as the user sets the two dates and searches.</summary>
+    Private Shared Sub ListTheYear(ByVal List As Form)
+        CType(List.Controls.Find("UcFarsiDate1", True).Single(), MelriRia.ucFarsiDate).Value = "1404/01/01"
+        CType(List.Controls.Find("UcFarsiDate2", True).Single(), MelriRia.ucFarsiDate).Value = "1404/12/29"
+        CType(List.Controls.Find("ucWhere1", True).Single(), MelriRia.ucWhereBuilder).btnSearch.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Column(ByVal Grid As GridEX, ByVal Key As String) As List(Of Object)
+        Return Enumerable.Range(0, Grid.RowCount).Select(Function(i) Grid.GetRow(i).Cells(Key).Value).ToList()
+    End Function
+
+    ''' <summary>A coffer's balance at the year's end as its balance report computes it (debit positive).</summary>
+    Private Shared Function Balance(ByVal Box As Long) As Decimal
+        Dim t = New ERP_DatabaseLayer.Treasury.TR_Reports().MojodiCoffer_For_One_Coffer(Box, "1404/01/01", "1404/12/29", False, False, "")
+        Dim last = t.Rows(t.Rows.Count - 1)
+        Return If(CStr(last("MondehType")) = "بستانکار", -1, 1) * CDec(last("Mondeh"))
+    End Function
+
+    ''' <summary>The lines of the automatic document of one kind and record: account, debit, credit, in their order.</summary>
+    Private Shared Function Posted(ByVal Kind As Enums.AC_Fix_AutoDoc, ByVal Record As Long) As List(Of String)
+        Return F.Rows("SELECT AC_AccountTree_ID, BedTot, BesTot FROM AC_DocD WHERE AC_Fix_AutoDoc_ID = " & CLng(Kind) & " AND AutoDocID = " & Record & " ORDER BY AutoDoc_Recognition") _
+            .Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0)) & ":" & CDec(r(1)).ToString("0") & "/" & CDec(r(2)).ToString("0")).ToList()
+    End Function
+#End Region
+
+#Region "Cash"
+    ''' <summary>Types a cash entry into the open entry screen and saves it with Save and new.</summary>
+    Private Shared Sub TypeCash(ByVal Frm As TR_FrmNewCash, ByVal Box As Long, ByVal Who As Long, ByVal Tot As Decimal)
+        Frm.ucfTR_Coffer.ID = Box
+        Frm.ucfGN_Person.ID = Who
+        Frm.ucFDate.Value = Day
+        Frm.ucTot.Value = Tot
+        Frm.txtBabat.Text = "Rent"
+        Frm.btnSaveAndNew.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub CashPaid_IsNumberedSavedAndPosted_ListedEditedAndDeleted()
+        Dim box = Coffer("Cash box 1")
+        Dim payee = Person("7001", "Cash payee")
+        Dim cash = Account("111", box, Enums.GN_Fix_AC_AccountTreeType.Machin_Cash)
+        Dim payable = Account("311", payee, Enums.GN_Fix_AC_AccountTreeType.AccountPayable)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewCash)(102101104100)
+            Assert.Equal("افزودن پرداخت نقدی", frm.Text)
+            Dim firstNo = CLng(frm.txtDocNo.Text)
+            TypeCash(frm, box, payee, 500000)
+            Assert.Equal((firstNo + 1).ToString(), frm.txtDocNo.Text)
+            TypeCash(frm, box, payee, 250000)
+            frm.Close()
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim rows = F.Rows("SELECT RowID, DocNo FROM TR_Cash WHERE TR_Fix_CashType_ID = 2 AND TR_Coffer_ID = " & box & " ORDER BY RowID")
+            Assert.Equal({firstNo, firstNo + 1}, rows.Rows.Cast(Of DataRow)().Select(Function(r) CLng(r("DocNo"))))
+            Dim first = CLng(rows.Rows(0)("RowID"))
+            Assert.Equal({payable & ":500000/0", cash & ":0/500000"}, Posted(Enums.AC_Fix_AutoDoc.TR_Cash_2, first))
+
+            Dim list = OpenMenu(Of TR_FrmSelectCash)(102101104101)
+            list.ucfGN_Person.ID = payee
+            ListTheYear(list)
+            Assert.Equal({firstNo, firstNo + 1}, Column(list.GridEX1, "DocNo").Select(Function(v) CLng(v)))
+            Assert.Equal(750000D, CDec(list.GridEX1.GetTotalRow().Cells("Tot").Value))
+
+            SelectRow(list.GridEX1, "RowID", first)
+            Dim edit = OpenedBy(Of TR_FrmNewCash)(list.UcGridToolBar1.btnEdit)
+            edit.ucTot.Value = 600000
+            edit.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({payable & ":600000/0", cash & ":0/600000"}, Posted(Enums.AC_Fix_AutoDoc.TR_Cash_2, first))
+            Assert.Equal(850000D, CDec(list.GridEX1.GetTotalRow().Cells("Tot").Value))
+
+            SelectRow(list.GridEX1, "RowID", first)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({firstNo + 1}, Column(list.GridEX1, "DocNo").Select(Function(v) CLng(v)))
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_Cash_2, first))
+            list.Close()
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CashReceived_WithoutCofferIsRefused_ThenPostedToTheReceivable_AndTheCofferBalanceFollows()
+        Dim box = Coffer("Cash box 2")
+        Dim payer = Person("7002", "Cash payer")
+        Dim cash = Account("112", box, Enums.GN_Fix_AC_AccountTreeType.Machin_Cash)
+        Dim receivable = Account("211", payer, Enums.GN_Fix_AC_AccountTreeType.AccountsReceivable)
+        Account("312", payer, Enums.GN_Fix_AC_AccountTreeType.AccountPayable)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewCash)(102101105100)
+            Assert.Equal("افزودن دریافت نقدی", frm.Text)
+            TypeCash(frm, -1, payer, 900000)
+            Assert.Equal({"خطا: صندوق را انتخاب کنید"}, dlg.Shown)
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_Cash WHERE GN_Person_ID = " & payer)))
+            TypeCash(frm, box, payer, 900000)
+            frm.Close()
+            Dim received = CLng(F.Scalar("SELECT RowID FROM TR_Cash WHERE TR_Fix_CashType_ID = 1 AND TR_Coffer_ID = " & box))
+            Assert.Equal({cash & ":900000/0", receivable & ":0/900000"}, Posted(Enums.AC_Fix_AutoDoc.TR_Cash_1, received))
+
+            frm = OpenMenu(Of TR_FrmNewCash)(102101104100)
+            TypeCash(frm, box, payer, 300000)
+            frm.Close()
+            Assert.Equal(600000D, Balance(box))
+
+            Dim list = OpenMenu(Of TR_FrmSelectCash)(102101105101)
+            Assert.Equal("دریافتهای نقدی", list.Text)
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", received)
+            Assert.Equal("Cash box 2", list.GridEX1.CurrentRow.Cells("TR_Coffer_ID_N").Value)
+            list.Close()
+            Assert.Single(dlg.Shown)
+            AssertNoErrors()
+        End Using
+    End Sub
+#End Region
+End Class
