@@ -23,6 +23,7 @@ Partial Class TR_FrmNewSafteD_1
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim GridEX1_DesignTimeLayout As Janus.Windows.GridEX.GridEXLayout
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(TR_FrmNewSafteD_1))
         GridEX1_DesignTimeLayout = New Janus.Windows.GridEX.GridEXLayout()
         Me.PanelBackground = New DevComponents.DotNetBar.PanelEx()
         Me.btnRefresh = New DevComponents.DotNetBar.ButtonX()
@@ -117,6 +118,7 @@ Partial Class TR_FrmNewSafteD_1
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.GridEX1.CellToolTip = Janus.Windows.GridEX.CellToolTip.CellFormattedValue
+        GridEX1_DesignTimeLayout.LayoutString = resources.GetString("GridEX1_DesignTimeLayout.LayoutString")
         Me.GridEX1.DesignTimeLayout = GridEX1_DesignTimeLayout
         Me.GridEX1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
         Me.GridEX1.GridLineStyle = Janus.Windows.GridEX.GridLineStyle.Solid

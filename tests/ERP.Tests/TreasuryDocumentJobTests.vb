@@ -34,8 +34,8 @@ Public Class TreasuryDocumentJobTests
         Return ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier(Table, uid)
     End Function
 
-    ''' <summary>An account of the chart, and the posting account of a coffer, bank account or person (Kind a GN_Fix_AC_AccountTreeType) on it.</summary>
-    Private Shared Function Account(ByVal Code As String, ByVal Owner As Long, ByVal Kind As Enums.GN_Fix_AC_AccountTreeType) As Long
+    ''' <summary>An account of the chart, and the posting account of Kind (an AC_Fix_AutoDocAccountType's number) of a coffer, bank account, person or guaranty type on it.</summary>
+    Private Shared Function Account(ByVal Code As String, ByVal Owner As Long, ByVal Kind As Integer) As Long
         Dim id = Inserted("AC_AccountTree", Function(tr, cn, uid) New ERP_DatabaseLayer.Accounting.AC_AccountTree(tr, cn).Insert_(-1, -1, Code, "Account " & Code, "", uid))
         F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn).Insert_(Owner, Kind, id)))
         Return id
@@ -43,6 +43,12 @@ Public Class TreasuryDocumentJobTests
 
     Private Shared Function Coffer(ByVal Name As String) As Long
         Return Inserted("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_(Name, Enums.AC_Fix_RemainedType.None, 0, "", uid))
+    End Function
+
+    ''' <summary>A guaranty type (Obverse False) or a guaranty obverse type of a category (1 received, 2 paid).</summary>
+    Private Shared Function Guaranty(ByVal Obverse As Boolean, ByVal Category As Integer, ByVal Name As String) As Long
+        If Obverse Then Return Inserted("TR_GuarantyTypeObverse", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_GuarantyTypeObverse(tr, cn).Insert_(Category, Name, "", uid))
+        Return Inserted("TR_GuarantyType", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_GuarantyType(tr, cn).Insert_(Category, Name, "", uid))
     End Function
 
     Private Shared Function Person(ByVal Code As String, ByVal Name As String) As Long
@@ -162,6 +168,138 @@ Public Class TreasuryDocumentJobTests
             Assert.Equal("Cash box 2", list.GridEX1.CurrentRow.Cells("TR_Coffer_ID_N").Value)
             list.Close()
             Assert.Single(dlg.Shown)
+            AssertNoErrors()
+        End Using
+    End Sub
+#End Region
+
+#Region "Sureties"
+    ''' <summary>Types a surety into the open entry screen of its kind and saves it with Save and new.</summary>
+    Private Shared Sub TypeSurety(ByVal Frm As TR_FrmNewSafteH, ByVal Kind As Long, ByVal Obverse As Long, ByVal Box As Long, ByVal Who As Long, ByVal Serial As String, ByVal Price As Decimal, ByVal Tot As Decimal)
+        Frm.ucfTR_GuarantyType.ID = Kind
+        Frm.ucfTR_GuarantyTypeObverse.ID = Obverse
+        Frm.ucfTR_Coffer.ID = Box
+        Frm.ucfGN_Person.ID = Who
+        Frm.txtSerial.Text = Serial
+        Frm.ucFDate1.Value = Day
+        Frm.ucFDate2.Value = "1404/11/30"
+        Frm.ucPrice.Value = Price
+        Frm.ucTot.Value = Tot
+        Frm.btnSaveAndNew.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>On a details screen (the return of received or paid sureties) marks the surety's row, types a note and saves.</summary>
+    Private Shared Sub ReturnSurety(ByVal Frm As Form, ByVal Surety As Long)
+        Dim grid = CType(Frm.Controls.Find("GridEX1", True).Single(), GridEX)
+        SelectRow(grid, "RowID", Surety)
+        grid.CurrentRow.Cells("RowDesc_D").Value = "Settled"
+        CType(Frm.Controls.Find("ucFDate", True).Single(), MelriRia.ucFarsiDate).Value = "1404/06/01"
+        CType(Frm.Controls.Find("btnSaveAndNew", True).Single(), DevComponents.DotNetBar.ButtonX).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub SuretyReceived_IsRefusedWithoutSerial_SavedPosted_Returned_ItsReturnCancelled_AndDeleted()
+        Dim box = Coffer("Surety box 1")
+        Dim payer = Person("7101", "Surety giver")
+        Dim kind = Guaranty(False, 1, "Contract surety")
+        Dim obverse = Guaranty(True, 1, "Contract party")
+        Dim held = Account("711", kind, Enums.GN_Fix_OtherParts.Guarantee)
+        Dim party = Account("811", obverse, Enums.GN_Fix_OtherParts.SideGuar)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewSafteH)(102101103100)
+            Assert.Equal("افزودن سفته دریافتی", frm.Text)
+            TypeSurety(frm, kind, obverse, box, payer, "", 2000000, 2000000)
+            Assert.Equal({"خطا: سریال سفته را وارد کنید"}, dlg.Shown)
+            TypeSurety(frm, kind, obverse, box, payer, "1001", 2000000, 2000000)
+            TypeSurety(frm, kind, obverse, box, payer, "1002", 1500000, 1000000)
+            frm.Close()
+            Dim ids = F.Rows("SELECT RowID FROM TR_SafteH WHERE GN_Person_ID = " & payer & " AND TR_Fix_SafteAction_ID = 1 ORDER BY Serial").Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToList()
+            Assert.Equal(2, ids.Count)
+            Dim first = ids(0)
+            Assert.Equal({held & ":2000000/0", party & ":0/2000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_SafteH_1, first))
+
+            Dim list = OpenMenu(Of TR_FrmSelectSafteH)(102101103101)
+            Assert.Equal("سفته های دریافتی", list.Text)
+            list.ucfGN_Person.ID = payer
+            ListTheYear(list)
+            Assert.Equal({"1001", "1002"}, Column(list.GridEX1, "Serial").Select(Function(v) CStr(v)).OrderBy(Function(v) v))
+            Assert.Equal(3000000D, CDec(list.GridEX1.GetTotalRow().Cells("Tot").Value))
+
+            ' The details screen returns the first surety to its giver; the return posts its own document.
+            Dim details = OpenMenu(Of TR_FrmNewSafteD_2)(102101103102)
+            ReturnSurety(details, first)
+            details.Close()
+            Assert.Equal({"توجه: تعداد 1 سفته دریافتی با موفقیت عودت داده شد "}, dlg.Shown.Skip(1))
+            Assert.Equal(2L, CLng(F.Scalar("SELECT TR_Fix_SafteAction_ID FROM TR_SafteH WHERE RowID = " & first)))
+            Dim returned = CLng(F.Scalar("SELECT MAX(RowID) FROM TR_SafteD WHERE TR_SafteH_ID = " & first))
+            Assert.Equal({party & ":2000000/0", held & ":0/2000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_SafteD_1, returned))
+
+            ' A surety with an operation on it is not deleted; cancelling the operation undoes the return and its document.
+            list.cboFilterTR_Fix_SafteAction_ID.SelectedIndex = 1
+            list.ucWhere1.btnSearch.PerformClick()
+            SelectRow(list.GridEX1, "RowID", first)
+            list.Fill_Grid_2()
+            Assert.Equal(2, list.GridEX2.RowCount)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal("خطا: بر روی سفته انتخاب شده عملیات صورت پذیرفته است، امکان حذف وجود ندارد", dlg.Shown.Last())
+            list.btnCancelLastOperation.PerformClick()
+            Application.DoEvents()
+            Assert.Equal(1L, CLng(F.Scalar("SELECT TR_Fix_SafteAction_ID FROM TR_SafteH WHERE RowID = " & first)))
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_SafteD_1, returned))
+
+            list.cboFilterTR_Fix_SafteAction_ID.SelectedIndex = 0
+            list.ucWhere1.btnSearch.PerformClick()
+            SelectRow(list.GridEX1, "RowID", first)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"1002"}, Column(list.GridEX1, "Serial").Select(Function(v) CStr(v)))
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_SafteH_1, first))
+            list.Close()
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SuretyPaid_AboveItsValueIsRefused_SavedPostedEdited_AndTakenBack()
+        Dim box = Coffer("Surety box 2")
+        Dim holder = Person("7102", "Surety holder")
+        Dim kind = Guaranty(False, 2, "Loan surety")
+        Dim obverse = Guaranty(True, 2, "Loan party")
+        Dim given = Account("712", kind, Enums.GN_Fix_OtherParts.Guarantee)
+        Dim party = Account("812", obverse, Enums.GN_Fix_OtherParts.SideGuar)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewSafteH)(102101102100)
+            Assert.Equal("افزودن سفته پرداختی", frm.Text)
+            TypeSurety(frm, kind, obverse, box, holder, "2001", 1000000, 1200000)
+            Assert.Equal({"خطا: مبلغ سفته نمیتواند از ارزش سفته بیشتر باشد"}, dlg.Shown)
+            TypeSurety(frm, kind, obverse, box, holder, "2001", 1000000, 1000000)
+            frm.Close()
+            Dim paid = CLng(F.Scalar("SELECT RowID FROM TR_SafteH WHERE GN_Person_ID = " & holder))
+            Assert.Equal(3L, CLng(F.Scalar("SELECT TR_Fix_SafteAction_ID FROM TR_SafteH WHERE RowID = " & paid)))
+            Assert.Equal({party & ":1000000/0", given & ":0/1000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_SafteH_2, paid))
+
+            Dim list = OpenMenu(Of TR_FrmSelectSafteH)(102101102101)
+            Assert.Equal("سفته های پرداختی", list.Text)
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", paid)
+            Dim edit = OpenedBy(Of TR_FrmNewSafteH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal("2001", edit.txtSerial.Text)
+            edit.ucTot.Value = 800000
+            edit.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({party & ":800000/0", given & ":0/800000"}, Posted(Enums.AC_Fix_AutoDoc.TR_SafteH_2, paid))
+
+            Dim details = OpenMenu(Of TR_FrmNewSafteD_1)(102101102102)
+            ReturnSurety(details, paid)
+            details.Close()
+            Assert.Equal("توجه: تعداد 1 سفته پرداختی با موفقیت مسترد شد ", dlg.Shown.Last())
+            Assert.Equal(4L, CLng(F.Scalar("SELECT TR_Fix_SafteAction_ID FROM TR_SafteH WHERE RowID = " & paid)))
+            Dim back = CLng(F.Scalar("SELECT MAX(RowID) FROM TR_SafteD WHERE TR_SafteH_ID = " & paid))
+            Assert.Equal(2, Posted(Enums.AC_Fix_AutoDoc.TR_SafteD_2, back).Count)
+            list.Close()
             AssertNoErrors()
         End Using
     End Sub
