@@ -357,8 +357,8 @@ Public Module Enums
         TR_BankTransaction_Pay = 194
         TR_BankTransaction_Rec = 195
         TR_BetweenCofferModul = 196
-        TR_ByBankDeposit = 197
-        TR_ByBankWithdraw = 198
+        TR_ByBankDeposit = TR_BankTransaction_2_1
+        TR_ByBankWithdraw = TR_BankTransaction_2_2
         TR_Cash = 199
         TR_Cash_Pay = TR_Cash_2
         TR_Cash_Receive = TR_Cash_1
@@ -384,8 +384,8 @@ Public Module Enums
         TR_CofferToCoffer_ = 221
         TR_CofferToCoffer_Change = 222
         TR_DraftPayD = 223
-        TR_Fix_BankTransaction_FromBankToCoffer = 224
-        TR_Fix_BankTransaction_FromCofferToBank = 225
+        TR_Fix_BankTransaction_FromBankToCoffer = TR_BankTransaction_2
+        TR_Fix_BankTransaction_FromCofferToBank = TR_BankTransaction_1
         TR_Payment__Cat10_Receive = 226
         TR_PaymentFromCash = 227
         TR_PaymentSaft = 228

@@ -45,6 +45,10 @@ Public Class TreasuryDocumentJobTests
         Return Inserted("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_(Name, Enums.AC_Fix_RemainedType.None, 0, "", uid))
     End Function
 
+    Private Shared Function Bank(ByVal Code As String) As Long
+        Return Inserted("TR_BankAccount", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_BankAccount(tr, cn).Insert_(Code, "Bank " & Code, Enums.AC_Fix_RemainedType.None, 0, "", uid))
+    End Function
+
     ''' <summary>A guaranty type (Obverse False) or a guaranty obverse type of a category (1 received, 2 paid).</summary>
     Private Shared Function Guaranty(ByVal Obverse As Boolean, ByVal Category As Integer, ByVal Name As String) As Long
         If Obverse Then Return Inserted("TR_GuarantyTypeObverse", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_GuarantyTypeObverse(tr, cn).Insert_(Category, Name, "", uid))
@@ -70,6 +74,13 @@ Public Class TreasuryDocumentJobTests
     ''' <summary>A coffer's balance at the year's end as its balance report computes it (debit positive).</summary>
     Private Shared Function Balance(ByVal Box As Long) As Decimal
         Dim t = New ERP_DatabaseLayer.Treasury.TR_Reports().MojodiCoffer_For_One_Coffer(Box, "1404/01/01", "1404/12/29", False, False, "")
+        Dim last = t.Rows(t.Rows.Count - 1)
+        Return If(CStr(last("MondehType")) = "بستانکار", -1, 1) * CDec(last("Mondeh"))
+    End Function
+
+    ''' <summary>A bank account's balance at the year's end as its balance report computes it (debit positive).</summary>
+    Private Shared Function BankBalance(ByVal Account As Long) As Decimal
+        Dim t = New ERP_DatabaseLayer.Treasury.TR_Reports().MojodiBank_For_One_BankAccount(Account, "1404/01/01", "1404/12/29", False, False, "")
         Dim last = t.Rows(t.Rows.Count - 1)
         Return If(CStr(last("MondehType")) = "بستانکار", -1, 1) * CDec(last("Mondeh"))
     End Function
@@ -299,6 +310,123 @@ Public Class TreasuryDocumentJobTests
             Assert.Equal(4L, CLng(F.Scalar("SELECT TR_Fix_SafteAction_ID FROM TR_SafteH WHERE RowID = " & paid)))
             Dim back = CLng(F.Scalar("SELECT MAX(RowID) FROM TR_SafteD WHERE TR_SafteH_ID = " & paid))
             Assert.Equal(2, Posted(Enums.AC_Fix_AutoDoc.TR_SafteD_2, back).Count)
+            list.Close()
+            AssertNoErrors()
+        End Using
+    End Sub
+#End Region
+
+#Region "Bank transactions"
+    Private Shared Sub TypeBankTransaction(ByVal Frm As TR_FrmNewBankTransaction, ByVal Box As Long, ByVal BankAccount As Long, ByVal Tot As Decimal)
+        Frm.ucfTR_Coffer.ID = Box
+        Frm.ucfTR_BankAccount.ID = BankAccount
+        Frm.ucFDate.Value = Day
+        Frm.ucFDate2.Value = Day
+        Frm.txtFishNo.Text = "5501"
+        Frm.ucTot.Value = Tot
+        Frm.btnSaveAndNew.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub BankDepositFromCoffer_AndWithdrawalToIt_ArePosted_Listed_Deleted_AndBothBalancesFollow()
+        Dim box = Coffer("Bank run box")
+        Dim acct = Bank("3101")
+        Dim cash = Account("113", box, Enums.GN_Fix_AC_AccountTreeType.Machin_Cash)
+        Dim atBank = Account("121", acct, Enums.GN_Fix_AC_AccountTreeType.Machin_Bank)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewBankTransaction)(102101106100)
+            TypeBankTransaction(frm, box, -1, 400000)
+            Assert.Equal({"خطا: حساب بانکی را انتخاب کنید"}, dlg.Shown)
+            TypeBankTransaction(frm, box, acct, 400000)
+            frm.Close()
+            Dim deposit = CLng(F.Scalar("SELECT RowID FROM TR_BankTransaction WHERE TR_Fix_BankTransactionType_ID = 1 AND TR_BankAccount_ID = " & acct))
+            Assert.Equal({atBank & ":400000/0", cash & ":0/400000"}, Posted(Enums.AC_Fix_AutoDoc.TR_BankTransaction_1, deposit))
+
+            frm = OpenMenu(Of TR_FrmNewBankTransaction)(102101106102)
+            TypeBankTransaction(frm, box, acct, 150000)
+            frm.Close()
+            Dim withdrawal = CLng(F.Scalar("SELECT RowID FROM TR_BankTransaction WHERE TR_Fix_BankTransactionType_ID = 2 AND TR_BankAccount_ID = " & acct))
+            Assert.Equal({cash & ":150000/0", atBank & ":0/150000"}, Posted(Enums.AC_Fix_AutoDoc.TR_BankTransaction_2, withdrawal))
+            Assert.Equal(250000D, BankBalance(acct))
+            Assert.Equal(-250000D, Balance(box))
+
+            Dim list = OpenMenu(Of TR_FrmSelectBankTransaction)(102101106103)
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", withdrawal)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_BankTransaction_2, withdrawal))
+            Assert.Equal(400000D, BankBalance(acct))
+            list.Close()
+            list = OpenMenu(Of TR_FrmSelectBankTransaction)(102101106101)
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", deposit)
+            list.Close()
+            Assert.Equal("توجه: تعداد 1 رکورد حذف گردید ", dlg.Shown.Last())
+            AssertNoErrors()
+        End Using
+    End Sub
+    ''' <summary>A bank transaction type (a kind of deposit or withdrawal of the second bank transactions) with its posting account.</summary>
+    Private Shared Function TransactionType(ByVal Fix As Enums.TR_Fix_BankTransactionType, ByVal Name As String, ByVal Code As String) As Long
+        Dim id = Inserted("TR_BankTransactionType", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_BankTransactionType(tr, cn).Insert_(Fix, Name, "", uid))
+        Account(Code, id, If(Fix = Enums.TR_Fix_BankTransactionType.Rec, Enums.AC_Fix_AccountType.TR_BankTransactionType, Enums.AC_Fix_AccountType.TR_BankTransactionType_2))
+        Return id
+    End Function
+
+    Private Shared Sub TypeBankTransaction2(ByVal Frm As TR_FrmNewBankTransaction_2, ByVal Type As Long, ByVal BankAccount As Long, ByVal Tot As Decimal)
+        Frm.ucfTR_BankTransactionType.ID = Type
+        Frm.ucfTR_BankAccount.ID = BankAccount
+        Frm.ucFDate.Value = Day
+        Frm.ucFDate2.Value = Day
+        Frm.txtFishNo.Text = "7701"
+        Frm.ucTot.Value = Tot
+        Frm.btnSaveAndNew.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub BankTransactionsOfAType_AreRefusedWithoutType_Posted_Listed_Edited_Deleted_AndTheBalanceFollows()
+        Dim acct = Bank("3102")
+        Dim atBank = Account("122", acct, Enums.AC_Fix_AccountType.TR_Bank)
+        Dim interest = TransactionType(Enums.TR_Fix_BankTransactionType.Rec, "Interest", "611")
+        Dim fee = TransactionType(Enums.TR_Fix_BankTransactionType.Pay, "Bank fee", "612")
+        Dim interestAccount = CLng(F.Scalar("SELECT RowID FROM AC_AccountTree WHERE RowCode = '611'"))
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewBankTransaction_2)(102101110100)
+            TypeBankTransaction2(frm, -1, acct, 90000)
+            Assert.Equal({"خطا: نوع واریز را انتخاب کنید"}, dlg.Shown)
+            TypeBankTransaction2(frm, interest, acct, 90000)
+            frm.Close()
+            Dim income = CLng(F.Scalar("SELECT RowID FROM TR_BankTransaction_2 WHERE TR_BankAccount_ID = " & acct))
+            Assert.Equal({atBank & ":90000/0", interestAccount & ":0/90000"}, Posted(Enums.AC_Fix_AutoDoc.TR_BankTransaction_2_1, income))
+
+            frm = OpenMenu(Of TR_FrmNewBankTransaction_2)(102101110102)
+            TypeBankTransaction2(frm, fee, acct, 2000)
+            frm.Close()
+            Dim cost = CLng(F.Scalar("SELECT RowID FROM TR_BankTransaction_2 WHERE TR_BankTransactionType_ID = " & fee))
+            Assert.Equal(2, Posted(Enums.AC_Fix_AutoDoc.TR_BankTransaction_2_2, cost).Count)
+            Assert.Equal(88000D, BankBalance(acct))
+
+            Dim list = OpenMenu(Of TR_FrmSelectBankTransaction_2)(102101110101)
+            Assert.Equal("واریز به حساب بانکی", list.Text)
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", income)
+            Assert.Equal("Interest", list.GridEX1.CurrentRow.Cells("TR_BankTransactionType_ID_N").Value)
+            Dim edit = OpenedBy(Of TR_FrmNewBankTransaction_2)(list.UcGridToolBar1.btnEdit)
+            edit.ucTot.Value = 95000
+            edit.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({atBank & ":95000/0", interestAccount & ":0/95000"}, Posted(Enums.AC_Fix_AutoDoc.TR_BankTransaction_2_1, income))
+            list.Close()
+
+            list = OpenMenu(Of TR_FrmSelectBankTransaction_2)(102101110103)
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", cost)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_BankTransaction_2_2, cost))
+            Assert.Equal(95000D, BankBalance(acct))
             list.Close()
             AssertNoErrors()
         End Using
