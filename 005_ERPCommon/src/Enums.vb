@@ -381,7 +381,7 @@ Public Module Enums
         TR_ChequeRecD_Transfer = 218
         TR_ChequeRecD_WorkingInCollection = 219
         TR_CofferToCoffer = 220
-        TR_CofferToCoffer_ = 221
+        TR_CofferToCoffer_ = TR_CofferToCoffer_1
         TR_CofferToCoffer_Change = 222
         TR_DraftPayD = 223
         TR_Fix_BankTransaction_FromBankToCoffer = TR_BankTransaction_2
@@ -412,7 +412,7 @@ Public Module Enums
         ارزی_دریافت_پرداخت = 249
         انتقال_وجه_بین_بانکها = 250
         انتقال_وجه_بین_صندوق_ها = 251
-        حواله_های_انتقال_وجه_بین_حساهای_بانکی = 252
+        حواله_های_انتقال_وجه_بین_حساهای_بانکی = TR_BankToBank_1
         ریالی_دریافت_پرداخت = 253
         سند_برداشت_چک = 38
         سند_دریافت_حواله = 36

@@ -432,4 +432,114 @@ Public Class TreasuryDocumentJobTests
         End Using
     End Sub
 #End Region
+
+#Region "Transfers and drafts"
+    ''' <summary>Clicks Save and close on an entry screen and lets it close.</summary>
+    Private Shared Sub SaveAndClose(ByVal Frm As Form)
+        CType(Frm.Controls.Find("btnSaveAndClose", True).Single(), DevComponents.DotNetBar.ButtonX).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub CofferToCoffer_ToItselfIsRefused_PostedAndListed_AndBothCoffersFollow()
+        Dim source = Coffer("Transfer from")
+        Dim target = Coffer("Transfer to")
+        Dim fromCash = Account("114", source, Enums.AC_Fix_AccountType.TR_Coffer)
+        Dim toCash = Account("115", target, Enums.AC_Fix_AccountType.TR_Coffer)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewCofferToCoffer)(102101106104)
+            frm.ucfTR_Coffer_ID_1.ID = source
+            frm.ucfTR_Coffer_ID_2.ID = source
+            frm.ucFDate.Value = Day
+            frm.ucTot.Value = 70000
+            SaveAndClose(frm)
+            Assert.Equal({"خطا: صندوق مبدا و مقصد نمی توانند یکی باشند"}, dlg.Shown)
+            frm.ucfTR_Coffer_ID_2.ID = target
+            SaveAndClose(frm)
+            Assert.True(frm.IsDisposed)
+            Dim move = CLng(F.Scalar("SELECT RowID FROM TR_CofferToCoffer WHERE TR_Coffer_ID_From = " & source))
+            Assert.Equal({toCash & ":70000/0", fromCash & ":0/70000"}, Posted(Enums.AC_Fix_AutoDoc.TR_CofferToCoffer_1, move))
+            Assert.Equal(-70000D, Balance(source))
+            Assert.Equal(70000D, Balance(target))
+
+            Dim list = OpenMenu(Of TR_FrmSelectCofferToCoffer)(102101106105)
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", move)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_CofferToCoffer_1, move))
+            Assert.Equal(0D, Balance(target))
+            list.Close()
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BankToBank_IsPostedListedEdited_AndBothBankBalancesFollow()
+        Dim source = Bank("3201")
+        Dim target = Bank("3202")
+        Dim fromBank = Account("123", source, Enums.AC_Fix_AccountType.TR_Bank)
+        Dim toBank = Account("124", target, Enums.AC_Fix_AccountType.TR_Bank)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewBankToBank)(102101106106)
+            frm.ucfTR_BankAccount_1.ID = source
+            frm.ucfTR_BankAccount_2.ID = target
+            frm.ucFDate.Value = Day
+            frm.ucTot.Value = 300000
+            SaveAndClose(frm)
+            Dim move = CLng(F.Scalar("SELECT RowID FROM TR_BankToBank WHERE TR_BankAccount_ID_From = " & source))
+            Assert.Equal({toBank & ":300000/0", fromBank & ":0/300000"}, Posted(Enums.AC_Fix_AutoDoc.TR_BankToBank_1, move))
+
+            Dim list = OpenMenu(Of TR_FrmSelectBankToBank)(102101106107)
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", move)
+            Dim edit = OpenedBy(Of TR_FrmNewBankToBank)(list.UcGridToolBar1.btnEdit)
+            edit.ucTot.Value = 320000
+            SaveAndClose(edit)
+            Assert.Equal({toBank & ":320000/0", fromBank & ":0/320000"}, Posted(Enums.AC_Fix_AutoDoc.TR_BankToBank_1, move))
+            Assert.Equal(-320000D, BankBalance(source))
+            Assert.Equal(320000D, BankBalance(target))
+            SelectRow(list.GridEX1, "RowID", move)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_BankToBank_1, move))
+            list.Close()
+            Assert.Empty(dlg.Shown.Where(Function(m) m.StartsWith("خطا")))
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Draft_WithoutPayerIsRefused_PostedToTheBankAndThePayer_ListedAndDeleted()
+        Dim acct = Bank("3301")
+        Dim payer = Person("7301", "Draft payer")
+        Dim atBank = Account("125", acct, Enums.AC_Fix_AccountType.TR_Bank)
+        Dim receivable = Account("213", payer, Enums.AC_Fix_AccountType.GN_Person)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewDraft)(102101107100)
+            frm.ucfTR_BankAccount.ID = acct
+            frm.txtSerial.Text = "D-88"
+            frm.ucFDate1.Value = Day
+            frm.ucFDate2.Value = Day
+            frm.ucTot.Value = 640000
+            SaveAndClose(frm)
+            Assert.Equal({"خطا: واریز کننده را انتخاب کنید"}, dlg.Shown)
+            frm.ucfGN_Person.ID = payer
+            SaveAndClose(frm)
+            Dim draft = CLng(F.Scalar("SELECT RowID FROM TR_Draft WHERE GN_Person_ID = " & payer))
+            Assert.Equal({atBank & ":640000/0", receivable & ":0/640000"}, Posted(Enums.AC_Fix_AutoDoc.TR_Draft_1, draft))
+            Assert.Equal(640000D, BankBalance(acct))
+
+            Dim list = OpenMenu(Of TR_FrmSelectDraft)(102101107101)
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", draft)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_Draft_1, draft))
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_Draft WHERE GN_Person_ID = " & payer)))
+            list.Close()
+            AssertNoErrors()
+        End Using
+    End Sub
+#End Region
 End Class
