@@ -286,7 +286,7 @@ Public Class TR_FrmNewChequePayD_2
                     Dim GUID_RecPayD_ As String = Get_UniqueIdentifier().ToString
                     Dim TR_RecPayD_ As New ERP_DatabaseLayer.Treasury.TR_RecPayD(SQL_Transaction, ConnectSQL_)
 
-                    If TR_RecPayD_.Insert_(Enums.TR_Fix_RecPayDType.Cheque, _
+                    If TR_RecPayD_.Insert_(Enums.TR_Fix_RecPayDType.PayToPerson, _
                                            TR_RecPayH_ID_, _
                                            ID_Created_, _
                                            "", _

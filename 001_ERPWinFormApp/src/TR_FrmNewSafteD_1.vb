@@ -179,7 +179,7 @@ Public Class TR_FrmNewSafteD_1
                     If TR_RecPayH_Mode = True Then 'For Insert Into TR_RecPayD
                         Dim UniqueIden = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
                         Dim CL_recpayd = New Treasury.TR_RecPayD(MainTrans, MainCnn)
-                        If CL_recpayd.Insert_(Enums.TR_Fix_RecPayDType.SafteD, TR_RecPayH_ID_, TR_SafteD_ID, "", UniqueIden) = False Then
+                        If CL_recpayd.Insert_(Enums.TR_Fix_RecPayDType.SafteFromPerson, TR_RecPayH_ID_, TR_SafteD_ID, "", UniqueIden) = False Then
                             GridEX1.MoveTo(row_.GetRow)
                             Exit Try
                         End If

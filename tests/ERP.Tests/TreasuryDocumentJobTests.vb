@@ -542,4 +542,109 @@ Public Class TreasuryDocumentJobTests
         End Using
     End Sub
 #End Region
+
+#Region "Receipts and payments"
+    ''' <summary>On the receipt or payment screen: New, the header's kind, coffer, person and date typed, Save.</summary>
+    Private Shared Sub NewHeader(ByVal Frm As TR_FrmNewRecPayH, ByVal Kind As Enums.TR_Fix_RecPayHType, ByVal Box As Long, ByVal Who As Long)
+        Frm.btnNewHeader.PerformClick()
+        Frm.cboTR_Fix_RecPayHType.SelectedValue = CLng(Kind)
+        Frm.ucfTR_Coffer_ID_From.ID = Box
+        Frm.ucfGN_Person_ID_To.ID = Who
+        Frm.ucFDate.Value = Day
+        Frm.txtBabat.Text = "Settlement"
+        Frm.btnSaveHeader.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Picks a kind of line and clicks Add; returns the entry screen that opens for it.</summary>
+    Private Shared Function AddLine(Of T As Form)(ByVal Frm As TR_FrmNewRecPayH, ByVal Kind As Enums.TR_Fix_RecPayDType) As T
+        Frm.cboTR_Fix_RecPayDType.SelectedValue = CLng(Kind)
+        Dim before = OpenForms(Of T)()
+        Frm.btnAdd.PerformClick()
+        Application.DoEvents()
+        Return Assert.Single(OpenForms(Of T)().Except(before))
+    End Function
+
+    <Fact>
+    Public Sub Payment_WithLinesOfEachKind_TotalsAndPostsThem_AndALineIsDeleted()
+        Dim box = Coffer("Payment box")
+        Dim other = Coffer("Payment box 2")
+        Dim acct = Bank("3401")
+        Dim payee = Person("7401", "Payment payee")
+        Dim kind = Guaranty(False, 2, "Payment surety")
+        Dim obverse = Guaranty(True, 2, "Payment party")
+        Dim cash = Account("116", box, Enums.AC_Fix_AccountType.TR_Coffer)
+        Dim cash2 = Account("117", other, Enums.AC_Fix_AccountType.TR_Coffer)
+        Dim atBank = Account("126", acct, Enums.AC_Fix_AccountType.TR_Bank)
+        Dim payable = Account("313", payee, Enums.GN_Fix_AC_AccountTreeType.AccountPayable)
+        Dim given = Account("713", kind, Enums.GN_Fix_OtherParts.Guarantee)
+        Dim party = Account("813", obverse, Enums.GN_Fix_OtherParts.SideGuar)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewRecPayH)(102101111100)
+            NewHeader(frm, Enums.TR_Fix_RecPayHType.Coffer_To_Others, box, payee)
+            Assert.Empty(dlg.Shown)
+            Dim head = CLng(F.Scalar("SELECT RowID FROM TR_RecPayH WHERE GN_Person_ID_To = " & payee))
+            Assert.True(frm.PanelDetail.Enabled)
+
+            Dim cashLine = AddLine(Of TR_FrmNewCash)(frm, Enums.TR_Fix_RecPayDType.CashPay)
+            Assert.Equal(CDbl(box), cashLine.ucfTR_Coffer.ReturnId)
+            cashLine.ucFDate.Value = Day
+            cashLine.ucTot.Value = 500000
+            SaveAndClose(cashLine)
+            Dim suretyLine = AddLine(Of TR_FrmNewSafteH)(frm, Enums.TR_Fix_RecPayDType.SafteRec)
+            suretyLine.ucfTR_GuarantyType.ID = kind
+            suretyLine.ucfTR_GuarantyTypeObverse.ID = obverse
+            suretyLine.txtSerial.Text = "3001"
+            suretyLine.ucFDate1.Value = Day
+            suretyLine.ucPrice.Value = 200000
+            SaveAndClose(suretyLine)
+            Dim depositLine = AddLine(Of TR_FrmNewBankTransaction)(frm, Enums.TR_Fix_RecPayDType.bank_dpst)
+            depositLine.ucfTR_Coffer.ID = box
+            depositLine.ucfTR_BankAccount.ID = acct
+            depositLine.ucFDate.Value = Day
+            depositLine.ucTot.Value = 100000
+            SaveAndClose(depositLine)
+            Dim moveLine = AddLine(Of TR_FrmNewCofferToCoffer)(frm, Enums.TR_Fix_RecPayDType.CofferToCoffer)
+            moveLine.ucfTR_Coffer_ID_1.ID = box
+            moveLine.ucfTR_Coffer_ID_2.ID = other
+            moveLine.ucFDate.Value = Day
+            moveLine.ucTot.Value = 50000
+            SaveAndClose(moveLine)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal({"پرداخت نقدی", "پرداخت سفته", "واریز به حساب بانکی", "انتقال وجه بین صندوقها"}, Column(frm.GridEX1, "TR_Fix_RecPayDType_ID_N"))
+            Assert.Equal(850000D, CDec(frm.GridEX1.GetTotalRow().Cells("ItemTot").Value))
+            ' One document for the payment, its lines grouped by account.
+            Assert.Equal({atBank & ":100000/0", cash & ":0/650000", payable & ":500000/0", cash2 & ":50000/0", given & ":0/200000", party & ":200000/0"}.OrderBy(Function(l) l), Posted(Enums.AC_Fix_AutoDoc.TR_RecPayH_2, head).OrderBy(Function(l) l))
+
+            ' Deleting a line takes its record away and posts the payment again without it.
+            SelectRow(frm.GridEX1, "TR_Fix_RecPayDType_ID_N", "انتقال وجه بین صندوقها")
+            frm.btnDelete.PerformClick()
+            Application.DoEvents()
+            Assert.Equal(800000D, CDec(frm.GridEX1.GetTotalRow().Cells("ItemTot").Value))
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_CofferToCoffer WHERE TR_Coffer_ID_To = " & other)))
+            Assert.Contains(cash & ":0/600000", Posted(Enums.AC_Fix_AutoDoc.TR_RecPayH_2, head))
+            Assert.DoesNotContain(cash2 & ":50000/0", Posted(Enums.AC_Fix_AutoDoc.TR_RecPayH_2, head))
+            frm.Close()
+
+            ' The cash line is the payment's own: its list shows it and refuses to delete it.
+            Dim cashList = OpenMenu(Of TR_FrmSelectCash)(102101104101)
+            ListTheYear(cashList)
+            SelectRow(cashList.GridEX1, "GN_Person_ID_N", "Payment payee")
+            cashList.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal("خطا: این برگه از طریق اعلامیه های پرداخت یا رسیدهای دریافت ثبت شده است" & vbNewLine & "امکان حذف از این قسمت وجود ندارد", dlg.Shown.Last())
+            cashList.Close()
+
+            Dim list = OpenMenu(Of TR_FrmSelectRecPayH)(102101111101)
+            Assert.Equal("اعلامیه های پرداخت", list.Text)
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", head)
+            Assert.Equal(3L, CLng(list.GridEX1.CurrentRow.Cells("CountDetail").Value))
+            Assert.Equal("پرداخت از صندوق به اشخاص", list.GridEX1.CurrentRow.Cells("TR_Fix_RecPayHType_ID_N").Value)
+            list.Close()
+            AssertNoErrors()
+        End Using
+    End Sub
+#End Region
 End Class
