@@ -556,13 +556,18 @@ Public Class TreasuryDocumentJobTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Clicks a button of a screen and returns the screen of type T that it opened.</summary>
+    Private Shared Function Opened(Of T As Form)(ByVal Button As DevComponents.DotNetBar.ButtonX) As T
+        Dim before = OpenForms(Of T)()
+        Button.PerformClick()
+        Application.DoEvents()
+        Return Assert.Single(OpenForms(Of T)().Except(before))
+    End Function
+
     ''' <summary>Picks a kind of line and clicks Add; returns the entry screen that opens for it.</summary>
     Private Shared Function AddLine(Of T As Form)(ByVal Frm As TR_FrmNewRecPayH, ByVal Kind As Enums.TR_Fix_RecPayDType) As T
         Frm.cboTR_Fix_RecPayDType.SelectedValue = CLng(Kind)
-        Dim before = OpenForms(Of T)()
-        Frm.btnAdd.PerformClick()
-        Application.DoEvents()
-        Return Assert.Single(OpenForms(Of T)().Except(before))
+        Return Opened(Of T)(Frm.btnAdd)
     End Function
 
     <Fact>
@@ -643,6 +648,86 @@ Public Class TreasuryDocumentJobTests
             Assert.Equal(3L, CLng(list.GridEX1.CurrentRow.Cells("CountDetail").Value))
             Assert.Equal("پرداخت از صندوق به اشخاص", list.GridEX1.CurrentRow.Cells("TR_Fix_RecPayHType_ID_N").Value)
             list.Close()
+            AssertNoErrors()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub Receipt_WithoutPayerIsRefused_ItsCashSuretyAndSuretyTakenBackLinesArePosted_ALineAndTheHeaderEdited()
+        Dim box = Coffer("Receipt box")
+        Dim payer = Person("7501", "Receipt payer")
+        Dim paidKind = Guaranty(False, 2, "Receipt paid surety")
+        Dim paidParty = Guaranty(True, 2, "Receipt paid party")
+        Dim heldKind = Guaranty(False, 1, "Receipt held surety")
+        Dim heldParty = Guaranty(True, 1, "Receipt held party")
+        Dim cash = Account("118", box, Enums.AC_Fix_AccountType.TR_Coffer)
+        Dim receivable = Account("214", payer, Enums.GN_Fix_AC_AccountTreeType.AccountsReceivable)
+        Account("314", payer, Enums.GN_Fix_AC_AccountTreeType.AccountPayable)
+        Dim given = Account("714", paidKind, Enums.GN_Fix_OtherParts.Guarantee)
+        Dim givenParty = Account("814", paidParty, Enums.GN_Fix_OtherParts.SideGuar)
+        Dim held = Account("715", heldKind, Enums.GN_Fix_OtherParts.Guarantee)
+        Dim heldAgainst = Account("815", heldParty, Enums.GN_Fix_OtherParts.SideGuar)
+        Using dlg As New Dialogs(Main)
+            ' A surety paid to the payer earlier, which this receipt takes back.
+            Dim paid = OpenMenu(Of TR_FrmNewSafteH)(102101102100)
+            TypeSurety(paid, paidKind, paidParty, box, payer, "4001", 300000, 300000)
+            paid.Close()
+            Dim paidSurety = CLng(F.Scalar("SELECT RowID FROM TR_SafteH WHERE Serial = '4001'"))
+
+            Dim frm = OpenMenu(Of TR_FrmNewRecPayH)(102101112100)
+            Assert.Equal("افزودن رسید دریافت", frm.Text)
+            NewHeader(frm, Enums.TR_Fix_RecPayHType.Others_To_Coffer, box, -1)
+            Assert.Equal({"خطا: پرداخت کننده را انتخاب کنید"}, dlg.Shown)
+            Assert.False(frm.PanelDetail.Enabled)
+            frm.ucfGN_Person_ID_To.ID = payer
+            frm.btnSaveHeader.PerformClick()
+            Application.DoEvents()
+            Dim head = CLng(F.Scalar("SELECT RowID FROM TR_RecPayH WHERE GN_Person_ID_To = " & payer))
+
+            Dim cashLine = AddLine(Of TR_FrmNewCash)(frm, Enums.TR_Fix_RecPayDType.CashRec)
+            cashLine.ucFDate.Value = Day
+            cashLine.ucTot.Value = 400000
+            SaveAndClose(cashLine)
+            Dim suretyLine = AddLine(Of TR_FrmNewSafteH)(frm, Enums.TR_Fix_RecPayDType.SafteRev)
+            Assert.Equal("افزودن سفته دریافتی", suretyLine.Text)
+            suretyLine.ucfTR_GuarantyType.ID = heldKind
+            suretyLine.ucfTR_GuarantyTypeObverse.ID = heldParty
+            suretyLine.txtSerial.Text = "4002"
+            suretyLine.ucFDate1.Value = Day
+            suretyLine.ucPrice.Value = 700000
+            SaveAndClose(suretyLine)
+            Dim backLine = AddLine(Of TR_FrmNewSafteD_1)(frm, Enums.TR_Fix_RecPayDType.SafteFromPerson)
+            ReturnSurety(backLine, paidSurety)
+            backLine.Close()
+            Assert.Equal("توجه: تعداد 1 سفته پرداختی با موفقیت مسترد شد ", dlg.Shown.Last())
+            Assert.Equal({"دریافت نقدی", "دریافت سفته", "استرداد سفته های پرداختی"}, Column(frm.GridEX1, "TR_Fix_RecPayDType_ID_N"))
+            Assert.Equal(1400000D, CDec(frm.GridEX1.GetTotalRow().Cells("ItemTot").Value))
+            Assert.Equal({cash & ":400000/0", receivable & ":0/400000", held & ":700000/0", heldAgainst & ":0/700000", givenParty & ":0/300000", given & ":300000/0"}.OrderBy(Function(l) l),
+                         Posted(Enums.AC_Fix_AutoDoc.TR_RecPayH_1, head).OrderBy(Function(l) l))
+
+            ' The cash line's edit screen changes the amount; the receipt is posted again.
+            SelectRow(frm.GridEX1, "TR_Fix_RecPayDType_ID_N", "دریافت نقدی")
+            Dim edit = Opened(Of TR_FrmNewCash)(frm.btnEdit)
+            edit.ucTot.Value = 450000
+            SaveAndClose(edit)
+            Assert.Contains(cash & ":450000/0", Posted(Enums.AC_Fix_AutoDoc.TR_RecPayH_1, head))
+            frm.Close()
+
+            ' The list opens the receipt for edit; its header is edited and saved.
+            Dim list = OpenMenu(Of TR_FrmSelectRecPayH)(102101112101)
+            Assert.Equal("رسیدهای دریافت", list.Text)
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", head)
+            Assert.Equal(3L, CLng(list.GridEX1.CurrentRow.Cells("CountDetail").Value))
+            Dim again = OpenedBy(Of TR_FrmNewRecPayH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal(3, again.GridEX1.RowCount)
+            again.btnEditHeader.PerformClick()
+            again.txtBabat.Text = "Settled in full"
+            again.btnSaveHeader.PerformClick()
+            Application.DoEvents()
+            Assert.Equal("Settled in full", F.Scalar("SELECT Babat FROM TR_RecPayH WHERE RowID = " & head))
+            again.Close()
+            list.Close()
+            Assert.Equal(2, dlg.Shown.Count)
             AssertNoErrors()
         End Using
     End Sub
