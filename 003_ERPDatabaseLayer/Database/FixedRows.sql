@@ -364,16 +364,24 @@ INSERT INTO SL_Fix_PercentOrPrice (RowID, RowName) VALUES (2, N'Price')
 SET IDENTITY_INSERT SL_Fix_PercentOrPrice OFF
 GO
 
+-- What changes a bank account's balance, as TR_Reports' open items and balances name each kind (100-104
+-- raise it, 200-203 lower it), in categories 1 and 2.
+SET IDENTITY_INSERT TR_Fix_AffectedInBankCategory ON
+INSERT INTO TR_Fix_AffectedInBankCategory (RowID, Caption) VALUES (1, N'افزایش موجودی بانک')
+INSERT INTO TR_Fix_AffectedInBankCategory (RowID, Caption) VALUES (2, N'کاهش موجودی بانک')
+SET IDENTITY_INSERT TR_Fix_AffectedInBankCategory OFF
+GO
+
 SET IDENTITY_INSERT TR_Fix_AffectedInBankType ON
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (101, N'BankRec Pay 2 Bank')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (102, N'BankRec Pay 2 Bank Checked')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (103, N'BankSend Payment 2 Bank')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (104, N'BankSend Payment 2 Bank Checked')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (200, N'BankCheq Rec 4 Bank')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (201, N'CashCheq Pay 4 BankChecked')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (202, N'InChequeAccVahedTransfeComplete')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (203, N'OutChequeAccVahed Complete Transfer')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (204, N'LoanPayChequeDraft')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (100, 1, N'واریز از صندوق به حساب بانکی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (101, 1, N'واریز به حساب بانکی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (102, 1, N'وصول چک دریافتی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (103, 1, N'انتقال از حساب بانکی دیگر')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (104, 1, N'حواله واریزی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (200, 2, N'برداشت از حساب بانکی به صندوق')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (201, 2, N'انتقال به حساب بانکی دیگر')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (202, 2, N'برداشت از حساب بانکی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (203, 2, N'وصول چک پرداختی')
 SET IDENTITY_INSERT TR_Fix_AffectedInBankType OFF
 GO
 

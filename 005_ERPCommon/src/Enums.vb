@@ -1241,15 +1241,15 @@ Public Module Enums
     End Enum
 
     Public Enum TR_Fix_AffectedInBankType
-        BankRec_Pay_2_Bank = 101
-        BankRec_Pay_2_Bank_Checked = 102
-        BankSend_Payment_2_Bank = 103
-        BankSend_Payment_2_Bank_Checked = 104
-        BankCheq_Rec_4_Bank = 200
-        CashCheq_Pay_4_BankChecked = 201
-        InChequeAccVahedTransfeComplete = 202
-        OutChequeAccVahed_Complete_Transfer = 203
-        LoanPayChequeDraft = 204
+        BankRec_Pay_2_Bank = 200
+        BankRec_Pay_2_Bank_Checked = 202
+        BankSend_Payment_2_Bank = 101
+        BankSend_Payment_2_Bank_Checked = 100
+        BankCheq_Rec_4_Bank = 102
+        CashCheq_Pay_4_BankChecked = 203
+        InChequeAccVahedTransfeComplete = 103
+        OutChequeAccVahed_Complete_Transfer = 201
+        LoanPayChequeDraft = 104
     End Enum
 
     Public Enum TR_Fix_BankTransactionType

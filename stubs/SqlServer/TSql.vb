@@ -173,6 +173,33 @@ Friend Module TSql
         Return res
     End Function
 
+    ''' <summary>
+    ''' Casts each result of every CASE (after THEN and ELSE) to NVARCHAR: SQL Server converts the
+    ''' results of a CASE to one type, PostgreSQL refuses results of types it cannot match.
+    ''' </summary>
+    Public Function CaseAsText(toks As List(Of Tok)) As List(Of Tok)
+        Dim res As New List(Of Tok)
+        ' For each open CASE: the paren depth of the result being cast, or -1 between results.
+        Dim opened As New Stack(Of Integer)
+        Dim depth = 0
+        For Each t In toks
+            If opened.Count > 0 AndAlso opened.Peek() = depth AndAlso t.IsWord("WHEN", "ELSE", "END") Then
+                res.AddRange(Tokenize("AS NVARCHAR(4000))"))
+                opened.Pop() : opened.Push(-1)
+            End If
+            If t.IsWord("CASE") Then opened.Push(-1)
+            If t.IsWord("END") AndAlso opened.Count > 0 Then opened.Pop()
+            If t.Kind = TK.LParen Then depth += 1
+            If t.Kind = TK.RParen Then depth -= 1
+            res.Add(t)
+            If t.IsWord("THEN", "ELSE") AndAlso opened.Count > 0 Then
+                res.AddRange(Tokenize("CAST("))
+                opened.Pop() : opened.Push(depth)
+            End If
+        Next
+        Return res
+    End Function
+
     ''' <summary>Splits a script at lines that hold GO alone.</summary>
     Public Function SplitGo(sql As String) As List(Of String)
         Return Regex.Split(sql, "^\s*GO\s*;?\s*$", RegexOptions.Multiline Or RegexOptions.IgnoreCase).Where(Function(s) s.Trim() <> "").ToList()

@@ -663,6 +663,7 @@ Friend Class TdsSession
            (verb Is Nothing OrElse verb = "SELECT") AndAlso Not toks.Any(Function(t) t.Text.StartsWith("#") OrElse t.IsWord("INTO")) Then
             host = DirtyReadHost()
         End If
+        Dim caseText = False
         Do
             Dim params As New List(Of NpgsqlParameter)
             Dim bound As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
@@ -688,6 +689,12 @@ Friend Class TdsSession
                     ' parameters sent without a type that PostgreSQL could not place: send them as text
                     If anyUnknown AndAlso Not TextTyped AndAlso {"42P18", "42P08", "42804", "42725"}.Contains(ex.SqlState) Then
                         TextTyped = True
+                        Continue Do
+                    End If
+                    ' a CASE whose results are of types PostgreSQL cannot match: its results as text
+                    If ex.SqlState = "42804" AndAlso ex.MessageText.StartsWith("CASE types") AndAlso Not caseText Then
+                        caseText = True
+                        toks = TSql.CaseAsText(toks)
                         Continue Do
                     End If
                     If Attention Then Throw New OperationCanceledException()

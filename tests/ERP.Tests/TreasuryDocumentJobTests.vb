@@ -732,4 +732,144 @@ Public Class TreasuryDocumentJobTests
         End Using
     End Sub
 #End Region
+
+#Region "Bank bills"
+    ''' <summary>Types a line of the bank's bill into its entry screen and saves it with Save and new.</summary>
+    Private Shared Sub TypeBill(ByVal Frm As TR_FrmNewBankBill, ByVal BankAccount As Long, ByVal DocNumber As String, ByVal Debit As Decimal, ByVal Credit As Decimal)
+        Frm.ucfTR_BankAccount.ID = BankAccount
+        Frm.txtBillDate.Text = "1404/05/11"
+        Frm.txtDocNumber.Text = DocNumber
+        Frm.ucFDate.Value = "1404/05/11"
+        Frm.ucBedTot.Value = Debit
+        Frm.ucBesTot.Value = Credit
+        Frm.btnSaveAndNew.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A bank account with a deposit from a coffer (a treasury item that raises its balance) and the bank's bill line for it.</summary>
+    Private Function DepositAndItsBill(ByVal Code As String, ByVal Tot As Decimal) As Long
+        Dim acct = Bank(Code)
+        Dim box = Coffer("Bill box " & Code)
+        Account("1" & Code, acct, Enums.AC_Fix_AccountType.TR_Bank)
+        Account("2" & Code, box, Enums.AC_Fix_AccountType.TR_Coffer)
+        Dim frm = OpenMenu(Of TR_FrmNewBankTransaction)(102101106100)
+        TypeBankTransaction(frm, box, acct, Tot)
+        frm.Close()
+        Return acct
+    End Function
+
+    <Fact>
+    Public Sub BankBill_WithoutAccountIsRefused_ItsLinesAreListedEditedAndDeleted()
+        Dim acct = Bank("3501")
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectBankBill)(102101113100)
+            Dim frm = OpenedBy(Of TR_FrmNewBankBill)(list.UcGridToolBar1.btnNew)
+            TypeBill(frm, -1, "901", 250000, 0)
+            Assert.Equal({"خطا: حساب بانکی را انتخاب کنید"}, dlg.Shown)
+            TypeBill(frm, acct, "901", 250000, 0)
+            TypeBill(frm, acct, "902", 0, 12000)
+            frm.Close()
+            list.ucfTR_BankAccount.ID = acct
+            list.ucWhere1.btnSearch.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"901", "902"}, Column(list.GridEX1, "DocNumber").Select(Function(v) CStr(v)).OrderBy(Function(v) v))
+
+            SelectRow(list.GridEX1, "DocNumber", "902")
+            Dim edit = OpenedBy(Of TR_FrmNewBankBill)(list.UcGridToolBar1.btnEdit)
+            edit.ucBesTot.Value = 15000
+            SaveAndClose(edit)
+            Assert.Equal(15000D, CDec(F.Scalar("SELECT BesTot FROM TR_BankBill WHERE DocNumber = '902'")))
+            SelectRow(list.GridEX1, "DocNumber", "902")
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"901"}, Column(list.GridEX1, "DocNumber").Select(Function(v) CStr(v)))
+            list.Close()
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BankBillContrast_MatchesADepositWithItsBillLine_RefusesAnotherAmount_AndTheMatchIsUndoneFromEitherSide()
+        Dim acct = DepositAndItsBill("3601", 400000)
+        Dim deposit = CLng(F.Scalar("SELECT RowID FROM TR_BankTransaction WHERE TR_BankAccount_ID = " & acct))
+        Using dlg As New Dialogs(Main)
+            Dim bills = OpenMenu(Of TR_FrmSelectBankBill)(102101113100)
+            Dim frm = OpenedBy(Of TR_FrmNewBankBill)(bills.UcGridToolBar1.btnNew)
+            TypeBill(frm, acct, "911", 400000, 0)
+            TypeBill(frm, acct, "912", 390000, 0)
+            frm.Close()
+            bills.Close()
+            Dim bill = CLng(F.Scalar("SELECT RowID FROM TR_BankBill WHERE DocNumber = '911'"))
+            Dim other = CLng(F.Scalar("SELECT RowID FROM TR_BankBill WHERE DocNumber = '912'"))
+
+            Dim match = OpenMenu(Of TR_FrmSelectBankBillContrast)(102101113101)
+            match.ucfTR_BankAccount.ID = acct
+            match.UcFarsiDate1.Value = "1404/01/01"
+            match.UcFarsiDate2.Value = "1404/12/29"
+            match.ucWhere1_A.btnSearch.PerformClick()
+            match.ucWhere1_B.btnSearch.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({deposit}, Column(match.GridEX1, "RowID").Select(Function(v) CLng(v)))
+            Assert.Equal(2, match.GridEX2.RowCount)
+            ' Picking the deposit leaves the bank lines of its amount; a line of another amount is refused.
+            SelectRow(match.GridEX1, "RowID", deposit)
+            match.btnSelectForInsert_A.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({bill}, Column(match.GridEX2, "RowID").Select(Function(v) CLng(v)))
+            match.ucWhere1_B.btnSearch.PerformClick()
+            SelectRow(match.GridEX2, "RowID", other)
+            match.btnSave_B.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal("خطا: جمع مبالغ رکوردهای انتخاب شده در سمت بانک با رکورد انتخاب شده در خزانه برابر نمی باشد", dlg.Shown.Last())
+            SelectRow(match.GridEX2, "RowID", bill)
+            match.btnSave_B.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal("توجه: تعداد 1 رکورد با موفقیت افزوده شد ", dlg.Shown.Last())
+            Assert.Equal(bill, CLng(F.Scalar("SELECT TR_BankBill_ID FROM TR_BankBillContrast WHERE TR_BankTransaction_ID = " & deposit)))
+            Assert.Equal(0, match.GridEX1.RowCount)
+            Assert.Equal({other}, Column(match.GridEX2, "RowID").Select(Function(v) CLng(v)))
+            match.Close()
+
+            ' The bank side lists the matched line with its treasury item; undoing it there frees both.
+            Dim bankSide = OpenMenu(Of TR_FrmSelectBankBillContrast_3)(102101113103)
+            bankSide.ucfTR_BankAccount.ID = acct
+            bankSide.ucWhere1.btnSearch.PerformClick()
+            Application.DoEvents()
+            SelectRow(bankSide.GridEX1, "RowID", bill)
+            bankSide.Fill_Grid_2()
+            Assert.Equal(1, bankSide.GridEX2.RowCount)
+            bankSide.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_BankBillContrast WHERE TR_BankBill_ID = " & bill)))
+            bankSide.Close()
+
+            ' Matched again, and undone from the treasury side.
+            match = OpenMenu(Of TR_FrmSelectBankBillContrast)(102101113101)
+            match.ucfTR_BankAccount.ID = acct
+            match.UcFarsiDate1.Value = "1404/01/01"
+            match.UcFarsiDate2.Value = "1404/12/29"
+            match.ucWhere1_A.btnSearch.PerformClick()
+            SelectRow(match.GridEX1, "RowID", deposit)
+            match.btnSelectForInsert_A.RaiseClick()
+            SelectRow(match.GridEX2, "RowID", bill)
+            match.btnSave_B.RaiseClick()
+            Application.DoEvents()
+            match.Close()
+            Dim treasurySide = OpenMenu(Of TR_FrmSelectBankBillContrast_2)(102101113102)
+            treasurySide.ucfTR_BankAccount.ID = acct
+            treasurySide.UcFarsiDate1.Value = "1404/01/01"
+            treasurySide.UcFarsiDate2.Value = "1404/12/29"
+            treasurySide.ucWhere1.btnSearch.PerformClick()
+            Application.DoEvents()
+            SelectRow(treasurySide.GridEX1, "RowID", deposit)
+            treasurySide.Fill_Grid_2()
+            Assert.Equal({bill}, Column(treasurySide.GridEX2, "TR_BankBill_ID").Select(Function(v) CLng(v)))
+            treasurySide.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_BankBillContrast")))
+            treasurySide.Close()
+            AssertNoErrors()
+        End Using
+    End Sub
+#End Region
 End Class
