@@ -584,7 +584,18 @@ Public Class TreasuryDocumentJobTests
         Dim payable = Account("313", payee, Enums.GN_Fix_AC_AccountTreeType.AccountPayable)
         Dim given = Account("713", kind, Enums.GN_Fix_OtherParts.Guarantee)
         Dim party = Account("813", obverse, Enums.GN_Fix_OtherParts.SideGuar)
+        Dim acct2 = Bank("3402")
+        Dim atBank2 = Account("127", acct2, Enums.AC_Fix_AccountType.TR_Bank)
+        Dim heldKind = Guaranty(False, 1, "Payment held surety")
+        Dim heldParty = Guaranty(True, 1, "Payment held party")
+        Dim held = Account("716", heldKind, Enums.GN_Fix_OtherParts.Guarantee)
+        Dim heldAgainst = Account("816", heldParty, Enums.GN_Fix_OtherParts.SideGuar)
         Using dlg As New Dialogs(Main)
+            ' A surety the payee gave earlier, which this payment returns.
+            Dim received = OpenMenu(Of TR_FrmNewSafteH)(102101103100)
+            TypeSurety(received, heldKind, heldParty, box, payee, "3002", 90000, 90000)
+            received.Close()
+            Dim heldSurety = CLng(F.Scalar("SELECT RowID FROM TR_SafteH WHERE Serial = '3002'"))
             Dim frm = OpenMenu(Of TR_FrmNewRecPayH)(102101111100)
             NewHeader(frm, Enums.TR_Fix_RecPayHType.Coffer_To_Others, box, payee)
             Assert.Empty(dlg.Shown)
@@ -609,24 +620,42 @@ Public Class TreasuryDocumentJobTests
             depositLine.ucFDate.Value = Day
             depositLine.ucTot.Value = 100000
             SaveAndClose(depositLine)
+            Dim withdrawalLine = AddLine(Of TR_FrmNewBankTransaction)(frm, Enums.TR_Fix_RecPayDType.bank_cwd)
+            withdrawalLine.ucfTR_Coffer.ID = box
+            withdrawalLine.ucfTR_BankAccount.ID = acct
+            withdrawalLine.ucFDate.Value = Day
+            withdrawalLine.ucTot.Value = 30000
+            SaveAndClose(withdrawalLine)
+            Dim transferLine = AddLine(Of TR_FrmNewBankToBank)(frm, Enums.TR_Fix_RecPayDType.BankToBank)
+            transferLine.ucfTR_BankAccount_1.ID = acct
+            transferLine.ucfTR_BankAccount_2.ID = acct2
+            transferLine.ucFDate.Value = Day
+            transferLine.ucTot.Value = 20000
+            SaveAndClose(transferLine)
+            Dim returnLine = AddLine(Of TR_FrmNewSafteD_2)(frm, Enums.TR_Fix_RecPayDType.SafteRev_IN)
+            ReturnSurety(returnLine, heldSurety)
+            returnLine.Close()
             Dim moveLine = AddLine(Of TR_FrmNewCofferToCoffer)(frm, Enums.TR_Fix_RecPayDType.CofferToCoffer)
             moveLine.ucfTR_Coffer_ID_1.ID = box
             moveLine.ucfTR_Coffer_ID_2.ID = other
             moveLine.ucFDate.Value = Day
             moveLine.ucTot.Value = 50000
             SaveAndClose(moveLine)
-            Assert.Empty(dlg.Shown)
+            Assert.Equal({"توجه: تعداد 1 سفته دریافتی با موفقیت عودت داده شد "}, dlg.Shown)
             AssertNoErrors()
-            Assert.Equal({"پرداخت نقدی", "پرداخت سفته", "واریز به حساب بانکی", "انتقال وجه بین صندوقها"}, Column(frm.GridEX1, "TR_Fix_RecPayDType_ID_N"))
-            Assert.Equal(850000D, CDec(frm.GridEX1.GetTotalRow().Cells("ItemTot").Value))
+            Assert.Equal({"پرداخت نقدی", "پرداخت سفته", "واریز به حساب بانکی", "برداشت از حساب بانکی", "انتقال وجه بین حسابهای بانکی", "عودت سفته های دریافتی", "انتقال وجه بین صندوقها"},
+                         Column(frm.GridEX1, "TR_Fix_RecPayDType_ID_N"))
+            Assert.Equal(990000D, CDec(frm.GridEX1.GetTotalRow().Cells("ItemTot").Value))
             ' One document for the payment, its lines grouped by account.
-            Assert.Equal({atBank & ":100000/0", cash & ":0/650000", payable & ":500000/0", cash2 & ":50000/0", given & ":0/200000", party & ":200000/0"}.OrderBy(Function(l) l), Posted(Enums.AC_Fix_AutoDoc.TR_RecPayH_2, head).OrderBy(Function(l) l))
+            Assert.Equal({atBank & ":100000/0", atBank & ":0/50000", cash & ":30000/0", cash & ":0/650000", payable & ":500000/0", cash2 & ":50000/0", given & ":0/200000",
+                          party & ":200000/0", atBank2 & ":20000/0", held & ":0/90000", heldAgainst & ":90000/0"}.OrderBy(Function(l) l),
+                         Posted(Enums.AC_Fix_AutoDoc.TR_RecPayH_2, head).OrderBy(Function(l) l))
 
             ' Deleting a line takes its record away and posts the payment again without it.
             SelectRow(frm.GridEX1, "TR_Fix_RecPayDType_ID_N", "انتقال وجه بین صندوقها")
             frm.btnDelete.PerformClick()
             Application.DoEvents()
-            Assert.Equal(800000D, CDec(frm.GridEX1.GetTotalRow().Cells("ItemTot").Value))
+            Assert.Equal(940000D, CDec(frm.GridEX1.GetTotalRow().Cells("ItemTot").Value))
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_CofferToCoffer WHERE TR_Coffer_ID_To = " & other)))
             Assert.Contains(cash & ":0/600000", Posted(Enums.AC_Fix_AutoDoc.TR_RecPayH_2, head))
             Assert.DoesNotContain(cash2 & ":50000/0", Posted(Enums.AC_Fix_AutoDoc.TR_RecPayH_2, head))
@@ -645,14 +674,14 @@ Public Class TreasuryDocumentJobTests
             Assert.Equal("اعلامیه های پرداخت", list.Text)
             ListTheYear(list)
             SelectRow(list.GridEX1, "RowID", head)
-            Assert.Equal(3L, CLng(list.GridEX1.CurrentRow.Cells("CountDetail").Value))
+            Assert.Equal(6L, CLng(list.GridEX1.CurrentRow.Cells("CountDetail").Value))
             Assert.Equal("پرداخت از صندوق به اشخاص", list.GridEX1.CurrentRow.Cells("TR_Fix_RecPayHType_ID_N").Value)
             list.Close()
             AssertNoErrors()
         End Using
     End Sub
     <Fact>
-    Public Sub Receipt_WithoutPayerIsRefused_ItsCashSuretyAndSuretyTakenBackLinesArePosted_ALineAndTheHeaderEdited()
+    Public Sub Receipt_WithoutPayerIsRefused_ItsCashSuretyChequeAndSuretyTakenBackLinesArePosted_ALineAndTheHeaderEdited()
         Dim box = Coffer("Receipt box")
         Dim payer = Person("7501", "Receipt payer")
         Dim paidKind = Guaranty(False, 2, "Receipt paid surety")
@@ -666,6 +695,7 @@ Public Class TreasuryDocumentJobTests
         Dim givenParty = Account("814", paidParty, Enums.GN_Fix_OtherParts.SideGuar)
         Dim held = Account("715", heldKind, Enums.GN_Fix_OtherParts.Guarantee)
         Dim heldAgainst = Account("815", heldParty, Enums.GN_Fix_OtherParts.SideGuar)
+        Dim cheques = Account("119", box, Enums.AC_Fix_AccountTree.اسناد_دریافتنی_نزد_صندوق)
         Using dlg As New Dialogs(Main)
             ' A surety paid to the payer earlier, which this receipt takes back.
             Dim paid = OpenMenu(Of TR_FrmNewSafteH)(102101102100)
@@ -695,13 +725,25 @@ Public Class TreasuryDocumentJobTests
             suretyLine.ucFDate1.Value = Day
             suretyLine.ucPrice.Value = 700000
             SaveAndClose(suretyLine)
+            Dim chequeLine = AddLine(Of TR_FrmNewChequeRecH)(frm, Enums.TR_Fix_RecPayDType.ChequeRec)
+            chequeLine.ucfTR_GuarantyType.ID = heldKind
+            chequeLine.ucfTR_GuarantyTypeObverse.ID = heldParty
+            chequeLine.cboTR_Fix_ChequeType.SelectedIndex = 0
+            chequeLine.txtBankName.Text = "Melli"
+            chequeLine.txtShobeName.Text = "Central"
+            chequeLine.txtBankAccountNo.Text = "1020"
+            chequeLine.txtSerial.Text = "778899"
+            chequeLine.ucFDate1.Value = Day
+            chequeLine.ucFDate2.Value = "1404/08/01"
+            chequeLine.ucTot.Value = 600000
+            SaveAndClose(chequeLine)
             Dim backLine = AddLine(Of TR_FrmNewSafteD_1)(frm, Enums.TR_Fix_RecPayDType.SafteFromPerson)
             ReturnSurety(backLine, paidSurety)
             backLine.Close()
             Assert.Equal("توجه: تعداد 1 سفته پرداختی با موفقیت مسترد شد ", dlg.Shown.Last())
-            Assert.Equal({"دریافت نقدی", "دریافت سفته", "استرداد سفته های پرداختی"}, Column(frm.GridEX1, "TR_Fix_RecPayDType_ID_N"))
-            Assert.Equal(1400000D, CDec(frm.GridEX1.GetTotalRow().Cells("ItemTot").Value))
-            Assert.Equal({cash & ":400000/0", receivable & ":0/400000", held & ":700000/0", heldAgainst & ":0/700000", givenParty & ":0/300000", given & ":300000/0"}.OrderBy(Function(l) l),
+            Assert.Equal({"دریافت نقدی", "دریافت سفته", "دریافت چک", "استرداد سفته های پرداختی"}, Column(frm.GridEX1, "TR_Fix_RecPayDType_ID_N"))
+            Assert.Equal(2000000D, CDec(frm.GridEX1.GetTotalRow().Cells("ItemTot").Value))
+            Assert.Equal({cash & ":400000/0", cheques & ":600000/0", receivable & ":0/1000000", held & ":700000/0", heldAgainst & ":0/700000", givenParty & ":0/300000", given & ":300000/0"}.OrderBy(Function(l) l),
                          Posted(Enums.AC_Fix_AutoDoc.TR_RecPayH_1, head).OrderBy(Function(l) l))
 
             ' The cash line's edit screen changes the amount; the receipt is posted again.
@@ -717,9 +759,9 @@ Public Class TreasuryDocumentJobTests
             Assert.Equal("رسیدهای دریافت", list.Text)
             ListTheYear(list)
             SelectRow(list.GridEX1, "RowID", head)
-            Assert.Equal(3L, CLng(list.GridEX1.CurrentRow.Cells("CountDetail").Value))
+            Assert.Equal(4L, CLng(list.GridEX1.CurrentRow.Cells("CountDetail").Value))
             Dim again = OpenedBy(Of TR_FrmNewRecPayH)(list.UcGridToolBar1.btnEdit)
-            Assert.Equal(3, again.GridEX1.RowCount)
+            Assert.Equal(4, again.GridEX1.RowCount)
             again.btnEditHeader.PerformClick()
             again.txtBabat.Text = "Settled in full"
             again.btnSaveHeader.PerformClick()
