@@ -364,16 +364,24 @@ INSERT INTO SL_Fix_PercentOrPrice (RowID, RowName) VALUES (2, N'Price')
 SET IDENTITY_INSERT SL_Fix_PercentOrPrice OFF
 GO
 
+-- What changes a bank account's balance, as TR_Reports' open items and balances name each kind (100-104
+-- raise it, 200-203 lower it), in categories 1 and 2.
+SET IDENTITY_INSERT TR_Fix_AffectedInBankCategory ON
+INSERT INTO TR_Fix_AffectedInBankCategory (RowID, Caption) VALUES (1, N'افزایش موجودی بانک')
+INSERT INTO TR_Fix_AffectedInBankCategory (RowID, Caption) VALUES (2, N'کاهش موجودی بانک')
+SET IDENTITY_INSERT TR_Fix_AffectedInBankCategory OFF
+GO
+
 SET IDENTITY_INSERT TR_Fix_AffectedInBankType ON
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (101, N'BankRec Pay 2 Bank')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (102, N'BankRec Pay 2 Bank Checked')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (103, N'BankSend Payment 2 Bank')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (104, N'BankSend Payment 2 Bank Checked')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (200, N'BankCheq Rec 4 Bank')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (201, N'CashCheq Pay 4 BankChecked')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (202, N'InChequeAccVahedTransfeComplete')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (203, N'OutChequeAccVahed Complete Transfer')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (204, N'LoanPayChequeDraft')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (100, 1, N'واریز از صندوق به حساب بانکی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (101, 1, N'واریز به حساب بانکی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (102, 1, N'وصول چک دریافتی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (103, 1, N'انتقال از حساب بانکی دیگر')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (104, 1, N'حواله واریزی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (200, 2, N'برداشت از حساب بانکی به صندوق')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (201, 2, N'انتقال به حساب بانکی دیگر')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (202, 2, N'برداشت از حساب بانکی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (203, 2, N'وصول چک پرداختی')
 SET IDENTITY_INSERT TR_Fix_AffectedInBankType OFF
 GO
 
@@ -428,69 +436,39 @@ INSERT INTO TR_Fix_ChequeType (RowID, RowName) VALUES (2, N'Collateral')
 SET IDENTITY_INSERT TR_Fix_ChequeType OFF
 GO
 
+-- The kinds of line of a receipt (1-6) and of a payment (20-31): the RowIDs by which TR_RecPayD.Select_All
+-- (003 Treasury/TR_RecPayD.vb) joins each line to its record.
 SET IDENTITY_INSERT TR_Fix_RecPayDType ON
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (2, N'bank cwd', N'bank cwd')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (3, N'bank dpst', N'bank dpst')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (4, N'BankMoveToBankPay', N'BankMoveToBankPay')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (5, N'BankMoveToBankReceive', N'BankMoveToBankReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (6, N'BankToBank', N'BankToBank')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (7, N'BankToBank Commission', N'BankToBank Commission')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (9, N'CashPay', N'CashPay')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (10, N'CashRec', N'CashRec')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (11, N'CashReceive', N'CashReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (12, N'Cheque', N'Cheque')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (14, N'ChequeBackReceive', N'ChequeBackReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (15, N'ChequeCheckReceive', N'ChequeCheckReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (16, N'ChequeCosignReceive', N'ChequeCosignReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (17, N'ChequeGetPay', N'ChequeGetPay')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (18, N'ChequePay', N'ChequePay')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (20, N'ChequeRec', N'ChequeRec')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (21, N'ChequeReceive', N'ChequeReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (22, N'ChequeRecFromPerson', N'ChequeRecFromPerson')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (23, N'Back Cheque', N'Back Cheque')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (24, N'ChequeSafteCosignPay', N'ChequeSafteCosignPay')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (25, N'ChequeSafteReceive', N'ChequeSafteReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (26, N'CofferToCoffer', N'CofferToCoffer')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (31, N'PayToPerson', N'PayToPerson')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (32, N'Cheque 3', N'Cheque 3')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (34, N'RecFromPerson', N'RecFromPerson')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (35, N'SafteD', N'SafteD')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (36, N'SafteFromPerson', N'SafteFromPerson')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (37, N'SaftePay', N'SaftePay')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (38, N'SaftePayGet', N'SaftePayGet')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (39, N'SafteRec', N'SafteRec')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (40, N'SafteReceive', N'SafteReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (41, N'SafteReceiveGet', N'SafteReceiveGet')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (42, N'SafteRev', N'SafteRev')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (43, N'SafteRev IN', N'SafteRev IN')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (44, N'ChequePayD', N'ChequePayD')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (1, 1, N'دریافت چک', N'دریافت چک')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (2, 1, N'دریافت سفته', N'دریافت سفته')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (3, 1, N'دریافت نقدی', N'دریافت نقدی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (4, 1, N'استرداد چکهای پرداختی', N'استرداد چکهای پرداختی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (5, 1, N'استرداد سفته های پرداختی', N'استرداد سفته های پرداختی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (6, 1, N'استرداد چکهای دریافتی واگذار شده', N'استرداد چکهای دریافتی واگذار شده')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (20, 2, N'پرداخت چک', N'پرداخت چک')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (21, 2, N'پرداخت سفته', N'پرداخت سفته')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (22, 2, N'پرداخت نقدی', N'پرداخت نقدی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (23, 2, N'واگذاری چکهای دریافتی', N'واگذاری چکهای دریافتی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (24, 2, N'عودت سفته های دریافتی', N'عودت سفته های دریافتی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (25, 2, N'واگذاری چکهای پرداختی استرداد شده', N'واگذاری چکهای پرداختی استرداد شده')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (26, 2, N'به حساب خواباندن چکهای دریافتی', N'به حساب خواباندن چکهای دریافتی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (27, 2, N'عودت چکهای دریافتی', N'عودت چکهای دریافتی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (28, 2, N'واریز به حساب بانکی', N'واریز به حساب بانکی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (29, 2, N'برداشت از حساب بانکی', N'برداشت از حساب بانکی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (30, 2, N'انتقال وجه بین حسابهای بانکی', N'انتقال وجه بین حسابهای بانکی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (31, 2, N'انتقال وجه بین صندوقها', N'انتقال وجه بین صندوقها')
 SET IDENTITY_INSERT TR_Fix_RecPayDType OFF
 GO
 
+-- The kinds of receipt (1) and payment (20-24) header: the receipt and payment notice that name a coffer and
+-- a person are 1 and 20, as TR_FrmNewSafteH reads them.
 SET IDENTITY_INSERT TR_Fix_RecPayHType ON
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (1, N'Bank ToCoffer', N'Bank ToCoffer')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (2, N'Bank ToPerson', N'Bank ToPerson')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (3, N'Bank Transfer', N'Bank Transfer')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (4, N'BankAccount To Coffer', N'BankAccount To Coffer')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (5, N'BankPayment', N'BankPayment')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (7, N'Coffer To BankAccount', N'Coffer To BankAccount')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (8, N'Coffer To Coffer', N'Coffer To Coffer')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (9, N'Coffer To Others', N'Coffer To Others')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (10, N'Coffer ToCoffer', N'Coffer ToCoffer')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (11, N'Coffer ToPerson', N'Coffer ToPerson')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (14, N'ExchangeSameBankAccount', N'ExchangeSameBankAccount')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (15, N'Fix Const RecPayHType EstankBarg', N'Fix Const RecPayHType EstankBarg')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (16, N'Fix Const RecPayHType Kala', N'Fix Const RecPayHType Kala')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (17, N'Fix Const RecPayHType Mosaferat', N'Fix Const RecPayHType Mosaferat')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (18, N'Fix Const RecPayHType Vaam Daryafti', N'Fix Const RecPayHType Vaam Daryafti')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (19, N'Fix Const RecPayHType Vam Pardakhti', N'Fix Const RecPayHType Vam Pardakhti')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (20, N'Fix Const RecPayHType Vosool EstankKhede', N'Fix Const RecPayHType Vosool EstankKhede')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (21, N'Others To Coffer', N'Others To Coffer')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (25, N'Payments', N'Payments')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (26, N'PayNotice', N'PayNotice')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (29, N'RecPay Type ExpenditureNotification', N'RecPay Type ExpenditureNotification')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (30, N'Pardakht', N'Pardakht')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (32, N'WarrantTransfer', N'WarrantTransfer')
+INSERT INTO TR_Fix_RecPayHType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (1, 1, N'دریافت از اشخاص به صندوق', N'دریافت از اشخاص به صندوق')
+INSERT INTO TR_Fix_RecPayHType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (20, 2, N'پرداخت از صندوق به اشخاص', N'پرداخت از صندوق به اشخاص')
+INSERT INTO TR_Fix_RecPayHType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (21, 2, N'واریز از صندوق به حساب بانکی', N'واریز از صندوق به حساب بانکی')
+INSERT INTO TR_Fix_RecPayHType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (22, 2, N'برداشت از حساب بانکی به صندوق', N'برداشت از حساب بانکی به صندوق')
+INSERT INTO TR_Fix_RecPayHType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (23, 2, N'انتقال بین صندوقها', N'انتقال بین صندوقها')
+INSERT INTO TR_Fix_RecPayHType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (24, 2, N'انتقال بین حسابهای بانکی', N'انتقال بین حسابهای بانکی')
 SET IDENTITY_INSERT TR_Fix_RecPayHType OFF
 GO
 
@@ -1648,6 +1626,8 @@ UPDATE TR_Fix_ChequeRecAction SET StatusName = N'برگشت خورده در حس
 UPDATE TR_Fix_ChequeRecAction SET StatusName = N'عودت داده شده' WHERE RowID = 9
 UPDATE TR_Fix_ChequeRecAction SET StatusName = N'سوخت شده' WHERE RowID = 10
 GO
--- The first company posts the treasury's automatic documents (the same row as issue 28's block).
+-- Treasury documents (issue 28): the first company posts the treasury's automatic accounting
+-- documents (GN_AppSetting.IsAC_AutoDoc_TR, which every treasury entry screen reads; no screen
+-- writes the settings row).
 INSERT INTO GN_AppSetting (GN_Company_ID, IsAC_AutoDoc_TR) VALUES (1, 1)
 GO
