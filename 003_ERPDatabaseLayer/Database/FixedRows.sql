@@ -1576,3 +1576,31 @@ INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_
 INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (4, 4)
 SET IDENTITY_INSERT AC_Fix_AutoDocAccountType OFF
 GO
+
+-- Warehouse (WH): the receipt types that the receipt screen (WH_FrmNewInputDocH) names by number
+-- beside 9 and 10 above, the delivery manners its header asks for (no code names them), and the
+-- issue types of the issue screen (WH_FrmNewOutputDocH.5.vb): 1 without a reference, 12 with a
+-- destination warehouse.
+SET IDENTITY_INSERT WH_Fix_InputDocHType ON
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (1, N'اظهارنامه', N'اظهارنامه')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (2, N'حکم حمل', N'حکم حمل')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (3, N'فاکتور خرید', N'فاکتور خرید')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (4, N'برگشت از کار کارپرداخت', N'برگشت از کار کارپرداخت')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (5, N'واسط پرداخت موسسات فیزیکی', N'واسط پرداخت موسسات فیزیکی')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (6, N'حق سکوت معدن', N'حق سکوت معدن')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (7, N'نت بیل - خروج محصول از تراشه', N'نت بیل - خروج محصول از تراشه')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (8, N'حواله انبار', N'حواله انبار')
+SET IDENTITY_INSERT WH_Fix_InputDocHType OFF
+GO
+
+SET IDENTITY_INSERT WH_Fix_InputDocHType_2 ON
+INSERT INTO WH_Fix_InputDocHType_2 (RowID, RowName, Caption) VALUES (1, N'تحویل در انبار', N'تحویل در انبار')
+INSERT INTO WH_Fix_InputDocHType_2 (RowID, RowName, Caption) VALUES (2, N'ارسال به انبار', N'ارسال به انبار')
+SET IDENTITY_INSERT WH_Fix_InputDocHType_2 OFF
+GO
+
+SET IDENTITY_INSERT WH_Fix_OutputDocHType ON
+INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (1, N'Output Without Refrence', N'Output Without Refrence')
+INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (12, N'Output From Production', N'Output From Production')
+SET IDENTITY_INSERT WH_Fix_OutputDocHType OFF
+GO
