@@ -628,13 +628,13 @@ Public Module Enums
     Public Enum FrmNewEditModes
         Empty = -1
         EmptyMode = -1
-        FRM_UNDEFINED = -1
         None = -1
         NoneMode = -1
         NothingMode = -1
         Unknown = -1
         _New_ = 0
         NotSet = _New_
+        FRM_UNDEFINED = _New_
         Undefined = _New_
         ADD = 0
         Add_ = 0
