@@ -940,8 +940,8 @@ SET IDENTITY_INSERT WH_Fix_OutputDocHDestination OFF
 GO
 
 SET IDENTITY_INSERT WH_Fix_OutputDocHType ON
-INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (2, N'WH InputDocH VirtaulOutputDocH', N'WH InputDocH VirtaulOutputDocH')
-INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (13, N'Sell', N'Sell')
+INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (2, N'Output From Purchase Return', N'Output From Purchase Return')
+INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (13, N'Output From Sale Invoice', N'Output From Sale Invoice')
 SET IDENTITY_INSERT WH_Fix_OutputDocHType OFF
 GO
 
@@ -1579,8 +1579,9 @@ GO
 
 -- Warehouse (WH): the receipt types that the receipt screen (WH_FrmNewInputDocH) names by number
 -- beside 9 and 10 above, the delivery manners its header asks for (no code names them), and the
--- issue types of the issue screen (WH_FrmNewOutputDocH.5.vb): 1 without a reference, 12 with a
--- destination warehouse.
+-- issue types of the issue screen (WH_FrmNewOutputDocH.5.vb): 1 without a reference, 12 to a
+-- destination warehouse (its receipt there, type 8, picks it: Enums.WH_Fix_OutputDocHType); 2 and
+-- 13 above are named by that file's comments (from a purchase return, from a sale invoice).
 SET IDENTITY_INSERT WH_Fix_InputDocHType ON
 INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (1, N'اظهارنامه', N'اظهارنامه')
 INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (2, N'حکم حمل', N'حکم حمل')
@@ -1601,6 +1602,6 @@ GO
 
 SET IDENTITY_INSERT WH_Fix_OutputDocHType ON
 INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (1, N'Output Without Refrence', N'Output Without Refrence')
-INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (12, N'Output From Production', N'Output From Production')
+INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (12, N'WH InputDocH VirtaulOutputDocH', N'WH InputDocH VirtaulOutputDocH')
 SET IDENTITY_INSERT WH_Fix_OutputDocHType OFF
 GO

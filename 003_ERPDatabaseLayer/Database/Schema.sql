@@ -3821,7 +3821,7 @@ CREATE TABLE WH_RequestFromWarehouseD (
     CM_MeasureUnit_ID_Main bigint NULL,
     Quantity money NULL,
     Quantity_Claculated money NULL,
-    NotAccepted bit NOT NULL DEFAULT 0,
+    NotAccepted bit NULL,
     NotAcceptedReason nvarchar(max) NULL,
     RowDesc nvarchar(max) NULL,
     UniqueIdentifierValue uniqueidentifier NULL DEFAULT NEWID()

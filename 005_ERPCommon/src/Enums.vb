@@ -2096,8 +2096,8 @@ Public Module Enums
     End Enum
 
     Public Enum WH_Fix_OutputDocHType
-        WH_InputDocH_VirtaulOutputDocH = 2
-        Sell = 13
+        WH_InputDocH_VirtaulOutputDocH = 12
+        Sell = 12
     End Enum
 
     ''' <summary>The RowID of a receipt/payment type (TR_Fix_RecPayType.RowID).</summary>

@@ -5,7 +5,8 @@ Imports F = ERP.Tests.DatabaseFixture
 ''' <summary>
 ''' The warehouse jobs (menu 2021xxxxx), behind the module's licence check: each screen opened with
 ''' Do_Functions with the main window up, its toolbar, entry screens, Save and message boxes; the
-''' rows in the database and on screen.
+''' rows in the database and on screen. Warehouses, clerks, units and goods that a job only reads
+''' are put in through the layer's own inserts.
 ''' </summary>
 Public Class WarehouseJobTests
     Implements IClassFixture(Of MainWindowFixture)
@@ -19,6 +20,7 @@ Public Class WarehouseJobTests
         Errors.Clear()
     End Sub
 
+#Region "Steps"
     Private Sub AssertNoErrors()
         Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
     End Sub
@@ -31,14 +33,23 @@ Public Class WarehouseJobTests
         Return CLng(F.Scalar("SELECT COUNT(*) FROM " & Table & " WHERE " & Where))
     End Function
 
+    Private Shared Function Id(ByVal Table As String, ByVal Where As String) As Long
+        Return CLng(F.Scalar("SELECT MAX(RowID) FROM " & Table & " WHERE " & Where))
+    End Function
+
+    Private Shared Function Stock(ByVal House As Long, ByVal Good As Long) As Decimal
+        Return CDec(F.Scalar("SELECT Stock FROM WH_Stock WHERE CM_Good_ID = " & Good & " AND WH_Warehouse_ID = " & House))
+    End Function
+
     Private Shared Sub Click(ByVal Button As DevComponents.DotNetBar.ButtonX)
         Button.PerformClick()
         Application.DoEvents()
     End Sub
 
-    Private Shared Function Id(ByVal Table As String, ByVal Where As String) As Long
-        Return CLng(F.Scalar("SELECT MAX(RowID) FROM " & Table & " WHERE " & Where))
-    End Function
+    Private Shared Sub Click(ByVal Button As DevComponents.DotNetBar.ButtonItem)
+        Button.RaiseClick()
+        Application.DoEvents()
+    End Sub
 
     ''' <summary>A warehouse with one stock clerk, put in through the layer's own inserts.</summary>
     Private Shared Function NewWarehouse(ByVal Name As String) As Long
@@ -54,12 +65,6 @@ Public Class WarehouseJobTests
         Return house
     End Function
 
-    ''' <summary>A good whose main and default unit is Unit, put in through the layer's own insert.</summary>
-    Private Shared Function NewGood(ByVal Name As String, ByVal Unit As Long) As Long
-        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.CommodityManagement.CM_Good(tr, cn).Insert_(Name, "", "", -1, Unit, Unit, 1, True, True, "", Guid.NewGuid().ToString())))
-        Return Id("CM_Good", "RowName = N'" & Name & "'")
-    End Function
-
     Private Shared Function NewUnit(ByVal Name As String) As Long
         F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.CommodityManagement.CM_MeasureGroup(tr, cn).Insert_(Name & " group", "", Guid.NewGuid().ToString())))
         Dim group = Id("CM_MeasureGroup", "RowName = N'" & Name & " group'")
@@ -67,196 +72,19 @@ Public Class WarehouseJobTests
         Return Id("CM_MeasureUnit", "RowName = N'" & Name & "'")
     End Function
 
-    ''' <summary>
-    ''' Clicks the document screen's Add, and on the line screen (a dialog) picks the good in its
-    ''' selector, types the quantity and unit price, and saves.
-    ''' </summary>
-    Private Shared Sub AddLine(ByVal Dlg As Dialogs, ByVal Add As DevComponents.DotNetBar.ButtonX, ByVal Good As Long, ByVal Quantity As String, ByVal Price As Decimal)
-        Dim shown = False
-        Dlg.Screens(GetType(CM_FrmReturnGood)) = Sub(f)
-                                                     Dim sel = CType(f, CM_FrmReturnGood)
-                                                     sel.ucWhere1.btnSearch.PerformClick()
-                                                     Application.DoEvents()
-                                                     SelectRow(sel.GridEX1, "RowID", Good)
-                                                     sel.btnSelect.PerformClick()
-                                                 End Sub
-        Dim fill = Sub(f As Form)
-                       shown = True
-                       CType(f.Controls.Find("btnSelect_CM_Good", True)(0), DevComponents.DotNetBar.ButtonX).PerformClick()
-                       Application.DoEvents()
-                       f.Controls.Find("txtQuantity", True)(0).Text = Quantity
-                       Dim money = f.Controls.Find("ucmUnitPrice", True)
-                       If money.Length > 0 Then CType(money(0), MelriRia.ucMoney).Value = Price
-                       CType(f.Controls.Find("btnSaveAndClose", True)(0), DevComponents.DotNetBar.ButtonX).PerformClick()
-                       Application.DoEvents()
-                       If Not f.IsDisposed AndAlso f.Visible Then f.Close()
-                   End Sub
-        Dim lines = {GetType(WH_FrmNewInputDocD), GetType(WH_FrmNewOutputDocD), GetType(WH_FrmNewRequestFromWarehouseD)}
-        For Each t In lines
-            Dlg.Screens(t) = fill
-        Next
-        Click(Add)
-        For Each t In lines
-            Dlg.Screens.Remove(t)
-        Next
-        Assert.True(shown, "the line screen did not show")
-    End Sub
-
-    <Fact>
-    Public Sub InputDoc_HeaderAndLines_RaiseTheStock()
-        Using dlg As New Dialogs(Main)
-            Dim house = NewWarehouse("Store A")
-            Dim kg = NewUnit("kg")
-            Dim rice = NewGood("Rice", kg)
-            Dim sugar = NewGood("Sugar", kg)
-            Dim frm = OpenMenu(Of WH_FrmNewInputDocH)(202101100)
-            frm.ucfWH_Warehouse.ID = house
-            Application.DoEvents()
-            Assert.Equal("1", frm.txtDocNo.Text)
-            frm.cboWH_StockClerk.SelectedIndex = 0
-            frm.ucfWH_Fix_InputDocHType.ID = 3
-            frm.ucfWH_Fix_InputDocHType_2.ID = 1
-            frm.txtRowDesc.Text = "first receipt"
-            Click(frm.btnSaveHeader)
-            AssertNoErrors()
-            Assert.Empty(dlg.Shown)
-            Dim doc = Id("WH_InputDocH", "WH_Warehouse_ID = " & house)
-            Assert.True(frm.PanelDetail.Enabled)
-            AddLine(dlg, frm.btnAdd, rice, "10", 5000)
-            AddLine(dlg, frm.btnAdd, sugar, "4", 2500)
-            AssertNoErrors()
-            Assert.Empty(dlg.Shown)
-            Assert.Equal(2, frm.GridEX1.RowCount)
-            Assert.Equal(10D, CDec(F.Scalar("SELECT Stock FROM WH_Stock WHERE CM_Good_ID = " & rice & " AND WH_Warehouse_ID = " & house)))
-            Assert.Equal(60000D, CDec(F.Scalar("SELECT SUM(TotalPrice) FROM WH_InputDocD WHERE WH_InputDocH_ID = " & doc)))
-            frm.Close()
-        End Using
-    End Sub
-
-    ''' <summary>Types a receipt of Quantity of Good into House through the receipt screen (menu 202101100).</summary>
-    Private Function Receipt(ByVal Dlg As Dialogs, ByVal House As Long, ByVal Good As Long, ByVal Quantity As String, ByVal Price As Decimal) As Long
-        Dim frm = OpenMenu(Of WH_FrmNewInputDocH)(202101100)
-        frm.ucfWH_Warehouse.ID = House
-        frm.cboWH_StockClerk.SelectedIndex = 0
-        frm.ucfWH_Fix_InputDocHType.ID = 3
-        frm.ucfWH_Fix_InputDocHType_2.ID = 1
-        Click(frm.btnSaveHeader)
-        AddLine(Dlg, frm.btnAdd, Good, Quantity, Price)
-        frm.Close()
-        Return Id("WH_InputDocH", "WH_Warehouse_ID = " & House)
+    ''' <summary>A good counted in MainUnit, typed in DefaultUnit, put in through the layer's own insert.</summary>
+    Private Shared Function NewGood(ByVal Name As String, ByVal MainUnit As Long, Optional ByVal DefaultUnit As Long = -1) As Long
+        If DefaultUnit = -1 Then DefaultUnit = MainUnit
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.CommodityManagement.CM_Good(tr, cn).Insert_(Name, "", "", -1, MainUnit, DefaultUnit, 1, True, True, "", Guid.NewGuid().ToString())))
+        Return Id("CM_Good", "RowName = N'" & Name & "'")
     End Function
 
-    Private Shared Function Stock(ByVal House As Long, ByVal Good As Long) As Decimal
-        Return CDec(F.Scalar("SELECT Stock FROM WH_Stock WHERE CM_Good_ID = " & Good & " AND WH_Warehouse_ID = " & House))
+    Private Shared Function NewOrganisationUnit(ByVal Code As String, ByVal Name As String) As Long
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.HumanAndOrganization.HO_OrganizationChart(tr, cn).Insert_(-1, Code, Name, "", Guid.NewGuid().ToString())))
+        Return Id("HO_OrganizationChart", "RowName = N'" & Name & "'")
     End Function
 
-    <Fact>
-    Public Sub OutputDoc_HeaderAndLines_LowerTheStock()
-        Using dlg As New Dialogs(Main)
-            Dim house = NewWarehouse("Store B")
-            Dim box = NewUnit("box")
-            Dim tea = NewGood("Tea", box)
-            Receipt(dlg, house, tea, "20", 100)
-            Dim frm = OpenMenu(Of WH_FrmNewOutputDocH)(202101102)
-            Assert.True(frm.btnSaveHeader.Enabled)
-            frm.ucfWH_Warehouse.ID = house
-            Application.DoEvents()
-            Assert.Equal("1", frm.txtDocNo.Text)
-            frm.cboWH_StockClerk.SelectedIndex = 0
-            frm.ucfWH_Fix_OutputDocHType.ID = 1
-            Click(frm.btnSaveHeader)
-            AssertNoErrors()
-            Assert.Empty(dlg.Shown)
-            AddLine(dlg, frm.btnAdd, tea, "8", 100)
-            AssertNoErrors()
-            Assert.Empty(dlg.Shown)
-            Assert.Equal(1, frm.GridEX1.RowCount)
-            Assert.Equal(12D, Stock(house, tea))
-            frm.Close()
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub Request_HeaderAndLines_AreSaved()
-        Using dlg As New Dialogs(Main)
-            Dim house = NewWarehouse("Store C")
-            Dim pack = NewUnit("pack")
-            Dim paper = NewGood("Paper", pack)
-            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.HumanAndOrganization.HO_OrganizationChart(tr, cn).Insert_(-1, "1", "Office", "", Guid.NewGuid().ToString())))
-            Dim office = Id("HO_OrganizationChart", "RowName = N'Office'")
-            Dim frm = OpenMenu(Of WH_FrmNewRequestFromWarehouseH)(202101104)
-            frm.ucfWH_Warehouse.ID = house
-            frm.ucfHO_OrganizationChart.ID = office
-            Application.DoEvents()
-            Click(frm.btnSaveHeader)
-            AssertNoErrors()
-            Assert.Empty(dlg.Shown)
-            AddLine(dlg, frm.btnAdd, paper, "3", 0)
-            AssertNoErrors()
-            Assert.Empty(dlg.Shown)
-            Assert.Equal(1, frm.GridEX1.RowCount)
-            frm.Close()
-        End Using
-    End Sub
-
-    ''' <summary>Types an issue of Quantity of Good from House through the issue screen (menu 202101102).</summary>
-    Private Function Issue(ByVal Dlg As Dialogs, ByVal House As Long, ByVal Good As Long, ByVal Quantity As String) As Long
-        Dim frm = OpenMenu(Of WH_FrmNewOutputDocH)(202101102)
-        frm.ucfWH_Warehouse.ID = House
-        frm.cboWH_StockClerk.SelectedIndex = 0
-        frm.ucfWH_Fix_OutputDocHType.ID = 1
-        Click(frm.btnSaveHeader)
-        AddLine(Dlg, frm.btnAdd, Good, Quantity, 0)
-        frm.Close()
-        Return Id("WH_OutputDocH", "WH_Warehouse_ID = " & House)
-    End Function
-
-    <Fact>
-    Public Sub DocumentLists_ShowTheDocumentsTyped_OpenOneToEdit_AndDeleteOne()
-        Using dlg As New Dialogs(Main)
-            Dim house = NewWarehouse("Store D")
-            Dim kg = NewUnit("litre")
-            Dim oil = NewGood("Oil", kg)
-            Dim first = Receipt(dlg, house, oil, "6", 300)
-            Dim second = Receipt(dlg, house, oil, "5", 200)
-            Dim out = Issue(dlg, house, oil, "2")
-            Assert.Empty(dlg.Shown)
-            AssertNoErrors()
-
-            Dim inputs = OpenMenu(Of WH_FrmSelectInputDocH)(202101101)
-            Assert.Equal(0, inputs.GridEX1.RowCount)
-            inputs.ucWhere1.btnSearch.PerformClick()
-            Application.DoEvents()
-            SelectRow(inputs.GridEX1, "RowID", first)
-            Assert.Equal(1800D, CDec(inputs.GridEX1.CurrentRow.Cells("Sum_TotalPrice").Value))
-            Dim edit = OpenedBy(Of WH_FrmNewInputDocH)(inputs.UcGridToolBar1.btnEdit)
-            Assert.Equal("1", edit.txtDocNo.Text)
-            Assert.Equal(1, edit.GridEX1.RowCount)
-            edit.Close()
-            SelectRow(inputs.GridEX1, "RowID", second)
-            inputs.UcGridToolBar1.btnDelete.RaiseClick()
-            Application.DoEvents()
-            AssertNoErrors()
-            Assert.Equal(0L, Count("WH_InputDocD", "WH_InputDocH_ID = " & second))
-            Assert.Equal(4D, Stock(house, oil))
-            inputs.Close()
-
-            Dim outputs = OpenMenu(Of WH_FrmSelectOutputDocH)(202101103)
-            outputs.ucWhere1.btnSearch.PerformClick()
-            Application.DoEvents()
-            SelectRow(outputs.GridEX1, "RowID", out)
-            Dim editOut = OpenedBy(Of WH_FrmNewOutputDocH)(outputs.UcGridToolBar1.btnEdit)
-            Assert.Equal(1, editOut.GridEX1.RowCount)
-            editOut.Close()
-            outputs.UcGridToolBar1.btnDelete.RaiseClick()
-            Application.DoEvents()
-            AssertNoErrors()
-            Assert.Equal(6D, Stock(house, oil))
-            outputs.Close()
-        End Using
-    End Sub
-
-    ''' <summary>Picks a good in the report screen's good selector (CM_FrmReturnGood, a dialog).</summary>
+    ''' <summary>Picks a good in the good selector (CM_FrmReturnGood, a dialog) that Button opens.</summary>
     Private Shared Sub PickGood(ByVal Dlg As Dialogs, ByVal Button As DevComponents.DotNetBar.ButtonX, ByVal Good As Long)
         Dlg.Screens(GetType(CM_FrmReturnGood)) = Sub(f)
                                                      Dim sel = CType(f, CM_FrmReturnGood)
@@ -268,8 +96,369 @@ Public Class WarehouseJobTests
         Click(Button)
     End Sub
 
+    ''' <summary>
+    ''' Clicks the document screen's Add (or Edit), and on the line screen that it shows as a dialog
+    ''' picks the good in its selector (unless Good is -1), types the quantity and unit price and
+    ''' saves; a line screen that its checks keep open is closed.
+    ''' </summary>
+    Private Shared Sub TypeLine(ByVal Dlg As Dialogs, ByVal Button As DevComponents.DotNetBar.ButtonX, ByVal Good As Long, ByVal Quantity As String, Optional ByVal Price As Decimal = 0)
+        Dim shown = False
+        Dim fill = Sub(f As Form)
+                       shown = True
+                       If Good <> -1 Then PickGood(Dlg, CType(f.Controls.Find("btnSelect_CM_Good", True)(0), DevComponents.DotNetBar.ButtonX), Good)
+                       f.Controls.Find("txtQuantity", True)(0).Text = Quantity
+                       Dim money = f.Controls.Find("ucmUnitPrice", True)
+                       If money.Length > 0 Then CType(money(0), MelriRia.ucMoney).Value = Price
+                       Click(CType(f.Controls.Find("btnSaveAndClose", True)(0), DevComponents.DotNetBar.ButtonX))
+                       If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                   End Sub
+        Dim lines = {GetType(WH_FrmNewInputDocD), GetType(WH_FrmNewOutputDocD), GetType(WH_FrmNewRequestFromWarehouseD)}
+        For Each t In lines
+            Dlg.Screens(t) = fill
+        Next
+        Click(Button)
+        For Each t In lines
+            Dlg.Screens.Remove(t)
+        Next
+        Assert.True(shown, "the line screen did not show")
+    End Sub
+
+    ''' <summary>The receipt screen of menu 202101100 with its header typed for House (a purchase receipt).</summary>
+    Private Shared Function ReceiptHeader(ByVal House As Long) As WH_FrmNewInputDocH
+        Dim frm = OpenMenu(Of WH_FrmNewInputDocH)(202101100)
+        frm.ucfWH_Warehouse.ID = House
+        frm.cboWH_StockClerk.SelectedIndex = 0
+        frm.ucfWH_Fix_InputDocHType.ID = 3
+        frm.ucfWH_Fix_InputDocHType_2.ID = 1
+        Return frm
+    End Function
+
+    ''' <summary>Types a receipt of Quantity of Good into House through menu 202101100.</summary>
+    Private Shared Function Receipt(ByVal Dlg As Dialogs, ByVal House As Long, ByVal Good As Long, ByVal Quantity As String, ByVal Price As Decimal) As Long
+        Dim frm = ReceiptHeader(House)
+        Click(frm.btnSaveHeader)
+        TypeLine(Dlg, frm.btnAdd, Good, Quantity, Price)
+        frm.Close()
+        Return frm.RowID_
+    End Function
+
+    ''' <summary>The issue screen of menu 202101102 with its header typed for House (an issue without a reference).</summary>
+    Private Shared Function IssueHeader(ByVal House As Long) As WH_FrmNewOutputDocH
+        Dim frm = OpenMenu(Of WH_FrmNewOutputDocH)(202101102)
+        frm.ucfWH_Warehouse.ID = House
+        frm.cboWH_StockClerk.SelectedIndex = 0
+        frm.ucfWH_Fix_OutputDocHType.ID = 1
+        Return frm
+    End Function
+
+    ''' <summary>Types an issue of Quantity of Good from House through menu 202101102.</summary>
+    Private Shared Function Issue(ByVal Dlg As Dialogs, ByVal House As Long, ByVal Good As Long, ByVal Quantity As String) As Long
+        Dim frm = IssueHeader(House)
+        Click(frm.btnSaveHeader)
+        TypeLine(Dlg, frm.btnAdd, Good, Quantity)
+        frm.Close()
+        Return frm.RowID_
+    End Function
+
+    ''' <summary>Types a request of Office to House for Quantity of Good through menu 202101104.</summary>
+    Private Shared Function Request(ByVal Dlg As Dialogs, ByVal House As Long, ByVal Office As Long, ByVal Good As Long, ByVal Quantity As String) As Long
+        Dim frm = OpenMenu(Of WH_FrmNewRequestFromWarehouseH)(202101104)
+        frm.ucfWH_Warehouse.ID = House
+        frm.ucfHO_OrganizationChart.ID = Office
+        Click(frm.btnSaveHeader)
+        TypeLine(Dlg, frm.btnAdd, Good, Quantity)
+        frm.Close()
+        Return frm.RowID_
+    End Function
+
+    ''' <summary>Runs the list's search with its filters as they are, as the search button does.</summary>
+    Private Shared Sub Search(ByVal Where As MelriRia.ucWhereBuilder)
+        Where.btnSearch.PerformClick()
+        Application.DoEvents()
+    End Sub
+#End Region
+
+#Region "Jobs"
     <Fact>
-    Public Sub Reports_StockAndKardex_FollowTheDocumentsTyped()
+    Public Sub WarehouseTypes_202100100_NewEditDelete_AndAnEmptyNameRefused()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of WH_FrmSelectWarehouseType)(202100100)
+            For Each name In {"Raw", "Goods", ""}
+                Dim t = OpenedBy(Of WH_FrmNewWarehouseType)(list.UcGridToolBar1.btnNew)
+                t.txtRowName.Text = name
+                Click(t.btnSaveAndClose)
+                If Not t.IsDisposed Then t.Close()
+            Next
+            AssertNoErrors()
+            Assert.Equal({"خطا: نوع انبار را وارد کنید"}, dlg.Shown)
+            Assert.Contains("Raw", ListValues(list.GridEX1, "RowName"))
+
+            SelectRow(list.GridEX1, "RowName", "Raw")
+            Dim edit = OpenedBy(Of WH_FrmNewWarehouseType)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal("Raw", edit.txtRowName.Text)
+            edit.txtRowName.Text = "Raw materials"
+            Click(edit.btnSaveAndClose)
+            Assert.Equal(1L, Count("WH_WarehouseType", "RowName = N'Raw materials'"))
+            Assert.Equal("Raw materials", list.GridEX1.CurrentRow.Cells("RowName").Value)
+
+            dlg.Shown.Clear()
+            SelectRow(list.GridEX1, "RowName", "Goods")
+            Click(list.UcGridToolBar1.btnDelete)
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0L, Count("WH_WarehouseType", "RowName = N'Goods'"))
+            Assert.DoesNotContain("Goods", ListValues(list.GridEX1, "RowName"))
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Warehouses_202100101_NewEditDelete_AndOneWithoutATypeRefused()
+        Using dlg As New Dialogs(Main)
+            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Warehouse.WH_WarehouseType(tr, cn).Insert_("Cold", "", Guid.NewGuid().ToString())))
+            Dim cold = Id("WH_WarehouseType", "RowName = N'Cold'")
+            Dim list = OpenMenu(Of WH_FrmSelectWarehouse)(202100101)
+            For Each name In {"North", "South"}
+                Dim w = OpenedBy(Of WH_FrmNewWarehouse)(list.UcGridToolBar1.btnNew)
+                w.ucfWH_WarehouseType.ID = If(name = "North", cold, -1)
+                w.txtRowName.Text = name
+                Click(w.btnSaveAndClose)
+                If Not w.IsDisposed Then w.Close()
+            Next
+            AssertNoErrors()
+            Assert.Equal({"خطا: نوع انبار را انتخاب کنید"}, dlg.Shown)
+            Assert.Equal(0L, Count("WH_Warehouse", "RowName = N'South'"))
+            Assert.Equal(cold, CLng(F.Scalar("SELECT WH_WarehouseType_ID FROM WH_Warehouse WHERE RowName = N'North'")))
+
+            SelectRow(list.GridEX1, "RowName", "North")
+            Assert.Equal("Cold", list.GridEX1.CurrentRow.Cells("WH_WarehouseType_ID_N").Value)
+            Dim edit = OpenedBy(Of WH_FrmNewWarehouse)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal(cold, CLng(edit.ucfWH_WarehouseType.ReturnId))
+            edit.txtRowName.Text = "North store"
+            Click(edit.btnSaveAndClose)
+            Assert.Contains("North store", ListValues(list.GridEX1, "RowName"))
+
+            dlg.Shown.Clear()
+            SelectRow(list.GridEX1, "RowName", "North store")
+            Click(list.UcGridToolBar1.btnDelete)
+            AssertNoErrors()
+            Assert.Equal("توجه: تعداد 1 رکورد حذف گردید ", dlg.Shown.Last())
+            Assert.Equal(0L, Count("WH_Warehouse", "RowName LIKE N'North%'"))
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StockClerks_202100102_NewAndDelete_AndTheSamePersonTwiceRefused()
+        Using dlg As New Dialogs(Main)
+            Dim house = NewWarehouse("Depot")
+            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.General.GN_Person(tr, cn).Insert_(Enums.GN_Fix_PersonOrCompany.شخص, "9100", "Ali Rahimi", "Ali", "Rahimi", 1, 0, "", -1, Guid.NewGuid().ToString())))
+            Dim ali = Id("GN_Person", "RowCode = N'9100'")
+            Dim list = OpenMenu(Of WH_FrmSelectStockClerk)(202100102)
+            For i = 1 To 2
+                Dim c = OpenedBy(Of WH_FrmNewStockClerk)(list.UcGridToolBar1.btnNew)
+                c.ucfWH_Warehouse.ID = house
+                c.ucfGN_Person.ID = ali
+                Click(c.btnSaveAndClose)
+                If Not c.IsDisposed Then c.Close()
+            Next
+            AssertNoErrors()
+            Assert.Equal({"خطا: انباردار تکراری می باشد"}, dlg.Shown)
+            Dim clerk = Id("WH_StockClerk", "WH_Warehouse_ID = " & house & " AND GN_Person_ID = " & ali)
+            Assert.Equal(2L, Count("WH_StockClerk", "WH_Warehouse_ID = " & house))
+            Assert.Equal("Ali Rahimi", ListValues(list.GridEX1, "GN_Person_ID_N").Single(Function(n) n = "Ali Rahimi"))
+
+            dlg.Shown.Clear()
+            SelectRow(list.GridEX1, "RowID", clerk)
+            Click(list.UcGridToolBar1.btnDelete)
+            AssertNoErrors()
+            Assert.Equal(0L, Count("WH_StockClerk", "RowID = " & clerk))
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Receipt_202101100_HeaderAndTwoLines_RaiseTheStock()
+        Using dlg As New Dialogs(Main)
+            Dim house = NewWarehouse("Store A")
+            Dim kg = NewUnit("kg")
+            Dim rice = NewGood("Rice", kg)
+            Dim sugar = NewGood("Sugar", kg)
+            Dim frm = ReceiptHeader(house)
+            Assert.Equal("1", frm.txtDocNo.Text)
+            frm.txtRowDesc.Text = "first receipt"
+            Click(frm.btnSaveHeader)
+            Assert.True(frm.PanelDetail.Enabled)
+            TypeLine(dlg, frm.btnAdd, rice, "10", 5000)
+            TypeLine(dlg, frm.btnAdd, sugar, "4", 2500)
+            AssertNoErrors()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"50000", "10000"}, ListValues(frm.GridEX1, "TotalPrice").Select(Function(v) CDec(v).ToString("0")).ToArray())
+            Dim row = F.Rows("SELECT DocNo, WH_Fix_InputDocHType_ID, RowDesc FROM WH_InputDocH WHERE RowID = " & frm.RowID_).Rows(0)
+            Assert.Equal({"1", "3", "first receipt"}, {row(0).ToString(), row(1).ToString(), row(2).ToString()})
+            Assert.Equal(10D, Stock(house, rice))
+            Assert.Equal(4D, Stock(house, sugar))
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReceiptList_202101101_FindsByNumber_OpensOneToEdit_AndDeletesOneWithItsStock()
+        Using dlg As New Dialogs(Main)
+            Dim house = NewWarehouse("Store D")
+            Dim litre = NewUnit("litre")
+            Dim oil = NewGood("Oil", litre)
+            Dim first = Receipt(dlg, house, oil, "6", 300)
+            Dim second = Receipt(dlg, house, oil, "5", 200)
+            Assert.Equal(2L, CLng(F.Scalar("SELECT DocNo FROM WH_InputDocH WHERE RowID = " & second)))
+
+            Dim list = OpenMenu(Of WH_FrmSelectInputDocH)(202101101)
+            Assert.Equal(0, list.GridEX1.RowCount)
+            list.ucfWH_Warehouse.ID = house
+            list.chkFilter_FDateOrDocNo.Checked = True
+            list.optDocNo.Checked = True
+            list.txtDocNo1.Text = "2"
+            list.txtDocNo2.Text = "2"
+            Search(list.ucWhere1)
+            Assert.Equal({second.ToString()}, ListValues(list.GridEX1, "RowID").ToArray())
+            list.chkFilter_FDateOrDocNo.Checked = False
+            Search(list.ucWhere1)
+            Assert.Equal(2, list.GridEX1.RowCount)
+            SelectRow(list.GridEX1, "RowID", first)
+            Assert.Equal(1800D, CDec(list.GridEX1.CurrentRow.Cells("Sum_TotalPrice").Value))
+
+            Dim edit = OpenedBy(Of WH_FrmNewInputDocH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal({"1", "1"}, {edit.txtDocNo.Text, edit.GridEX1.RowCount.ToString()})
+            Click(edit.btnEditHeader)
+            edit.txtRowDesc.Text = "checked"
+            Click(edit.btnSaveHeader)
+            Assert.Equal("checked", F.Scalar("SELECT RowDesc FROM WH_InputDocH WHERE RowID = " & first))
+            edit.Close()
+
+            SelectRow(list.GridEX1, "RowID", second)
+            Click(list.UcGridToolBar1.btnDelete)
+            AssertNoErrors()
+            Assert.Equal("توجه: تعداد 1 رکورد حذف گردید ", dlg.Shown.Last())
+            Assert.Equal(0L, Count("WH_InputDocD", "WH_InputDocH_ID = " & second))
+            Assert.Equal(6D, Stock(house, oil))
+            Assert.Equal({first.ToString()}, ListValues(list.GridEX1, "RowID").ToArray())
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Issue_202101102_HeaderAndLine_LowerTheStock()
+        Using dlg As New Dialogs(Main)
+            Dim house = NewWarehouse("Store B")
+            Dim box = NewUnit("box")
+            Dim tea = NewGood("Tea", box)
+            Receipt(dlg, house, tea, "20", 100)
+            Dim frm = IssueHeader(house)
+            Assert.Equal("1", frm.txtDocNo.Text)
+            Click(frm.btnSaveHeader)
+            AssertNoErrors()
+            Assert.True(frm.PanelDetail.Enabled)
+            TypeLine(dlg, frm.btnAdd, tea, "8", 100)
+            AssertNoErrors()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"8"}, ListValues(frm.GridEX1, "Quantity").Select(Function(v) CDec(v).ToString("0")).ToArray())
+            Assert.Equal(1L, CLng(F.Scalar("SELECT WH_Fix_OutputDocHType_ID FROM WH_OutputDocH WHERE RowID = " & frm.RowID_)))
+            Assert.Equal(12D, Stock(house, tea))
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IssueList_202101103_OpensOneToEdit_AndDeletesItWithItsStock()
+        Using dlg As New Dialogs(Main)
+            Dim house = NewWarehouse("Store H")
+            Dim bag = NewUnit("bag")
+            Dim beans = NewGood("Beans", bag)
+            Receipt(dlg, house, beans, "10", 50)
+            Dim out = Issue(dlg, house, beans, "3")
+            Issue(dlg, house, beans, "1")
+            Assert.Equal(6D, Stock(house, beans))
+
+            Dim list = OpenMenu(Of WH_FrmSelectOutputDocH)(202101103)
+            list.ucfWH_Warehouse.ID = house
+            Search(list.ucWhere1)
+            Assert.Equal(2, list.GridEX1.RowCount)
+            SelectRow(list.GridEX1, "RowID", out)
+            Dim edit = OpenedBy(Of WH_FrmNewOutputDocH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal({"1", "1"}, {edit.txtDocNo.Text, edit.GridEX1.RowCount.ToString()})
+            edit.Close()
+            Click(list.UcGridToolBar1.btnDelete)
+            AssertNoErrors()
+            Assert.Equal("توجه: تعداد 1 رکورد حذف گردید ", dlg.Shown.Last())
+            Assert.Equal(0L, Count("WH_OutputDocH", "RowID = " & out))
+            Assert.Equal(9D, Stock(house, beans))
+            Assert.Equal(1, list.GridEX1.RowCount)
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Request_202101104_HeaderAndLine_AndOneWithoutItsUnitRefused()
+        Using dlg As New Dialogs(Main)
+            Dim house = NewWarehouse("Store C")
+            Dim pack = NewUnit("pack")
+            Dim paper = NewGood("Paper", pack)
+            Dim office = NewOrganisationUnit("1", "Office")
+            Dim frm = OpenMenu(Of WH_FrmNewRequestFromWarehouseH)(202101104)
+            frm.ucfWH_Warehouse.ID = house
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: واحد درخواست کننده را انتخاب کنید"}, dlg.Shown)
+            Assert.Equal(0L, Count("WH_RequestFromWarehouseH", "WH_Warehouse_ID = " & house))
+
+            dlg.Shown.Clear()
+            frm.ucfHO_OrganizationChart.ID = office
+            Click(frm.btnSaveHeader)
+            TypeLine(dlg, frm.btnAdd, paper, "3")
+            AssertNoErrors()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(1, frm.GridEX1.RowCount)
+            Dim row = F.Rows("SELECT H.DocNo, H.HO_OrganizationChart_ID, D.CM_Good_ID, D.Quantity FROM WH_RequestFromWarehouseH H JOIN WH_RequestFromWarehouseD D ON D.WH_RequestFromWarehouseH_ID = H.RowID WHERE H.RowID = " & frm.RowID_).Rows(0)
+            Assert.Equal({"1", office.ToString(), paper.ToString(), "3"}, {row(0).ToString(), row(1).ToString(), row(2).ToString(), CDec(row(3)).ToString("0")})
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RequestList_202101105_OpensOneToEdit_AndDeletesIt()
+        Using dlg As New Dialogs(Main)
+            Dim house = NewWarehouse("Store J")
+            Dim roll = NewUnit("roll")
+            Dim cable = NewGood("Cable", roll)
+            Dim office = NewOrganisationUnit("2", "Workshop")
+            Dim first = Request(dlg, house, office, cable, "2")
+            Dim second = Request(dlg, house, office, cable, "4")
+            Assert.Empty(dlg.Shown)
+
+            Dim list = OpenMenu(Of WH_FrmSelectRequestFromWarehouseH)(202101105)
+            list.ucfWH_Warehouse.ID = house
+            Search(list.ucWhere1)
+            Assert.Equal(2, list.GridEX1.RowCount)
+            SelectRow(list.GridEX1, "RowID", first)
+            Dim edit = OpenedBy(Of WH_FrmNewRequestFromWarehouseH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal(office, CLng(edit.ucfHO_OrganizationChart.ReturnId))
+            Assert.Equal(1, edit.GridEX1.RowCount)
+            Click(edit.btnEditHeader)
+            edit.txtRowDesc.Text = "urgent"
+            Click(edit.btnSaveHeader)
+            Assert.Equal("urgent", F.Scalar("SELECT RowDesc FROM WH_RequestFromWarehouseH WHERE RowID = " & first))
+            edit.Close()
+
+            SelectRow(list.GridEX1, "RowID", second)
+            Click(list.UcGridToolBar1.btnDelete)
+            AssertNoErrors()
+            Assert.Equal("توجه: تعداد 1 رکورد حذف گردید ", dlg.Shown.Last())
+            Assert.Equal(0L, Count("WH_RequestFromWarehouseD", "WH_RequestFromWarehouseH_ID = " & second))
+            Assert.Equal(1, list.GridEX1.RowCount)
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Reports_202102100_And_202102101_StockAndKardex_FollowTheDocumentsTyped()
         Using dlg As New Dialogs(Main)
             Dim house = NewWarehouse("Store E")
             Dim other = NewWarehouse("Store F")
@@ -282,111 +471,243 @@ Public Class WarehouseJobTests
             Issue(dlg, house, flour, "12")
             Assert.Empty(dlg.Shown)
 
-            Dim stock = OpenMenu(Of WH_FrmReportStock)(202102100)
-            stock.ucfWH_Warehouse.ID = house
-            stock.ucWhere1.btnSearch.PerformClick()
-            Application.DoEvents()
+            Dim report = OpenMenu(Of WH_FrmReportStock)(202102100)
+            Assert.Equal(0, report.GridEX1.RowCount)
+            report.ucfWH_Warehouse.ID = house
+            Search(report.ucWhere1)
             AssertNoErrors()
-            Assert.Equal(2, stock.GridEX1.RowCount)
-            SelectRow(stock.GridEX1, "RowID", flour)
-            Assert.Equal(18D, CDec(stock.GridEX1.CurrentRow.Cells("Stock").Value))
-            SelectRow(stock.GridEX1, "RowID", salt)
-            Assert.Equal(7D, CDec(stock.GridEX1.CurrentRow.Cells("Stock").Value))
-            stock.Close()
+            Assert.Equal(2, report.GridEX1.RowCount)
+            SelectRow(report.GridEX1, "RowID", flour)
+            Assert.Equal(18D, CDec(report.GridEX1.CurrentRow.Cells("Stock").Value))
+            SelectRow(report.GridEX1, "RowID", salt)
+            Assert.Equal(7D, CDec(report.GridEX1.CurrentRow.Cells("Stock").Value))
+            ' Without a warehouse the stock of both adds up.
+            report.ucfWH_Warehouse.ID = -1
+            PickGood(dlg, report.btnSelect_CM_Good, flour)
+            Search(report.ucWhere1)
+            Assert.Equal({"20"}, ListValues(report.GridEX1, "Stock").Select(Function(v) CDec(v).ToString("0")).ToArray())
+            report.Close()
 
             Dim kardex = OpenMenu(Of WH_FrmReportKardexKala)(202102101)
             PickGood(dlg, kardex.btnSelect_CM_Good, flour)
             Assert.Equal("Flour", kardex.txtCM_Good_ID_N.Text)
             kardex.ucfWH_Warehouse.ID = house
-            kardex.ucWhere1.btnSearch.PerformClick()
-            Application.DoEvents()
+            Search(kardex.ucWhere1)
             AssertNoErrors()
-            Assert.Equal(2, kardex.GridEX1.RowCount)
             Dim rows = Enumerable.Range(0, kardex.GridEX1.RowCount).Select(Function(i) kardex.GridEX1.GetRow(i)).ToList()
-            Assert.Equal(30D, rows.Sum(Function(r) CDec(r.Cells("Quantity_Input").Value)))
-            Assert.Equal(12D, rows.Sum(Function(r) CDec(r.Cells("Quantity_Output").Value)))
+            Assert.Equal({"30/0", "0/12"}, rows.Select(Function(r) CDec(r.Cells("Quantity_Input").Value).ToString("0") & "/" & CDec(r.Cells("Quantity_Output").Value).ToString("0")).ToArray())
             kardex.Close()
         End Using
     End Sub
 
     <Fact>
-    Public Sub Reports_LinesOfInputsOutputsAndRequests_ListTheLinesTyped()
+    Public Sub Reports_202102102_To_202102104_ListTheLinesOfReceiptsIssuesAndRequests()
         Using dlg As New Dialogs(Main)
             Dim house = NewWarehouse("Store G")
             Dim can = NewUnit("can")
             Dim paint = NewGood("Paint", can)
+            Dim office = NewOrganisationUnit("3", "Paint shop")
             Receipt(dlg, house, paint, "9", 700)
             Issue(dlg, house, paint, "4")
+            Request(dlg, house, office, paint, "5")
             Assert.Empty(dlg.Shown)
 
             Dim inputs = OpenMenu(Of WH_FrmReportInputDocD)(202102102)
             inputs.ucfWH_Warehouse.ID = house
-            inputs.ucWhere1.btnSearch.PerformClick()
-            Application.DoEvents()
-            AssertNoErrors()
-            Assert.Equal(1, inputs.GridEX1.RowCount)
-            Assert.Equal(6300D, CDec(inputs.GridEX1.GetRow(0).Cells("TotalPrice").Value))
+            Search(inputs.ucWhere1)
+            Assert.Equal({"6300"}, ListValues(inputs.GridEX1, "TotalPrice").Select(Function(v) CDec(v).ToString("0")).ToArray())
             inputs.Close()
 
             Dim outputs = OpenMenu(Of WH_FrmReportOutputDocD)(202102103)
             outputs.ucfWH_Warehouse.ID = house
-            outputs.ucWhere1.btnSearch.PerformClick()
-            Application.DoEvents()
-            AssertNoErrors()
-            Assert.Equal(1, outputs.GridEX1.RowCount)
-            Assert.Equal(4D, CDec(outputs.GridEX1.GetRow(0).Cells("Quantity").Value))
+            Search(outputs.ucWhere1)
+            Assert.Equal({"4"}, ListValues(outputs.GridEX1, "Quantity").Select(Function(v) CDec(v).ToString("0")).ToArray())
             outputs.Close()
 
             Dim requests = OpenMenu(Of WH_FrmReportRequestFromWarehouseD)(202102104)
-            requests.ucWhere1.btnSearch.PerformClick()
-            Application.DoEvents()
-            AssertNoErrors()
+            requests.ucfWH_Warehouse.ID = house
+            Search(requests.ucWhere1)
+            Assert.Equal({"5"}, ListValues(requests.GridEX1, "Quantity").Select(Function(v) CDec(v).ToString("0")).ToArray())
             requests.Close()
+            AssertNoErrors()
+        End Using
+    End Sub
+#End Region
+
+#Region "Rules"
+    <Fact>
+    Public Sub ReceiptHeader_MissingFieldsAndARepeatedNumberRefused_NumbersRunPerWarehouse_AndItsWarehouseStaysOnceItHasLines()
+        Using dlg As New Dialogs(Main)
+            Dim house = NewWarehouse("Store K")
+            Dim other = NewWarehouse("Store L")
+            Dim unit = NewUnit("piece")
+            Dim nail = NewGood("Nail", unit)
+            Receipt(dlg, house, nail, "1", 1)
+
+            Dim frm = OpenMenu(Of WH_FrmNewInputDocH)(202101100)
+            Click(frm.btnSaveHeader)
+            frm.ucfWH_Warehouse.ID = house
+            Assert.Equal("2", frm.txtDocNo.Text)
+            frm.cboWH_StockClerk.SelectedIndex = 0
+            Click(frm.btnSaveHeader)
+            frm.ucfWH_Fix_InputDocHType.ID = 8
+            frm.ucfWH_Fix_InputDocHType_2.ID = 1
+            Click(frm.btnSaveHeader)
+            frm.ucfWH_Fix_InputDocHType.ID = 3
+            frm.txtDocNo.Text = "1"
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: انبار را انتخاب کنید", "خطا: نوع رسید را انتخاب کنید", "خطا: انبار مبدا را انتخاب کنید", "خطا: شماره برگه تکراری می باشد"}, dlg.Shown)
+            Assert.Equal(1L, Count("WH_InputDocH", "WH_Warehouse_ID = " & house))
+
+            ' The other warehouse numbers from 1; its own 1 is no repeat.
+            dlg.Shown.Clear()
+            frm.ucfWH_Warehouse.ID = other
+            Assert.Equal("1", frm.txtDocNo.Text)
+            frm.cboWH_StockClerk.SelectedIndex = 0
+            Click(frm.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            TypeLine(dlg, frm.btnAdd, nail, "2", 1)
+            Click(frm.btnEditHeader)
+            frm.ucfWH_Warehouse.ID = house
+            frm.cboWH_StockClerk.SelectedIndex = 0
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: این برگه دارای جزئیات می باشد امکان ویرایش انبار وجود ندارد"}, dlg.Shown)
+            Assert.Equal(other, CLng(F.Scalar("SELECT WH_Warehouse_ID FROM WH_InputDocH WHERE RowID = " & frm.RowID_)))
+            AssertNoErrors()
+            frm.Close()
         End Using
     End Sub
 
     <Fact>
-    Public Sub BaseData_WarehouseTypeWarehouseAndStockClerk_NewEditDelete()
+    Public Sub Lines_CountInTheMainUnit_EditAndDeleteMoveTheStock_AndAnIssuePastTheStockLeavesItNegative()
         Using dlg As New Dialogs(Main)
-            Dim types = OpenMenu(Of WH_FrmSelectWarehouseType)(202100100)
-            For Each name In {"Raw", "Goods"}
-                Dim t = OpenedBy(Of WH_FrmNewWarehouseType)(types.UcGridToolBar1.btnNew)
-                t.txtRowName.Text = name
-                Click(t.btnSaveAndClose)
-            Next
-            AssertNoErrors()
-            Assert.Empty(dlg.Shown)
-            Assert.Contains("Goods", ListValues(types.GridEX1, "RowName"))
-            Dim raw = CLng(F.Scalar("SELECT RowID FROM WH_WarehouseType WHERE RowName = N'Raw'"))
+            Dim house = NewWarehouse("Store M")
+            Dim piece = NewUnit("bottle")
+            Dim crate = Id("CM_MeasureUnit", "RowID = " & piece)
+            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.CommodityManagement.CM_MeasureUnit(tr, cn).Insert_(CLng(F.Scalar("SELECT CM_MeasureGroup_ID FROM CM_MeasureUnit WHERE RowID = " & piece)), "crate", "", Guid.NewGuid().ToString())))
+            crate = Id("CM_MeasureUnit", "RowName = N'crate'")
+            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.CommodityManagement.CM_MeasureConvert(tr, cn).Insert_(crate, piece, 12, "", Guid.NewGuid().ToString())))
+            Dim water = NewGood("Water", piece, crate)
 
-            Dim houses = OpenMenu(Of WH_FrmSelectWarehouse)(202100101)
-            For Each name In {"Central", "Branch"}
-                Dim w = OpenedBy(Of WH_FrmNewWarehouse)(houses.UcGridToolBar1.btnNew)
-                w.ucfWH_WarehouseType.ID = raw
-                w.txtRowName.Text = name
-                Click(w.btnSaveAndClose)
-            Next
-            AssertNoErrors()
-            Assert.Empty(dlg.Shown)
-            Assert.Equal({"Branch", "Central"}, ListValues(houses.GridEX1, "RowName").OrderBy(Function(n) n).ToArray())
-            Dim central = CLng(F.Scalar("SELECT RowID FROM WH_Warehouse WHERE RowName = N'Central'"))
+            Dim frm = ReceiptHeader(house)
+            Click(frm.btnSaveHeader)
+            TypeLine(dlg, frm.btnAdd, water, "", 0)
+            TypeLine(dlg, frm.btnAdd, water, "2", 24000)
+            Assert.Equal({"خطا: مقدار صحیح نمی باشد"}, dlg.Shown)
+            Dim line = F.Rows("SELECT CM_MeasureUnit_ID, Quantity_Claculated, UnitPrice_Claculated FROM WH_InputDocD WHERE WH_InputDocH_ID = " & frm.RowID_).Rows(0)
+            Assert.Equal({crate.ToString(), "24", "2000"}, {line(0).ToString(), CDec(line(1)).ToString("0"), CDec(line(2)).ToString("0")})
+            Assert.Equal(24D, Stock(house, water))
 
-            Dim persons = OpenMenu(Of GN_FrmSelectPerson)(900)
-            NewPerson(persons, "9100", "Ali", "Rahimi")
-            persons.Close()
-            Dim ali = CLng(F.Scalar("SELECT RowID FROM GN_Person WHERE RowCode = '9100'"))
-            Dim clerks = OpenMenu(Of WH_FrmSelectStockClerk)(202100102)
-            Dim c = OpenedBy(Of WH_FrmNewStockClerk)(clerks.UcGridToolBar1.btnNew)
-            c.ucfWH_Warehouse.ID = central
-            c.ucfGN_Person.ID = ali
-            Click(c.btnSaveAndClose)
-            AssertNoErrors()
+            ' Edit the line to 3 crates, then delete it.
+            TypeLine(dlg, frm.btnEdit, -1, "3", 24000)
+            Assert.Equal(36D, Stock(house, water))
+            Click(frm.btnDelete)
+            Assert.Equal("توجه: تعداد 1 رکورد حذف گردید ", dlg.Shown.Last())
+            Assert.Equal(0D, Stock(house, water))
+            Assert.Equal(0, frm.GridEX1.RowCount)
+            frm.Close()
+
+            ' Nothing refuses an issue larger than the stock: the stock goes below zero.
+            dlg.Shown.Clear()
+            Receipt(dlg, house, water, "1", 0)
+            Issue(dlg, house, water, "2")
             Assert.Empty(dlg.Shown)
-            Assert.Equal(1L, Count("WH_StockClerk", "WH_Warehouse_ID = " & central & " AND GN_Person_ID = " & ali))
-            Assert.Equal(1, clerks.GridEX1.RowCount)
-            clerks.Close()
-            houses.Close()
-            types.Close()
+            Assert.Equal(-12D, Stock(house, water))
+            AssertNoErrors()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Transfer_AnIssueToAnotherWarehouseIsPickedByItsReceiptThere_WhichCopiesItsLines()
+        Using dlg As New Dialogs(Main)
+            Dim source = NewWarehouse("Store N")
+            Dim target = NewWarehouse("Store P")
+            Dim unit = NewUnit("sheet")
+            Dim glass = NewGood("Glass", unit)
+            Receipt(dlg, source, glass, "10", 80)
+
+            Dim outward = IssueHeader(source)
+            outward.ucfWH_Fix_OutputDocHType.ID = 12
+            Click(outward.btnSaveHeader)
+            outward.ucfWH_Warehouse_ID_To.ID = source
+            Click(outward.btnSaveHeader)
+            outward.ucfWH_Warehouse_ID_To.ID = target
+            Click(outward.btnSaveHeader)
+            Assert.Equal({"خطا: انبار مقصد را انتخاب کنید", "خطا: انبار مقصد و انبار مبدا نمیتوانند یکی باشند"}, dlg.Shown)
+            TypeLine(dlg, outward.btnAdd, glass, "4", 80)
+            outward.Close()
+            Assert.Equal(6D, Stock(source, glass))
+
+            dlg.Shown.Clear()
+            Dim inward = ReceiptHeader(target)
+            inward.ucfWH_Fix_InputDocHType.ID = 8
+            inward.ucfWH_Warehouse_ID_From.ID = source
+            Click(inward.btnSaveHeader)
+            Dim listed = 0
+            dlg.Screens(GetType(WH_FrmReturnOutputDocH_ForWH_InputDocH)) = Sub(f)
+                                                                               Dim sel = CType(f, WH_FrmReturnOutputDocH_ForWH_InputDocH)
+                                                                               listed = sel.GridEX1.RowCount
+                                                                               SelectRow(sel.GridEX1, "RowID", outward.RowID_)
+                                                                               sel.btnSelect.PerformClick()
+                                                                           End Sub
+            Click(inward.btnSelectAutoDocID)
+            AssertNoErrors()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(1, listed)
+            Assert.StartsWith("حواله شماره 1 بتاریخ", inward.txtAutoDocID_Info.Text)
+            Assert.Equal(1, inward.GridEX1.RowCount)
+            Assert.Equal(4D, Stock(target, glass))
+
+            ' Once received, the issue is not offered again.
+            dlg.Screens(GetType(WH_FrmReturnOutputDocH_ForWH_InputDocH)) = Sub(f)
+                                                                               listed = CType(f, WH_FrmReturnOutputDocH_ForWH_InputDocH).GridEX1.RowCount
+                                                                               f.Close()
+                                                                           End Sub
+            Click(inward.btnSelectAutoDocID)
+            Assert.Equal(0, listed)
+            inward.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RequestAnsweredByAnIssueOfItsUnit_IssuesWhatIsLeft_AndIsOfferedNoMore()
+        Using dlg As New Dialogs(Main)
+            Dim house = NewWarehouse("Store Q")
+            Dim unit = NewUnit("ream")
+            Dim paper = NewGood("A4", unit)
+            Dim office = NewOrganisationUnit("4", "Accounts")
+            Receipt(dlg, house, paper, "50", 10)
+            Request(dlg, house, office, paper, "7")
+
+            Dim outward = IssueHeader(house)
+            outward.cboWH_Fix_OutputDocHDestination.SelectedValue = CLng(Enums.WH_Fix_OutputDocHDestination.HO_OrganizationChart)
+            outward.ucfHO_OrganizationChart.ID = office
+            Click(outward.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            Dim offered As New List(Of String)
+            dlg.Screens(GetType(WH_FrmNewOutputDocD_Batch)) = Sub(f)
+                                                                  Dim batch = CType(f, WH_FrmNewOutputDocD_Batch)
+                                                                  offered = ListValues(batch.GridEX1, "Sum_NotDelivered")
+                                                                  batch.GridEX1.SelectedItems.Add(0)
+                                                                  batch.btnSelect.PerformClick()
+                                                                  Application.DoEvents()
+                                                                  batch.Close()
+                                                              End Sub
+            Click(outward.btnAdd_Batch)
+            AssertNoErrors()
+            Assert.Equal({"7"}, offered.Select(Function(v) CDec(v).ToString("0")).ToArray())
+            Assert.Equal({"تایید عملیات: آیا از افزودن رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد اضافه گردید "}, dlg.Shown)
+            Assert.Equal(1, outward.GridEX1.RowCount)
+            Assert.Equal(43D, Stock(house, paper))
+
+            dlg.Screens(GetType(WH_FrmNewOutputDocD_Batch)) = Sub(f)
+                                                                  offered = ListValues(CType(f, WH_FrmNewOutputDocD_Batch).GridEX1, "RowID")
+                                                                  f.Close()
+                                                              End Sub
+            Click(outward.btnAdd_Batch)
+            Assert.Empty(offered)
+            outward.Close()
+        End Using
+    End Sub
+#End Region
 End Class
