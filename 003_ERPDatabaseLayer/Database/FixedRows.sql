@@ -918,8 +918,8 @@ SET IDENTITY_INSERT WH_Fix_OutputDocHDestination OFF
 GO
 
 SET IDENTITY_INSERT WH_Fix_OutputDocHType ON
-INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (2, N'WH InputDocH VirtaulOutputDocH', N'WH InputDocH VirtaulOutputDocH')
-INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (13, N'Sell', N'Sell')
+INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (2, N'Output From Purchase Return', N'Output From Purchase Return')
+INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (13, N'Output From Sale Invoice', N'Output From Sale Invoice')
 SET IDENTITY_INSERT WH_Fix_OutputDocHType OFF
 GO
 
@@ -1630,4 +1630,33 @@ GO
 -- documents (GN_AppSetting.IsAC_AutoDoc_TR, which every treasury entry screen reads; no screen
 -- writes the settings row).
 INSERT INTO GN_AppSetting (GN_Company_ID, IsAC_AutoDoc_TR) VALUES (1, 1)
+GO
+
+-- Warehouse (WH): the receipt types that the receipt screen (WH_FrmNewInputDocH) names by number
+-- beside 9 and 10 above, the delivery manners its header asks for (no code names them), and the
+-- issue types of the issue screen (WH_FrmNewOutputDocH.5.vb): 1 without a reference, 12 to a
+-- destination warehouse (its receipt there, type 8, picks it: Enums.WH_Fix_OutputDocHType); 2 and
+-- 13 above are named by that file's comments (from a purchase return, from a sale invoice).
+SET IDENTITY_INSERT WH_Fix_InputDocHType ON
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (1, N'اظهارنامه', N'اظهارنامه')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (2, N'حکم حمل', N'حکم حمل')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (3, N'فاکتور خرید', N'فاکتور خرید')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (4, N'برگشت از کار کارپرداخت', N'برگشت از کار کارپرداخت')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (5, N'واسط پرداخت موسسات فیزیکی', N'واسط پرداخت موسسات فیزیکی')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (6, N'حق سکوت معدن', N'حق سکوت معدن')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (7, N'نت بیل - خروج محصول از تراشه', N'نت بیل - خروج محصول از تراشه')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (8, N'حواله انبار', N'حواله انبار')
+SET IDENTITY_INSERT WH_Fix_InputDocHType OFF
+GO
+
+SET IDENTITY_INSERT WH_Fix_InputDocHType_2 ON
+INSERT INTO WH_Fix_InputDocHType_2 (RowID, RowName, Caption) VALUES (1, N'تحویل در انبار', N'تحویل در انبار')
+INSERT INTO WH_Fix_InputDocHType_2 (RowID, RowName, Caption) VALUES (2, N'ارسال به انبار', N'ارسال به انبار')
+SET IDENTITY_INSERT WH_Fix_InputDocHType_2 OFF
+GO
+
+SET IDENTITY_INSERT WH_Fix_OutputDocHType ON
+INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (1, N'Output Without Refrence', N'Output Without Refrence')
+INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (12, N'WH InputDocH VirtaulOutputDocH', N'WH InputDocH VirtaulOutputDocH')
+SET IDENTITY_INSERT WH_Fix_OutputDocHType OFF
 GO
