@@ -351,10 +351,11 @@ INSERT INTO PR_Fix_PercentOrPrice (RowID, RowName) VALUES (2, N'تام')
 SET IDENTITY_INSERT PR_Fix_PercentOrPrice OFF
 GO
 
+-- Purchase types by amount: the bands of a request line's total that the acceptance screen filters by.
 SET IDENTITY_INSERT PR_Fix_PurchaseType ON
-INSERT INTO PR_Fix_PurchaseType (RowID, RowName, Caption) VALUES (1, N'Type1', N'Type1')
-INSERT INTO PR_Fix_PurchaseType (RowID, RowName, Caption) VALUES (2, N'Type2', N'Type2')
-INSERT INTO PR_Fix_PurchaseType (RowID, RowName, Caption) VALUES (3, N'Type3', N'Type3')
+INSERT INTO PR_Fix_PurchaseType (RowID, RowName, Caption, FromTot, ToTot) VALUES (1, N'Type1', N'معاملات جزئی', NULL, 100000000)
+INSERT INTO PR_Fix_PurchaseType (RowID, RowName, Caption, FromTot, ToTot) VALUES (2, N'Type2', N'معاملات متوسط', 100000000, 1000000000)
+INSERT INTO PR_Fix_PurchaseType (RowID, RowName, Caption, FromTot, ToTot) VALUES (3, N'Type3', N'معاملات عمده', 1000000000, NULL)
 SET IDENTITY_INSERT PR_Fix_PurchaseType OFF
 GO
 

@@ -2380,7 +2380,7 @@ CREATE TABLE PR_RequestForPurchaseD (
     UnitPrice money NULL,
     TotalPrice money NULL,
     FDateNeed nvarchar(10) NULL,
-    NotAccepted bit NOT NULL DEFAULT 0,
+    NotAccepted bit NULL,
     NotAcceptedReason nvarchar(max) NULL,
     QuantityAccepted money NULL,
     RowDesc nvarchar(max) NULL,

@@ -1139,7 +1139,7 @@ Public Module Enums
         DoNot = 0
         DontSearch = 0
         Empty = 0
-        Exact = 0
+        Exact = 1
         FullDocs = 0
         GetAll = 0
         In_Duration = 0
@@ -1169,7 +1169,7 @@ Public Module Enums
         BetweenFDate = 1
         by_date = 1
         ByDate = 1
-        byDate_no = 1
+        byDate_no = 0
         ByFarsiDate = 1
         ByFDate = 1
         ByFDateCondition = 1
