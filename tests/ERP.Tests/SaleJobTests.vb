@@ -1,0 +1,271 @@
+Imports ERP_Common
+Imports ERP_WinFormApp
+Imports Janus.Windows.GridEX
+Imports F = ERP.Tests.DatabaseFixture
+
+''' <summary>
+''' The sale jobs (menu 2041xx), behind the module's licence check: Do_Functions with the main
+''' window up opens each screen, and the test types and clicks as a user would.
+''' </summary>
+Public Class SaleJobTests
+    Implements IClassFixture(Of MainWindowFixture)
+
+    Private ReadOnly Main As GN_FrmMainERP
+    Private ReadOnly Errors As List(Of Exception)
+
+    Public Sub New(ByVal Fixture As MainWindowFixture)
+        Main = Fixture.Main
+        Errors = Fixture.Errors
+        Errors.Clear()
+    End Sub
+
+#Region "A user's steps"
+    Private Sub AssertNoErrors()
+        Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
+    End Sub
+
+    Private Shared Sub Click(ByVal Button As Button)
+        Button.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function IdOf(ByVal Table As String, ByVal Where As String) As Long
+        Return CLng(F.Scalar("SELECT RowID FROM " & Table & " WHERE " & Where))
+    End Function
+
+    Private Shared Function Count(ByVal Table As String, ByVal Where As String) As Long
+        Return CLng(F.Scalar("SELECT COUNT(*) FROM " & Table & " WHERE " & Where))
+    End Function
+
+    Private Shared Function ListValues(ByVal Grid As GridEX, ByVal Column As String) As List(Of String)
+        Return Enumerable.Range(0, Grid.RowCount).Select(Function(i) CStr(Grid.GetRow(i).Cells(Column).Value)).ToList()
+    End Function
+
+    ''' <summary>A control of a screen, by its name in the designer.</summary>
+    Private Shared Function Part(Of T)(ByVal Screen As Form, ByVal Name As String) As T
+        Return CType(Screen.GetType().GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(Screen), T)
+    End Function
+
+    ''' <summary>An account of the chart (typed on the accounting screens), inserted through the layer.</summary>
+    Private Shared Function NewAccount(ByVal Code As String, ByVal Name As String) As Long
+        Dim uid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree(tr, cn).Insert_(-1, -1, Code, Name, "", uid)))
+        Return CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", uid))
+    End Function
+
+    ''' <summary>Picks the account for every posting type row of an account-tree control, through its chooser button.</summary>
+    Private Shared Sub PickAccounts(ByVal Dlg As Dialogs, ByVal Tree As AC_ucAccountTreeForOtherParts, ByVal Code As String, ByVal Account As Long)
+        Dim grid = Tree.GridEX1
+        For r = 0 To grid.RowCount - 1
+            grid.MoveTo(r)
+            Dlg.Screens(GetType(AC_FrmReturnAccountLastLevel)) =
+                Sub(s)
+                    Dim sel = CType(s, AC_FrmReturnAccountLastLevel)
+                    sel.txtSearch.Text = Code
+                    SelectRow(sel.GridEX1, "RowID", Account)
+                    sel.btnSelect.PerformClick()
+                End Sub
+            ClickCell(grid, "btnAC_AccountTree_ID")
+            Assert.Equal(Code, grid.GetRow(r).Cells("AC_AccountTree_ID_C").Value)
+        Next
+    End Sub
+#End Region
+
+#Region "Base data"
+    ''' <summary>
+    ''' Customers or marketers: a category type on the TypesCode list with a category under it, a
+    ''' person taken onto the ListCode list with a code and that category; the same person is refused
+    ''' a second time.
+    ''' </summary>
+    Private Sub PersonsOfType(ByVal TypesCode As Long, ByVal ListCode As Long, ByVal Type As Enums.GN_Fix_PersonType, ByVal Code As String, ByVal Last As String)
+        Using dlg As New Dialogs(Main)
+            Dim persons = OpenMenu(Of GN_FrmSelectPerson)(900)
+            NewPerson(persons, Code, "Reza", Last)
+            persons.Close()
+            Dim personID = IdOf("GN_Person", "RowCode = '" & Code & "'")
+
+            Dim types = OpenMenu(Of GN_FrmSelectPersonCategoryType)(TypesCode)
+            Dim frmType = OpenedBy(Of GN_FrmNewPersonCategoryType)(types.UcGridToolBar1.btnNew)
+            frmType.txtRowName.Text = "Region " & Code
+            Click(frmType.btnSaveAndClose)
+            Dim typeID = IdOf("GN_PersonCategoryType", "RowName = N'Region " & Code & "'")
+            Assert.Equal(CLng(Type), CLng(F.Scalar("SELECT GN_Fix_PersonType_ID FROM GN_PersonCategoryType WHERE RowID = " & typeID)))
+            SelectRow(types.GridEX1, "RowID", typeID)
+            ClickCell(types.GridEX1, "btnViewDetails")
+            Dim categories = Assert.Single(OpenForms(Of GN_FrmSelectPersonCategory)())
+            dlg.Screens(GetType(GN_FrmNewPersonCategory)) = Sub(f)
+                                                                Dim frm = CType(f, GN_FrmNewPersonCategory)
+                                                                frm.txtRowCode.Text = "1"
+                                                                frm.txtRowName.Text = "West " & Code
+                                                                frm.btnSaveAndClose.PerformClick()
+                                                            End Sub
+            categories.UcGridToolBar1.btnNew.RaiseClick()
+            Application.DoEvents()
+            categories.Close()
+            types.Close()
+            Dim categoryID = IdOf("GN_PersonCategory", "RowName = N'West " & Code & "'")
+
+            Dim list = OpenMenu(Of GN_FrmSelectPerson_PersonType)(ListCode)
+            For Each attempt In {1, 2}
+                Dim frm = OpenedBy(Of GN_FrmNewPerson_PersonType)(list.UcGridToolBar1.btnNew)
+                frm.ucfGN_Person.ID = personID
+                frm.txtRowCode.Text = Code & attempt
+                SelectRow(frm.GridEX1, "RowID", typeID)
+                dlg.Screens(GetType(MelriRia.FrmForienKeySelector)) = Sub(f)
+                                                                          Dim sel = CType(f, MelriRia.FrmForienKeySelector)
+                                                                          SelectRow(sel.GridEX1, "RowID", categoryID)
+                                                                          sel.btnReturn.PerformClick()
+                                                                      End Sub
+                ClickCell(frm.GridEX1, "GN_PersonCategory_ID_N")
+                Click(frm.btnSaveAndClose)
+                If Not frm.IsDisposed Then frm.Close()
+            Next
+            Assert.Equal({"خطا: شخص تکراری می باشد"}, dlg.Shown)
+            AssertNoErrors()
+            Dim id = IdOf("GN_Person_GN_Fix_PersonType", "GN_Person_ID = " & personID)
+            Assert.Equal(CLng(Type), CLng(F.Scalar("SELECT GN_Fix_PersonType_ID FROM GN_Person_GN_Fix_PersonType WHERE RowID = " & id)))
+            Assert.Equal(categoryID, CLng(F.Scalar("SELECT GN_PersonCategory_ID FROM GN_PFPT_PC WHERE GN_Person_GN_Fix_PersonType_ID = " & id)))
+            SelectRow(list.GridEX1, "RowID", id)
+            Assert.Equal(Code & "1", list.GridEX1.CurrentRow.Cells("RowCode").Value)
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Customer_WithACategoryOfItsType_204100100_204100101()
+        PersonsOfType(204100100, 204100101, Enums.GN_Fix_PersonType.Customer, "71", "Karimi")
+    End Sub
+
+    <Fact>
+    Public Sub Marketer_WithACategoryOfItsType_204100102_204100103()
+        PersonsOfType(204100102, 204100103, Enums.GN_Fix_PersonType.Marketer, "72", "Sadeghi")
+    End Sub
+
+    <Fact>
+    Public Sub SaleCenter_NewEditDelete_AndAnEmptyCodeRefused_204100104()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of SL_FrmSelectSaleCenter)(204100104)
+            Dim frm = OpenedBy(Of SL_FrmNewSaleCenter)(list.UcGridToolBar1.btnNew)
+            frm.txtRowName.Text = "Central"
+            Click(Part(Of Button)(frm, "btnSaveAndClose"))
+            Assert.Equal({"خطا: کد را وارد کنید"}, dlg.Shown)
+            frm.txtRowCode.Text = "1"
+            Click(Part(Of Button)(frm, "btnSaveAndClose"))
+            frm = OpenedBy(Of SL_FrmNewSaleCenter)(list.UcGridToolBar1.btnNew)
+            frm.txtRowCode.Text = "2"
+            frm.txtRowName.Text = "North"
+            Click(Part(Of Button)(frm, "btnSaveAndClose"))
+            Assert.Single(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal({"Central", "North"}, ListValues(list.GridEX1, "RowName").Where(Function(n) n = "Central" OrElse n = "North").OrderBy(Function(n) n).ToArray())
+
+            SelectRow(list.GridEX1, "RowName", "North")
+            frm = OpenedBy(Of SL_FrmNewSaleCenter)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal("2", frm.txtRowCode.Text)
+            frm.txtRowName.Text = "North east"
+            Click(Part(Of Button)(frm, "btnSaveAndClose"))
+            Assert.Equal(1L, Count("SL_SaleCenter", "RowCode = '2' AND RowName = N'North east'"))
+
+            SelectRow(list.GridEX1, "RowName", "North east")
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.Equal(0L, Count("SL_SaleCenter", "RowCode = '2'"))
+            Assert.Equal(1L, Count("SL_SaleCenter", "RowName = N'Central'"))
+            Assert.DoesNotContain("North east", ListValues(list.GridEX1, "RowName"))
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryPlace_NewEditDelete_AndANameRefusedTwice_204100105()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of SL_FrmSelectDeliveryPlace)(204100105)
+            For Each name In {"Dock A", "Dock B", "Dock A"}
+                Dim frm = OpenedBy(Of SL_FrmNewDeliveryPlace)(list.UcGridToolBar1.btnNew)
+                frm.txtRowName.Text = name
+                Click(Part(Of Button)(frm, "btnSaveAndClose"))
+                If Not frm.IsDisposed Then frm.Close()
+            Next
+            Assert.Equal({"خطا: نام تکراری می باشد"}, dlg.Shown)
+            Assert.Equal(2L, Count("SL_DeliveryPlace", "RowName LIKE N'Dock %'"))
+
+            SelectRow(list.GridEX1, "RowName", "Dock B")
+            Dim edit = OpenedBy(Of SL_FrmNewDeliveryPlace)(list.UcGridToolBar1.btnEdit)
+            edit.txtRowDesc.Text = "behind the store"
+            Click(edit.btnSaveAndClose)
+            Assert.Equal("behind the store", F.Scalar("SELECT RowDesc FROM SL_DeliveryPlace WHERE RowName = N'Dock B'"))
+
+            SelectRow(list.GridEX1, "RowName", "Dock B")
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.Equal({"Dock A"}, ListValues(list.GridEX1, "RowName").Where(Function(n) n.StartsWith("Dock")).ToArray())
+            list.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A type list with posting accounts (increase, decrease and pattern types): an empty name is
+    ''' refused with Refusal; a type is added with an account picked for each of its posting types
+    ''' (Types); the edit screen shows them; delete takes the type and its accounts.
+    ''' </summary>
+    Private Sub TypeWithAccounts(Of TList As Form, TEntry As Form)(ByVal Code As Long, ByVal Table As String, ByVal Name As String, ByVal Refusal As String, ByVal Types As Long())
+        Dim account = NewAccount(Code.ToString().Substring(7), "Account " & Name)
+        Dim accountCode = Code.ToString().Substring(7)
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TList)(Code)
+            Dim toolbar = Part(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1")
+            Dim grid = Part(Of GridEX)(list, "GridEX1")
+            Dim frm = OpenedBy(Of TEntry)(toolbar.btnNew)
+            Dim tree = Part(Of AC_ucAccountTreeForOtherParts)(frm, "AC_ucAccountTreeForOtherParts1")
+            Assert.Equal(Types, ListValues(tree.GridEX1, "RowID").Select(Function(v) CLng(v)).ToArray())
+            PickAccounts(dlg, tree, accountCode, account)
+            Click(Part(Of Button)(frm, "btnSaveAndClose"))
+            Assert.Equal({Refusal}, dlg.Shown)
+            Part(Of TextBox)(frm, "txtRowName").Text = Name
+            Click(Part(Of Button)(frm, "btnSaveAndClose"))
+            Assert.Single(dlg.Shown)
+            AssertNoErrors()
+            Dim id = IdOf(Table, "RowName = N'" & Name & "'")
+            Assert.Equal(Types, F.Rows("SELECT AC_Fix_AutoDocAccountType_ID FROM AC_AccountTree_ForOtherParts WHERE AC_AccountTree_ID = " & account &
+                                       " AND OtherParts_RowID = " & id & " ORDER BY 1").Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray())
+
+            SelectRow(grid, "RowID", id)
+            Dim edit = OpenedBy(Of TEntry)(toolbar.btnEdit)
+            tree = Part(Of AC_ucAccountTreeForOtherParts)(edit, "AC_ucAccountTreeForOtherParts1")
+            Assert.All(ListValues(tree.GridEX1, "AC_AccountTree_ID_C"), Sub(c) Assert.Equal(accountCode, c))
+            edit.Close()
+
+            SelectRow(grid, "RowID", id)
+            toolbar.btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.Equal(0L, Count(Table, "RowID = " & id))
+            Assert.Equal(0L, Count("AC_AccountTree_ForOtherParts", "AC_AccountTree_ID = " & account))
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceIncreaseType_KeepsItsPostingAccounts_204100106()
+        TypeWithAccounts(Of SL_FrmSelectInvoiceIncreaseType, SL_FrmNewInvoiceIncreaseType)(204100106, "SL_InvoiceIncreaseType", "Transport", "خطا: نوع اضافات فاکتور فروش را وارد کنید", {25, 30})
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceDecreaseType_KeepsItsPostingAccounts_204100107()
+        TypeWithAccounts(Of SL_FrmSelectInvoiceDecreaseType, SL_FrmNewInvoiceDecreaseType)(204100107, "SL_InvoiceDecreaseType", "Damage", "خطا: نوع کسورات فاکتور فروش را وارد کنید", {26, 31})
+    End Sub
+
+    <Fact>
+    Public Sub InvoicePatternType_KeepsItsPostingAccounts_204100108()
+        TypeWithAccounts(Of SL_FrmSelectAccDocPatternType_InvoiceH, SL_FrmNewAccDocPatternType_InvoiceH)(204100108, "SL_AccDocPatternType_InvoiceH", "Retail", "خطا: نوع فاکتور فروش را وارد کنید", {22, 23, 24})
+    End Sub
+
+    <Fact>
+    Public Sub ReturnPatternType_KeepsItsPostingAccounts_204100109()
+        TypeWithAccounts(Of SL_FrmSelectAccDocPatternType_InvoiceReturnH, SL_FrmNewAccDocPatternType_InvoiceReturnH)(204100109, "SL_AccDocPatternType_InvoiceReturnH", "Retail returns", "خطا: نوع فاکتور برگشت از فروش را وارد کنید", {27, 28, 29})
+    End Sub
+#End Region
+
+End Class
