@@ -1612,22 +1612,3 @@ INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_
 INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (33, 8, N'کارمزد')
 SET IDENTITY_INSERT AC_Fix_AutoDocAccountType OFF
 GO
-
--- Sale (issue 31): the posting-account types that the sale postings read (AC_AutoDoc.11.vb
--- SL_InvoiceH_1, AC_AutoDoc.3.vb SL_InvoiceReturnH_1), in the categories whose screens list them:
--- an invoice pattern (21) sale 22, tax 23, discount 24; a return pattern (22) return 27, tax 28,
--- discount 29; an increase type (24) 25 and 30; a decrease type (25) 26 and 31. Each is added
--- unless the posting-account types above hold it already.
-SET IDENTITY_INSERT AC_Fix_AutoDocAccountType ON
-IF NOT EXISTS (SELECT 1 FROM AC_Fix_AutoDocAccountType WHERE RowID = 22) INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (22, 21)
-IF NOT EXISTS (SELECT 1 FROM AC_Fix_AutoDocAccountType WHERE RowID = 23) INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (23, 21)
-IF NOT EXISTS (SELECT 1 FROM AC_Fix_AutoDocAccountType WHERE RowID = 24) INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (24, 21)
-IF NOT EXISTS (SELECT 1 FROM AC_Fix_AutoDocAccountType WHERE RowID = 25) INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (25, 24)
-IF NOT EXISTS (SELECT 1 FROM AC_Fix_AutoDocAccountType WHERE RowID = 26) INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (26, 25)
-IF NOT EXISTS (SELECT 1 FROM AC_Fix_AutoDocAccountType WHERE RowID = 27) INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (27, 22)
-IF NOT EXISTS (SELECT 1 FROM AC_Fix_AutoDocAccountType WHERE RowID = 28) INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (28, 22)
-IF NOT EXISTS (SELECT 1 FROM AC_Fix_AutoDocAccountType WHERE RowID = 29) INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (29, 22)
-IF NOT EXISTS (SELECT 1 FROM AC_Fix_AutoDocAccountType WHERE RowID = 30) INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (30, 24)
-IF NOT EXISTS (SELECT 1 FROM AC_Fix_AutoDocAccountType WHERE RowID = 31) INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID) VALUES (31, 25)
-SET IDENTITY_INSERT AC_Fix_AutoDocAccountType OFF
-GO

@@ -2727,7 +2727,7 @@ GO
 CREATE TABLE SL_BeforeInvoiceDecrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    SL_BeforeInvoiceH_ID bigint NULL REFERENCES SL_BeforeInvoiceH (RowID),
+    SL_BeforeInvoiceH_ID bigint NULL REFERENCES SL_BeforeInvoiceH (RowID) ON DELETE CASCADE,
     SL_InvoiceDecreaseType_ID bigint NULL REFERENCES SL_InvoiceDecreaseType (RowID),
     SL_Fix_PercentOrPrice_ID bigint NULL,
     DecreasePercent money NULL,
@@ -2768,7 +2768,7 @@ GO
 CREATE TABLE SL_BeforeInvoiceIncrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    SL_BeforeInvoiceH_ID bigint NULL REFERENCES SL_BeforeInvoiceH (RowID),
+    SL_BeforeInvoiceH_ID bigint NULL REFERENCES SL_BeforeInvoiceH (RowID) ON DELETE CASCADE,
     SL_InvoiceIncreaseType_ID bigint NULL REFERENCES SL_InvoiceIncreaseType (RowID),
     SL_Fix_PercentOrPrice_ID bigint NULL,
     IncreasePercent money NULL,
@@ -2859,7 +2859,7 @@ GO
 CREATE TABLE SL_InvoiceDecrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    SL_InvoiceH_ID bigint NULL REFERENCES SL_InvoiceH (RowID),
+    SL_InvoiceH_ID bigint NULL REFERENCES SL_InvoiceH (RowID) ON DELETE CASCADE,
     SL_InvoiceDecreaseType_ID bigint NULL REFERENCES SL_InvoiceDecreaseType (RowID),
     SL_Fix_PercentOrPrice_ID bigint NULL,
     DecreasePercent money NULL,
@@ -2881,7 +2881,7 @@ GO
 CREATE TABLE SL_InvoiceIncrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    SL_InvoiceH_ID bigint NULL REFERENCES SL_InvoiceH (RowID),
+    SL_InvoiceH_ID bigint NULL REFERENCES SL_InvoiceH (RowID) ON DELETE CASCADE,
     SL_InvoiceIncreaseType_ID bigint NULL REFERENCES SL_InvoiceIncreaseType (RowID),
     SL_Fix_PercentOrPrice_ID bigint NULL,
     IncreasePercent money NULL,
@@ -2966,7 +2966,7 @@ GO
 CREATE TABLE SL_InvoiceReturnDecrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    SL_InvoiceReturnH_ID bigint NULL REFERENCES SL_InvoiceReturnH (RowID),
+    SL_InvoiceReturnH_ID bigint NULL REFERENCES SL_InvoiceReturnH (RowID) ON DELETE CASCADE,
     SL_InvoiceDecreaseType_ID bigint NULL REFERENCES SL_InvoiceDecreaseType (RowID),
     SL_Fix_PercentOrPrice_ID bigint NULL,
     DecreasePercent money NULL,
@@ -2988,7 +2988,7 @@ GO
 CREATE TABLE SL_InvoiceReturnIncrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    SL_InvoiceReturnH_ID bigint NULL REFERENCES SL_InvoiceReturnH (RowID),
+    SL_InvoiceReturnH_ID bigint NULL REFERENCES SL_InvoiceReturnH (RowID) ON DELETE CASCADE,
     SL_InvoiceIncreaseType_ID bigint NULL REFERENCES SL_InvoiceIncreaseType (RowID),
     SL_Fix_PercentOrPrice_ID bigint NULL,
     IncreasePercent money NULL,

@@ -46,25 +46,104 @@ Public Class SaleJobTests
         Return CType(Screen.GetType().GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(Screen), T)
     End Function
 
-    ''' <summary>An account of the chart (typed on the accounting screens), inserted through the layer.</summary>
-    Private Shared Function NewAccount(ByVal Code As String, ByVal Name As String) As Long
+    ''' <summary>
+    ''' Drives the next modal screen of type T that a click opens (Dialogs hands it over), and closes
+    ''' it if Act leaves it open (its checks refused the input) or fails.
+    ''' </summary>
+    Private Shared Sub OnScreen(Of T As Form)(ByVal Dlg As Dialogs, ByVal Act As Action(Of T))
+        Dlg.Screens(GetType(T)) = Sub(f)
+                                      Try
+                                          Act(CType(f, T))
+                                      Finally
+                                          If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                      End Try
+                                  End Sub
+    End Sub
+
+    ''' <summary>Inserts a row through the layer (rows that the accounting or commodity screens make) and returns its RowID.</summary>
+    Private Shared Function Inserted(ByVal Table As String, ByVal Insert As Func(Of SqlClient.SqlTransaction, SqlClient.SqlConnection, String, Boolean)) As Long
         Dim uid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
-        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree(tr, cn).Insert_(-1, -1, Code, Name, "", uid)))
-        Return CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", uid))
+        F.InTransaction(Sub(tr, cn) Assert.True(Insert(tr, cn, uid)))
+        Return CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier(Table, uid))
     End Function
+
+    ''' <summary>An account of the chart.</summary>
+    Private Shared Function NewAccount(ByVal Code As String, ByVal Name As String) As Long
+        Return Inserted("AC_AccountTree", Function(tr, cn, u) New ERP_DatabaseLayer.Accounting.AC_AccountTree(tr, cn).Insert_(-1, -1, Code, Name, "", u))
+    End Function
+
+    Private Shared Unit As Long = -1
+
+    ''' <summary>A good that can be sold, counted in the unit "Piece".</summary>
+    Private Shared Function NewGood(ByVal Name As String) As Long
+        If Unit = -1 OrElse Count("CM_MeasureUnit", "RowID = " & Unit) = 0 Then
+            Dim group = Inserted("CM_MeasureGroup", Function(tr, cn, u) New ERP_DatabaseLayer.CommodityManagement.CM_MeasureGroup(tr, cn).Insert_("Count", "", u))
+            Unit = Inserted("CM_MeasureUnit", Function(tr, cn, u) New ERP_DatabaseLayer.CommodityManagement.CM_MeasureUnit(tr, cn).Insert_(group, "Piece", "", u))
+        End If
+        Return Inserted("CM_Good", Function(tr, cn, u) New ERP_DatabaseLayer.CommodityManagement.CM_Good(tr, cn).Insert_(Name, "", "", -1, Unit, Unit, 1, True, True, "", u))
+    End Function
+
+    ''' <summary>Registers the good selector (CM_FrmReturnGood) that a button opens next: the user picks the good.</summary>
+    Private Shared Sub PickGood(ByVal Dlg As Dialogs, ByVal Good As Long)
+        OnScreen(Of CM_FrmReturnGood)(Dlg, Sub(sel)
+            SelectRow(sel.GridEX1, "RowID", Good)
+            sel.btnSelect.PerformClick()
+        End Sub)
+    End Sub
+
+    ''' <summary>A sale centre, typed on 204100104.</summary>
+    Private Function NewSaleCenter(ByVal Code As String) As Long
+        Dim list = OpenMenu(Of SL_FrmSelectSaleCenter)(204100104)
+        Dim frm = OpenedBy(Of SL_FrmNewSaleCenter)(list.UcGridToolBar1.btnNew)
+        frm.txtRowCode.Text = Code
+        frm.txtRowName.Text = "Centre " & Code
+        Click(frm.btnSaveAndClose)
+        list.Close()
+        Return IdOf("SL_SaleCenter", "RowCode = '" & Code & "'")
+    End Function
+
+    ''' <summary>A person taken onto the customer list (204100101) with a code; returns the customer's RowID.</summary>
+    Private Function NewCustomer(ByVal Code As String, ByVal Last As String) As Long
+        Dim persons = OpenMenu(Of GN_FrmSelectPerson)(900)
+        NewPerson(persons, Code, "Sara", Last)
+        persons.Close()
+        Dim list = OpenMenu(Of GN_FrmSelectPerson_PersonType)(204100101)
+        Dim frm = OpenedBy(Of GN_FrmNewPerson_PersonType)(list.UcGridToolBar1.btnNew)
+        frm.ucfGN_Person.ID = IdOf("GN_Person", "RowCode = '" & Code & "'")
+        frm.txtRowCode.Text = Code
+        Click(frm.btnSaveAndClose)
+        list.Close()
+        Return IdOf("GN_Person_GN_Fix_PersonType", "RowCode = '" & Code & "'")
+    End Function
+
+    ''' <summary>Registers the person-of-a-type selector that a button opens next: the user lists the active ones and picks the row.</summary>
+    Private Shared Sub PickPerson(ByVal Dlg As Dialogs, ByVal ID As Long)
+        OnScreen(Of GN_FrmReturnPerson_PersonType)(Dlg, Sub(sel)
+            sel.cboIsActive_GN_Person_GN_Fix_PersonType.SelectedIndex = 0
+            SelectRow(sel.GridEX1, "RowID", ID)
+            sel.btnSelect.PerformClick()
+        End Sub)
+    End Sub
+
+    ''' <summary>Registers the percent-or-amount screen (discount, tax) that a button opens next: the user types a percent.</summary>
+    Private Shared Sub TypePercent(ByVal Dlg As Dialogs, ByVal Percent As String)
+        OnScreen(Of GN_FrmReturnPercentOrTot)(Dlg, Sub(p)
+            p.optPercent.Checked = True
+            p.txtPercent.Text = Percent
+            p.btnSaveAndClose.PerformClick()
+        End Sub)
+    End Sub
 
     ''' <summary>Picks the account for every posting type row of an account-tree control, through its chooser button.</summary>
     Private Shared Sub PickAccounts(ByVal Dlg As Dialogs, ByVal Tree As AC_ucAccountTreeForOtherParts, ByVal Code As String, ByVal Account As Long)
         Dim grid = Tree.GridEX1
         For r = 0 To grid.RowCount - 1
             grid.MoveTo(r)
-            Dlg.Screens(GetType(AC_FrmReturnAccountLastLevel)) =
-                Sub(s)
-                    Dim sel = CType(s, AC_FrmReturnAccountLastLevel)
-                    sel.txtSearch.Text = Code
-                    SelectRow(sel.GridEX1, "RowID", Account)
-                    sel.btnSelect.PerformClick()
-                End Sub
+            OnScreen(Of AC_FrmReturnAccountLastLevel)(Dlg, Sub(sel)
+                sel.txtSearch.Text = Code
+                SelectRow(sel.GridEX1, "RowID", Account)
+                sel.btnSelect.PerformClick()
+            End Sub)
             ClickCell(grid, "btnAC_AccountTree_ID")
             Assert.Equal(Code, grid.GetRow(r).Cells("AC_AccountTree_ID_C").Value)
         Next
@@ -93,12 +172,11 @@ Public Class SaleJobTests
             SelectRow(types.GridEX1, "RowID", typeID)
             ClickCell(types.GridEX1, "btnViewDetails")
             Dim categories = Assert.Single(OpenForms(Of GN_FrmSelectPersonCategory)())
-            dlg.Screens(GetType(GN_FrmNewPersonCategory)) = Sub(f)
-                                                                Dim frm = CType(f, GN_FrmNewPersonCategory)
-                                                                frm.txtRowCode.Text = "1"
-                                                                frm.txtRowName.Text = "West " & Code
-                                                                frm.btnSaveAndClose.PerformClick()
-                                                            End Sub
+            OnScreen(Of GN_FrmNewPersonCategory)(dlg, Sub(frm)
+                frm.txtRowCode.Text = "1"
+                frm.txtRowName.Text = "West " & Code
+                frm.btnSaveAndClose.PerformClick()
+            End Sub)
             categories.UcGridToolBar1.btnNew.RaiseClick()
             Application.DoEvents()
             categories.Close()
@@ -111,11 +189,10 @@ Public Class SaleJobTests
                 frm.ucfGN_Person.ID = personID
                 frm.txtRowCode.Text = Code & attempt
                 SelectRow(frm.GridEX1, "RowID", typeID)
-                dlg.Screens(GetType(MelriRia.FrmForienKeySelector)) = Sub(f)
-                                                                          Dim sel = CType(f, MelriRia.FrmForienKeySelector)
-                                                                          SelectRow(sel.GridEX1, "RowID", categoryID)
-                                                                          sel.btnReturn.PerformClick()
-                                                                      End Sub
+                OnScreen(Of MelriRia.FrmForienKeySelector)(dlg, Sub(sel)
+                    SelectRow(sel.GridEX1, "RowID", categoryID)
+                    sel.btnReturn.PerformClick()
+                End Sub)
                 ClickCell(frm.GridEX1, "GN_PersonCategory_ID_N")
                 Click(frm.btnSaveAndClose)
                 If Not frm.IsDisposed Then frm.Close()
@@ -265,6 +342,151 @@ Public Class SaleJobTests
     <Fact>
     Public Sub ReturnPatternType_KeepsItsPostingAccounts_204100109()
         TypeWithAccounts(Of SL_FrmSelectAccDocPatternType_InvoiceReturnH, SL_FrmNewAccDocPatternType_InvoiceReturnH)(204100109, "SL_AccDocPatternType_InvoiceReturnH", "Retail returns", "خطا: نوع فاکتور برگشت از فروش را وارد کنید", {27, 28, 29})
+    End Sub
+#End Region
+
+#Region "Documents"
+    ''' <summary>Adds a line to a price list through its Add button: the good from the selector, the quantity range, the unit and the unit price.</summary>
+    Private Shared Sub AddPriceLine(ByVal Dlg As Dialogs, ByVal Frm As SL_FrmNewPriceListH, ByVal Good As Long, ByVal QuantityFrom As String, ByVal QuantityTo As String, ByVal Price As Decimal)
+        OnScreen(Of SL_FrmNewPriceListD)(Dlg, Sub(line)
+            PickGood(Dlg, Good)
+            line.btnSelect_CM_Good.PerformClick()
+            line.txtQuantityFrom.Text = QuantityFrom
+            line.txtQuantityTo.Text = QuantityTo
+            line.ucfCM_MeasureUnit.ID = Unit
+            line.ucmUnitPrice.Value = Price
+            line.btnSaveAndClose.PerformClick()
+        End Sub)
+        Click(Frm.btnAdd)
+        Assert.Empty(Dlg.Screens)
+    End Sub
+
+    <Fact>
+    Public Sub PriceList_WithLinesByQuantity_ListedEditedAndDeleted_204101100_204101101()
+        Dim center = NewSaleCenter("11")
+        Dim tea = NewGood("Tea")
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of SL_FrmNewPriceListH)(204101100)
+            Assert.Equal("1", frm.txtDocNo.Text)
+            frm.ucfSL_SaleCenter.ID = center
+            frm.txtRowDesc.Text = "Spring prices"
+            Click(frm.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim header = IdOf("SL_PriceListH", "DocNo = 1")
+            Assert.Equal(center, CLng(F.Scalar("SELECT SL_SaleCenter_ID FROM SL_PriceListH WHERE RowID = " & header)))
+
+            AddPriceLine(dlg, frm, tea, "1", "10", 1500D)
+            AddPriceLine(dlg, frm, tea, "11", "100", 1400D)
+            AddPriceLine(dlg, frm, tea, "50", "200", 1300D)
+            Assert.Equal({"خطا: محدوده مقداری تکراری می باشد"}, dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(2, frm.GridEX1.RowCount)
+            Assert.Equal(2900D, CDec(F.Scalar("SELECT SUM(UnitPrice) FROM SL_PriceListD WHERE SL_PriceListH_ID = " & header & " AND CM_Good_ID = " & tea)))
+            frm.Close()
+
+            Dim list = OpenMenu(Of SL_FrmSelectPriceListH)(204101101)
+            SelectRow(list.GridEX1, "RowID", header)
+            Dim edit = OpenedBy(Of SL_FrmNewPriceListH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal("Spring prices", edit.txtRowDesc.Text)
+            Assert.Equal(2, edit.GridEX1.RowCount)
+            Click(edit.btnEditHeader)
+            edit.txtRowDesc.Text = "Summer prices"
+            Click(edit.btnSaveHeader)
+            edit.Close()
+            Assert.Equal("Summer prices", F.Scalar("SELECT RowDesc FROM SL_PriceListH WHERE RowID = " & header))
+
+            SelectRow(list.GridEX1, "RowID", header)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.Equal(0L, Count("SL_PriceListH", "RowID = " & header))
+            Assert.Equal(0L, Count("SL_PriceListD", "SL_PriceListH_ID = " & header))
+            list.Close()
+        End Using
+    End Sub
+    ''' <summary>Adds a line to a pre-invoice through its Add button: the good, the quantity, the unit price and a discount percent.</summary>
+    Private Shared Sub AddPreInvoiceLine(ByVal Dlg As Dialogs, ByVal Frm As SL_FrmNewBeforeInvoiceH, ByVal Good As Long, ByVal Quantity As String, ByVal Price As Decimal, ByVal Discount As String)
+        OnScreen(Of SL_FrmNewBeforeInvoiceD)(Dlg, Sub(line)
+            PickGood(Dlg, Good)
+            line.btnSelect_CM_Good.PerformClick()
+            line.txtQuantity.Text = Quantity
+            line.ucmUnitPrice.Value = Price
+            If Discount <> "" Then
+                TypePercent(Dlg, Discount)
+                line.btnDiscount.PerformClick()
+            End If
+            line.btnSaveAndClose.PerformClick()
+        End Sub)
+        Click(Frm.btnAdd)
+        Assert.Empty(Dlg.Screens)
+    End Sub
+
+    <Fact>
+    Public Sub PreInvoice_LinesDiscountTaxAndIncrease_MakeItsTotals_204101102_204101103()
+        Dim center = NewSaleCenter("21")
+        Dim customer = NewCustomer("7301", "Amini")
+        Dim sugar = NewGood("Sugar")
+        Dim rice = NewGood("Rice")
+        Dim freight = Inserted("SL_InvoiceIncreaseType", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_InvoiceIncreaseType(tr, cn).Insert_("Freight", "", u))
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of SL_FrmNewBeforeInvoiceH)(204101102)
+            Dim docNo = frm.txtDocNo.Text
+            frm.txtExpirationDays.Text = "10"
+            frm.ucfSL_SaleCenter.ID = center
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: مشتری را انتخاب کنید"}, dlg.Shown)
+            PickPerson(dlg, customer)
+            Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+            Assert.Equal("7301", frm.txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text)
+            Click(frm.btnSaveHeader)
+            Assert.Single(dlg.Shown)
+            AssertNoErrors()
+            Dim header = IdOf("SL_BeforeInvoiceH", "DocNo = " & docNo)
+            Assert.True(frm.PanelDetail.Enabled)
+
+            ' Sugar 10 x 2,000 less 10%; rice 4 x 5,000.
+            AddPreInvoiceLine(dlg, frm, sugar, "10", 2000D, "10")
+            AddPreInvoiceLine(dlg, frm, rice, "4", 5000D, "")
+            Assert.Equal(2, frm.GridEX1.RowCount)
+            Assert.Equal("40,000", frm.txtSumItemTot.Text)
+            Assert.Equal("2,000", frm.txtSumDiscountItemTot.Text)
+
+            ' Tax of 9% on the whole, and a freight of 1,000.
+            TypePercent(dlg, "9")
+            Click(frm.btnTax)
+            OnScreen(Of SL_FrmNewBeforeInvoiceIncrease)(dlg, Sub(inc)
+                inc.ucfSL_InvoiceIncreaseType.ID = freight
+                inc.optTot.Checked = True
+                inc.ucmIncreaseTot.Value = 1000D
+                inc.btnSaveHeader.PerformClick()
+            End Sub)
+            Click(frm.btnSumInvoiceIncrease)
+            Assert.Single(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal("3,600", frm.txtTaxTot.Text)
+            Assert.Equal("1,000", frm.txtSumInvoiceIncreaseTot.Text)
+            Assert.Equal("42,600", frm.txtPayableTot.Text)
+            Dim row = F.Rows("SELECT SumItemTot, SumDiscountItemTot, TaxTot, SumInvoiceIncreaseTot, PayableTot FROM SL_BeforeInvoiceH WHERE RowID = " & header).Rows(0)
+            Assert.Equal({40000D, 2000D, 3600D, 1000D, 42600D}, row.ItemArray.Select(Function(v) CDec(v)).ToArray())
+            frm.Close()
+
+            ' The list finds it by its number; its edit screen shows the lines; delete takes it with its lines.
+            Dim list = OpenMenu(Of SL_FrmSelectBeforeInvoiceH)(204101103)
+            SelectRow(list.GridEX1, "RowID", header)
+            Dim edit = OpenedBy(Of SL_FrmNewBeforeInvoiceH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal(2, edit.GridEX1.RowCount)
+            Assert.Equal("42,600", edit.txtPayableTot.Text)
+            edit.Close()
+            SelectRow(list.GridEX1, "RowID", header)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.Equal(0L, Count("SL_BeforeInvoiceH", "RowID = " & header))
+            Assert.Equal(0L, Count("SL_BeforeInvoiceD", "SL_BeforeInvoiceH_ID = " & header))
+            Assert.Equal(0L, Count("SL_BeforeInvoiceIncrease", "SL_BeforeInvoiceH_ID = " & header))
+            list.Close()
+        End Using
     End Sub
 #End Region
 
