@@ -1612,3 +1612,12 @@ INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_
 INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (33, 8, N'کارمزد')
 SET IDENTITY_INSERT AC_Fix_AutoDocAccountType OFF
 GO
+
+-- Sale (issue 31): the first company posts the sale's automatic accounting documents
+-- (GN_AppSetting.IsAC_AutoDoc_SL, which the invoice and return screens read) and keeps its
+-- inventory in the way whose postings carry the sale and return rows (InventoryRecordSystem 1,
+-- read by AC_AutoDoc's SL_InvoiceH_1 and SL_InvoiceReturnH_1). No screen writes the settings
+-- row; it is made here unless a block above made it.
+IF NOT EXISTS (SELECT 1 FROM GN_AppSetting WHERE GN_Company_ID = 1) INSERT INTO GN_AppSetting (GN_Company_ID) VALUES (1)
+UPDATE GN_AppSetting SET IsAC_AutoDoc_SL = 1, InventoryRecordSystem = 1 WHERE GN_Company_ID = 1
+GO

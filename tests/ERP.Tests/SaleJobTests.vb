@@ -102,10 +102,18 @@ Public Class SaleJobTests
         Return IdOf("SL_SaleCenter", "RowCode = '" & Code & "'")
     End Function
 
-    ''' <summary>A person taken onto the customer list (204100101) with a code; returns the customer's RowID.</summary>
-    Private Function NewCustomer(ByVal Code As String, ByVal Last As String) As Long
+    ''' <summary>
+    ''' A person (typed on 900's list, with Account picked for each of its posting types when given)
+    ''' taken onto the customer list (204100101) with a code; returns the customer's RowID.
+    ''' </summary>
+    Private Function NewCustomer(ByVal Dlg As Dialogs, ByVal Code As String, ByVal Last As String, Optional ByVal Account As Long = -1) As Long
         Dim persons = OpenMenu(Of GN_FrmSelectPerson)(900)
-        NewPerson(persons, Code, "Sara", Last)
+        Dim person = OpenedBy(Of GN_FrmNewPerson)(persons.UcGridToolBar1.btnNew)
+        person.txtRowCode.Text = Code
+        person.txtFirstName.Text = "Sara"
+        person.txtLastName.Text = Last
+        If Account <> -1 Then PickAccounts(Dlg, person.AC_ucAccountTreeForOtherParts1, CStr(F.Scalar("SELECT RowCode FROM AC_AccountTree WHERE RowID = " & Account)), Account)
+        Click(person.btnSaveAndClose)
         persons.Close()
         Dim list = OpenMenu(Of GN_FrmSelectPerson_PersonType)(204100101)
         Dim frm = OpenedBy(Of GN_FrmNewPerson_PersonType)(list.UcGridToolBar1.btnNew)
@@ -367,13 +375,15 @@ Public Class SaleJobTests
         Dim tea = NewGood("Tea")
         Using dlg As New Dialogs(Main)
             Dim frm = OpenMenu(Of SL_FrmNewPriceListH)(204101100)
-            Assert.Equal("1", frm.txtDocNo.Text)
+            ' The next number after the last list's.
+            Dim docNo = CLng(F.Scalar("SELECT COALESCE(MAX(DocNo), 0) + 1 FROM SL_PriceListH"))
+            Assert.Equal(docNo.ToString(), frm.txtDocNo.Text)
             frm.ucfSL_SaleCenter.ID = center
             frm.txtRowDesc.Text = "Spring prices"
             Click(frm.btnSaveHeader)
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
-            Dim header = IdOf("SL_PriceListH", "DocNo = 1")
+            Dim header = IdOf("SL_PriceListH", "DocNo = " & docNo)
             Assert.Equal(center, CLng(F.Scalar("SELECT SL_SaleCenter_ID FROM SL_PriceListH WHERE RowID = " & header)))
 
             AddPriceLine(dlg, frm, tea, "1", "10", 1500D)
@@ -425,7 +435,7 @@ Public Class SaleJobTests
     <Fact>
     Public Sub PreInvoice_LinesDiscountTaxAndIncrease_MakeItsTotals_204101102_204101103()
         Dim center = NewSaleCenter("21")
-        Dim customer = NewCustomer("7301", "Amini")
+        Dim customer = NewCustomer(Nothing, "7301", "Amini")
         Dim sugar = NewGood("Sugar")
         Dim rice = NewGood("Rice")
         Dim freight = Inserted("SL_InvoiceIncreaseType", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_InvoiceIncreaseType(tr, cn).Insert_("Freight", "", u))
@@ -485,6 +495,129 @@ Public Class SaleJobTests
             Assert.Equal(0L, Count("SL_BeforeInvoiceH", "RowID = " & header))
             Assert.Equal(0L, Count("SL_BeforeInvoiceD", "SL_BeforeInvoiceH_ID = " & header))
             Assert.Equal(0L, Count("SL_BeforeInvoiceIncrease", "SL_BeforeInvoiceH_ID = " & header))
+            list.Close()
+        End Using
+    End Sub
+    ''' <summary>Adds a line to an invoice through its Add button: the good and the quantity; the price is the one the screen shows. Returns that price.</summary>
+    Private Shared Function AddInvoiceLine(ByVal Dlg As Dialogs, ByVal Frm As SL_FrmNewInvoiceH, ByVal Good As Long, ByVal Quantity As String) As Decimal
+        Dim price As Decimal = -1
+        OnScreen(Of SL_FrmNewInvoiceD)(Dlg, Sub(line)
+            PickGood(Dlg, Good)
+            line.btnSelect_CM_Good.PerformClick()
+            line.txtQuantity.Text = Quantity
+            price = line.ucmUnitPrice.Value
+            line.btnSaveAndClose.PerformClick()
+        End Sub)
+        Click(Frm.btnAdd)
+        Assert.Empty(Dlg.Screens)
+        Return price
+    End Function
+
+    ''' <summary>
+    ''' The sale of a pattern type whose sale, tax and discount accounts are 4101, 2301 and 4102, to
+    ''' a customer whose receivable account is 1301 (rows of the accounting screens, inserted here).
+    ''' </summary>
+    Private Class Posting
+        Public Pattern, Customer, Damage, Sale, Tax, Receivable, Decrease As Long
+    End Class
+
+    Private Function NewPosting(ByVal Dlg As Dialogs, ByVal Code As String) As Posting
+        Dim p As New Posting
+        p.Sale = NewAccount("41" & Code, "Sales " & Code)
+        p.Tax = NewAccount("23" & Code, "Tax " & Code)
+        p.Receivable = NewAccount("13" & Code, "Debtors " & Code)
+        p.Decrease = NewAccount("42" & Code, "Damages " & Code)
+        p.Pattern = Inserted("SL_AccDocPatternType_InvoiceH", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_AccDocPatternType_InvoiceH(tr, cn).Insert_("Retail " & Code, "", u))
+        p.Damage = Inserted("SL_InvoiceDecreaseType", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_InvoiceDecreaseType(tr, cn).Insert_("Damage " & Code, "", u))
+        p.Customer = NewCustomer(Dlg, "74" & Code, "Rahmani", p.Receivable)
+        F.InTransaction(Sub(tr, cn)
+                            Dim o As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn)
+                            Assert.True(o.Insert_(p.Pattern, 22, p.Sale) AndAlso o.Insert_(p.Pattern, 23, p.Tax) AndAlso o.Insert_(p.Pattern, 24, p.Sale))
+                            Assert.True(o.Insert_(p.Damage, 26, p.Decrease))
+                        End Sub)
+        Return p
+    End Function
+
+    ''' <summary>A price list of the sale centre dated Date, typed on 204101100: each line (good, from, to, price).</summary>
+    Private Sub NewPriceList(ByVal Dlg As Dialogs, ByVal Center As Long, ByVal FDate As String, ByVal ParamArray Lines As Object()())
+        Dim frm = OpenMenu(Of SL_FrmNewPriceListH)(204101100)
+        frm.ucfSL_SaleCenter.ID = Center
+        frm.ucFDate.Value = FDate
+        Click(frm.btnSaveHeader)
+        For Each l In Lines
+            AddPriceLine(Dlg, frm, CLng(l(0)), CStr(l(1)), CStr(l(2)), CDec(l(3)))
+        Next
+        frm.Close()
+    End Sub
+
+    ''' <summary>The rows of the automatic accounting document posted for a document: account, debit, credit.</summary>
+    Private Shared Function Posted(ByVal AutoDoc As Enums.AC_Fix_AutoDoc, ByVal ID As Long) As DataTable
+        Return F.Rows("SELECT AC_AccountTree_ID, BedTot, BesTot FROM AC_DocD WHERE AC_Fix_AutoDoc_ID = " & CLng(AutoDoc) & " AND AutoDocID = " & ID & " ORDER BY SortInDocH")
+    End Function
+
+    <Fact>
+    Public Sub Invoice_PricesFromThePriceList_TaxAndDecrease_PostsItsDocument_204101104_204101105()
+        Dim center = NewSaleCenter("31")
+        Dim tea = NewGood("Green tea")
+        Dim rice = NewGood("Brown rice")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "31")
+            NewPriceList(dlg, center, "1404/01/10", {tea, "1", "10", 1500D}, {tea, "11", "100", 1400D}, {rice, "1", "100", 5000D})
+            Dim frm = OpenMenu(Of SL_FrmNewInvoiceH)(204101104)
+            Dim docNo = frm.txtDocNo.Text
+            PickPerson(dlg, p.Customer)
+            Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+            frm.ucfSL_SaleCenter.ID = center
+            frm.ucFDate.Value = "1404/06/15"
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: نوع فاکتور را انتخاب کنید"}, dlg.Shown)
+            frm.ucfSL_AccDocPatternType_InvoiceH.ID = p.Pattern
+            Click(frm.btnSaveHeader)
+            Assert.Single(dlg.Shown)
+            AssertNoErrors()
+            Dim header = IdOf("SL_InvoiceH", "DocNo = " & docNo)
+
+            ' 12 tea at the 11-100 band's 1,400 and 3 rice at 5,000; tax of 10%; a damage of 800.
+            Assert.Equal(1400D, AddInvoiceLine(dlg, frm, tea, "12"))
+            Assert.Equal(5000D, AddInvoiceLine(dlg, frm, rice, "3"))
+            TypePercent(dlg, "10")
+            Click(frm.btnTax)
+            OnScreen(Of SL_FrmNewInvoiceDecrease)(dlg, Sub(d)
+                d.ucfSL_InvoiceDecreaseType.ID = p.Damage
+                d.optTot.Checked = True
+                d.ucmDecreaseTot.Value = 800D
+                d.btnSaveHeader.PerformClick()
+            End Sub)
+            Click(frm.btnSumInvoiceDecrease)
+            Assert.Single(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(2, frm.GridEX1.RowCount)
+            Assert.Equal("31,800", frm.txtSumItemTot.Text)
+            Assert.Equal("3,180", frm.txtTaxTot.Text)
+            Assert.Equal("800", frm.txtSumInvoiceDecreaseTot.Text)
+            Assert.Equal("34,180", frm.txtPayableTot.Text)
+            Assert.Equal(34180D, CDec(F.Scalar("SELECT PayableTot FROM SL_InvoiceH WHERE RowID = " & header)))
+
+            ' Its document: the customer owes the payable, the damage is a debit; tax and sale are credits.
+            Dim doc = Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceH, header)
+            Assert.Equal({p.Receivable & ":34180:0", p.Decrease & ":800:0", p.Tax & ":0:3180", p.Sale & ":0:31800"},
+                         doc.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+            frm.Close()
+
+            ' The list finds it; delete takes it with its lines and its document.
+            Dim list = OpenMenu(Of SL_FrmSelectInvoiceH)(204101105)
+            SelectRow(list.GridEX1, "RowID", header)
+            Dim edit = OpenedBy(Of SL_FrmNewInvoiceH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal(2, edit.GridEX1.RowCount)
+            Assert.Equal("34,180", edit.txtPayableTot.Text)
+            edit.Close()
+            SelectRow(list.GridEX1, "RowID", header)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.Equal(0L, Count("SL_InvoiceH", "RowID = " & header))
+            Assert.Equal(0L, Count("SL_InvoiceD", "SL_InvoiceH_ID = " & header))
+            Assert.Equal(0, Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceH, header).Rows.Count)
             list.Close()
         End Using
     End Sub
