@@ -1661,3 +1661,12 @@ INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (1, N'Output 
 INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (12, N'WH InputDocH VirtaulOutputDocH', N'WH InputDocH VirtaulOutputDocH')
 SET IDENTITY_INSERT WH_Fix_OutputDocHType OFF
 GO
+
+-- Sale (issue 31): the first company posts the sale's automatic accounting documents
+-- (GN_AppSetting.IsAC_AutoDoc_SL, which the invoice and return screens read) and keeps its
+-- inventory in the way whose postings carry the sale and return rows (InventoryRecordSystem 1,
+-- read by AC_AutoDoc's SL_InvoiceH_1 and SL_InvoiceReturnH_1). No screen writes the settings
+-- row; it is made here unless a block above made it.
+IF NOT EXISTS (SELECT 1 FROM GN_AppSetting WHERE GN_Company_ID = 1) INSERT INTO GN_AppSetting (GN_Company_ID) VALUES (1)
+UPDATE GN_AppSetting SET IsAC_AutoDoc_SL = 1, InventoryRecordSystem = 1 WHERE GN_Company_ID = 1
+GO
