@@ -461,6 +461,13 @@ Public Class AC_FrmBatchUpdateAccountTree_ForOtherParts
                     Next
                 End If
 
+                If TypeOf (CalledForm_) Is BN_FrmSelectFix_AccountType1 Then
+                    For Each gRow As GridEXSelectedItem In CType(CalledForm_, BN_FrmSelectFix_AccountType1).GridEX1.SelectedItems
+                        AC_ucAccountTreeForOtherParts1.OtherParts_RowID = CLng(gRow.GetRow.Cells("RowID").Value)
+                        If Not AC_ucAccountTreeForOtherParts1.Save_Data(cn, tr) Then Exit Try
+                        CountSuccessCall += 1
+                    Next
+                End If
                 If TypeOf (CalledForm_) Is SL_FrmSelectAccDocPatternType_InvoiceReturnH Then
                     Dim frm As SL_FrmSelectAccDocPatternType_InvoiceReturnH = CalledForm_
                     Dim AllRowCount As Integer = frm.GridEX1.SelectedItems.Count

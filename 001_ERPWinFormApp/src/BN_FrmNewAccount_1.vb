@@ -29,10 +29,10 @@ Partial Public Class BN_FrmNewAccount_1
     Friend WithEvents txtFirstSerial As DevComponents.DotNetBar.Controls.TextBoxX
 
     ''' <summary>
-    ''' FormMode_ is public and starts as Unknown, so it keeps that value until code outside the
-    ''' form assigns it.
+    ''' FormMode_ is public and starts as the new mode, which the screens that add an account
+    ''' leave it at; the edit callers assign it.
     ''' </summary>
-    Public FormMode_ As Enums.FrmNewEditModes = Enums.FrmNewEditModes.Unknown
+    Public FormMode_ As Enums.FrmNewEditModes = Enums.FrmNewEditModes.New_0
     ''' <summary>
     ''' RowID_ and CalledForm_ are public and start at -1 and Nothing. Any code that reads
     ''' CalledForm_ has to handle the case where no caller ever set it.

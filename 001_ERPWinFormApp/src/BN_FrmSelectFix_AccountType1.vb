@@ -37,6 +37,14 @@ Public Class BN_FrmSelectFix_AccountType1
         WhereCondition_ = WhereClasue
         Fill_Grid()
     End Sub
+
+    ''' <summary>The posting account of the selected account types, which the banking postings read.</summary>
+    Private Sub UcGridToolBar1_Edit_Click() Handles UcGridToolBar1.Edit_Click
+        If GridEX1.RowCount = 0 OrElse GridEX1.SelectedItems.Count = 0 Then Exit Sub
+        With New AC_FrmBatchUpdateAccountTree_ForOtherParts With {.AC_Fix_AutoDocAccountTypeCategory_ID = Enums.AC_Fix_AutoDocAccountTypeCategory.BN_Fix_AccountType1, .CalledForm_ = Me}
+            .ShowDialog()
+        End With
+    End Sub
 #End Region
 
 #Region " Methods "

@@ -1612,3 +1612,51 @@ INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_
 INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (33, 8, N'کارمزد')
 SET IDENTITY_INSERT AC_Fix_AutoDocAccountType OFF
 GO
+
+-- Banking (issue 32): the fixed rows whose RowIDs the banking screens and postings test. Account
+-- types (BN_Fix_AccountType1): 1 and 3 keep a current-activity book, 2 a deposit book
+-- (BN_FrmNewAccount_1); payment types; the slip types of a transaction (deposits 1, 2; withdrawals
+-- 1, 3, 4; 1 and 4 are pages of the account's book types 1 and 2, BN_FrmNewAccountTransaction_2);
+-- the notes that a cash count lists (100-170 counted, 200 typed as a total,
+-- BN_FrmNewAccountTransactionSitvasion_Temp); the special accounts of banking, numbered as
+-- AC_Fix_FreeType_Ref (the commissions that the transfer posting reads).
+SET IDENTITY_INSERT BN_Fix_AccountType1 ON
+INSERT INTO BN_Fix_AccountType1 (RowID, RowName, Caption) VALUES (1, N'قرض الحسنه جاری', N'قرض الحسنه جاری')
+INSERT INTO BN_Fix_AccountType1 (RowID, RowName, Caption) VALUES (2, N'سپرده سرمایه گذاری', N'سپرده سرمایه گذاری')
+INSERT INTO BN_Fix_AccountType1 (RowID, RowName, Caption) VALUES (3, N'جاری', N'جاری')
+SET IDENTITY_INSERT BN_Fix_AccountType1 OFF
+GO
+
+SET IDENTITY_INSERT BN_Fix_AccountPaymentType ON
+INSERT INTO BN_Fix_AccountPaymentType (RowID, RowName, Caption) VALUES (1, N'با امضای صاحب حساب', N'با امضای صاحب حساب')
+INSERT INTO BN_Fix_AccountPaymentType (RowID, RowName, Caption) VALUES (2, N'با امضای همه صاحبان حساب', N'با امضای همه صاحبان حساب')
+INSERT INTO BN_Fix_AccountPaymentType (RowID, RowName, Caption) VALUES (3, N'با امضای دارندگان حق امضا', N'با امضای دارندگان حق امضا')
+SET IDENTITY_INSERT BN_Fix_AccountPaymentType OFF
+GO
+
+SET IDENTITY_INSERT BN_Fix_AccountTransactionType2 ON
+INSERT INTO BN_Fix_AccountTransactionType2 (RowID, Caption) VALUES (1, N'برگه دفترچه جاری')
+INSERT INTO BN_Fix_AccountTransactionType2 (RowID, Caption) VALUES (2, N'فیش واریز')
+INSERT INTO BN_Fix_AccountTransactionType2 (RowID, Caption) VALUES (3, N'برگه برداشت')
+INSERT INTO BN_Fix_AccountTransactionType2 (RowID, Caption) VALUES (4, N'برگه دفترچه سپرده')
+SET IDENTITY_INSERT BN_Fix_AccountTransactionType2 OFF
+GO
+
+SET IDENTITY_INSERT BN_Fix_MoneyType ON
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (100, N'500000', N'اسکناس 500,000 ریالی', 500000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (110, N'100000', N'اسکناس 100,000 ریالی', 100000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (120, N'50000', N'اسکناس 50,000 ریالی', 50000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (130, N'20000', N'اسکناس 20,000 ریالی', 20000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (140, N'10000', N'اسکناس 10,000 ریالی', 10000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (150, N'5000', N'اسکناس 5,000 ریالی', 5000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (160, N'2000', N'اسکناس 2,000 ریالی', 2000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (170, N'1000', N'اسکناس 1,000 ریالی', 1000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (200, N'سایر', N'سکه و سایر', 1)
+SET IDENTITY_INSERT BN_Fix_MoneyType OFF
+GO
+
+SET IDENTITY_INSERT GN_Fix_SpecialAccounts ON
+INSERT INTO GN_Fix_SpecialAccounts (RowID, GN_Fix_Systems_ID, RowName, Caption) VALUES (1, 5, N'Welmevia_CommissionPayed', N'هزینه کارمزد پرداختی')
+INSERT INTO GN_Fix_SpecialAccounts (RowID, GN_Fix_Systems_ID, RowName, Caption) VALUES (2, 5, N'Welmevia_CommissionReceived', N'درآمد کارمزد دریافتی')
+SET IDENTITY_INSERT GN_Fix_SpecialAccounts OFF
+GO

@@ -1433,6 +1433,7 @@ GO
 
 CREATE TABLE GN_Education (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
     RowName nvarchar(400) NULL
 )
 GO

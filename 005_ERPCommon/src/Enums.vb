@@ -457,6 +457,7 @@ Public Module Enums
         AmalBank = 26
         BankTransactionType_Report_Limb_Deposit = 27
         BankTransactionType_Report_Limb_Withdrawal = 28
+        BN_Fix_AccountType1 = 9
         CofferForm = 4
         DarainDaryaftaniHayeOtherParts = 5
         Empty = 6
