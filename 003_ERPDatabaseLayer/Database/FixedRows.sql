@@ -1619,7 +1619,8 @@ GO
 -- 1, 3, 4; 1 and 4 are pages of the account's book types 1 and 2, BN_FrmNewAccountTransaction_2);
 -- the notes that a cash count lists (100-170 counted, 200 typed as a total,
 -- BN_FrmNewAccountTransactionSitvasion_Temp); the special accounts of banking, numbered as
--- AC_Fix_FreeType_Ref (the commissions that the transfer posting reads).
+-- AC_Fix_FreeType_Ref (the commissions that the transfer posting reads); where a loan request is
+-- referred (BN_FrmNewLoanRequestH).
 SET IDENTITY_INSERT BN_Fix_AccountType1 ON
 INSERT INTO BN_Fix_AccountType1 (RowID, RowName, Caption) VALUES (1, N'قرض الحسنه جاری', N'قرض الحسنه جاری')
 INSERT INTO BN_Fix_AccountType1 (RowID, RowName, Caption) VALUES (2, N'سپرده سرمایه گذاری', N'سپرده سرمایه گذاری')
@@ -1659,4 +1660,11 @@ SET IDENTITY_INSERT GN_Fix_SpecialAccounts ON
 INSERT INTO GN_Fix_SpecialAccounts (RowID, GN_Fix_Systems_ID, RowName, Caption) VALUES (1, 5, N'Welmevia_CommissionPayed', N'هزینه کارمزد پرداختی')
 INSERT INTO GN_Fix_SpecialAccounts (RowID, GN_Fix_Systems_ID, RowName, Caption) VALUES (2, 5, N'Welmevia_CommissionReceived', N'درآمد کارمزد دریافتی')
 SET IDENTITY_INSERT GN_Fix_SpecialAccounts OFF
+GO
+
+SET IDENTITY_INSERT BN_Fix_LoanRequestTo ON
+INSERT INTO BN_Fix_LoanRequestTo (RowID, Caption) VALUES (1, N'کمیته اعتبارات')
+INSERT INTO BN_Fix_LoanRequestTo (RowID, Caption) VALUES (2, N'مدیر عامل')
+INSERT INTO BN_Fix_LoanRequestTo (RowID, Caption) VALUES (3, N'هیئت مدیره')
+SET IDENTITY_INSERT BN_Fix_LoanRequestTo OFF
 GO

@@ -90,6 +90,88 @@ Public Class BankingJobTests
         Click(account.btnDo)
         Return Assert.Single(OpenForms(Of BN_FrmNewAccount_2)())
     End Function
+
+    ''' <summary>
+    ''' What the treasury and accounting modules give the cash postings: the user's default coffer
+    ''' (a treasury record and the user's setting), the posting accounts of the coffer (cash 5,
+    ''' cheques 6), of the account types (32) and of the commissions (33). Made through the layer
+    ''' once.
+    ''' </summary>
+    Private Shared Function Coffer() As Long
+        Dim id = F.Scalar("SELECT RowID FROM TR_Coffer WHERE RowName = N'Main coffer'")
+        If id IsNot Nothing Then Return CLng(id)
+        Dim uid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Main coffer", 1, 0, "", uid)))
+        Dim cofferID = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_Coffer", uid))
+        Dim user = PublicVariables.CurrentUserInfo_.RowID
+        Dim cofferAccount = TreeAccount("1101"), typeAccount = TreeAccount("2101"), cheques = TreeAccount("1103"), commissions = TreeAccount("6101")
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Security.SC_AppUserSettings(tr, cn).Insert_(user, Guid.NewGuid())))
+        Dim settingsID = CLng(F.Scalar("SELECT MAX(RowID) FROM SC_AppUserSettings"))
+        F.InTransaction(Sub(tr, cn)
+                            Assert.True(New ERP_DatabaseLayer.Security.SC_AppUserSettings(tr, cn).Update_(settingsID, cofferID))
+                            Dim postings As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn)
+                            Assert.True(postings.Insert_(cofferID, 5, cofferAccount))
+                            Assert.True(postings.Insert_(cofferID, 6, cheques))
+                            For Each commission In {1L, 2L}
+                                If postings.Get_RowID(33, commission) = -1 Then Assert.True(postings.Insert_(commission, 33, commissions))
+                            Next
+                            For Each type In {1L, 2L, 3L}
+                                If postings.Get_RowID(32, type) = -1 Then Assert.True(postings.Insert_(type, 32, typeAccount))
+                            Next
+                        End Sub)
+        Return cofferID
+    End Function
+
+    ''' <summary>
+    ''' On the transaction screens: the operation code, then the account number, a date of the
+    ''' financial year, the amount, the
+    ''' slip type and its serial; Save and close. Returns the transaction screen.
+    ''' </summary>
+    Private Shared Function Transaction(ByVal Code As String, ByVal AccountNo As String, ByVal Price As String, ByVal SlipType As Integer, ByVal Serial As String, Optional ByVal Dlg As Dialogs = Nothing, Optional ByVal MoreInfo As Action(Of Form) = Nothing) As BN_FrmNewAccountTransaction_2
+        Dim before = OpenForms(Of BN_FrmNewAccountTransaction_2)()
+        Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
+        codes.txtBN_Fix_AccountTransactionType_RowCode.Text = Code
+        Click(codes.btnDo)
+        Dim frm = Assert.Single(OpenForms(Of BN_FrmNewAccountTransaction_2)().Except(before))
+        frm.txtAccountNo.Text = AccountNo
+        frm.txtFDate.Text = "1404/06/15"
+        frm.txtPrice.Text = Price
+        frm.ucfBN_Fix_AccountTransactionType2.ID = SlipType
+        frm.txtDocSerial.Text = Serial
+        If MoreInfo IsNot Nothing Then
+            Dlg.Screens(If(Code = "11", GetType(BN_FrmNewAccountTransaction_POS_Temp), If(Code = "12", GetType(BN_FrmNewAccountTransaction_Draft_Temp), If(Code = "21", GetType(BN_FrmNewAccountTransaction_PayToBank_Temp), GetType(BN_FrmNewAccountTransaction_PayByChequePay_Temp))))) = MoreInfo
+            Click(frm.btnMoreInfo)
+        End If
+        Click(frm.btnSaveAndClose)
+        Return frm
+    End Function
+
+    ''' <summary>
+    ''' A bank account of the treasury with a POS and a cheque book of three pages, and its posting
+    ''' accounts (stock 1, payable documents 2); made through the layer once.
+    ''' </summary>
+    Private Shared Function BankAccount() As Long
+        Dim id = F.Scalar("SELECT RowID FROM TR_BankAccount WHERE RowCode = '77'")
+        If id IsNot Nothing Then Return CLng(id)
+        Dim stock = TreeAccount("1102"), payable = TreeAccount("2201")
+        Dim uid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Treasury.TR_BankAccount(tr, cn).Insert_("77", "Melli 77", 1, 0, "", uid)))
+        Dim bank = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("TR_BankAccount", uid))
+        F.InTransaction(Sub(tr, cn)
+                            Assert.True(New ERP_DatabaseLayer.Treasury.TR_BankAccountPOS(tr, cn).Insert_(bank, "POS 1", "", Guid.NewGuid().ToString()))
+                            Assert.True(New ERP_DatabaseLayer.Treasury.TR_ChequeBook(tr, cn).Insert_(bank, "Book 1", 5001, "", 3, "", Guid.NewGuid().ToString()))
+                            Dim postings As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn)
+                            Assert.True(postings.Insert_(bank, 1, stock))
+                            Assert.True(postings.Insert_(bank, 2, payable))
+                        End Sub)
+        Dim book = CLng(F.Scalar("SELECT MAX(RowID) FROM TR_ChequeBook"))
+        F.InTransaction(Sub(tr, cn)
+                            For serial = 5001 To 5003
+                                Assert.True(New ERP_DatabaseLayer.Treasury.TR_ChequeBookPage(tr, cn).Insert_(book, serial))
+                            Next
+                        End Sub)
+        Return bank
+    End Function
 #End Region
 
 #Region "Jobs"
@@ -98,11 +180,11 @@ Public Class BankingJobTests
         Using dlg As New Dialogs(Main)
             Dim list = Open(Of BN_FrmSelectFix_AccountType1)("BN_FrmSelectFix_AccountType1_Show")
             Assert.Equal(3, list.GridEX1.RowCount)
-            SelectRow(list.GridEX1, "RowID", 3L)
-            Assert.Equal("جاری", list.GridEX1.CurrentRow.Cells("Caption").Value)
-            Dim third = list.GridEX1.CurrentRow.RowIndex
+            SelectRow(list.GridEX1, "RowID", 2L)
+            Assert.Equal("سپرده سرمایه گذاری", list.GridEX1.CurrentRow.Cells("Caption").Value)
+            Dim second = list.GridEX1.CurrentRow.RowIndex
             SelectRow(list.GridEX1, "RowID", 1L)
-            list.GridEX1.SelectedItems.Add(third)
+            list.GridEX1.SelectedItems.Add(second)
 
             Dim typesShown = -1
             dlg.Screens(GetType(AC_FrmBatchUpdateAccountTree_ForOtherParts)) =
@@ -120,9 +202,8 @@ Public Class BankingJobTests
             AssertNoErrors()
             Assert.Equal(1, typesShown)
             Assert.Equal({"توجه: تعداد 2 رکورد با موفقیت بروزرسانی گردید "}, dlg.Shown)
-            Dim saved = F.Rows("SELECT OtherParts_RowID, AC_AccountTree_ID FROM AC_AccountTree_ForOtherParts WHERE AC_Fix_AutoDocAccountType_ID = 32 ORDER BY OtherParts_RowID")
-            Assert.Equal({1L, 3L}, saved.Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray())
-            Assert.All(saved.Rows.Cast(Of DataRow)(), Sub(r) Assert.Equal(TreeAccount("5101"), CLng(r(1))))
+            Dim saved = F.Rows("SELECT OtherParts_RowID FROM AC_AccountTree_ForOtherParts WHERE AC_Fix_AutoDocAccountType_ID = 32 AND AC_AccountTree_ID = " & TreeAccount("5101") & " ORDER BY OtherParts_RowID")
+            Assert.Equal({1L, 2L}, saved.Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray())
             list.Close()
         End Using
     End Sub
@@ -192,6 +273,121 @@ Public Class BankingJobTests
             Assert.True(view.IsDisposed)
             Assert.Equal("Reza Amini Rad", F.Scalar("SELECT RowName FROM GN_Person WHERE RowID = " & CLng(person(0))))
             Assert.Equal(account("AccountNo").ToString() & " جاری-Reza Amini Rad", F.Scalar("SELECT F.RowName FROM BN_Account A JOIN AC_AccountFloat F ON F.RowID = A.AC_AccountFloat_ID WHERE A.RowID = " & CLng(account("RowID"))))
+        End Using
+    End Sub
+    <Fact>
+    Public Sub CustomerAccounts_AJointAccountOfTwoCustomersIsAdded_AndEdited()
+        Using dlg As New Dialogs(Main)
+            NewCustomer("0033333333", "Maryam", "Sadeghi").Close()
+            NewCustomer("0044444444", "Hamid", "Sadeghi").Close()
+            Dim hamid = CLng(F.Scalar("SELECT C.RowID FROM BN_Customer C JOIN GN_Person P ON P.RowID = C.GN_Person_ID WHERE P.NationalNumber = '0044444444'"))
+
+            ' The customer's screen, then Continue: his accounts; New adds another for him.
+            Dim search = Open(Of BN_FrmNewCustomer_1)("BN_FrmNewCustomer_1_Show")
+            search.txtNationalNumber.Text = "0033333333"
+            Click(search.btnDo)
+            Click(Assert.Single(OpenForms(Of BN_FrmNewCustomer_2)()).btnDo)
+            Dim accounts = Assert.Single(OpenForms(Of BN_FrmCustomerAccounts)())
+            Assert.Equal(1, accounts.GridEX1.RowCount)
+            Assert.Equal("Maryam Sadeghi", accounts.txtRowName.Text)
+            Click(accounts.btnNew)
+            Dim frm = Assert.Single(OpenForms(Of BN_FrmNewAccount_1)())
+            frm.ucfBN_Fix_AccountType1.ID = 1
+            frm.ucfBN_Fix_AccountType2.ID = 3
+            frm.ucfBN_Fix_AccountPaymentType.ID = 2
+            frm.txtFirstSerial.Text = "2001"
+            frm.txtCountPage.Text = "5"
+            ' A joint account needs two owners: refused with one, saved with the second picked.
+            Click(frm.btnDo)
+            Assert.Equal({"خطا: حساب اشتراکی حداقل باید دو صاحب حساب داشته باشد"}, dlg.Shown)
+            dlg.Shown.Clear()
+            Click(frm.btnAdd)
+            frm.GridEX1.MoveTo(1)
+            dlg.Screens(GetType(BN_FrmReturnCustomer)) = Sub(s)
+                                                             Dim sel = CType(s, BN_FrmReturnCustomer)
+                                                             SelectRow(sel.GridEX1, "BN_Customer_ID", hamid)
+                                                             sel.btnSelect.PerformClick()
+                                                         End Sub
+            ClickCell(frm.GridEX1, "btnBN_Customer_ID")
+            Assert.Equal("Hamid Sadeghi", frm.GridEX1.GetRow(1).Cells("GN_Person_ID_N").Value)
+            Dim accountNo = frm.txtAccountNo.Text
+            Click(frm.btnDo)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim shown = Assert.Single(OpenForms(Of BN_FrmNewAccount_2)())
+            Assert.Equal(2, shown.GridEX1.RowCount)
+            Dim id = CLng(F.Scalar("SELECT RowID FROM BN_Account WHERE AccountNo = '" & accountNo & "'"))
+            Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_AccountOwner WHERE BN_Account_ID = " & id)))
+            Assert.Equal(accountNo & " قرض الحسنه جاری-Maryam Sadeghi-Hamid Sadeghi", F.Scalar("SELECT F.RowName FROM BN_Account A JOIN AC_AccountFloat F ON F.RowID = A.AC_AccountFloat_ID WHERE A.RowID = " & id))
+            shown.Close()
+
+            ' Edit from his accounts: the payment type changes.
+            search = Open(Of BN_FrmNewCustomer_1)("BN_FrmNewCustomer_1_Show")
+            search.txtNationalNumber.Text = "0044444444"
+            Click(search.btnDo)
+            Click(Assert.Single(OpenForms(Of BN_FrmNewCustomer_2)()).btnDo)
+            accounts = Assert.Single(OpenForms(Of BN_FrmCustomerAccounts)())
+            Assert.Equal(2, accounts.GridEX1.RowCount)
+            SelectRow(accounts.GridEX1, "BN_Account_ID", id)
+            Click(accounts.btnEdit)
+            frm = Assert.Single(OpenForms(Of BN_FrmNewAccount_1)())
+            Assert.Equal(accountNo, frm.txtAccountNo.Text)
+            Assert.Equal(2, frm.GridEX1.RowCount)
+            frm.ucfBN_Fix_AccountPaymentType.ID = 3
+            Click(frm.btnDo)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(3L, CLng(F.Scalar("SELECT BN_Fix_AccountPaymentType_ID FROM BN_Account WHERE RowID = " & id)))
+            Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_AccountOwner WHERE BN_Account_ID = " & id)))
+            Assert.Single(OpenForms(Of BN_FrmNewAccount_2)()).Close()
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("", "خطا: کد ملی را وارد کنید")>
+    <InlineData("12345", "خطا: کد ملی صحیح نیست")>
+    <InlineData("00123456ab", "خطا: کد ملی صحیح نیست")>
+    Public Sub NewCustomer_RefusesAMissingOrMalformedNationalNumber(ByVal NationalNumber As String, ByVal Message As String)
+        Using dlg As New Dialogs(Main)
+            Dim search = Open(Of BN_FrmNewCustomer_1)("BN_FrmNewCustomer_1_Show")
+            search.txtNationalNumber.Text = NationalNumber
+            Click(search.btnDo)
+            Assert.Equal({Message}, dlg.Shown)
+            Assert.Empty(OpenForms(Of BN_FrmNewCustomer_2)())
+            search.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CashDepositAndWithdrawal_KeepTheBalance_PostTheirDocuments_AndAnOverdraftIsRefused()
+        Dim cofferID = Coffer()
+        Using dlg As New Dialogs(Main)
+            Dim shown = NewCustomer("0055555555", "Sara", "Karimi")
+            Dim accountNo = shown.txtAccountNo.Text
+            shown.Close()
+            Transaction("10", accountNo, "5000000", 2, "1")
+            Dim withdrawal = Transaction("20", accountNo, "1200000", 3, "2")
+            Assert.Equal({"توجه: عملیات با موفقیت انجام شد", "توجه: عملیات با موفقیت انجام شد"}, dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal("5,000,000", withdrawal.txtRemainedPrice_Old.Text)
+            Assert.Equal("3,800,000", withdrawal.txtRemainedPrice_New.Text)
+            dlg.Shown.Clear()
+            Dim overdraft = Transaction("20", accountNo, "9000000", 3, "3")
+            Assert.Equal({"خطا: با انجام این ثبت موجودی حساب منفی می گردد" & vbCrLf & "ادامه عملیات ممکن نیست"}, dlg.Shown)
+            Assert.Equal("-5,200,000", overdraft.txtRemainedPrice_New.Text)
+            overdraft.Close()
+
+            Dim account = CLng(F.Scalar("SELECT RowID FROM BN_Account WHERE AccountNo = '" & accountNo & "'"))
+            Dim rows = F.Rows("SELECT RowID, InPrice, OutPrice, RemainedPrice FROM BN_AccountTransaction WHERE BN_Account_ID = " & account & " ORDER BY RowID")
+            Assert.Equal({"5000000,0,5000000", "0,1200000,3800000"}, rows.Rows.Cast(Of DataRow)().Select(Function(r) CDec(r(1)).ToString("0") & "," & CDec(r(2)).ToString("0") & "," & CDec(r(3)).ToString("0")).ToArray())
+            Assert.Equal(CLng(rows.Rows(1)(0)), CLng(F.Scalar("SELECT BN_AccountTransaction_ID_Last FROM BN_Account WHERE RowID = " & account)))
+            Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_Cash WHERE TR_Coffer_ID = " & cofferID & " AND BN_AccountTransaction_ID IN (" & rows.Rows(0)(0).ToString() & "," & rows.Rows(1)(0).ToString() & ")")))
+            ' The deposit: the coffer takes 5,000,000 in the first column, the account type's
+            ' account with the account's float the same in the second; the withdrawal the reverse.
+            Dim lines = F.Rows("SELECT D.AutoDocID, T.RowCode, D.AC_AccountFloat_ID, D.BedTot, D.BesTot FROM AC_DocD D JOIN AC_AccountTree T ON T.RowID = D.AC_AccountTree_ID WHERE D.AutoDocID IN (" & rows.Rows(0)(0).ToString() & "," & rows.Rows(1)(0).ToString() & ") ORDER BY D.RowID")
+            Dim float = CLng(F.Scalar("SELECT AC_AccountFloat_ID FROM BN_Account WHERE RowID = " & account))
+            Assert.Equal({"1101 - 5000000 0", "2101 " & float & " 0 5000000", "2101 " & float & " 1200000 0", "1101 - 0 1200000"},
+                         lines.Rows.Cast(Of DataRow)().Select(Function(r) r(1).ToString() & " " & If(IsDBNull(r(2)), "-", r(2).ToString()) & " " & CDec(r(3)).ToString("0") & " " & CDec(r(4)).ToString("0")).ToArray())
         End Using
     End Sub
 #End Region
