@@ -1109,7 +1109,7 @@ Public Module Enums
 
     Public Enum PayToBankAccountOrCoffer
         banking = 1
-        coffer = 2
+        coffer = 0
     End Enum
 
     Public Enum SL_Fix_PercentOrPrice

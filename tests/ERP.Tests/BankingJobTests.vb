@@ -390,5 +390,99 @@ Public Class BankingJobTests
                          lines.Rows.Cast(Of DataRow)().Select(Function(r) r(1).ToString() & " " & If(IsDBNull(r(2)), "-", r(2).ToString()) & " " & CDec(r(3)).ToString("0") & " " & CDec(r(4)).ToString("0")).ToArray())
         End Using
     End Sub
+    <Fact>
+    Public Sub PosDraftChequeAndTransfer_AreSavedWithTheirTreasuryRecords_AndTheConfirmedTransferPostsItsCommissions()
+        Coffer()
+        Dim bank = BankAccount()
+        Using dlg As New Dialogs(Main)
+            Dim shown = NewCustomer("0066666666", "Ali", "Moradi")
+            Dim accountNo = shown.txtAccountNo.Text
+            shown.Close()
+            Transaction("11", accountNo, "300000", 2, "11", dlg, Sub(s)
+                                                                    Dim pos = CType(s, BN_FrmNewAccountTransaction_POS_Temp)
+                                                                    pos.ucfTR_BankAccountPOS.ID = CDbl(F.Scalar("SELECT MAX(RowID) FROM TR_BankAccountPOS"))
+                                                                    pos.txtPOS_Bank.Text = "Mellat"
+                                                                    pos.txtPOS_CardNo.Text = "6104-3377"
+                                                                    pos.txtPOS_AccountOwnerName.Text = "Ali Moradi"
+                                                                    pos.btnSaveHeader.PerformClick()
+                                                                End Sub)
+            Transaction("12", accountNo, "700000", 2, "12", dlg, Sub(s)
+                                                                    Dim draft = CType(s, BN_FrmNewAccountTransaction_Draft_Temp)
+                                                                    draft.ucfTR_BankAccount.ID = bank
+                                                                    draft.maskDraftFDate.Text = "1404/06/14"
+                                                                    draft.txtDraftNo.Text = "D-9"
+                                                                    draft.txtDraftBank.Text = "Sepah"
+                                                                    draft.txtDraftBranch.Text = "Central"
+                                                                    draft.txtDraftPersonName.Text = "Hasan"
+                                                                    draft.btnSaveHeader.PerformClick()
+                                                                End Sub)
+            Transaction("22", accountNo, "100000", 3, "13", dlg, Sub(s)
+                                                                    Dim cheque = CType(s, BN_FrmNewAccountTransaction_PayByChequePay_Temp)
+                                                                    cheque.ucfTR_BankAccount.ID = bank
+                                                                    cheque.ucfTR_ChequeBook.ID = CDbl(F.Scalar("SELECT MAX(RowID) FROM TR_ChequeBook"))
+                                                                    cheque.cboTR_ChequeBookPage_ID.SelectedIndex = 0
+                                                                    cheque.maskFDate2.Text = "1404/07/01"
+                                                                    cheque.btnSaveHeader.PerformClick()
+                                                                End Sub)
+            Dim transfer = Transaction("21", accountNo, "200000", 3, "14", dlg, Sub(s)
+                                                                                   Dim payTo = CType(s, BN_FrmNewAccountTransaction_PayToBank_Temp)
+                                                                                   payTo.txtPayToBank.Text = "Saderat"
+                                                                                   payTo.txtPayToBranch.Text = "North"
+                                                                                   payTo.txtPayToAccountNo.Text = "998877"
+                                                                                   payTo.txtPayToPersonName.Text = "Mina"
+                                                                                   payTo.btnSaveHeader.PerformClick()
+                                                                               End Sub)
+            Assert.Equal(4, dlg.Shown.Count)
+            Assert.All(dlg.Shown, Sub(m) Assert.Equal("توجه: عملیات با موفقیت انجام شد", m))
+            Assert.Empty(dlg.Screens)
+            AssertNoErrors()
+            Assert.Equal("900,000", transfer.txtRemainedPrice_Old.Text)
+            Assert.Equal("700,000", transfer.txtRemainedPrice_New.Text)
+
+            Dim account = CLng(F.Scalar("SELECT RowID FROM BN_Account WHERE AccountNo = '" & accountNo & "'"))
+            Dim ids = F.Rows("SELECT RowID FROM BN_AccountTransaction WHERE BN_Account_ID = " & account & " ORDER BY RowID").Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray()
+            Assert.Equal(4, ids.Length)
+            Assert.Equal("Mellat", F.Scalar("SELECT CardBankName FROM TR_POSTransaction WHERE BN_AccountTransaction_ID = " & ids(0)))
+            Assert.Equal("D-9", F.Scalar("SELECT Serial FROM TR_Draft WHERE BN_AccountTransaction_ID = " & ids(1)))
+            Assert.Equal(5001D, CDec(F.Scalar("SELECT P.Serial FROM BN_AccountTransaction T JOIN TR_ChequePayD D ON D.RowID = T.TR_ChequePayD_ID JOIN TR_ChequePayH H ON H.RowID = D.TR_ChequePayH_ID JOIN TR_ChequeBookPage P ON P.RowID = H.TR_ChequeBookPage_ID WHERE T.RowID = " & ids(2))))
+            ' Each posting balances: POS, draft and cheque have their two lines, the transfer none
+            ' until it is confirmed.
+            For Each posting In ids.Take(3)
+                Dim sums = F.Rows("SELECT COUNT(*), SUM(BedTot), SUM(BesTot) FROM AC_DocD WHERE AutoDocID = " & posting & " AND AC_Fix_AutoDoc_ID BETWEEN 34 AND 40").Rows(0)
+                Assert.Equal(2L, CLng(sums(0)))
+                Assert.Equal(CDec(sums(1)), CDec(sums(2)))
+            Next
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM AC_DocD WHERE AutoDocID = " & ids(3) & " AND AC_Fix_AutoDoc_ID = 40")))
+
+            ' Code 40 lists the unconfirmed transfers; the transfer is confirmed paid from the
+            ' coffer, with a commission taken from the account and one paid to the bank in cash.
+            Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
+            codes.txtBN_Fix_AccountTransactionType_RowCode.Text = "40"
+            Click(codes.btnDo)
+            Dim transfers = Assert.Single(OpenForms(Of BN_FrmNewAccountTransaction_3)())
+            SelectRow(transfers.GridEX1, "RowID", ids(3))
+            Click(transfers.btnEdit)
+            Dim confirm = Assert.Single(OpenForms(Of BN_FrmEditAccountTransaction_1)())
+            Assert.Equal("998877", confirm.txtPayToAccountNo.Text)
+            confirm.optFromCoffer.Checked = True
+            confirm.maskPayToFDate.Text = "1404/06/16"
+            confirm.txtPayToNo.Text = "H-55"
+            confirm.txtPayToWage1.Text = "10000"
+            confirm.cboPayToWage1Type.SelectedIndex = 1
+            confirm.txtPayToWage2.Text = "5000"
+            confirm.cboPayToWage2Type.SelectedIndex = 0
+            Click(confirm.btnSaveAndClose)
+            Assert.Equal(4, dlg.Shown.Count)
+            AssertNoErrors()
+            Assert.True(confirm.IsDisposed)
+            Assert.Equal("1404/06/16", F.Scalar("SELECT PayToFDate FROM BN_AccountTransaction WHERE RowID = " & ids(3)))
+            Assert.False(transfers.GridEX1.Find(transfers.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, ids(3), -1, 1))
+            ' The commission from the account is a withdrawal of its own: the balance falls by it.
+            Assert.Equal(690000D, CDec(F.Scalar("SELECT T.RemainedPrice FROM BN_Account A JOIN BN_AccountTransaction T ON T.RowID = A.BN_AccountTransaction_ID_Last WHERE A.RowID = " & account)))
+            Dim posted = F.Rows("SELECT COUNT(*), SUM(BedTot), SUM(BesTot) FROM AC_DocD WHERE AutoDocID = " & ids(3) & " AND AC_Fix_AutoDoc_ID = 40").Rows(0)
+            Assert.Equal({8D, 225000D, 225000D}, {CDec(posted(0)), CDec(posted(1)), CDec(posted(2))})
+            transfers.Close()
+        End Using
+    End Sub
 #End Region
 End Class
