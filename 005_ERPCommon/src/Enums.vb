@@ -457,6 +457,7 @@ Public Module Enums
         AmalBank = 26
         BankTransactionType_Report_Limb_Deposit = 27
         BankTransactionType_Report_Limb_Withdrawal = 28
+        BN_Fix_AccountType1 = 9
         CofferForm = 4
         DarainDaryaftaniHayeOtherParts = 5
         Empty = 6
@@ -1108,7 +1109,7 @@ Public Module Enums
 
     Public Enum PayToBankAccountOrCoffer
         banking = 1
-        coffer = 2
+        coffer = 0
     End Enum
 
     Public Enum SL_Fix_PercentOrPrice
