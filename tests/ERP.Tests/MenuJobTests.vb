@@ -50,8 +50,7 @@ Public Class MenuJobTests
     End Sub
 
     ''' <summary>Codes whose screen fails now: runtime faults, each mended by the job's own work.</summary>
-    Private Shared ReadOnly KnownFaults As Long() = {102100105, 102100106, 102101100101, 102101101101, 102101102101, 102101103101,
-                                                     102101104101, 102101105101, 102101110101, 102101110103, 102101111101, 102101112101}
+    Private Shared ReadOnly KnownFaults As Long() = {102100105, 102100106, 102101100101, 102101101101}
 
     ''' <summary>The codes of Do_Functions that open a screen, read from its source (four Cases are empty).</summary>
     Public Shared Iterator Function MenuCodes() As IEnumerable(Of Object())
