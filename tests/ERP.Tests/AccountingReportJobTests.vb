@@ -377,7 +377,7 @@ Public Class AccountingReportJobTests
         Dim before = Application.OpenForms.Cast(Of Form)().ToList()
         ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(Code)
         Application.DoEvents()
-        Dim frm = Application.OpenForms.Cast(Of Form)().Except(before).Single()
+        Dim frm = Application.OpenForms.Cast(Of Form)().Except(before).Single(Function(f) f.Name.StartsWith("AC_FrmReport"))
         If Box = "txtCode" Then Find(Of Control)(frm, Box).Text = Container Else Pick(Find(Of Control)(frm, Box), Container)
         Search(frm)
         Try
