@@ -9,14 +9,19 @@ Imports F = ERP.Tests.DatabaseFixture
 Public Class AccountingJobTests
     Implements IClassFixture(Of MainWindowFixture)
 
-    Private ReadOnly Main As GN_FrmMainERP
     Private ReadOnly Errors As List(Of Exception)
 
     Public Sub New(ByVal Fixture As MainWindowFixture)
-        Main = Fixture.Main
         Errors = Fixture.Errors
         Errors.Clear()
     End Sub
+
+    ''' <summary>The main window that is up now (the accountant's test brings up a new one).</summary>
+    Private Shared ReadOnly Property Main As GN_FrmMainERP
+        Get
+            Return Forms.GN_FrmMainERP
+        End Get
+    End Property
 
     Private Sub AssertNoErrors()
         Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
@@ -32,14 +37,18 @@ Public Class AccountingJobTests
 
     ''' <summary>Clicks Click, which shows a T with ShowDialog, fills it with Fill and closes it if Fill leaves it open.</summary>
     Private Shared Sub Modal(Of T As Form)(ByVal Dlg As Dialogs, ByVal Click As Action, ByVal Fill As Action(Of T))
-        Dlg.Screens(GetType(T)) = Sub(f)
-                                      Fill(CType(f, T))
-                                      Application.DoEvents()
-                                      If Not f.IsDisposed AndAlso f.Visible Then f.Close()
-                                  End Sub
+        Modal(Dlg, GetType(T), Click, Sub(f) Fill(CType(f, T)))
+    End Sub
+
+    Private Shared Sub Modal(ByVal Dlg As Dialogs, ByVal Type As Type, ByVal Click As Action, ByVal Fill As Action(Of Form))
+        Dlg.Screens(Type) = Sub(f)
+                                Fill(f)
+                                Application.DoEvents()
+                                If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                            End Sub
         Click()
         Application.DoEvents()
-        Assert.False(Dlg.Screens.ContainsKey(GetType(T)), GetType(T).Name & " was not shown")
+        Assert.False(Dlg.Screens.ContainsKey(Type), Type.Name & " was not shown")
     End Sub
 
     ''' <summary>An account group typed into the group list's entry screen (menu 101100100).</summary>
@@ -265,5 +274,201 @@ Public Class AccountingJobTests
                          lines.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & " " & CLng(r(1)) & " " & CLng(r(2)) & " " & CStr(r(3))).ToArray())
         End Using
         AssertNoErrors()
+    End Sub
+
+    ''' <summary>A document of balanced articles (account, debit, credit) typed into the new-document screen; returns its RowID.</summary>
+    Private Function NewDoc(ByVal FDate As String, ByVal Desc As String, ByVal ParamArray Lines As Object()()) As Long
+        Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+        doc.UcFarsiDate1.Value = FDate
+        doc.txtRowDesc.Text = Desc
+        For Each l In Lines
+            Article(doc, CLng(l(0)), CDec(l(1)), CDec(l(2)), Desc)
+        Next
+        doc.btnSaveAndClose.PerformClick()
+        Application.DoEvents()
+        Return IdOf("AC_DocH", "RowDesc = N'" & Desc & "'")
+    End Function
+
+    ''' <summary>The documents list (menu 101101101) showing the documents of Aban 1404.</summary>
+    Private Shared Function DocList() As AC_FrmSelectDocH
+        Dim list = OpenMenu(Of AC_FrmSelectDocH)(101101101)
+        list.optFDate.Checked = True
+        list.UcFarsiDate1.Value = "1404/08/01"
+        list.UcFarsiDate2.Value = "1404/08/30"
+        list.Fill_Grid()
+        Return list
+    End Function
+
+    ''' <summary>The tab names and row counts of the report preview that Click opens.</summary>
+    Private Shared Function Printed(ByVal Dlg As Dialogs, ByVal Click As Action) As String()
+        Dim tabs As String() = Nothing
+        Dim preview = GetType(FastReport.Report).Assembly.GetType("FastReport.PreviewForm")
+        Modal(Dlg, preview, Click, Sub(f) tabs = f.Controls.OfType(Of TabControl)().Single().TabPages.Cast(Of TabPage)() _
+                                                 .Select(Function(t) t.Text & " " & t.Controls.OfType(Of DataGridView)().Single().RowCount).ToArray())
+        Return tabs
+    End Function
+
+    <Fact>
+    Public Sub DocumentList_FindsByDate_ViewsByAccounts_Edits_Prints_Merges_AndDeletes()
+        Using dlg As New Dialogs(Main)
+            Dim bank = NewAccount(dlg, "6", "61", "01", "001")
+            Dim sales = NewAccount(dlg, "7", "71", "01", "001")
+            Dim sold = NewDoc("1404/08/05", "Sales of Aban", New Object() {bank, 300000D, 0D}, New Object() {sales, 0D, 300000D})
+            Dim bought = NewDoc("1404/08/06", "Purchase of Aban", New Object() {sales, 120000D, 0D}, New Object() {bank, 0D, 120000D})
+            dlg.Shown.Clear()
+
+            Dim list = DocList()
+            Assert.Equal(2, list.GridEX1.RowCount)
+            SelectRow(list.GridEX1, "RowID", sold)
+            Assert.Equal({300000D, 300000D}, {CDec(list.GridEX1.CurrentRow.Cells("Sum_BedTot").Value), CDec(list.GridEX1.CurrentRow.Cells("Sum_BesTot").Value)})
+
+            Dim kol = OpenedBy(Of AC_FrmViewDocH_AccountsKol)(list.btnViewDocH_AccountKol)
+            Assert.Equal(2, kol.GridEX1.RowCount)
+            kol.Close()
+            Dim last = OpenedBy(Of AC_FrmViewDocH_AccountsLastLevel)(list.btnViewDocH_LastLevel)
+            Assert.Equal(2, last.GridEX1.RowCount)
+            last.Close()
+
+            ' Edit: the description changes and two articles are added.
+            Dim doc = OpenedBy(Of AC_FrmNewDocH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal(2, doc.GridEX1.RowCount)
+            doc.txtRowDesc.Text = "Sales of Aban, edited"
+            Article(doc, bank, 50000D, 0D, "extra")
+            Article(doc, sales, 0D, 50000D, "extra")
+            doc.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal("Sales of Aban, edited", CStr(F.Scalar("SELECT RowDesc FROM AC_DocH WHERE RowID = " & sold)))
+            Assert.Equal(350000L, CLng(F.Scalar("SELECT SUM(BedTot) FROM AC_DocD WHERE AC_DocH_ID = " & sold)))
+
+            Assert.Equal({"سند 1", "آرتیکلهای سند 4"}, Printed(dlg, Sub() list.btnPrint.RaiseClick()))
+
+            ' Merge: one document is refused, both go into the first.
+            list.Fill_Grid()
+            SelectRow(list.GridEX1, "RowID", sold)
+            list.btnMergeDocH.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"خطا: جهت یکی کردن اسناد حداقل دو سند باید انتخاب شده باشد"}, dlg.Shown)
+            dlg.Shown.Clear()
+            list.btnSelectAll.RaiseClick()
+            Modal(Of AC_FrmMergeDocH)(dlg, Sub() list.btnMergeDocH.RaiseClick(),
+                                       Sub(m)
+                                           m.cboTarget.SelectedValue = sold
+                                           m.btnMerge.PerformClick()
+                                       End Sub)
+            Assert.Equal({"یکی کردن اسناد: آیا اسناد انتخاب شده در سند مقصد یکی شوند"}, dlg.Shown)
+            Assert.Equal(0L, Count("AC_DocH", "RowID = " & bought))
+            Assert.Equal(6L, Count("AC_DocD", "AC_DocH_ID = " & sold))
+            Assert.Equal(1, list.GridEX1.RowCount)
+
+            dlg.Shown.Clear()
+            SelectRow(list.GridEX1, "RowID", sold)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal(0L, Count("AC_DocH", "RowID = " & sold))
+            Assert.Equal(0L, Count("AC_DocD", "AC_DocH_ID = " & sold))
+            Assert.Equal(0, list.GridEX1.RowCount)
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>The program's start again as the given user, with company 1 and the current financial year.</summary>
+    Private Shared Sub StartAs(ByVal User As String, ByVal Password As String)
+        Dim year = PublicVariables.CurrentFinancialYearInfo_.RowID
+        DisposeMainWindow()
+        Using dlg As New Dialogs()
+            LogIn(User, Password)
+            Dim sel = Forms.GN_FrmCompanySelect
+            SelectRow(sel.GridEX1, "RowID", 1L)
+            SelectRow(sel.GridEX2, "RowID", year)
+            sel.btnLogin.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AcceptanceLevel_GivenToAnAccountant_WhoAcceptsADocumentOnce_AndTakesTheAcceptanceBack()
+        Dim lent As Long
+        Using dlg As New Dialogs(Main)
+            Dim bank = NewAccount(dlg, "8", "81", "01", "001")
+            Dim loan = NewAccount(dlg, "9", "91", "01", "001")
+            lent = NewDoc("1404/08/10", "Loan of Aban", New Object() {bank, 900000D, 0D}, New Object() {loan, 0D, 900000D})
+            dlg.Shown.Clear()
+
+            ' An acceptance level (menu 101100109): the screen proposes the next number; a level
+            ' without a name is refused.
+            Dim levels = OpenMenu(Of AC_FrmSelectAcceptDocLevel)(101100109)
+            Dim level = OpenedBy(Of AC_FrmNewAcceptDocLevel)(levels.UcGridToolBar1.btnNew)
+            Assert.Equal("1", level.txtAcceptLevel.Text)
+            level.btnSaveAndClose.PerformClick()
+            Assert.Equal({"خطا: نام سطح تایید را وارد کنید"}, dlg.Shown)
+            level.txtRowName.Text = "Chief accountant"
+            level.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Equal(1, levels.GridEX1.RowCount)
+            Assert.Equal(1L, Count("AC_AcceptDocLevel", "RowName = N'Chief accountant' AND AcceptLevel = 1"))
+            levels.Close()
+
+            ' A user, given the level through the user list.
+            Dim users = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
+            users.UcGridToolBar1.btnNew.RaiseClick()
+            Application.DoEvents()
+            Dim user = Assert.Single(OpenForms(Of SC_FrmNewUserInfo)())
+            user.txtRowName.Text = "Parisa Ahmadi"
+            user.txtUserLoginName.Text = "parisa"
+            user.txtUserLoginPassword.Text = "pw"
+            user.txtUserLoginPasswordRepeat.Text = "pw"
+            user.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            SelectRow(users.GridEX1, "UserLoginName", "parisa")
+            Dim grant = OpenedBy(Of SC_FrmSelectUserInfo_AC_AcceptDocLevel)(users.btnSC_UserInfo_AC_AcceptDocLevel)
+            SelectRow(grant.GridEX1, "RowName", "Chief accountant")
+            grant.btnAdd.PerformClick()
+            Assert.Equal(1, grant.GridEX2.RowCount)
+            grant.Close()
+            users.Close()
+        End Using
+
+        StartAs("parisa", "pw")
+        Try
+            Using dlg As New Dialogs(Forms.GN_FrmMainERP)
+                Dim list = DocList()
+                SelectRow(list.GridEX1, "RowID", lent)
+                Dim accept = OpenedBy(Of AC_FrmNewAcceptDocH)(list.btnAC_AcceptDocH_1)
+                Assert.Equal("Chief accountant", accept.txtAC_AcceptDocLevel_N.Text)
+                accept.btnSave.PerformClick()
+                Application.DoEvents()
+                Assert.Empty(dlg.Shown)
+                Dim accepted = CLng(F.Scalar("SELECT RowID FROM AC_AcceptDocH WHERE AC_DocH_ID = " & lent))
+                Assert.Equal(accepted, CLng(F.Scalar("SELECT AC_AcceptDocHRowID_Last FROM AC_DocH WHERE RowID = " & lent)))
+                Assert.Equal(1, accept.GridEX1.RowCount)
+
+                ' Accepted at the last level, it has no level left to be accepted at.
+                accept.btnSave.PerformClick()
+                Application.DoEvents()
+                Assert.Equal({"خطا: سطح تایید مشخص نیست"}, dlg.Shown)
+                Assert.Equal(1L, Count("AC_AcceptDocH", "AC_DocH_ID = " & lent))
+                accept.Close()
+                list.Fill_Grid()
+                SelectRow(list.GridEX1, "RowID", lent)
+                Assert.Equal("Chief accountant", CStr(list.GridEX1.CurrentRow.Cells("AC_AcceptDocLevel_ID_N").Value))
+
+                dlg.Shown.Clear()
+                Dim undo = OpenedBy(Of AC_FrmNewAcceptDocH_Delete)(list.btnAC_AcceptDocH_2)
+                Assert.Equal(1, undo.GridEX1.RowCount)
+                undo.btnSave.PerformClick()
+                Application.DoEvents()
+                Assert.Empty(dlg.Shown)
+                Assert.Equal(0L, Count("AC_AcceptDocH", "AC_DocH_ID = " & lent))
+                Assert.Equal(0, undo.GridEX1.RowCount)
+                undo.Close()
+                list.Close()
+            End Using
+            AssertNoErrors()
+        Finally
+            StartAs("admin", "admin")
+        End Try
     End Sub
 End Class
