@@ -471,4 +471,100 @@ Public Class AccountingJobTests
             StartAs("admin", "admin")
         End Try
     End Sub
+
+    ''' <summary>Types a code and a name into the modal expense-centre screen of the list's New button.</summary>
+    Private Shared Sub NewCentre(ByVal Dlg As Dialogs, ByVal List As AC_FrmSelectExpenseCenter, ByVal Code As String, ByVal Name As String)
+        Modal(Of AC_FrmNewExpenseCenter)(Dlg, Sub() List.UcGridToolBar1.btnNew.RaiseClick(),
+                                          Sub(f)
+                                              f.txtRowCode.Text = Code
+                                              f.txtRowName.Text = Name
+                                              f.btnSaveAndClose.PerformClick()
+                                          End Sub)
+    End Sub
+
+    ''' <summary>The paths of the tree's nodes below its root (names joined by /), sorted: the code orders no siblings.</summary>
+    Private Shared Function TreePaths(ByVal Tree As TreeView) As String()
+        Dim paths As New List(Of String)
+        Dim walk As Action(Of TreeNodeCollection, String) = Sub(nodes, prefix)
+                                                                  For Each n As TreeNode In nodes
+                                                                      paths.Add(prefix & n.Text)
+                                                                      walk(n.Nodes, prefix & n.Text & "/")
+                                                                  Next
+                                                              End Sub
+        walk(Tree.Nodes(0).Nodes, "")
+        paths.Sort(StringComparer.Ordinal)
+        Return paths.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ExpenseCentres_TypedInByLevel_ACentreIsCopiedWithItsSubCentres_AndTheTreeShowsThem()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of AC_FrmSelectExpenseCenter)(101100103)
+            NewCentre(dlg, list, "10", "Production")
+            NewCentre(dlg, list, "20", "Services")
+            NewCentre(dlg, list, "", "No code")
+            Assert.Equal({"خطا: کد مرکز هزینه را وارد کنید"}, dlg.Shown)
+            Assert.Equal(2, list.GridEX1.RowCount)
+
+            SelectRow(list.GridEX1, "RowCode", "10")
+            ClickCell(list.GridEX1, "btnViewDetails2")
+            NewCentre(dlg, list, "01", "Cutting")
+            SelectRow(list.GridEX1, "RowCode", "01")
+            ClickCell(list.GridEX1, "btnViewDetails2")
+            NewCentre(dlg, list, "001", "Blades")
+            Assert.Equal("Production-Cutting-Blades", CStr(F.Scalar("SELECT FullRowName FROM AC_ExpenseCenter WHERE RowName = N'Blades'")))
+
+            ' Cutting, with its sub-centre, is copied under Services.
+            list.btnDrillBack.RaiseClick()
+            SelectRow(list.GridEX1, "RowCode", "01")
+            list.btnCopy.RaiseClick()
+            list.btnDrillBack.RaiseClick()
+            SelectRow(list.GridEX1, "RowCode", "20")
+            ClickCell(list.GridEX1, "btnViewDetails2")
+            list.btnPaste.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal(1, list.GridEX1.RowCount)
+            Assert.Equal(1L, Count("AC_ExpenseCenter", "FullRowName = N'Services-Cutting-Blades'"))
+            list.Close()
+
+            Dim tree = OpenMenu(Of AC_FrmExpenseCenter)(101100104)
+            Assert.Equal("درختواره مراکز هزینه", tree.TreeView1.Nodes(0).Text)
+            Assert.Equal({"Production", "Production/Cutting", "Production/Cutting/Blades", "Services", "Services/Cutting", "Services/Cutting/Blades"}, TreePaths(tree.TreeView1))
+            tree.Close()
+            Assert.Single(dlg.Shown)
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>Types a code and a name into the modal project screen of the list's New button.</summary>
+    Private Shared Sub NewProject(ByVal Dlg As Dialogs, ByVal List As AC_FrmSelectProject, ByVal Code As String, ByVal Name As String)
+        Modal(Of AC_FrmNewProject)(Dlg, Sub() List.UcGridToolBar1.btnNew.RaiseClick(),
+                                    Sub(f)
+                                        f.txtRowCode.Text = Code
+                                        f.txtRowName.Text = Name
+                                        f.btnSaveAndClose.PerformClick()
+                                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Projects_TypedInByLevel_AnEmptyNameIsRefused_AndTheTreeShowsThem()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of AC_FrmSelectProject)(101100105)
+            NewProject(dlg, list, "1", "Tower")
+            NewProject(dlg, list, "2", "Bridge")
+            SelectRow(list.GridEX1, "RowCode", "1")
+            ClickCell(list.GridEX1, "btnViewDetails2")
+            NewProject(dlg, list, "01", "Foundation")
+            NewProject(dlg, list, "02", "")
+            Assert.Equal({"خطا: نام پروژه را وارد کنید"}, dlg.Shown)
+            Assert.Equal(1, list.GridEX1.RowCount)
+            Assert.Equal("Tower-Foundation", CStr(F.Scalar("SELECT FullRowName FROM AC_Project WHERE RowName = N'Foundation'")))
+            list.Close()
+
+            Dim tree = OpenMenu(Of AC_FrmProject)(101100106)
+            Assert.Equal({"Bridge", "Tower", "Tower/Foundation"}, TreePaths(tree.TreeView1))
+            tree.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
 End Class
