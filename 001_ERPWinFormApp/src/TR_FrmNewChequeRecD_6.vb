@@ -257,7 +257,7 @@ Public Class TR_FrmNewChequeRecD_6
                     Dim AC_AutoDoc_ As New ERP_DatabaseLayer.Accounting.AC_AutoDoc(Tr, Cn)
                     If Not AC_AutoDoc_.Create_AutoDoc(LastRowID, _
                                                       ucFDate.Value, _
-                                                      Enums.AC_Fix_AutoDoc.TR_ChequeRecD, _
+                                                      Enums.AC_Fix_AutoDoc.TR_ChequeRecH_9, _
                                                       Enums.GN_Fix_Systems.Treasury) Then
                         GridEX1.MoveTo(SelectedGridExRow.GetRow())
                         Exit Try

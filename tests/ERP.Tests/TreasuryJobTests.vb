@@ -718,5 +718,52 @@ Public Class TreasuryJobTests
         End Using
         AssertNoErrors()
     End Sub
+
+    <Fact>
+    Public Sub ChequesReceived_GoThroughTheirNineOperations_EachPostingItsDocument()
+        Dim d = NewDesk("72")
+        Dim other = NewDesk("73")
+        Using dlg As New Dialogs(Main)
+            Dim c = ReceiveCheques(d, 1000000, 2000000, 3000000, 4000000, 5000000, 6000000, 7000000)
+            Assert.Empty(dlg.Shown)
+            ' Each operation: its screen's message, the cheque's new status and the document's lines.
+            Dim check = Sub(Shown As List(Of String), Message As String, Cheque As Long, Status As Long, Kind As Enums.AC_Fix_AutoDoc, Lines As String())
+                            Assert.Equal({"توجه: تعداد " & Message}, Shown)
+                            Assert.Equal(Status, ReceivedStatus(Cheque))
+                            Assert.Equal(Lines, Posted(Kind, LastReceivedDetail(Cheque)))
+                        End Sub
+            check(Operate(Of TR_FrmNewChequeRecD_1)(dlg, 102101101102, {c(0)}, Sub(f) f.ucfTR_Coffer.ID = d.Coffer), "1 چک با موفقیت وصول شد ",
+                  c(0), 2, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_Transfer, {"725:1000000/0", "726:0/1000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_2)(dlg, 102101101103, {c(1)}, Nothing), "1 چک با موفقیت برگشت زده شد ",
+                  c(1), 3, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_ReturnCheque, {"723:2000000/0", "726:0/2000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_3)(dlg, 102101101104, {c(2)}, Sub(f) f.ucfGN_Person.ID = other.Person), "1 چک با موفقیت واگذار شد ",
+                  c(2), 4, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_Redemption, {"734:3000000/0", "726:0/3000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_4)(dlg, 102101101105, {c(3), c(4)}, Sub(f) f.ucfTR_BankAccount.ID = d.Bank), "2 چک با موفقیت به حساب خوابانده شد ",
+                  c(3), 5, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_WorkingInCollection, {"727:4000000/0", "726:0/4000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_5)(dlg, 102101101106, {c(2)}, Nothing), "1 چک با موفقیت استرداد شد ",
+                  c(2), 6, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_AgainSupply, {"726:3000000/0", "734:0/3000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_6)(dlg, 102101101107, {c(3)}, Nothing), "1 چک با موفقیت برگشت زده شد ",
+                  c(3), 8, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_Blocking, {"726:4000000/0", "727:0/4000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_7)(dlg, 102101101108, {c(4)}, Nothing), "1 چک با موفقیت اعلام وصول شد ",
+                  c(4), 7, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_ConvertToCash, {"721:5000000/0", "727:0/5000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_8)(dlg, 102101101109, {c(5)}, Nothing), "1 چک با موفقیت عودت داده شد ",
+                  c(5), 9, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_Reserve, {"723:6000000/0", "726:0/6000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_9)(dlg, 102101101110, {c(6)}, Nothing), "1 چک با موفقیت سوخت شد ",
+                  c(6), 10, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_2ndAgainSupply, {"724:7000000/0", "726:0/7000000"})
+
+            ' A collected cheque is no longer offered for collection; a bounced one is, but not on a
+            ' date that does not exist.
+            Dim collect = OpenMenu(Of TR_FrmNewChequeRecD_1)(102101101102)
+            Assert.DoesNotContain(CStr(c(0)), Values(collect.GridEX1, "RowID"))
+            SelectRow(collect.GridEX1, "RowID", c(1))
+            collect.ucFDate.Value = "1404/13/40"
+            dlg.Shown.Clear()
+            Click(collect.btnSaveAndNew)
+            Assert.StartsWith("خطا: ", Assert.Single(dlg.Shown))
+            Assert.Equal(3L, ReceivedStatus(c(1)))
+            collect.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
 #End Region
 End Class
