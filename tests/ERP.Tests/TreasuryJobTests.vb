@@ -765,5 +765,61 @@ Public Class TreasuryJobTests
         End Using
         AssertNoErrors()
     End Sub
+
+    <Fact>
+    Public Sub ChequesReceivedList_ListsEditsAndDeletes_AndUndoesAChequesLastOperation()
+        Dim d = NewDesk("74")
+        Using dlg As New Dialogs(Main)
+            Dim c = ReceiveCheques(d, 1000000, 2000000)
+            Operate(Of TR_FrmNewChequeRecD_1)(dlg, 102101101102, {c(0)}, Sub(f) f.ucfTR_Coffer.ID = d.Coffer)
+            Dim list = OpenMenu(Of TR_FrmSelectChequeRecH)(102101101101)
+            AssertNoErrors()
+            list.ucfGN_Person.ID = d.Person
+            ListTheYear(list)
+            ' Not collected yet (the list's first filter): the second cheque, with its one operation.
+            Assert.Equal({CStr(c(1))}, Values(list.GridEX1, "RowID").ToArray())
+            Assert.Equal("وصول نشده", list.GridEX1.GetRow(0).Cells("StatusName").Value)
+            SelectRow(list.GridEX1, "RowID", c(1))
+            list.Fill_Grid_2()
+            Assert.Equal(1, list.GridEX2.RowCount)
+
+            ' Edit: a new amount, posted again in place of the old lines.
+            Dim frm = OpenedBy(Of TR_FrmNewChequeRecH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal(2000000D, frm.ucTot.Value)
+            frm.ucTot.Value = 2200000
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"746:2200000/0", "743:0/2200000"}, Posted(Enums.AC_Fix_AutoDoc.TR_RecCheque, c(1)))
+
+            ' The collected cheque cannot be deleted while it has an operation; its last one is undone.
+            list.cboFilterTR_Fix_ChequeRecAction_ID.SelectedIndex = 1
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", c(0))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "خطا: بر روی چک انتخاب شده عملیات صورت پذیرفته است، امکان حذف وجود ندارد"}, dlg.Shown)
+            dlg.Shown.Clear()
+            Dim collected = LastReceivedDetail(c(0))
+            list.Fill_Grid_2()
+            Assert.Equal(2, list.GridEX2.RowCount)
+            Click(list.btnCancelLastOperation)
+            Assert.Equal({"تائید حذف: آیا از لغو آخرین عملیات انجام گرفته بر روی چک انتخاب شده مطمئن هستید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            Assert.Equal(1L, ReceivedStatus(c(0)))
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_ChequeRecD_Transfer, collected))
+
+            ' Now it is deleted, with its document's lines.
+            list.cboFilterTR_Fix_ChequeRecAction_ID.SelectedIndex = 0
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", c(0))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0L, Count("TR_ChequeRecH", "RowID = " & c(0)))
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_RecCheque, c(0)))
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
 #End Region
 End Class
