@@ -337,13 +337,13 @@ Public Class TR_FrmEditChequePayD
 
         Select Case TR_Fix_ChequePayAction_ID_
             Case 1, 3
-                AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.AC_AutoDoc_31
+                AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.TR_ChequePayD_New
             Case 2
-                AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.AC_AutoDoc_36
+                AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.TR_ChequePayD_VosoolCheque
             Case 4
-                AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.AC_AutoDoc_43
+                AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.TR_ChequePayD_OkalatBankGarar
             Case 5
-                AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.AC_AutoDoc_48
+                AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.TR_ChequePayD_EbtalCheque
             Case 6
                 AC_Fix_AutoDoc_ID_ = ERP_Common.Enums.AC_Fix_AutoDoc.AC_AutoDoc_Undefined
         End Select

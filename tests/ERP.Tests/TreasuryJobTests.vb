@@ -640,6 +640,17 @@ Public Class TreasuryJobTests
             dlg.Shown.Clear()
             list.Fill_Grid_2()
             Assert.Equal(2, list.GridEX2.RowCount)
+            ' The pass is edited: a new date moves its document's lines to that day's document.
+            Dim pass = LastPaidDetail(c(0))
+            SelectRow(list.GridEX2, "RowID", pass)
+            Dim before = OpenForms(Of TR_FrmEditChequePayD)()
+            Click(list.btnEdit_D)
+            Dim op = Assert.Single(OpenForms(Of TR_FrmEditChequePayD)().Except(before))
+            op.ucFDate.Value = "1404/05/15"
+            Click(op.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"642:1000000/0", "641:0/1000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_ChequePayD_VosoolCheque, pass))
+            Assert.Equal("1404/05/15", F.Scalar("SELECT H.FDate FROM AC_DocH H JOIN AC_DocD D ON D.AC_DocH_ID = H.RowID WHERE D.AC_Fix_AutoDoc_ID = 2 AND D.AutoDocID = " & pass & " AND D.AutoDoc_Recognition = 1"))
             Click(list.btnCancelLastOperation)
             Assert.Equal({"تائید حذف: آیا از لغو آخرین عملیات انجام گرفته بر روی چک انتخاب شده مطمئن هستید"}, dlg.Shown)
             dlg.Shown.Clear()
