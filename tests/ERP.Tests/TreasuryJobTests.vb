@@ -832,5 +832,92 @@ Public Class TreasuryJobTests
         End Using
         AssertNoErrors()
     End Sub
+
+    ''' <summary>
+    ''' A desk whose bank paid a cheque of 1,000,000 (passed) and has one of 2,500,000 out, and which
+    ''' received cheques of 5,000,000 (deposited and collected in the bank), 700,000 (collected into
+    ''' the coffer) and 300,000 (still in the coffer), all from and to its person.
+    ''' </summary>
+    Private Shared Function Movements(ByVal Dlg As Dialogs, ByVal Tag As String) As Desk
+        Dim d = NewDesk(Tag)
+        Dim paid = IssueCheques(d, 1000000, 2500000)
+        Operate(Of TR_FrmNewChequePayD_1)(Dlg, 102101100102, {paid(0)}, Nothing)
+        Dim rec = ReceiveCheques(d, 5000000, 700000, 300000)
+        Operate(Of TR_FrmNewChequeRecD_4)(Dlg, 102101101105, {rec(0)}, Sub(f) f.ucfTR_BankAccount.ID = d.Bank)
+        Operate(Of TR_FrmNewChequeRecD_7)(Dlg, 102101101108, {rec(0)}, Nothing)
+        Operate(Of TR_FrmNewChequeRecD_1)(Dlg, 102101101102, {rec(1)}, Sub(f) f.ucfTR_Coffer.ID = d.Coffer)
+        Return d
+    End Function
+
+    ''' <summary>Each row's Column values, from the first line after the balance brought forward.</summary>
+    Private Shared Function Lines(ByVal Grid As GridEX, ByVal Column As String) As String()
+        Return Enumerable.Range(1, Grid.RowCount - 1).Select(Function(i) Convert.ToDecimal(Grid.GetRow(i).Cells(Column).Value).ToString("0")).ToArray()
+    End Function
+
+    ''' <summary>The same, in order of amount (lines of one day come in any order).</summary>
+    Private Shared Function Amounts(ByVal Grid As GridEX, ByVal Column As String) As String()
+        Return Lines(Grid, Column).OrderBy(Function(a) CDec(a)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub BankBalanceReport_RunsThePaidAndCollectedChequesBalance_AndPrintsIt()
+        Using dlg As New Dialogs(Main)
+            Dim d = Movements(dlg, "81")
+            Dim report = OpenMenu(Of TR_FrmReportMojodiBank)(102102100)
+            report.ucfTR_BankAccount.ID = d.Bank
+            ListTheYear(report)
+            Assert.Equal({"0", "5000000"}, Amounts(report.GridEX1, "BedTot"))
+            Assert.Equal({"0", "1000000"}, Amounts(report.GridEX1, "BesTot"))
+            Assert.Equal("4000000", Lines(report.GridEX1, "Mondeh").Last())
+            Assert.Equal("بدهکار", report.GridEX1.GetRow(report.GridEX1.RowCount - 1).Cells("MondehType").Value)
+            ' With the cheques still out and in collection: the unpassed cheque of 2,500,000 joins.
+            report.chkShow_ChequePay_DarJarianVosol.Checked = True
+            ListTheYear(report)
+            Assert.Contains("2500000", Lines(report.GridEX1, "BesTot"))
+            Dim printed = False
+            dlg.Screens(GetType(PrintPreviewDialog)) = Sub(f)
+                                                           printed = TypeOf CType(f, PrintPreviewDialog).Document Is GridEXPrintDocument
+                                                           f.Close()
+                                                       End Sub
+            report.UcGridToolBar1.btnPrintGrid.RaiseClick()
+            Application.DoEvents()
+            Assert.True(printed, "the report's grid was not previewed for printing")
+            report.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub CofferBalanceReport_RunsTheCollectedCheques_AndThoseNotYetCollectedOnRequest()
+        Using dlg As New Dialogs(Main)
+            Dim d = Movements(dlg, "82")
+            Dim report = OpenMenu(Of TR_FrmReportMojodiCoffer)(102102101)
+            report.ucfTR_Coffer.ID = d.Coffer
+            ListTheYear(report)
+            Assert.Equal({"700000"}, Lines(report.GridEX1, "BedTot"))
+            Assert.Equal({"700000"}, Lines(report.GridEX1, "Mondeh"))
+            report.chkShow_ChequeRec_VosolNashode.Checked = True
+            ListTheYear(report)
+            Assert.Equal("1000000", Lines(report.GridEX1, "Mondeh").Last())
+            report.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub PersonsBillReport_RunsTheChequesPaidAndReceivedBalance()
+        Using dlg As New Dialogs(Main)
+            Dim d = Movements(dlg, "83")
+            Dim report = OpenMenu(Of TR_FrmReportBillPerson)(102102102)
+            report.ucfGN_Person.ID = d.Person
+            ListTheYear(report)
+            Assert.Equal({"0", "0", "0", "1000000", "2500000"}, Amounts(report.GridEX1, "BedTot"))
+            Assert.Equal({"0", "0", "300000", "700000", "5000000"}, Amounts(report.GridEX1, "BesTot"))
+            Assert.Equal("2500000", Lines(report.GridEX1, "Mondeh").Last())
+            Assert.Equal("بستانکار", report.GridEX1.GetRow(report.GridEX1.RowCount - 1).Cells("MondehType").Value)
+            report.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
 #End Region
 End Class
