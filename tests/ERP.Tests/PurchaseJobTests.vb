@@ -6,12 +6,13 @@ Imports F = ERP.Tests.DatabaseFixture
 ''' <summary>
 ''' The main window up as the program's start brings it, with the rows that other modules' screens
 ''' make for the purchase documents: a warehouse with its clerk, a requesting unit, two goods that
-''' can be bought (barcodes 5001, 5002; unit piece) and a vendor (person type 3, code 7001).
+''' can be bought (barcodes 5001, 5002; unit piece), a vendor (person type 3, code 7001) and a supplier (type 5,
+''' code 8001, the clerk).
 ''' </summary>
 Public Class PurchaseFixture
     Inherits MainWindowFixture
 
-    Public ReadOnly Warehouse, Clerk, Unit, Piece, Pen, Paper, Vendor As Long
+    Public ReadOnly Warehouse, Clerk, Unit, Piece, Pen, Paper, Vendor, Supplier As Long
 
     Public Sub New()
         Warehouse = Made("WH_Warehouse", Function(tr, cn, uid) New ERP_DatabaseLayer.Warehouse.WH_Warehouse(tr, cn).Insert_(
@@ -26,6 +27,7 @@ Public Class PurchaseFixture
         Paper = Good("Paper", "5002", coding)
         Dim vendorPerson = Person("7001", "Kaveh", "Supplies")
         Vendor = Made("GN_Person_GN_Fix_PersonType", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType(tr, cn).Insert_(vendorPerson, Enums.GN_Fix_PersonType.Vendor, "7001", "", uid))
+        Supplier = Made("GN_Person_GN_Fix_PersonType", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType(tr, cn).Insert_(clerkPerson, Enums.GN_Fix_PersonType.Supplier, "8001", "", uid))
     End Sub
 
     Private Function Good(ByVal Name As String, ByVal Barcode As String, ByVal Coding As Long) As Long
@@ -119,10 +121,77 @@ Public Class PurchaseJobTests
 
     ''' <summary>Clicks a document screen's add button and types a line into the modal line screen it shows.</summary>
     Private Shared Sub AddLine(Of T As Form)(ByVal Dlg As Dialogs, ByVal Add As Button, ByVal Barcode As String, ByVal Quantity As String, Optional ByVal Price As Decimal = -1)
-        Dlg.Screens(GetType(T)) = Sub(f) TypeLine(f, Barcode, Quantity, Price)
+        Fill(Of T)(Dlg, Sub(f) TypeLine(f, Barcode, Quantity, Price))
         Click(Add)
         Assert.False(Dlg.Screens.ContainsKey(GetType(T)), GetType(T).Name & " was not shown")
     End Sub
+
+    ''' <summary>
+    ''' Drives the next modal screen of type T with Act once it shows; closes it if Act leaves it
+    ''' open (its checks refused the input, or Act failed: the failure goes to the fixture's errors).
+    ''' </summary>
+    Private Shared Sub Fill(Of T As Form)(ByVal Dlg As Dialogs, ByVal Act As Action(Of T))
+        Dlg.Screens(GetType(T)) = Sub(f)
+                                      Try
+                                          Act(CType(f, T))
+                                      Finally
+                                          If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                      End Try
+                                  End Sub
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next modal screen of type T: its search button where the list starts empty, the
+    ''' grid's row whose RowID is ID, then its select button.
+    ''' </summary>
+    Private Shared Sub Pick(Of T As Form)(ByVal Dlg As Dialogs, ByVal ID As Long)
+        Fill(Of T)(Dlg, Sub(f)
+                            Dim grid = Find(Of GridEX)(f, "GridEX1")
+                            If grid.RowCount = 0 Then Click(Find(Of MelriRia.ucWhereBuilder)(f, "ucWhere1").btnSearch)
+                            SelectRow(grid, "RowID", ID)
+                            Click(Find(Of Button)(f, "btnSelect"))
+                        End Sub)
+    End Sub
+
+    ''' <summary>Picks the vendor and the supplier through the document's two person buttons.</summary>
+    Private Sub PickVendorAndSupplier(ByVal Dlg As Dialogs, ByVal Frm As Form)
+        Pick(Of GN_FrmReturnPerson_PersonType)(Dlg, Db.Vendor)
+        Click(Find(Of Button)(Frm, "btnSelect_GN_Person_GN_Fix_PersonType_Vendor"))
+        AssertNoErrors()
+        If Frm.GetType().GetProperty("btnSelect_GN_Person_GN_Fix_PersonType_Supplier", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public) Is Nothing Then Return
+        Pick(Of GN_FrmReturnPerson_PersonType)(Dlg, Db.Supplier)
+        Click(Find(Of Button)(Frm, "btnSelect_GN_Person_GN_Fix_PersonType_Supplier"))
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>Gives a percent in the percent-or-amount screen that Button opens (a document's or a line's discount or tax).</summary>
+    Private Shared Sub Percent(ByVal Dlg As Dialogs, ByVal Button As Button, ByVal Value As String)
+        Fill(Of GN_FrmReturnPercentOrTot)(Dlg, Sub(frm)
+                                                   frm.optPercent.Checked = True
+                                                   frm.txtPercent.Text = Value
+                                                   Click(frm.btnSaveAndClose)
+                                               End Sub)
+        Click(Button)
+        Assert.False(Dlg.Screens.ContainsKey(GetType(GN_FrmReturnPercentOrTot)), "the percent screen was not shown")
+    End Sub
+
+    Private Shared Function Money(ByVal Box As TextBox) As Decimal
+        Return CDec(Box.Text)
+    End Function
+
+    ''' <summary>A purchase order of the fixture's vendor made through the layer: Quantity pens, number DocNo.</summary>
+    Private Function MadeOrder(ByVal DocNo As Long, ByVal Quantity As Decimal) As Long
+        Dim h = PurchaseFixture.Made("PR_PurchaseOrderH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_PurchaseOrderH(tr, cn).Insert_(Db.Vendor, Db.Supplier, DocNo, "1404/02/01", "", "", uid))
+        PurchaseFixture.Made("PR_PurchaseOrderD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_PurchaseOrderD(tr, cn).Insert_(h, Db.Pen, -1, Db.Piece, -1, Quantity, "", uid))
+        Return h
+    End Function
+
+    ''' <summary>A pre-invoice made through the layer: Quantity pens at Price.</summary>
+    Private Function MadePreInvoice(ByVal DocNo As Long, ByVal Quantity As Decimal, ByVal Price As Decimal) As Long
+        Dim h = PurchaseFixture.Made("PR_BeforeInvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceH(tr, cn).Insert_(Db.Vendor, Db.Supplier, 10, "1404/02/11", DocNo, "1404/02/01", "", "", uid))
+        PurchaseFixture.Made("PR_BeforeInvoiceD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceD(tr, cn).Insert_(h, Db.Pen, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, Quantity, Price, "", uid))
+        Return h
+    End Function
 #End Region
 
 #Region "Base data"
@@ -289,6 +358,136 @@ Public Class PurchaseJobTests
             Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_RequestForPurchaseD WHERE NotAccepted = 1 AND CM_Good_ID = " & Db.Paper)))
             Assert.Equal(0, accept.GridEX1.RowCount)
             accept.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Menu203101103_PurchaseOrder_TakesAnAcceptedRequestAndATypedLine()
+        ' An accepted request line (acceptance is the job above): 4 papers.
+        Dim rh = PurchaseFixture.Made("PR_RequestForPurchaseH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_RequestForPurchaseH(tr, cn).Insert_(Db.Warehouse, Db.Clerk, Db.Unit, 901, "1404/01/20", "", uid))
+        Dim rd = PurchaseFixture.Made("PR_RequestForPurchaseD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_RequestForPurchaseD(tr, cn).Insert_(rh, Db.Paper, -1, Db.Piece, -1, 4, 500, "", uid))
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Purchase.PR_RequestForPurchaseD(tr, cn).Update_QuantityAccepted(rd, 4)))
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of PR_FrmNewPurchaseOrderH)(203101103)
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: فروشنده را انتخاب کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            PickVendorAndSupplier(dlg, frm)
+            Assert.Equal("7001", frm.txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text)
+            frm.txtConditions.Text = "Delivery in a week"
+            Click(frm.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim po = IdOf("PR_PurchaseOrderH", "GN_Person_GN_Fix_PersonType_ID_Vendor = " & Db.Vendor & " AND Conditions = N'Delivery in a week'")
+
+            AddLine(Of PR_FrmNewPurchaseOrderD)(dlg, frm.btnAdd, "5001", "5")
+            Fill(Of PR_FrmNewRequestForPurchaseD_Batch_PO)(dlg, Sub(batch)
+                                                                    SelectRow(batch.GridEX1, "RowID", rd)
+                                                                    Click(batch.btnSave)
+                                                                End Sub)
+            Click(frm.btnAdd_Batch)
+            Assert.Equal("توجه: تعداد 1 رکورد اضافه گردید ", dlg.Shown.Last())
+            dlg.Shown.Clear()
+            AssertNoErrors()
+            Assert.Equal({"Paper", "Pen"}, Column(frm.GridEX1, "CM_Good_ID_N").OrderBy(Function(n) n).ToArray())
+            Dim lines = F.Rows("SELECT CM_Good_ID, Quantity FROM PR_PurchaseOrderD WHERE PR_PurchaseOrderH_ID = " & po & " ORDER BY RowID")
+            Assert.Equal({CDec(Db.Pen), 5D, CDec(Db.Paper), 4D}, lines.Rows.Cast(Of DataRow)().SelectMany(Function(r) r.ItemArray).Select(Function(v) CDec(v)).ToArray())
+            ' The order's paper line names the request line it came from; the request leaves the batch list.
+            Assert.Equal(rd, CLng(F.Scalar("SELECT PR_RequestForPurchaseD_ID FROM PR_POD_PR_RFPD WHERE PR_PurchaseOrderD_ID = (SELECT MAX(RowID) FROM PR_PurchaseOrderD WHERE PR_PurchaseOrderH_ID = " & po & ")")))
+            SelectRow(frm.GridEX1, "CM_Good_ID_N", "Paper")
+            frm.Fill_Grid_3()
+            Assert.Equal(1, frm.GridEX3.RowCount)
+            frm.Close()
+
+            Dim list = OpenMenu(Of PR_FrmSelectPurchaseOrderH)(203101104)
+            SelectRow(list.GridEX1, "RowID", po)
+            Assert.Equal("Kaveh Supplies", list.GridEX1.CurrentRow.Cells("GN_Person_ID_Vendor_N").Value)
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Menu203101105_PreInvoice_TakesAPurchaseOrder_PricesDiscountsAndTaxesItsLines()
+        Dim order = MadeOrder(902, 10)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of PR_FrmNewBeforeInvoiceH)(203101105)
+            PickVendorAndSupplier(dlg, frm)
+            frm.ucFDate.Value = "1404/03/01"
+            frm.txtExpirationDays.Text = ""
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: مهلت اعتبار را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtExpirationDays.Text = "15"
+            Assert.Equal("1404/03/16", frm.txtExpirationDate.Text)
+            Click(frm.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim pre = IdOf("PR_BeforeInvoiceH", "ExpirationDays = 15")
+
+            ' The order's line comes over without a price; the user prices it and adds a line of papers.
+            Pick(Of PR_FrmReturnPurchaseOrderH_ForBeforeInvoiceH)(dlg, order)
+            Click(frm.btnSelectPR_PurchaseOrderH)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(order, CLng(F.Scalar("SELECT PR_PurchaseOrderH_ID FROM PR_BeforeInvoiceH WHERE RowID = " & pre)))
+            Assert.Equal(1, frm.GridEX1.RowCount)
+            Fill(Of PR_FrmNewBeforeInvoiceD)(dlg, Sub(line)
+                                                      Assert.Equal(10D, CDec(line.txtQuantity.Text))
+                                                      line.ucmUnitPrice.Value = 3000
+                                                      Percent(dlg, line.btnDiscount, "10")
+                                                      Click(line.btnSaveAndClose)
+                                                  End Sub)
+            SelectRow(frm.GridEX1, "CM_Good_ID_N", "Pen")
+            Click(frm.btnEdit)
+            AssertNoErrors()
+            AddLine(Of PR_FrmNewBeforeInvoiceD)(dlg, frm.btnAdd, "5002", "20", 500)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            ' pens 10 x 3,000 less 10% = 27,000; papers 20 x 500 = 10,000
+            Assert.Equal(40000D, Money(frm.txtSumItemTot))
+            Assert.Equal(3000D, Money(frm.txtSumDiscountItemTot))
+            ' a tax of 9% on the whole (40,000) and a discount of 5% on it
+            Percent(dlg, frm.btnTax, "9")
+            Percent(dlg, frm.btnDiscount, "5")
+            Assert.Equal(3600D, Money(frm.txtTaxTot))
+            Assert.Equal(2000D, Money(frm.txtDiscountTot))
+            Assert.Equal(40000D - 3000D + 3600D - 2000D, Money(frm.txtPayableTot))
+            Assert.Equal(38600D, CDec(F.Scalar("SELECT PayableTot FROM PR_BeforeInvoiceH WHERE RowID = " & pre)))
+            frm.Close()
+
+            Dim list = OpenMenu(Of PR_FrmSelectBeforeInvoiceH)(203101106)
+            SelectRow(list.GridEX1, "RowID", pre)
+            Assert.Equal(38600D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Menu203101107_OrderToBuy_TakesAPreInvoicesLinesAndPrices()
+        Dim pre = MadePreInvoice(903, 6, 2500)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of PR_FrmNewOrderToBuyH)(203101107)
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: فروشنده را انتخاب کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            PickVendorAndSupplier(dlg, frm)
+            frm.ucFDate.Value = "1404/03/05"
+            Click(frm.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            Dim otb = IdOf("PR_OrderToBuyH", "FDate = '1404/03/05'")
+            Pick(Of PR_FrmReturnBeforeInvoiceH_ForOrderToBuyH)(dlg, pre)
+            Click(frm.btnSelectPR_BeforeInvoiceH)
+            AddLine(Of PR_FrmNewOrderToBuyD)(dlg, frm.btnAdd, "5002", "3", 400)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(2, frm.GridEX1.RowCount)
+            Assert.Equal(6D * 2500D + 3D * 400D, Money(frm.txtSumItemTot))
+            Assert.Equal(16200D, CDec(F.Scalar("SELECT SumItemTot FROM PR_OrderToBuyH WHERE RowID = " & otb)))
+            Assert.Equal(pre, CLng(F.Scalar("SELECT PR_BeforeInvoiceH_ID FROM PR_OrderToBuyH WHERE RowID = " & otb)))
+            frm.Close()
+
+            Dim list = OpenMenu(Of PR_FrmSelectOrderToBuyH)(203101108)
+            SelectRow(list.GridEX1, "RowID", otb)
+            list.Close()
         End Using
     End Sub
 #End Region
