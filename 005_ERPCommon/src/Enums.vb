@@ -10,10 +10,10 @@ Public Module Enums
     End Enum
 
     Public Enum AC_ChartMode
-        Daryaftani_X = 0
+        Daryaftani_X = 2
         Daryaftani_Y = 1
-        GardeshHesab_X = 2
-        GardeshHesab_Y = 3
+        GardeshHesab_X = 8
+        GardeshHesab_Y = 9
         Pardaxtani_X = 4
     End Enum
 
@@ -26,23 +26,23 @@ Public Module Enums
     End Enum
 
     Public Enum AC_Fix_AccountTree
-        Decreases = 1
-        Increases = 2
-        Purchase = 3
-        PurchaseDiscount = 4
-        PurchaseTax = 5
-        Vendor = 6
-        اسناد_دریافتنی_نزد_صندوق = 7
-        اسناد_دریافتی_دستور_واریز_بانکی = 8
-        اسناد_پرداختنی = 9
-        صندوق = 10
-        موجودی_صندوق_ها = 11
+        Decreases = 16
+        Increases = 15
+        Purchase = 12
+        PurchaseDiscount = 14
+        PurchaseTax = 13
+        Vendor = 4
+        اسناد_دریافتنی_نزد_صندوق = 6
+        اسناد_دریافتی_دستور_واریز_بانکی = 32
+        اسناد_پرداختنی = 2
+        صندوق = 5
+        موجودی_صندوق_ها = 1
     End Enum
 
     Public Enum AC_Fix_AccountTreeMode
-        BANK_PAYABLE = 1
-        GUARANTEE = 2
-        GUARANTEE_OBVERSE = 3
+        BANK_PAYABLE = 2
+        GUARANTEE = 8
+        GUARANTEE_OBVERSE = 9
         PEOPLE_OR_COMPANY_PAYABLE = 4
     End Enum
 
@@ -53,15 +53,15 @@ Public Module Enums
     End Enum
 
     Public Enum AC_Fix_AccountType
-        AC_Fix_FreeType = 1
-        BN_Fix_Account = 2
-        BN_Fix_AccountType1 = 3
-        GN_Person = 4
-        TR_Bank = 5
-        TR_BankTransactionType = 6
-        TR_BankTransactionType_2 = 7
-        TR_Coffer = 8
-        TR_Fix_Place = 9
+        AC_Fix_FreeType = 33
+        BN_Fix_Account = 1
+        BN_Fix_AccountType1 = 32
+        GN_Person = 3
+        TR_Bank = 1
+        TR_BankTransactionType = 10
+        TR_BankTransactionType_2 = 11
+        TR_Coffer = 5
+        TR_Fix_Place = 5
     End Enum
 
     Public Enum AC_Fix_AutoDoc
@@ -266,11 +266,11 @@ Public Module Enums
         AC_SafteH_1 = 103
         AllFixAutoDoc = 104
         AP_ChequeH_1 = 105
-        bankCost = 106
-        BankCosts = 107
+        bankCost = 29
+        BankCosts = 24
         BankDraft_1 = 108
-        BankIncome = 109
-        BankProfit = 110
+        BankIncome = 28
+        BankProfit = 23
         BankReceipt = 111
         BankToBank_1 = 112
         BankTransaction_1 = 113
@@ -284,10 +284,10 @@ Public Module Enums
         Cash_1 = 121
         Cash_2 = 122
         Cash_Pay = 123
-        Cashexpenses = 124
-        cashIncome = 125
-        ChangingChequePay = 126
-        Cheque_Issued = 127
+        Cashexpenses = 20
+        cashIncome = 19
+        ChangingChequePay = 10
+        Cheque_Issued = 1
         ChequePay_0 = 128
         ChequePayD_0 = 129
         ChequePayD_1 = 130
@@ -305,16 +305,16 @@ Public Module Enums
         CollectionCheque = 142
         CustomForAutoDocEngine = 143
         Damage = 144
-        debtor = 145
+        debtor = 21
         DeliveryReceipt = 146
         DerbAz = 147
         Discount = 148
-        Disposal = 149
-        DraftPay = 150
-        EndorseDisposal = 151
+        Disposal = 2
+        DraftPay = 27
+        EndorseDisposal = 11
         FinalDamage = 152
         General = 153
-        Indebted = 154
+        Indebted = 22
         KesrSaham = 155
         NAMOSHAKAS = 156
         Pay_F = 157
@@ -322,8 +322,8 @@ Public Module Enums
         PaymentRefund = 159
         PayToBankAfterConfirm = 40
         Rec_F = 161
-        receipt = 162
-        ReceiptFromAnotherCoffer = 163
+        receipt = 3
+        ReceiptFromAnotherCoffer = 18
         Receive = 164
         RecPay_Doc_Edit = 165
         RecPayH_1 = 166
@@ -343,13 +343,13 @@ Public Module Enums
         SafteD_2 = 180
         SafteH1 = 181
         SafteH2 = 182
-        SafteH_Pay = 183
+        SafteH_Pay = 16
         SafteH_Rec = 184
-        SafteReceipt = 185
+        SafteReceipt = 15
         SanadForoshSaham = 186
         SanadKharidSaham = 187
         selves = 188
-        Spend = 189
+        Spend = 1
         SuccessiveSelf = 190
         TakhfifSaham = 191
         TR_BankTransaction_Deposit_Rec = 192
@@ -401,52 +401,52 @@ Public Module Enums
         TR_RecPayHPayment = 238
         TR_SafteH_Daryaftani = 15
         TR_SafteH_Pardakhtani = 16
-        Transfer = 241
-        transport = 242
-        transportCoffer = 243
+        Transfer = 17
+        transport = 25
+        transportCoffer = 26
         Treasury = 244
         Treasury_Cheque_Pay_Act_1_Cash = 245
         Treasury_Cheque_Pay_Act_2_Collect = 246
         Treasury_Cheque_Pay_Act_4_Return_to_Seller = 247
         Treasury_Cheque_Pay_Act_5_Change_Guaranty = 248
-        ارزی_دریافت_پرداخت = 249
-        انتقال_وجه_بین_بانکها = 250
-        انتقال_وجه_بین_صندوق_ها = 251
+        ارزی_دریافت_پرداخت = 22
+        انتقال_وجه_بین_بانکها = 25
+        انتقال_وجه_بین_صندوق_ها = 26
         حواله_های_انتقال_وجه_بین_حساهای_بانکی = 252
-        ریالی_دریافت_پرداخت = 253
+        ریالی_دریافت_پرداخت = 21
         سند_برداشت_چک = 38
         سند_دریافت_حواله = 36
         سند_دریافت_نقدی = 34
         سند_دریافت_پوز = 35
-        سند_نقدی_دریافت = 258
-        سند_نقدی_پرداخت = 259
+        سند_نقدی_دریافت = 20
+        سند_نقدی_پرداخت = 19
         سند_پرداخت_نقدی = 37
-        صدور_سفته_وئ = 261
-        صدور_چک_حساب_سپرده = 262
-        عودت_سفته_لمی = 263
-        عودت_سفته_وئ = 264
-        عودت_سند_لمی_ثبت_شده_در_تنخواه = 265
-        عودت_چک_دریافتی_اسناد_دریافتنی = 266
-        عودت_چک_دریافتی_برگشت_خورده = 267
-        عودت_چک_دریافتی_حساب_جاری = 268
-        عودت_چک_دریافتی_خرج_شده_صندوق = 269
-        عودت_چک_دریافتی_سایر = 270
-        عودت_چک_دریافتی_طرف_حساب_سپرده = 271
-        عودت_چک_دریافتی_واگذار_شده = 272
-        عودت_چک_دریافتی_پاس_شده_نزد_بانک = 273
-        عودت_چک_دریافتی_پاس_شده_نزد_شرکت = 274
-        عودت_چک_پرداختی = 275
-        مالیات_سرفصل_بانکی = 276
-        مرجوع_چک_پرداختی = 277
-        مرجوع_چک_پرداختی_طرف_سپرده_بانک = 278
-        هزینه_خرید_تفصیلی = 279
-        هزینه_خرید_مرجوعی_تفصیلی = 280
-        هزینه_فروش_تفصیلی = 281
-        هزینه_فروش_مرجوعی_تفصیلی = 282
-        واریز_تیپ2 = 283
-        واریز_مشتری = 284
-        کارمزد_سرفصل_بانکی = 285
-        کسری_دریافت = 286
+        صدور_سفته_وئ = 15
+        صدور_چک_حساب_سپرده = 3
+        عودت_سفته_لمی = 17
+        عودت_سفته_وئ = 16
+        عودت_سند_لمی_ثبت_شده_در_تنخواه = 18
+        عودت_چک_دریافتی_اسناد_دریافتنی = 13
+        عودت_چک_دریافتی_برگشت_خورده = 8
+        عودت_چک_دریافتی_حساب_جاری = 4
+        عودت_چک_دریافتی_خرج_شده_صندوق = 6
+        عودت_چک_دریافتی_سایر = 14
+        عودت_چک_دریافتی_طرف_حساب_سپرده = 5
+        عودت_چک_دریافتی_واگذار_شده = 12
+        عودت_چک_دریافتی_پاس_شده_نزد_بانک = 7
+        عودت_چک_دریافتی_پاس_شده_نزد_شرکت = 9
+        عودت_چک_پرداختی = 10
+        مالیات_سرفصل_بانکی = 29
+        مرجوع_چک_پرداختی = 2
+        مرجوع_چک_پرداختی_طرف_سپرده_بانک = 11
+        هزینه_خرید_تفصیلی = 30
+        هزینه_خرید_مرجوعی_تفصیلی = 31
+        هزینه_فروش_تفصیلی = 32
+        هزینه_فروش_مرجوعی_تفصیلی = 33
+        واریز_تیپ2 = 24
+        واریز_مشتری = 23
+        کارمزد_سرفصل_بانکی = 28
+        کسری_دریافت = 27
     End Enum
 
     Public Enum AC_Fix_AutoDocAccountType
@@ -483,7 +483,7 @@ Public Module Enums
         TR_BankTransactionType_Deposit = 27
         TR_BankTransactionType_Withdrawals = 28
         TR_Coffer = 4
-        TR_FrmSelectGuarantyTypeObverse = 30
+        TR_FrmSelectGuarantyTypeObverse = 5
         TR_Guaranty = 32
         TR_GuarantyType = 32
         Undefined = 33
@@ -500,11 +500,11 @@ Public Module Enums
 
     Public Enum AC_Fix_DocHType
         Basic = 1
-        Eftetahieh = 1
-        Opening = 1
-        افتتاحیه = 1
-        Automatic = 2
-        AutomaticDoc = 2
+        Eftetahieh = 2
+        Opening = 2
+        افتتاحیه = 2
+        Automatic = 7
+        AutomaticDoc = 7
         Closing = 3
         Ekhtetamieh = 3
         اختتامیه = 3
@@ -792,10 +792,10 @@ Public Module Enums
     End Enum
 
     Public Enum GN_Fix_AC_AccountTreeType
-        AccountPayable = 1
-        AccountsReceivable = 2
-        Machin_Bank = 3
-        Machin_Cash = 4
+        AccountPayable = 4
+        AccountsReceivable = 3
+        Machin_Bank = 1
+        Machin_Cash = 5
     End Enum
 
     Public Enum GN_Fix_Access_Items
@@ -847,8 +847,8 @@ Public Module Enums
     End Enum
 
     Public Enum GN_Fix_DocHType
-        Openning = 1
-        Other = 2
+        Openning = 2
+        Other = 4
         Closing = 3
     End Enum
 
@@ -886,12 +886,12 @@ Public Module Enums
     End Enum
 
     Public Enum GN_Fix_OtherParts
-        AccountType = 1
-        Coffer = 2
-        Guarantee = 3
-        People = 4
-        People_Advanc_Payments = 5
-        SideGuar = 6
+        AccountType = 32
+        Coffer = 6
+        Guarantee = 8
+        People = 3
+        People_Advanc_Payments = 4
+        SideGuar = 9
     End Enum
 
     Public Enum GN_Fix_PersonOrCompany
@@ -1129,10 +1129,10 @@ Public Module Enums
         ALL_ = 0
         ALL_Dates_Docs = 0
         All_Docs = 0
-        AllDate = 0
+        AllDate = 1
         AllDoc = 0
         AllDocs = 0
-        AllNumber = 0
+        AllNumber = 2
         Both = 0
         ByAll = 0
         DocNoSearch = 0
@@ -1161,8 +1161,8 @@ Public Module Enums
         svAll = 0
         WithoutFilter = 0
         Yes = 0
-        تاریخ = 0
-        شماره_سند = 0
+        تاریخ = 1
+        شماره_سند = 2
         همه = 0
         BasedOnDateRange = 1
         BetweenDates = 1
@@ -1234,7 +1234,7 @@ Public Module Enums
         SearchDocNo = 2
         SearchInDocNo = 2
         svOnlyDocNo = 2
-        TemporaryDocs = 2
+        TemporaryDocs = 1
         ByFDateOrByDocNo = 3
         Date_And_No = 3
         FDate_DocNo = 3
