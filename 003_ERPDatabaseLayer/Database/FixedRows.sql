@@ -1622,3 +1622,12 @@ UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 3 WHERE RowID BETWEEN 30 AND 31
 UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 4 WHERE RowID BETWEEN 32 AND 33
 UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 5 WHERE RowID BETWEEN 34 AND 39
 GO
+
+-- Purchase (issue 30).
+-- The first company posts the purchase invoices' and returns' automatic accounting documents
+-- (GN_AppSetting.IsAC_AutoDoc_PR, which the invoice and return screens read; no screen writes the
+-- settings row) and keeps its stock periodically (InventoryRecordSystem 1: an invoice debits the
+-- purchases' account, a return credits the returns'). The row is made only where no other block made it.
+INSERT INTO GN_AppSetting (GN_Company_ID) SELECT 1 WHERE NOT EXISTS (SELECT 1 FROM GN_AppSetting WHERE GN_Company_ID = 1)
+UPDATE GN_AppSetting SET IsAC_AutoDoc_PR = 1, InventoryRecordSystem = 1 WHERE GN_Company_ID = 1
+GO

@@ -6,13 +6,15 @@ Imports F = ERP.Tests.DatabaseFixture
 ''' <summary>
 ''' The main window up as the program's start brings it, with the rows that other modules' screens
 ''' make for the purchase documents: a warehouse with its clerk, a requesting unit, two goods that
-''' can be bought (barcodes 5001, 5002; unit piece), a vendor (person type 3, code 7001) and a supplier (type 5,
-''' code 8001, the clerk).
+''' can be bought (barcodes 5001, 5002; unit piece), a vendor (person type 3, code 7001) with its payable and receivable
+''' accounts, a supplier (type 5, code 8001, the clerk) and the accounts the purchase postings use.
 ''' </summary>
 Public Class PurchaseFixture
     Inherits MainWindowFixture
 
     Public ReadOnly Warehouse, Clerk, Unit, Piece, Pen, Paper, Vendor, Supplier As Long
+    ''' <summary>Last-level accounts (made on the accounting module's screens, here through the layer) by name.</summary>
+    Public ReadOnly Account As New Dictionary(Of String, Long)
 
     Public Sub New()
         Warehouse = Made("WH_Warehouse", Function(tr, cn, uid) New ERP_DatabaseLayer.Warehouse.WH_Warehouse(tr, cn).Insert_(
@@ -28,6 +30,16 @@ Public Class PurchaseFixture
         Dim vendorPerson = Person("7001", "Kaveh", "Supplies")
         Vendor = Made("GN_Person_GN_Fix_PersonType", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType(tr, cn).Insert_(vendorPerson, Enums.GN_Fix_PersonType.Vendor, "7001", "", uid))
         Supplier = Made("GN_Person_GN_Fix_PersonType", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType(tr, cn).Insert_(clerkPerson, Enums.GN_Fix_PersonType.Supplier, "8001", "", uid))
+        For Each a In {"31 Payables", "32 Receivables", "51 Purchases", "52 Tax", "53 Discounts", "54 Freight", "55 Deductions", "56 Returns"}
+            Account(a.Substring(3)) = Made("AC_AccountTree", Function(tr, cn, uid) New ERP_DatabaseLayer.Accounting.AC_AccountTree(tr, cn).Insert_(-1, -1, a.Substring(0, 2), a.Substring(3), "", uid))
+        Next
+        ' The vendor's payable (4) and receivable (3) accounts in the rows its person screen made, as
+        ' the person list's batch headings give them.
+        InTransaction(Sub(tr, cn)
+                          Dim o As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn)
+                          Assert.True(o.Update_(o.Get_RowID(4, vendorPerson), Account("Payables")))
+                          Assert.True(o.Update_(o.Get_RowID(3, vendorPerson), Account("Receivables")))
+                      End Sub)
     End Sub
 
     Private Function Good(ByVal Name As String, ByVal Barcode As String, ByVal Coding As Long) As Long
@@ -294,7 +306,53 @@ Public Class PurchaseJobTests
             list.Close()
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Adds a type through its list's New button (203100102, 103, 106, 107): its name, then in the
+    ''' entry screen's posting-account grid each type row's account through the row's chooser
+    ''' (Accounts names the account of each posting type); returns the new row's RowID.
+    ''' </summary>
+    Private Function TypeWithAccounts(ByVal Dlg As Dialogs, ByVal Code As Long, ByVal Table As String, ByVal Name As String, ByVal Accounts As Dictionary(Of Long, String)) As Long
+        Dim list = Opened(Code)
+        Dim before = Application.OpenForms.Cast(Of Form)().ToList()
+        Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnNew.RaiseClick()
+        Application.DoEvents()
+        Dim frm = Assert.Single(Application.OpenForms.Cast(Of Form)().Except(before))
+        Find(Of TextBox)(frm, "txtRowName").Text = Name
+        Dim types = Find(Of AC_ucAccountTreeForOtherParts)(frm, "AC_ucAccountTreeForOtherParts1").GridEX1
+        Assert.Equal(Accounts.Keys.OrderBy(Function(k) k).ToArray(), Column(types, "RowID").Select(Function(v) CLng(v)).OrderBy(Function(k) k).ToArray())
+        For r = 0 To types.RowCount - 1
+            types.MoveTo(r)
+            Dim account = Db.Account(Accounts(CLng(types.GetRow(r).Cells("RowID").Value)))
+            Fill(Of AC_FrmReturnAccountLastLevel)(Dlg, Sub(sel)
+                                                          SelectRow(sel.GridEX1, "RowID", account)
+                                                          Click(sel.btnSelect)
+                                                      End Sub)
+            ClickCell(types, "btnAC_AccountTree_ID")
+        Next
+        Click(Find(Of Button)(frm, "btnSaveAndClose"))
+        list.Close()
+        AssertNoErrors()
+        Return IdOf(Table, "RowName = N'" & Name & "'")
+    End Function
+
+    <Theory>
+    <InlineData(203100102L, "PR_InvoiceIncreaseType", "15 Freight, 20 Freight")>
+    <InlineData(203100103L, "PR_InvoiceDecreaseType", "16 Deductions, 21 Deductions")>
+    <InlineData(203100106L, "PR_AccDocPatternType_InvoiceH", "12 Purchases, 13 Tax, 14 Discounts")>
+    <InlineData(203100107L, "PR_AccDocPatternType_InvoiceReturnH", "17 Returns, 18 Tax, 19 Discounts")>
+    Public Sub TypeWithPostingAccounts_SavesAnAccountForEachPostingTypeOfItsCategory(ByVal Code As Long, ByVal Table As String, ByVal Accounts As String)
+        Dim map = Accounts.Split(","c).Select(Function(a) a.Trim().Split(" "c)).ToDictionary(Function(a) CLng(a(0)), Function(a) a(1))
+        Using dlg As New Dialogs(Main)
+            Dim id = TypeWithAccounts(dlg, Code, Table, "Headings-" & Code, map)
+            Assert.Empty(dlg.Shown)
+            Dim saved = F.Rows("SELECT AC_Fix_AutoDocAccountType_ID, AC_AccountTree_ID FROM AC_AccountTree_ForOtherParts WHERE OtherParts_RowID = " & id & " AND AC_Fix_AutoDocAccountType_ID IN (" & String.Join(",", map.Keys) & ") ORDER BY AC_Fix_AutoDocAccountType_ID")
+            Assert.Equal(map.OrderBy(Function(kv) kv.Key).SelectMany(Function(kv) {kv.Key, Db.Account(kv.Value)}).ToArray(),
+                         saved.Rows.Cast(Of DataRow)().SelectMany(Function(r) {CLng(r(0)), CLng(r(1))}).ToArray())
+        End Using
+    End Sub
 #End Region
+
 #Region "Documents"
     <Fact>
     Public Sub Menu203101100_RequestForPurchase_HeaderAndLines_ListedAndAccepted()
@@ -487,6 +545,114 @@ Public Class PurchaseJobTests
 
             Dim list = OpenMenu(Of PR_FrmSelectOrderToBuyH)(203101108)
             SelectRow(list.GridEX1, "RowID", otb)
+            list.Close()
+        End Using
+    End Sub
+
+    ''' <summary>The invoice pattern of the posting types 12-14 (purchases, tax, discounts) through 203100106, made once.</summary>
+    Private Function Pattern(ByVal Dlg As Dialogs) As Long
+        Dim id = F.Scalar("SELECT MAX(RowID) FROM PR_AccDocPatternType_InvoiceH WHERE RowName = N'Stationery'")
+        If Not IsDBNull(id) Then Return CLng(id)
+        Return TypeWithAccounts(Dlg, 203100106, "PR_AccDocPatternType_InvoiceH", "Stationery", New Dictionary(Of Long, String) From {{12, "Purchases"}, {13, "Tax"}, {14, "Discounts"}})
+    End Function
+
+    ''' <summary>The articles that a document's posting (AC_Fix_AutoDoc Kind) wrote: account name, debit, credit.</summary>
+    Private Function Posted(ByVal Kind As Integer, ByVal ID As Long) As String()
+        Dim names = Db.Account.ToDictionary(Function(kv) kv.Value, Function(kv) kv.Key)
+        Return F.Rows("SELECT AC_AccountTree_ID, BedTot, BesTot FROM AC_DocD WHERE AC_Fix_AutoDoc_ID = " & Kind & " AND AutoDocID = " & ID & " ORDER BY RowID").Rows.Cast(Of DataRow)() _
+            .Select(Function(r) names(CLng(r(0))) & " " & CDec(r(1)).ToString("0") & " " & CDec(r(2)).ToString("0")).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub Menu203101109_Invoice_TakesAnOrderToBuy_LinesIncreaseAndDiscount_PostsItsDocument()
+        Dim otb = PurchaseFixture.Made("PR_OrderToBuyH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyH(tr, cn).Insert_(Db.Vendor, 904, "1404/04/01", "", "", uid))
+        PurchaseFixture.Made("PR_OrderToBuyD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyD(tr, cn).Insert_(otb, Db.Pen, -1, Db.Piece, -1, 6, 2500, "", uid))
+        Using dlg As New Dialogs(Main)
+            Dim pat = Pattern(dlg)
+            Dim freight = TypeWithAccounts(dlg, 203100102, "PR_InvoiceIncreaseType", "Freight in", New Dictionary(Of Long, String) From {{15, "Freight"}, {20, "Freight"}})
+            Dim frm = OpenMenu(Of PR_FrmNewInvoiceH)(203101109)
+            PickVendorAndSupplier(dlg, frm)
+            frm.ucFDate.Value = "1404/04/10"
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: نوع فاکتور را انتخاب کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.ucfPR_AccDocPatternType_InvoiceH.ID = pat
+            Click(frm.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim inv = IdOf("PR_InvoiceH", "FDate = '1404/04/10'")
+
+            ' The order to buy's line comes over with its price; a line of papers is taxed 9%.
+            Pick(Of PR_FrmReturnOrderToBuyH_ForInvoiceH)(dlg, otb)
+            Click(frm.btnSelectPR_OrderToBuyH)
+            Fill(Of PR_FrmNewInvoiceD)(dlg, Sub(line)
+                                                Dim search = line.txtSearchBarcode
+                                                search.Focus()
+                                                search.Text = "5002"
+                                                Press(search, Keys.Enter)
+                                                line.txtQuantity.Text = "10"
+                                                line.ucmUnitPrice.Value = 500
+                                                Percent(dlg, line.btnTax, "9")
+                                                Click(line.btnSaveAndClose)
+                                            End Sub)
+            Click(frm.btnAdd)
+            ' Freight of 1,000 and a discount of 5% on the goods.
+            Fill(Of PR_FrmNewInvoiceIncrease)(dlg, Sub(inc)
+                                                       inc.ucfPR_InvoiceIncreaseType.ID = freight
+                                                       inc.optTot.Checked = True
+                                                       inc.ucmIncreaseTot.Value = 1000
+                                                       Click(inc.btnSaveHeader)
+                                                   End Sub)
+            Click(frm.btnSumInvoiceIncrease)
+            Percent(dlg, frm.btnDiscount, "5")
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(2, frm.GridEX1.RowCount)
+            Assert.Equal(20000D, Money(frm.txtSumItemTot))
+            Assert.Equal(450D, Money(frm.txtSumTaxItemTot))
+            Assert.Equal(1000D, Money(frm.txtSumInvoiceIncreaseTot))
+            Assert.Equal(1000D, Money(frm.txtDiscountTot))
+            Assert.Equal(20450D, Money(frm.txtPayableTot))
+            ' The posting: purchases, tax and freight to the debit, the discount and the vendor to the credit.
+            Assert.Equal({"Purchases 20000 0", "Tax 450 0", "Freight 1000 0", "Discounts 0 1000", "Payables 0 20450"}, Posted(30, inv))
+            frm.Close()
+
+            Dim list = OpenMenu(Of PR_FrmSelectInvoiceH)(203101110)
+            SelectRow(list.GridEX1, "RowID", inv)
+            Assert.Equal(20450D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Menu203101111_Return_TakesAnInvoicesLines_PostsItsDocument()
+        Using dlg As New Dialogs(Main)
+            Dim pat = Pattern(dlg)
+            Dim retPat = TypeWithAccounts(dlg, 203100107, "PR_AccDocPatternType_InvoiceReturnH", "Stationery returns", New Dictionary(Of Long, String) From {{17, "Returns"}, {18, "Tax"}, {19, "Discounts"}})
+            Dim inv = PurchaseFixture.Made("PR_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceH(tr, cn).Insert_(pat, Db.Vendor, Db.Supplier, 905, "1404/05/01", "", "", uid))
+            PurchaseFixture.Made("PR_InvoiceD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceD(tr, cn).Insert_(inv, Db.Pen, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, 4, 2500, "", uid))
+
+            Dim frm = OpenMenu(Of PR_FrmNewInvoiceReturnH)(203101111)
+            PickVendorAndSupplier(dlg, frm)
+            frm.ucFDate.Value = "1404/05/20"
+            frm.ucfPR_AccDocPatternType_InvoiceReturnH.ID = retPat
+            Click(frm.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim ret = IdOf("PR_InvoiceReturnH", "FDate = '1404/05/20'")
+            Pick(Of PR_FrmReturnInvoiceH_ForInvoiceReturnH)(dlg, inv)
+            Click(frm.btnSelectPR_InvoiceH)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(1, frm.GridEX1.RowCount)
+            Assert.Equal(10000D, Money(frm.txtPayableTot))
+            ' The vendor owes the returned goods: his receivable to the debit, the returns to the credit.
+            Assert.Equal({"Receivables 10000 0", "Returns 0 10000"}, Posted(31, ret).OrderBy(Function(a) a).ToArray())
+            frm.Close()
+
+            Dim list = OpenMenu(Of PR_FrmSelectInvoiceReturnH)(203101112)
+            SelectRow(list.GridEX1, "RowID", ret)
+            Assert.Equal(10000D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
             list.Close()
         End Using
     End Sub
