@@ -397,6 +397,7 @@ Public Class PurchaseJobTests
             ' Acceptance (203101102): the pen's line is accepted in full, the paper's refused.
             Dim accept = OpenMenu(Of PR_FrmNewRequestForPurchaseD_Accept)(203101102)
             Assert.Equal("معاملات جزئی", accept.cboPR_Fix_PurchaseType.Text)
+            Search(accept, False, docNo, docNo)
             Assert.Equal(2, accept.GridEX1.RowCount)
             ' The large purchases' band (over 1,000,000,000) holds neither line.
             accept.cboPR_Fix_PurchaseType.SelectedValue = 3L
@@ -412,8 +413,8 @@ Public Class PurchaseJobTests
             accept.btnUpdate_NotAccepted.RaiseClick()
             Application.DoEvents()
             AssertNoErrors()
-            Assert.Equal(10D, CDec(F.Scalar("SELECT QuantityAccepted FROM PR_RequestForPurchaseD WHERE CM_Good_ID = " & Db.Pen)))
-            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_RequestForPurchaseD WHERE NotAccepted = 1 AND CM_Good_ID = " & Db.Paper)))
+            Assert.Equal(10D, CDec(F.Scalar("SELECT QuantityAccepted FROM PR_RequestForPurchaseD WHERE CM_Good_ID = " & Db.Pen & " AND PR_RequestForPurchaseH_ID = " & CLng(header(0)))))
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_RequestForPurchaseD WHERE NotAccepted = 1 AND CM_Good_ID = " & Db.Paper & " AND PR_RequestForPurchaseH_ID = " & CLng(header(0)))))
             Assert.Equal(0, accept.GridEX1.RowCount)
             accept.Close()
         End Using
@@ -654,6 +655,85 @@ Public Class PurchaseJobTests
             SelectRow(list.GridEX1, "RowID", ret)
             Assert.Equal(10000D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
             list.Close()
+        End Using
+    End Sub
+#End Region
+#Region "Reports"
+    ''' <summary>
+    ''' A document of the kind that a report lists (0 request ... 5 return), made through the layer
+    ''' as its screen makes it: Pens pens at 1,000 and Papers papers at 200.
+    ''' </summary>
+    Private Function MadeDocument(ByVal Kind As Integer, ByVal DocNo As Long, ByVal FDate As String, ByVal Pens As Decimal, ByVal Papers As Decimal) As Long
+        Dim h As Long
+        Dim lines As Action(Of Long, Decimal, Decimal) = Nothing
+        Dim line As Func(Of SqlClient.SqlTransaction, SqlClient.SqlConnection, String, Long, Decimal, Decimal, Boolean) = Nothing
+        Select Case Kind
+            Case 0
+                h = PurchaseFixture.Made("PR_RequestForPurchaseH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_RequestForPurchaseH(tr, cn).Insert_(Db.Warehouse, Db.Clerk, Db.Unit, DocNo, FDate, "", uid))
+                line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_RequestForPurchaseD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, q, p, "", uid)
+            Case 1
+                h = PurchaseFixture.Made("PR_PurchaseOrderH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_PurchaseOrderH(tr, cn).Insert_(Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
+                line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_PurchaseOrderD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, q, "", uid)
+            Case 2
+                h = PurchaseFixture.Made("PR_BeforeInvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceH(tr, cn).Insert_(Db.Vendor, Db.Supplier, 10, FDate, DocNo, FDate, "", "", uid))
+                line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, q, p, "", uid)
+            Case 3
+                h = PurchaseFixture.Made("PR_OrderToBuyH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyH(tr, cn).Insert_(Db.Vendor, DocNo, FDate, "", "", uid))
+                line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, q, p, "", uid)
+            Case 4
+                h = PurchaseFixture.Made("PR_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceH(tr, cn).Insert_(PurchaseFixture.Made("PR_AccDocPatternType_InvoiceH", Function(t, c, u) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceH(t, c).Insert_("Report " & DocNo, "", u)), Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
+                line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_InvoiceD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, q, p, "", uid)
+            Case Else
+                h = PurchaseFixture.Made("PR_InvoiceReturnH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH(tr, cn).Insert_(PurchaseFixture.Made("PR_AccDocPatternType_InvoiceReturnH", Function(t, c, u) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceReturnH(t, c).Insert_("Report " & DocNo, "", u)), Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
+                line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, q, p, "", uid)
+        End Select
+        Dim table = {"PR_RequestForPurchaseD", "PR_PurchaseOrderD", "PR_BeforeInvoiceD", "PR_OrderToBuyD", "PR_InvoiceD", "PR_InvoiceReturnD"}(Kind)
+        PurchaseFixture.Made(table, Function(tr, cn, uid) line(tr, cn, uid, Db.Pen, Pens, 1000))
+        PurchaseFixture.Made(table, Function(tr, cn, uid) line(tr, cn, uid, Db.Paper, Papers, 200))
+        Return h
+    End Function
+
+    ''' <summary>Sets the report's date or number range and clicks its search button.</summary>
+    Private Shared Sub Search(ByVal Report As Form, ByVal ByDate As Boolean, ByVal From As String, ByVal [To] As String)
+        Find(Of CheckBox)(Report, "chkFilter_FDateOrDocNo").Checked = True
+        If ByDate Then
+            Find(Of CheckBox)(Report, "optFDate").Checked = True
+            Find(Of MelriRia.ucFarsiDate)(Report, "UcFarsiDate1").Value = From
+            Find(Of MelriRia.ucFarsiDate)(Report, "UcFarsiDate2").Value = [To]
+        Else
+            Find(Of CheckBox)(Report, "optDocNo").Checked = True
+            Find(Of TextBox)(Report, "txtDocNo1").Text = From
+            Find(Of TextBox)(Report, "txtDocNo2").Text = [To]
+        End If
+        Click(Find(Of MelriRia.ucWhereBuilder)(Report, "ucWhere1").btnSearch)
+    End Sub
+
+    <Theory>
+    <InlineData(203102100L, 0)>
+    <InlineData(203102101L, 1)>
+    <InlineData(203102102L, 2)>
+    <InlineData(203102103L, 3)>
+    <InlineData(203102104L, 4)>
+    <InlineData(203102105L, 5)>
+    Public Sub Report_ListsTheLinesOfTheDocumentsInItsDateOrNumberRange_WithTheirSums(ByVal Code As Long, ByVal Kind As Integer)
+        ' Two documents in Mehr 1404 (numbers 701, 702), one in Aban (703).
+        MadeDocument(Kind, 701, "1404/07/03", 5, 10)
+        MadeDocument(Kind, 702, "1404/07/20", 2, 4)
+        MadeDocument(Kind, 703, "1404/08/02", 7, 1)
+        Using dlg As New Dialogs(Main)
+            Dim report = Opened(Code)
+            Dim grid = Find(Of GridEX)(report, "GridEX1")
+            Assert.Equal(0, grid.RowCount)
+            Search(report, True, "1404/07/01", "1404/07/30")
+            AssertNoErrors()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"701", "701", "702", "702"}, Column(grid, "DocNo").OrderBy(Function(n) n).ToArray())
+            Assert.Equal(21D, Column(grid, "Quantity").Sum(Function(q) CDec(q)))
+            If Kind <> 1 Then Assert.Equal(7000D + 2800D, Column(grid, "TotalPrice").Sum(Function(t) CDec(t)))
+            Search(report, False, "703", "703")
+            Assert.Equal({"Paper", "Pen"}, Column(grid, "CM_Good_ID_N").OrderBy(Function(n) n).ToArray())
+            Assert.Equal(8D, Column(grid, "Quantity").Sum(Function(q) CDec(q)))
+            report.Close()
         End Using
     End Sub
 #End Region
