@@ -1726,3 +1726,12 @@ INSERT INTO BN_Fix_LoanRequestTo (RowID, Caption) VALUES (2, N'مدیر عامل
 INSERT INTO BN_Fix_LoanRequestTo (RowID, Caption) VALUES (3, N'هیئت مدیره')
 SET IDENTITY_INSERT BN_Fix_LoanRequestTo OFF
 GO
+
+-- Purchase (issue 30).
+-- The first company posts the purchase invoices' and returns' automatic accounting documents
+-- (GN_AppSetting.IsAC_AutoDoc_PR, which the invoice and return screens read; no screen writes the
+-- settings row) and keeps its stock periodically (InventoryRecordSystem 1: an invoice debits the
+-- purchases' account, a return credits the returns'). The row is made only where no other block made it.
+INSERT INTO GN_AppSetting (GN_Company_ID) SELECT 1 WHERE NOT EXISTS (SELECT 1 FROM GN_AppSetting WHERE GN_Company_ID = 1)
+UPDATE GN_AppSetting SET IsAC_AutoDoc_PR = 1, InventoryRecordSystem = 1 WHERE GN_Company_ID = 1
+GO
