@@ -1206,7 +1206,7 @@ Public Module Enums
         ByDocNo = 2
         ByDocNoCondition = 2
         ByDocNumber = 2
-        ByFarsiDoc = 2
+        ByFarsiDoc = 1
         ByNumericId = 2
         Doc_Segment = 2
         DocNo = 2

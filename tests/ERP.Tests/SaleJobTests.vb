@@ -514,11 +514,13 @@ Public Class SaleJobTests
     End Function
 
     ''' <summary>
-    ''' The sale of a pattern type whose sale, tax and discount accounts are 4101, 2301 and 4102, to
-    ''' a customer whose receivable account is 1301 (rows of the accounting screens, inserted here).
+    ''' What a sale posts to (rows of the accounting screens, inserted here): invoice and return
+    ''' pattern types whose sale (and return), tax and discount accounts are Sale, Tax and Sale; a
+    ''' damage decrease type on Decrease; a customer whose person accounts are Receivable, picked on
+    ''' the person screen.
     ''' </summary>
     Private Class Posting
-        Public Pattern, Customer, Damage, Sale, Tax, Receivable, Decrease As Long
+        Public Pattern, ReturnPattern, Customer, Damage, Sale, Tax, Receivable, Decrease As Long
     End Class
 
     Private Function NewPosting(ByVal Dlg As Dialogs, ByVal Code As String) As Posting
@@ -528,14 +530,48 @@ Public Class SaleJobTests
         p.Receivable = NewAccount("13" & Code, "Debtors " & Code)
         p.Decrease = NewAccount("42" & Code, "Damages " & Code)
         p.Pattern = Inserted("SL_AccDocPatternType_InvoiceH", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_AccDocPatternType_InvoiceH(tr, cn).Insert_("Retail " & Code, "", u))
+        p.ReturnPattern = Inserted("SL_AccDocPatternType_InvoiceReturnH", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_AccDocPatternType_InvoiceReturnH(tr, cn).Insert_("Returns " & Code, "", u))
         p.Damage = Inserted("SL_InvoiceDecreaseType", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_InvoiceDecreaseType(tr, cn).Insert_("Damage " & Code, "", u))
         p.Customer = NewCustomer(Dlg, "74" & Code, "Rahmani", p.Receivable)
         F.InTransaction(Sub(tr, cn)
                             Dim o As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn)
-                            Assert.True(o.Insert_(p.Pattern, 22, p.Sale) AndAlso o.Insert_(p.Pattern, 23, p.Tax) AndAlso o.Insert_(p.Pattern, 24, p.Sale))
-                            Assert.True(o.Insert_(p.Damage, 26, p.Decrease))
+                            For Each t In New Long()() {New Long() {p.Pattern, 22, p.Sale}, New Long() {p.Pattern, 23, p.Tax}, New Long() {p.Pattern, 24, p.Sale},
+                                                        New Long() {p.ReturnPattern, 27, p.Sale}, New Long() {p.ReturnPattern, 28, p.Tax}, New Long() {p.ReturnPattern, 29, p.Sale},
+                                                        New Long() {p.Damage, 26, p.Decrease}, New Long() {p.Damage, 31, p.Decrease}}
+                                Assert.True(o.Insert_(t(0), t(1), t(2)))
+                            Next
                         End Sub)
         Return p
+    End Function
+
+    ''' <summary>An invoice header typed on 204101104 (customer, sale centre, pattern type, date) and saved; its screen stays open for the lines.</summary>
+    Private Function NewInvoice(ByVal Dlg As Dialogs, ByVal P As Posting, ByVal Center As Long, ByVal FDate As String) As SL_FrmNewInvoiceH
+        Dim frm = OpenMenu(Of SL_FrmNewInvoiceH)(204101104)
+        PickPerson(Dlg, P.Customer)
+        Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+        frm.ucfSL_SaleCenter.ID = Center
+        frm.ucfSL_AccDocPatternType_InvoiceH.ID = P.Pattern
+        frm.ucFDate.Value = FDate
+        Click(frm.btnSaveHeader)
+        Assert.False(frm.btnSaveHeader.Enabled, "the invoice header was not saved")
+        Return frm
+    End Function
+
+    ''' <summary>A pre-invoice typed on 204101102 for the customer and sale centre with lines (good, quantity, price); returns its RowID.</summary>
+    Private Function NewPreInvoice(ByVal Dlg As Dialogs, ByVal Customer As Long, ByVal Center As Long, ByVal FDate As String, ByVal ParamArray Lines As Object()()) As Long
+        Dim frm = OpenMenu(Of SL_FrmNewBeforeInvoiceH)(204101102)
+        Dim docNo = frm.txtDocNo.Text
+        PickPerson(Dlg, Customer)
+        Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+        frm.txtExpirationDays.Text = "30"
+        frm.ucfSL_SaleCenter.ID = Center
+        frm.ucFDate.Value = FDate
+        Click(frm.btnSaveHeader)
+        For Each l In Lines
+            AddPreInvoiceLine(Dlg, frm, CLng(l(0)), CStr(l(1)), CDec(l(2)), "")
+        Next
+        frm.Close()
+        Return IdOf("SL_BeforeInvoiceH", "DocNo = " & docNo)
     End Function
 
     ''' <summary>A price list of the sale centre dated Date, typed on 204101100: each line (good, from, to, price).</summary>
@@ -619,6 +655,243 @@ Public Class SaleJobTests
             Assert.Equal(0L, Count("SL_InvoiceD", "SL_InvoiceH_ID = " & header))
             Assert.Equal(0, Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceH, header).Rows.Count)
             list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Invoice_MadeFromAPreInvoiceFoundByDate_TakesItsLines()
+        Dim center = NewSaleCenter("32")
+        Dim flour = NewGood("Flour")
+        Dim oil = NewGood("Oil")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "32")
+            Dim pre = NewPreInvoice(dlg, p.Customer, center, "1404/03/01", {flour, "8", 3000D}, {oil, "2", 9000D})
+            Dim frm = NewInvoice(dlg, p, center, "1404/06/20")
+            Dim header = frm.RowID_
+
+            ' The selector offers the customer's pre-invoices of the centre; the user filters by date and picks it.
+            Dim offered = -1
+            OnScreen(Of SL_FrmReturnBeforeInvoiceH_ForInvoiceH)(dlg, Sub(sel)
+                sel.chkFilter_FDateOrDocNo.Checked = True
+                sel.optFDate.Checked = True
+                sel.UcFarsiDate1.Value = "1404/02/01"
+                sel.UcFarsiDate2.Value = "1404/03/31"
+                sel.ucWhere1.btnSearch.PerformClick()
+                offered = sel.GridEX1.RowCount
+                SelectRow(sel.GridEX1, "RowID", pre)
+                sel.btnSelect.PerformClick()
+            End Sub)
+            Click(frm.btnSelectSL_BeforeInvoiceH)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(1, offered)
+            Assert.Equal(pre, CLng(F.Scalar("SELECT SL_BeforeInvoiceH_ID FROM SL_InvoiceH WHERE RowID = " & header)))
+            Assert.StartsWith("پیش فاکتور فروش شماره ", frm.txtSL_BeforeInvoiceH_Info.Text)
+            Assert.Equal(2, frm.GridEX1.RowCount)
+            Assert.Equal("42,000", frm.txtSumItemTot.Text)
+            Assert.Equal("42,000", frm.txtPayableTot.Text)
+            Assert.Equal({"flour:8:3000", "oil:2:9000"}, F.Rows("SELECT G.RowName, D.Quantity, D.UnitPrice FROM SL_InvoiceD D JOIN CM_Good G ON G.RowID = D.CM_Good_ID WHERE D.SL_InvoiceH_ID = " & header & " ORDER BY G.RowName").Rows.Cast(Of DataRow)().
+                         Select(Function(r) CStr(r(0)).ToLower() & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+            Dim doc = Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceH, header)
+            Assert.Equal({p.Receivable & ":42000:0", p.Sale & ":0:42000"}, doc.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+
+            ' Taken by an invoice, the pre-invoice is offered no more.
+            OnScreen(Of SL_FrmReturnBeforeInvoiceH_ForInvoiceH)(dlg, Sub(sel) offered = sel.GridEX1.RowCount)
+            Click(frm.btnSelectSL_BeforeInvoiceH)
+            Assert.Equal(0, offered)
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Return_OfAnInvoice_TakesItsLines_ChangedAndDecreased_PostsItsDocument_204101106_204101107()
+        Dim center = NewSaleCenter("33")
+        Dim salt = NewGood("Salt")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "33")
+            NewPriceList(dlg, center, "1404/01/10", {salt, "1", "100", 2000D})
+            Dim inv = NewInvoice(dlg, p, center, "1404/06/25")
+            AddInvoiceLine(dlg, inv, salt, "5")
+            Dim invoice = inv.RowID_
+            inv.Close()
+
+            Dim frm = OpenMenu(Of SL_FrmNewInvoiceReturnH)(204101106)
+            Dim docNo = frm.txtDocNo.Text
+            PickPerson(dlg, p.Customer)
+            Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+            frm.ucfSL_SaleCenter.ID = center
+            frm.ucfSL_AccDocPatternType_InvoiceReturnH.ID = p.ReturnPattern
+            frm.ucFDate.Value = "1404/07/01"
+            frm.txtDocNo.Text = "0"
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: شماره برگه صحیح نمی باشد"}, dlg.Shown)
+            frm.txtDocNo.Text = docNo
+            Click(frm.btnSaveHeader)
+            Assert.Single(dlg.Shown)
+            AssertNoErrors()
+            Dim header = IdOf("SL_InvoiceReturnH", "DocNo = " & docNo)
+
+            ' The invoice's lines come over; 2 of the 5 are returned, less a damage of 300.
+            OnScreen(Of SL_FrmReturnInvoiceH_ForInvoiceReturnH)(dlg, Sub(sel)
+                SelectRow(sel.GridEX1, "RowID", invoice)
+                sel.btnSelect.PerformClick()
+            End Sub)
+            Click(frm.btnSelectSL_InvoiceH)
+            Assert.Equal(invoice, CLng(F.Scalar("SELECT SL_InvoiceH_ID FROM SL_InvoiceReturnH WHERE RowID = " & header)))
+            Assert.Equal(1, frm.GridEX1.RowCount)
+            Assert.Equal("10,000", frm.txtSumItemTot.Text)
+            frm.GridEX1.MoveFirst()
+            OnScreen(Of SL_FrmNewInvoiceReturnD)(dlg, Sub(line)
+                line.txtQuantity.Text = "2"
+                line.btnSaveAndClose.PerformClick()
+            End Sub)
+            Click(frm.btnEdit)
+            OnScreen(Of SL_FrmNewInvoiceReturnDecrease)(dlg, Sub(d)
+                d.ucfSL_InvoiceDecreaseType.ID = p.Damage
+                d.optTot.Checked = True
+                d.ucmDecreaseTot.Value = 300D
+                d.btnSaveHeader.PerformClick()
+            End Sub)
+            Click(frm.btnSumInvoiceDecrease)
+            Assert.Single(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal("4,000", frm.txtSumItemTot.Text)
+            Assert.Equal("300", frm.txtSumInvoiceDecreaseTot.Text)
+            Assert.Equal("3,700", frm.txtPayableTot.Text)
+            Assert.Equal(3700D, CDec(F.Scalar("SELECT PayableTot FROM SL_InvoiceReturnH WHERE RowID = " & header)))
+
+            ' Its document: the goods come back (debit), the damage and the customer's due are credits.
+            Dim doc = Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceReturnH_1, header)
+            Assert.Equal({p.Sale & ":4000:0", p.Decrease & ":0:300", p.Receivable & ":0:3700"},
+                         doc.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+            frm.Close()
+
+            Dim list = OpenMenu(Of SL_FrmSelectInvoiceReturnH)(204101107)
+            SelectRow(list.GridEX1, "RowID", header)
+            Dim edit = OpenedBy(Of SL_FrmNewInvoiceReturnH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal("3,700", edit.txtPayableTot.Text)
+            edit.Close()
+            SelectRow(list.GridEX1, "RowID", header)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.Equal(0L, Count("SL_InvoiceReturnH", "RowID = " & header))
+            Assert.Equal(0L, Count("SL_InvoiceReturnD", "SL_InvoiceReturnH_ID = " & header))
+            Assert.Equal(0, Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceReturnH_1, header).Rows.Count)
+            list.Close()
+        End Using
+    End Sub
+#End Region
+
+#Region "Reports"
+    ''' <summary>
+    ''' Opens a report from the menu, picks the customer (when given) and the sale centre, filters
+    ''' by the dates and searches; returns the listed rows as the given columns joined by ":".
+    ''' </summary>
+    Private Function ReportRows(Of T As Form)(ByVal Dlg As Dialogs, ByVal Code As Long, ByVal Customer As Long, ByVal Center As Long,
+                                              ByVal FDate1 As String, ByVal FDate2 As String, ByVal ParamArray Columns As String()) As String()
+        Dim frm = OpenMenu(Of T)(Code)
+        If Customer <> -1 Then
+            PickPerson(Dlg, Customer)
+            Click(Part(Of Button)(frm, "btnSelect_GN_Person_GN_Fix_PersonType_Customer"))
+        End If
+        Part(Of MelriRia.ucFKSelector)(frm, "ucfSL_SaleCenter").ID = Center
+        Part(Of DevComponents.DotNetBar.Controls.CheckBoxX)(frm, "chkFilter_FDateOrDocNo").Checked = True
+        Part(Of DevComponents.DotNetBar.Controls.CheckBoxX)(frm, "optFDate").Checked = True
+        Part(Of MelriRia.ucFarsiDate)(frm, "UcFarsiDate1").Value = FDate1
+        Part(Of MelriRia.ucFarsiDate)(frm, "UcFarsiDate2").Value = FDate2
+        Part(Of MelriRia.ucWhereBuilder)(frm, "ucWhere1").btnSearch.PerformClick()
+        Application.DoEvents()
+        Dim grid = Part(Of GridEX)(frm, "GridEX1")
+        Dim rows = Enumerable.Range(0, grid.RowCount).Select(Function(i) String.Join(":", Columns.Select(Function(c) Shown(grid.GetRow(i).Cells(c).Value)))).ToArray()
+        frm.Close()
+        Return rows
+    End Function
+
+    ''' <summary>A cell as the test compares it: amounts without their decimals.</summary>
+    Private Shared Function Shown(ByVal Value As Object) As String
+        If TypeOf Value Is Decimal OrElse TypeOf Value Is Double Then Return CDec(Value).ToString("0")
+        Return CStr(Value)
+    End Function
+
+    <Fact>
+    Public Sub PriceListReport_ListsTheLinesOfTheCentreInTheDates_204102100()
+        Dim center = NewSaleCenter("41")
+        Dim cake = NewGood("Cake")
+        Using dlg As New Dialogs(Main)
+            NewPriceList(dlg, center, "1404/02/05", {cake, "1", "9", 700D}, {cake, "10", "50", 650D})
+            NewPriceList(dlg, center, "1404/05/05", {cake, "1", "50", 800D})
+            Dim rows = ReportRows(Of SL_FrmReportPriceListD)(dlg, 204102100, -1, center, "1404/02/01", "1404/02/28", "CM_Good_ID_N", "QuantityFrom", "QuantityTo", "UnitPrice")
+            Assert.Equal({"Cake:1:9:700", "Cake:10:50:650"}, rows.OrderBy(Function(r) r).ToArray())
+            Assert.Equal(3, ReportRows(Of SL_FrmReportPriceListD)(dlg, 204102100, -1, center, "1404/01/01", "1404/12/29", "UnitPrice").Length)
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PreInvoiceReport_ListsTheCustomersLines_WithTheirSum_204102101()
+        Dim center = NewSaleCenter("42")
+        Dim jam = NewGood("Jam")
+        Dim honey = NewGood("Honey")
+        Using dlg As New Dialogs(Main)
+            Dim customer = NewCustomer(dlg, "7542", "Ghasemi")
+            Dim pre = NewPreInvoice(dlg, customer, center, "1404/04/10", {jam, "6", 1200D}, {honey, "2", 8000D})
+            NewPreInvoice(dlg, customer, center, "1404/08/10", {jam, "1", 1200D})
+            Dim rows = ReportRows(Of SL_FrmReportBeforeInvoiceD)(dlg, 204102101, customer, center, "1404/04/01", "1404/04/30", "CM_Good_ID_N", "Quantity", "TotalPrice")
+            Assert.Equal({"Honey:2:16000", "Jam:6:7200"}, rows.OrderBy(Function(r) r).ToArray())
+            Assert.Equal(CDec(F.Scalar("SELECT SumItemTot FROM SL_BeforeInvoiceH WHERE RowID = " & pre)), rows.Sum(Function(r) CDec(r.Split(":"c)(2))))
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceReport_ListsTheCustomersLines_WithTheInvoicesPayable_204102102()
+        Dim center = NewSaleCenter("43")
+        Dim tuna = NewGood("Tuna")
+        Dim beans = NewGood("Beans")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "43")
+            NewPriceList(dlg, center, "1404/01/10", {tuna, "1", "100", 3500D}, {beans, "1", "100", 1800D})
+            Dim frm = NewInvoice(dlg, p, center, "1404/09/03")
+            AddInvoiceLine(dlg, frm, tuna, "4")
+            AddInvoiceLine(dlg, frm, beans, "10")
+            Dim invoice = frm.RowID_
+            frm.Close()
+            Dim rows = ReportRows(Of SL_FrmReportInvoiceD)(dlg, 204102102, p.Customer, center, "1404/09/01", "1404/09/30", "CM_Good_ID_N", "Quantity", "UnitPrice", "PayableTot")
+            Assert.Equal({"Beans:10:1800:18000", "Tuna:4:3500:14000"}, rows.OrderBy(Function(r) r).ToArray())
+            Assert.Equal(CDec(F.Scalar("SELECT PayableTot FROM SL_InvoiceH WHERE RowID = " & invoice)), rows.Sum(Function(r) CDec(r.Split(":"c)(3))))
+            Assert.Empty(ReportRows(Of SL_FrmReportInvoiceD)(dlg, 204102102, p.Customer, center, "1404/10/01", "1404/10/30", "PayableTot"))
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReturnReport_ListsTheCustomersReturnedLines_204102103()
+        Dim center = NewSaleCenter("44")
+        Dim soap = NewGood("Soap")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "44")
+            NewPriceList(dlg, center, "1404/01/10", {soap, "1", "100", 600D})
+            Dim inv = NewInvoice(dlg, p, center, "1404/10/02")
+            AddInvoiceLine(dlg, inv, soap, "20")
+            Dim invoice = inv.RowID_
+            inv.Close()
+            Dim frm = OpenMenu(Of SL_FrmNewInvoiceReturnH)(204101106)
+            PickPerson(dlg, p.Customer)
+            Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+            frm.ucfSL_SaleCenter.ID = center
+            frm.ucfSL_AccDocPatternType_InvoiceReturnH.ID = p.ReturnPattern
+            frm.ucFDate.Value = "1404/10/15"
+            Click(frm.btnSaveHeader)
+            OnScreen(Of SL_FrmReturnInvoiceH_ForInvoiceReturnH)(dlg, Sub(sel)
+                SelectRow(sel.GridEX1, "RowID", invoice)
+                sel.btnSelect.PerformClick()
+            End Sub)
+            Click(frm.btnSelectSL_InvoiceH)
+            frm.Close()
+            Dim rows = ReportRows(Of SL_FrmReportInvoiceReturnD)(dlg, 204102103, p.Customer, center, "1404/10/01", "1404/10/30", "CM_Good_ID_N", "Quantity", "TotalPrice")
+            Assert.Equal({"Soap:20:12000"}, rows)
+            AssertNoErrors()
         End Using
     End Sub
 #End Region
