@@ -786,7 +786,8 @@ Public Class SaleJobTests
 #Region "Reports"
     ''' <summary>
     ''' Opens a report from the menu, picks the customer (when given) and the sale centre, filters
-    ''' by the dates and searches; returns the listed rows as the given columns joined by ":".
+    ''' by the dates and searches; returns the listed rows as the given columns joined by ":", after
+    ''' previewing their print.
     ''' </summary>
     Private Function ReportRows(Of T As Form)(ByVal Dlg As Dialogs, ByVal Code As Long, ByVal Customer As Long, ByVal Center As Long,
                                               ByVal FDate1 As String, ByVal FDate2 As String, ByVal ParamArray Columns As String()) As String()
@@ -804,6 +805,14 @@ Public Class SaleJobTests
         Application.DoEvents()
         Dim grid = Part(Of GridEX)(frm, "GridEX1")
         Dim rows = Enumerable.Range(0, grid.RowCount).Select(Function(i) String.Join(":", Columns.Select(Function(c) Shown(grid.GetRow(i).Cells(c).Value)))).ToArray()
+        If grid.RowCount > 0 Then
+            ' The toolbar's print button previews the listed grid.
+            Dim printed As GridEX = Nothing
+            OnScreen(Of PrintPreviewDialog)(Dlg, Sub(pv) printed = CType(pv.Document, GridEXPrintDocument).GridEX)
+            Part(Of MelriRia.ucGridToolBar)(frm, "UcGridToolBar1").btnPrintGrid.RaiseClick()
+            Application.DoEvents()
+            Assert.Same(grid, printed)
+        End If
         frm.Close()
         Return rows
     End Function
@@ -891,6 +900,141 @@ Public Class SaleJobTests
             frm.Close()
             Dim rows = ReportRows(Of SL_FrmReportInvoiceReturnD)(dlg, 204102103, p.Customer, center, "1404/10/01", "1404/10/30", "CM_Good_ID_N", "Quantity", "TotalPrice")
             Assert.Equal({"Soap:20:12000"}, rows)
+            AssertNoErrors()
+        End Using
+    End Sub
+#End Region
+
+#Region "Rules"
+    <Fact>
+    Public Sub SalePrice_IsTheLatestValidListsBandPrice_AVoidedListIsPassedOver()
+        Dim center = NewSaleCenter("51")
+        Dim milk = NewGood("Milk")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "51")
+            NewPriceList(dlg, center, "1404/01/05", {milk, "1", "10", 1000D})
+            NewPriceList(dlg, center, "1404/02/05", {milk, "1", "10", 1200D})
+            NewPriceList(dlg, center, "1404/09/05", {milk, "1", "10", 1500D})
+            Dim frm = NewInvoice(dlg, p, center, "1404/06/01")
+            ' The list of 1404/02/05 is the latest on the invoice's date; 11 is in no band.
+            Assert.Equal(1200D, AddInvoiceLine(dlg, frm, milk, "3"))
+            Assert.Equal(0D, AddInvoiceLine(dlg, frm, milk, "11"))
+
+            ' Voided on its edit screen, that list gives way to the one before it.
+            Dim list = OpenMenu(Of SL_FrmSelectPriceListH)(204101101)
+            SelectRow(list.GridEX1, "RowID", IdOf("SL_PriceListH", "FDate = '1404/02/05' AND SL_SaleCenter_ID = " & center))
+            Dim edit = OpenedBy(Of SL_FrmNewPriceListH)(list.UcGridToolBar1.btnEdit)
+            Click(edit.btnEditHeader)
+            edit.chkIsVoid.Checked = True
+            Click(edit.btnSaveHeader)
+            edit.Close()
+            list.Close()
+            Assert.Equal(1000D, AddInvoiceLine(dlg, frm, milk, "3"))
+            AssertNoErrors()
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceHeaderPercents_FollowItsLines_AndItsDocumentIsPostedAgain()
+        Dim center = NewSaleCenter("52")
+        Dim nuts = NewGood("Nuts")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "52")
+            NewPriceList(dlg, center, "1404/01/10", {nuts, "1", "100", 10000D})
+            Dim frm = NewInvoice(dlg, p, center, "1404/06/02")
+            AddInvoiceLine(dlg, frm, nuts, "2")
+            TypePercent(dlg, "10")
+            Click(frm.btnDiscount)
+            TypePercent(dlg, "9")
+            Click(frm.btnTax)
+            Assert.Equal({"2,000", "1,800", "19,800"}, {frm.txtDiscountTot.Text, frm.txtTaxTot.Text, frm.txtPayableTot.Text})
+
+            ' A second line: the 10% discount and 9% tax are taken on the new sum.
+            AddInvoiceLine(dlg, frm, nuts, "3")
+            Assert.Equal({"50,000", "5,000", "4,500", "49,500"}, {frm.txtSumItemTot.Text, frm.txtDiscountTot.Text, frm.txtTaxTot.Text, frm.txtPayableTot.Text})
+            Dim doc = Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceH, frm.RowID_)
+            Assert.Equal({p.Receivable & ":49500:0", p.Sale & ":5000:0", p.Tax & ":0:4500", p.Sale & ":0:50000"},
+                         doc.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+
+            ' The first line deleted: the sums and the document follow.
+            frm.GridEX1.MoveFirst()
+            frm.GridEX1.SelectedItems.Clear()
+            frm.GridEX1.SelectedItems.Add(0)
+            Click(frm.btnDelete)
+            Assert.Equal({"30,000", "29,700"}, {frm.txtSumItemTot.Text, frm.txtPayableTot.Text})
+            Assert.Equal(29700D, CDec(Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceH, frm.RowID_).Rows(0)("BedTot")))
+            AssertNoErrors()
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Invoice_IsNotSaved_WhenItsDocumentCannotBePosted()
+        Dim center = NewSaleCenter("53")
+        Dim fig = NewGood("Figs")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "53")
+            NewPriceList(dlg, center, "1404/01/10", {fig, "1", "100", 4000D})
+
+            ' A date outside the financial year (1404) is refused and nothing is saved.
+            Dim frm = OpenMenu(Of SL_FrmNewInvoiceH)(204101104)
+            Dim docNo = frm.txtDocNo.Text
+            PickPerson(dlg, p.Customer)
+            Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+            frm.ucfSL_SaleCenter.ID = center
+            frm.ucfSL_AccDocPatternType_InvoiceH.ID = p.Pattern
+            frm.ucFDate.Value = "1405/01/15"
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: تاریخ سند در محدوده تاریخ دوره مالی نمی باشد"}, dlg.Shown)
+            Assert.Equal(0L, Count("SL_InvoiceH", "DocNo = " & docNo))
+            frm.Close()
+
+            ' A tax on a pattern type without a tax account is refused, and the tax is not kept.
+            Dim bare = Inserted("SL_AccDocPatternType_InvoiceH", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_AccDocPatternType_InvoiceH(tr, cn).Insert_("No tax 53", "", u))
+            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn).Insert_(bare, 22, p.Sale)))
+            p.Pattern = bare
+            frm = NewInvoice(dlg, p, center, "1404/06/03")
+            AddInvoiceLine(dlg, frm, fig, "1")
+            TypePercent(dlg, "9")
+            Click(frm.btnTax)
+            Assert.Equal("خطا: سر فصل مربوط به مالیات فروش یافت نشد", dlg.Shown.Last())
+            Assert.Equal(0D, CDec(F.Scalar("SELECT TaxTot FROM SL_InvoiceH WHERE RowID = " & frm.RowID_)))
+            Assert.Equal("0", frm.txtTaxTot.Text)
+            AssertNoErrors()
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DocumentNumbers_AreTheNextOnes_AndATakenNumberIsRefused()
+        Dim center = NewSaleCenter("54")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "54")
+            Dim first = NewInvoice(dlg, p, center, "1404/06/04")
+            Dim taken = first.txtDocNo.Text
+            first.Close()
+            Dim frm = OpenMenu(Of SL_FrmNewInvoiceH)(204101104)
+            Assert.Equal(CLng(taken) + 1, CLng(frm.txtDocNo.Text))
+            PickPerson(dlg, p.Customer)
+            Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+            frm.ucfSL_SaleCenter.ID = center
+            frm.ucfSL_AccDocPatternType_InvoiceH.ID = p.Pattern
+            frm.ucFDate.Value = "1404/06/04"
+            frm.txtDocNo.Text = taken
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: شماره برگه تکراری می باشد"}, dlg.Shown)
+            Assert.Equal(1L, Count("SL_InvoiceH", "DocNo = " & taken))
+            frm.Close()
+
+            For Each code In {204101102L, 204101106L, 204101100L}
+                Dim table = If(code = 204101102L, "SL_BeforeInvoiceH", If(code = 204101106L, "SL_InvoiceReturnH", "SL_PriceListH"))
+                ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(code)
+                Application.DoEvents()
+                Dim screen = Application.OpenForms.Cast(Of Form)().Last()
+                Assert.Equal(CLng(F.Scalar("SELECT COALESCE(MAX(DocNo), 0) + 1 FROM " & table)).ToString(), Part(Of TextBox)(screen, "txtDocNo").Text)
+                screen.Close()
+            Next
             AssertNoErrors()
         End Using
     End Sub
