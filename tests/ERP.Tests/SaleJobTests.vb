@@ -415,6 +415,7 @@ Public Class SaleJobTests
             list.Close()
         End Using
     End Sub
+
     ''' <summary>Adds a line to a pre-invoice through its Add button: the good, the quantity, the unit price and a discount percent.</summary>
     Private Shared Sub AddPreInvoiceLine(ByVal Dlg As Dialogs, ByVal Frm As SL_FrmNewBeforeInvoiceH, ByVal Good As Long, ByVal Quantity As String, ByVal Price As Decimal, ByVal Discount As String)
         OnScreen(Of SL_FrmNewBeforeInvoiceD)(Dlg, Sub(line)
