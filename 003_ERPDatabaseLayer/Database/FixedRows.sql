@@ -248,8 +248,8 @@ SET IDENTITY_INSERT AC_Fix_AutoDoc OFF
 GO
 
 SET IDENTITY_INSERT AC_Fix_DocHType ON
-INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (1, N'افتتاحیه')
-INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (2, N'Automatic')
+INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (1, N'عادی')
+INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (2, N'افتتاحیه')
 INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (3, N'اختتامیه')
 INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (4, N'Bastan')
 INSERT INTO AC_Fix_DocHType (RowID, RowName) VALUES (5, N'Bastan2')
@@ -1611,6 +1611,15 @@ INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_
 INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (32, 9, N'نوع حساب بانکی')
 INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (33, 8, N'کارمزد')
 SET IDENTITY_INSERT AC_Fix_AutoDocAccountType OFF
+GO
+
+-- Accounting (issue 25).
+-- The automatic postings' module (AC_Fix_AutoDoc.Select_All lists a module's postings on the
+-- automatic-document screen, AC_FrmAutoDoc): treasury 1-29, purchase 30-31, sale 32-33, banking 34-39.
+UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 2 WHERE RowID BETWEEN 1 AND 29
+UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 3 WHERE RowID BETWEEN 30 AND 31
+UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 4 WHERE RowID BETWEEN 32 AND 33
+UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 5 WHERE RowID BETWEEN 34 AND 39
 GO
 
 -- Sale (issue 31): the first company posts the sale's automatic accounting documents
