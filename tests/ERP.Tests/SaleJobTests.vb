@@ -1039,6 +1039,37 @@ Public Class SaleJobTests
             AssertNoErrors()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SetOfGoods_OnAnInvoice_BringsItsComponents_ShownFromItsLine()
+        Dim center = NewSaleCenter("55")
+        Dim cup = NewGood("Cup")
+        Dim saucer = NewGood("Saucer")
+        Dim teaSet = Inserted("CM_Good", Function(tr, cn, u) New ERP_DatabaseLayer.CommodityManagement.CM_Good(tr, cn).Insert_("Tea set", "", "", -1, Unit, Unit, 2, True, True, "", u))
+        F.InTransaction(Sub(tr, cn)
+                            Dim c As New ERP_DatabaseLayer.CommodityManagement.CM_GoodComponents(tr, cn)
+                            Assert.True(c.Insert_(teaSet, cup, Unit, 6D, "", ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()))
+                            Assert.True(c.Insert_(teaSet, saucer, Unit, 6D, "", ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()))
+                        End Sub)
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "55")
+            NewPriceList(dlg, center, "1404/01/10", {teaSet, "1", "10", 90000D})
+            Dim frm = NewInvoice(dlg, p, center, "1404/06/05")
+            AddInvoiceLine(dlg, frm, teaSet, "2")
+            Assert.Equal(1, frm.GridEX1.RowCount)
+            Assert.Equal("180,000", frm.txtSumItemTot.Text)
+
+            ' The line's component count opens the components: 2 sets of 6 cups and 6 saucers.
+            Dim parts As String() = Nothing
+            OnScreen(Of SL_FrmViewInvoiceD_Components)(dlg, Sub(v) parts = ListValues(v.GridEX1, "CM_Good_ID_N").Zip(ListValues(v.GridEX1, "Quantity"), Function(g, q) g & ":" & CDec(q).ToString("0")).OrderBy(Function(s) s).ToArray())
+            frm.GridEX1.MoveFirst()
+            Assert.Equal("2", CStr(frm.GridEX1.CurrentRow.Cells("Count_DocD").Value))
+            ClickCell(frm.GridEX1, "Count_DocD")
+            Assert.Equal({"Cup:12", "Saucer:12"}, parts)
+            AssertNoErrors()
+            frm.Close()
+        End Using
+    End Sub
 #End Region
 
 End Class
