@@ -349,13 +349,13 @@ Public Class SL_FrmSelectPriceListH
         DocNo1 = WelmeviaValidation.Validating.GetNumericValue(txtDocNo1.Text, -1)
         DocNo2 = WelmeviaValidation.Validating.GetNumericValue(txtDocNo2.Text, -1)
 
-        ' Date_And_No is sent when the filter checkbox is off. No or Date is sent only when it is
+        ' Date_And_No is sent when the filter checkbox is off. ByDocNo or Date is sent only when it is
         ' on. Both dates and both numbers are passed either way.
         SearchDocs = SearchDocs.Date_And_No
 
         If chkFilter_FDateOrDocNo.Checked Then
             If optDocNo.Checked Then
-                SearchDocs = SearchDocs.No
+                SearchDocs = SearchDocs.ByDocNo
             ElseIf optFDate.Checked Then
                 SearchDocs = SearchDocs.Date
             End If

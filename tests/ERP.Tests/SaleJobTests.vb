@@ -558,6 +558,19 @@ Public Class SaleJobTests
         Return frm
     End Function
 
+    ''' <summary>A return header typed on 204101106 (customer, sale centre, return pattern type, date) and saved; its screen stays open.</summary>
+    Private Function NewReturn(ByVal Dlg As Dialogs, ByVal P As Posting, ByVal Center As Long, ByVal FDate As String) As SL_FrmNewInvoiceReturnH
+        Dim frm = OpenMenu(Of SL_FrmNewInvoiceReturnH)(204101106)
+        PickPerson(Dlg, P.Customer)
+        Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+        frm.ucfSL_SaleCenter.ID = Center
+        frm.ucfSL_AccDocPatternType_InvoiceReturnH.ID = P.ReturnPattern
+        frm.ucFDate.Value = FDate
+        Click(frm.btnSaveHeader)
+        Assert.False(frm.btnSaveHeader.Enabled, "the return header was not saved")
+        Return frm
+    End Function
+
     ''' <summary>A pre-invoice typed on 204101102 for the customer and sale centre with lines (good, quantity, price); returns its RowID.</summary>
     Private Function NewPreInvoice(ByVal Dlg As Dialogs, ByVal Customer As Long, ByVal Center As Long, ByVal FDate As String, ByVal ParamArray Lines As Object()()) As Long
         Dim frm = OpenMenu(Of SL_FrmNewBeforeInvoiceH)(204101102)
@@ -886,13 +899,7 @@ Public Class SaleJobTests
             AddInvoiceLine(dlg, inv, soap, "20")
             Dim invoice = inv.RowID_
             inv.Close()
-            Dim frm = OpenMenu(Of SL_FrmNewInvoiceReturnH)(204101106)
-            PickPerson(dlg, p.Customer)
-            Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
-            frm.ucfSL_SaleCenter.ID = center
-            frm.ucfSL_AccDocPatternType_InvoiceReturnH.ID = p.ReturnPattern
-            frm.ucFDate.Value = "1404/10/15"
-            Click(frm.btnSaveHeader)
+            Dim frm = NewReturn(dlg, p, center, "1404/10/15")
             OnScreen(Of SL_FrmReturnInvoiceH_ForInvoiceReturnH)(dlg, Sub(sel)
                 SelectRow(sel.GridEX1, "RowID", invoice)
                 sel.btnSelect.PerformClick()
@@ -1068,6 +1075,43 @@ Public Class SaleJobTests
             Assert.Equal({"Cup:12", "Saucer:12"}, parts)
             AssertNoErrors()
             frm.Close()
+        End Using
+    End Sub
+
+    ''' <summary>The document numbers that a list (opened by Code) shows when filtered by the number range From-To.</summary>
+    Private Function ListedNumbers(ByVal Code As Long, ByVal From As String, ByVal [To] As String) As String()
+        ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(Code)
+        Application.DoEvents()
+        Dim list = Application.OpenForms.Cast(Of Form)().Last()
+        Part(Of DevComponents.DotNetBar.Controls.CheckBoxX)(list, "chkFilter_FDateOrDocNo").Checked = True
+        Part(Of DevComponents.DotNetBar.Controls.CheckBoxX)(list, "optDocNo").Checked = True
+        Part(Of TextBox)(list, "txtDocNo1").Text = From
+        Part(Of TextBox)(list, "txtDocNo2").Text = [To]
+        Part(Of MelriRia.ucWhereBuilder)(list, "ucWhere1").btnSearch.PerformClick()
+        Application.DoEvents()
+        Dim numbers = ListValues(Part(Of GridEX)(list, "GridEX1"), "DocNo").ToArray()
+        list.Close()
+        Return numbers
+    End Function
+
+    <Fact>
+    Public Sub DocumentLists_FindTheirDocumentsByNumber()
+        Dim center = NewSaleCenter("56")
+        Dim bread = NewGood("Bread")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "56")
+            For Each d In {"1404/03/01", "1404/03/02"}
+                NewPriceList(dlg, center, d, {bread, "1", "5", 100D})
+                NewPreInvoice(dlg, p.Customer, center, d, {bread, "1", 100D})
+                NewInvoice(dlg, p, center, d).Close()
+                NewReturn(dlg, p, center, d).Close()
+            Next
+            For Each l In {New Object() {204101101L, "SL_PriceListH"}, New Object() {204101103L, "SL_BeforeInvoiceH"},
+                           New Object() {204101105L, "SL_InvoiceH"}, New Object() {204101107L, "SL_InvoiceReturnH"}}
+                Dim last = CStr(F.Scalar("SELECT MAX(DocNo) FROM " & CStr(l(1))))
+                Assert.Equal({last}, ListedNumbers(CLng(l(0)), last, last))
+            Next
+            AssertNoErrors()
         End Using
     End Sub
 #End Region
