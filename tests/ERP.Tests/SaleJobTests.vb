@@ -517,11 +517,11 @@ Public Class SaleJobTests
     ''' <summary>
     ''' What a sale posts to (rows of the accounting screens, inserted here): invoice and return
     ''' pattern types whose sale (and return), tax and discount accounts are Sale, Tax and Sale; a
-    ''' damage decrease type on Decrease; a customer whose person accounts are Receivable, picked on
+    ''' damage decrease type on Decrease, a freight increase type on Increase; a customer whose person accounts are Receivable, picked on
     ''' the person screen.
     ''' </summary>
     Private Class Posting
-        Public Pattern, ReturnPattern, Customer, Damage, Sale, Tax, Receivable, Decrease As Long
+        Public Pattern, ReturnPattern, Customer, Damage, Freight, Sale, Tax, Receivable, Decrease, Increase As Long
     End Class
 
     Private Function NewPosting(ByVal Dlg As Dialogs, ByVal Code As String) As Posting
@@ -530,15 +530,18 @@ Public Class SaleJobTests
         p.Tax = NewAccount("23" & Code, "Tax " & Code)
         p.Receivable = NewAccount("13" & Code, "Debtors " & Code)
         p.Decrease = NewAccount("42" & Code, "Damages " & Code)
+        p.Increase = NewAccount("43" & Code, "Freight " & Code)
         p.Pattern = Inserted("SL_AccDocPatternType_InvoiceH", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_AccDocPatternType_InvoiceH(tr, cn).Insert_("Retail " & Code, "", u))
         p.ReturnPattern = Inserted("SL_AccDocPatternType_InvoiceReturnH", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_AccDocPatternType_InvoiceReturnH(tr, cn).Insert_("Returns " & Code, "", u))
         p.Damage = Inserted("SL_InvoiceDecreaseType", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_InvoiceDecreaseType(tr, cn).Insert_("Damage " & Code, "", u))
+        p.Freight = Inserted("SL_InvoiceIncreaseType", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_InvoiceIncreaseType(tr, cn).Insert_("Freight " & Code, "", u))
         p.Customer = NewCustomer(Dlg, "74" & Code, "Rahmani", p.Receivable)
         F.InTransaction(Sub(tr, cn)
                             Dim o As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn)
                             For Each t In New Long()() {New Long() {p.Pattern, 22, p.Sale}, New Long() {p.Pattern, 23, p.Tax}, New Long() {p.Pattern, 24, p.Sale},
                                                         New Long() {p.ReturnPattern, 27, p.Sale}, New Long() {p.ReturnPattern, 28, p.Tax}, New Long() {p.ReturnPattern, 29, p.Sale},
-                                                        New Long() {p.Damage, 26, p.Decrease}, New Long() {p.Damage, 31, p.Decrease}}
+                                                        New Long() {p.Damage, 26, p.Decrease}, New Long() {p.Damage, 31, p.Decrease},
+                                                        New Long() {p.Freight, 25, p.Increase}, New Long() {p.Freight, 30, p.Increase}}
                                 Assert.True(o.Insert_(t(0), t(1), t(2)))
                             Next
                         End Sub)
@@ -1111,6 +1114,71 @@ Public Class SaleJobTests
                 Dim last = CStr(F.Scalar("SELECT MAX(DocNo) FROM " & CStr(l(1))))
                 Assert.Equal({last}, ListedNumbers(CLng(l(0)), last, last))
             Next
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IncreasesAndDecreases_OfEachDocument_MakeItsPayable_AndThoseOfInvoicesAndReturnsArePosted()
+        Dim center = NewSaleCenter("57")
+        Dim lamp = NewGood("Lamp")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "57")
+            NewPriceList(dlg, center, "1404/01/10", {lamp, "1", "100", 5000D})
+
+            ' A pre-invoice less a damage of 500.
+            Dim pre = NewPreInvoice(dlg, p.Customer, center, "1404/04/01", {lamp, "2", 5000D})
+            Dim list = OpenMenu(Of SL_FrmSelectBeforeInvoiceH)(204101103)
+            SelectRow(list.GridEX1, "RowID", pre)
+            Dim preFrm = OpenedBy(Of SL_FrmNewBeforeInvoiceH)(list.UcGridToolBar1.btnEdit)
+            OnScreen(Of SL_FrmNewBeforeInvoiceDecrease)(dlg, Sub(d)
+                d.ucfSL_InvoiceDecreaseType.ID = p.Damage
+                d.optTot.Checked = True
+                d.ucmDecreaseTot.Value = 500D
+                d.btnSaveHeader.PerformClick()
+            End Sub)
+            Click(preFrm.btnSumInvoiceDecrease)
+            Assert.Equal({"500", "9,500"}, {preFrm.txtSumInvoiceDecreaseTot.Text, preFrm.txtPayableTot.Text})
+            preFrm.Close()
+            list.Close()
+
+            ' An invoice with a freight of 700: the customer owes it, the freight account is credited.
+            Dim inv = NewInvoice(dlg, p, center, "1404/06/06")
+            AddInvoiceLine(dlg, inv, lamp, "2")
+            OnScreen(Of SL_FrmNewInvoiceIncrease)(dlg, Sub(d)
+                d.ucfSL_InvoiceIncreaseType.ID = p.Freight
+                d.optTot.Checked = True
+                d.ucmIncreaseTot.Value = 700D
+                d.btnSaveHeader.PerformClick()
+            End Sub)
+            Click(inv.btnSumInvoiceIncrease)
+            Assert.Equal({"700", "10,700"}, {inv.txtSumInvoiceIncreaseTot.Text, inv.txtPayableTot.Text})
+            Assert.Equal({p.Receivable & ":10700:0", p.Increase & ":0:700", p.Sale & ":0:10000"}, Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceH, inv.RowID_).Rows.Cast(Of DataRow)().
+                         Select(Function(r) r(0) & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+            inv.Close()
+
+            ' A return with a freight of 200 given back: debited, with the goods; the customer is credited.
+            Dim ret = NewReturn(dlg, p, center, "1404/06/07")
+            OnScreen(Of SL_FrmNewInvoiceReturnD)(dlg, Sub(line)
+                PickGood(dlg, lamp)
+                line.btnSelect_CM_Good.PerformClick()
+                line.txtQuantity.Text = "1"
+                line.ucmUnitPrice.Value = 5000D
+                line.btnSaveAndClose.PerformClick()
+            End Sub)
+            Click(ret.btnAdd)
+            OnScreen(Of SL_FrmNewInvoiceReturnIncrease)(dlg, Sub(d)
+                d.ucfSL_InvoiceIncreaseType.ID = p.Freight
+                d.optTot.Checked = True
+                d.ucmIncreaseTot.Value = 200D
+                d.btnSaveHeader.PerformClick()
+            End Sub)
+            Click(ret.btnSumInvoiceIncrease)
+            Assert.Equal({"200", "5,200"}, {ret.txtSumInvoiceIncreaseTot.Text, ret.txtPayableTot.Text})
+            Assert.Equal({p.Sale & ":5000:0", p.Increase & ":200:0", p.Receivable & ":0:5200"}, Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceReturnH_1, ret.RowID_).Rows.Cast(Of DataRow)().
+                         Select(Function(r) r(0) & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+            ret.Close()
+            Assert.Empty(dlg.Shown)
             AssertNoErrors()
         End Using
     End Sub
