@@ -351,10 +351,11 @@ INSERT INTO PR_Fix_PercentOrPrice (RowID, RowName) VALUES (2, N'تام')
 SET IDENTITY_INSERT PR_Fix_PercentOrPrice OFF
 GO
 
+-- Purchase types by amount: the bands of a request line's total that the acceptance screen filters by.
 SET IDENTITY_INSERT PR_Fix_PurchaseType ON
-INSERT INTO PR_Fix_PurchaseType (RowID, RowName, Caption) VALUES (1, N'Type1', N'Type1')
-INSERT INTO PR_Fix_PurchaseType (RowID, RowName, Caption) VALUES (2, N'Type2', N'Type2')
-INSERT INTO PR_Fix_PurchaseType (RowID, RowName, Caption) VALUES (3, N'Type3', N'Type3')
+INSERT INTO PR_Fix_PurchaseType (RowID, RowName, Caption, FromTot, ToTot) VALUES (1, N'Type1', N'معاملات جزئی', NULL, 100000000)
+INSERT INTO PR_Fix_PurchaseType (RowID, RowName, Caption, FromTot, ToTot) VALUES (2, N'Type2', N'معاملات متوسط', 100000000, 1000000000)
+INSERT INTO PR_Fix_PurchaseType (RowID, RowName, Caption, FromTot, ToTot) VALUES (3, N'Type3', N'معاملات عمده', 1000000000, NULL)
 SET IDENTITY_INSERT PR_Fix_PurchaseType OFF
 GO
 
@@ -364,16 +365,24 @@ INSERT INTO SL_Fix_PercentOrPrice (RowID, RowName) VALUES (2, N'Price')
 SET IDENTITY_INSERT SL_Fix_PercentOrPrice OFF
 GO
 
+-- What changes a bank account's balance, as TR_Reports' open items and balances name each kind (100-104
+-- raise it, 200-203 lower it), in categories 1 and 2.
+SET IDENTITY_INSERT TR_Fix_AffectedInBankCategory ON
+INSERT INTO TR_Fix_AffectedInBankCategory (RowID, Caption) VALUES (1, N'افزایش موجودی بانک')
+INSERT INTO TR_Fix_AffectedInBankCategory (RowID, Caption) VALUES (2, N'کاهش موجودی بانک')
+SET IDENTITY_INSERT TR_Fix_AffectedInBankCategory OFF
+GO
+
 SET IDENTITY_INSERT TR_Fix_AffectedInBankType ON
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (101, N'BankRec Pay 2 Bank')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (102, N'BankRec Pay 2 Bank Checked')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (103, N'BankSend Payment 2 Bank')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (104, N'BankSend Payment 2 Bank Checked')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (200, N'BankCheq Rec 4 Bank')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (201, N'CashCheq Pay 4 BankChecked')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (202, N'InChequeAccVahedTransfeComplete')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (203, N'OutChequeAccVahed Complete Transfer')
-INSERT INTO TR_Fix_AffectedInBankType (RowID, Caption) VALUES (204, N'LoanPayChequeDraft')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (100, 1, N'واریز از صندوق به حساب بانکی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (101, 1, N'واریز به حساب بانکی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (102, 1, N'وصول چک دریافتی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (103, 1, N'انتقال از حساب بانکی دیگر')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (104, 1, N'حواله واریزی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (200, 2, N'برداشت از حساب بانکی به صندوق')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (201, 2, N'انتقال به حساب بانکی دیگر')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (202, 2, N'برداشت از حساب بانکی')
+INSERT INTO TR_Fix_AffectedInBankType (RowID, TR_Fix_AffectedInBankCategory_ID, Caption) VALUES (203, 2, N'وصول چک پرداختی')
 SET IDENTITY_INSERT TR_Fix_AffectedInBankType OFF
 GO
 
@@ -428,69 +437,39 @@ INSERT INTO TR_Fix_ChequeType (RowID, RowName) VALUES (2, N'Collateral')
 SET IDENTITY_INSERT TR_Fix_ChequeType OFF
 GO
 
+-- The kinds of line of a receipt (1-6) and of a payment (20-31): the RowIDs by which TR_RecPayD.Select_All
+-- (003 Treasury/TR_RecPayD.vb) joins each line to its record.
 SET IDENTITY_INSERT TR_Fix_RecPayDType ON
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (2, N'bank cwd', N'bank cwd')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (3, N'bank dpst', N'bank dpst')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (4, N'BankMoveToBankPay', N'BankMoveToBankPay')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (5, N'BankMoveToBankReceive', N'BankMoveToBankReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (6, N'BankToBank', N'BankToBank')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (7, N'BankToBank Commission', N'BankToBank Commission')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (9, N'CashPay', N'CashPay')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (10, N'CashRec', N'CashRec')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (11, N'CashReceive', N'CashReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (12, N'Cheque', N'Cheque')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (14, N'ChequeBackReceive', N'ChequeBackReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (15, N'ChequeCheckReceive', N'ChequeCheckReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (16, N'ChequeCosignReceive', N'ChequeCosignReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (17, N'ChequeGetPay', N'ChequeGetPay')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (18, N'ChequePay', N'ChequePay')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (20, N'ChequeRec', N'ChequeRec')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (21, N'ChequeReceive', N'ChequeReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (22, N'ChequeRecFromPerson', N'ChequeRecFromPerson')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (23, N'Back Cheque', N'Back Cheque')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (24, N'ChequeSafteCosignPay', N'ChequeSafteCosignPay')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (25, N'ChequeSafteReceive', N'ChequeSafteReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (26, N'CofferToCoffer', N'CofferToCoffer')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (31, N'PayToPerson', N'PayToPerson')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (32, N'Cheque 3', N'Cheque 3')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (34, N'RecFromPerson', N'RecFromPerson')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (35, N'SafteD', N'SafteD')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (36, N'SafteFromPerson', N'SafteFromPerson')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (37, N'SaftePay', N'SaftePay')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (38, N'SaftePayGet', N'SaftePayGet')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (39, N'SafteRec', N'SafteRec')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (40, N'SafteReceive', N'SafteReceive')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (41, N'SafteReceiveGet', N'SafteReceiveGet')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (42, N'SafteRev', N'SafteRev')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (43, N'SafteRev IN', N'SafteRev IN')
-INSERT INTO TR_Fix_RecPayDType (RowID, RowName, Caption) VALUES (44, N'ChequePayD', N'ChequePayD')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (1, 1, N'دریافت چک', N'دریافت چک')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (2, 1, N'دریافت سفته', N'دریافت سفته')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (3, 1, N'دریافت نقدی', N'دریافت نقدی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (4, 1, N'استرداد چکهای پرداختی', N'استرداد چکهای پرداختی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (5, 1, N'استرداد سفته های پرداختی', N'استرداد سفته های پرداختی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (6, 1, N'استرداد چکهای دریافتی واگذار شده', N'استرداد چکهای دریافتی واگذار شده')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (20, 2, N'پرداخت چک', N'پرداخت چک')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (21, 2, N'پرداخت سفته', N'پرداخت سفته')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (22, 2, N'پرداخت نقدی', N'پرداخت نقدی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (23, 2, N'واگذاری چکهای دریافتی', N'واگذاری چکهای دریافتی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (24, 2, N'عودت سفته های دریافتی', N'عودت سفته های دریافتی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (25, 2, N'واگذاری چکهای پرداختی استرداد شده', N'واگذاری چکهای پرداختی استرداد شده')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (26, 2, N'به حساب خواباندن چکهای دریافتی', N'به حساب خواباندن چکهای دریافتی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (27, 2, N'عودت چکهای دریافتی', N'عودت چکهای دریافتی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (28, 2, N'واریز به حساب بانکی', N'واریز به حساب بانکی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (29, 2, N'برداشت از حساب بانکی', N'برداشت از حساب بانکی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (30, 2, N'انتقال وجه بین حسابهای بانکی', N'انتقال وجه بین حسابهای بانکی')
+INSERT INTO TR_Fix_RecPayDType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (31, 2, N'انتقال وجه بین صندوقها', N'انتقال وجه بین صندوقها')
 SET IDENTITY_INSERT TR_Fix_RecPayDType OFF
 GO
 
+-- The kinds of receipt (1) and payment (20-24) header: the receipt and payment notice that name a coffer and
+-- a person are 1 and 20, as TR_FrmNewSafteH reads them.
 SET IDENTITY_INSERT TR_Fix_RecPayHType ON
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (1, N'Bank ToCoffer', N'Bank ToCoffer')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (2, N'Bank ToPerson', N'Bank ToPerson')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (3, N'Bank Transfer', N'Bank Transfer')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (4, N'BankAccount To Coffer', N'BankAccount To Coffer')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (5, N'BankPayment', N'BankPayment')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (7, N'Coffer To BankAccount', N'Coffer To BankAccount')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (8, N'Coffer To Coffer', N'Coffer To Coffer')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (9, N'Coffer To Others', N'Coffer To Others')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (10, N'Coffer ToCoffer', N'Coffer ToCoffer')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (11, N'Coffer ToPerson', N'Coffer ToPerson')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (14, N'ExchangeSameBankAccount', N'ExchangeSameBankAccount')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (15, N'Fix Const RecPayHType EstankBarg', N'Fix Const RecPayHType EstankBarg')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (16, N'Fix Const RecPayHType Kala', N'Fix Const RecPayHType Kala')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (17, N'Fix Const RecPayHType Mosaferat', N'Fix Const RecPayHType Mosaferat')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (18, N'Fix Const RecPayHType Vaam Daryafti', N'Fix Const RecPayHType Vaam Daryafti')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (19, N'Fix Const RecPayHType Vam Pardakhti', N'Fix Const RecPayHType Vam Pardakhti')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (20, N'Fix Const RecPayHType Vosool EstankKhede', N'Fix Const RecPayHType Vosool EstankKhede')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (21, N'Others To Coffer', N'Others To Coffer')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (25, N'Payments', N'Payments')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (26, N'PayNotice', N'PayNotice')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (29, N'RecPay Type ExpenditureNotification', N'RecPay Type ExpenditureNotification')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (30, N'Pardakht', N'Pardakht')
-INSERT INTO TR_Fix_RecPayHType (RowID, RowName, Caption) VALUES (32, N'WarrantTransfer', N'WarrantTransfer')
+INSERT INTO TR_Fix_RecPayHType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (1, 1, N'دریافت از اشخاص به صندوق', N'دریافت از اشخاص به صندوق')
+INSERT INTO TR_Fix_RecPayHType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (20, 2, N'پرداخت از صندوق به اشخاص', N'پرداخت از صندوق به اشخاص')
+INSERT INTO TR_Fix_RecPayHType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (21, 2, N'واریز از صندوق به حساب بانکی', N'واریز از صندوق به حساب بانکی')
+INSERT INTO TR_Fix_RecPayHType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (22, 2, N'برداشت از حساب بانکی به صندوق', N'برداشت از حساب بانکی به صندوق')
+INSERT INTO TR_Fix_RecPayHType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (23, 2, N'انتقال بین صندوقها', N'انتقال بین صندوقها')
+INSERT INTO TR_Fix_RecPayHType (RowID, TR_Fix_RecPayType_ID, RowName, Caption) VALUES (24, 2, N'انتقال بین حسابهای بانکی', N'انتقال بین حسابهای بانکی')
 SET IDENTITY_INSERT TR_Fix_RecPayHType OFF
 GO
 
@@ -940,8 +919,8 @@ SET IDENTITY_INSERT WH_Fix_OutputDocHDestination OFF
 GO
 
 SET IDENTITY_INSERT WH_Fix_OutputDocHType ON
-INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (2, N'WH InputDocH VirtaulOutputDocH', N'WH InputDocH VirtaulOutputDocH')
-INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (13, N'Sell', N'Sell')
+INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (2, N'Output From Purchase Return', N'Output From Purchase Return')
+INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (13, N'Output From Sale Invoice', N'Output From Sale Invoice')
 SET IDENTITY_INSERT WH_Fix_OutputDocHType OFF
 GO
 
@@ -1622,6 +1601,67 @@ UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 4 WHERE RowID BETWEEN 32 AND 33
 UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 5 WHERE RowID BETWEEN 34 AND 39
 GO
 
+-- Treasury base data and cheques (issue 27): the categories of guaranty types and their obverse
+-- types, which their entry screens offer in a list and the cheque and surety screens filter by
+-- number (1 the received ones, 2 the paid ones: TR_FrmNewSafteH's received and paid sureties).
+SET IDENTITY_INSERT TR_Fix_GuarantyTypeCategory ON
+INSERT INTO TR_Fix_GuarantyTypeCategory (RowID, RowName) VALUES (1, N'دریافتی')
+INSERT INTO TR_Fix_GuarantyTypeCategory (RowID, RowName) VALUES (2, N'پرداختی')
+SET IDENTITY_INSERT TR_Fix_GuarantyTypeCategory OFF
+GO
+-- A cheque's status as the cheque lists show it (StatusName), in the words of the screens' own
+-- refusals for each action (TR_FrmNewChequePayD_1..4, TR_FrmNewChequeRecD_6).
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'پاس نشده' WHERE RowID = 1
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'پاس شده' WHERE RowID IN (2, 3)
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'استرداد شده' WHERE RowID = 4
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'واگذار شده' WHERE RowID = 5
+UPDATE TR_Fix_ChequePayAction SET StatusName = N'ابطال شده' WHERE RowID = 6
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'وصول نشده' WHERE RowID = 1
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'وصول شده' WHERE RowID = 2
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'برگشت خورده' WHERE RowID = 3
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'واگذار شده' WHERE RowID = 4
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'در جریان وصول' WHERE RowID = 5
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'استرداد شده' WHERE RowID = 6
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'وصول شده در حساب بانکی' WHERE RowID = 7
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'برگشت خورده در حساب بانکی' WHERE RowID = 8
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'عودت داده شده' WHERE RowID = 9
+UPDATE TR_Fix_ChequeRecAction SET StatusName = N'سوخت شده' WHERE RowID = 10
+GO
+-- Treasury documents (issue 28): the first company posts the treasury's automatic accounting
+-- documents (GN_AppSetting.IsAC_AutoDoc_TR, which every treasury entry screen reads; no screen
+-- writes the settings row).
+INSERT INTO GN_AppSetting (GN_Company_ID, IsAC_AutoDoc_TR) VALUES (1, 1)
+GO
+
+-- Warehouse (WH): the receipt types that the receipt screen (WH_FrmNewInputDocH) names by number
+-- beside 9 and 10 above, the delivery manners its header asks for (no code names them), and the
+-- issue types of the issue screen (WH_FrmNewOutputDocH.5.vb): 1 without a reference, 12 to a
+-- destination warehouse (its receipt there, type 8, picks it: Enums.WH_Fix_OutputDocHType); 2 and
+-- 13 above are named by that file's comments (from a purchase return, from a sale invoice).
+SET IDENTITY_INSERT WH_Fix_InputDocHType ON
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (1, N'اظهارنامه', N'اظهارنامه')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (2, N'حکم حمل', N'حکم حمل')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (3, N'فاکتور خرید', N'فاکتور خرید')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (4, N'برگشت از کار کارپرداخت', N'برگشت از کار کارپرداخت')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (5, N'واسط پرداخت موسسات فیزیکی', N'واسط پرداخت موسسات فیزیکی')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (6, N'حق سکوت معدن', N'حق سکوت معدن')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (7, N'نت بیل - خروج محصول از تراشه', N'نت بیل - خروج محصول از تراشه')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (8, N'حواله انبار', N'حواله انبار')
+SET IDENTITY_INSERT WH_Fix_InputDocHType OFF
+GO
+
+SET IDENTITY_INSERT WH_Fix_InputDocHType_2 ON
+INSERT INTO WH_Fix_InputDocHType_2 (RowID, RowName, Caption) VALUES (1, N'تحویل در انبار', N'تحویل در انبار')
+INSERT INTO WH_Fix_InputDocHType_2 (RowID, RowName, Caption) VALUES (2, N'ارسال به انبار', N'ارسال به انبار')
+SET IDENTITY_INSERT WH_Fix_InputDocHType_2 OFF
+GO
+
+SET IDENTITY_INSERT WH_Fix_OutputDocHType ON
+INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (1, N'Output Without Refrence', N'Output Without Refrence')
+INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (12, N'WH InputDocH VirtaulOutputDocH', N'WH InputDocH VirtaulOutputDocH')
+SET IDENTITY_INSERT WH_Fix_OutputDocHType OFF
+GO
+
 -- Sale (issue 31): the first company posts the sale's automatic accounting documents
 -- (GN_AppSetting.IsAC_AutoDoc_SL, which the invoice and return screens read) and keeps its
 -- inventory in the way whose postings carry the sale and return rows (InventoryRecordSystem 1,
@@ -1629,4 +1669,60 @@ GO
 -- row; it is made here unless a block above made it.
 IF NOT EXISTS (SELECT 1 FROM GN_AppSetting WHERE GN_Company_ID = 1) INSERT INTO GN_AppSetting (GN_Company_ID) VALUES (1)
 UPDATE GN_AppSetting SET IsAC_AutoDoc_SL = 1, InventoryRecordSystem = 1 WHERE GN_Company_ID = 1
+GO
+
+-- Banking (issue 32): the fixed rows whose RowIDs the banking screens and postings test. Account
+-- types (BN_Fix_AccountType1): 1 and 3 keep a current-activity book, 2 a deposit book
+-- (BN_FrmNewAccount_1); payment types; the slip types of a transaction (deposits 1, 2; withdrawals
+-- 1, 3, 4; 1 and 4 are pages of the account's book types 1 and 2, BN_FrmNewAccountTransaction_2);
+-- the notes that a cash count lists (100-170 counted, 200 typed as a total,
+-- BN_FrmNewAccountTransactionSitvasion_Temp); the special accounts of banking, numbered as
+-- AC_Fix_FreeType_Ref (the commissions that the transfer posting reads); where a loan request is
+-- referred (BN_FrmNewLoanRequestH).
+SET IDENTITY_INSERT BN_Fix_AccountType1 ON
+INSERT INTO BN_Fix_AccountType1 (RowID, RowName, Caption) VALUES (1, N'قرض الحسنه جاری', N'قرض الحسنه جاری')
+INSERT INTO BN_Fix_AccountType1 (RowID, RowName, Caption) VALUES (2, N'سپرده سرمایه گذاری', N'سپرده سرمایه گذاری')
+INSERT INTO BN_Fix_AccountType1 (RowID, RowName, Caption) VALUES (3, N'جاری', N'جاری')
+SET IDENTITY_INSERT BN_Fix_AccountType1 OFF
+GO
+
+SET IDENTITY_INSERT BN_Fix_AccountPaymentType ON
+INSERT INTO BN_Fix_AccountPaymentType (RowID, RowName, Caption) VALUES (1, N'با امضای صاحب حساب', N'با امضای صاحب حساب')
+INSERT INTO BN_Fix_AccountPaymentType (RowID, RowName, Caption) VALUES (2, N'با امضای همه صاحبان حساب', N'با امضای همه صاحبان حساب')
+INSERT INTO BN_Fix_AccountPaymentType (RowID, RowName, Caption) VALUES (3, N'با امضای دارندگان حق امضا', N'با امضای دارندگان حق امضا')
+SET IDENTITY_INSERT BN_Fix_AccountPaymentType OFF
+GO
+
+SET IDENTITY_INSERT BN_Fix_AccountTransactionType2 ON
+INSERT INTO BN_Fix_AccountTransactionType2 (RowID, Caption) VALUES (1, N'برگه دفترچه جاری')
+INSERT INTO BN_Fix_AccountTransactionType2 (RowID, Caption) VALUES (2, N'فیش واریز')
+INSERT INTO BN_Fix_AccountTransactionType2 (RowID, Caption) VALUES (3, N'برگه برداشت')
+INSERT INTO BN_Fix_AccountTransactionType2 (RowID, Caption) VALUES (4, N'برگه دفترچه سپرده')
+SET IDENTITY_INSERT BN_Fix_AccountTransactionType2 OFF
+GO
+
+SET IDENTITY_INSERT BN_Fix_MoneyType ON
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (100, N'500000', N'اسکناس 500,000 ریالی', 500000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (110, N'100000', N'اسکناس 100,000 ریالی', 100000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (120, N'50000', N'اسکناس 50,000 ریالی', 50000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (130, N'20000', N'اسکناس 20,000 ریالی', 20000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (140, N'10000', N'اسکناس 10,000 ریالی', 10000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (150, N'5000', N'اسکناس 5,000 ریالی', 5000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (160, N'2000', N'اسکناس 2,000 ریالی', 2000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (170, N'1000', N'اسکناس 1,000 ریالی', 1000)
+INSERT INTO BN_Fix_MoneyType (RowID, RowName, Caption, MoneyValue) VALUES (200, N'سایر', N'سکه و سایر', 1)
+SET IDENTITY_INSERT BN_Fix_MoneyType OFF
+GO
+
+SET IDENTITY_INSERT GN_Fix_SpecialAccounts ON
+INSERT INTO GN_Fix_SpecialAccounts (RowID, GN_Fix_Systems_ID, RowName, Caption) VALUES (1, 5, N'Welmevia_CommissionPayed', N'هزینه کارمزد پرداختی')
+INSERT INTO GN_Fix_SpecialAccounts (RowID, GN_Fix_Systems_ID, RowName, Caption) VALUES (2, 5, N'Welmevia_CommissionReceived', N'درآمد کارمزد دریافتی')
+SET IDENTITY_INSERT GN_Fix_SpecialAccounts OFF
+GO
+
+SET IDENTITY_INSERT BN_Fix_LoanRequestTo ON
+INSERT INTO BN_Fix_LoanRequestTo (RowID, Caption) VALUES (1, N'کمیته اعتبارات')
+INSERT INTO BN_Fix_LoanRequestTo (RowID, Caption) VALUES (2, N'مدیر عامل')
+INSERT INTO BN_Fix_LoanRequestTo (RowID, Caption) VALUES (3, N'هیئت مدیره')
+SET IDENTITY_INSERT BN_Fix_LoanRequestTo OFF
 GO

@@ -1,0 +1,722 @@
+Imports ERP_Common
+Imports ERP_WinFormApp
+Imports Janus.Windows.GridEX
+Imports F = ERP.Tests.DatabaseFixture
+
+''' <summary>
+''' The treasury's base data, cheques and reports (menu 1021xx) behind the module's licence check:
+''' each screen opened through Do_Functions with the main window up, driven as a user types and
+''' clicks, its rows checked on screen and in the database, and the accounting documents the cheque
+''' operations post read back.
+''' </summary>
+Public Class TreasuryJobTests
+    Implements IClassFixture(Of MainWindowFixture)
+
+    Private ReadOnly Main As GN_FrmMainERP
+    Private ReadOnly Errors As List(Of Exception)
+
+    Public Sub New(ByVal Fixture As MainWindowFixture)
+        Main = Fixture.Main
+        Errors = Fixture.Errors
+        Errors.Clear()
+    End Sub
+
+#Region "A user's steps"
+    Private Sub AssertNoErrors()
+        Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
+    End Sub
+
+    Private Shared Sub Click(ByVal Button As Button)
+        Button.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Values(ByVal Grid As GridEX, ByVal Column As String) As List(Of String)
+        Return Enumerable.Range(0, Grid.RowCount).Select(Function(i) CStr(Grid.GetRow(i).Cells(Column).Value)).ToList()
+    End Function
+
+    ''' <summary>The names in a list that the test typed, in order (the rows the cheque jobs read end with their desk's number).</summary>
+    Private Shared Function Typed(ByVal Grid As GridEX) As String()
+        Return Values(Grid, "RowName").Where(Function(n) Not Char.IsDigit(n.Last())).OrderBy(Function(n) n).ToArray()
+    End Function
+
+    Private Shared Function Count(ByVal Table As String, ByVal Where As String) As Long
+        Return CLng(F.Scalar("SELECT COUNT(*) FROM " & Table & " WHERE " & Where))
+    End Function
+
+    Private Shared Function IdOf(ByVal Table As String, ByVal Where As String) As Long
+        Return CLng(F.Scalar("SELECT MAX(RowID) FROM " & Table & " WHERE " & Where))
+    End Function
+
+    ''' <summary>A last-level account of the chart (typed in the accounting module), inserted through the layer.</summary>
+    Private Shared Function NewAccount(ByVal Code As String, ByVal Name As String) As Long
+        Dim uid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree(tr, cn).Insert_(-1, -1, Code, Name, "", uid)))
+        Return CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", uid))
+    End Function
+
+    ''' <summary>Gives every posting-account type that an entry screen's grid lists the account, through the row's chooser.</summary>
+    Private Shared Sub PickAccounts(ByVal Dlg As Dialogs, ByVal Grid As GridEX, ByVal Account As Long)
+        For r = 0 To Grid.RowCount - 1
+            Grid.MoveTo(r)
+            Dlg.Screens(GetType(AC_FrmReturnAccountLastLevel)) =
+                Sub(s)
+                    Dim sel = CType(s, AC_FrmReturnAccountLastLevel)
+                    SelectRow(sel.GridEX1, "RowID", Account)
+                    sel.btnSelect.PerformClick()
+                End Sub
+            ClickCell(Grid, "btnAC_AccountTree_ID")
+            Assert.Equal(Account, CLng(Grid.GetRow(r).Cells("AC_AccountTree_ID").Value))
+        Next
+    End Sub
+
+    ''' <summary>Inserts a row through the layer class's Insert_ (data the job under test reads) and returns its RowID.</summary>
+    Private Shared Function Inserted(ByVal Table As String, ByVal Insert As Func(Of SqlClient.SqlTransaction, SqlClient.SqlConnection, String, Boolean)) As Long
+        Dim uid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
+        F.InTransaction(Sub(tr, cn) Assert.True(Insert(tr, cn, uid)))
+        Return CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier(Table, uid))
+    End Function
+
+    Private Shared Function NewBank(ByVal Code As String, ByVal Name As String) As Long
+        Return Inserted("TR_BankAccount", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_BankAccount(tr, cn).Insert_(Code, Name, Enums.AC_Fix_RemainedType.None, 0, "", uid))
+    End Function
+#End Region
+
+#Region "Base data"
+    <Fact>
+    Public Sub BankAccount_NewEditDelete_WithItsPostingAccounts()
+        Dim account = NewAccount("1101", "Bank Melli")
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectBankAccount)(102100100)
+            Dim frm = OpenedBy(Of TR_FrmNewBankAccount)(list.UcGridToolBar1.btnNew)
+            frm.txtRowName.Text = "Melli central"
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: شماره حساب را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+
+            frm.txtRowCode.Text = "1001-1"
+            frm.ucmRemainedTot.Value = 5000000
+            frm.cboAC_Fix_RemainedType.SelectedValue = CInt(Enums.AC_Fix_RemainedType.بدهکار)
+            Assert.True(frm.AC_ucAccountTreeForOtherParts1.GridEX1.RowCount > 0, "the bank account lists no posting-account types")
+            PickAccounts(dlg, frm.AC_ucAccountTreeForOtherParts1.GridEX1, account)
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.True(frm.IsDisposed, "the bank account screen stays open after save")
+            frm = OpenedBy(Of TR_FrmNewBankAccount)(list.UcGridToolBar1.btnNew)
+            frm.txtRowCode.Text = "2002-2"
+            frm.txtRowName.Text = "Saderat"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim melli = IdOf("TR_BankAccount", "RowCode = N'1001-1'")
+            Assert.Equal(5000000D, CDec(F.Scalar("SELECT RemainedTot FROM TR_BankAccount WHERE RowID = " & melli)))
+            Assert.Equal(CLng(Enums.AC_Fix_RemainedType.بدهکار), CLng(F.Scalar("SELECT AC_Fix_RemainedType_ID FROM TR_BankAccount WHERE RowID = " & melli)))
+            Assert.True(Count("AC_AccountTree_ForOtherParts", "OtherParts_RowID = " & melli & " AND AC_AccountTree_ID = " & account) > 0)
+            Assert.Equal({"Melli central", "Saderat"}, Typed(list.GridEX1))
+
+            SelectRow(list.GridEX1, "RowCode", "2002-2")
+            frm = OpenedBy(Of TR_FrmNewBankAccount)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal("Saderat", frm.txtRowName.Text)
+            frm.txtRowName.Text = "Saderat branch"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(1L, Count("TR_BankAccount", "RowName = N'Saderat branch'"))
+            Assert.Contains("Saderat branch", Values(list.GridEX1, "RowName"))
+
+            SelectRow(list.GridEX1, "RowCode", "2002-2")
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0L, Count("TR_BankAccount", "RowCode = N'2002-2'"))
+            Assert.Equal({"Melli central"}, Typed(list.GridEX1))
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub ChequeBook_NewEditDelete_MakesItsPages_AndAPageIsVoided()
+        Dim bank = NewBank("3003-3", "Tejarat")
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectChequeBook)(102100101)
+            Dim frm = OpenedBy(Of TR_FrmNewChequeBook)(list.UcGridToolBar1.btnNew)
+            frm.txtSerialFixPart.Text = "AB"
+            frm.txtFirstSerial.Text = "1001"
+            frm.txtSerialCount.Text = "5"
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: حساب بانکی را انتخاب کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.ucfTR_BankAccount.ID = bank
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim book = IdOf("TR_ChequeBook", "TR_BankAccount_ID = " & bank)
+            Assert.Equal("Tejarat از شماره 1001 تا شماره 1005", F.Scalar("SELECT RowName FROM TR_ChequeBook WHERE RowID = " & book))
+            Assert.Equal({"1001", "1002", "1003", "1004", "1005"}, F.Rows("SELECT Serial FROM TR_ChequeBookPage WHERE TR_ChequeBook_ID = " & book & " ORDER BY Serial").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+
+            frm = OpenedBy(Of TR_FrmNewChequeBook)(list.UcGridToolBar1.btnNew)
+            frm.ucfTR_BankAccount.ID = bank
+            frm.txtSerialFixPart.Text = "CD"
+            frm.txtFirstSerial.Text = "2001"
+            frm.txtSerialCount.Text = "3"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(2, Values(list.GridEX1, "TR_BankAccount_ID_N").Where(Function(n) n = "Tejarat").Count())
+
+            ' Edit: one more page; the pages are made again from the first serial.
+            SelectRow(list.GridEX1, "RowID", book)
+            frm = OpenedBy(Of TR_FrmNewChequeBook)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal("1001", frm.txtFirstSerial.Text)
+            frm.txtSerialCount.Text = "6"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(6L, Count("TR_ChequeBookPage", "TR_ChequeBook_ID = " & book))
+
+            ' The book's pages: page 1003 is voided.
+            SelectRow(list.GridEX1, "RowID", book)
+            Dim pages = OpenedBy(Of TR_FrmSelectChequeBookPage)(list.btnViewChequeBookPage)
+            Assert.Equal(6, pages.GridEX1.RowCount)
+            SelectRow(pages.GridEX1, "Serial", "1003")
+            Dim page = OpenedBy(Of TR_FrmNewChequeBookPage)(pages.UcGridToolBar1.btnEdit)
+            page.chkIsVoid.Checked = True
+            Click(page.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(1L, Count("TR_ChequeBookPage", "TR_ChequeBook_ID = " & book & " AND IsVoid = 1 AND Serial = '1003'"))
+            pages.Close()
+
+            SelectRow(list.GridEX1, "RowID", IdOf("TR_ChequeBook", "FirstSerial = '2001'"))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0L, Count("TR_ChequeBook", "FirstSerial = '2001'"))
+            Assert.Equal(1, Values(list.GridEX1, "TR_BankAccount_ID_N").Where(Function(n) n = "Tejarat").Count())
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub Coffer_NewEditDelete()
+        Dim account = NewAccount("1201", "Cash on hand")
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectCoffer)(102100102)
+            Dim frm = OpenedBy(Of TR_FrmNewCoffer)(list.UcGridToolBar1.btnNew)
+            frm.ucmRemainedTot.Value = 1000
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: نام صندوق را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtRowName.Text = "Main coffer"
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: نوع مانده اول دوره را مشخص سازید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.cboAC_Fix_RemainedType.SelectedValue = CInt(Enums.AC_Fix_RemainedType.بدهکار)
+            PickAccounts(dlg, frm.AC_ucAccountTreeForOtherParts1.GridEX1, account)
+            Click(frm.btnSaveAndClose)
+            frm = OpenedBy(Of TR_FrmNewCoffer)(list.UcGridToolBar1.btnNew)
+            frm.txtRowName.Text = "Branch coffer"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim main = IdOf("TR_Coffer", "RowName = N'Main coffer'")
+            Assert.Equal(1000D, CDec(F.Scalar("SELECT RemainedTot FROM TR_Coffer WHERE RowID = " & main)))
+            Assert.Equal(CLng(frm.AC_ucAccountTreeForOtherParts1.GridEX1.RowCount), Count("AC_AccountTree_ForOtherParts", "OtherParts_RowID = " & main & " AND AC_AccountTree_ID = " & account))
+            Assert.Equal({"Branch coffer", "Main coffer"}, Typed(list.GridEX1))
+
+            SelectRow(list.GridEX1, "RowName", "Branch coffer")
+            frm = OpenedBy(Of TR_FrmNewCoffer)(list.UcGridToolBar1.btnEdit)
+            frm.txtRowName.Text = "Second coffer"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Contains("Second coffer", Values(list.GridEX1, "RowName"))
+
+            SelectRow(list.GridEX1, "RowName", "Second coffer")
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal({"Main coffer"}, Typed(list.GridEX1))
+            Assert.Equal(0L, Count("TR_Coffer", "RowName = N'Second coffer'"))
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub GuarantyTypes_AndTheirObverseTypes_NewEditDelete()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectGuarantyType)(102100103)
+            Dim frm = OpenedBy(Of TR_FrmNewGuarantyType)(list.UcGridToolBar1.btnNew)
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: نوع تضمین را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtRowName.Text = "Contract performance"
+            Click(frm.btnSaveAndClose)
+            frm = OpenedBy(Of TR_FrmNewGuarantyType)(list.UcGridToolBar1.btnNew)
+            frm.txtRowName.Text = "Contract performance"
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: نوع تضمین تکراری می باشد"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtRowName.Text = "Tender"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"Contract performance", "Tender"}, Typed(list.GridEX1))
+            SelectRow(list.GridEX1, "RowName", "Tender")
+            frm = OpenedBy(Of TR_FrmNewGuarantyType)(list.UcGridToolBar1.btnEdit)
+            frm.txtRowName.Text = "Tender bond"
+            Click(frm.btnSaveAndClose)
+            SelectRow(list.GridEX1, "RowName", "Tender bond")
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal({"Contract performance"}, F.Rows("SELECT RowName FROM TR_GuarantyType WHERE RowName NOT LIKE N'Guaranty %'").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+            list.Close()
+            dlg.Shown.Clear()
+
+            Dim obverses = OpenMenu(Of TR_FrmSelectGuarantyTypeObverse)(102100104)
+            Dim ob = OpenedBy(Of TR_FrmNewGuarantyTypeObverse)(obverses.UcGridToolBar1.btnNew)
+            Click(ob.btnSaveAndClose)
+            Assert.Equal({"خطا: نوع طرف تضمین را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            ob.txtRowName.Text = "Employer"
+            Click(ob.btnSaveAndClose)
+            ob = OpenedBy(Of TR_FrmNewGuarantyTypeObverse)(obverses.UcGridToolBar1.btnNew)
+            ob.txtRowName.Text = "Bank"
+            Click(ob.btnSaveAndClose)
+            SelectRow(obverses.GridEX1, "RowName", "Bank")
+            ob = OpenedBy(Of TR_FrmNewGuarantyTypeObverse)(obverses.UcGridToolBar1.btnEdit)
+            ob.txtRowName.Text = "Issuing bank"
+            Click(ob.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"Employer", "Issuing bank"}, Typed(obverses.GridEX1))
+            SelectRow(obverses.GridEX1, "RowName", "Employer")
+            obverses.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal({"Issuing bank"}, F.Rows("SELECT RowName FROM TR_GuarantyTypeObverse WHERE RowName NOT LIKE N'Obverse %'").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+            obverses.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Theory>
+    <InlineData(102100105, 1, "نوع واریز به بانک", "خطا: نوع واریز را وارد کنید")>
+    <InlineData(102100106, 2, "نوع برداشت از بانک", "خطا: نوع برداشت را وارد کنید")>
+    Public Sub BankTransactionTypes_NewEditDelete_EachListItsOwn(ByVal Code As Long, ByVal Kind As Integer, ByVal Caption As String, ByVal Missing As String)
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectBankTransactionType)(Code)
+            AssertNoErrors()
+            Assert.Equal(Caption, list.Text)
+            Dim frm = OpenedBy(Of TR_FrmNewBankTransactionType)(list.UcGridToolBar1.btnNew)
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({Missing}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtRowName.Text = "Type A" & Kind
+            Click(frm.btnSaveAndClose)
+            frm = OpenedBy(Of TR_FrmNewBankTransactionType)(list.UcGridToolBar1.btnNew)
+            frm.txtRowName.Text = "Type B" & Kind
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"Type A" & Kind, "Type B" & Kind}, Values(list.GridEX1, "RowName").OrderBy(Function(n) n).ToArray())
+            Assert.Equal(2L, Count("TR_BankTransactionType", "TR_Fix_BankTransactionType_ID = " & Kind & " AND RowName LIKE N'Type%'"))
+
+            SelectRow(list.GridEX1, "RowName", "Type B" & Kind)
+            frm = OpenedBy(Of TR_FrmNewBankTransactionType)(list.UcGridToolBar1.btnEdit)
+            frm.txtRowName.Text = "Type C" & Kind
+            Click(frm.btnSaveAndClose)
+            SelectRow(list.GridEX1, "RowName", "Type C" & Kind)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal({"Type A" & Kind}, Values(list.GridEX1, "RowName").ToArray())
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>Control_Left, Control_Top and Control_TextPrifix of a pattern's control, by its name.</summary>
+    Private Shared Function PatternControl(ByVal Pattern As Long, ByVal Name As String) As DataRow
+        Return F.Rows("SELECT P.Control_Left, P.Control_Top, P.Control_TextPrifix FROM TR_ChequePrintControlsProperty P JOIN TR_ChequePrintControls C ON P.TR_ChequePrintControls_ID = C.RowID WHERE C.TR_ChequePrintPattern_ID = " & Pattern & " AND C.RowName = N'" & Name & "'").Rows(0)
+    End Function
+
+    <Fact>
+    Public Sub ChequePrintPattern_IsMadeAndLaidOut_AndAPaidChequeIsPrintedWithIt()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectChequePrintPattern)(102100107)
+            Dim frm = OpenedBy(Of TR_FrmNewChequePrintPattern)(list.UcGridToolBar1.btnNew)
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: نام الگو را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtRowName.Text = "Melli cheque"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim pattern = IdOf("TR_ChequePrintPattern", "RowName = N'Melli cheque'")
+            Assert.Equal(10L, Count("TR_ChequePrintControls", "TR_ChequePrintPattern_ID = " & pattern))
+            Assert.Equal({"Melli cheque"}, Values(list.GridEX1, "RowName").ToArray())
+
+            ' The editor shows each control as a label on the cheque's face; the amount is moved
+            ' and its properties window gives it a prefix.
+            SelectRow(list.GridEX1, "RowID", pattern)
+            Dim editor = OpenedBy(Of TR_FrmEditChequePrintPattern)(list.btnEditPattern)
+            AssertNoErrors()
+            Assert.Equal(10, editor.Panel_Design.Controls.OfType(Of Label)().Count())
+            Dim price = editor.Panel_Design.Controls.OfType(Of Label)().Single(Function(l) l.Name = "Price")
+            price.Location = New Drawing.Point(300, 40)
+            editor.cboObjects.SelectedIndex = editor.cboObjects.Items.IndexOf("مبلغ چک")
+            Dim left = -1D
+            dlg.Screens(GetType(TR_FrmEditChequePrintCotrolProperty)) =
+                Sub(f)
+                    Dim props = CType(f, TR_FrmEditChequePrintCotrolProperty)
+                    left = props.nudLeft.Value
+                    props.txtTextPrifix.Text = "#"
+                    props.btnSaveAndClose.PerformClick()
+                    If props.Visible Then props.Close()
+                End Sub
+            Click(editor.btnProperties)
+            Assert.Empty(dlg.Screens)
+            Assert.Equal(300D, left)
+            Assert.Equal("#1,000,000", price.Text)
+            Click(editor.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim row = PatternControl(pattern, "Price")
+            Assert.Equal({300L, 40L}, {CLng(row("Control_Left")), CLng(row("Control_Top"))})
+            Assert.Equal("#", row("Control_TextPrifix"))
+            list.Close()
+
+            ' A paid cheque is printed with it from the paid-cheque list: the preview puts the
+            ' cheque's amount, due date and payee where the pattern has them.
+            Dim d = NewDesk("65")
+            Dim cheque = IssueCheques(d, 5000000).Single()
+            Dim cheques = OpenMenu(Of TR_FrmSelectChequePayH)(102101100101)
+            cheques.ucfTR_BankAccount.ID = d.Bank
+            ListTheYear(cheques)
+            SelectRow(cheques.GridEX1, "RowID", cheque)
+            Dim print = OpenedBy(Of TR_FrmPrintChequePay)(cheques.btnPrintCheque)
+            Assert.Equal("Person 65", print.txtDarVajh_Print.Text)
+            Click(print.btnPrint)
+            Assert.Equal({"خطا: الگویی انتخاب نشده است"}, dlg.Shown)
+            dlg.Shown.Clear()
+            print.ucfTR_ChequePrintPattern.ID = pattern
+            Dim before = OpenForms(Of TR_FrmChequePrintPreview)()
+            Click(print.btnPrint)
+            Dim preview = Assert.Single(OpenForms(Of TR_FrmChequePrintPreview)().Except(before))
+            Dim face = preview.Controls.OfType(Of Label)().ToDictionary(Function(l) l.Name)
+            Assert.Equal("#5,000,000", face("Price").Text)
+            Assert.Equal(New Drawing.Point(300, 40), face("Price").Location)
+            Assert.Equal("1404/04/10", face("FDate").Text)
+            Assert.Contains("Person 65", face("DarVajh").Text)
+            Assert.EndsWith(" ریال ", face("PriceHorofRial").Text)
+            Dim previewed = False
+            dlg.Screens(GetType(PrintPreviewDialog)) = Sub(f)
+                                                           previewed = CType(f, PrintPreviewDialog).Document IsNot Nothing
+                                                           f.Close()
+                                                       End Sub
+            Click(preview.btnPrintPreview)
+            Assert.True(previewed, "the cheque's print preview did not show")
+            Assert.True(preview.btnPrint.Visible)
+            preview.Close()
+            print.Close()
+            cheques.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+#End Region
+
+#Region "Cheques"
+    ''' <summary>The day the cheque jobs are dated, in the fixture's financial year.</summary>
+    Private Const Day As String = "1404/03/10"
+
+    ''' <summary>An account of the chart, given to Owner (a bank account, person, coffer or guaranty type) as its posting account of Kind (an AC_Fix_AutoDocAccountType's number).</summary>
+    Private Shared Function Account(ByVal Code As String, ByVal Owner As Long, ByVal Kind As Integer) As Long
+        Dim id = NewAccount(Code, "Account " & Code)
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn).Insert_(Owner, Kind, id)))
+        Return id
+    End Function
+
+    ''' <summary>What the cheque jobs read: a coffer, a bank account with a cheque book, a person, a guaranty type and its obverse, each with its posting accounts (coded Tag and the type's number).</summary>
+    Private Class Desk
+        Public Coffer, Bank, Person, Guaranty, Obverse As Long
+        Public Pages As Long()
+    End Class
+
+    Private Shared Function NewDesk(ByVal Tag As String) As Desk
+        Dim d As New Desk
+        d.Coffer = Inserted("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Coffer " & Tag, Enums.AC_Fix_RemainedType.None, 0, "", uid))
+        d.Bank = NewBank(Tag, "Bank " & Tag)
+        d.Person = Inserted("GN_Person", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person(tr, cn).Insert_(Enums.GN_Fix_PersonOrCompany.شخص, Tag, "Person " & Tag, "Person", Tag, Enums.AC_Fix_RemainedType.None, 0, "", -1, uid))
+        d.Guaranty = Inserted("TR_GuarantyType", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_GuarantyType(tr, cn).Insert_(2, "Guaranty " & Tag, "", uid))
+        d.Obverse = Inserted("TR_GuarantyTypeObverse", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_GuarantyTypeObverse(tr, cn).Insert_(2, "Obverse " & Tag, "", uid))
+        Dim book = Inserted("TR_ChequeBook", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_ChequeBook(tr, cn).Insert_(d.Bank, "Book " & Tag, 100, "X", 4, "", uid))
+        F.InTransaction(Sub(tr, cn)
+                            For serial = 100 To 103
+                                Assert.True(New ERP_DatabaseLayer.Treasury.TR_ChequeBookPage(tr, cn).Insert_(book, serial))
+                            Next
+                        End Sub)
+        d.Pages = F.Rows("SELECT RowID FROM TR_ChequeBookPage WHERE TR_ChequeBook_ID = " & book & " ORDER BY Serial").Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray()
+        For Each kind In {1, 2, 7}
+            Account(Tag & kind, d.Bank, kind)
+        Next
+        For Each kind In {3, 4}
+            Account(Tag & kind, d.Person, kind)
+        Next
+        For Each kind In {5, 6}
+            Account(Tag & kind, d.Coffer, kind)
+        Next
+        Account(Tag & 8, d.Guaranty, 8)
+        Account(Tag & 9, d.Obverse, 9)
+        Return d
+    End Function
+
+    ''' <summary>The lines of the automatic document of one kind and record: account code, debit/credit, in their order.</summary>
+    Private Shared Function Posted(ByVal Kind As Enums.AC_Fix_AutoDoc, ByVal Record As Long) As String()
+        Return F.Rows("SELECT A.RowCode, D.BedTot, D.BesTot FROM AC_DocD D JOIN AC_AccountTree A ON D.AC_AccountTree_ID = A.RowID WHERE D.AC_Fix_AutoDoc_ID = " & CLng(Kind) & " AND D.AutoDocID = " & Record & " ORDER BY D.SortInDocH") _
+            .Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0)) & ":" & CDec(r(1)).ToString("0") & "/" & CDec(r(2)).ToString("0")).ToArray()
+    End Function
+
+    ''' <summary>The detail rows of a paid cheque: the action of each, in order.</summary>
+    Private Shared Function PaidActions(ByVal Cheque As Long) As Long()
+        Return F.Rows("SELECT TR_Fix_ChequePayAction_ID FROM TR_ChequePayD WHERE TR_ChequePayH_ID = " & Cheque & " ORDER BY RowID").Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray()
+    End Function
+
+    Private Shared Function LastPaidDetail(ByVal Cheque As Long) As Long
+        Return IdOf("TR_ChequePayD", "TR_ChequePayH_ID = " & Cheque)
+    End Function
+
+    ''' <summary>Types a cash cheque on page Page of the desk's book into the open paid-cheque screen.</summary>
+    Private Shared Sub TypeChequePaid(ByVal Frm As TR_FrmNewChequePayH, ByVal D As Desk, ByVal Page As Integer, ByVal Tot As Decimal)
+        Frm.cboTR_Fix_ChequeType.SelectedValue = CLng(Enums.TR_Fix_ChequeType.Pecuniary)
+        Frm.ucfTR_Coffer.ID = D.Coffer
+        Frm.ucfTR_BankAccount.ID = D.Bank
+        Frm.ucfTR_ChequeBook.ID = CLng(F.Scalar("SELECT TR_ChequeBook_ID FROM TR_ChequeBookPage WHERE RowID = " & D.Pages(Page)))
+        Frm.cboTR_ChequeBookPage_ID.SelectedValue = D.Pages(Page)
+        Frm.ucfGN_Person.ID = D.Person
+        Frm.ucFDate1.Value = Day
+        Frm.ucFDate2.Value = "1404/04/10"
+        Frm.ucTot.Value = Tot
+        Frm.txtBabat.Text = "Rent"
+    End Sub
+
+    ''' <summary>Cheques issued through the paid-cheque screen, as the user does (the first commit's own path); returns their RowIDs.</summary>
+    Private Shared Function IssueCheques(ByVal D As Desk, ParamArray Tots As Decimal()) As Long()
+        Dim frm = OpenMenu(Of TR_FrmNewChequePayH)(102101100100)
+        For i = 0 To Tots.Length - 1
+            TypeChequePaid(frm, D, i, Tots(i))
+            Click(frm.btnSaveAndNew)
+        Next
+        frm.Close()
+        Return D.Pages.Take(Tots.Length).Select(Function(p) IdOf("TR_ChequePayH", "TR_ChequeBookPage_ID = " & p)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ChequePaid_IsIssuedOnItsScreen_AndPostsThePayeeAgainstTheBanksPayables()
+        Dim d = NewDesk("61")
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewChequePayH)(102101100100)
+            frm.ucTot.Value = 5000000
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: صندوق را انتخاب کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            TypeChequePaid(frm, d, 0, 5000000)
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.True(frm.IsDisposed, "the paid-cheque screen stays open after save")
+            Dim cheque = IdOf("TR_ChequePayH", "TR_ChequeBookPage_ID = " & d.Pages(0))
+            Assert.Equal(5000000D, CDec(F.Scalar("SELECT Tot FROM TR_ChequePayH WHERE RowID = " & cheque)))
+            Assert.Equal({CLng(Enums.TR_Fix_ChequePayAction.Cheque_Pay)}, PaidActions(cheque))
+            Assert.Equal({"614:5000000/0", "612:0/5000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_Chequepay, LastPaidDetail(cheque)))
+
+            ' A page is used once: the same page again is refused.
+            frm = OpenMenu(Of TR_FrmNewChequePayH)(102101100100)
+            TypeChequePaid(frm, d, 1, 750000)
+            frm.cboTR_ChequeBookPage_ID.SelectedIndex = -1
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: شماره چک را انتخاب کنید"}, dlg.Shown)
+            frm.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>Shows a list's rows dated in the fixture's year, as the user sets its two dates and searches.</summary>
+    Private Shared Sub ListTheYear(ByVal List As Form)
+        CType(List.Controls.Find("UcFarsiDate1", True).Single(), MelriRia.ucFarsiDate).Value = "1404/01/01"
+        CType(List.Controls.Find("UcFarsiDate2", True).Single(), MelriRia.ucFarsiDate).Value = "1404/12/29"
+        CType(List.Controls.Find("ucWhere1", True).Single(), MelriRia.ucWhereBuilder).btnSearch.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function PaidStatus(ByVal Cheque As Long) As Long
+        Return CLng(F.Scalar("SELECT TR_Fix_ChequePayAction_ID FROM TR_ChequePayH WHERE RowID = " & Cheque))
+    End Function
+
+    ''' <summary>Opens a paid-cheque operation's screen, selects the cheques in its grid, dates it and saves; returns the message boxes' texts.</summary>
+    Private Shared Function Operate(Of T As Form)(ByVal Dlg As Dialogs, ByVal Code As Long, ByVal Cheques As Long(), ByVal Prepare As Action(Of T)) As List(Of String)
+        Dim frm = OpenMenu(Of T)(Code)
+        Dim grid = CType(frm.Controls.Find("GridEX1", True).Single(), GridEX)
+        SelectRows(grid, Cheques)
+        CType(frm.Controls.Find("ucFDate", True).Single(), MelriRia.ucFarsiDate).Value = "1404/05/01"
+        If Prepare IsNot Nothing Then Prepare(frm)
+        Dlg.Shown.Clear()
+        Click(CType(frm.Controls.Find("btnSaveAndNew", True).Single(), Button))
+        Dim shown = Dlg.Shown.ToList()
+        Dlg.Shown.Clear()
+        frm.Close()
+        Return shown
+    End Function
+
+    ''' <summary>Selects the grid's rows of these RowIDs, as control-clicks do.</summary>
+    Private Shared Sub SelectRows(ByVal Grid As GridEX, ByVal RowIDs As Long())
+        Dim rows = RowIDs.Select(Function(id)
+                                     Assert.True(Grid.Find(Grid.CurrentTable.Columns("RowID"), ConditionOperator.Equal, id, -1, 1), "row " & id & " is not in the list")
+                                     Return Grid.CurrentRow.RowIndex
+                                 End Function).ToList()
+        Grid.SelectedItems.Clear()
+        rows.ForEach(Sub(r) Grid.SelectedItems.Add(r))
+    End Sub
+
+    <Fact>
+    Public Sub ChequesPaid_ArePassedRefundedHandedOverAndVoided_EachPostingItsDocument()
+        Dim d = NewDesk("62")
+        Using dlg As New Dialogs(Main)
+            Dim c = IssueCheques(d, 1000000, 2000000, 3000000, 4000000)
+            Assert.Empty(dlg.Shown)
+
+            ' Passed: the bank's payables are debited, its balance credited.
+            Assert.Equal({"توجه: تعداد 2 چک با موفقیت پاس شد "}, Operate(Of TR_FrmNewChequePayD_1)(dlg, 102101100102, {c(0), c(1)}, Nothing))
+            Assert.Equal({2L, 2L}, {PaidStatus(c(0)), PaidStatus(c(1))})
+            Assert.Equal({"622:1000000/0", "621:0/1000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_ChequePayD_VosoolCheque, LastPaidDetail(c(0))))
+
+            ' Refunded: the issue is reversed.
+            Assert.Equal({"توجه: تعداد 2 چک با موفقیت استرداد شد "}, Operate(Of TR_FrmNewChequePayD_2)(dlg, 102101100103, {c(2), c(3)}, Nothing))
+            Assert.Equal(4L, PaidStatus(c(2)))
+            Assert.Equal({"622:3000000/0", "624:0/3000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_ChequePayD_OkalatBankGarar, LastPaidDetail(c(2))))
+
+            ' A refunded cheque is handed over to a person again, and another is voided.
+            Dim other = NewDesk("63")
+            Dim shown = Operate(Of TR_FrmNewChequePayD_3)(dlg, 102101100104, {c(2)}, Sub(f) f.ucfGN_Person.ID = other.Person)
+            Assert.Equal(5L, PaidStatus(c(2)))
+            Assert.Equal({"634:3000000/0", "622:0/3000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_ChequePayD_EbtalCheque, LastPaidDetail(c(2))))
+            shown = Operate(Of TR_FrmNewChequePayD_4)(dlg, 102101100105, {c(3)}, Nothing)
+            Assert.Equal({"توجه: تعداد 1 چک با موفقیت ابطال شد "}, shown)
+            Assert.Equal({1L, 4L, 6L}, PaidActions(c(3)))
+            Assert.Equal(0L, Count("AC_DocD", "AutoDocID = " & LastPaidDetail(c(3)) & " AND AC_Fix_AutoDoc_ID IN (1, 2, 10, 11)"))
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub ChequesPaidList_ListsEditsAndDeletes_AndUndoesAChequesLastOperation()
+        Dim d = NewDesk("64")
+        Using dlg As New Dialogs(Main)
+            Dim c = IssueCheques(d, 1000000, 2000000)
+            Operate(Of TR_FrmNewChequePayD_1)(dlg, 102101100102, {c(0)}, Nothing)
+            Dim list = OpenMenu(Of TR_FrmSelectChequePayH)(102101100101)
+            AssertNoErrors()
+            list.ucfTR_BankAccount.ID = d.Bank
+            ListTheYear(list)
+            ' Not passed yet (the list's first filter): the second cheque only, with its one operation.
+            Assert.Equal({"101"}, Values(list.GridEX1, "Serial").ToArray())
+            SelectRow(list.GridEX1, "RowID", c(1))
+            list.GridEX2.DataSource = Nothing
+            list.Fill_Grid_2()
+            Assert.Equal(1, list.GridEX2.RowCount)
+            Assert.Equal("پاس نشده", list.GridEX1.CurrentRow.Cells("StatusName").Value)
+
+            ' Edit: a new amount, posted again in place of the old lines.
+            Dim frm = OpenedBy(Of TR_FrmNewChequePayH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal(2000000D, frm.ucTot.Value)
+            frm.ucTot.Value = 2500000
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"644:2500000/0", "642:0/2500000"}, Posted(Enums.AC_Fix_AutoDoc.TR_Chequepay, LastPaidDetail(c(1))))
+
+            ' The passed cheque: it cannot be deleted while it has an operation; its last one is undone.
+            list.cboFilterTR_Fix_ChequePayAction_ID.SelectedIndex = 1
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", c(0))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "خطا: بر روی چک انتخاب شده عملیات صورت پذیرفته است، امکان حذف وجود ندارد"}, dlg.Shown)
+            dlg.Shown.Clear()
+            list.Fill_Grid_2()
+            Assert.Equal(2, list.GridEX2.RowCount)
+            Click(list.btnCancelLastOperation)
+            Assert.Equal({"تائید حذف: آیا از لغو آخرین عملیات انجام گرفته بر روی چک انتخاب شده مطمئن هستید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            Assert.Equal({1L}, PaidActions(c(0)))
+            Assert.Equal(1L, PaidStatus(c(0)))
+            Assert.Equal(0L, Count("AC_DocD", "AC_Fix_AutoDoc_ID = " & CLng(Enums.AC_Fix_AutoDoc.TR_ChequePayD_VosoolCheque) & " AND AutoDocID IN (SELECT RowID FROM TR_ChequePayD WHERE TR_ChequePayH_ID = " & c(0) & ")"))
+
+            ' Now it is deleted, with its document's lines.
+            list.cboFilterTR_Fix_ChequePayAction_ID.SelectedIndex = 0
+            ListTheYear(list)
+            Dim first = LastPaidDetail(c(0))
+            SelectRow(list.GridEX1, "RowID", c(0))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0L, Count("TR_ChequePayH", "RowID = " & c(0)))
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_Chequepay, first))
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>Types a cash cheque received from the desk's person into the open received-cheque screen.</summary>
+    Private Shared Sub TypeChequeReceived(ByVal Frm As TR_FrmNewChequeRecH, ByVal D As Desk, ByVal Serial As String, ByVal Tot As Decimal)
+        Frm.cboTR_Fix_ChequeType.SelectedValue = CLng(Enums.TR_Fix_ChequeType.Pecuniary)
+        Frm.ucfTR_Coffer.ID = D.Coffer
+        Frm.ucfGN_Person.ID = D.Person
+        Frm.txtBankName.Text = "Mellat"
+        Frm.txtShobeName.Text = "Central"
+        Frm.txtBankAccountNo.Text = "55-1"
+        Frm.txtSerial.Text = Serial
+        Frm.ucFDate1.Value = Day
+        Frm.ucFDate2.Value = "1404/04/20"
+        Frm.ucTot.Value = Tot
+        Frm.txtBabat.Text = "Sale"
+    End Sub
+
+    ''' <summary>Cheques received through the received-cheque screen, as the user types them; returns their RowIDs.</summary>
+    Private Shared Function ReceiveCheques(ByVal D As Desk, ParamArray Tots As Decimal()) As Long()
+        Dim frm = OpenMenu(Of TR_FrmNewChequeRecH)(102101101100)
+        Dim serials = Tots.Select(Function(t, i) D.Bank & "-" & i).ToArray()
+        For i = 0 To Tots.Length - 1
+            TypeChequeReceived(frm, D, serials(i), Tots(i))
+            Click(frm.btnSaveAndNew)
+        Next
+        frm.Close()
+        Return serials.Select(Function(s) IdOf("TR_ChequeRecH", "Serial = N'" & s & "'")).ToArray()
+    End Function
+
+    Private Shared Function ReceivedStatus(ByVal Cheque As Long) As Long
+        Return CLng(F.Scalar("SELECT TR_Fix_ChequeRecAction_ID FROM TR_ChequeRecH WHERE RowID = " & Cheque))
+    End Function
+
+    Private Shared Function LastReceivedDetail(ByVal Cheque As Long) As Long
+        Return IdOf("TR_ChequeRecD", "TR_ChequeRecH_ID = " & Cheque)
+    End Function
+
+    <Fact>
+    Public Sub ChequeReceived_IsTypedOnItsScreen_AndPostsTheCoffersNotesAgainstThePayer()
+        Dim d = NewDesk("71")
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewChequeRecH)(102101101100)
+            TypeChequeReceived(frm, d, "", 3000000)
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: شماره چک را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtSerial.Text = "778899"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.True(frm.IsDisposed, "the received-cheque screen stays open after save")
+            Dim cheque = IdOf("TR_ChequeRecH", "Serial = N'778899'")
+            Assert.Equal(1L, ReceivedStatus(cheque))
+            Assert.Equal(1L, Count("TR_ChequeRecD", "TR_ChequeRecH_ID = " & cheque & " AND TR_Fix_ChequeRecAction_ID = 1"))
+            Assert.Equal({"716:3000000/0", "713:0/3000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_RecCheque, cheque))
+        End Using
+        AssertNoErrors()
+    End Sub
+#End Region
+End Class
