@@ -1207,7 +1207,7 @@ Public Module Enums
         ByDocNo = 2
         ByDocNoCondition = 2
         ByDocNumber = 2
-        ByFarsiDoc = 2
+        ByFarsiDoc = 1
         ByNumericId = 2
         Doc_Segment = 2
         DocNo = 2

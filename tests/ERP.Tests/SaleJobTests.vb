@@ -415,6 +415,7 @@ Public Class SaleJobTests
             list.Close()
         End Using
     End Sub
+
     ''' <summary>Adds a line to a pre-invoice through its Add button: the good, the quantity, the unit price and a discount percent.</summary>
     Private Shared Sub AddPreInvoiceLine(ByVal Dlg As Dialogs, ByVal Frm As SL_FrmNewBeforeInvoiceH, ByVal Good As Long, ByVal Quantity As String, ByVal Price As Decimal, ByVal Discount As String)
         OnScreen(Of SL_FrmNewBeforeInvoiceD)(Dlg, Sub(line)
@@ -514,11 +515,13 @@ Public Class SaleJobTests
     End Function
 
     ''' <summary>
-    ''' The sale of a pattern type whose sale, tax and discount accounts are 4101, 2301 and 4102, to
-    ''' a customer whose receivable account is 1301 (rows of the accounting screens, inserted here).
+    ''' What a sale posts to (rows of the accounting screens, inserted here): invoice and return
+    ''' pattern types whose sale (and return), tax and discount accounts are Sale, Tax and Sale; a
+    ''' damage decrease type on Decrease, a freight increase type on Increase; a customer whose person accounts are Receivable, picked on
+    ''' the person screen.
     ''' </summary>
     Private Class Posting
-        Public Pattern, Customer, Damage, Sale, Tax, Receivable, Decrease As Long
+        Public Pattern, ReturnPattern, Customer, Damage, Freight, Sale, Tax, Receivable, Decrease, Increase As Long
     End Class
 
     Private Function NewPosting(ByVal Dlg As Dialogs, ByVal Code As String) As Posting
@@ -527,15 +530,65 @@ Public Class SaleJobTests
         p.Tax = NewAccount("23" & Code, "Tax " & Code)
         p.Receivable = NewAccount("13" & Code, "Debtors " & Code)
         p.Decrease = NewAccount("42" & Code, "Damages " & Code)
+        p.Increase = NewAccount("43" & Code, "Freight " & Code)
         p.Pattern = Inserted("SL_AccDocPatternType_InvoiceH", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_AccDocPatternType_InvoiceH(tr, cn).Insert_("Retail " & Code, "", u))
+        p.ReturnPattern = Inserted("SL_AccDocPatternType_InvoiceReturnH", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_AccDocPatternType_InvoiceReturnH(tr, cn).Insert_("Returns " & Code, "", u))
         p.Damage = Inserted("SL_InvoiceDecreaseType", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_InvoiceDecreaseType(tr, cn).Insert_("Damage " & Code, "", u))
+        p.Freight = Inserted("SL_InvoiceIncreaseType", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_InvoiceIncreaseType(tr, cn).Insert_("Freight " & Code, "", u))
         p.Customer = NewCustomer(Dlg, "74" & Code, "Rahmani", p.Receivable)
         F.InTransaction(Sub(tr, cn)
                             Dim o As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn)
-                            Assert.True(o.Insert_(p.Pattern, 22, p.Sale) AndAlso o.Insert_(p.Pattern, 23, p.Tax) AndAlso o.Insert_(p.Pattern, 24, p.Sale))
-                            Assert.True(o.Insert_(p.Damage, 26, p.Decrease))
+                            For Each t In New Long()() {New Long() {p.Pattern, 22, p.Sale}, New Long() {p.Pattern, 23, p.Tax}, New Long() {p.Pattern, 24, p.Sale},
+                                                        New Long() {p.ReturnPattern, 27, p.Sale}, New Long() {p.ReturnPattern, 28, p.Tax}, New Long() {p.ReturnPattern, 29, p.Sale},
+                                                        New Long() {p.Damage, 26, p.Decrease}, New Long() {p.Damage, 31, p.Decrease},
+                                                        New Long() {p.Freight, 25, p.Increase}, New Long() {p.Freight, 30, p.Increase}}
+                                Assert.True(o.Insert_(t(0), t(1), t(2)))
+                            Next
                         End Sub)
         Return p
+    End Function
+
+    ''' <summary>An invoice header typed on 204101104 (customer, sale centre, pattern type, date) and saved; its screen stays open for the lines.</summary>
+    Private Function NewInvoice(ByVal Dlg As Dialogs, ByVal P As Posting, ByVal Center As Long, ByVal FDate As String) As SL_FrmNewInvoiceH
+        Dim frm = OpenMenu(Of SL_FrmNewInvoiceH)(204101104)
+        PickPerson(Dlg, P.Customer)
+        Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+        frm.ucfSL_SaleCenter.ID = Center
+        frm.ucfSL_AccDocPatternType_InvoiceH.ID = P.Pattern
+        frm.ucFDate.Value = FDate
+        Click(frm.btnSaveHeader)
+        Assert.False(frm.btnSaveHeader.Enabled, "the invoice header was not saved")
+        Return frm
+    End Function
+
+    ''' <summary>A return header typed on 204101106 (customer, sale centre, return pattern type, date) and saved; its screen stays open.</summary>
+    Private Function NewReturn(ByVal Dlg As Dialogs, ByVal P As Posting, ByVal Center As Long, ByVal FDate As String) As SL_FrmNewInvoiceReturnH
+        Dim frm = OpenMenu(Of SL_FrmNewInvoiceReturnH)(204101106)
+        PickPerson(Dlg, P.Customer)
+        Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+        frm.ucfSL_SaleCenter.ID = Center
+        frm.ucfSL_AccDocPatternType_InvoiceReturnH.ID = P.ReturnPattern
+        frm.ucFDate.Value = FDate
+        Click(frm.btnSaveHeader)
+        Assert.False(frm.btnSaveHeader.Enabled, "the return header was not saved")
+        Return frm
+    End Function
+
+    ''' <summary>A pre-invoice typed on 204101102 for the customer and sale centre with lines (good, quantity, price); returns its RowID.</summary>
+    Private Function NewPreInvoice(ByVal Dlg As Dialogs, ByVal Customer As Long, ByVal Center As Long, ByVal FDate As String, ByVal ParamArray Lines As Object()()) As Long
+        Dim frm = OpenMenu(Of SL_FrmNewBeforeInvoiceH)(204101102)
+        Dim docNo = frm.txtDocNo.Text
+        PickPerson(Dlg, Customer)
+        Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+        frm.txtExpirationDays.Text = "30"
+        frm.ucfSL_SaleCenter.ID = Center
+        frm.ucFDate.Value = FDate
+        Click(frm.btnSaveHeader)
+        For Each l In Lines
+            AddPreInvoiceLine(Dlg, frm, CLng(l(0)), CStr(l(1)), CDec(l(2)), "")
+        Next
+        frm.Close()
+        Return IdOf("SL_BeforeInvoiceH", "DocNo = " & docNo)
     End Function
 
     ''' <summary>A price list of the sale centre dated Date, typed on 204101100: each line (good, from, to, price).</summary>
@@ -619,6 +672,514 @@ Public Class SaleJobTests
             Assert.Equal(0L, Count("SL_InvoiceD", "SL_InvoiceH_ID = " & header))
             Assert.Equal(0, Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceH, header).Rows.Count)
             list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Invoice_MadeFromAPreInvoiceFoundByDate_TakesItsLines()
+        Dim center = NewSaleCenter("32")
+        Dim flour = NewGood("Flour")
+        Dim oil = NewGood("Oil")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "32")
+            Dim pre = NewPreInvoice(dlg, p.Customer, center, "1404/03/01", {flour, "8", 3000D}, {oil, "2", 9000D})
+            Dim frm = NewInvoice(dlg, p, center, "1404/06/20")
+            Dim header = frm.RowID_
+
+            ' The selector offers the customer's pre-invoices of the centre; the user filters by date and picks it.
+            Dim offered = -1
+            OnScreen(Of SL_FrmReturnBeforeInvoiceH_ForInvoiceH)(dlg, Sub(sel)
+                sel.chkFilter_FDateOrDocNo.Checked = True
+                sel.optFDate.Checked = True
+                sel.UcFarsiDate1.Value = "1404/02/01"
+                sel.UcFarsiDate2.Value = "1404/03/31"
+                sel.ucWhere1.btnSearch.PerformClick()
+                offered = sel.GridEX1.RowCount
+                SelectRow(sel.GridEX1, "RowID", pre)
+                sel.btnSelect.PerformClick()
+            End Sub)
+            Click(frm.btnSelectSL_BeforeInvoiceH)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(1, offered)
+            Assert.Equal(pre, CLng(F.Scalar("SELECT SL_BeforeInvoiceH_ID FROM SL_InvoiceH WHERE RowID = " & header)))
+            Assert.StartsWith("پیش فاکتور فروش شماره ", frm.txtSL_BeforeInvoiceH_Info.Text)
+            Assert.Equal(2, frm.GridEX1.RowCount)
+            Assert.Equal("42,000", frm.txtSumItemTot.Text)
+            Assert.Equal("42,000", frm.txtPayableTot.Text)
+            Assert.Equal({"flour:8:3000", "oil:2:9000"}, F.Rows("SELECT G.RowName, D.Quantity, D.UnitPrice FROM SL_InvoiceD D JOIN CM_Good G ON G.RowID = D.CM_Good_ID WHERE D.SL_InvoiceH_ID = " & header & " ORDER BY G.RowName").Rows.Cast(Of DataRow)().
+                         Select(Function(r) CStr(r(0)).ToLower() & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+            Dim doc = Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceH, header)
+            Assert.Equal({p.Receivable & ":42000:0", p.Sale & ":0:42000"}, doc.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+
+            ' Taken by an invoice, the pre-invoice is offered no more.
+            OnScreen(Of SL_FrmReturnBeforeInvoiceH_ForInvoiceH)(dlg, Sub(sel) offered = sel.GridEX1.RowCount)
+            Click(frm.btnSelectSL_BeforeInvoiceH)
+            Assert.Equal(0, offered)
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Return_OfAnInvoice_TakesItsLines_ChangedAndDecreased_PostsItsDocument_204101106_204101107()
+        Dim center = NewSaleCenter("33")
+        Dim salt = NewGood("Salt")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "33")
+            NewPriceList(dlg, center, "1404/01/10", {salt, "1", "100", 2000D})
+            Dim inv = NewInvoice(dlg, p, center, "1404/06/25")
+            AddInvoiceLine(dlg, inv, salt, "5")
+            Dim invoice = inv.RowID_
+            inv.Close()
+
+            Dim frm = OpenMenu(Of SL_FrmNewInvoiceReturnH)(204101106)
+            Dim docNo = frm.txtDocNo.Text
+            PickPerson(dlg, p.Customer)
+            Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+            frm.ucfSL_SaleCenter.ID = center
+            frm.ucfSL_AccDocPatternType_InvoiceReturnH.ID = p.ReturnPattern
+            frm.ucFDate.Value = "1404/07/01"
+            frm.txtDocNo.Text = "0"
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: شماره برگه صحیح نمی باشد"}, dlg.Shown)
+            frm.txtDocNo.Text = docNo
+            Click(frm.btnSaveHeader)
+            Assert.Single(dlg.Shown)
+            AssertNoErrors()
+            Dim header = IdOf("SL_InvoiceReturnH", "DocNo = " & docNo)
+
+            ' The invoice's lines come over; 2 of the 5 are returned, less a damage of 300.
+            OnScreen(Of SL_FrmReturnInvoiceH_ForInvoiceReturnH)(dlg, Sub(sel)
+                SelectRow(sel.GridEX1, "RowID", invoice)
+                sel.btnSelect.PerformClick()
+            End Sub)
+            Click(frm.btnSelectSL_InvoiceH)
+            Assert.Equal(invoice, CLng(F.Scalar("SELECT SL_InvoiceH_ID FROM SL_InvoiceReturnH WHERE RowID = " & header)))
+            Assert.Equal(1, frm.GridEX1.RowCount)
+            Assert.Equal("10,000", frm.txtSumItemTot.Text)
+            frm.GridEX1.MoveFirst()
+            OnScreen(Of SL_FrmNewInvoiceReturnD)(dlg, Sub(line)
+                line.txtQuantity.Text = "2"
+                line.btnSaveAndClose.PerformClick()
+            End Sub)
+            Click(frm.btnEdit)
+            OnScreen(Of SL_FrmNewInvoiceReturnDecrease)(dlg, Sub(d)
+                d.ucfSL_InvoiceDecreaseType.ID = p.Damage
+                d.optTot.Checked = True
+                d.ucmDecreaseTot.Value = 300D
+                d.btnSaveHeader.PerformClick()
+            End Sub)
+            Click(frm.btnSumInvoiceDecrease)
+            Assert.Single(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal("4,000", frm.txtSumItemTot.Text)
+            Assert.Equal("300", frm.txtSumInvoiceDecreaseTot.Text)
+            Assert.Equal("3,700", frm.txtPayableTot.Text)
+            Assert.Equal(3700D, CDec(F.Scalar("SELECT PayableTot FROM SL_InvoiceReturnH WHERE RowID = " & header)))
+
+            ' Its document: the goods come back (debit), the damage and the customer's due are credits.
+            Dim doc = Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceReturnH_1, header)
+            Assert.Equal({p.Sale & ":4000:0", p.Decrease & ":0:300", p.Receivable & ":0:3700"},
+                         doc.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+            frm.Close()
+
+            Dim list = OpenMenu(Of SL_FrmSelectInvoiceReturnH)(204101107)
+            SelectRow(list.GridEX1, "RowID", header)
+            Dim edit = OpenedBy(Of SL_FrmNewInvoiceReturnH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal("3,700", edit.txtPayableTot.Text)
+            edit.Close()
+            SelectRow(list.GridEX1, "RowID", header)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.Equal(0L, Count("SL_InvoiceReturnH", "RowID = " & header))
+            Assert.Equal(0L, Count("SL_InvoiceReturnD", "SL_InvoiceReturnH_ID = " & header))
+            Assert.Equal(0, Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceReturnH_1, header).Rows.Count)
+            list.Close()
+        End Using
+    End Sub
+#End Region
+
+#Region "Reports"
+    ''' <summary>
+    ''' Opens a report from the menu, picks the customer (when given) and the sale centre, filters
+    ''' by the dates and searches; returns the listed rows as the given columns joined by ":", after
+    ''' previewing their print.
+    ''' </summary>
+    Private Function ReportRows(Of T As Form)(ByVal Dlg As Dialogs, ByVal Code As Long, ByVal Customer As Long, ByVal Center As Long,
+                                              ByVal FDate1 As String, ByVal FDate2 As String, ByVal ParamArray Columns As String()) As String()
+        Dim frm = OpenMenu(Of T)(Code)
+        If Customer <> -1 Then
+            PickPerson(Dlg, Customer)
+            Click(Part(Of Button)(frm, "btnSelect_GN_Person_GN_Fix_PersonType_Customer"))
+        End If
+        Part(Of MelriRia.ucFKSelector)(frm, "ucfSL_SaleCenter").ID = Center
+        Part(Of DevComponents.DotNetBar.Controls.CheckBoxX)(frm, "chkFilter_FDateOrDocNo").Checked = True
+        Part(Of DevComponents.DotNetBar.Controls.CheckBoxX)(frm, "optFDate").Checked = True
+        Part(Of MelriRia.ucFarsiDate)(frm, "UcFarsiDate1").Value = FDate1
+        Part(Of MelriRia.ucFarsiDate)(frm, "UcFarsiDate2").Value = FDate2
+        Part(Of MelriRia.ucWhereBuilder)(frm, "ucWhere1").btnSearch.PerformClick()
+        Application.DoEvents()
+        Dim grid = Part(Of GridEX)(frm, "GridEX1")
+        Dim rows = Enumerable.Range(0, grid.RowCount).Select(Function(i) String.Join(":", Columns.Select(Function(c) Shown(grid.GetRow(i).Cells(c).Value)))).ToArray()
+        If grid.RowCount > 0 Then
+            ' The toolbar's print button previews the listed grid.
+            Dim printed As GridEX = Nothing
+            OnScreen(Of PrintPreviewDialog)(Dlg, Sub(pv) printed = CType(pv.Document, GridEXPrintDocument).GridEX)
+            Part(Of MelriRia.ucGridToolBar)(frm, "UcGridToolBar1").btnPrintGrid.RaiseClick()
+            Application.DoEvents()
+            Assert.Same(grid, printed)
+        End If
+        frm.Close()
+        Return rows
+    End Function
+
+    ''' <summary>A cell as the test compares it: amounts without their decimals.</summary>
+    Private Shared Function Shown(ByVal Value As Object) As String
+        If TypeOf Value Is Decimal OrElse TypeOf Value Is Double Then Return CDec(Value).ToString("0")
+        Return CStr(Value)
+    End Function
+
+    <Fact>
+    Public Sub PriceListReport_ListsTheLinesOfTheCentreInTheDates_204102100()
+        Dim center = NewSaleCenter("41")
+        Dim cake = NewGood("Cake")
+        Using dlg As New Dialogs(Main)
+            NewPriceList(dlg, center, "1404/02/05", {cake, "1", "9", 700D}, {cake, "10", "50", 650D})
+            NewPriceList(dlg, center, "1404/05/05", {cake, "1", "50", 800D})
+            Dim rows = ReportRows(Of SL_FrmReportPriceListD)(dlg, 204102100, -1, center, "1404/02/01", "1404/02/28", "CM_Good_ID_N", "QuantityFrom", "QuantityTo", "UnitPrice")
+            Assert.Equal({"Cake:1:9:700", "Cake:10:50:650"}, rows.OrderBy(Function(r) r).ToArray())
+            Assert.Equal(3, ReportRows(Of SL_FrmReportPriceListD)(dlg, 204102100, -1, center, "1404/01/01", "1404/12/29", "UnitPrice").Length)
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PreInvoiceReport_ListsTheCustomersLines_WithTheirSum_204102101()
+        Dim center = NewSaleCenter("42")
+        Dim jam = NewGood("Jam")
+        Dim honey = NewGood("Honey")
+        Using dlg As New Dialogs(Main)
+            Dim customer = NewCustomer(dlg, "7542", "Ghasemi")
+            Dim pre = NewPreInvoice(dlg, customer, center, "1404/04/10", {jam, "6", 1200D}, {honey, "2", 8000D})
+            NewPreInvoice(dlg, customer, center, "1404/08/10", {jam, "1", 1200D})
+            Dim rows = ReportRows(Of SL_FrmReportBeforeInvoiceD)(dlg, 204102101, customer, center, "1404/04/01", "1404/04/30", "CM_Good_ID_N", "Quantity", "TotalPrice")
+            Assert.Equal({"Honey:2:16000", "Jam:6:7200"}, rows.OrderBy(Function(r) r).ToArray())
+            Assert.Equal(CDec(F.Scalar("SELECT SumItemTot FROM SL_BeforeInvoiceH WHERE RowID = " & pre)), rows.Sum(Function(r) CDec(r.Split(":"c)(2))))
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceReport_ListsTheCustomersLines_WithTheInvoicesPayable_204102102()
+        Dim center = NewSaleCenter("43")
+        Dim tuna = NewGood("Tuna")
+        Dim beans = NewGood("Beans")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "43")
+            NewPriceList(dlg, center, "1404/01/10", {tuna, "1", "100", 3500D}, {beans, "1", "100", 1800D})
+            Dim frm = NewInvoice(dlg, p, center, "1404/09/03")
+            AddInvoiceLine(dlg, frm, tuna, "4")
+            AddInvoiceLine(dlg, frm, beans, "10")
+            Dim invoice = frm.RowID_
+            frm.Close()
+            Dim rows = ReportRows(Of SL_FrmReportInvoiceD)(dlg, 204102102, p.Customer, center, "1404/09/01", "1404/09/30", "CM_Good_ID_N", "Quantity", "UnitPrice", "PayableTot")
+            Assert.Equal({"Beans:10:1800:18000", "Tuna:4:3500:14000"}, rows.OrderBy(Function(r) r).ToArray())
+            Assert.Equal(CDec(F.Scalar("SELECT PayableTot FROM SL_InvoiceH WHERE RowID = " & invoice)), rows.Sum(Function(r) CDec(r.Split(":"c)(3))))
+            Assert.Empty(ReportRows(Of SL_FrmReportInvoiceD)(dlg, 204102102, p.Customer, center, "1404/10/01", "1404/10/30", "PayableTot"))
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReturnReport_ListsTheCustomersReturnedLines_204102103()
+        Dim center = NewSaleCenter("44")
+        Dim soap = NewGood("Soap")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "44")
+            NewPriceList(dlg, center, "1404/01/10", {soap, "1", "100", 600D})
+            Dim inv = NewInvoice(dlg, p, center, "1404/10/02")
+            AddInvoiceLine(dlg, inv, soap, "20")
+            Dim invoice = inv.RowID_
+            inv.Close()
+            Dim frm = NewReturn(dlg, p, center, "1404/10/15")
+            OnScreen(Of SL_FrmReturnInvoiceH_ForInvoiceReturnH)(dlg, Sub(sel)
+                SelectRow(sel.GridEX1, "RowID", invoice)
+                sel.btnSelect.PerformClick()
+            End Sub)
+            Click(frm.btnSelectSL_InvoiceH)
+            frm.Close()
+            Dim rows = ReportRows(Of SL_FrmReportInvoiceReturnD)(dlg, 204102103, p.Customer, center, "1404/10/01", "1404/10/30", "CM_Good_ID_N", "Quantity", "TotalPrice")
+            Assert.Equal({"Soap:20:12000"}, rows)
+            AssertNoErrors()
+        End Using
+    End Sub
+#End Region
+
+#Region "Rules"
+    <Fact>
+    Public Sub SalePrice_IsTheLatestValidListsBandPrice_AVoidedListIsPassedOver()
+        Dim center = NewSaleCenter("51")
+        Dim milk = NewGood("Milk")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "51")
+            NewPriceList(dlg, center, "1404/01/05", {milk, "1", "10", 1000D})
+            NewPriceList(dlg, center, "1404/02/05", {milk, "1", "10", 1200D})
+            NewPriceList(dlg, center, "1404/09/05", {milk, "1", "10", 1500D})
+            Dim frm = NewInvoice(dlg, p, center, "1404/06/01")
+            ' The list of 1404/02/05 is the latest on the invoice's date; 11 is in no band.
+            Assert.Equal(1200D, AddInvoiceLine(dlg, frm, milk, "3"))
+            Assert.Equal(0D, AddInvoiceLine(dlg, frm, milk, "11"))
+
+            ' Voided on its edit screen, that list gives way to the one before it.
+            Dim list = OpenMenu(Of SL_FrmSelectPriceListH)(204101101)
+            SelectRow(list.GridEX1, "RowID", IdOf("SL_PriceListH", "FDate = '1404/02/05' AND SL_SaleCenter_ID = " & center))
+            Dim edit = OpenedBy(Of SL_FrmNewPriceListH)(list.UcGridToolBar1.btnEdit)
+            Click(edit.btnEditHeader)
+            edit.chkIsVoid.Checked = True
+            Click(edit.btnSaveHeader)
+            edit.Close()
+            list.Close()
+            Assert.Equal(1000D, AddInvoiceLine(dlg, frm, milk, "3"))
+            AssertNoErrors()
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceHeaderPercents_FollowItsLines_AndItsDocumentIsPostedAgain()
+        Dim center = NewSaleCenter("52")
+        Dim nuts = NewGood("Nuts")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "52")
+            NewPriceList(dlg, center, "1404/01/10", {nuts, "1", "100", 10000D})
+            Dim frm = NewInvoice(dlg, p, center, "1404/06/02")
+            AddInvoiceLine(dlg, frm, nuts, "2")
+            TypePercent(dlg, "10")
+            Click(frm.btnDiscount)
+            TypePercent(dlg, "9")
+            Click(frm.btnTax)
+            Assert.Equal({"2,000", "1,800", "19,800"}, {frm.txtDiscountTot.Text, frm.txtTaxTot.Text, frm.txtPayableTot.Text})
+
+            ' A second line: the 10% discount and 9% tax are taken on the new sum.
+            AddInvoiceLine(dlg, frm, nuts, "3")
+            Assert.Equal({"50,000", "5,000", "4,500", "49,500"}, {frm.txtSumItemTot.Text, frm.txtDiscountTot.Text, frm.txtTaxTot.Text, frm.txtPayableTot.Text})
+            Dim doc = Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceH, frm.RowID_)
+            Assert.Equal({p.Receivable & ":49500:0", p.Sale & ":5000:0", p.Tax & ":0:4500", p.Sale & ":0:50000"},
+                         doc.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+
+            ' The first line deleted: the sums and the document follow.
+            frm.GridEX1.MoveFirst()
+            frm.GridEX1.SelectedItems.Clear()
+            frm.GridEX1.SelectedItems.Add(0)
+            Click(frm.btnDelete)
+            Assert.Equal({"30,000", "29,700"}, {frm.txtSumItemTot.Text, frm.txtPayableTot.Text})
+            Assert.Equal(29700D, CDec(Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceH, frm.RowID_).Rows(0)("BedTot")))
+            AssertNoErrors()
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Invoice_IsNotSaved_WhenItsDocumentCannotBePosted()
+        Dim center = NewSaleCenter("53")
+        Dim fig = NewGood("Figs")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "53")
+            NewPriceList(dlg, center, "1404/01/10", {fig, "1", "100", 4000D})
+
+            ' A date outside the financial year (1404) is refused and nothing is saved.
+            Dim frm = OpenMenu(Of SL_FrmNewInvoiceH)(204101104)
+            Dim docNo = frm.txtDocNo.Text
+            PickPerson(dlg, p.Customer)
+            Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+            frm.ucfSL_SaleCenter.ID = center
+            frm.ucfSL_AccDocPatternType_InvoiceH.ID = p.Pattern
+            frm.ucFDate.Value = "1405/01/15"
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: تاریخ سند در محدوده تاریخ دوره مالی نمی باشد"}, dlg.Shown)
+            Assert.Equal(0L, Count("SL_InvoiceH", "DocNo = " & docNo))
+            frm.Close()
+
+            ' A tax on a pattern type without a tax account is refused, and the tax is not kept.
+            Dim bare = Inserted("SL_AccDocPatternType_InvoiceH", Function(tr, cn, u) New ERP_DatabaseLayer.Sale.SL_AccDocPatternType_InvoiceH(tr, cn).Insert_("No tax 53", "", u))
+            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn).Insert_(bare, 22, p.Sale)))
+            p.Pattern = bare
+            frm = NewInvoice(dlg, p, center, "1404/06/03")
+            AddInvoiceLine(dlg, frm, fig, "1")
+            TypePercent(dlg, "9")
+            Click(frm.btnTax)
+            Assert.Equal("خطا: سر فصل مربوط به مالیات فروش یافت نشد", dlg.Shown.Last())
+            Assert.Equal(0D, CDec(F.Scalar("SELECT TaxTot FROM SL_InvoiceH WHERE RowID = " & frm.RowID_)))
+            Assert.Equal("0", frm.txtTaxTot.Text)
+            AssertNoErrors()
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DocumentNumbers_AreTheNextOnes_AndATakenNumberIsRefused()
+        Dim center = NewSaleCenter("54")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "54")
+            Dim first = NewInvoice(dlg, p, center, "1404/06/04")
+            Dim taken = first.txtDocNo.Text
+            first.Close()
+            Dim frm = OpenMenu(Of SL_FrmNewInvoiceH)(204101104)
+            Assert.Equal(CLng(taken) + 1, CLng(frm.txtDocNo.Text))
+            PickPerson(dlg, p.Customer)
+            Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Customer)
+            frm.ucfSL_SaleCenter.ID = center
+            frm.ucfSL_AccDocPatternType_InvoiceH.ID = p.Pattern
+            frm.ucFDate.Value = "1404/06/04"
+            frm.txtDocNo.Text = taken
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: شماره برگه تکراری می باشد"}, dlg.Shown)
+            Assert.Equal(1L, Count("SL_InvoiceH", "DocNo = " & taken))
+            frm.Close()
+
+            For Each code In {204101102L, 204101106L, 204101100L}
+                Dim table = If(code = 204101102L, "SL_BeforeInvoiceH", If(code = 204101106L, "SL_InvoiceReturnH", "SL_PriceListH"))
+                ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(code)
+                Application.DoEvents()
+                Dim screen = Application.OpenForms.Cast(Of Form)().Last()
+                Assert.Equal(CLng(F.Scalar("SELECT COALESCE(MAX(DocNo), 0) + 1 FROM " & table)).ToString(), Part(Of TextBox)(screen, "txtDocNo").Text)
+                screen.Close()
+            Next
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SetOfGoods_OnAnInvoice_BringsItsComponents_ShownFromItsLine()
+        Dim center = NewSaleCenter("55")
+        Dim cup = NewGood("Cup")
+        Dim saucer = NewGood("Saucer")
+        Dim teaSet = Inserted("CM_Good", Function(tr, cn, u) New ERP_DatabaseLayer.CommodityManagement.CM_Good(tr, cn).Insert_("Tea set", "", "", -1, Unit, Unit, 2, True, True, "", u))
+        F.InTransaction(Sub(tr, cn)
+                            Dim c As New ERP_DatabaseLayer.CommodityManagement.CM_GoodComponents(tr, cn)
+                            Assert.True(c.Insert_(teaSet, cup, Unit, 6D, "", ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()))
+                            Assert.True(c.Insert_(teaSet, saucer, Unit, 6D, "", ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()))
+                        End Sub)
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "55")
+            NewPriceList(dlg, center, "1404/01/10", {teaSet, "1", "10", 90000D})
+            Dim frm = NewInvoice(dlg, p, center, "1404/06/05")
+            AddInvoiceLine(dlg, frm, teaSet, "2")
+            Assert.Equal(1, frm.GridEX1.RowCount)
+            Assert.Equal("180,000", frm.txtSumItemTot.Text)
+
+            ' The line's component count opens the components: 2 sets of 6 cups and 6 saucers.
+            Dim parts As String() = Nothing
+            OnScreen(Of SL_FrmViewInvoiceD_Components)(dlg, Sub(v) parts = ListValues(v.GridEX1, "CM_Good_ID_N").Zip(ListValues(v.GridEX1, "Quantity"), Function(g, q) g & ":" & CDec(q).ToString("0")).OrderBy(Function(s) s).ToArray())
+            frm.GridEX1.MoveFirst()
+            Assert.Equal("2", CStr(frm.GridEX1.CurrentRow.Cells("Count_DocD").Value))
+            ClickCell(frm.GridEX1, "Count_DocD")
+            Assert.Equal({"Cup:12", "Saucer:12"}, parts)
+            AssertNoErrors()
+            frm.Close()
+        End Using
+    End Sub
+
+    ''' <summary>The document numbers that a list (opened by Code) shows when filtered by the number range From-To.</summary>
+    Private Function ListedNumbers(ByVal Code As Long, ByVal From As String, ByVal [To] As String) As String()
+        ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(Code)
+        Application.DoEvents()
+        Dim list = Application.OpenForms.Cast(Of Form)().Last()
+        Part(Of DevComponents.DotNetBar.Controls.CheckBoxX)(list, "chkFilter_FDateOrDocNo").Checked = True
+        Part(Of DevComponents.DotNetBar.Controls.CheckBoxX)(list, "optDocNo").Checked = True
+        Part(Of TextBox)(list, "txtDocNo1").Text = From
+        Part(Of TextBox)(list, "txtDocNo2").Text = [To]
+        Part(Of MelriRia.ucWhereBuilder)(list, "ucWhere1").btnSearch.PerformClick()
+        Application.DoEvents()
+        Dim numbers = ListValues(Part(Of GridEX)(list, "GridEX1"), "DocNo").ToArray()
+        list.Close()
+        Return numbers
+    End Function
+
+    <Fact>
+    Public Sub DocumentLists_FindTheirDocumentsByNumber()
+        Dim center = NewSaleCenter("56")
+        Dim bread = NewGood("Bread")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "56")
+            For Each d In {"1404/03/01", "1404/03/02"}
+                NewPriceList(dlg, center, d, {bread, "1", "5", 100D})
+                NewPreInvoice(dlg, p.Customer, center, d, {bread, "1", 100D})
+                NewInvoice(dlg, p, center, d).Close()
+                NewReturn(dlg, p, center, d).Close()
+            Next
+            For Each l In {New Object() {204101101L, "SL_PriceListH"}, New Object() {204101103L, "SL_BeforeInvoiceH"},
+                           New Object() {204101105L, "SL_InvoiceH"}, New Object() {204101107L, "SL_InvoiceReturnH"}}
+                Dim last = CStr(F.Scalar("SELECT MAX(DocNo) FROM " & CStr(l(1))))
+                Assert.Equal({last}, ListedNumbers(CLng(l(0)), last, last))
+            Next
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IncreasesAndDecreases_OfEachDocument_MakeItsPayable_AndThoseOfInvoicesAndReturnsArePosted()
+        Dim center = NewSaleCenter("57")
+        Dim lamp = NewGood("Lamp")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "57")
+            NewPriceList(dlg, center, "1404/01/10", {lamp, "1", "100", 5000D})
+
+            ' A pre-invoice less a damage of 500.
+            Dim pre = NewPreInvoice(dlg, p.Customer, center, "1404/04/01", {lamp, "2", 5000D})
+            Dim list = OpenMenu(Of SL_FrmSelectBeforeInvoiceH)(204101103)
+            SelectRow(list.GridEX1, "RowID", pre)
+            Dim preFrm = OpenedBy(Of SL_FrmNewBeforeInvoiceH)(list.UcGridToolBar1.btnEdit)
+            OnScreen(Of SL_FrmNewBeforeInvoiceDecrease)(dlg, Sub(d)
+                d.ucfSL_InvoiceDecreaseType.ID = p.Damage
+                d.optTot.Checked = True
+                d.ucmDecreaseTot.Value = 500D
+                d.btnSaveHeader.PerformClick()
+            End Sub)
+            Click(preFrm.btnSumInvoiceDecrease)
+            Assert.Equal({"500", "9,500"}, {preFrm.txtSumInvoiceDecreaseTot.Text, preFrm.txtPayableTot.Text})
+            preFrm.Close()
+            list.Close()
+
+            ' An invoice with a freight of 700: the customer owes it, the freight account is credited.
+            Dim inv = NewInvoice(dlg, p, center, "1404/06/06")
+            AddInvoiceLine(dlg, inv, lamp, "2")
+            OnScreen(Of SL_FrmNewInvoiceIncrease)(dlg, Sub(d)
+                d.ucfSL_InvoiceIncreaseType.ID = p.Freight
+                d.optTot.Checked = True
+                d.ucmIncreaseTot.Value = 700D
+                d.btnSaveHeader.PerformClick()
+            End Sub)
+            Click(inv.btnSumInvoiceIncrease)
+            Assert.Equal({"700", "10,700"}, {inv.txtSumInvoiceIncreaseTot.Text, inv.txtPayableTot.Text})
+            Assert.Equal({p.Receivable & ":10700:0", p.Increase & ":0:700", p.Sale & ":0:10000"}, Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceH, inv.RowID_).Rows.Cast(Of DataRow)().
+                         Select(Function(r) r(0) & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+            inv.Close()
+
+            ' A return with a freight of 200 given back: debited, with the goods; the customer is credited.
+            Dim ret = NewReturn(dlg, p, center, "1404/06/07")
+            OnScreen(Of SL_FrmNewInvoiceReturnD)(dlg, Sub(line)
+                PickGood(dlg, lamp)
+                line.btnSelect_CM_Good.PerformClick()
+                line.txtQuantity.Text = "1"
+                line.ucmUnitPrice.Value = 5000D
+                line.btnSaveAndClose.PerformClick()
+            End Sub)
+            Click(ret.btnAdd)
+            OnScreen(Of SL_FrmNewInvoiceReturnIncrease)(dlg, Sub(d)
+                d.ucfSL_InvoiceIncreaseType.ID = p.Freight
+                d.optTot.Checked = True
+                d.ucmIncreaseTot.Value = 200D
+                d.btnSaveHeader.PerformClick()
+            End Sub)
+            Click(ret.btnSumInvoiceIncrease)
+            Assert.Equal({"200", "5,200"}, {ret.txtSumInvoiceIncreaseTot.Text, ret.txtPayableTot.Text})
+            Assert.Equal({p.Sale & ":5000:0", p.Increase & ":200:0", p.Receivable & ":0:5200"}, Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceReturnH_1, ret.RowID_).Rows.Cast(Of DataRow)().
+                         Select(Function(r) r(0) & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+            ret.Close()
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
         End Using
     End Sub
 #End Region
