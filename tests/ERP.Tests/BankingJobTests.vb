@@ -384,7 +384,7 @@ Public Class BankingJobTests
             Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_Cash WHERE TR_Coffer_ID = " & cofferID & " AND BN_AccountTransaction_ID IN (" & rows.Rows(0)(0).ToString() & "," & rows.Rows(1)(0).ToString() & ")")))
             ' The deposit: the coffer takes 5,000,000 in the first column, the account type's
             ' account with the account's float the same in the second; the withdrawal the reverse.
-            Dim lines = F.Rows("SELECT D.AutoDocID, T.RowCode, D.AC_AccountFloat_ID, D.BedTot, D.BesTot FROM AC_DocD D JOIN AC_AccountTree T ON T.RowID = D.AC_AccountTree_ID WHERE D.AutoDocID IN (" & rows.Rows(0)(0).ToString() & "," & rows.Rows(1)(0).ToString() & ") ORDER BY D.RowID")
+            Dim lines = F.Rows("SELECT D.AutoDocID, T.RowCode, D.AC_AccountFloat_ID, D.BedTot, D.BesTot FROM AC_DocD D JOIN AC_AccountTree T ON T.RowID = D.AC_AccountTree_ID WHERE D.AC_Fix_AutoDoc_ID IN (34, 37) AND D.AutoDocID IN (" & rows.Rows(0)(0).ToString() & "," & rows.Rows(1)(0).ToString() & ") ORDER BY D.RowID")
             Dim float = CLng(F.Scalar("SELECT AC_AccountFloat_ID FROM BN_Account WHERE RowID = " & account))
             Assert.Equal({"1101 - 5000000 0", "2101 " & float & " 0 5000000", "2101 " & float & " 1200000 0", "1101 - 0 1200000"},
                          lines.Rows.Cast(Of DataRow)().Select(Function(r) r(1).ToString() & " " & If(IsDBNull(r(2)), "-", r(2).ToString()) & " " & CDec(r(3)).ToString("0") & " " & CDec(r(4)).ToString("0")).ToArray())
@@ -482,6 +482,151 @@ Public Class BankingJobTests
             Dim posted = F.Rows("SELECT COUNT(*), SUM(BedTot), SUM(BesTot) FROM AC_DocD WHERE AutoDocID = " & ids(3) & " AND AC_Fix_AutoDoc_ID = 40").Rows(0)
             Assert.Equal({8D, 225000D, 225000D}, {CDec(posted(0)), CDec(posted(1)), CDec(posted(2))})
             transfers.Close()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub ChequeReceivedForAnAccount_IsSavedWithTheAccountPostedAndListed()
+        Coffer()
+        Using dlg As New Dialogs(Main)
+            Dim shown = NewCustomer("0077777777", "Nasrin", "Tehrani")
+            Dim accountNo = shown.txtAccountNo.Text
+            shown.Close()
+            Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
+            codes.txtBN_Fix_AccountTransactionType_RowCode.Text = "30"
+            Click(codes.btnDo)
+            Dim frm = Assert.Single(OpenForms(Of BN_FrmNewChequeRecHForAccount)())
+            frm.txtAccountNo.Text = accountNo
+            frm.txtFDate.Text = "1404/06/17"
+            frm.txtPrice.Text = "450000"
+            frm.maskFDate2.Text = "1404/08/01"
+            frm.txtBankName.Text = "Tejarat"
+            frm.txtShobeName.Text = "Azadi"
+            frm.txtBankAccountNo.Text = "4455"
+            ' The cheque's number is required: refused without it.
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"خطا: شماره چک را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtSerial.Text = "778899"
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"توجه: عملیات با موفقیت انجام شد"}, dlg.Shown)
+            AssertNoErrors()
+            Assert.True(frm.IsDisposed)
+
+            Dim account = CLng(F.Scalar("SELECT RowID FROM BN_Account WHERE AccountNo = '" & accountNo & "'"))
+            Dim cheque = F.Rows("SELECT RowID, Tot, Serial, GN_Person_ID FROM TR_ChequeRecH WHERE BN_Account_ID = " & account).Rows(0)
+            Assert.Equal(450000D, CDec(cheque("Tot")))
+            Assert.Equal(F.Scalar("SELECT C.GN_Person_ID FROM BN_AccountOwner O JOIN BN_Customer C ON C.RowID = O.BN_Customer_ID WHERE O.BN_Account_ID = " & account), cheque("GN_Person_ID"))
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_ChequeRecD WHERE TR_ChequeRecH_ID = " & CLng(cheque("RowID")))))
+            ' Posted: the coffer's cheques account takes it, the account type's account gives it.
+            Dim lines = F.Rows("SELECT T.RowCode, D.BedTot, D.BesTot FROM AC_DocD D JOIN AC_AccountTree T ON T.RowID = D.AC_AccountTree_ID WHERE D.AC_Fix_AutoDoc_ID = 39 AND D.AutoDocID = " & CLng(cheque("RowID")) & " ORDER BY D.RowID")
+            Assert.Equal({"1103 450000 0", "2101 0 450000"}, lines.Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString() & " " & CDec(r(1)).ToString("0") & " " & CDec(r(2)).ToString("0")).ToArray())
+
+            Dim list = Open(Of BN_FrmSelectChequeRecH_1)("BN_FrmSelectChequeRecH_1_Show")
+            SelectRow(list.GridEX1, "Serial", "778899")
+            Assert.Equal(450000D, CDec(list.GridEX1.CurrentRow.Cells("Tot").Value))
+            Assert.Equal("Nasrin Tehrani", list.GridEX1.CurrentRow.Cells("GN_Person_ID_N").Value)
+            list.Close()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub AccountBooks_ANewBookGetsItsPages_AndABannedPageWarnsTheTeller()
+        Coffer()
+        Using dlg As New Dialogs(Main)
+            Dim shown = NewCustomer("0088888888", "Omid", "Rahimi")
+            Dim accountNo = shown.txtAccountNo.Text
+            shown.Close()
+            Dim account = CLng(F.Scalar("SELECT RowID FROM BN_Account WHERE AccountNo = '" & accountNo & "'"))
+            Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
+            codes.txtBN_Fix_AccountTransactionType_RowCode.Text = "10"
+            Click(codes.btnDo)
+            Dim teller = Assert.Single(OpenForms(Of BN_FrmNewAccountTransaction_2)())
+            teller.txtAccountNo.Text = accountNo
+            Assert.False(teller.btnDocSerialAlarm.Visible)
+
+            Dim booksShown = -1, pagesShown = -1
+            Dim failure As Exception = Nothing
+            dlg.Screens(GetType(BN_FrmSelectAccountBook)) =
+                Sub(s)
+                    Dim books = CType(s, BN_FrmSelectAccountBook)
+                    Try
+                    dlg.Screens(GetType(BN_FrmNewAccountBook)) = Sub(b)
+                                                                     Dim book = CType(b, BN_FrmNewAccountBook)
+                                                                     book.txtFirstSerial.Text = "3001"
+                                                                     book.txtCountPage.Text = "4"
+                                                                     book.btnSaveAndClose.PerformClick()
+                                                                 End Sub
+                    books.UcGridToolBar1.btnNew.RaiseClick()
+                    Application.DoEvents()
+                    booksShown = books.GridEX1.RowCount
+                    SelectRow(books.GridEX1, "FirstSerial", 3001.0)
+                    pagesShown = books.GridEX2.RowCount
+                    SelectRow(books.GridEX2, "Serial", "3002")
+                    ' A banned page needs its reason: refused without, saved with it.
+                    dlg.Screens(GetType(BN_FrmNewAccountBookPage)) = Sub(p)
+                                                                         Dim page = CType(p, BN_FrmNewAccountBookPage)
+                                                                         page.chkIsBanned.Checked = True
+                                                                         page.btnSaveAndClose.PerformClick()
+                                                                         page.txtBanReason.Text = "Lost"
+                                                                         page.btnSaveAndClose.PerformClick()
+                                                                     End Sub
+                    books.btnEdit_D.PerformClick()
+                    Application.DoEvents()
+                    Catch ex As Exception
+                        failure = ex
+                    Finally
+                        books.Close()
+                    End Try
+                End Sub
+            Click(teller.btnSelectBN_AccountBook)
+            If failure IsNot Nothing Then Throw failure
+            Assert.Empty(dlg.Screens)
+            Assert.Equal({"خطا: دلیل مسدودی را وارد کنید"}, dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(2, booksShown)
+            Assert.Equal(4, pagesShown)
+            Dim pages = F.Rows("SELECT P.Serial, P.IsBanned, P.BanReason FROM BN_AccountBookPage P JOIN BN_AccountBook B ON B.RowID = P.BN_AccountBook_ID WHERE B.BN_Account_ID = " & account & " AND B.FirstSerial = 3001 ORDER BY P.Serial")
+            Assert.Equal({"3001 False ", "3002 True Lost", "3003 False ", "3004 False "}, pages.Rows.Cast(Of DataRow)().Select(Function(r) CDec(r(0)).ToString("0") & " " & r(1).ToString() & " " & r(2).ToString()).ToArray())
+            ' The teller is warned of the account's banned page when he takes the account again.
+            teller.txtAccountNo.Text = ""
+            teller.txtAccountNo.Text = accountNo
+            Assert.True(teller.btnDocSerialAlarm.Visible)
+            teller.btnDocSerialAlarm.PerformClick()
+            Assert.Equal("هشدار: این حساب دارای برگه مسدودی می باشد", dlg.Shown.Last())
+            teller.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BannedAmount_IsSetOnTheAccount_AndATransferBelowItIsRefused()
+        Coffer()
+        Using dlg As New Dialogs(Main)
+            Dim shown = NewCustomer("0099999999", "Zahra", "Jafari")
+            Dim accountNo = shown.txtAccountNo.Text
+            shown.Close()
+            Transaction("10", accountNo, "1000000", 2, "1")
+            Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
+            codes.txtBN_Fix_AccountTransactionType_RowCode.Text = "80"
+            Click(codes.btnDo)
+            Dim banned = Assert.Single(OpenForms(Of BN_FrmEditAccountBanned)())
+            banned.txtAccountNo.Text = accountNo
+            Assert.Equal("1,000,000", banned.txtRemainedPrice_Old.Text)
+            banned.txtPrice.Text = "300000"
+            banned.txtRowDesc.Text = "Court order"
+            Click(banned.btnSaveAndClose)
+            Assert.Equal({"توجه: عملیات با موفقیت انجام شد", "توجه: عملیات با موفقیت انجام شد"}, dlg.Shown)
+            AssertNoErrors()
+            Dim account = F.Rows("SELECT BannedTot, BannedReason FROM BN_Account WHERE AccountNo = '" & accountNo & "'").Rows(0)
+            Assert.Equal(300000D, CDec(account(0)))
+            Assert.Equal("Court order", account(1))
+
+            ' A transfer that would leave 200,000 of the banned 300,000 is refused.
+            dlg.Shown.Clear()
+            Dim transfer = Transaction("21", accountNo, "800000", 3, "2")
+            Assert.True(transfer.txtBannedTot.Visible)
+            Assert.Equal("300,000", transfer.txtBannedTot.Text)
+            Assert.Equal({"خطا: بدلیل مسدودی حساب حق برداشت این مقدار وجه را ندارد" & vbCrLf & "ادامه عملیات ممکن نیست"}, dlg.Shown)
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_AccountTransaction T JOIN BN_Account A ON A.RowID = T.BN_Account_ID WHERE A.AccountNo = '" & accountNo & "'")))
+            transfer.Close()
         End Using
     End Sub
 #End Region
