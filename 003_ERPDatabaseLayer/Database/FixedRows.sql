@@ -1665,9 +1665,7 @@ GO
 -- Sale (issue 31): the first company posts the sale's automatic accounting documents
 -- (GN_AppSetting.IsAC_AutoDoc_SL, which the invoice and return screens read) and keeps its
 -- inventory in the way whose postings carry the sale and return rows (InventoryRecordSystem 1,
--- read by AC_AutoDoc's SL_InvoiceH_1 and SL_InvoiceReturnH_1). No screen writes the settings
--- row; it is made here unless a block above made it.
-IF NOT EXISTS (SELECT 1 FROM GN_AppSetting WHERE GN_Company_ID = 1) INSERT INTO GN_AppSetting (GN_Company_ID) VALUES (1)
+-- read by AC_AutoDoc's SL_InvoiceH_1 and SL_InvoiceReturnH_1), in the settings row made above.
 UPDATE GN_AppSetting SET IsAC_AutoDoc_SL = 1, InventoryRecordSystem = 1 WHERE GN_Company_ID = 1
 GO
 
@@ -1731,7 +1729,6 @@ GO
 -- The first company posts the purchase invoices' and returns' automatic accounting documents
 -- (GN_AppSetting.IsAC_AutoDoc_PR, which the invoice and return screens read; no screen writes the
 -- settings row) and keeps its stock periodically (InventoryRecordSystem 1: an invoice debits the
--- purchases' account, a return credits the returns'). The row is made only where no other block made it.
-INSERT INTO GN_AppSetting (GN_Company_ID) SELECT 1 WHERE NOT EXISTS (SELECT 1 FROM GN_AppSetting WHERE GN_Company_ID = 1)
+-- purchases' account, a return credits the returns').
 UPDATE GN_AppSetting SET IsAC_AutoDoc_PR = 1, InventoryRecordSystem = 1 WHERE GN_Company_ID = 1
 GO
