@@ -505,7 +505,8 @@ Namespace Janus.Windows.GridEX
         Private Sub PaintTotals(ByVal sender As Object, ByVal e As PaintEventArgs)
             Dim style As GridEXFormatStyle = TotalRowFormatStyle
             Dim font As Font = If(style.Font, Grid.Font)
-            If style.FontBold = TriState.True Then font = New Font(font, FontStyle.Bold)
+            Dim bold As Boolean = style.FontBold = TriState.True
+            If bold Then font = New Font(font, FontStyle.Bold)
             e.Graphics.Clear(If(style.BackColor.IsEmpty, SystemColors.Info, style.BackColor))
             For Each dc As DataGridViewColumn In Grid.Columns
                 Dim c As GridEXColumn = TryCast(dc.Tag, GridEXColumn)
@@ -516,6 +517,7 @@ Namespace Janus.Windows.GridEX
                 TextRenderer.DrawText(e.Graphics, c.FormatTotal(Total(c)), font, r, SystemColors.ControlText,
                                       TextFormatFlags.VerticalCenter Or TextFormatFlags.HorizontalCenter)
             Next
+            If bold Then font.Dispose()
         End Sub
 
         Protected Overrides Sub OnFontChanged(ByVal e As EventArgs)
