@@ -9,7 +9,7 @@ Imports ERP_DatabaseLayer
 Public Class DatabaseFixture
     Implements IDisposable
 
-    Public ReadOnly Name As String = "erptest_" & Guid.NewGuid().ToString("N").Substring(0, 12)
+    Public ReadOnly Name As String = "erptest_" & If(Environment.GetEnvironmentVariable("TDS_PORT"), "1433") & "_" & Guid.NewGuid().ToString("N").Substring(0, 12)
 
     Public Sub New()
         Dim dir = Path.GetDirectoryName(GetType(DatabaseFixture).Assembly.Location)
