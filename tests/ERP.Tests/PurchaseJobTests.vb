@@ -6,12 +6,15 @@ Imports F = ERP.Tests.DatabaseFixture
 ''' <summary>
 ''' The main window up as the program's start brings it, with the rows that other modules' screens
 ''' make for the purchase documents: a warehouse with its clerk, a requesting unit, two goods that
-''' can be bought (barcodes 5001, 5002; unit piece) and a vendor (person type 3, code 7001).
+''' can be bought (barcodes 5001, 5002; unit piece), a vendor (person type 3, code 7001) with its payable and receivable
+''' accounts, a supplier (type 5, code 8001, the clerk) and the accounts the purchase postings use.
 ''' </summary>
 Public Class PurchaseFixture
     Inherits MainWindowFixture
 
-    Public ReadOnly Warehouse, Clerk, Unit, Piece, Pen, Paper, Vendor As Long
+    Public ReadOnly Warehouse, Clerk, Unit, Piece, Pen, Paper, Vendor, Supplier As Long
+    ''' <summary>Last-level accounts (made on the accounting module's screens, here through the layer) by name.</summary>
+    Public ReadOnly Account As New Dictionary(Of String, Long)
 
     Public Sub New()
         Warehouse = Made("WH_Warehouse", Function(tr, cn, uid) New ERP_DatabaseLayer.Warehouse.WH_Warehouse(tr, cn).Insert_(
@@ -26,6 +29,17 @@ Public Class PurchaseFixture
         Paper = Good("Paper", "5002", coding)
         Dim vendorPerson = Person("7001", "Kaveh", "Supplies")
         Vendor = Made("GN_Person_GN_Fix_PersonType", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType(tr, cn).Insert_(vendorPerson, Enums.GN_Fix_PersonType.Vendor, "7001", "", uid))
+        Supplier = Made("GN_Person_GN_Fix_PersonType", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType(tr, cn).Insert_(clerkPerson, Enums.GN_Fix_PersonType.Supplier, "8001", "", uid))
+        For Each a In {"31 Payables", "32 Receivables", "51 Purchases", "52 Tax", "53 Discounts", "54 Freight", "55 Deductions", "56 Returns"}
+            Account(a.Substring(3)) = Made("AC_AccountTree", Function(tr, cn, uid) New ERP_DatabaseLayer.Accounting.AC_AccountTree(tr, cn).Insert_(-1, -1, a.Substring(0, 2), a.Substring(3), "", uid))
+        Next
+        ' The vendor's payable (4) and receivable (3) accounts in the rows its person screen made, as
+        ' the person list's batch headings give them.
+        InTransaction(Sub(tr, cn)
+                          Dim o As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn)
+                          Assert.True(o.Update_(o.Get_RowID(4, vendorPerson), Account("Payables")))
+                          Assert.True(o.Update_(o.Get_RowID(3, vendorPerson), Account("Receivables")))
+                      End Sub)
     End Sub
 
     Private Function Good(ByVal Name As String, ByVal Barcode As String, ByVal Coding As Long) As Long
@@ -119,10 +133,77 @@ Public Class PurchaseJobTests
 
     ''' <summary>Clicks a document screen's add button and types a line into the modal line screen it shows.</summary>
     Private Shared Sub AddLine(Of T As Form)(ByVal Dlg As Dialogs, ByVal Add As Button, ByVal Barcode As String, ByVal Quantity As String, Optional ByVal Price As Decimal = -1)
-        Dlg.Screens(GetType(T)) = Sub(f) TypeLine(f, Barcode, Quantity, Price)
+        Fill(Of T)(Dlg, Sub(f) TypeLine(f, Barcode, Quantity, Price))
         Click(Add)
         Assert.False(Dlg.Screens.ContainsKey(GetType(T)), GetType(T).Name & " was not shown")
     End Sub
+
+    ''' <summary>
+    ''' Drives the next modal screen of type T with Act once it shows; closes it if Act leaves it
+    ''' open (its checks refused the input, or Act failed: the failure goes to the fixture's errors).
+    ''' </summary>
+    Private Shared Sub Fill(Of T As Form)(ByVal Dlg As Dialogs, ByVal Act As Action(Of T))
+        Dlg.Screens(GetType(T)) = Sub(f)
+                                      Try
+                                          Act(CType(f, T))
+                                      Finally
+                                          If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                      End Try
+                                  End Sub
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next modal screen of type T: its search button where the list starts empty, the
+    ''' grid's row whose RowID is ID, then its select button.
+    ''' </summary>
+    Private Shared Sub Pick(Of T As Form)(ByVal Dlg As Dialogs, ByVal ID As Long)
+        Fill(Of T)(Dlg, Sub(f)
+                            Dim grid = Find(Of GridEX)(f, "GridEX1")
+                            If grid.RowCount = 0 Then Click(Find(Of MelriRia.ucWhereBuilder)(f, "ucWhere1").btnSearch)
+                            SelectRow(grid, "RowID", ID)
+                            Click(Find(Of Button)(f, "btnSelect"))
+                        End Sub)
+    End Sub
+
+    ''' <summary>Picks the vendor and the supplier through the document's two person buttons.</summary>
+    Private Sub PickVendorAndSupplier(ByVal Dlg As Dialogs, ByVal Frm As Form)
+        Pick(Of GN_FrmReturnPerson_PersonType)(Dlg, Db.Vendor)
+        Click(Find(Of Button)(Frm, "btnSelect_GN_Person_GN_Fix_PersonType_Vendor"))
+        AssertNoErrors()
+        If Frm.GetType().GetProperty("btnSelect_GN_Person_GN_Fix_PersonType_Supplier", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public) Is Nothing Then Return
+        Pick(Of GN_FrmReturnPerson_PersonType)(Dlg, Db.Supplier)
+        Click(Find(Of Button)(Frm, "btnSelect_GN_Person_GN_Fix_PersonType_Supplier"))
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>Gives a percent in the percent-or-amount screen that Button opens (a document's or a line's discount or tax).</summary>
+    Private Shared Sub Percent(ByVal Dlg As Dialogs, ByVal Button As Button, ByVal Value As String)
+        Fill(Of GN_FrmReturnPercentOrTot)(Dlg, Sub(frm)
+                                                   frm.optPercent.Checked = True
+                                                   frm.txtPercent.Text = Value
+                                                   Click(frm.btnSaveAndClose)
+                                               End Sub)
+        Click(Button)
+        Assert.False(Dlg.Screens.ContainsKey(GetType(GN_FrmReturnPercentOrTot)), "the percent screen was not shown")
+    End Sub
+
+    Private Shared Function Money(ByVal Box As TextBox) As Decimal
+        Return CDec(Box.Text)
+    End Function
+
+    ''' <summary>A purchase order of the fixture's vendor made through the layer: Quantity pens, number DocNo.</summary>
+    Private Function MadeOrder(ByVal DocNo As Long, ByVal Quantity As Decimal) As Long
+        Dim h = PurchaseFixture.Made("PR_PurchaseOrderH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_PurchaseOrderH(tr, cn).Insert_(Db.Vendor, Db.Supplier, DocNo, "1404/02/01", "", "", uid))
+        PurchaseFixture.Made("PR_PurchaseOrderD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_PurchaseOrderD(tr, cn).Insert_(h, Db.Pen, -1, Db.Piece, -1, Quantity, "", uid))
+        Return h
+    End Function
+
+    ''' <summary>A pre-invoice made through the layer: Quantity pens at Price.</summary>
+    Private Function MadePreInvoice(ByVal DocNo As Long, ByVal Quantity As Decimal, ByVal Price As Decimal) As Long
+        Dim h = PurchaseFixture.Made("PR_BeforeInvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceH(tr, cn).Insert_(Db.Vendor, Db.Supplier, 10, "1404/02/11", DocNo, "1404/02/01", "", "", uid))
+        PurchaseFixture.Made("PR_BeforeInvoiceD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceD(tr, cn).Insert_(h, Db.Pen, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, Quantity, Price, "", uid))
+        Return h
+    End Function
 #End Region
 
 #Region "Base data"
@@ -225,7 +306,53 @@ Public Class PurchaseJobTests
             list.Close()
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Adds a type through its list's New button (203100102, 103, 106, 107): its name, then in the
+    ''' entry screen's posting-account grid each type row's account through the row's chooser
+    ''' (Accounts names the account of each posting type); returns the new row's RowID.
+    ''' </summary>
+    Private Function TypeWithAccounts(ByVal Dlg As Dialogs, ByVal Code As Long, ByVal Table As String, ByVal Name As String, ByVal Accounts As Dictionary(Of Long, String)) As Long
+        Dim list = Opened(Code)
+        Dim before = Application.OpenForms.Cast(Of Form)().ToList()
+        Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnNew.RaiseClick()
+        Application.DoEvents()
+        Dim frm = Assert.Single(Application.OpenForms.Cast(Of Form)().Except(before))
+        Find(Of TextBox)(frm, "txtRowName").Text = Name
+        Dim types = Find(Of AC_ucAccountTreeForOtherParts)(frm, "AC_ucAccountTreeForOtherParts1").GridEX1
+        Assert.Equal(Accounts.Keys.OrderBy(Function(k) k).ToArray(), Column(types, "RowID").Select(Function(v) CLng(v)).OrderBy(Function(k) k).ToArray())
+        For r = 0 To types.RowCount - 1
+            types.MoveTo(r)
+            Dim account = Db.Account(Accounts(CLng(types.GetRow(r).Cells("RowID").Value)))
+            Fill(Of AC_FrmReturnAccountLastLevel)(Dlg, Sub(sel)
+                                                          SelectRow(sel.GridEX1, "RowID", account)
+                                                          Click(sel.btnSelect)
+                                                      End Sub)
+            ClickCell(types, "btnAC_AccountTree_ID")
+        Next
+        Click(Find(Of Button)(frm, "btnSaveAndClose"))
+        list.Close()
+        AssertNoErrors()
+        Return IdOf(Table, "RowName = N'" & Name & "'")
+    End Function
+
+    <Theory>
+    <InlineData(203100102L, "PR_InvoiceIncreaseType", "15 Freight, 20 Freight")>
+    <InlineData(203100103L, "PR_InvoiceDecreaseType", "16 Deductions, 21 Deductions")>
+    <InlineData(203100106L, "PR_AccDocPatternType_InvoiceH", "12 Purchases, 13 Tax, 14 Discounts")>
+    <InlineData(203100107L, "PR_AccDocPatternType_InvoiceReturnH", "17 Returns, 18 Tax, 19 Discounts")>
+    Public Sub TypeWithPostingAccounts_SavesAnAccountForEachPostingTypeOfItsCategory(ByVal Code As Long, ByVal Table As String, ByVal Accounts As String)
+        Dim map = Accounts.Split(","c).Select(Function(a) a.Trim().Split(" "c)).ToDictionary(Function(a) CLng(a(0)), Function(a) a(1))
+        Using dlg As New Dialogs(Main)
+            Dim id = TypeWithAccounts(dlg, Code, Table, "Headings-" & Code, map)
+            Assert.Empty(dlg.Shown)
+            Dim saved = F.Rows("SELECT AC_Fix_AutoDocAccountType_ID, AC_AccountTree_ID FROM AC_AccountTree_ForOtherParts WHERE OtherParts_RowID = " & id & " AND AC_Fix_AutoDocAccountType_ID IN (" & String.Join(",", map.Keys) & ") ORDER BY AC_Fix_AutoDocAccountType_ID")
+            Assert.Equal(map.OrderBy(Function(kv) kv.Key).SelectMany(Function(kv) {kv.Key, Db.Account(kv.Value)}).ToArray(),
+                         saved.Rows.Cast(Of DataRow)().SelectMany(Function(r) {CLng(r(0)), CLng(r(1))}).ToArray())
+        End Using
+    End Sub
 #End Region
+
 #Region "Documents"
     <Fact>
     Public Sub Menu203101100_RequestForPurchase_HeaderAndLines_ListedAndAccepted()
@@ -270,6 +397,7 @@ Public Class PurchaseJobTests
             ' Acceptance (203101102): the pen's line is accepted in full, the paper's refused.
             Dim accept = OpenMenu(Of PR_FrmNewRequestForPurchaseD_Accept)(203101102)
             Assert.Equal("معاملات جزئی", accept.cboPR_Fix_PurchaseType.Text)
+            Search(accept, False, docNo, docNo)
             Assert.Equal(2, accept.GridEX1.RowCount)
             ' The large purchases' band (over 1,000,000,000) holds neither line.
             accept.cboPR_Fix_PurchaseType.SelectedValue = 3L
@@ -285,10 +413,327 @@ Public Class PurchaseJobTests
             accept.btnUpdate_NotAccepted.RaiseClick()
             Application.DoEvents()
             AssertNoErrors()
-            Assert.Equal(10D, CDec(F.Scalar("SELECT QuantityAccepted FROM PR_RequestForPurchaseD WHERE CM_Good_ID = " & Db.Pen)))
-            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_RequestForPurchaseD WHERE NotAccepted = 1 AND CM_Good_ID = " & Db.Paper)))
+            Assert.Equal(10D, CDec(F.Scalar("SELECT QuantityAccepted FROM PR_RequestForPurchaseD WHERE CM_Good_ID = " & Db.Pen & " AND PR_RequestForPurchaseH_ID = " & CLng(header(0)))))
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_RequestForPurchaseD WHERE NotAccepted = 1 AND CM_Good_ID = " & Db.Paper & " AND PR_RequestForPurchaseH_ID = " & CLng(header(0)))))
             Assert.Equal(0, accept.GridEX1.RowCount)
             accept.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Menu203101103_PurchaseOrder_TakesAnAcceptedRequestAndATypedLine()
+        ' An accepted request line (acceptance is the job above): 4 papers.
+        Dim rh = PurchaseFixture.Made("PR_RequestForPurchaseH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_RequestForPurchaseH(tr, cn).Insert_(Db.Warehouse, Db.Clerk, Db.Unit, 901, "1404/01/20", "", uid))
+        Dim rd = PurchaseFixture.Made("PR_RequestForPurchaseD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_RequestForPurchaseD(tr, cn).Insert_(rh, Db.Paper, -1, Db.Piece, -1, 4, 500, "", uid))
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Purchase.PR_RequestForPurchaseD(tr, cn).Update_QuantityAccepted(rd, 4)))
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of PR_FrmNewPurchaseOrderH)(203101103)
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: فروشنده را انتخاب کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            PickVendorAndSupplier(dlg, frm)
+            Assert.Equal("7001", frm.txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text)
+            frm.txtConditions.Text = "Delivery in a week"
+            Click(frm.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim po = IdOf("PR_PurchaseOrderH", "GN_Person_GN_Fix_PersonType_ID_Vendor = " & Db.Vendor & " AND Conditions = N'Delivery in a week'")
+
+            AddLine(Of PR_FrmNewPurchaseOrderD)(dlg, frm.btnAdd, "5001", "5")
+            Fill(Of PR_FrmNewRequestForPurchaseD_Batch_PO)(dlg, Sub(batch)
+                                                                    SelectRow(batch.GridEX1, "RowID", rd)
+                                                                    Click(batch.btnSave)
+                                                                End Sub)
+            Click(frm.btnAdd_Batch)
+            Assert.Equal("توجه: تعداد 1 رکورد اضافه گردید ", dlg.Shown.Last())
+            dlg.Shown.Clear()
+            AssertNoErrors()
+            Assert.Equal({"Paper", "Pen"}, Column(frm.GridEX1, "CM_Good_ID_N").OrderBy(Function(n) n).ToArray())
+            Dim lines = F.Rows("SELECT CM_Good_ID, Quantity FROM PR_PurchaseOrderD WHERE PR_PurchaseOrderH_ID = " & po & " ORDER BY RowID")
+            Assert.Equal({CDec(Db.Pen), 5D, CDec(Db.Paper), 4D}, lines.Rows.Cast(Of DataRow)().SelectMany(Function(r) r.ItemArray).Select(Function(v) CDec(v)).ToArray())
+            ' The order's paper line names the request line it came from; the request leaves the batch list.
+            Assert.Equal(rd, CLng(F.Scalar("SELECT PR_RequestForPurchaseD_ID FROM PR_POD_PR_RFPD WHERE PR_PurchaseOrderD_ID = (SELECT MAX(RowID) FROM PR_PurchaseOrderD WHERE PR_PurchaseOrderH_ID = " & po & ")")))
+            SelectRow(frm.GridEX1, "CM_Good_ID_N", "Paper")
+            frm.Fill_Grid_3()
+            Assert.Equal(1, frm.GridEX3.RowCount)
+            frm.Close()
+
+            Dim list = OpenMenu(Of PR_FrmSelectPurchaseOrderH)(203101104)
+            SelectRow(list.GridEX1, "RowID", po)
+            Assert.Equal("Kaveh Supplies", list.GridEX1.CurrentRow.Cells("GN_Person_ID_Vendor_N").Value)
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Menu203101105_PreInvoice_TakesAPurchaseOrder_PricesDiscountsAndTaxesItsLines()
+        Dim order = MadeOrder(902, 10)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of PR_FrmNewBeforeInvoiceH)(203101105)
+            PickVendorAndSupplier(dlg, frm)
+            frm.ucFDate.Value = "1404/03/01"
+            frm.txtExpirationDays.Text = ""
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: مهلت اعتبار را وارد کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtExpirationDays.Text = "15"
+            Assert.Equal("1404/03/16", frm.txtExpirationDate.Text)
+            Click(frm.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim pre = IdOf("PR_BeforeInvoiceH", "ExpirationDays = 15")
+
+            ' The order's line comes over without a price; the user prices it and adds a line of papers.
+            Pick(Of PR_FrmReturnPurchaseOrderH_ForBeforeInvoiceH)(dlg, order)
+            Click(frm.btnSelectPR_PurchaseOrderH)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(order, CLng(F.Scalar("SELECT PR_PurchaseOrderH_ID FROM PR_BeforeInvoiceH WHERE RowID = " & pre)))
+            Assert.Equal(1, frm.GridEX1.RowCount)
+            Fill(Of PR_FrmNewBeforeInvoiceD)(dlg, Sub(line)
+                                                      Assert.Equal(10D, CDec(line.txtQuantity.Text))
+                                                      line.ucmUnitPrice.Value = 3000
+                                                      Percent(dlg, line.btnDiscount, "10")
+                                                      Click(line.btnSaveAndClose)
+                                                  End Sub)
+            SelectRow(frm.GridEX1, "CM_Good_ID_N", "Pen")
+            Click(frm.btnEdit)
+            AssertNoErrors()
+            AddLine(Of PR_FrmNewBeforeInvoiceD)(dlg, frm.btnAdd, "5002", "20", 500)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            ' pens 10 x 3,000 less 10% = 27,000; papers 20 x 500 = 10,000
+            Assert.Equal(40000D, Money(frm.txtSumItemTot))
+            Assert.Equal(3000D, Money(frm.txtSumDiscountItemTot))
+            ' a tax of 9% on the whole (40,000) and a discount of 5% on it
+            Percent(dlg, frm.btnTax, "9")
+            Percent(dlg, frm.btnDiscount, "5")
+            Assert.Equal(3600D, Money(frm.txtTaxTot))
+            Assert.Equal(2000D, Money(frm.txtDiscountTot))
+            Assert.Equal(40000D - 3000D + 3600D - 2000D, Money(frm.txtPayableTot))
+            Assert.Equal(38600D, CDec(F.Scalar("SELECT PayableTot FROM PR_BeforeInvoiceH WHERE RowID = " & pre)))
+            frm.Close()
+
+            Dim list = OpenMenu(Of PR_FrmSelectBeforeInvoiceH)(203101106)
+            SelectRow(list.GridEX1, "RowID", pre)
+            Assert.Equal(38600D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Menu203101107_OrderToBuy_TakesAPreInvoicesLinesAndPrices()
+        Dim pre = MadePreInvoice(903, 6, 2500)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of PR_FrmNewOrderToBuyH)(203101107)
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: فروشنده را انتخاب کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            PickVendorAndSupplier(dlg, frm)
+            frm.ucFDate.Value = "1404/03/05"
+            Click(frm.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            Dim otb = IdOf("PR_OrderToBuyH", "FDate = '1404/03/05'")
+            Pick(Of PR_FrmReturnBeforeInvoiceH_ForOrderToBuyH)(dlg, pre)
+            Click(frm.btnSelectPR_BeforeInvoiceH)
+            AddLine(Of PR_FrmNewOrderToBuyD)(dlg, frm.btnAdd, "5002", "3", 400)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(2, frm.GridEX1.RowCount)
+            Assert.Equal(6D * 2500D + 3D * 400D, Money(frm.txtSumItemTot))
+            Assert.Equal(16200D, CDec(F.Scalar("SELECT SumItemTot FROM PR_OrderToBuyH WHERE RowID = " & otb)))
+            Assert.Equal(pre, CLng(F.Scalar("SELECT PR_BeforeInvoiceH_ID FROM PR_OrderToBuyH WHERE RowID = " & otb)))
+            frm.Close()
+
+            Dim list = OpenMenu(Of PR_FrmSelectOrderToBuyH)(203101108)
+            SelectRow(list.GridEX1, "RowID", otb)
+            list.Close()
+        End Using
+    End Sub
+
+    ''' <summary>The invoice pattern of the posting types 12-14 (purchases, tax, discounts) through 203100106, made once.</summary>
+    Private Function Pattern(ByVal Dlg As Dialogs) As Long
+        Dim id = F.Scalar("SELECT MAX(RowID) FROM PR_AccDocPatternType_InvoiceH WHERE RowName = N'Stationery'")
+        If Not IsDBNull(id) Then Return CLng(id)
+        Return TypeWithAccounts(Dlg, 203100106, "PR_AccDocPatternType_InvoiceH", "Stationery", New Dictionary(Of Long, String) From {{12, "Purchases"}, {13, "Tax"}, {14, "Discounts"}})
+    End Function
+
+    ''' <summary>The articles that a document's posting (AC_Fix_AutoDoc Kind) wrote: account name, debit, credit.</summary>
+    Private Function Posted(ByVal Kind As Integer, ByVal ID As Long) As String()
+        Dim names = Db.Account.ToDictionary(Function(kv) kv.Value, Function(kv) kv.Key)
+        Return F.Rows("SELECT AC_AccountTree_ID, BedTot, BesTot FROM AC_DocD WHERE AC_Fix_AutoDoc_ID = " & Kind & " AND AutoDocID = " & ID & " ORDER BY RowID").Rows.Cast(Of DataRow)() _
+            .Select(Function(r) names(CLng(r(0))) & " " & CDec(r(1)).ToString("0") & " " & CDec(r(2)).ToString("0")).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub Menu203101109_Invoice_TakesAnOrderToBuy_LinesIncreaseAndDiscount_PostsItsDocument()
+        Dim otb = PurchaseFixture.Made("PR_OrderToBuyH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyH(tr, cn).Insert_(Db.Vendor, 904, "1404/04/01", "", "", uid))
+        PurchaseFixture.Made("PR_OrderToBuyD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyD(tr, cn).Insert_(otb, Db.Pen, -1, Db.Piece, -1, 6, 2500, "", uid))
+        Using dlg As New Dialogs(Main)
+            Dim pat = Pattern(dlg)
+            Dim freight = TypeWithAccounts(dlg, 203100102, "PR_InvoiceIncreaseType", "Freight in", New Dictionary(Of Long, String) From {{15, "Freight"}, {20, "Freight"}})
+            Dim frm = OpenMenu(Of PR_FrmNewInvoiceH)(203101109)
+            PickVendorAndSupplier(dlg, frm)
+            frm.ucFDate.Value = "1404/04/10"
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: نوع فاکتور را انتخاب کنید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.ucfPR_AccDocPatternType_InvoiceH.ID = pat
+            Click(frm.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim inv = IdOf("PR_InvoiceH", "FDate = '1404/04/10'")
+
+            ' The order to buy's line comes over with its price; a line of papers is taxed 9%.
+            Pick(Of PR_FrmReturnOrderToBuyH_ForInvoiceH)(dlg, otb)
+            Click(frm.btnSelectPR_OrderToBuyH)
+            Fill(Of PR_FrmNewInvoiceD)(dlg, Sub(line)
+                                                Dim search = line.txtSearchBarcode
+                                                search.Focus()
+                                                search.Text = "5002"
+                                                Press(search, Keys.Enter)
+                                                line.txtQuantity.Text = "10"
+                                                line.ucmUnitPrice.Value = 500
+                                                Percent(dlg, line.btnTax, "9")
+                                                Click(line.btnSaveAndClose)
+                                            End Sub)
+            Click(frm.btnAdd)
+            ' Freight of 1,000 and a discount of 5% on the goods.
+            Fill(Of PR_FrmNewInvoiceIncrease)(dlg, Sub(inc)
+                                                       inc.ucfPR_InvoiceIncreaseType.ID = freight
+                                                       inc.optTot.Checked = True
+                                                       inc.ucmIncreaseTot.Value = 1000
+                                                       Click(inc.btnSaveHeader)
+                                                   End Sub)
+            Click(frm.btnSumInvoiceIncrease)
+            Percent(dlg, frm.btnDiscount, "5")
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(2, frm.GridEX1.RowCount)
+            Assert.Equal(20000D, Money(frm.txtSumItemTot))
+            Assert.Equal(450D, Money(frm.txtSumTaxItemTot))
+            Assert.Equal(1000D, Money(frm.txtSumInvoiceIncreaseTot))
+            Assert.Equal(1000D, Money(frm.txtDiscountTot))
+            Assert.Equal(20450D, Money(frm.txtPayableTot))
+            ' The posting: purchases, tax and freight to the debit, the discount and the vendor to the credit.
+            Assert.Equal({"Purchases 20000 0", "Tax 450 0", "Freight 1000 0", "Discounts 0 1000", "Payables 0 20450"}, Posted(30, inv))
+            frm.Close()
+
+            Dim list = OpenMenu(Of PR_FrmSelectInvoiceH)(203101110)
+            SelectRow(list.GridEX1, "RowID", inv)
+            Assert.Equal(20450D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Menu203101111_Return_TakesAnInvoicesLines_PostsItsDocument()
+        Using dlg As New Dialogs(Main)
+            Dim pat = Pattern(dlg)
+            Dim retPat = TypeWithAccounts(dlg, 203100107, "PR_AccDocPatternType_InvoiceReturnH", "Stationery returns", New Dictionary(Of Long, String) From {{17, "Returns"}, {18, "Tax"}, {19, "Discounts"}})
+            Dim inv = PurchaseFixture.Made("PR_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceH(tr, cn).Insert_(pat, Db.Vendor, Db.Supplier, 905, "1404/05/01", "", "", uid))
+            PurchaseFixture.Made("PR_InvoiceD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceD(tr, cn).Insert_(inv, Db.Pen, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, 4, 2500, "", uid))
+
+            Dim frm = OpenMenu(Of PR_FrmNewInvoiceReturnH)(203101111)
+            PickVendorAndSupplier(dlg, frm)
+            frm.ucFDate.Value = "1404/05/20"
+            frm.ucfPR_AccDocPatternType_InvoiceReturnH.ID = retPat
+            Click(frm.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim ret = IdOf("PR_InvoiceReturnH", "FDate = '1404/05/20'")
+            Pick(Of PR_FrmReturnInvoiceH_ForInvoiceReturnH)(dlg, inv)
+            Click(frm.btnSelectPR_InvoiceH)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(1, frm.GridEX1.RowCount)
+            Assert.Equal(10000D, Money(frm.txtPayableTot))
+            ' The vendor owes the returned goods: his receivable to the debit, the returns to the credit.
+            Assert.Equal({"Receivables 10000 0", "Returns 0 10000"}, Posted(31, ret).OrderBy(Function(a) a).ToArray())
+            frm.Close()
+
+            Dim list = OpenMenu(Of PR_FrmSelectInvoiceReturnH)(203101112)
+            SelectRow(list.GridEX1, "RowID", ret)
+            Assert.Equal(10000D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            list.Close()
+        End Using
+    End Sub
+#End Region
+#Region "Reports"
+    ''' <summary>
+    ''' A document of the kind that a report lists (0 request ... 5 return), made through the layer
+    ''' as its screen makes it: Pens pens at 1,000 and Papers papers at 200.
+    ''' </summary>
+    Private Function MadeDocument(ByVal Kind As Integer, ByVal DocNo As Long, ByVal FDate As String, ByVal Pens As Decimal, ByVal Papers As Decimal) As Long
+        Dim h As Long
+        Dim lines As Action(Of Long, Decimal, Decimal) = Nothing
+        Dim line As Func(Of SqlClient.SqlTransaction, SqlClient.SqlConnection, String, Long, Decimal, Decimal, Boolean) = Nothing
+        Select Case Kind
+            Case 0
+                h = PurchaseFixture.Made("PR_RequestForPurchaseH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_RequestForPurchaseH(tr, cn).Insert_(Db.Warehouse, Db.Clerk, Db.Unit, DocNo, FDate, "", uid))
+                line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_RequestForPurchaseD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, q, p, "", uid)
+            Case 1
+                h = PurchaseFixture.Made("PR_PurchaseOrderH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_PurchaseOrderH(tr, cn).Insert_(Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
+                line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_PurchaseOrderD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, q, "", uid)
+            Case 2
+                h = PurchaseFixture.Made("PR_BeforeInvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceH(tr, cn).Insert_(Db.Vendor, Db.Supplier, 10, FDate, DocNo, FDate, "", "", uid))
+                line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, q, p, "", uid)
+            Case 3
+                h = PurchaseFixture.Made("PR_OrderToBuyH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyH(tr, cn).Insert_(Db.Vendor, DocNo, FDate, "", "", uid))
+                line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, q, p, "", uid)
+            Case 4
+                h = PurchaseFixture.Made("PR_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceH(tr, cn).Insert_(PurchaseFixture.Made("PR_AccDocPatternType_InvoiceH", Function(t, c, u) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceH(t, c).Insert_("Report " & DocNo, "", u)), Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
+                line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_InvoiceD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, q, p, "", uid)
+            Case Else
+                h = PurchaseFixture.Made("PR_InvoiceReturnH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH(tr, cn).Insert_(PurchaseFixture.Made("PR_AccDocPatternType_InvoiceReturnH", Function(t, c, u) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceReturnH(t, c).Insert_("Report " & DocNo, "", u)), Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
+                line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, q, p, "", uid)
+        End Select
+        Dim table = {"PR_RequestForPurchaseD", "PR_PurchaseOrderD", "PR_BeforeInvoiceD", "PR_OrderToBuyD", "PR_InvoiceD", "PR_InvoiceReturnD"}(Kind)
+        PurchaseFixture.Made(table, Function(tr, cn, uid) line(tr, cn, uid, Db.Pen, Pens, 1000))
+        PurchaseFixture.Made(table, Function(tr, cn, uid) line(tr, cn, uid, Db.Paper, Papers, 200))
+        Return h
+    End Function
+
+    ''' <summary>Sets the report's date or number range and clicks its search button.</summary>
+    Private Shared Sub Search(ByVal Report As Form, ByVal ByDate As Boolean, ByVal From As String, ByVal [To] As String)
+        Find(Of CheckBox)(Report, "chkFilter_FDateOrDocNo").Checked = True
+        If ByDate Then
+            Find(Of CheckBox)(Report, "optFDate").Checked = True
+            Find(Of MelriRia.ucFarsiDate)(Report, "UcFarsiDate1").Value = From
+            Find(Of MelriRia.ucFarsiDate)(Report, "UcFarsiDate2").Value = [To]
+        Else
+            Find(Of CheckBox)(Report, "optDocNo").Checked = True
+            Find(Of TextBox)(Report, "txtDocNo1").Text = From
+            Find(Of TextBox)(Report, "txtDocNo2").Text = [To]
+        End If
+        Click(Find(Of MelriRia.ucWhereBuilder)(Report, "ucWhere1").btnSearch)
+    End Sub
+
+    <Theory>
+    <InlineData(203102100L, 0)>
+    <InlineData(203102101L, 1)>
+    <InlineData(203102102L, 2)>
+    <InlineData(203102103L, 3)>
+    <InlineData(203102104L, 4)>
+    <InlineData(203102105L, 5)>
+    Public Sub Report_ListsTheLinesOfTheDocumentsInItsDateOrNumberRange_WithTheirSums(ByVal Code As Long, ByVal Kind As Integer)
+        ' Two documents in Mehr 1404 (numbers 701, 702), one in Aban (703).
+        MadeDocument(Kind, 701, "1404/07/03", 5, 10)
+        MadeDocument(Kind, 702, "1404/07/20", 2, 4)
+        MadeDocument(Kind, 703, "1404/08/02", 7, 1)
+        Using dlg As New Dialogs(Main)
+            Dim report = Opened(Code)
+            Dim grid = Find(Of GridEX)(report, "GridEX1")
+            Assert.Equal(0, grid.RowCount)
+            Search(report, True, "1404/07/01", "1404/07/30")
+            AssertNoErrors()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"701", "701", "702", "702"}, Column(grid, "DocNo").OrderBy(Function(n) n).ToArray())
+            Assert.Equal(21D, Column(grid, "Quantity").Sum(Function(q) CDec(q)))
+            If Kind <> 1 Then Assert.Equal(7000D + 2800D, Column(grid, "TotalPrice").Sum(Function(t) CDec(t)))
+            Search(report, False, "703", "703")
+            Assert.Equal({"Paper", "Pen"}, Column(grid, "CM_Good_ID_N").OrderBy(Function(n) n).ToArray())
+            Assert.Equal(8D, Column(grid, "Quantity").Sum(Function(q) CDec(q)))
+            report.Close()
         End Using
     End Sub
 #End Region

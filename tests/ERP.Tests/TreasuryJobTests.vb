@@ -640,6 +640,17 @@ Public Class TreasuryJobTests
             dlg.Shown.Clear()
             list.Fill_Grid_2()
             Assert.Equal(2, list.GridEX2.RowCount)
+            ' The pass is edited: a new date moves its document's lines to that day's document.
+            Dim pass = LastPaidDetail(c(0))
+            SelectRow(list.GridEX2, "RowID", pass)
+            Dim before = OpenForms(Of TR_FrmEditChequePayD)()
+            Click(list.btnEdit_D)
+            Dim op = Assert.Single(OpenForms(Of TR_FrmEditChequePayD)().Except(before))
+            op.ucFDate.Value = "1404/05/15"
+            Click(op.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"642:1000000/0", "641:0/1000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_ChequePayD_VosoolCheque, pass))
+            Assert.Equal("1404/05/15", F.Scalar("SELECT H.FDate FROM AC_DocH H JOIN AC_DocD D ON D.AC_DocH_ID = H.RowID WHERE D.AC_Fix_AutoDoc_ID = 2 AND D.AutoDocID = " & pass & " AND D.AutoDoc_Recognition = 1"))
             Click(list.btnCancelLastOperation)
             Assert.Equal({"تائید حذف: آیا از لغو آخرین عملیات انجام گرفته بر روی چک انتخاب شده مطمئن هستید"}, dlg.Shown)
             dlg.Shown.Clear()
@@ -715,6 +726,196 @@ Public Class TreasuryJobTests
             Assert.Equal(1L, ReceivedStatus(cheque))
             Assert.Equal(1L, Count("TR_ChequeRecD", "TR_ChequeRecH_ID = " & cheque & " AND TR_Fix_ChequeRecAction_ID = 1"))
             Assert.Equal({"716:3000000/0", "713:0/3000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_RecCheque, cheque))
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub ChequesReceived_GoThroughTheirNineOperations_EachPostingItsDocument()
+        Dim d = NewDesk("72")
+        Dim other = NewDesk("73")
+        Using dlg As New Dialogs(Main)
+            Dim c = ReceiveCheques(d, 1000000, 2000000, 3000000, 4000000, 5000000, 6000000, 7000000)
+            Assert.Empty(dlg.Shown)
+            ' Each operation: its screen's message, the cheque's new status and the document's lines.
+            Dim check = Sub(Shown As List(Of String), Message As String, Cheque As Long, Status As Long, Kind As Enums.AC_Fix_AutoDoc, Lines As String())
+                            Assert.Equal({"توجه: تعداد " & Message}, Shown)
+                            Assert.Equal(Status, ReceivedStatus(Cheque))
+                            Assert.Equal(Lines, Posted(Kind, LastReceivedDetail(Cheque)))
+                        End Sub
+            check(Operate(Of TR_FrmNewChequeRecD_1)(dlg, 102101101102, {c(0)}, Sub(f) f.ucfTR_Coffer.ID = d.Coffer), "1 چک با موفقیت وصول شد ",
+                  c(0), 2, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_Transfer, {"725:1000000/0", "726:0/1000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_2)(dlg, 102101101103, {c(1)}, Nothing), "1 چک با موفقیت برگشت زده شد ",
+                  c(1), 3, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_ReturnCheque, {"723:2000000/0", "726:0/2000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_3)(dlg, 102101101104, {c(2)}, Sub(f) f.ucfGN_Person.ID = other.Person), "1 چک با موفقیت واگذار شد ",
+                  c(2), 4, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_Redemption, {"734:3000000/0", "726:0/3000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_4)(dlg, 102101101105, {c(3), c(4)}, Sub(f) f.ucfTR_BankAccount.ID = d.Bank), "2 چک با موفقیت به حساب خوابانده شد ",
+                  c(3), 5, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_WorkingInCollection, {"727:4000000/0", "726:0/4000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_5)(dlg, 102101101106, {c(2)}, Nothing), "1 چک با موفقیت استرداد شد ",
+                  c(2), 6, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_AgainSupply, {"726:3000000/0", "734:0/3000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_6)(dlg, 102101101107, {c(3)}, Nothing), "1 چک با موفقیت برگشت زده شد ",
+                  c(3), 8, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_Blocking, {"726:4000000/0", "727:0/4000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_7)(dlg, 102101101108, {c(4)}, Nothing), "1 چک با موفقیت اعلام وصول شد ",
+                  c(4), 7, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_ConvertToCash, {"721:5000000/0", "727:0/5000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_8)(dlg, 102101101109, {c(5)}, Nothing), "1 چک با موفقیت عودت داده شد ",
+                  c(5), 9, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_Reserve, {"723:6000000/0", "726:0/6000000"})
+            check(Operate(Of TR_FrmNewChequeRecD_9)(dlg, 102101101110, {c(6)}, Nothing), "1 چک با موفقیت سوخت شد ",
+                  c(6), 10, Enums.AC_Fix_AutoDoc.TR_ChequeRecD_2ndAgainSupply, {"724:7000000/0", "726:0/7000000"})
+
+            ' A collected cheque is no longer offered for collection; a bounced one is, but not on a
+            ' date that does not exist.
+            Dim collect = OpenMenu(Of TR_FrmNewChequeRecD_1)(102101101102)
+            Assert.DoesNotContain(CStr(c(0)), Values(collect.GridEX1, "RowID"))
+            SelectRow(collect.GridEX1, "RowID", c(1))
+            collect.ucFDate.Value = "1404/13/40"
+            dlg.Shown.Clear()
+            Click(collect.btnSaveAndNew)
+            Assert.StartsWith("خطا: ", Assert.Single(dlg.Shown))
+            Assert.Equal(3L, ReceivedStatus(c(1)))
+            collect.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub ChequesReceivedList_ListsEditsAndDeletes_AndUndoesAChequesLastOperation()
+        Dim d = NewDesk("74")
+        Using dlg As New Dialogs(Main)
+            Dim c = ReceiveCheques(d, 1000000, 2000000)
+            Operate(Of TR_FrmNewChequeRecD_1)(dlg, 102101101102, {c(0)}, Sub(f) f.ucfTR_Coffer.ID = d.Coffer)
+            Dim list = OpenMenu(Of TR_FrmSelectChequeRecH)(102101101101)
+            AssertNoErrors()
+            list.ucfGN_Person.ID = d.Person
+            ListTheYear(list)
+            ' Not collected yet (the list's first filter): the second cheque, with its one operation.
+            Assert.Equal({CStr(c(1))}, Values(list.GridEX1, "RowID").ToArray())
+            Assert.Equal("وصول نشده", list.GridEX1.GetRow(0).Cells("StatusName").Value)
+            SelectRow(list.GridEX1, "RowID", c(1))
+            list.Fill_Grid_2()
+            Assert.Equal(1, list.GridEX2.RowCount)
+
+            ' Edit: a new amount, posted again in place of the old lines.
+            Dim frm = OpenedBy(Of TR_FrmNewChequeRecH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal(2000000D, frm.ucTot.Value)
+            frm.ucTot.Value = 2200000
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"746:2200000/0", "743:0/2200000"}, Posted(Enums.AC_Fix_AutoDoc.TR_RecCheque, c(1)))
+
+            ' The collected cheque cannot be deleted while it has an operation; its last one is undone.
+            list.cboFilterTR_Fix_ChequeRecAction_ID.SelectedIndex = 1
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", c(0))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "خطا: بر روی چک انتخاب شده عملیات صورت پذیرفته است، امکان حذف وجود ندارد"}, dlg.Shown)
+            dlg.Shown.Clear()
+            Dim collected = LastReceivedDetail(c(0))
+            list.Fill_Grid_2()
+            Assert.Equal(2, list.GridEX2.RowCount)
+            Click(list.btnCancelLastOperation)
+            Assert.Equal({"تائید حذف: آیا از لغو آخرین عملیات انجام گرفته بر روی چک انتخاب شده مطمئن هستید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            Assert.Equal(1L, ReceivedStatus(c(0)))
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_ChequeRecD_Transfer, collected))
+
+            ' Now it is deleted, with its document's lines.
+            list.cboFilterTR_Fix_ChequeRecAction_ID.SelectedIndex = 0
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", c(0))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0L, Count("TR_ChequeRecH", "RowID = " & c(0)))
+            Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_RecCheque, c(0)))
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>
+    ''' A desk whose bank paid a cheque of 1,000,000 (passed) and has one of 2,500,000 out, and which
+    ''' received cheques of 5,000,000 (deposited and collected in the bank), 700,000 (collected into
+    ''' the coffer) and 300,000 (still in the coffer), all from and to its person.
+    ''' </summary>
+    Private Shared Function Movements(ByVal Dlg As Dialogs, ByVal Tag As String) As Desk
+        Dim d = NewDesk(Tag)
+        Dim paid = IssueCheques(d, 1000000, 2500000)
+        Operate(Of TR_FrmNewChequePayD_1)(Dlg, 102101100102, {paid(0)}, Nothing)
+        Dim rec = ReceiveCheques(d, 5000000, 700000, 300000)
+        Operate(Of TR_FrmNewChequeRecD_4)(Dlg, 102101101105, {rec(0)}, Sub(f) f.ucfTR_BankAccount.ID = d.Bank)
+        Operate(Of TR_FrmNewChequeRecD_7)(Dlg, 102101101108, {rec(0)}, Nothing)
+        Operate(Of TR_FrmNewChequeRecD_1)(Dlg, 102101101102, {rec(1)}, Sub(f) f.ucfTR_Coffer.ID = d.Coffer)
+        Return d
+    End Function
+
+    ''' <summary>Each row's Column values, from the first line after the balance brought forward.</summary>
+    Private Shared Function Lines(ByVal Grid As GridEX, ByVal Column As String) As String()
+        Return Enumerable.Range(1, Grid.RowCount - 1).Select(Function(i) Convert.ToDecimal(Grid.GetRow(i).Cells(Column).Value).ToString("0")).ToArray()
+    End Function
+
+    ''' <summary>The same, in order of amount (lines of one day come in any order).</summary>
+    Private Shared Function Amounts(ByVal Grid As GridEX, ByVal Column As String) As String()
+        Return Lines(Grid, Column).OrderBy(Function(a) CDec(a)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub BankBalanceReport_RunsThePaidAndCollectedChequesBalance_AndPrintsIt()
+        Using dlg As New Dialogs(Main)
+            Dim d = Movements(dlg, "81")
+            Dim report = OpenMenu(Of TR_FrmReportMojodiBank)(102102100)
+            report.ucfTR_BankAccount.ID = d.Bank
+            ListTheYear(report)
+            Assert.Equal({"0", "5000000"}, Amounts(report.GridEX1, "BedTot"))
+            Assert.Equal({"0", "1000000"}, Amounts(report.GridEX1, "BesTot"))
+            Assert.Equal("4000000", Lines(report.GridEX1, "Mondeh").Last())
+            Assert.Equal("بدهکار", report.GridEX1.GetRow(report.GridEX1.RowCount - 1).Cells("MondehType").Value)
+            ' With the cheques still out and in collection: the unpassed cheque of 2,500,000 joins.
+            report.chkShow_ChequePay_DarJarianVosol.Checked = True
+            ListTheYear(report)
+            Assert.Contains("2500000", Lines(report.GridEX1, "BesTot"))
+            Dim printed = False
+            dlg.Screens(GetType(PrintPreviewDialog)) = Sub(f)
+                                                           printed = TypeOf CType(f, PrintPreviewDialog).Document Is GridEXPrintDocument
+                                                           f.Close()
+                                                       End Sub
+            report.UcGridToolBar1.btnPrintGrid.RaiseClick()
+            Application.DoEvents()
+            Assert.True(printed, "the report's grid was not previewed for printing")
+            report.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub CofferBalanceReport_RunsTheCollectedCheques_AndThoseNotYetCollectedOnRequest()
+        Using dlg As New Dialogs(Main)
+            Dim d = Movements(dlg, "82")
+            Dim report = OpenMenu(Of TR_FrmReportMojodiCoffer)(102102101)
+            report.ucfTR_Coffer.ID = d.Coffer
+            ListTheYear(report)
+            Assert.Equal({"700000"}, Lines(report.GridEX1, "BedTot"))
+            Assert.Equal({"700000"}, Lines(report.GridEX1, "Mondeh"))
+            report.chkShow_ChequeRec_VosolNashode.Checked = True
+            ListTheYear(report)
+            Assert.Equal("1000000", Lines(report.GridEX1, "Mondeh").Last())
+            report.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub PersonsBillReport_RunsTheChequesPaidAndReceivedBalance()
+        Using dlg As New Dialogs(Main)
+            Dim d = Movements(dlg, "83")
+            Dim report = OpenMenu(Of TR_FrmReportBillPerson)(102102102)
+            report.ucfGN_Person.ID = d.Person
+            ListTheYear(report)
+            Assert.Equal({"0", "0", "0", "1000000", "2500000"}, Amounts(report.GridEX1, "BedTot"))
+            Assert.Equal({"0", "0", "300000", "700000", "5000000"}, Amounts(report.GridEX1, "BesTot"))
+            Assert.Equal("2500000", Lines(report.GridEX1, "Mondeh").Last())
+            Assert.Equal("بستانکار", report.GridEX1.GetRow(report.GridEX1.RowCount - 1).Cells("MondehType").Value)
+            report.Close()
         End Using
         AssertNoErrors()
     End Sub
