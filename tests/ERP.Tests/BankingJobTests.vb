@@ -22,6 +22,9 @@ Public Class BankingJobTests
     End Sub
 
 #Region "A user's steps"
+    ''' <summary>The account numbers the tests type, one after another.</summary>
+    Private Shared LastAccountNo As Integer = 70000
+
     ''' <summary>Calls the GN_FormManager method of a banking button and returns the screen it opened.</summary>
     Private Shared Function Open(Of T As Form)(ByVal Method As String) As T
         Dim before = OpenForms(Of T)()
@@ -69,7 +72,7 @@ Public Class BankingJobTests
     End Sub
 
     ''' <summary>
-    ''' Adds a customer on the new-customer screens (national number, then the person) and his
+    ''' Adds a customer on the new-customer screens (national number, then the person and his code) and his
     ''' first account (type, real person, payment type, first serial and pages of its book); returns
     ''' the account screen that follows the save.
     ''' </summary>
@@ -78,10 +81,16 @@ Public Class BankingJobTests
         search.txtNationalNumber.Text = NationalNumber
         Click(search.btnDo)
         Dim person = Assert.Single(OpenForms(Of BN_FrmNewCustomer_2)())
+        ' The proposed customer code is the highest code plus one as text compares them, which
+        ' repeats an existing code once there are ten (so does the proposed account number); the user
+        ' types his national number, and an account number of his own.
+        person.txtRowCode.Text = NationalNumber
         person.txtFirstName.Text = First
         person.txtLastName.Text = Last
         Click(person.btnDo)
         Dim account = Assert.Single(OpenForms(Of BN_FrmNewAccount_1)())
+        LastAccountNo += 1
+        account.txtAccountNo.Text = LastAccountNo.ToString()
         account.ucfBN_Fix_AccountType1.ID = AccountType
         account.ucfBN_Fix_AccountType2.ID = 1
         account.ucfBN_Fix_AccountPaymentType.ID = 1
@@ -292,6 +301,7 @@ Public Class BankingJobTests
             Assert.Equal("Maryam Sadeghi", accounts.txtRowName.Text)
             Click(accounts.btnNew)
             Dim frm = Assert.Single(OpenForms(Of BN_FrmNewAccount_1)())
+            frm.txtAccountNo.Text = "80001"
             frm.ucfBN_Fix_AccountType1.ID = 1
             frm.ucfBN_Fix_AccountType2.ID = 3
             frm.ucfBN_Fix_AccountPaymentType.ID = 2
@@ -627,6 +637,119 @@ Public Class BankingJobTests
             Assert.Equal({"خطا: بدلیل مسدودی حساب حق برداشت این مقدار وجه را ندارد" & vbCrLf & "ادامه عملیات ممکن نیست"}, dlg.Shown)
             Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_AccountTransaction T JOIN BN_Account A ON A.RowID = T.BN_Account_ID WHERE A.AccountNo = '" & accountNo & "'")))
             transfer.Close()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub CustomerRelations_AreAddedBetweenCustomers_AndShownInTheirTree()
+        Using dlg As New Dialogs(Main)
+            For Each c In {("1011111111", "Akbar"), ("1022222222", "Fatemeh"), ("1033333333", "Reza")}
+                NewCustomer(c.Item1, c.Item2, "Nouri").Close()
+            Next
+            Dim customer = Function(no As String) CLng(F.Scalar("SELECT C.RowID FROM BN_Customer C JOIN GN_Person P ON P.RowID = C.GN_Person_ID WHERE P.NationalNumber = '" & no & "'"))
+            Dim pick = Sub(no As String) dlg.Screens(GetType(BN_FrmReturnCustomer)) = Sub(s)
+                                                                                         Dim sel = CType(s, BN_FrmReturnCustomer)
+                                                                                         SelectRow(sel.GridEX1, "BN_Customer_ID", customer(no))
+                                                                                         sel.btnSelect.PerformClick()
+                                                                                     End Sub
+            Dim list = Open(Of BN_FrmSelectCustomersRelations)("BN_FrmSelectCustomersRelations_Show")
+            pick("1011111111")
+            Click(list.btnSelectBN_Customer)
+            Assert.Equal("Akbar Nouri", list.txtGN_Person_ID_N.Text)
+            Assert.Equal(0, list.GridEX1.RowCount)
+
+            Dim frm = OpenedBy(Of BN_FrmNewCustomersRelations)(list.UcGridToolBar1.btnNew)
+            Assert.Equal("Akbar Nouri", frm.txtGN_Person_ID_N_1.Text)
+            ' The first customer cannot be his own relation.
+            pick("1011111111")
+            Click(frm.btnSelectBN_Customer_2)
+            frm.txtRelationToCustomer1.Text = "همسر"
+            Click(frm.btnSaveAndNew)
+            Assert.Equal({"خطا: مشتری اول و دوم نمی توانند یکی باشند"}, dlg.Shown)
+            dlg.Shown.Clear()
+            pick("1022222222")
+            Click(frm.btnSelectBN_Customer_2)
+            Assert.Equal("Fatemeh Nouri همسر Akbar Nouri می باشد", frm.lblResult.Text)
+            Click(frm.btnSaveAndNew)
+            pick("1033333333")
+            Click(frm.btnSelectBN_Customer_2)
+            frm.txtRelationToCustomer1.Text = "فرزند"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.True(frm.IsDisposed)
+            Assert.Equal(2, list.GridEX1.RowCount)
+            Assert.Equal({"فرزند", "همسر"}, F.Rows("SELECT RelationToCustomer1 FROM BN_CustomersRelations WHERE BN_Customer_ID_1 = " & customer("1011111111") & " ORDER BY RelationToCustomer1").Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString()).ToArray())
+
+            ' Fatemeh's own relation: her son; Akbar's tree then holds both, and his son under her.
+            frm = OpenedBy(Of BN_FrmNewCustomersRelations)(list.UcGridToolBar1.btnNew)
+            pick("1022222222")
+            Click(frm.btnSelectBN_Customer_1)
+            pick("1033333333")
+            Click(frm.btnSelectBN_Customer_2)
+            frm.txtRelationToCustomer1.Text = "فرزند"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Dim tree = OpenedBy(Of BN_FrmCustomersRelations_Tree)(list.btnShowTree)
+            Dim root = Assert.Single(tree.TreeView1.Nodes.Cast(Of TreeNode)())
+            Assert.Equal("Akbar Nouri (2)", root.Text)
+            Assert.Equal({"Fatemeh Nouri (1)", "Reza Nouri (0)"}, root.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).OrderBy(Function(t) t).ToArray())
+            Assert.Equal("Reza Nouri (0)", Assert.Single(root.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text.StartsWith("Fatemeh")).Nodes.Cast(Of TreeNode)()).Text)
+            AssertNoErrors()
+            tree.Close()
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LoanRequest_IsAddedForAnAccount_AndAcceptedWithinTheRequestedAmount()
+        Using dlg As New Dialogs(Main)
+            Dim shown = NewCustomer("1044444444", "Kamran", "Abbasi")
+            Dim accountNo = shown.txtAccountNo.Text
+            shown.Close()
+            Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
+            codes.txtBN_Fix_AccountTransactionType_RowCode.Text = "50"
+            Click(codes.btnDo)
+            Dim frm = Assert.Single(OpenForms(Of BN_FrmNewLoanRequestH)())
+            Dim requestNo = frm.txtLoanRequestHNo.Text
+            frm.txtAccountNo.Text = accountNo
+            frm.txtPrice.Text = "20000000"
+            frm.txtPaymentCount.Text = "12"
+            frm.ucfBN_Fix_LoanRequestTo.ID = 1
+            frm.cboAddDays.SelectedIndex = 1
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"توجه: عملیات با موفقیت انجام شد"}, dlg.Shown)
+            AssertNoErrors()
+            Dim request = F.Rows("SELECT H.RowID, H.LoanRequestHNo, D.Tot, D.PaymentCount, D.BN_Fix_LoanRequestDType_ID FROM BN_LoanRequestH H JOIN BN_LoanRequestD D ON D.RowID = H.BN_LoanRequestD_ID_Last JOIN BN_Account A ON A.RowID = H.BN_Account_ID WHERE A.AccountNo = '" & accountNo & "'").Rows(0)
+            Assert.Equal(requestNo, request("LoanRequestHNo").ToString())
+            Assert.Equal({20000000D, 12D, 1D}, {CDec(request("Tot")), CDec(request("PaymentCount")), CDec(request("BN_Fix_LoanRequestDType_ID"))})
+
+            ' The new requests; accepting more than requested is refused, then 15,000,000 in 10.
+            dlg.Shown.Clear()
+            Dim list = Open(Of BN_FrmSelectLoanRequestH)("BN_FrmSelectLoanRequestH_Show")
+            list.ucfBN_Fix_LoanRequestDType.ID = 1
+            list.ucWhere1.btnSearch.PerformClick()
+            Application.DoEvents()
+            SelectRow(list.GridEX1, "RowID", CLng(request("RowID")))
+            Assert.Equal(1, list.GridEX2.RowCount)
+            dlg.Screens(GetType(BN_FrmNewLoanRequestD_1)) = Sub(s)
+                                                                Dim accept = CType(s, BN_FrmNewLoanRequestD_1)
+                                                                Assert.Equal("20,000,000", accept.txtTotRequst.Text)
+                                                                accept.txtTot.Text = "25000000"
+                                                                accept.txtPaymentCount.Text = "10"
+                                                                accept.ucFDate.Value = "1404/06/20"
+                                                                accept.btnSaveAndClose.PerformClick()
+                                                                accept.txtTot.Text = "15000000"
+                                                                accept.btnSaveAndClose.PerformClick()
+                                                            End Sub
+            list.btnAcceptRequest.RaiseClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Screens)
+            Assert.Equal("خطا: مبلغ تاییدی نمی تواند از مبلغ درخواست بیشتر باشد", dlg.Shown.First())
+            AssertNoErrors()
+            Dim accepted = F.Rows("SELECT D.Tot, D.PaymentCount, D.BN_Fix_LoanRequestDType_ID FROM BN_LoanRequestH H JOIN BN_LoanRequestD D ON D.RowID = H.BN_LoanRequestD_ID_Last WHERE H.RowID = " & CLng(request("RowID"))).Rows(0)
+            Assert.Equal({15000000D, 10D, 2D}, {CDec(accepted(0)), CDec(accepted(1)), CDec(accepted(2))})
+            Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_LoanRequestD WHERE BN_LoanRequestH_ID = " & CLng(request("RowID")))))
+            list.Close()
         End Using
     End Sub
 #End Region
