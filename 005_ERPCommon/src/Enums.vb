@@ -1161,7 +1161,7 @@ Public Module Enums
         ShowAll = 0
         svAll = 0
         WithoutFilter = 0
-        Yes = 0
+        Yes = 1
         تاریخ = 0
         شماره_سند = 0
         همه = 0

@@ -9,7 +9,6 @@ SELECT pg_advisory_xact_lock(14330001);
 CREATE TABLE IF NOT EXISTS tds_names (lname text PRIMARY KEY, name text NOT NULL);
 CREATE OR REPLACE FUNCTION tds_isnull(anycompatible, anycompatible) RETURNS anycompatible LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2)';
 CREATE OR REPLACE FUNCTION tds_isnull(boolean, integer) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2 <> 0)';
-CREATE OR REPLACE FUNCTION tds_isnull(text, integer) RETURNS text LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2::text)';
 CREATE OR REPLACE FUNCTION tds_textplusint(text, integer) RETURNS numeric LANGUAGE sql IMMUTABLE AS 'SELECT $1::numeric + $2';
 CREATE OR REPLACE FUNCTION getdate() RETURNS timestamp LANGUAGE sql VOLATILE AS 'SELECT clock_timestamp()::timestamp(3)';
 CREATE OR REPLACE FUNCTION tds_len(text) RETURNS integer LANGUAGE sql IMMUTABLE AS $f$SELECT length(rtrim($1, ' '))$f$;

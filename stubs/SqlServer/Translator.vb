@@ -388,7 +388,14 @@ Friend Class Translator
         Dim a = Args(open)
         Dim arg = Function(k As Integer) If(k < a.Count, Emit(a(k).S, a(k).E), "NULL")
         Select Case t.U
-            Case "ISNULL" : Add(sb, "tds_isnull")
+            Case "ISNULL"
+                ' A number as the replacement takes the first argument's type, as in SQL Server
+                ' (ISNULL(MAX(text), 0) is a text): it goes in as an untyped literal.
+                If a.Count = 2 AndAlso a(1).E = a(1).S + 1 AndAlso Ts(a(1).S).Kind = TK.Num AndAlso Not Ts(a(1).S).Text.StartsWith("0x", StringComparison.OrdinalIgnoreCase) Then
+                    Add(sb, "tds_isnull(" & arg(0) & ", '" & Ts(a(1).S).Text & "')")
+                    Return close + 1
+                End If
+                Add(sb, "tds_isnull")
             Case "LEN" : Add(sb, "tds_len")
             Case "DATALENGTH" : Add(sb, "octet_length")
             Case "CHARINDEX" : Add(sb, "tds_charindex")

@@ -136,14 +136,14 @@ Public Class BankingJobTests
     ''' financial year, the amount, the
     ''' slip type and its serial; Save and close. Returns the transaction screen.
     ''' </summary>
-    Private Shared Function Transaction(ByVal Code As String, ByVal AccountNo As String, ByVal Price As String, ByVal SlipType As Integer, ByVal Serial As String, Optional ByVal Dlg As Dialogs = Nothing, Optional ByVal MoreInfo As Action(Of Form) = Nothing) As BN_FrmNewAccountTransaction_2
+    Private Shared Function Transaction(ByVal Code As String, ByVal AccountNo As String, ByVal Price As String, ByVal SlipType As Integer, ByVal Serial As String, Optional ByVal Dlg As Dialogs = Nothing, Optional ByVal MoreInfo As Action(Of Form) = Nothing, Optional ByVal FDate As String = "1404/06/15") As BN_FrmNewAccountTransaction_2
         Dim before = OpenForms(Of BN_FrmNewAccountTransaction_2)()
         Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
         codes.txtBN_Fix_AccountTransactionType_RowCode.Text = Code
         Click(codes.btnDo)
         Dim frm = Assert.Single(OpenForms(Of BN_FrmNewAccountTransaction_2)().Except(before))
         frm.txtAccountNo.Text = AccountNo
-        frm.txtFDate.Text = "1404/06/15"
+        frm.txtFDate.Text = FDate
         frm.txtPrice.Text = Price
         frm.ucfBN_Fix_AccountTransactionType2.ID = SlipType
         frm.txtDocSerial.Text = Serial
@@ -181,6 +181,15 @@ Public Class BankingJobTests
                         End Sub)
         Return bank
     End Function
+    ''' <summary>Types Text into the cell of column Key in row Row, as a user edits a grid cell.</summary>
+    Private Shared Sub TypeCell(ByVal Grid As GridEX, ByVal Row As Integer, ByVal Key As String, ByVal Text As String)
+        Dim inner = Grid.Controls.OfType(Of DataGridView)().Single()
+        Dim col = inner.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) CType(c.Tag, GridEXColumn).Key = Key)
+        inner.CurrentCell = inner.Rows(Row).Cells(col.Index)
+        Assert.True(inner.BeginEdit(False), Key & " cannot be edited")
+        inner.EditingControl.Text = Text
+        inner.EndEdit()
+    End Sub
 #End Region
 
 #Region "Jobs"
@@ -750,6 +759,118 @@ Public Class BankingJobTests
             Assert.Equal({15000000D, 10D, 2D}, {CDec(accepted(0)), CDec(accepted(1)), CDec(accepted(2))})
             Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_LoanRequestD WHERE BN_LoanRequestH_ID = " & CLng(request("RowID")))))
             list.Close()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub Reports_ShowTheTransactionsTyped_TheirBalanceAndCashCount_AndADeletedTransactionIsTakenOut()
+        Dim cofferID = Coffer()
+        Using dlg As New Dialogs(Main)
+            Dim shown = NewCustomer("1055555555", "Parisa", "Kazemi")
+            Dim accountNo = shown.txtAccountNo.Text
+            shown.Close()
+            ' A deposit counted note by note: four of 500,000 and ten of 50,000.
+            Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
+            codes.txtBN_Fix_AccountTransactionType_RowCode.Text = "10"
+            Click(codes.btnDo)
+            Dim teller = Assert.Single(OpenForms(Of BN_FrmNewAccountTransaction_2)())
+            teller.txtAccountNo.Text = accountNo
+            teller.txtFDate.Text = "1404/09/09"
+            dlg.Screens(GetType(BN_FrmNewAccountTransactionSitvasion_Temp)) = Sub(s)
+                                                                                   Dim count = CType(s, BN_FrmNewAccountTransactionSitvasion_Temp)
+                                                                                   TypeCell(count.GridEX1, 0, "MoneyTypeCount", "4")
+                                                                                   TypeCell(count.GridEX1, 2, "MoneyTypeCount", "10")
+                                                                                   count.btnSaveHeader.PerformClick()
+                                                                               End Sub
+            Click(teller.btnPrice)
+            Assert.Equal("2,500,000", teller.txtPrice.Text)
+            teller.ucfBN_Fix_AccountTransactionType2.ID = 2
+            teller.txtDocSerial.Text = "1"
+            Click(teller.btnSaveAndClose)
+            Transaction("20", accountNo, "700000", 3, "2", FDate:="1404/09/09")
+            Transaction("10", accountNo, "300000", 2, "3", FDate:="1404/09/09")
+            Assert.Equal(3, dlg.Shown.Count)
+            AssertNoErrors()
+
+            ' The account's transactions with their balance; the first one's cash count.
+            Dim report = Open(Of BN_FrmReportAccountTransaction)("BN_FrmReportAccountTransaction_Show")
+            report.txtAccountNo.Text = accountNo
+            Assert.Equal(3, report.GridEX1.RowCount)
+            Assert.Equal("2,100,000", report.txtRemainedPrice.Text)
+            Assert.Equal({"2500000 0 2500000", "0 700000 1800000", "300000 0 2100000"}, Enumerable.Range(0, 3).Select(Function(i) String.Join(" ", {"InPrice", "OutPrice", "RemainedPrice"}.Select(Function(k) CDec(report.GridEX1.GetRow(i).Cells(k).Value).ToString("0")))).ToArray())
+            report.GridEX1.MoveTo(0)
+            dlg.Screens(GetType(BN_FrmReportAccountTransactionSitvasion)) = Sub(s)
+                                                                                Dim count = CType(s, BN_FrmReportAccountTransactionSitvasion)
+                                                                                Assert.Equal(2, count.GridEX1.RowCount)
+                                                                                Assert.Equal(2500000D, CDec(count.GridEX1.GetTotalRow().Cells("Total").Value))
+                                                                                count.Close()
+                                                                            End Sub
+            report.btnSitvasion.RaiseClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Screens)
+            report.chkFilter_FDateOrDocNo.Checked = True
+            report.UcFarsiDate1.Value = "1404/09/10"
+            report.UcFarsiDate2.Value = "1404/09/10"
+            Click(report.btnSearch)
+            Assert.Equal(0, report.GridEX1.RowCount)
+            report.UcFarsiDate1.Value = "1404/09/09"
+            Click(report.btnSearch)
+            Assert.Equal(3, report.GridEX1.RowCount)
+
+            ' The withdrawal is deleted: its cash record and posting go, the balances after it follow.
+            Dim withdrawal = CLng(report.GridEX1.GetRow(1).Cells("RowID").Value)
+            report.GridEX1.MoveTo(1)
+            report.GridEX1.SelectedItems.Clear()
+            report.GridEX1.SelectedItems.Add(1)
+            dlg.Shown.Clear()
+            report.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(2, report.GridEX1.RowCount)
+            Assert.Equal("2,800,000", report.txtRemainedPrice.Text)
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_Cash WHERE BN_AccountTransaction_ID = " & withdrawal)))
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM AC_DocD WHERE AC_Fix_AutoDoc_ID = 37 AND AutoDocID = " & withdrawal)))
+            Assert.Equal(2800000D, CDec(F.Scalar("SELECT T.RemainedPrice FROM BN_Account A JOIN BN_AccountTransaction T ON T.RowID = A.BN_AccountTransaction_ID_Last WHERE A.AccountNo = '" & accountNo & "'")))
+            report.Close()
+
+            ' The day's journal of the user: the two deposits, summed by kind.
+            Dim journal = Open(Of BN_FrmReportAccountTransactionRozname)("BN_FrmReportAccountTransactionRozname_Show")
+            journal.UcFarsiDate1.Value = "1404/09/09"
+            journal.UcFarsiDate2.Value = "1404/09/09"
+            Click(journal.btnSearch)
+            Assert.Equal(2, journal.GridEX1.RowCount)
+            SelectRow(journal.GridEX2, "BN_Fix_AccountTransactionType_ID", 10L)
+            Assert.Equal({2D, 2800000D, 0D}, {"CountRecords", "InPrice", "OutPrice"}.Select(Function(k) CDec(journal.GridEX2.CurrentRow.Cells(k).Value)).ToArray())
+            journal.Close()
+
+            ' The accounts with their last balance, and the accounts opened by day of this month.
+            Dim accounts = Open(Of BN_FrmReportAccount_1)("BN_FrmReportAccount_1_Show")
+            SelectRow(accounts.GridEX1, "AccountNo", accountNo)
+            Assert.Equal(2800000D, CDec(accounts.GridEX1.CurrentRow.Cells("RemainedPrice").Value))
+            Assert.Equal("Parisa Kazemi", accounts.GridEX1.CurrentRow.Cells("GN_Person_ID_N").Value)
+            accounts.Close()
+            Dim opened = Open(Of BN_FrmReportAccount_2)("BN_FrmReportAccount_2_Show")
+            Click(opened.btnSearch)
+            Dim today = CInt(PublicVariables.FDate_Server.Substring(8, 2))
+            Assert.Equal(CDbl(F.Scalar("SELECT COUNT(*) FROM BN_Account WHERE FDateOpen = '" & PublicVariables.FDate_Server & "'")), opened.Chart1.Series(0).Points(today - 1).YValue)
+            Assert.True(opened.Chart1.Series(0).Points(today - 1).YValue >= 1)
+            opened.Close()
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CofferBalanceOfTheUser_OpensTheLedgerOfTheCoffersPostingAccount()
+        Coffer()
+        Using dlg As New Dialogs(Main)
+            ERP_WinFormApp.General.GN_FormManager.BN_MojodiSandoghCurrentUser_Show()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim ledger = Assert.Single(OpenForms(Of AC_FrmReportDaftarHesab)().Where(Function(f) f.Name = "BN_MojodiSandoghCurrentUser"))
+            Assert.Equal("1101", ledger.txtAC_AccountTree_ID_C.Text)
+            Assert.False(ledger.PanelFilter.Enabled)
+            ledger.Close()
         End Using
     End Sub
 #End Region
