@@ -514,7 +514,15 @@ Public Class BankingJobTests
             codes.txtBN_Fix_AccountTransactionType_RowCode.Text = "30"
             Click(codes.btnDo)
             Dim frm = Assert.Single(OpenForms(Of BN_FrmNewChequeRecHForAccount)())
-            frm.txtAccountNo.Text = accountNo
+            ' The account is picked from the accounts and their owners.
+            dlg.Screens(GetType(BN_FrmReturnAccountOwner)) = Sub(s)
+                                                                 Dim owners = CType(s, BN_FrmReturnAccountOwner)
+                                                                 SelectRow(owners.GridEX1, "AccountNo", accountNo)
+                                                                 Assert.Equal("Nasrin Tehrani", owners.GridEX1.CurrentRow.Cells("GN_Person_ID_N").Value)
+                                                                 owners.btnSelect.PerformClick()
+                                                             End Sub
+            Click(frm.btnSelectAccountNo)
+            Assert.Equal(accountNo, frm.txtAccountNo.Text)
             frm.txtFDate.Text = "1404/06/17"
             frm.txtPrice.Text = "450000"
             frm.maskFDate2.Text = "1404/08/01"
@@ -831,6 +839,12 @@ Public Class BankingJobTests
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_Cash WHERE BN_AccountTransaction_ID = " & withdrawal)))
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM AC_DocD WHERE AC_Fix_AutoDoc_ID = 37 AND AutoDocID = " & withdrawal)))
             Assert.Equal(2800000D, CDec(F.Scalar("SELECT T.RemainedPrice FROM BN_Account A JOIN BN_AccountTransaction T ON T.RowID = A.BN_AccountTransaction_ID_Last WHERE A.AccountNo = '" & accountNo & "'")))
+            ' Its print button hands the report list the rows shown.
+            report.UcGridToolBar1.btnFastReports.RaiseClick()
+            Application.DoEvents()
+            Dim reports = Assert.Single(OpenForms(Of MelriRia.FrmTblFastReports)())
+            Assert.Equal(2, CType(reports.ReportData_, DataView).Count)
+            reports.Close()
             report.Close()
 
             ' The day's journal of the user: the two deposits, summed by kind.
