@@ -1725,6 +1725,11 @@ INSERT INTO BN_Fix_LoanRequestTo (RowID, Caption) VALUES (3, N'هیئت مدیر
 SET IDENTITY_INSERT BN_Fix_LoanRequestTo OFF
 GO
 
+-- A transaction type's code is its number, which the code screen
+-- of BN_FrmNewAccountTransaction_1 takes back from its selector and shows on the teller's screen.
+UPDATE BN_Fix_AccountTransactionType SET RowCode = CAST(RowID AS nvarchar(400))
+GO
+
 -- Purchase (issue 30).
 -- The first company posts the purchase invoices' and returns' automatic accounting documents
 -- (GN_AppSetting.IsAC_AutoDoc_PR, which the invoice and return screens read; no screen writes the

@@ -384,7 +384,18 @@ Public Class BankingJobTests
             Dim shown = NewCustomer("0055555555", "Sara", "Karimi")
             Dim accountNo = shown.txtAccountNo.Text
             shown.Close()
-            Transaction("10", accountNo, "5000000", 2, "1")
+            ' The operation is picked by its code from the list of operations.
+            Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
+            dlg.Screens(GetType(MelriRia.FrmForienKeySelector)) = Sub(s)
+                                                                      Dim sel = CType(s, MelriRia.FrmForienKeySelector)
+                                                                      SelectRow(sel.GridEX1, "RowID", 10L)
+                                                                      sel.btnReturn.PerformClick()
+                                                                  End Sub
+            Click(codes.btnSelect)
+            Assert.Equal("10", codes.txtBN_Fix_AccountTransactionType_RowCode.Text)
+            codes.Close()
+            Dim deposit = Transaction("10", accountNo, "5000000", 2, "1")
+            Assert.Equal("  10 واریز سایر", deposit.lblBN_Fix_AccountTransactionType_N.Text)
             Dim withdrawal = Transaction("20", accountNo, "1200000", 3, "2")
             Assert.Equal({"توجه: عملیات با موفقیت انجام شد", "توجه: عملیات با موفقیت انجام شد"}, dlg.Shown)
             AssertNoErrors()
