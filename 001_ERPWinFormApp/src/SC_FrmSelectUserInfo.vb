@@ -152,6 +152,9 @@ Partial Public Class SC_FrmSelectUserInfo
         If GridEX1.RowCount = 0 Then Return
         If GridEX1.CurrentRow Is Nothing Then Return
         If GridEX1.CurrentRow.RowIndex < 0 Then Return
+        Dim obj As New SC_FrmEditAppUserSettings
+        obj.SC_UserInfo_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
+        obj.ShowDialog()
     End Sub
     Private Sub btnChangePassword_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnChangePassword.Click
         If ERP_DatabaseLayer.General.Functions.IsAccess(24004, True) = False Then Return

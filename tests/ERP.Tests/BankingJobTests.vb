@@ -885,6 +885,28 @@ Public Class BankingJobTests
     End Sub
 
     <Fact>
+    Public Sub DefaultCofferOfATeller_IsSetInTheUserList_WhereTheTellersRefusalPointsTo()
+        Dim cofferID = Coffer()
+        Dim uid = Guid.NewGuid()
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Security.SC_UserInfo(tr, cn).Insert_("Teller", "teller", "t", "", False, uid)))
+        Dim teller = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("SC_UserInfo", uid.ToString()))
+        Dim users = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
+        SelectRow(users.GridEX1, "RowID", teller)
+        Assert.Empty(WithModal(Of SC_FrmEditAppUserSettings)(Sub() users.btnUserSettings.RaiseClick(),
+                                                             Sub(s)
+                                                                 Assert.Equal(-1L, CLng(s.ucfTR_Coffer_ID.ReturnId))
+                                                                 s.ucfTR_Coffer_ID.ID = cofferID
+                                                                 s.btnSaveAndClose.PerformClick()
+                                                             End Sub))
+        Assert.Equal(cofferID, CLng(F.Scalar("SELECT TR_Coffer_ID FROM SC_AppUserSettings WHERE SC_UserInfo_ID = " & teller)))
+        ' Opened again, the screen shows the teller's coffer.
+        Assert.Empty(WithModal(Of SC_FrmEditAppUserSettings)(Sub() users.btnUserSettings.RaiseClick(),
+                                                             Sub(s) Assert.Equal(cofferID, CLng(s.ucfTR_Coffer_ID.ReturnId))))
+        users.Close()
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
     Public Sub CofferBalanceOfTheUser_OpensTheLedgerOfTheCoffersPostingAccount()
         Coffer()
         Using dlg As New Dialogs(Main)
