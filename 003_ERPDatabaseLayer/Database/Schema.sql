@@ -567,7 +567,7 @@ CREATE TABLE BN_AccountBookPage (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
     BN_AccountBook_ID bigint NULL REFERENCES BN_AccountBook (RowID),
-    Serial nvarchar(400) NULL,
+    Serial float NULL,
     IsUsed bit NOT NULL DEFAULT 0,
     IsVoid bit NOT NULL DEFAULT 0,
     IsBanned bit NOT NULL DEFAULT 0,

@@ -396,7 +396,7 @@ Public Class BankingJobTests
             codes.Close()
             Dim deposit = Transaction("10", accountNo, "5000000", 2, "1")
             Assert.Equal("  10 واریز سایر", deposit.lblBN_Fix_AccountTransactionType_N.Text)
-            Dim withdrawal = Transaction("20", accountNo, "1200000", 3, "2")
+            Dim withdrawal = Transaction("20", accountNo, "1200000", 1, "1001")
             Assert.Equal({"توجه: عملیات با موفقیت انجام شد", "توجه: عملیات با موفقیت انجام شد"}, dlg.Shown)
             AssertNoErrors()
             Assert.Equal("5,000,000", withdrawal.txtRemainedPrice_Old.Text)
@@ -412,6 +412,8 @@ Public Class BankingJobTests
             Assert.Equal({"5000000,0,5000000", "0,1200000,3800000"}, rows.Rows.Cast(Of DataRow)().Select(Function(r) CDec(r(1)).ToString("0") & "," & CDec(r(2)).ToString("0") & "," & CDec(r(3)).ToString("0")).ToArray())
             Assert.Equal(CLng(rows.Rows(1)(0)), CLng(F.Scalar("SELECT BN_AccountTransaction_ID_Last FROM BN_Account WHERE RowID = " & account)))
             Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_Cash WHERE TR_Coffer_ID = " & cofferID & " AND BN_AccountTransaction_ID IN (" & rows.Rows(0)(0).ToString() & "," & rows.Rows(1)(0).ToString() & ")")))
+            ' The withdrawal on the first page of the account's book uses that page up.
+            Assert.True(CBool(F.Scalar("SELECT P.IsUsed FROM BN_AccountTransaction T JOIN BN_AccountBookPage P ON P.RowID = T.BN_AccountBookPage_ID WHERE P.Serial = 1001 AND T.RowID = " & rows.Rows(1)(0).ToString())))
             ' The deposit: the coffer takes 5,000,000 in the first column, the account type's
             ' account with the account's float the same in the second; the withdrawal the reverse.
             Dim lines = F.Rows("SELECT D.AutoDocID, T.RowCode, D.AC_AccountFloat_ID, D.BedTot, D.BesTot FROM AC_DocD D JOIN AC_AccountTree T ON T.RowID = D.AC_AccountTree_ID WHERE D.AC_Fix_AutoDoc_ID IN (34, 37) AND D.AutoDocID IN (" & rows.Rows(0)(0).ToString() & "," & rows.Rows(1)(0).ToString() & ") ORDER BY D.RowID")
@@ -598,7 +600,7 @@ Public Class BankingJobTests
                     booksShown = books.GridEX1.RowCount
                     SelectRow(books.GridEX1, "FirstSerial", 3001.0)
                     pagesShown = books.GridEX2.RowCount
-                    SelectRow(books.GridEX2, "Serial", "3002")
+                    SelectRow(books.GridEX2, "Serial", 3002.0)
                     ' A banned page needs its reason: refused without, saved with it.
                     dlg.Screens(GetType(BN_FrmNewAccountBookPage)) = Sub(p)
                                                                          Dim page = CType(p, BN_FrmNewAccountBookPage)
