@@ -123,12 +123,19 @@ Public Class TreasuryJobTests
             Assert.Equal(1L, Count("TR_BankAccount", "RowName = N'Saderat branch'"))
             Assert.Contains("Saderat branch", Values(list.GridEX1, "RowName"))
 
+            ' Find: a word of the name in all columns.
+            list.ucWhere1.cboFields.SelectedIndex = 1
+            list.ucWhere1.txtSearch1.Text = "branch"
+            list.ucWhere1.btnSearch.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"Saderat branch"}, Values(list.GridEX1, "RowName").ToArray())
+
             SelectRow(list.GridEX1, "RowCode", "2002-2")
             list.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal(0L, Count("TR_BankAccount", "RowCode = N'2002-2'"))
-            Assert.Equal({"Melli central"}, Typed(list.GridEX1))
+            Assert.Equal(0, list.GridEX1.RowCount)
             list.Close()
         End Using
         AssertNoErrors()
