@@ -49,9 +49,6 @@ Public Class MenuJobTests
         Errors.Clear()
     End Sub
 
-    ''' <summary>Codes whose screen fails now: runtime faults, each mended by the job's own work.</summary>
-    Private Shared ReadOnly KnownFaults As Long() = {102100105, 102100106, 102101100101, 102101101101}
-
     ''' <summary>The codes of Do_Functions that open a screen, read from its source (four Cases are empty).</summary>
     Public Shared Iterator Function MenuCodes() As IEnumerable(Of Object())
         Dim dir = Path.GetDirectoryName(GetType(MenuJobTests).Assembly.Location)
@@ -61,7 +58,7 @@ Public Class MenuJobTests
         Dim source = File.ReadAllText(Path.Combine(dir, "001_ERPWinFormApp", "src", "General", "GN_MenuClickEvent.vb"))
         For Each m As Match In Regex.Matches(source, "^\s*Case (\d+)\s*$((?:(?!^\s*Case ).)*)", RegexOptions.Multiline Or RegexOptions.Singleline)
             Dim code = CLng(m.Groups(1).Value)
-            If m.Groups(2).Value.Contains("GN_FormManager.") AndAlso Not KnownFaults.Contains(code) Then Yield New Object() {code}
+            If m.Groups(2).Value.Contains("GN_FormManager.") Then Yield New Object() {code}
         Next
     End Function
 
