@@ -1946,7 +1946,7 @@ GO
 CREATE TABLE PR_BeforeInvoiceDecrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    PR_BeforeInvoiceH_ID bigint NULL REFERENCES PR_BeforeInvoiceH (RowID),
+    PR_BeforeInvoiceH_ID bigint NULL REFERENCES PR_BeforeInvoiceH (RowID) ON DELETE CASCADE,
     PR_InvoiceDecreaseType_ID bigint NULL REFERENCES PR_InvoiceDecreaseType (RowID),
     PR_Fix_PercentOrPrice_ID bigint NULL,
     DecreasePercent money NULL,
@@ -1987,7 +1987,7 @@ GO
 CREATE TABLE PR_BeforeInvoiceIncrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    PR_BeforeInvoiceH_ID bigint NULL REFERENCES PR_BeforeInvoiceH (RowID),
+    PR_BeforeInvoiceH_ID bigint NULL REFERENCES PR_BeforeInvoiceH (RowID) ON DELETE CASCADE,
     PR_InvoiceIncreaseType_ID bigint NULL REFERENCES PR_InvoiceIncreaseType (RowID),
     PR_Fix_PercentOrPrice_ID bigint NULL,
     IncreasePercent money NULL,
@@ -2111,7 +2111,7 @@ GO
 CREATE TABLE PR_InvoiceDecrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    PR_InvoiceH_ID bigint NULL REFERENCES PR_InvoiceH (RowID),
+    PR_InvoiceH_ID bigint NULL REFERENCES PR_InvoiceH (RowID) ON DELETE CASCADE,
     PR_InvoiceDecreaseType_ID bigint NULL REFERENCES PR_InvoiceDecreaseType (RowID),
     PR_Fix_PercentOrPrice_ID bigint NULL,
     DecreasePercent money NULL,
@@ -2133,7 +2133,7 @@ GO
 CREATE TABLE PR_InvoiceIncrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    PR_InvoiceH_ID bigint NULL REFERENCES PR_InvoiceH (RowID),
+    PR_InvoiceH_ID bigint NULL REFERENCES PR_InvoiceH (RowID) ON DELETE CASCADE,
     PR_InvoiceIncreaseType_ID bigint NULL REFERENCES PR_InvoiceIncreaseType (RowID),
     PR_Fix_PercentOrPrice_ID bigint NULL,
     IncreasePercent money NULL,
@@ -2216,7 +2216,7 @@ GO
 CREATE TABLE PR_InvoiceReturnDecrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    PR_InvoiceReturnH_ID bigint NULL REFERENCES PR_InvoiceReturnH (RowID),
+    PR_InvoiceReturnH_ID bigint NULL REFERENCES PR_InvoiceReturnH (RowID) ON DELETE CASCADE,
     PR_InvoiceDecreaseType_ID bigint NULL REFERENCES PR_InvoiceDecreaseType (RowID),
     PR_Fix_PercentOrPrice_ID bigint NULL,
     DecreasePercent money NULL,
@@ -2238,7 +2238,7 @@ GO
 CREATE TABLE PR_InvoiceReturnIncrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    PR_InvoiceReturnH_ID bigint NULL REFERENCES PR_InvoiceReturnH (RowID),
+    PR_InvoiceReturnH_ID bigint NULL REFERENCES PR_InvoiceReturnH (RowID) ON DELETE CASCADE,
     PR_InvoiceIncreaseType_ID bigint NULL REFERENCES PR_InvoiceIncreaseType (RowID),
     PR_Fix_PercentOrPrice_ID bigint NULL,
     IncreasePercent money NULL,

@@ -417,6 +417,25 @@ Public Class PurchaseJobTests
             Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_RequestForPurchaseD WHERE NotAccepted = 1 AND CM_Good_ID = " & Db.Paper & " AND PR_RequestForPurchaseH_ID = " & CLng(header(0)))))
             Assert.Equal(0, accept.GridEX1.RowCount)
             accept.Close()
+
+            ' A request whose lines were decided is not deleted; one not yet looked at is.
+            Dim fresh = MadeDocument(0, 990, "1404/01/15", 1, 1)
+            list = OpenMenu(Of PR_FrmSelectRequestForPurchaseH)(203101101)
+            Assert.Equal(2, dlg.Shown.Where(Function(m) m = "توجه: تعداد 1 رکورد بروزرسانی گردید ").Count())
+            dlg.Shown.Clear()
+            SelectRow(list.GridEX1, "RowID", CLng(header(0)))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.StartsWith("خطا: برخی از اقلام این درخواست توسط واحد تدارکات بررسی شده", Assert.Single(dlg.Shown))
+            dlg.Shown.Clear()
+            SelectRow(list.GridEX1, "RowID", fresh)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_RequestForPurchaseH WHERE RowID = " & fresh)))
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_RequestForPurchaseH WHERE RowID = " & CLng(header(0)))))
+            Assert.DoesNotContain(fresh.ToString(), Column(list.GridEX1, "RowID"))
+            list.Close()
         End Using
     End Sub
 
@@ -616,11 +635,25 @@ Public Class PurchaseJobTests
             Assert.Equal(20450D, Money(frm.txtPayableTot))
             ' The posting: purchases, tax and freight to the debit, the discount and the vendor to the credit.
             Assert.Equal({"Purchases 20000 0", "Tax 450 0", "Freight 1000 0", "Discounts 0 1000", "Payables 0 20450"}, Posted(30, inv))
+
+            ' Deleting the papers' line posts the invoice again: 15,000 of pens, 5% discount 750.
+            SelectRow(frm.GridEX1, "CM_Good_ID_N", "Paper")
+            Click(frm.btnDelete)
+            AssertNoErrors()
+            Assert.Equal(15000D, Money(frm.txtSumItemTot))
+            Assert.Equal({"Purchases 15000 0", "Freight 1000 0", "Discounts 0 750", "Payables 0 15250"}, Posted(30, inv))
             frm.Close()
 
+            ' The invoice list shows it; deleting it there takes its posting with it.
+            dlg.Shown.Clear()
             Dim list = OpenMenu(Of PR_FrmSelectInvoiceH)(203101110)
             SelectRow(list.GridEX1, "RowID", inv)
-            Assert.Equal(20450D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            Assert.Equal(15250D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.True(0L = CLng(F.Scalar("SELECT COUNT(*) FROM PR_InvoiceH WHERE RowID = " & inv)), String.Join(vbLf, dlg.Shown))
+            Assert.Empty(Posted(30, inv))
             list.Close()
         End Using
     End Sub
