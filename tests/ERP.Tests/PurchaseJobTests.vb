@@ -12,7 +12,7 @@ Imports F = ERP.Tests.DatabaseFixture
 Public Class PurchaseFixture
     Inherits MainWindowFixture
 
-    Public ReadOnly Warehouse, Clerk, Unit, Piece, Pen, Paper, Vendor, Supplier As Long
+    Public ReadOnly Warehouse, Clerk, Unit, Piece, Pen, Paper, Vendor, Supplier, InvoicePattern, ReturnPattern As Long
     ''' <summary>Last-level accounts (made on the accounting module's screens, here through the layer) by name.</summary>
     Public ReadOnly Account As New Dictionary(Of String, Long)
 
@@ -39,6 +39,16 @@ Public Class PurchaseFixture
                           Dim o As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn)
                           Assert.True(o.Update_(o.Get_RowID(4, vendorPerson), Account("Payables")))
                           Assert.True(o.Update_(o.Get_RowID(3, vendorPerson), Account("Receivables")))
+                      End Sub)
+        ' An invoice pattern and a return pattern with their accounts, as their screens (203100106, 107) give them.
+        InvoicePattern = Made("PR_AccDocPatternType_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceH(tr, cn).Insert_("Stationery", "", uid))
+        ReturnPattern = Made("PR_AccDocPatternType_InvoiceReturnH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceReturnH(tr, cn).Insert_("Stationery returns", "", uid))
+        InTransaction(Sub(tr, cn)
+                          Dim o As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn)
+                          For Each t In {12, 13, 14, 17, 18, 19}
+                              Dim name = {"Purchases", "Tax", "Discounts", "Returns", "Tax", "Discounts"}(Array.IndexOf({12, 13, 14, 17, 18, 19}, t))
+                              Assert.True(o.Insert_(If(t < 17, InvoicePattern, ReturnPattern), CType(t, Enums.AC_Fix_AutoDocAccountType), Account(name)))
+                          Next
                       End Sub)
     End Sub
 
@@ -569,13 +579,6 @@ Public Class PurchaseJobTests
         End Using
     End Sub
 
-    ''' <summary>The invoice pattern of the posting types 12-14 (purchases, tax, discounts) through 203100106, made once.</summary>
-    Private Function Pattern(ByVal Dlg As Dialogs) As Long
-        Dim id = F.Scalar("SELECT MAX(RowID) FROM PR_AccDocPatternType_InvoiceH WHERE RowName = N'Stationery'")
-        If Not IsDBNull(id) Then Return CLng(id)
-        Return TypeWithAccounts(Dlg, 203100106, "PR_AccDocPatternType_InvoiceH", "Stationery", New Dictionary(Of Long, String) From {{12, "Purchases"}, {13, "Tax"}, {14, "Discounts"}})
-    End Function
-
     ''' <summary>The articles that a document's posting (AC_Fix_AutoDoc Kind) wrote: account name, debit, credit.</summary>
     Private Function Posted(ByVal Kind As Integer, ByVal ID As Long) As String()
         Dim names = Db.Account.ToDictionary(Function(kv) kv.Value, Function(kv) kv.Key)
@@ -588,7 +591,6 @@ Public Class PurchaseJobTests
         Dim otb = PurchaseFixture.Made("PR_OrderToBuyH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyH(tr, cn).Insert_(Db.Vendor, 904, "1404/04/01", "", "", uid))
         PurchaseFixture.Made("PR_OrderToBuyD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyD(tr, cn).Insert_(otb, Db.Pen, -1, Db.Piece, -1, 6, 2500, "", uid))
         Using dlg As New Dialogs(Main)
-            Dim pat = Pattern(dlg)
             Dim freight = TypeWithAccounts(dlg, 203100102, "PR_InvoiceIncreaseType", "Freight in", New Dictionary(Of Long, String) From {{15, "Freight"}, {20, "Freight"}})
             Dim frm = OpenMenu(Of PR_FrmNewInvoiceH)(203101109)
             PickVendorAndSupplier(dlg, frm)
@@ -596,7 +598,7 @@ Public Class PurchaseJobTests
             Click(frm.btnSaveHeader)
             Assert.Equal({"خطا: نوع فاکتور را انتخاب کنید"}, dlg.Shown)
             dlg.Shown.Clear()
-            frm.ucfPR_AccDocPatternType_InvoiceH.ID = pat
+            frm.ucfPR_AccDocPatternType_InvoiceH.ID = Db.InvoicePattern
             Click(frm.btnSaveHeader)
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
@@ -661,15 +663,13 @@ Public Class PurchaseJobTests
     <Fact>
     Public Sub Menu203101111_Return_TakesAnInvoicesLines_PostsItsDocument()
         Using dlg As New Dialogs(Main)
-            Dim pat = Pattern(dlg)
-            Dim retPat = TypeWithAccounts(dlg, 203100107, "PR_AccDocPatternType_InvoiceReturnH", "Stationery returns", New Dictionary(Of Long, String) From {{17, "Returns"}, {18, "Tax"}, {19, "Discounts"}})
-            Dim inv = PurchaseFixture.Made("PR_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceH(tr, cn).Insert_(pat, Db.Vendor, Db.Supplier, 905, "1404/05/01", "", "", uid))
+            Dim inv = PurchaseFixture.Made("PR_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceH(tr, cn).Insert_(Db.InvoicePattern, Db.Vendor, Db.Supplier, 905, "1404/05/01", "", "", uid))
             PurchaseFixture.Made("PR_InvoiceD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceD(tr, cn).Insert_(inv, Db.Pen, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, 4, 2500, "", uid))
 
             Dim frm = OpenMenu(Of PR_FrmNewInvoiceReturnH)(203101111)
             PickVendorAndSupplier(dlg, frm)
             frm.ucFDate.Value = "1404/05/20"
-            frm.ucfPR_AccDocPatternType_InvoiceReturnH.ID = retPat
+            frm.ucfPR_AccDocPatternType_InvoiceReturnH.ID = Db.ReturnPattern
             Click(frm.btnSaveHeader)
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
@@ -714,10 +714,10 @@ Public Class PurchaseJobTests
                 h = PurchaseFixture.Made("PR_OrderToBuyH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyH(tr, cn).Insert_(Db.Vendor, DocNo, FDate, "", "", uid))
                 line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, q, p, "", uid)
             Case 4
-                h = PurchaseFixture.Made("PR_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceH(tr, cn).Insert_(PurchaseFixture.Made("PR_AccDocPatternType_InvoiceH", Function(t, c, u) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceH(t, c).Insert_("Report " & DocNo, "", u)), Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
+                h = PurchaseFixture.Made("PR_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceH(tr, cn).Insert_(Db.InvoicePattern, Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
                 line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_InvoiceD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, q, p, "", uid)
             Case Else
-                h = PurchaseFixture.Made("PR_InvoiceReturnH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH(tr, cn).Insert_(PurchaseFixture.Made("PR_AccDocPatternType_InvoiceReturnH", Function(t, c, u) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceReturnH(t, c).Insert_("Report " & DocNo, "", u)), Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
+                h = PurchaseFixture.Made("PR_InvoiceReturnH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH(tr, cn).Insert_(Db.ReturnPattern, Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
                 line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, q, p, "", uid)
         End Select
         Dim table = {"PR_RequestForPurchaseD", "PR_PurchaseOrderD", "PR_BeforeInvoiceD", "PR_OrderToBuyD", "PR_InvoiceD", "PR_InvoiceReturnD"}(Kind)
@@ -767,6 +767,49 @@ Public Class PurchaseJobTests
             Assert.Equal({"Paper", "Pen"}, Column(grid, "CM_Good_ID_N").OrderBy(Function(n) n).ToArray())
             Assert.Equal(8D, Column(grid, "Quantity").Sum(Function(q) CDec(q)))
             report.Close()
+        End Using
+    End Sub
+    <Theory>
+    <InlineData(203101101L, 0)>
+    <InlineData(203101104L, 1)>
+    <InlineData(203101106L, 2)>
+    <InlineData(203101108L, 3)>
+    <InlineData(203101110L, 4)>
+    <InlineData(203101112L, 5)>
+    Public Sub DocumentList_FindsADocumentByNumber_EditsItsHeader_AndDeletesIt(ByVal Code As Long, ByVal Kind As Integer)
+        Dim doc = MadeDocument(Kind, 801, "1404/09/01", 1, 2)
+        MadeDocument(Kind, 802, "1404/09/02", 3, 4)
+        Dim table = {"PR_RequestForPurchaseH", "PR_PurchaseOrderH", "PR_BeforeInvoiceH", "PR_OrderToBuyH", "PR_InvoiceH", "PR_InvoiceReturnH"}(Kind)
+        Using dlg As New Dialogs(Main)
+            Dim list = Opened(Code)
+            Dim grid = Find(Of GridEX)(list, "GridEX1")
+            Search(list, False, "801", "801")
+            Assert.Equal({doc.ToString()}, Column(grid, "RowID").ToArray())
+
+            ' Edit: the entry screen shows the document; its header's note is changed and saved.
+            SelectRow(grid, "RowID", doc)
+            Dim before = Application.OpenForms.Cast(Of Form)().ToList()
+            Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnEdit.RaiseClick()
+            Application.DoEvents()
+            Dim frm = Assert.Single(Application.OpenForms.Cast(Of Form)().Except(before))
+            Assert.Equal("801", Find(Of TextBox)(frm, "txtDocNo").Text)
+            Click(Find(Of Button)(frm, "btnEditHeader"))
+            Find(Of TextBox)(frm, "txtRowDesc").Text = "Checked by the store"
+            Click(Find(Of Button)(frm, "btnSaveHeader"))
+            frm.Close()
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal("Checked by the store", F.Scalar("SELECT RowDesc FROM " & table & " WHERE RowID = " & doc))
+
+            Search(list, False, "801", "801")
+            SelectRow(grid, "RowID", doc)
+            Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM " & table & " WHERE RowID = " & doc)))
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM " & table & " WHERE DocNo = 802")))
+            Assert.Equal(0, grid.RowCount)
+            list.Close()
         End Using
     End Sub
 #End Region
