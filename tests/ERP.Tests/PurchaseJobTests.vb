@@ -766,6 +766,11 @@ Public Class PurchaseJobTests
             Search(report, False, "703", "703")
             Assert.Equal({"Paper", "Pen"}, Column(grid, "CM_Good_ID_N").OrderBy(Function(n) n).ToArray())
             Assert.Equal(8D, Column(grid, "Quantity").Sum(Function(q) CDec(q)))
+            ' Printing hands the report list (MelriRia) the rows shown.
+            Dim printed = OpenedBy(Of MelriRia.FrmTblFastReports)(Find(Of MelriRia.ucGridToolBar)(report, "UcGridToolBar1").btnFastReports)
+            Assert.Equal(2, CType(printed.ReportData_, DataView).Count)
+            printed.Close()
+            AssertNoErrors()
             report.Close()
         End Using
     End Sub
