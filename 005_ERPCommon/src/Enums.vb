@@ -318,14 +318,14 @@ Public Module Enums
         KesrSaham = 155
         NAMOSHAKAS = 156
         Pay_F = 157
-        PayDoc_Edit = 158
+        PayDoc_Edit = TR_RecPayH_2
         PaymentRefund = 159
         PayToBankAfterConfirm = 40
         Rec_F = 161
         receipt = 3
         ReceiptFromAnotherCoffer = 18
         Receive = 164
-        RecPay_Doc_Edit = 165
+        RecPay_Doc_Edit = TR_RecPayH_1
         RecPayH_1 = 166
         RecPayH_2 = 167
         RecTDForBreakPayable = 168
@@ -356,48 +356,48 @@ Public Module Enums
         TR_BankTransaction_Drawing_Pay = 193
         TR_BankTransaction_Pay = 194
         TR_BankTransaction_Rec = 195
-        TR_BetweenCofferModul = 196
-        TR_ByBankDeposit = 197
-        TR_ByBankWithdraw = 198
+        TR_BetweenCofferModul = TR_CofferToCoffer_1
+        TR_ByBankDeposit = TR_BankTransaction_2_1
+        TR_ByBankWithdraw = TR_BankTransaction_2_2
         TR_Cash = 199
-        TR_Cash_Pay = 200
-        TR_Cash_Receive = 201
+        TR_Cash_Pay = TR_Cash_2
+        TR_Cash_Receive = TR_Cash_1
         TR_CashPayD = 202
         TR_CashRecD = 203
         TR_ChequePayD = 204
-        TR_ChequePayD_EbtalCheque = 205
-        TR_ChequePayD_New = 206
-        TR_ChequePayD_OkalatBankGarar = 207
-        TR_ChequePayD_VosoolCheque = 208
-        TR_ChequePayH = 209
-        TR_ChequeRec_Collection = 210
-        TR_ChequeRecD_2ndAgainSupply = 211
-        TR_ChequeRecD_AgainSupply = 212
-        TR_ChequeRecD_Blocking = 213
-        TR_ChequeRecD_ConvertToCash = 214
-        TR_ChequeRecD_Redemption = 215
-        TR_ChequeRecD_Reserve = 216
-        TR_ChequeRecD_ReturnCheque = 217
-        TR_ChequeRecD_Transfer = 218
-        TR_ChequeRecD_WorkingInCollection = 219
+        TR_ChequePayD_EbtalCheque = ChequePay_Out_Bank_11
+        TR_ChequePayD_New = ChequePay_1
+        TR_ChequePayD_OkalatBankGarar = ChequePay_Pay_In_OtherBank_10
+        TR_ChequePayD_VosoolCheque = ChequePay_2
+        TR_ChequePayH = ChequePay_1
+        TR_ChequeRec_Collection = TR_ChequeRecH_1
+        TR_ChequeRecD_2ndAgainSupply = TR_ChequeRecH_14
+        TR_ChequeRecD_AgainSupply = TR_ChequeRecH_7
+        TR_ChequeRecD_Blocking = TR_ChequeRecH_9
+        TR_ChequeRecD_ConvertToCash = TR_ChequeRecH_8
+        TR_ChequeRecD_Redemption = TR_ChequeRecH_6
+        TR_ChequeRecD_Reserve = TR_ChequeRecH_13
+        TR_ChequeRecD_ReturnCheque = TR_ChequeRecH_3
+        TR_ChequeRecD_Transfer = TR_ChequeRecH_2
+        TR_ChequeRecD_WorkingInCollection = TR_ChequeRecH_12
         TR_CofferToCoffer = 220
-        TR_CofferToCoffer_ = 221
+        TR_CofferToCoffer_ = TR_CofferToCoffer_1
         TR_CofferToCoffer_Change = 222
         TR_DraftPayD = 223
-        TR_Fix_BankTransaction_FromBankToCoffer = 224
-        TR_Fix_BankTransaction_FromCofferToBank = 225
-        TR_Payment__Cat10_Receive = 226
-        TR_PaymentFromCash = 227
-        TR_PaymentSaft = 228
+        TR_Fix_BankTransaction_FromBankToCoffer = TR_BankTransaction_2
+        TR_Fix_BankTransaction_FromCofferToBank = TR_BankTransaction_1
+        TR_Payment__Cat10_Receive = TR_RecPayH_2
+        TR_PaymentFromCash = TR_Cash_2
+        TR_PaymentSaft = TR_SafteH_2
         TR_POSPayD = 229
-        TR_Receive__Cat10_Receive = 230
-        TR_ReceivingFromCash = 231
-        TR_ReceivingSaft = 232
+        TR_Receive__Cat10_Receive = TR_RecPayH_1
+        TR_ReceivingFromCash = TR_Cash_1
+        TR_ReceivingSaft = TR_SafteH_1
         TR_RecPayH = 233
-        TR_RecPayH_DPay = 234
-        TR_RecPayH_DRec = 235
-        TR_RecPayH_Neqd = 236
-        TR_RecPayH_Riz = 237
+        TR_RecPayH_DPay = TR_RecPayH_2
+        TR_RecPayH_DRec = TR_RecPayH_1
+        TR_RecPayH_Neqd = TR_RecPayH_1
+        TR_RecPayH_Riz = TR_RecPayH_2
         TR_RecPayHPayment = 238
         TR_SafteH_Daryaftani = 15
         TR_SafteH_Pardakhtani = 16
@@ -412,7 +412,7 @@ Public Module Enums
         ارزی_دریافت_پرداخت = 22
         انتقال_وجه_بین_بانکها = 25
         انتقال_وجه_بین_صندوق_ها = 26
-        حواله_های_انتقال_وجه_بین_حساهای_بانکی = 252
+        حواله_های_انتقال_وجه_بین_حساهای_بانکی = TR_BankToBank_1
         ریالی_دریافت_پرداخت = 21
         سند_برداشت_چک = 38
         سند_دریافت_حواله = 36
@@ -457,6 +457,7 @@ Public Module Enums
         AmalBank = 26
         BankTransactionType_Report_Limb_Deposit = 27
         BankTransactionType_Report_Limb_Withdrawal = 28
+        BN_Fix_AccountType1 = 9
         CofferForm = 4
         DarainDaryaftaniHayeOtherParts = 5
         Empty = 6
@@ -628,13 +629,13 @@ Public Module Enums
     Public Enum FrmNewEditModes
         Empty = -1
         EmptyMode = -1
-        FRM_UNDEFINED = -1
         None = -1
         NoneMode = -1
         NothingMode = -1
         Unknown = -1
         _New_ = 0
         NotSet = _New_
+        FRM_UNDEFINED = _New_
         Undefined = _New_
         ADD = 0
         Add_ = 0
@@ -769,7 +770,7 @@ Public Module Enums
         View_Only = 2
         ViewCurrentRecord = 2
         ViewData = 2
-        ViewEdit = 2
+        ViewEdit = 1
         ViewForEdit = 2
         ViewForm = 2
         ViewInfo = 2
@@ -919,24 +920,24 @@ Public Module Enums
     End Enum
 
     Public Enum GN_Fix_RecPayDType
-        BankToBank = 1
-        BankTransaction = 2
-        BankTransfer = 3
-        CashPay = 4
-        CashPayEndorsement = 5
-        CashPayIncrease = 6
-        CashPayReturn = 7
-        CashRec = 8
-        CashRecEndorsement = 9
-        CashRecReturn = 10
-        ChequePayDefrayment = 11
-        ChequePayReturn = 12
-        ChequePaySubmit = 13
-        ChequeRec = 14
-        ChequeRecDefrayment = 15
-        ChequeRecDiscount = 16
-        ChequeRecReturn = 17
-        CofferToCoffer = 18
+        BankToBank = 30
+        BankTransaction = 29
+        BankTransfer = 28
+        CashPay = 2
+        CashPayEndorsement = 22
+        CashPayIncrease = 24
+        CashPayReturn = 5
+        CashRec = 1
+        CashRecEndorsement = 3
+        CashRecReturn = 21
+        ChequePayDefrayment = 25
+        ChequePayReturn = 4
+        ChequePaySubmit = 20
+        ChequeRec = 6
+        ChequeRecDefrayment = 23
+        ChequeRecDiscount = 26
+        ChequeRecReturn = 27
+        CofferToCoffer = 31
     End Enum
 
     Public Enum GN_Fix_RecPayType
@@ -1108,7 +1109,7 @@ Public Module Enums
 
     Public Enum PayToBankAccountOrCoffer
         banking = 1
-        coffer = 2
+        coffer = 0
     End Enum
 
     Public Enum SL_Fix_PercentOrPrice
@@ -1206,7 +1207,7 @@ Public Module Enums
         ByDocNo = 2
         ByDocNoCondition = 2
         ByDocNumber = 2
-        ByFarsiDoc = 2
+        ByFarsiDoc = 1
         ByNumericId = 2
         Doc_Segment = 2
         DocNo = 2
@@ -1241,15 +1242,15 @@ Public Module Enums
     End Enum
 
     Public Enum TR_Fix_AffectedInBankType
-        BankRec_Pay_2_Bank = 101
-        BankRec_Pay_2_Bank_Checked = 102
-        BankSend_Payment_2_Bank = 103
-        BankSend_Payment_2_Bank_Checked = 104
-        BankCheq_Rec_4_Bank = 200
-        CashCheq_Pay_4_BankChecked = 201
-        InChequeAccVahedTransfeComplete = 202
-        OutChequeAccVahed_Complete_Transfer = 203
-        LoanPayChequeDraft = 204
+        BankRec_Pay_2_Bank = 200
+        BankRec_Pay_2_Bank_Checked = 202
+        BankSend_Payment_2_Bank = 101
+        BankSend_Payment_2_Bank_Checked = 100
+        BankCheq_Rec_4_Bank = 102
+        CashCheq_Pay_4_BankChecked = 203
+        InChequeAccVahedTransfeComplete = 103
+        OutChequeAccVahed_Complete_Transfer = 201
+        LoanPayChequeDraft = 104
     End Enum
 
     Public Enum TR_Fix_BankTransactionType
@@ -1422,7 +1423,7 @@ Public Module Enums
     End Enum
 
     Public Enum TR_Fix_ChequeType
-        None = 0
+        None = 1
         Cash = 1
         Check = 1
         Cheque_Recieved = 1
@@ -1433,96 +1434,96 @@ Public Module Enums
         Payable = 1
         Pecuniary = 1
         Physical = 1
+        Safteh = 1
+        Sefidameh = 1
         Collateral = 2
         GuaranteeCheque = 2
         Guaranty = 2
         GuarrantyCheque = 2
-        Safteh = 2
-        Sefidameh = 2
         Zemanati = 2
     End Enum
 
     Public Enum TR_Fix_RecPayDType
-        Back_Cheque = 23
-        bank_cwd = 2
-        bank_dpst = 3
-        BankMoveToBankPay = 4
-        BankMoveToBankReceive = 5
-        BankToBank = 6
+        Back_Cheque = 27
+        bank_cwd = 29
+        bank_dpst = 28
+        BankMoveToBankPay = 29
+        BankMoveToBankReceive = 28
+        BankToBank = 30
         BankToBank_Commission = 7
-        BARGHERARI_AZ_HESABE_BANK = 2
-        CashPay = 9
-        CashRec = 10
-        CashReceive = 11
-        Cheque = 12
-        Cheque_3 = 32
-        ChequeBackReceive = 14
-        ChequeCheckReceive = 15
-        ChequeCosignReceive = 16
-        ChequeGetPay = 17
-        ChequePay = 18
-        ChequePayD = 44
-        ChequeRec = 20
-        ChequeReceive = 21
-        ChequeRecFromPerson = 22
-        ChequeRev = 23
-        ChequeSafteCosignPay = 24
-        ChequeSafteReceive = 25
-        CofferToCoffer = 26
-        CofferToCoffer_MinusPayments = 26
-        CR = 22
-        CreateByTR_ChequePayD = 18
-        Pay_Cash = 9
-        PayToPerson = 31
-        Pos = 32
-        Receipt_Cash = 10
-        RecFromPerson = 34
-        SafteD = 35
-        SafteFromPerson = 36
-        SaftePay = 37
-        SaftePayGet = 38
-        SafteRec = 39
-        SafteReceive = 40
-        SafteReceiveGet = 41
-        SafteRev = 42
-        SafteRev_IN = 43
-        VisaCard_Send = 44
-        WAREZ_BE_HESABE_BANK = 3
+        BARGHERARI_AZ_HESABE_BANK = 29
+        CashPay = 22
+        CashRec = 3
+        CashReceive = 3
+        Cheque = 6
+        Cheque_3 = 23
+        ChequeBackReceive = 27
+        ChequeCheckReceive = 26
+        ChequeCosignReceive = 25
+        ChequeGetPay = 4
+        ChequePay = 20
+        ChequePayD = 25
+        ChequeRec = 1
+        ChequeReceive = 1
+        ChequeRecFromPerson = 26
+        ChequeRev = 27
+        ChequeSafteCosignPay = 23
+        ChequeSafteReceive = 6
+        CofferToCoffer = 31
+        CofferToCoffer_MinusPayments = 31
+        CR = 26
+        CreateByTR_ChequePayD = 20
+        Pay_Cash = 22
+        PayToPerson = 4
+        Pos = 23
+        Receipt_Cash = 3
+        RecFromPerson = 6
+        SafteD = 24
+        SafteFromPerson = 5
+        SaftePay = 21
+        SaftePayGet = 5
+        SafteRec = 21
+        SafteReceive = 2
+        SafteReceiveGet = 24
+        SafteRev = 2
+        SafteRev_IN = 24
+        VisaCard_Send = 25
+        WAREZ_BE_HESABE_BANK = 28
     End Enum
 
     Public Enum TR_Fix_RecPayHType
-        Bank_ToCoffer = 1
-        Bank_ToPerson = 2
-        Bank_Transfer = 3
-        BankAccount_To_Coffer = 4
-        BankPayment = 5
-        BARGHERARI_AZ_HESABE_BANK_BE_MHOLE_DARIAFTE_WOJOH = 1
-        Coffer_To_BankAccount = 7
-        Coffer_To_Coffer = 8
-        Coffer_To_Others = 9
-        Coffer_ToCoffer = 10
-        Coffer_ToPerson = 11
-        CofferToCoffer_MinusPayments = 10
-        Daryaft = 11
-        ExchangeSameBankAccount = 14
+        Bank_ToCoffer = 22
+        Bank_ToPerson = 21
+        Bank_Transfer = 24
+        BankAccount_To_Coffer = 22
+        BankPayment = 24
+        BARGHERARI_AZ_HESABE_BANK_BE_MHOLE_DARIAFTE_WOJOH = 22
+        Coffer_To_BankAccount = 21
+        Coffer_To_Coffer = 23
+        Coffer_To_Others = 20
+        Coffer_ToCoffer = 23
+        Coffer_ToPerson = 1
+        CofferToCoffer_MinusPayments = 23
+        Daryaft = 1
+        ExchangeSameBankAccount = 24
         Fix_Const_RecPayHType_EstankBarg = 15
         Fix_Const_RecPayHType_Kala = 16
         Fix_Const_RecPayHType_Mosaferat = 17
         Fix_Const_RecPayHType_Vaam_Daryafti = 18
         Fix_Const_RecPayHType_Vam_Pardakhti = 19
-        Fix_Const_RecPayHType_Vosool_EstankKhede = 20
-        Others_To_Coffer = 21
-        Pardakht = 30
-        Pardakht_CashDesk = 30
-        Pay = 30
-        Payments = 25
-        PayNotice = 26
-        Receipt = 11
-        Receive = 11
-        RecPay_Type_ExpenditureNotification = 29
-        Riz_ToBank = 30
-        VARIZE_WOJOHE_AZ_MHOLE_PARDAKHT_BE_HESABE_BANK = 2
-        WarrantTransfer = 32
+        Fix_Const_RecPayHType_Vosool_EstankKhede = 25
+        Others_To_Coffer = 1
+        Pardakht = 20
+        Pardakht_CashDesk = 20
+        Pay = 20
+        Payments = 20
+        PayNotice = 20
+        Receipt = 1
+        Receive = 1
+        RecPay_Type_ExpenditureNotification = 20
+        Riz_ToBank = 20
+        VARIZE_WOJOHE_AZ_MHOLE_PARDAKHT_BE_HESABE_BANK = 21
+        WarrantTransfer = 21
     End Enum
 
     Public Enum TR_Fix_RecPayType
@@ -1556,10 +1557,10 @@ Public Module Enums
         Issue = 4
         MOSTAGHIM = 5
         MOSTAGHIM2 = 6
-        Neqd = 7
+        Neqd = Receive
         Rec_Pay = 8
         Recpay = 9
-        Riz = 10
+        Riz = pay
         Write = 11
     End Enum
 
@@ -2096,8 +2097,8 @@ Public Module Enums
     End Enum
 
     Public Enum WH_Fix_OutputDocHType
-        WH_InputDocH_VirtaulOutputDocH = 2
-        Sell = 13
+        WH_InputDocH_VirtaulOutputDocH = 12
+        Sell = 12
     End Enum
 
     ''' <summary>The RowID of a receipt/payment type (TR_Fix_RecPayType.RowID).</summary>
