@@ -587,11 +587,12 @@ Public Class PurchaseJobTests
     End Function
 
     <Fact>
-    Public Sub Menu203101109_Invoice_TakesAnOrderToBuy_LinesIncreaseAndDiscount_PostsItsDocument()
+    Public Sub Menu203101109_Invoice_TakesAnOrderToBuy_LinesIncreaseDecreaseAndDiscount_PostsItsDocument()
         Dim otb = PurchaseFixture.Made("PR_OrderToBuyH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyH(tr, cn).Insert_(Db.Vendor, 904, "1404/04/01", "", "", uid))
         PurchaseFixture.Made("PR_OrderToBuyD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyD(tr, cn).Insert_(otb, Db.Pen, -1, Db.Piece, -1, 6, 2500, "", uid))
         Using dlg As New Dialogs(Main)
             Dim freight = TypeWithAccounts(dlg, 203100102, "PR_InvoiceIncreaseType", "Freight in", New Dictionary(Of Long, String) From {{15, "Freight"}, {20, "Freight"}})
+            Dim damage = TypeWithAccounts(dlg, 203100103, "PR_InvoiceDecreaseType", "Damaged", New Dictionary(Of Long, String) From {{16, "Deductions"}, {21, "Deductions"}})
             Dim frm = OpenMenu(Of PR_FrmNewInvoiceH)(203101109)
             PickVendorAndSupplier(dlg, frm)
             frm.ucFDate.Value = "1404/04/10"
@@ -618,7 +619,7 @@ Public Class PurchaseJobTests
                                                 Click(line.btnSaveAndClose)
                                             End Sub)
             Click(frm.btnAdd)
-            ' Freight of 1,000 and a discount of 5% on the goods.
+            ' Freight of 1,000, a deduction of 500 for damage and a discount of 5% on the goods.
             Fill(Of PR_FrmNewInvoiceIncrease)(dlg, Sub(inc)
                                                        inc.ucfPR_InvoiceIncreaseType.ID = freight
                                                        inc.optTot.Checked = True
@@ -626,6 +627,13 @@ Public Class PurchaseJobTests
                                                        Click(inc.btnSaveHeader)
                                                    End Sub)
             Click(frm.btnSumInvoiceIncrease)
+            Fill(Of PR_FrmNewInvoiceDecrease)(dlg, Sub(dec)
+                                                       dec.ucfPR_InvoiceDecreaseType.ID = damage
+                                                       dec.optTot.Checked = True
+                                                       dec.ucmDecreaseTot.Value = 500
+                                                       Click(dec.btnSaveHeader)
+                                                   End Sub)
+            Click(frm.btnSumInvoiceDecrease)
             Percent(dlg, frm.btnDiscount, "5")
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
@@ -633,24 +641,25 @@ Public Class PurchaseJobTests
             Assert.Equal(20000D, Money(frm.txtSumItemTot))
             Assert.Equal(450D, Money(frm.txtSumTaxItemTot))
             Assert.Equal(1000D, Money(frm.txtSumInvoiceIncreaseTot))
+            Assert.Equal(500D, Money(frm.txtSumInvoiceDecreaseTot))
             Assert.Equal(1000D, Money(frm.txtDiscountTot))
-            Assert.Equal(20450D, Money(frm.txtPayableTot))
-            ' The posting: purchases, tax and freight to the debit, the discount and the vendor to the credit.
-            Assert.Equal({"Purchases 20000 0", "Tax 450 0", "Freight 1000 0", "Discounts 0 1000", "Payables 0 20450"}, Posted(30, inv))
+            Assert.Equal(19950D, Money(frm.txtPayableTot))
+            ' The posting: purchases, tax and freight to the debit, the discount, the deduction and the vendor to the credit.
+            Assert.Equal({"Purchases 20000 0", "Tax 450 0", "Freight 1000 0", "Discounts 0 1000", "Deductions 0 500", "Payables 0 19950"}, Posted(30, inv))
 
             ' Deleting the papers' line posts the invoice again: 15,000 of pens, 5% discount 750.
             SelectRow(frm.GridEX1, "CM_Good_ID_N", "Paper")
             Click(frm.btnDelete)
             AssertNoErrors()
             Assert.Equal(15000D, Money(frm.txtSumItemTot))
-            Assert.Equal({"Purchases 15000 0", "Freight 1000 0", "Discounts 0 750", "Payables 0 15250"}, Posted(30, inv))
+            Assert.Equal({"Purchases 15000 0", "Freight 1000 0", "Discounts 0 750", "Deductions 0 500", "Payables 0 14750"}, Posted(30, inv))
             frm.Close()
 
             ' The invoice list shows it; deleting it there takes its posting with it.
             dlg.Shown.Clear()
             Dim list = OpenMenu(Of PR_FrmSelectInvoiceH)(203101110)
             SelectRow(list.GridEX1, "RowID", inv)
-            Assert.Equal(15250D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            Assert.Equal(14750D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
             list.UcGridToolBar1.btnDelete.RaiseClick()
             Application.DoEvents()
             AssertNoErrors()
