@@ -1093,7 +1093,6 @@ Public Module Enums
     End Enum
 
     Public Enum PR_Fix_PercentOrPrice
-        RowName = 0
         Percent = 1
         درصد = 1
         Amount = 2

@@ -495,9 +495,11 @@ Public Class PurchaseJobTests
     End Sub
 
     <Fact>
-    Public Sub Menu203101105_PreInvoice_TakesAPurchaseOrder_PricesDiscountsAndTaxesItsLines()
+    Public Sub Menu203101105_PreInvoice_TakesAPurchaseOrder_PricesDiscountsAndTaxesItsLines_WithIncreaseAndDecrease()
         Dim order = MadeOrder(902, 10)
         Using dlg As New Dialogs(Main)
+            Dim freight = TypeWithAccounts(dlg, 203100102, "PR_InvoiceIncreaseType", "Quoted freight", New Dictionary(Of Long, String) From {{15, "Freight"}, {20, "Freight"}})
+            Dim damage = TypeWithAccounts(dlg, 203100103, "PR_InvoiceDecreaseType", "Quoted rebate", New Dictionary(Of Long, String) From {{16, "Deductions"}, {21, "Deductions"}})
             Dim frm = OpenMenu(Of PR_FrmNewBeforeInvoiceH)(203101105)
             PickVendorAndSupplier(dlg, frm)
             frm.ucFDate.Value = "1404/03/01"
@@ -539,12 +541,32 @@ Public Class PurchaseJobTests
             Assert.Equal(3600D, Money(frm.txtTaxTot))
             Assert.Equal(2000D, Money(frm.txtDiscountTot))
             Assert.Equal(40000D - 3000D + 3600D - 2000D, Money(frm.txtPayableTot))
-            Assert.Equal(38600D, CDec(F.Scalar("SELECT PayableTot FROM PR_BeforeInvoiceH WHERE RowID = " & pre)))
+            ' Freight of 1,000 quoted on top, a rebate of 400 off.
+            Fill(Of PR_FrmNewBeforeInvoiceIncrease)(dlg, Sub(inc)
+                                                             inc.ucfPR_InvoiceIncreaseType.ID = freight
+                                                             inc.optTot.Checked = True
+                                                             inc.ucmIncreaseTot.Value = 1000
+                                                             Click(inc.btnSaveHeader)
+                                                         End Sub)
+            Click(frm.btnSumInvoiceIncrease)
+            Fill(Of PR_FrmNewBeforeInvoiceDecrease)(dlg, Sub(dec)
+                                                             dec.ucfPR_InvoiceDecreaseType.ID = damage
+                                                             dec.optTot.Checked = True
+                                                             dec.ucmDecreaseTot.Value = 400
+                                                             Click(dec.btnSaveHeader)
+                                                         End Sub)
+            Click(frm.btnSumInvoiceDecrease)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(1000D, Money(frm.txtSumInvoiceIncreaseTot))
+            Assert.Equal(400D, Money(frm.txtSumInvoiceDecreaseTot))
+            Assert.Equal(38600D + 1000D - 400D, Money(frm.txtPayableTot))
+            Assert.Equal(39200D, CDec(F.Scalar("SELECT PayableTot FROM PR_BeforeInvoiceH WHERE RowID = " & pre)))
             frm.Close()
 
             Dim list = OpenMenu(Of PR_FrmSelectBeforeInvoiceH)(203101106)
             SelectRow(list.GridEX1, "RowID", pre)
-            Assert.Equal(38600D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            Assert.Equal(39200D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
             list.Close()
         End Using
     End Sub
@@ -670,8 +692,10 @@ Public Class PurchaseJobTests
     End Sub
 
     <Fact>
-    Public Sub Menu203101111_Return_TakesAnInvoicesLines_PostsItsDocument()
+    Public Sub Menu203101111_Return_TakesAnInvoicesLines_IncreaseAndDecrease_PostsItsDocument()
         Using dlg As New Dialogs(Main)
+            Dim freight = TypeWithAccounts(dlg, 203100102, "PR_InvoiceIncreaseType", "Return freight", New Dictionary(Of Long, String) From {{15, "Freight"}, {20, "Freight"}})
+            Dim damage = TypeWithAccounts(dlg, 203100103, "PR_InvoiceDecreaseType", "Return damage", New Dictionary(Of Long, String) From {{16, "Deductions"}, {21, "Deductions"}})
             Dim inv = PurchaseFixture.Made("PR_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceH(tr, cn).Insert_(Db.InvoicePattern, Db.Vendor, Db.Supplier, 905, "1404/05/01", "", "", uid))
             PurchaseFixture.Made("PR_InvoiceD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceD(tr, cn).Insert_(inv, Db.Pen, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, 4, 2500, "", uid))
 
@@ -688,14 +712,34 @@ Public Class PurchaseJobTests
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
             Assert.Equal(1, frm.GridEX1.RowCount)
-            Assert.Equal(10000D, Money(frm.txtPayableTot))
-            ' The vendor owes the returned goods: his receivable to the debit, the returns to the credit.
-            Assert.Equal({"Receivables 10000 0", "Returns 0 10000"}, Posted(31, ret).OrderBy(Function(a) a).ToArray())
+            ' The vendor bears freight of 300 on the return; a deduction of 200 for damage is his.
+            Fill(Of PR_FrmNewInvoiceReturnIncrease)(dlg, Sub(inc)
+                                                             inc.ucfPR_InvoiceIncreaseType.ID = freight
+                                                             inc.optTot.Checked = True
+                                                             inc.ucmIncreaseTot.Value = 300
+                                                             Click(inc.btnSaveHeader)
+                                                         End Sub)
+            Click(frm.btnSumInvoiceIncrease)
+            Fill(Of PR_FrmNewInvoiceReturnDecrease)(dlg, Sub(dec)
+                                                             dec.ucfPR_InvoiceDecreaseType.ID = damage
+                                                             dec.optTot.Checked = True
+                                                             dec.ucmDecreaseTot.Value = 200
+                                                             Click(dec.btnSaveHeader)
+                                                         End Sub)
+            Click(frm.btnSumInvoiceDecrease)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(300D, Money(frm.txtSumInvoiceIncreaseTot))
+            Assert.Equal(200D, Money(frm.txtSumInvoiceDecreaseTot))
+            Assert.Equal(10100D, Money(frm.txtPayableTot))
+            ' The vendor owes the returned goods and the freight less the deduction: his receivable and the
+            ' deduction to the debit, the returns and the freight to the credit.
+            Assert.Equal({"Deductions 200 0", "Freight 0 300", "Receivables 10100 0", "Returns 0 10000"}, Posted(31, ret).OrderBy(Function(a) a).ToArray())
             frm.Close()
 
             Dim list = OpenMenu(Of PR_FrmSelectInvoiceReturnH)(203101112)
             SelectRow(list.GridEX1, "RowID", ret)
-            Assert.Equal(10000D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            Assert.Equal(10100D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
             list.Close()
         End Using
     End Sub

@@ -221,7 +221,7 @@ Public Class PR_BeforeInvoiceDecrease
 
             SqlBody_ &= "SELECT A.*" & vbCrLf
             SqlBody_ &= ",IDT." & PR_InvoiceDecreaseType.RowName & " AS " & PR_InvoiceDecreaseType_ID & "_N" & vbCrLf
-            SqlBody_ &= ",FPOP." & PR_Fix_PercentOrPrice.RowName & " AS " & PR_Fix_PercentOrPrice_ID & "_N" & vbCrLf
+            SqlBody_ &= ",FPOP.RowName AS " & PR_Fix_PercentOrPrice_ID & "_N" & vbCrLf
             SqlBody_ &= "FROM PR_BeforeInvoiceDecrease A " & vbCrLf
             SqlBody_ &= "INNER JOIN PR_InvoiceDecreaseType IDT ON A.PR_InvoiceDecreaseType_ID = IDT.RowID" & vbCrLf
             SqlBody_ &= "INNER JOIN PR_Fix_PercentOrPrice FPOP ON A.PR_Fix_PercentOrPrice_ID = FPOP.RowID" & vbCrLf
