@@ -692,7 +692,7 @@ Public Class PurchaseJobTests
     End Sub
 
     <Fact>
-    Public Sub Menu203101111_Return_TakesAnInvoicesLines_IncreaseAndDecrease_PostsItsDocument()
+    Public Sub Menu203101111_Return_TakesAnInvoicesLinesAndATypedLine_IncreaseAndDecrease_PostsItsDocument()
         Using dlg As New Dialogs(Main)
             Dim freight = TypeWithAccounts(dlg, 203100102, "PR_InvoiceIncreaseType", "Return freight", New Dictionary(Of Long, String) From {{15, "Freight"}, {20, "Freight"}})
             Dim damage = TypeWithAccounts(dlg, 203100103, "PR_InvoiceDecreaseType", "Return damage", New Dictionary(Of Long, String) From {{16, "Deductions"}, {21, "Deductions"}})
@@ -712,6 +712,9 @@ Public Class PurchaseJobTests
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
             Assert.Equal(1, frm.GridEX1.RowCount)
+            ' Two papers at 500 are typed in beside the invoice's pens.
+            AddLine(Of PR_FrmNewInvoiceReturnD)(dlg, frm.btnAdd, "5002", "2", 500)
+            Assert.Equal({"Paper", "Pen"}, Column(frm.GridEX1, "CM_Good_ID_N").OrderBy(Function(n) n).ToArray())
             ' The vendor bears freight of 300 on the return; a deduction of 200 for damage is his.
             Fill(Of PR_FrmNewInvoiceReturnIncrease)(dlg, Sub(inc)
                                                              inc.ucfPR_InvoiceIncreaseType.ID = freight
@@ -731,15 +734,16 @@ Public Class PurchaseJobTests
             AssertNoErrors()
             Assert.Equal(300D, Money(frm.txtSumInvoiceIncreaseTot))
             Assert.Equal(200D, Money(frm.txtSumInvoiceDecreaseTot))
-            Assert.Equal(10100D, Money(frm.txtPayableTot))
+            Assert.Equal(11000D, Money(frm.txtSumItemTot))
+            Assert.Equal(11100D, Money(frm.txtPayableTot))
             ' The vendor owes the returned goods and the freight less the deduction: his receivable and the
             ' deduction to the debit, the returns and the freight to the credit.
-            Assert.Equal({"Deductions 200 0", "Freight 0 300", "Receivables 10100 0", "Returns 0 10000"}, Posted(31, ret).OrderBy(Function(a) a).ToArray())
+            Assert.Equal({"Deductions 200 0", "Freight 0 300", "Receivables 11100 0", "Returns 0 11000"}, Posted(31, ret).OrderBy(Function(a) a).ToArray())
             frm.Close()
 
             Dim list = OpenMenu(Of PR_FrmSelectInvoiceReturnH)(203101112)
             SelectRow(list.GridEX1, "RowID", ret)
-            Assert.Equal(10100D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            Assert.Equal(11100D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
             list.Close()
         End Using
     End Sub
