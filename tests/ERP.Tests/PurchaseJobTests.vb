@@ -12,7 +12,7 @@ Imports F = ERP.Tests.DatabaseFixture
 Public Class PurchaseFixture
     Inherits MainWindowFixture
 
-    Public ReadOnly Warehouse, Clerk, Unit, Piece, Pen, Paper, Vendor, Supplier As Long
+    Public ReadOnly Warehouse, Clerk, Unit, Piece, Pen, Paper, Vendor, Supplier, InvoicePattern, ReturnPattern As Long
     ''' <summary>Last-level accounts (made on the accounting module's screens, here through the layer) by name.</summary>
     Public ReadOnly Account As New Dictionary(Of String, Long)
 
@@ -39,6 +39,16 @@ Public Class PurchaseFixture
                           Dim o As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn)
                           Assert.True(o.Update_(o.Get_RowID(4, vendorPerson), Account("Payables")))
                           Assert.True(o.Update_(o.Get_RowID(3, vendorPerson), Account("Receivables")))
+                      End Sub)
+        ' An invoice pattern and a return pattern with their accounts, as their screens (203100106, 107) give them.
+        InvoicePattern = Made("PR_AccDocPatternType_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceH(tr, cn).Insert_("Stationery", "", uid))
+        ReturnPattern = Made("PR_AccDocPatternType_InvoiceReturnH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceReturnH(tr, cn).Insert_("Stationery returns", "", uid))
+        InTransaction(Sub(tr, cn)
+                          Dim o As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn)
+                          For Each t In {12, 13, 14, 17, 18, 19}
+                              Dim name = {"Purchases", "Tax", "Discounts", "Returns", "Tax", "Discounts"}(Array.IndexOf({12, 13, 14, 17, 18, 19}, t))
+                              Assert.True(o.Insert_(If(t < 17, InvoicePattern, ReturnPattern), CType(t, Enums.AC_Fix_AutoDocAccountType), Account(name)))
+                          Next
                       End Sub)
     End Sub
 
@@ -417,6 +427,25 @@ Public Class PurchaseJobTests
             Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_RequestForPurchaseD WHERE NotAccepted = 1 AND CM_Good_ID = " & Db.Paper & " AND PR_RequestForPurchaseH_ID = " & CLng(header(0)))))
             Assert.Equal(0, accept.GridEX1.RowCount)
             accept.Close()
+
+            ' A request whose lines were decided is not deleted; one not yet looked at is.
+            Dim fresh = MadeDocument(0, 990, "1404/01/15", 1, 1)
+            list = OpenMenu(Of PR_FrmSelectRequestForPurchaseH)(203101101)
+            Assert.Equal(2, dlg.Shown.Where(Function(m) m = "توجه: تعداد 1 رکورد بروزرسانی گردید ").Count())
+            dlg.Shown.Clear()
+            SelectRow(list.GridEX1, "RowID", CLng(header(0)))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.StartsWith("خطا: برخی از اقلام این درخواست توسط واحد تدارکات بررسی شده", Assert.Single(dlg.Shown))
+            dlg.Shown.Clear()
+            SelectRow(list.GridEX1, "RowID", fresh)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_RequestForPurchaseH WHERE RowID = " & fresh)))
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_RequestForPurchaseH WHERE RowID = " & CLng(header(0)))))
+            Assert.DoesNotContain(fresh.ToString(), Column(list.GridEX1, "RowID"))
+            list.Close()
         End Using
     End Sub
 
@@ -466,9 +495,11 @@ Public Class PurchaseJobTests
     End Sub
 
     <Fact>
-    Public Sub Menu203101105_PreInvoice_TakesAPurchaseOrder_PricesDiscountsAndTaxesItsLines()
+    Public Sub Menu203101105_PreInvoice_TakesAPurchaseOrder_PricesDiscountsAndTaxesItsLines_WithIncreaseAndDecrease()
         Dim order = MadeOrder(902, 10)
         Using dlg As New Dialogs(Main)
+            Dim freight = TypeWithAccounts(dlg, 203100102, "PR_InvoiceIncreaseType", "Quoted freight", New Dictionary(Of Long, String) From {{15, "Freight"}, {20, "Freight"}})
+            Dim damage = TypeWithAccounts(dlg, 203100103, "PR_InvoiceDecreaseType", "Quoted rebate", New Dictionary(Of Long, String) From {{16, "Deductions"}, {21, "Deductions"}})
             Dim frm = OpenMenu(Of PR_FrmNewBeforeInvoiceH)(203101105)
             PickVendorAndSupplier(dlg, frm)
             frm.ucFDate.Value = "1404/03/01"
@@ -510,12 +541,32 @@ Public Class PurchaseJobTests
             Assert.Equal(3600D, Money(frm.txtTaxTot))
             Assert.Equal(2000D, Money(frm.txtDiscountTot))
             Assert.Equal(40000D - 3000D + 3600D - 2000D, Money(frm.txtPayableTot))
-            Assert.Equal(38600D, CDec(F.Scalar("SELECT PayableTot FROM PR_BeforeInvoiceH WHERE RowID = " & pre)))
+            ' Freight of 1,000 quoted on top, a rebate of 400 off.
+            Fill(Of PR_FrmNewBeforeInvoiceIncrease)(dlg, Sub(inc)
+                                                             inc.ucfPR_InvoiceIncreaseType.ID = freight
+                                                             inc.optTot.Checked = True
+                                                             inc.ucmIncreaseTot.Value = 1000
+                                                             Click(inc.btnSaveHeader)
+                                                         End Sub)
+            Click(frm.btnSumInvoiceIncrease)
+            Fill(Of PR_FrmNewBeforeInvoiceDecrease)(dlg, Sub(dec)
+                                                             dec.ucfPR_InvoiceDecreaseType.ID = damage
+                                                             dec.optTot.Checked = True
+                                                             dec.ucmDecreaseTot.Value = 400
+                                                             Click(dec.btnSaveHeader)
+                                                         End Sub)
+            Click(frm.btnSumInvoiceDecrease)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(1000D, Money(frm.txtSumInvoiceIncreaseTot))
+            Assert.Equal(400D, Money(frm.txtSumInvoiceDecreaseTot))
+            Assert.Equal(38600D + 1000D - 400D, Money(frm.txtPayableTot))
+            Assert.Equal(39200D, CDec(F.Scalar("SELECT PayableTot FROM PR_BeforeInvoiceH WHERE RowID = " & pre)))
             frm.Close()
 
             Dim list = OpenMenu(Of PR_FrmSelectBeforeInvoiceH)(203101106)
             SelectRow(list.GridEX1, "RowID", pre)
-            Assert.Equal(38600D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            Assert.Equal(39200D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
             list.Close()
         End Using
     End Sub
@@ -550,13 +601,6 @@ Public Class PurchaseJobTests
         End Using
     End Sub
 
-    ''' <summary>The invoice pattern of the posting types 12-14 (purchases, tax, discounts) through 203100106, made once.</summary>
-    Private Function Pattern(ByVal Dlg As Dialogs) As Long
-        Dim id = F.Scalar("SELECT MAX(RowID) FROM PR_AccDocPatternType_InvoiceH WHERE RowName = N'Stationery'")
-        If Not IsDBNull(id) Then Return CLng(id)
-        Return TypeWithAccounts(Dlg, 203100106, "PR_AccDocPatternType_InvoiceH", "Stationery", New Dictionary(Of Long, String) From {{12, "Purchases"}, {13, "Tax"}, {14, "Discounts"}})
-    End Function
-
     ''' <summary>The articles that a document's posting (AC_Fix_AutoDoc Kind) wrote: account name, debit, credit.</summary>
     Private Function Posted(ByVal Kind As Integer, ByVal ID As Long) As String()
         Dim names = Db.Account.ToDictionary(Function(kv) kv.Value, Function(kv) kv.Key)
@@ -565,19 +609,19 @@ Public Class PurchaseJobTests
     End Function
 
     <Fact>
-    Public Sub Menu203101109_Invoice_TakesAnOrderToBuy_LinesIncreaseAndDiscount_PostsItsDocument()
+    Public Sub Menu203101109_Invoice_TakesAnOrderToBuy_LinesIncreaseDecreaseAndDiscount_PostsItsDocument()
         Dim otb = PurchaseFixture.Made("PR_OrderToBuyH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyH(tr, cn).Insert_(Db.Vendor, 904, "1404/04/01", "", "", uid))
         PurchaseFixture.Made("PR_OrderToBuyD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyD(tr, cn).Insert_(otb, Db.Pen, -1, Db.Piece, -1, 6, 2500, "", uid))
         Using dlg As New Dialogs(Main)
-            Dim pat = Pattern(dlg)
             Dim freight = TypeWithAccounts(dlg, 203100102, "PR_InvoiceIncreaseType", "Freight in", New Dictionary(Of Long, String) From {{15, "Freight"}, {20, "Freight"}})
+            Dim damage = TypeWithAccounts(dlg, 203100103, "PR_InvoiceDecreaseType", "Damaged", New Dictionary(Of Long, String) From {{16, "Deductions"}, {21, "Deductions"}})
             Dim frm = OpenMenu(Of PR_FrmNewInvoiceH)(203101109)
             PickVendorAndSupplier(dlg, frm)
             frm.ucFDate.Value = "1404/04/10"
             Click(frm.btnSaveHeader)
             Assert.Equal({"خطا: نوع فاکتور را انتخاب کنید"}, dlg.Shown)
             dlg.Shown.Clear()
-            frm.ucfPR_AccDocPatternType_InvoiceH.ID = pat
+            frm.ucfPR_AccDocPatternType_InvoiceH.ID = Db.InvoicePattern
             Click(frm.btnSaveHeader)
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
@@ -597,7 +641,7 @@ Public Class PurchaseJobTests
                                                 Click(line.btnSaveAndClose)
                                             End Sub)
             Click(frm.btnAdd)
-            ' Freight of 1,000 and a discount of 5% on the goods.
+            ' Freight of 1,000, a deduction of 500 for damage and a discount of 5% on the goods.
             Fill(Of PR_FrmNewInvoiceIncrease)(dlg, Sub(inc)
                                                        inc.ucfPR_InvoiceIncreaseType.ID = freight
                                                        inc.optTot.Checked = True
@@ -605,6 +649,13 @@ Public Class PurchaseJobTests
                                                        Click(inc.btnSaveHeader)
                                                    End Sub)
             Click(frm.btnSumInvoiceIncrease)
+            Fill(Of PR_FrmNewInvoiceDecrease)(dlg, Sub(dec)
+                                                       dec.ucfPR_InvoiceDecreaseType.ID = damage
+                                                       dec.optTot.Checked = True
+                                                       dec.ucmDecreaseTot.Value = 500
+                                                       Click(dec.btnSaveHeader)
+                                                   End Sub)
+            Click(frm.btnSumInvoiceDecrease)
             Percent(dlg, frm.btnDiscount, "5")
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
@@ -612,31 +663,46 @@ Public Class PurchaseJobTests
             Assert.Equal(20000D, Money(frm.txtSumItemTot))
             Assert.Equal(450D, Money(frm.txtSumTaxItemTot))
             Assert.Equal(1000D, Money(frm.txtSumInvoiceIncreaseTot))
+            Assert.Equal(500D, Money(frm.txtSumInvoiceDecreaseTot))
             Assert.Equal(1000D, Money(frm.txtDiscountTot))
-            Assert.Equal(20450D, Money(frm.txtPayableTot))
-            ' The posting: purchases, tax and freight to the debit, the discount and the vendor to the credit.
-            Assert.Equal({"Purchases 20000 0", "Tax 450 0", "Freight 1000 0", "Discounts 0 1000", "Payables 0 20450"}, Posted(30, inv))
+            Assert.Equal(19950D, Money(frm.txtPayableTot))
+            ' The posting: purchases, tax and freight to the debit, the discount, the deduction and the vendor to the credit.
+            Assert.Equal({"Purchases 20000 0", "Tax 450 0", "Freight 1000 0", "Discounts 0 1000", "Deductions 0 500", "Payables 0 19950"}, Posted(30, inv))
+
+            ' Deleting the papers' line posts the invoice again: 15,000 of pens, 5% discount 750.
+            SelectRow(frm.GridEX1, "CM_Good_ID_N", "Paper")
+            Click(frm.btnDelete)
+            AssertNoErrors()
+            Assert.Equal(15000D, Money(frm.txtSumItemTot))
+            Assert.Equal({"Purchases 15000 0", "Freight 1000 0", "Discounts 0 750", "Deductions 0 500", "Payables 0 14750"}, Posted(30, inv))
             frm.Close()
 
+            ' The invoice list shows it; deleting it there takes its posting with it.
+            dlg.Shown.Clear()
             Dim list = OpenMenu(Of PR_FrmSelectInvoiceH)(203101110)
             SelectRow(list.GridEX1, "RowID", inv)
-            Assert.Equal(20450D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            Assert.Equal(14750D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.True(0L = CLng(F.Scalar("SELECT COUNT(*) FROM PR_InvoiceH WHERE RowID = " & inv)), String.Join(vbLf, dlg.Shown))
+            Assert.Empty(Posted(30, inv))
             list.Close()
         End Using
     End Sub
 
     <Fact>
-    Public Sub Menu203101111_Return_TakesAnInvoicesLines_PostsItsDocument()
+    Public Sub Menu203101111_Return_TakesAnInvoicesLinesAndATypedLine_IncreaseAndDecrease_PostsItsDocument()
         Using dlg As New Dialogs(Main)
-            Dim pat = Pattern(dlg)
-            Dim retPat = TypeWithAccounts(dlg, 203100107, "PR_AccDocPatternType_InvoiceReturnH", "Stationery returns", New Dictionary(Of Long, String) From {{17, "Returns"}, {18, "Tax"}, {19, "Discounts"}})
-            Dim inv = PurchaseFixture.Made("PR_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceH(tr, cn).Insert_(pat, Db.Vendor, Db.Supplier, 905, "1404/05/01", "", "", uid))
+            Dim freight = TypeWithAccounts(dlg, 203100102, "PR_InvoiceIncreaseType", "Return freight", New Dictionary(Of Long, String) From {{15, "Freight"}, {20, "Freight"}})
+            Dim damage = TypeWithAccounts(dlg, 203100103, "PR_InvoiceDecreaseType", "Return damage", New Dictionary(Of Long, String) From {{16, "Deductions"}, {21, "Deductions"}})
+            Dim inv = PurchaseFixture.Made("PR_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceH(tr, cn).Insert_(Db.InvoicePattern, Db.Vendor, Db.Supplier, 905, "1404/05/01", "", "", uid))
             PurchaseFixture.Made("PR_InvoiceD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceD(tr, cn).Insert_(inv, Db.Pen, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, 4, 2500, "", uid))
 
             Dim frm = OpenMenu(Of PR_FrmNewInvoiceReturnH)(203101111)
             PickVendorAndSupplier(dlg, frm)
             frm.ucFDate.Value = "1404/05/20"
-            frm.ucfPR_AccDocPatternType_InvoiceReturnH.ID = retPat
+            frm.ucfPR_AccDocPatternType_InvoiceReturnH.ID = Db.ReturnPattern
             Click(frm.btnSaveHeader)
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
@@ -646,14 +712,38 @@ Public Class PurchaseJobTests
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
             Assert.Equal(1, frm.GridEX1.RowCount)
-            Assert.Equal(10000D, Money(frm.txtPayableTot))
-            ' The vendor owes the returned goods: his receivable to the debit, the returns to the credit.
-            Assert.Equal({"Receivables 10000 0", "Returns 0 10000"}, Posted(31, ret).OrderBy(Function(a) a).ToArray())
+            ' Two papers at 500 are typed in beside the invoice's pens.
+            AddLine(Of PR_FrmNewInvoiceReturnD)(dlg, frm.btnAdd, "5002", "2", 500)
+            Assert.Equal({"Paper", "Pen"}, Column(frm.GridEX1, "CM_Good_ID_N").OrderBy(Function(n) n).ToArray())
+            ' The vendor bears freight of 300 on the return; a deduction of 200 for damage is his.
+            Fill(Of PR_FrmNewInvoiceReturnIncrease)(dlg, Sub(inc)
+                                                             inc.ucfPR_InvoiceIncreaseType.ID = freight
+                                                             inc.optTot.Checked = True
+                                                             inc.ucmIncreaseTot.Value = 300
+                                                             Click(inc.btnSaveHeader)
+                                                         End Sub)
+            Click(frm.btnSumInvoiceIncrease)
+            Fill(Of PR_FrmNewInvoiceReturnDecrease)(dlg, Sub(dec)
+                                                             dec.ucfPR_InvoiceDecreaseType.ID = damage
+                                                             dec.optTot.Checked = True
+                                                             dec.ucmDecreaseTot.Value = 200
+                                                             Click(dec.btnSaveHeader)
+                                                         End Sub)
+            Click(frm.btnSumInvoiceDecrease)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(300D, Money(frm.txtSumInvoiceIncreaseTot))
+            Assert.Equal(200D, Money(frm.txtSumInvoiceDecreaseTot))
+            Assert.Equal(11000D, Money(frm.txtSumItemTot))
+            Assert.Equal(11100D, Money(frm.txtPayableTot))
+            ' The vendor owes the returned goods and the freight less the deduction: his receivable and the
+            ' deduction to the debit, the returns and the freight to the credit.
+            Assert.Equal({"Deductions 200 0", "Freight 0 300", "Receivables 11100 0", "Returns 0 11000"}, Posted(31, ret).OrderBy(Function(a) a).ToArray())
             frm.Close()
 
             Dim list = OpenMenu(Of PR_FrmSelectInvoiceReturnH)(203101112)
             SelectRow(list.GridEX1, "RowID", ret)
-            Assert.Equal(10000D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            Assert.Equal(11100D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
             list.Close()
         End Using
     End Sub
@@ -681,10 +771,10 @@ Public Class PurchaseJobTests
                 h = PurchaseFixture.Made("PR_OrderToBuyH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyH(tr, cn).Insert_(Db.Vendor, DocNo, FDate, "", "", uid))
                 line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_OrderToBuyD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, q, p, "", uid)
             Case 4
-                h = PurchaseFixture.Made("PR_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceH(tr, cn).Insert_(PurchaseFixture.Made("PR_AccDocPatternType_InvoiceH", Function(t, c, u) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceH(t, c).Insert_("Report " & DocNo, "", u)), Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
+                h = PurchaseFixture.Made("PR_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceH(tr, cn).Insert_(Db.InvoicePattern, Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
                 line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_InvoiceD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, q, p, "", uid)
             Case Else
-                h = PurchaseFixture.Made("PR_InvoiceReturnH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH(tr, cn).Insert_(PurchaseFixture.Made("PR_AccDocPatternType_InvoiceReturnH", Function(t, c, u) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceReturnH(t, c).Insert_("Report " & DocNo, "", u)), Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
+                h = PurchaseFixture.Made("PR_InvoiceReturnH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH(tr, cn).Insert_(Db.ReturnPattern, Db.Vendor, Db.Supplier, DocNo, FDate, "", "", uid))
                 line = Function(tr, cn, uid, good, q, p) New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnD(tr, cn).Insert_(h, good, -1, Db.Piece, -1, 2, 2, 0, 0, 0, 0, q, p, "", uid)
         End Select
         Dim table = {"PR_RequestForPurchaseD", "PR_PurchaseOrderD", "PR_BeforeInvoiceD", "PR_OrderToBuyD", "PR_InvoiceD", "PR_InvoiceReturnD"}(Kind)
@@ -733,7 +823,55 @@ Public Class PurchaseJobTests
             Search(report, False, "703", "703")
             Assert.Equal({"Paper", "Pen"}, Column(grid, "CM_Good_ID_N").OrderBy(Function(n) n).ToArray())
             Assert.Equal(8D, Column(grid, "Quantity").Sum(Function(q) CDec(q)))
+            ' Printing hands the report list (MelriRia) the rows shown.
+            Dim printed = OpenedBy(Of MelriRia.FrmTblFastReports)(Find(Of MelriRia.ucGridToolBar)(report, "UcGridToolBar1").btnFastReports)
+            Assert.Equal(2, CType(printed.ReportData_, DataView).Count)
+            printed.Close()
+            AssertNoErrors()
             report.Close()
+        End Using
+    End Sub
+    <Theory>
+    <InlineData(203101101L, 0)>
+    <InlineData(203101104L, 1)>
+    <InlineData(203101106L, 2)>
+    <InlineData(203101108L, 3)>
+    <InlineData(203101110L, 4)>
+    <InlineData(203101112L, 5)>
+    Public Sub DocumentList_FindsADocumentByNumber_EditsItsHeader_AndDeletesIt(ByVal Code As Long, ByVal Kind As Integer)
+        Dim doc = MadeDocument(Kind, 801, "1404/09/01", 1, 2)
+        MadeDocument(Kind, 802, "1404/09/02", 3, 4)
+        Dim table = {"PR_RequestForPurchaseH", "PR_PurchaseOrderH", "PR_BeforeInvoiceH", "PR_OrderToBuyH", "PR_InvoiceH", "PR_InvoiceReturnH"}(Kind)
+        Using dlg As New Dialogs(Main)
+            Dim list = Opened(Code)
+            Dim grid = Find(Of GridEX)(list, "GridEX1")
+            Search(list, False, "801", "801")
+            Assert.Equal({doc.ToString()}, Column(grid, "RowID").ToArray())
+
+            ' Edit: the entry screen shows the document; its header's note is changed and saved.
+            SelectRow(grid, "RowID", doc)
+            Dim before = Application.OpenForms.Cast(Of Form)().ToList()
+            Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnEdit.RaiseClick()
+            Application.DoEvents()
+            Dim frm = Assert.Single(Application.OpenForms.Cast(Of Form)().Except(before))
+            Assert.Equal("801", Find(Of TextBox)(frm, "txtDocNo").Text)
+            Click(Find(Of Button)(frm, "btnEditHeader"))
+            Find(Of TextBox)(frm, "txtRowDesc").Text = "Checked by the store"
+            Click(Find(Of Button)(frm, "btnSaveHeader"))
+            frm.Close()
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal("Checked by the store", F.Scalar("SELECT RowDesc FROM " & table & " WHERE RowID = " & doc))
+
+            Search(list, False, "801", "801")
+            SelectRow(grid, "RowID", doc)
+            Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnDelete.RaiseClick()
+            Application.DoEvents()
+            AssertNoErrors()
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM " & table & " WHERE RowID = " & doc)))
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM " & table & " WHERE DocNo = 802")))
+            Assert.Equal(0, grid.RowCount)
+            list.Close()
         End Using
     End Sub
 #End Region
