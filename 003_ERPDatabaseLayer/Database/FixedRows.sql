@@ -1612,3 +1612,37 @@ INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_
 INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_ID, RowName) VALUES (33, 8, N'کارمزد')
 SET IDENTITY_INSERT AC_Fix_AutoDocAccountType OFF
 GO
+
+-- Workflow (WF): the function types and functions that the workflow screens read. A node's
+-- function type decides its place in a workflow: Start (1) begins one (the start screen lists
+-- the relations leaving such a node, the relation screen takes it only on the left), Condition (3)
+-- gives its relations an accept condition and the cartable its Accepted/Not accepted buttons, and
+-- a relation to a Result (40) node ends the process. The functions get their type by the work
+-- that WF_Operations does for them: INSERT_ a new record, EDIT_ an edit, SELECT_ a chosen record
+-- that is then accepted or not, VIEW_ a view, CONFIRM_ a confirmation, DISJUNCT_ the disjunct
+-- cartable, a document's own name (DoWork_DeleteRecord) the delete, the rest (DoWork_View) a view.
+SET IDENTITY_INSERT WF_Fix_FunctionType ON
+INSERT INTO WF_Fix_FunctionType (RowID, RowName) VALUES (3, N'Condition')
+SET IDENTITY_INSERT WF_Fix_FunctionType OFF
+DELETE FROM WF_Fix_FunctionType WHERE RowID = 44
+SET IDENTITY_INSERT WF_Fix_Function ON
+INSERT INTO WF_Fix_Function (RowID, WF_Fix_FunctionType_ID, RowName) VALUES (316, 1, N'Start')
+INSERT INTO WF_Fix_Function (RowID, WF_Fix_FunctionType_ID, RowName) VALUES (317, 40, N'End')
+SET IDENTITY_INSERT WF_Fix_Function OFF
+UPDATE WF_Fix_Function SET WF_Fix_FunctionType_ID = 33 WHERE RowName LIKE N'INSERT %'
+UPDATE WF_Fix_Function SET WF_Fix_FunctionType_ID = 28 WHERE RowName LIKE N'EDIT %'
+UPDATE WF_Fix_Function SET WF_Fix_FunctionType_ID = 3 WHERE RowName LIKE N'SELECT %'
+UPDATE WF_Fix_Function SET WF_Fix_FunctionType_ID = 54 WHERE RowName LIKE N'VIEW %'
+UPDATE WF_Fix_Function SET WF_Fix_FunctionType_ID = 18 WHERE RowName LIKE N'CONFIRM %'
+UPDATE WF_Fix_Function SET WF_Fix_FunctionType_ID = 23 WHERE RowName LIKE N'DISJUNCT %'
+UPDATE WF_Fix_Function SET WF_Fix_FunctionType_ID = 20 WHERE WF_Fix_FunctionType_ID IS NULL AND (RowName LIKE N'%H' OR RowName LIKE N'% Pay' OR RowName LIKE N'% Rec' OR RowName IN (N'TR BankToBank', N'TR CofferToCoffer', N'TR Draft'))
+UPDATE WF_Fix_Function SET WF_Fix_FunctionType_ID = 54 WHERE WF_Fix_FunctionType_ID IS NULL
+-- Accept conditions of a relation that leaves a Condition node: the step's result IsAccepted
+-- takes the relations of condition 1, IsNotAccepted those of 2, either takes those of 3
+-- (WF_FrmCartable.Fill_Grid_2, WF_WorkflowRelations.Select_NextCandidate).
+SET IDENTITY_INSERT WF_Fix_AcceptCondition ON
+INSERT INTO WF_Fix_AcceptCondition (RowID, RowName) VALUES (1, N'پذیرفته شده')
+INSERT INTO WF_Fix_AcceptCondition (RowID, RowName) VALUES (2, N'رد شده')
+INSERT INTO WF_Fix_AcceptCondition (RowID, RowName) VALUES (3, N'پذیرفته شده یا رد شده')
+SET IDENTITY_INSERT WF_Fix_AcceptCondition OFF
+GO

@@ -1921,9 +1921,11 @@ Public Module Enums
     Public Enum WF_Fix_FunctionType
         Start = 1
         Start_ = 1
-        StartNewProcess = 1
         ApplyRuleAction = 2
-        Condition = 2
+        ' A node whose relations carry an accept condition (the relation screen's type 3); the
+        ' cartable shows its Accepted/Not accepted buttons.
+        Condition = 3
+        Selection = 3
         __Faild = 10
         __Success = 11
         Accept = 12
@@ -1955,10 +1957,13 @@ Public Module Enums
         Reject = 38
         Request_For_Change_Prepayment = 39
         Result = 40
+        ' The node a process ends at: the cartable closes the process when a step is sent to it,
+        ' as the disjunct cartable does for Result. The relation screen never lets a relation lead
+        ' to a Start node.
+        StartNewProcess = 40
         ReturnBack = 41
         ReturnWork = 42
         Sale_Refer = 43
-        Selection = 44
         SetUpdateRow = 45
         Submit = 46
         SubmitWork = 47
@@ -2062,11 +2067,13 @@ Public Module Enums
     Public Enum WF_Fix_ProcessStepStatus
         IsSended = 1
         NotRead = 1
-        Start = 1
         Started = 1
         Waiting = 1
         Completed = 2
         IsDone = 2
+        ' The first step of a new process, done as it is made (its result is Success): it waits in
+        ' no cartable and keeps the process from closing.
+        Start = 2
     End Enum
 
     Public Enum WH_Fix_DocumentsType

@@ -12,7 +12,7 @@ Public Class SC_Roles
     Public Const TableName_ As String = "SC_Roles"
 
     Public Const RowID As String = "RowID"
-    Public Const SC_Roles_ID As String = "SC_Roles_ID"
+    Public Const SC_Roles_ID As String = "SC_Roles"
     Public Const RowName As String = "RowName"
     Public Const IsActive As String = "IsActive"
     Public Const RowDesc As String = "RowDesc"

@@ -20,7 +20,7 @@ Public Class SC_UserInfo
     'database
     Public Const TableName_ = "SC_UserInfo"
     Public Const RowID = "RowID"
-    Public Const SC_UserInfo_ID = "SC_UserInfo_ID"
+    Public Const SC_UserInfo_ID = "SC_UserInfo"
     Public Const RowName = "RowName"
     Public Const UserLoginName = "UserLoginName"
     Public Const UserLoginPassword = "UserLoginPassword"

@@ -553,7 +553,7 @@ Public Class WF_WorkflowRelations
             SelectStr_ += ",WFF2.RowName AS " & WF_WorkflowRelations.WF_WorkflowFix_Function_ID_Right & "_N_To" & vbCrLf
             SelectStr_ += ",FF2.RowName AS " & WF_Fix_Function.WF_Fix_Function_ID & "_N_To" & vbCrLf
             SelectStr_ += ",FFT2.RowName AS " & WF_Fix_Function.WF_Fix_FunctionType_ID & "_N_To" & vbCrLf
-            SelectStr_ += ",FFT2.RowID AS " & WF_Fix_Function.WF_Fix_FunctionType_ID & "_ID_To" & vbCrLf
+            SelectStr_ += ",FFT2.RowID AS " & WF_Fix_Function.WF_Fix_FunctionType_ID & "_To" & vbCrLf
 
 
             SelectStr_ += ",R.RowName AS " & SC_Roles.SC_Roles_ID & "_N_To" & vbCrLf
@@ -648,7 +648,7 @@ Public Class WF_WorkflowRelations
             StrSql += "LEFT JOIN WF_WorkflowFix_Function WFF ON A.WF_WorkflowFix_Function_ID_Left = WFF.RowID " & vbCrLf
             StrSql += "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
             StrSql += "AND (A.WF_Workflow_ID = @WF_Workflow_ID)" & vbCrLf
-            StrSql += "AND (WFF.WF_Fix_Function_ID = @WF_Fix_Function_ID) " & vbCrLf
+            StrSql += "AND (WFF.WF_Fix_Function_ID IN (SELECT F.RowID FROM WF_Fix_Function F WHERE F.WF_Fix_FunctionType_ID = @WF_Fix_FunctionType_ID)) " & vbCrLf
             StrSql += "" & vbCrLf
             '------------------------------------------------------------------------------
             Connection.Open()
@@ -660,7 +660,7 @@ Public Class WF_WorkflowRelations
                 .CommandText = StrSql
                 .Parameters.AddWithValue("@GN_Company_ID", PublicVariables.CurrentCompanyInfo_.RowID)
                 .Parameters.AddWithValue("@WF_Workflow_ID", WF_Workflow_ID_)
-                .Parameters.AddWithValue("@WF_Fix_Function_ID", ERP_Common.Enums.WF_Fix_FunctionType.Start)
+                .Parameters.AddWithValue("@WF_Fix_FunctionType_ID", ERP_Common.Enums.WF_Fix_FunctionType.Start)
 
             End With
 

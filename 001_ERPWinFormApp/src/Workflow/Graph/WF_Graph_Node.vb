@@ -4,11 +4,16 @@ Public Class WF_Graph_Node
     ''' Centre point of the node, not its top-left corner.
     ''' </summary>
     Private NodeLocation_ As System.Drawing.Point
-    Private NodeSize_ As System.Drawing.Size
     ''' <summary>
-    ''' Only the reference is kept; this class never creates or disposes the brush.
+    ''' The graph never sets a node's size: every node is drawn and hit at this size, the arrow heads
+    ''' stopping at its edge.
     ''' </summary>
-    Private NodeBrush_ As System.Drawing.Brush
+    Private NodeSize_ As System.Drawing.Size = New System.Drawing.Size(40, 40)
+    ''' <summary>
+    ''' Only the reference is kept; this class never creates or disposes the brush. The graph gives
+    ''' start (1) and rule (2) nodes their own; every other node is drawn with this one.
+    ''' </summary>
+    Private NodeBrush_ As System.Drawing.Brush = System.Drawing.Brushes.SteelBlue
     Private FunctionInstanceName_ As String
     Private FunctionName_ As String
     Private FunctionID_ As Long
