@@ -137,17 +137,14 @@ Public Class WorkflowJobTests
         Dim frm = OpenedBy(Of SC_FrmSelectRolesWorkflowFix_Function)(roles.btnSC_Roles_WF_WorkflowFix_Function)
         frm.cboWF_Workflow.SelectedValue = Workflow
         Application.DoEvents()
-        ' The nodes the role does not have yet: those of the workflow but the end node (its
-        ' function type applies a rule, which no user does).
-        Dim before = frm.GridEX2.RowCount
-        frm.GridEX1.SelectedItems.Clear()
         For Each n In Names
-            Assert.True(frm.GridEX1.Find(frm.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, NodeID(Workflow, n), -1, 1), n & " is not offered")
-            frm.GridEX1.SelectedItems.Add(frm.GridEX1.CurrentRow.RowIndex)
+            SelectRow(frm.GridEX1, "RowID", NodeID(Workflow, n))
+            frm.btnAdd.PerformClick()
+            Application.DoEvents()
+            ' The node leaves the list of those to give and shows among the role's.
+            Assert.False(frm.GridEX1.Find(frm.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, NodeID(Workflow, n), -1, 1))
         Next
-        frm.btnAdd.PerformClick()
-        Application.DoEvents()
-        Assert.Equal(before + Names.Length, frm.GridEX2.RowCount)
+        Assert.Equal(Names.Length, frm.GridEX2.RowCount)
         frm.Close()
         roles.Close()
     End Sub
@@ -238,5 +235,189 @@ Public Class WorkflowJobTests
         AssertNoErrors()
         graph.Close()
         list.Close()
+    End Sub
+
+    ''' <summary>The program's start as that user, with company 1 and an existing financial year.</summary>
+    Private Shared Sub StartAs(ByVal User As String, ByVal Password As String, ByVal Year As Long)
+        Using dlg As New Dialogs()
+            LogIn(User, Password)
+            Dim sel = Forms.GN_FrmCompanySelect
+            Assert.True(sel.GridEX1.Find(sel.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, 1L, -1, 1))
+            Assert.True(sel.GridEX2.Find(sel.GridEX2.CurrentTable.Columns("RowID"), ConditionOperator.Equal, Year, -1, 1))
+            sel.btnLogin.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' From the cartable's start button: picks the workflow's start relation and the receiver of
+    ''' its first step, types a note and starts the process; returns the process's RowID.
+    ''' </summary>
+    Private Shared Function StartProcess(ByVal Cartable As WF_FrmCartable, ByVal Workflow As Long, ByVal Receiver As Long, ByVal Note As String) As Long
+        Dim start = OpenedBy(Of WF_FrmStartNewProcess)(Cartable.btnStartProcess)
+        SelectRow(start.GridEX1, "WF_Workflow_ID", Workflow)
+        Assert.Equal("Start", start.GridEX1.CurrentRow.Cells("WF_WorkflowFix_Function_ID_Left_N").Value)
+        SelectRow(start.GridEX2, "SC_UserInfo_ID_To", Receiver)
+        start.txtRowDesc.Text = Note
+        Using dlg As New Dialogs(Main)
+            start.btnSave.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"ایجاد گردش کار جدید: آیا گردش کار انتخاب شده آغاز گردد", "توجه: گردش کار انتخاب شده با موفقیت آغاز شد"}, dlg.Shown)
+        End Using
+        start.Close()
+        Cartable.Fill_Grid()
+        Return CLng(F.Scalar("SELECT MAX(RowID) FROM WF_Process WHERE WF_Workflow_ID = " & Workflow))
+    End Function
+
+    ''' <summary>Sends the cartable's current step on to the next step's receiver (GridEX2's row of that user) with a note; returns the messages shown.</summary>
+    Private Shared Function SendOn(ByVal Cartable As WF_FrmCartable, ByVal Receiver As Object, ByVal Note As String) As List(Of String)
+        If Receiver IsNot Nothing Then SelectRow(Cartable.GridEX2, "SC_UserInfo_ID_To", Receiver)
+        Cartable.txtRowDesc.Text = Note
+        Using dlg As New Dialogs(Main)
+            Cartable.btnSave.PerformClick()
+            Application.DoEvents()
+            Return dlg.Shown
+        End Using
+    End Function
+
+    ''' <summary>The cartable's rows of the process, as GridEX1 shows them.</summary>
+    Private Shared Function StepsOf(ByVal Cartable As WF_FrmCartable, ByVal Process As Long) As List(Of GridEXRow)
+        Return Enumerable.Range(0, Cartable.GridEX1.RowCount).Select(Function(i) Cartable.GridEX1.GetRow(i)).Where(Function(r) CLng(r.Cells("WF_Process_ID").Value) = Process).ToList()
+    End Function
+
+    <Fact>
+    Public Sub Cartable_AProcessIsStarted_ItsReceiptTypedIn_SentToTheAuditor_WhoAcceptsIt_AndItEnds()
+        Dim wf = CashWorkflow("Cash receipt B")
+        Dim admin = PublicVariables.CurrentUserInfo_.RowID
+        Dim year = PublicVariables.CurrentFinancialYearInfo_.RowID
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Security.SC_UserInfo(tr, cn).Insert_("Reza Ahmadi", "reza", "pw", "", False, Guid.NewGuid())))
+        Dim reza = CLng(F.Scalar("SELECT RowID FROM SC_UserInfo WHERE UserLoginName = 'reza'"))
+        GrantNodes(NewRole("Cashiers B", admin), wf, "Start", "Receive cash", "Correct receipt")
+        GrantNodes(NewRole("Auditors B", reza), wf, "Check receipt")
+        Dim persons = OpenMenu(Of GN_FrmSelectPerson)(900)
+        NewPerson(persons, "7001", "Ali", "Karimi")
+        persons.Close()
+        Dim person = CLng(F.Scalar("SELECT RowID FROM GN_Person WHERE RowCode = '7001'"))
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Main box", 1, 0D, "", Guid.NewGuid().ToString())))
+        Dim coffer = CLng(F.Scalar("SELECT RowID FROM TR_Coffer WHERE RowName = N'Main box'"))
+
+        ' The cashier starts a process; the first step (the receipt) is his.
+        Dim cartable = OpenMenu(Of WF_FrmCartable)(902)
+        Dim process = StartProcess(cartable, wf, admin, "March receipts")
+        AssertNoErrors()
+        Dim steps = F.Rows("SELECT RowID, WF_Fix_ProcessStepStatus_ID, WF_Fix_ProcessStepResult_ID, SC_UserInfo_ID_Reciver, RowDesc FROM WF_ProcessStep WHERE WF_Process_ID = " & process & " ORDER BY RowID").Rows
+        Assert.Equal(2, steps.Count)
+        Assert.Equal({2L, 65L}, {CLng(steps(0)(1)), CLng(steps(0)(2))})
+        Assert.Equal({1L, admin}, {CLng(steps(1)(1)), CLng(steps(1)(3))})
+        Assert.Equal("March receipts", steps(1)("RowDesc"))
+        Dim first = CLng(steps(1)("RowID"))
+        ' Only the waiting step is in the cashier's cartable, not the start step.
+        Dim row = Assert.Single(StepsOf(cartable, process))
+        Assert.Equal(first, CLng(row.Cells("RowID").Value))
+        Assert.Equal("Receive cash", row.Cells("WF_WorkflowFix_Function_N_Current").Value)
+        cartable.GridEX1.MoveTo(row)
+        Application.DoEvents()
+        Assert.True(cartable.btnNotDo.Visible)
+
+        ' Its work: the cash receipt screen that the step opens, saved with the receipt.
+        Dim cash = OpenedBy(Of TR_FrmNewCash)(cartable.btnDoWork)
+        Using dlg As New Dialogs(Main)
+            Pick(dlg, cash.ucfTR_Coffer, coffer)
+            cash.ucfGN_Person.ID = person
+            cash.txtDocNo.Text = "1"
+            cash.ucTot.Value = 500000D
+            cash.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+        End Using
+        AssertNoErrors()
+        Dim receipt = CLng(F.Scalar("SELECT RowID FROM TR_Cash WHERE GN_Person_ID = " & person & " AND Tot = 500000"))
+        Assert.Equal({receipt, CLng(Enums.WF_Fix_ProcessStepResult.Completed_OK)}, F.Rows("SELECT RecordRowID, WF_Fix_ProcessStepResult_ID FROM WF_ProcessStep WHERE RowID = " & first).Rows(0).ItemArray.Select(Function(v) CLng(v)))
+        SelectRow(cartable.GridEX1, "RowID", first)
+        Assert.False(cartable.btnNotDo.Visible)
+        ' The next step: the check, whose role holds the auditor.
+        Assert.Equal(1, cartable.GridEX2.RowCount)
+        Assert.Equal("Check receipt", cartable.GridEX2.GetRow(0).Cells("WF_WorkflowFix_Function_ID_Right_N_To").Value)
+        Assert.Equal({"ارسال کار به نفر بعدی: آیا کار انتخاب شده به نفر بعدی ارسال گردد", "توجه: کار انتخاب شده با موفقیت به نفر بعدی ارسال شد"}, SendOn(cartable, reza, "Please check"))
+        Assert.Empty(StepsOf(cartable, process))
+        Dim sent = F.Rows("SELECT RowID, WF_Fix_ProcessStepStatus_ID, SC_UserInfo_ID_Reciver, RecordRowID, WF_ProcessStep_ID_Previous FROM WF_ProcessStep WHERE WF_Process_ID = " & process & " AND RowID > " & first).Rows
+        Assert.Equal({1L, reza, receipt, first}, Assert.Single(sent.Cast(Of DataRow)()).ItemArray.Skip(1).Select(Function(v) CLng(v)))
+        Assert.Equal(2L, CLng(F.Scalar("SELECT WF_Fix_ProcessStepStatus_ID FROM WF_ProcessStep WHERE RowID = " & first)))
+        AssertNoErrors()
+
+        ' The auditor logs in: the step is in his cartable with the receipt; he accepts it, and the
+        ' only way on is the end, where the process closes.
+        DisposeMainWindow()
+        Try
+            StartAs("reza", "pw", year)
+            cartable = OpenMenu(Of WF_FrmCartable)(902)
+            row = Assert.Single(StepsOf(cartable, process))
+            Assert.Equal("Check receipt", row.Cells("WF_WorkflowFix_Function_N_Current").Value)
+            Assert.Equal("Please check", row.Cells("RowDesc").Value)
+            Assert.Equal("admin", F.Scalar("SELECT UserLoginName FROM SC_UserInfo WHERE RowName = N'" & row.Cells("SC_UserInfo_N_Previous").Value.ToString() & "'"))
+            Assert.Equal(receipt, CLng(row.Cells("RecordRowID").Value))
+            cartable.GridEX1.MoveTo(row)
+            Application.DoEvents()
+            Assert.True(cartable.btnAccepted.Visible AndAlso cartable.btnNotAccepted.Visible)
+            ' Until he decides, no relation leaves the check.
+            Assert.Equal(0, cartable.GridEX2.RowCount)
+            Using dlg As New Dialogs(Main)
+                cartable.btnAccepted.PerformClick()
+                Application.DoEvents()
+                Assert.Equal({"توجه: کار پذیرفته شد"}, dlg.Shown)
+            End Using
+            SelectRow(cartable.GridEX1, "WF_Process_ID", process)
+            Assert.Equal("Done", Assert.Single(Enumerable.Range(0, cartable.GridEX2.RowCount).Select(Function(i) cartable.GridEX2.GetRow(i).Cells("WF_WorkflowFix_Function_ID_Right_N_To").Value)))
+            Assert.Equal({"ارسال کار به نفر بعدی: آیا کار انتخاب شده به نفر بعدی ارسال گردد", "توجه: کار انتخاب شده با موفقیت به نفر بعدی ارسال شد"}, SendOn(cartable, Nothing, "Accepted"))
+            Assert.Empty(StepsOf(cartable, process))
+            Assert.Equal(CLng(Enums.WF_Fix_ProcessStatus.Completed), CLng(F.Scalar("SELECT WF_Fix_ProcessStatus_ID FROM WF_Process WHERE RowID = " & process)))
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM WF_ProcessStep WHERE WF_Process_ID = " & process & " AND WF_Fix_ProcessStepStatus_ID = 1")))
+            AssertNoErrors()
+        Finally
+            DisposeMainWindow()
+            StartAs("admin", "admin", year)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Cartable_RefusesToSendUndoneWork_AndANotAcceptedCheckGoesToTheCorrection()
+        Dim wf = CashWorkflow("Cash receipt C")
+        Dim admin = PublicVariables.CurrentUserInfo_.RowID
+        GrantNodes(NewRole("Cashiers C", admin), wf, "Start", "Receive cash", "Check receipt", "Correct receipt")
+        Dim cartable = OpenMenu(Of WF_FrmCartable)(902)
+        Dim process = StartProcess(cartable, wf, admin, "April receipts")
+        Dim first = CLng(Assert.Single(StepsOf(cartable, process)).Cells("RowID").Value)
+        SelectRow(cartable.GridEX1, "RowID", first)
+
+        ' Work not done is not sent on; the receiver may mark it not done, and then send it.
+        Assert.Equal({"خطا: کار انجام نشده است ، امکان ارسال به نفر بعدی وجود ندارد"}, SendOn(cartable, admin, ""))
+        Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM WF_ProcessStep WHERE WF_Process_ID = " & process)))
+        Using dlg As New Dialogs(Main)
+            cartable.btnNotDo.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"توجه: وضعیت کار به انجام نشد ، بروز رسانی گردید"}, dlg.Shown)
+        End Using
+        Assert.Equal(CLng(Enums.WF_Fix_ProcessStepResult.NotDo), CLng(F.Scalar("SELECT WF_Fix_ProcessStepResult_ID FROM WF_ProcessStep WHERE RowID = " & first)))
+        SelectRow(cartable.GridEX1, "RowID", first)
+        Assert.Equal(2, SendOn(cartable, admin, "").Count)
+
+        ' Not accepted: the only way on is the correction, and the process stays open.
+        Dim check = CLng(Assert.Single(StepsOf(cartable, process)).Cells("RowID").Value)
+        SelectRow(cartable.GridEX1, "RowID", check)
+        Using dlg As New Dialogs(Main)
+            cartable.btnNotAccepted.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"توجه: کار رد شد"}, dlg.Shown)
+        End Using
+        SelectRow(cartable.GridEX1, "RowID", check)
+        Assert.Equal("Correct receipt", Assert.Single(Enumerable.Range(0, cartable.GridEX2.RowCount).Select(Function(i) cartable.GridEX2.GetRow(i).Cells("WF_WorkflowFix_Function_ID_Right_N_To").Value)))
+        Assert.Equal(2, SendOn(cartable, admin, "Sum is wrong").Count)
+        Dim row = Assert.Single(StepsOf(cartable, process))
+        Assert.Equal("Correct receipt", row.Cells("WF_WorkflowFix_Function_N_Current").Value)
+        Assert.Equal(CLng(Enums.WF_Fix_ProcessStepResult.IsNotAccepted), CLng(row.Cells("WF_Fix_ProcessStepResult_ID_Previous").Value))
+        Assert.Equal(CLng(Enums.WF_Fix_ProcessStatus.InProgress), CLng(F.Scalar("SELECT WF_Fix_ProcessStatus_ID FROM WF_Process WHERE RowID = " & process)))
+        AssertNoErrors()
+        cartable.Close()
     End Sub
 End Class
