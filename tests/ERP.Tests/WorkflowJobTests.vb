@@ -190,6 +190,21 @@ Public Class WorkflowJobTests
         End Using
         Assert.Equal(0, CInt(F.Scalar("SELECT COUNT(*) FROM WF_Workflow WHERE RowID = " & mission)))
         Assert.False(list.GridEX1.Find(list.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, mission, -1, 1))
+
+        ' Find among all workflows, and the print button's report list with the list's rows.
+        list.cboIsActive_WF_Workflow.SelectedIndex = 2
+        list.ucWhere1.cboFields.SelectedIndex = 1
+        list.ucWhere1.txtSearch1.Text = "Annual"
+        list.ucWhere1.btnSearch.PerformClick()
+        Application.DoEvents()
+        Assert.Equal(1, list.GridEX1.RowCount)
+        Assert.Equal(leave, CLng(list.GridEX1.GetRow(0).Cells("RowID").Value))
+        Assert.Equal("نام گردش کار", list.UcGridToolBar1.DataTableFastReport.Columns("RowName").Caption)
+        Assert.Equal(1, list.UcGridToolBar1.DataTableFastReport.Rows.Count)
+        list.UcGridToolBar1.btnFastReports.RaiseClick()
+        Application.DoEvents()
+        Assert.Single(OpenForms(Of MelriRia.FrmTblFastReports)()).Close()
+        list.cboIsActive_WF_Workflow.SelectedIndex = 0
         AssertNoErrors()
         list.Close()
     End Sub
@@ -360,6 +375,20 @@ Public Class WorkflowJobTests
             cartable.GridEX1.MoveTo(row)
             Application.DoEvents()
             Assert.True(cartable.btnAccepted.Visible AndAlso cartable.btnNotAccepted.Visible)
+            ' His work: the receipt picked on the cash receipts' list that the step opens.
+            Using dlg As New Dialogs(Main)
+                dlg.Screens(GetType(TR_FrmReturnCash)) = Sub(f)
+                                                             Dim sel = CType(f, TR_FrmReturnCash)
+                                                             SelectRow(sel.GridEX1, "RowID", receipt)
+                                                             sel.btnSelect.PerformClick()
+                                                         End Sub
+                cartable.btnDoWork.RaiseClick()
+                Application.DoEvents()
+                Assert.Empty(dlg.Screens)
+                Assert.Empty(dlg.Shown)
+            End Using
+            Assert.Equal(CLng(Enums.WF_Fix_ProcessStepResult.Register), CLng(F.Scalar("SELECT WF_Fix_ProcessStepResult_ID FROM WF_ProcessStep WHERE WF_Process_ID = " & process & " AND SC_UserInfo_ID_Reciver = " & reza)))
+            SelectRow(cartable.GridEX1, "WF_Process_ID", process)
             ' Until he decides, no relation leaves the check.
             Assert.Equal(0, cartable.GridEX2.RowCount)
             Using dlg As New Dialogs(Main)
@@ -378,6 +407,23 @@ Public Class WorkflowJobTests
             DisposeMainWindow()
             StartAs("admin", "admin", year)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Cartable_OpensFromTheMainWindowsMenuAndToolbar_AsOneScreenInTheMainWindow()
+        ' The menu item is in the unlicensed edition; the toolbar button is the module's, behind
+        ' its check, and its handler opens the same default screen.
+        Assert.True(Main.mnuWF_FrmCartable.Visible)
+        Assert.False(Main.tolCartable.Visible)
+        Main.mnuWF_FrmCartable.RaiseClick()
+        Application.DoEvents()
+        Dim frm = Assert.Single(OpenForms(Of WF_FrmCartable)())
+        Assert.Same(Main, frm.MdiParent)
+        Main.tolCartable.RaiseClick()
+        Application.DoEvents()
+        Assert.Same(frm, Assert.Single(OpenForms(Of WF_FrmCartable)()))
+        AssertNoErrors()
+        frm.Close()
     End Sub
 
     <Fact>
