@@ -90,34 +90,49 @@ Public Class WorkflowJobTests
     End Function
 
     ''' <summary>
-    ''' A cash receipt's workflow, defined on the 700100 list's node and relation screens: Start, the
-    ''' receipt typed in (INSERT TR Cash Rec), its check (SELECT TR Cash Rec, a Condition node)
-    ''' that leads to Done (an end node) when accepted and to the receipt's correction (EDIT TR Cash
-    ''' Rec) when not, the correction going back to the check. Returns the workflow's RowID.
+    ''' A workflow defined on the 700100 list's node and relation screens: its nodes (function,
+    ''' name) and its relations (left, right, accept condition or -1). Returns its RowID.
     ''' </summary>
-    Private Shared Function CashWorkflow(ByVal Name As String) As Long
+    Private Shared Function DefineWorkflow(ByVal Name As String, ByVal Nodes As Tuple(Of Long, String)(), ByVal Relations As Tuple(Of String, String, Long)()) As Long
         Dim list = OpenMenu(Of WF_FrmSelectWorkflow)(700100)
         Assert.Empty(NewWorkflow(list, Name))
         Dim wf = CLng(F.Scalar("SELECT RowID FROM WF_Workflow WHERE RowName = N'" & Name & "'"))
         SelectRow(list.GridEX1, "RowID", wf)
-        Dim nodes = OpenedBy(Of WF_FrmSelectWorkflowFix_Function)(list.btnWF_WorkflowFix_Function)
-        For Each n In {Tuple.Create(316L, "Start"), Tuple.Create(CLng(Enums.WF_Fix_Function.INSERT_TR_Cash_Rec), "Receive cash"),
-                       Tuple.Create(CLng(Enums.WF_Fix_Function.SELECT_TR_Cash_Rec), "Check receipt"),
-                       Tuple.Create(CLng(Enums.WF_Fix_Function.EDIT_TR_Cash_Rec), "Correct receipt"), Tuple.Create(317L, "Done")}
-            Assert.Empty(NewNode(nodes, n.Item1, n.Item2))
+        Dim nodeList = OpenedBy(Of WF_FrmSelectWorkflowFix_Function)(list.btnWF_WorkflowFix_Function)
+        For Each n In Nodes
+            Assert.Empty(NewNode(nodeList, n.Item1, n.Item2))
         Next
-        Assert.Equal(5, nodes.GridEX1.RowCount)
-        nodes.Close()
-        Dim relations = OpenedBy(Of WF_FrmSelectWorkflowRelations)(list.btnWF_WorkflowRelations)
-        Assert.Empty(NewRelation(relations, NodeID(wf, "Start"), NodeID(wf, "Receive cash"), -1))
-        Assert.Empty(NewRelation(relations, NodeID(wf, "Receive cash"), NodeID(wf, "Check receipt"), -1))
-        Assert.Empty(NewRelation(relations, NodeID(wf, "Check receipt"), NodeID(wf, "Done"), 1))
-        Assert.Empty(NewRelation(relations, NodeID(wf, "Check receipt"), NodeID(wf, "Correct receipt"), 2))
-        Assert.Empty(NewRelation(relations, NodeID(wf, "Correct receipt"), NodeID(wf, "Check receipt"), -1))
-        Assert.Equal(5, relations.GridEX1.RowCount)
-        relations.Close()
+        Assert.Equal(Nodes.Length, nodeList.GridEX1.RowCount)
+        nodeList.Close()
+        Dim relationList = OpenedBy(Of WF_FrmSelectWorkflowRelations)(list.btnWF_WorkflowRelations)
+        For Each r In Relations
+            Assert.Empty(NewRelation(relationList, NodeID(wf, r.Item1), NodeID(wf, r.Item2), r.Item3))
+        Next
+        Assert.Equal(Relations.Length, relationList.GridEX1.RowCount)
+        relationList.Close()
         list.Close()
         Return wf
+    End Function
+
+    ''' <summary>
+    ''' A cash receipt's workflow: Start, the receipt typed in (INSERT TR Cash Rec), its check
+    ''' (SELECT TR Cash Rec, a Condition node) that leads to Done (an end node) when accepted and to
+    ''' the receipt's correction (EDIT TR Cash Rec) when not, the correction going back to the check.
+    ''' </summary>
+    Private Shared Function CashWorkflow(ByVal Name As String) As Long
+        Return DefineWorkflow(Name,
+            {Tuple.Create(316L, "Start"), Tuple.Create(CLng(Enums.WF_Fix_Function.INSERT_TR_Cash_Rec), "Receive cash"),
+             Tuple.Create(CLng(Enums.WF_Fix_Function.SELECT_TR_Cash_Rec), "Check receipt"),
+             Tuple.Create(CLng(Enums.WF_Fix_Function.EDIT_TR_Cash_Rec), "Correct receipt"), Tuple.Create(317L, "Done")},
+            {Tuple.Create("Start", "Receive cash", -1L), Tuple.Create("Receive cash", "Check receipt", -1L), Tuple.Create("Check receipt", "Done", 1L),
+             Tuple.Create("Check receipt", "Correct receipt", 2L), Tuple.Create("Correct receipt", "Check receipt", -1L)})
+    End Function
+
+    ''' <summary>Inserts a row of another module through the layer, as that module's screens make it, and returns its RowID.</summary>
+    Private Shared Function Made(ByVal Table As String, ByVal Insert As Func(Of SqlClient.SqlTransaction, SqlClient.SqlConnection, String, Boolean)) As Long
+        Dim uid = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
+        F.InTransaction(Sub(tr, cn) Assert.True(Insert(tr, cn, uid), Table))
+        Return ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier(Table, uid)
     End Function
 
     ''' <summary>A role with the given users, through the layer (the security jobs test the role and user screens).</summary>
@@ -314,8 +329,7 @@ Public Class WorkflowJobTests
         NewPerson(persons, "7001", "Ali", "Karimi")
         persons.Close()
         Dim person = CLng(F.Scalar("SELECT RowID FROM GN_Person WHERE RowCode = '7001'"))
-        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Main box", 1, 0D, "", Guid.NewGuid().ToString())))
-        Dim coffer = CLng(F.Scalar("SELECT RowID FROM TR_Coffer WHERE RowName = N'Main box'"))
+        Dim coffer = Made("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Main box", 1, 0D, "", uid))
 
         ' The cashier starts a process; the first step (the receipt) is his.
         Dim cartable = OpenMenu(Of WF_FrmCartable)(902)
@@ -464,6 +478,84 @@ Public Class WorkflowJobTests
         Assert.Equal(CLng(Enums.WF_Fix_ProcessStepResult.IsNotAccepted), CLng(row.Cells("WF_Fix_ProcessStepResult_ID_Previous").Value))
         Assert.Equal(CLng(Enums.WF_Fix_ProcessStatus.InProgress), CLng(F.Scalar("SELECT WF_Fix_ProcessStatus_ID FROM WF_Process WHERE RowID = " & process)))
         AssertNoErrors()
+        cartable.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DisjunctCartable_ARequestsItemsAreSentOnOneByOne_EachAStepOfItsOwn()
+        ' A purchase request of two items (the purchase module's data, through the layer).
+        Dim store = Made("WH_Warehouse", Function(tr, cn, uid) New ERP_DatabaseLayer.Warehouse.WH_Warehouse(tr, cn).Insert_(
+                             Made("WH_WarehouseType", Function(t, c, u) New ERP_DatabaseLayer.Warehouse.WH_WarehouseType(t, c).Insert_("Stores", "", u)), "Main store", "", uid))
+        Dim persons = OpenMenu(Of GN_FrmSelectPerson)(900)
+        NewPerson(persons, "7101", "Hamid", "Rad")
+        persons.Close()
+        Dim clerk = Made("WH_StockClerk", Function(tr, cn, uid) New ERP_DatabaseLayer.Warehouse.WH_StockClerk(tr, cn).Insert_(store, CLng(F.Scalar("SELECT RowID FROM GN_Person WHERE RowCode = '7101'")), "", uid))
+        Dim group = Made("CM_MeasureGroup", Function(tr, cn, uid) New ERP_DatabaseLayer.CommodityManagement.CM_MeasureGroup(tr, cn).Insert_("Count", "", uid))
+        Dim piece = Made("CM_MeasureUnit", Function(tr, cn, uid) New ERP_DatabaseLayer.CommodityManagement.CM_MeasureUnit(tr, cn).Insert_(group, "Piece", "", uid))
+        Dim goods = {"Pen", "Paper"}.Select(Function(g) Made("CM_Good", Function(tr, cn, uid) New ERP_DatabaseLayer.CommodityManagement.CM_Good(tr, cn).Insert_(g, "", "", -1, piece, piece, Enums.CM_Fix_GoodType1.Commodity, True, False, "", uid))).ToArray()
+        Dim office = Made("HO_OrganizationChart", Function(tr, cn, uid) New ERP_DatabaseLayer.HumanAndOrganization.HO_OrganizationChart(tr, cn).Insert_(-1, "9", "Purchasing", "", uid))
+        Dim request = Made("PR_RequestForPurchaseH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_RequestForPurchaseH(tr, cn).Insert_(store, clerk, office, 901, "1404/01/20", "", uid))
+        Dim items = goods.Select(Function(g) Made("PR_RequestForPurchaseD", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_RequestForPurchaseD(tr, cn).Insert_(request, g, -1, piece, -1, 5, 1000, "", uid))).ToArray()
+
+        ' Start, the request picked and accepted, its items sent on one by one to their confirmation.
+        Dim wf = DefineWorkflow("Purchase request",
+            {Tuple.Create(316L, "Start"), Tuple.Create(CLng(Enums.WF_Fix_Function.SELECT_PR_RequestForPurchaseH), "Pick request"),
+             Tuple.Create(CLng(Enums.WF_Fix_Function.DISJUNCT_PR_RequestForPurchaseH), "Send items"),
+             Tuple.Create(CLng(Enums.WF_Fix_Function.CONFIRM_PR_RequestForPurchaseD), "Confirm item")},
+            {Tuple.Create("Start", "Pick request", -1L), Tuple.Create("Pick request", "Send items", 1L), Tuple.Create("Send items", "Confirm item", -1L)})
+        Dim admin = PublicVariables.CurrentUserInfo_.RowID
+        GrantNodes(NewRole("Buyers", admin), wf, "Start", "Pick request", "Send items", "Confirm item")
+        Dim cartable = OpenMenu(Of WF_FrmCartable)(902)
+        Dim process = StartProcess(cartable, wf, admin, "Stationery")
+        SelectRow(cartable.GridEX1, "WF_Process_ID", process)
+        Using dlg As New Dialogs(Main)
+            dlg.Screens(GetType(PR_FrmReturnRequestForPurchaseH)) = Sub(f)
+                                                                         Dim sel = CType(f, PR_FrmReturnRequestForPurchaseH)
+                                                                         SelectRow(sel.GridEX1, "RowID", request)
+                                                                         sel.btnSelect.PerformClick()
+                                                                     End Sub
+            cartable.btnDoWork.RaiseClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Screens)
+            SelectRow(cartable.GridEX1, "WF_Process_ID", process)
+            cartable.btnAccepted.PerformClick()
+            Application.DoEvents()
+        End Using
+        SelectRow(cartable.GridEX1, "WF_Process_ID", process)
+        Assert.Equal(2, SendOn(cartable, admin, "").Count)
+        Dim sendStep = Assert.Single(StepsOf(cartable, process))
+        Assert.Equal(request, CLng(sendStep.Cells("RecordRowID").Value))
+
+        ' Its work: the request, shown with its items and the send button; each item goes on
+        ' through the disjunct cartable.
+        cartable.GridEX1.MoveTo(sendStep)
+        Dim frm = OpenedBy(Of PR_FrmNewRequestForPurchaseH)(cartable.btnDoWork)
+        Assert.True(frm.btnDisjunct.Visible)
+        Assert.Equal(2, frm.GridEX1.RowCount)
+        For Each item In items
+            Using dlg As New Dialogs(Main)
+                dlg.Screens(GetType(WF_FrmCartableDisjunct)) = Sub(f)
+                                                                   Dim d = CType(f, WF_FrmCartableDisjunct)
+                                                                   Assert.Equal("Confirm item", d.GridEX2.GetRow(0).Cells("WF_WorkflowFix_Function_ID_Right_N_To").Value)
+                                                                   SelectRow(d.GridEX2, "SC_UserInfo_ID_To", admin)
+                                                                   d.txtRowDesc.Text = "Item " & item
+                                                                   d.btnSave.PerformClick()
+                                                                   d.Close()
+                                                               End Sub
+                SelectRow(frm.GridEX1, "RowID", item)
+                frm.btnDisjunct.PerformClick()
+                Application.DoEvents()
+                Assert.Empty(dlg.Screens)
+                Assert.Equal({"ارسال کار به نفر بعدی: آیا کار انتخاب شده به نفر بعدی ارسال گردد", "توجه: کار انتخاب شده با موفقیت به نفر بعدی ارسال شد"}, dlg.Shown)
+            End Using
+        Next
+        frm.Close()
+        AssertNoErrors()
+        Dim sent = F.Rows("SELECT RecordRowID, WF_ProcessStep_ID_Previous, SC_UserInfo_ID_Reciver, WF_Fix_ProcessStepStatus_ID FROM WF_ProcessStep WHERE WF_Process_ID = " & process & " AND RowDesc LIKE N'Item %' ORDER BY RowID").Rows
+        Assert.Equal(items, sent.Cast(Of DataRow)().Select(Function(r) CLng(r(0))))
+        Assert.All(sent.Cast(Of DataRow)(), Sub(r) Assert.Equal({CLng(sendStep.Cells("RowID").Value), admin, 1L}, {CLng(r(1)), CLng(r(2)), CLng(r(3))}))
+        cartable.Fill_Grid()
+        Assert.Equal(2, StepsOf(cartable, process).Where(Function(r) r.Cells("WF_WorkflowFix_Function_N_Current").Value.ToString() = "Confirm item").Count())
         cartable.Close()
     End Sub
 End Class
