@@ -704,7 +704,7 @@ GO
 CREATE TABLE TR_ChequeBookPage (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    TR_ChequeBook_ID bigint NULL REFERENCES TR_ChequeBook (RowID),
+    TR_ChequeBook_ID bigint NULL REFERENCES TR_ChequeBook (RowID) ON DELETE CASCADE,
     Serial float NULL,
     IsVoid bit NOT NULL DEFAULT 0,
     RowDesc nvarchar(max) NULL,
@@ -716,7 +716,8 @@ CREATE TABLE TR_ChequeBookPage (
     FTimeUpdate nvarchar(8) NULL,
     InsertServerDateTime datetime NOT NULL DEFAULT GETDATE(),
     UpdateServerDateTime datetime NULL,
-    RowUpdateVersion int NOT NULL DEFAULT 1
+    RowUpdateVersion int NOT NULL DEFAULT 1,
+    UniqueIdentifierValue uniqueidentifier NULL DEFAULT NEWID()
 )
 GO
 
@@ -1433,6 +1434,7 @@ GO
 
 CREATE TABLE GN_Education (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
     RowName nvarchar(400) NULL
 )
 GO
@@ -2381,7 +2383,7 @@ CREATE TABLE PR_RequestForPurchaseD (
     UnitPrice money NULL,
     TotalPrice money NULL,
     FDateNeed nvarchar(10) NULL,
-    NotAccepted bit NOT NULL DEFAULT 0,
+    NotAccepted bit NULL,
     NotAcceptedReason nvarchar(max) NULL,
     QuantityAccepted money NULL,
     RowDesc nvarchar(max) NULL,
@@ -2727,7 +2729,7 @@ GO
 CREATE TABLE SL_BeforeInvoiceDecrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    SL_BeforeInvoiceH_ID bigint NULL REFERENCES SL_BeforeInvoiceH (RowID),
+    SL_BeforeInvoiceH_ID bigint NULL REFERENCES SL_BeforeInvoiceH (RowID) ON DELETE CASCADE,
     SL_InvoiceDecreaseType_ID bigint NULL REFERENCES SL_InvoiceDecreaseType (RowID),
     SL_Fix_PercentOrPrice_ID bigint NULL,
     DecreasePercent money NULL,
@@ -2768,7 +2770,7 @@ GO
 CREATE TABLE SL_BeforeInvoiceIncrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    SL_BeforeInvoiceH_ID bigint NULL REFERENCES SL_BeforeInvoiceH (RowID),
+    SL_BeforeInvoiceH_ID bigint NULL REFERENCES SL_BeforeInvoiceH (RowID) ON DELETE CASCADE,
     SL_InvoiceIncreaseType_ID bigint NULL REFERENCES SL_InvoiceIncreaseType (RowID),
     SL_Fix_PercentOrPrice_ID bigint NULL,
     IncreasePercent money NULL,
@@ -2859,7 +2861,7 @@ GO
 CREATE TABLE SL_InvoiceDecrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    SL_InvoiceH_ID bigint NULL REFERENCES SL_InvoiceH (RowID),
+    SL_InvoiceH_ID bigint NULL REFERENCES SL_InvoiceH (RowID) ON DELETE CASCADE,
     SL_InvoiceDecreaseType_ID bigint NULL REFERENCES SL_InvoiceDecreaseType (RowID),
     SL_Fix_PercentOrPrice_ID bigint NULL,
     DecreasePercent money NULL,
@@ -2881,7 +2883,7 @@ GO
 CREATE TABLE SL_InvoiceIncrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    SL_InvoiceH_ID bigint NULL REFERENCES SL_InvoiceH (RowID),
+    SL_InvoiceH_ID bigint NULL REFERENCES SL_InvoiceH (RowID) ON DELETE CASCADE,
     SL_InvoiceIncreaseType_ID bigint NULL REFERENCES SL_InvoiceIncreaseType (RowID),
     SL_Fix_PercentOrPrice_ID bigint NULL,
     IncreasePercent money NULL,
@@ -2966,7 +2968,7 @@ GO
 CREATE TABLE SL_InvoiceReturnDecrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    SL_InvoiceReturnH_ID bigint NULL REFERENCES SL_InvoiceReturnH (RowID),
+    SL_InvoiceReturnH_ID bigint NULL REFERENCES SL_InvoiceReturnH (RowID) ON DELETE CASCADE,
     SL_InvoiceDecreaseType_ID bigint NULL REFERENCES SL_InvoiceDecreaseType (RowID),
     SL_Fix_PercentOrPrice_ID bigint NULL,
     DecreasePercent money NULL,
@@ -2988,7 +2990,7 @@ GO
 CREATE TABLE SL_InvoiceReturnIncrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    SL_InvoiceReturnH_ID bigint NULL REFERENCES SL_InvoiceReturnH (RowID),
+    SL_InvoiceReturnH_ID bigint NULL REFERENCES SL_InvoiceReturnH (RowID) ON DELETE CASCADE,
     SL_InvoiceIncreaseType_ID bigint NULL REFERENCES SL_InvoiceIncreaseType (RowID),
     SL_Fix_PercentOrPrice_ID bigint NULL,
     IncreasePercent money NULL,
@@ -3822,7 +3824,7 @@ CREATE TABLE WH_RequestFromWarehouseD (
     CM_MeasureUnit_ID_Main bigint NULL,
     Quantity money NULL,
     Quantity_Claculated money NULL,
-    NotAccepted bit NOT NULL DEFAULT 0,
+    NotAccepted bit NULL,
     NotAcceptedReason nvarchar(max) NULL,
     RowDesc nvarchar(max) NULL,
     UniqueIdentifierValue uniqueidentifier NULL DEFAULT NEWID()

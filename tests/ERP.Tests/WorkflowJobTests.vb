@@ -135,6 +135,13 @@ Public Class WorkflowJobTests
         Return ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier(Table, uid)
     End Function
 
+    ''' <summary>An account of the chart, made the posting account of Kind of a coffer or person (as the accounting screens make them).</summary>
+    Private Shared Function PostingAccount(ByVal Code As String, ByVal Owner As Long, ByVal Kind As Integer) As Long
+        Dim id = Made("AC_AccountTree", Function(tr, cn, uid) New ERP_DatabaseLayer.Accounting.AC_AccountTree(tr, cn).Insert_(-1, -1, Code, "Account " & Code, "", uid))
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn).Insert_(Owner, Kind, id)))
+        Return id
+    End Function
+
     ''' <summary>A role with the given users, through the layer (the security jobs test the role and user screens).</summary>
     Private Shared Function NewRole(ByVal Name As String, ByVal ParamArray Users As Long()) As Long
         F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Security.SC_Roles(tr, cn).Insert_(Name, "", Guid.NewGuid())))
@@ -325,11 +332,11 @@ Public Class WorkflowJobTests
         Dim reza = CLng(F.Scalar("SELECT RowID FROM SC_UserInfo WHERE UserLoginName = 'reza'"))
         GrantNodes(NewRole("Cashiers B", admin), wf, "Start", "Receive cash", "Correct receipt")
         GrantNodes(NewRole("Auditors B", reza), wf, "Check receipt")
-        Dim persons = OpenMenu(Of GN_FrmSelectPerson)(900)
-        NewPerson(persons, "7001", "Ali", "Karimi")
-        persons.Close()
-        Dim person = CLng(F.Scalar("SELECT RowID FROM GN_Person WHERE RowCode = '7001'"))
+        Dim person = Made("GN_Person", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person(tr, cn).Insert_(Enums.GN_Fix_PersonOrCompany.شخص, "7001", "Ali", "Karimi", "", Enums.AC_Fix_RemainedType.None, 0, "", -1, uid))
         Dim coffer = Made("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Main box", 1, 0D, "", uid))
+        ' The receipt posts its accounting document to the coffer's and the person's accounts.
+        Dim cashAccount = PostingAccount("1101", coffer, Enums.GN_Fix_AC_AccountTreeType.Machin_Cash)
+        Dim receivable = PostingAccount("2101", person, Enums.GN_Fix_AC_AccountTreeType.AccountsReceivable)
 
         ' The cashier starts a process; the first step (the receipt) is his.
         Dim cartable = OpenMenu(Of WF_FrmCartable)(902)
@@ -355,6 +362,7 @@ Public Class WorkflowJobTests
             Pick(dlg, cash.ucfTR_Coffer, coffer)
             cash.ucfGN_Person.ID = person
             cash.txtDocNo.Text = "1"
+            cash.ucFDate.Value = "1404/02/15"
             cash.ucTot.Value = 500000D
             cash.btnSaveAndClose.PerformClick()
             Application.DoEvents()
@@ -362,6 +370,7 @@ Public Class WorkflowJobTests
         End Using
         AssertNoErrors()
         Dim receipt = CLng(F.Scalar("SELECT RowID FROM TR_Cash WHERE GN_Person_ID = " & person & " AND Tot = 500000"))
+        Assert.Equal({cashAccount & ":500000/0", receivable & ":0/500000"}, F.Rows("SELECT AC_AccountTree_ID, BedTot, BesTot FROM AC_DocD WHERE AC_Fix_AutoDoc_ID = " & CLng(Enums.AC_Fix_AutoDoc.TR_Cash_1) & " AND AutoDocID = " & receipt & " ORDER BY AutoDoc_Recognition").Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0)) & ":" & CDec(r(1)).ToString("0") & "/" & CDec(r(2)).ToString("0")))
         Assert.Equal({receipt, CLng(Enums.WF_Fix_ProcessStepResult.Completed_OK)}, F.Rows("SELECT RecordRowID, WF_Fix_ProcessStepResult_ID FROM WF_ProcessStep WHERE RowID = " & first).Rows(0).ItemArray.Select(Function(v) CLng(v)))
         SelectRow(cartable.GridEX1, "RowID", first)
         Assert.False(cartable.btnNotDo.Visible)
@@ -393,6 +402,9 @@ Public Class WorkflowJobTests
             Using dlg As New Dialogs(Main)
                 dlg.Screens(GetType(TR_FrmReturnCash)) = Sub(f)
                                                              Dim sel = CType(f, TR_FrmReturnCash)
+                                                             ' It lists today's receipts; the auditor searches from the receipt's day.
+                                                             sel.UcFarsiDate1.Value = "1404/02/15"
+                                                             sel.ucWhere1.btnSearch.PerformClick()
                                                              SelectRow(sel.GridEX1, "RowID", receipt)
                                                              sel.btnSelect.PerformClick()
                                                          End Sub

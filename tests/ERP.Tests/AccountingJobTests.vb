@@ -1,0 +1,570 @@
+Imports ERP_Common
+Imports ERP_WinFormApp
+Imports F = ERP.Tests.DatabaseFixture
+
+''' <summary>
+''' The accounting jobs (menu 1011xx), begun behind the module's licence check: each screen opened
+''' by Do_Functions with the main window up, driven through its toolbar, entry screens and Save.
+''' </summary>
+Public Class AccountingJobTests
+    Implements IClassFixture(Of MainWindowFixture)
+
+    Private ReadOnly Errors As List(Of Exception)
+
+    Public Sub New(ByVal Fixture As MainWindowFixture)
+        Errors = Fixture.Errors
+        Errors.Clear()
+    End Sub
+
+    ''' <summary>The main window that is up now (the accountant's test brings up a new one).</summary>
+    Private Shared ReadOnly Property Main As GN_FrmMainERP
+        Get
+            Return Forms.GN_FrmMainERP
+        End Get
+    End Property
+
+    Private Sub AssertNoErrors()
+        Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
+    End Sub
+
+    Private Shared Function Count(ByVal Table As String, ByVal Where As String) As Long
+        Return CLng(F.Scalar("SELECT COUNT(*) FROM " & Table & " WHERE " & Where))
+    End Function
+
+    Private Shared Function IdOf(ByVal Table As String, ByVal Where As String) As Long
+        Return CLng(F.Scalar("SELECT MAX(RowID) FROM " & Table & " WHERE " & Where))
+    End Function
+
+    ''' <summary>Clicks Click, which shows a T with ShowDialog, fills it with Fill and closes it if Fill leaves it open.</summary>
+    Private Shared Sub Modal(Of T As Form)(ByVal Dlg As Dialogs, ByVal Click As Action, ByVal Fill As Action(Of T))
+        Modal(Dlg, GetType(T), Click, Sub(f) Fill(CType(f, T)))
+    End Sub
+
+    Private Shared Sub Modal(ByVal Dlg As Dialogs, ByVal Type As Type, ByVal Click As Action, ByVal Fill As Action(Of Form))
+        Dlg.Screens(Type) = Sub(f)
+                                Fill(f)
+                                Application.DoEvents()
+                                If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                            End Sub
+        Click()
+        Application.DoEvents()
+        Assert.False(Dlg.Screens.ContainsKey(Type), Type.Name & " was not shown")
+    End Sub
+
+    ''' <summary>An account group typed into the group list's entry screen (menu 101100100).</summary>
+    Private Function NewGroup(ByVal Code As String, ByVal Name As String) As Long
+        Dim list = OpenMenu(Of AC_FrmSelectAccountGroup)(101100100)
+        Dim frm = OpenedBy(Of AC_FrmNewAccountGroup)(list.UcGridToolBar1.btnNew)
+        frm.ucfAC_Fix_AccountType_ID.ID = 1
+        frm.ucfAC_Fix_AccountGroupType.ID = 2
+        frm.txtRowCode.Text = Code
+        frm.txtRowName.Text = Name
+        frm.btnSaveAndClose.PerformClick()
+        Application.DoEvents()
+        list.Close()
+        Return IdOf("AC_AccountGroup", "RowCode = N'" & Code & "'")
+    End Function
+
+    ''' <summary>A kol account of the group typed into the kol list's entry screen (menu 101100101); the list stays open.</summary>
+    Private Function NewKol(ByVal Group As Long, ByVal Code As String, ByVal Name As String) As AC_FrmSelectAccountTreeKol
+        Dim list = OpenMenu(Of AC_FrmSelectAccountTreeKol)(101100101)
+        list.ucfAC_AccountGroup.ID = Group
+        Dim frm = OpenedBy(Of AC_FrmNewAccountTreeKol)(list.UcGridToolBar1.btnNew)
+        frm.txtRowCode.Text = Code
+        frm.txtRowName.Text = Name
+        frm.btnSaveAndClose.PerformClick()
+        Application.DoEvents()
+        Return list
+    End Function
+
+    ''' <summary>Types a sub-account of the list's account into the modal entry screen of the list's New button.</summary>
+    Private Shared Sub NewSub(ByVal Dlg As Dialogs, ByVal List As AC_FrmSelectAccountTree, ByVal Code As String, ByVal Name As String)
+        Modal(Of AC_FrmNewAccountTree)(Dlg, Sub() List.UcGridToolBar1.btnNew.RaiseClick(),
+                                        Sub(f)
+                                            f.txtRowCode.Text = Code
+                                            f.txtRowName.Text = Name
+                                            f.btnSaveAndClose.PerformClick()
+                                        End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A group, a kol account, a moeen under it and a tafsili under that, each typed into its own
+    ''' screen; returns the tafsili's RowID (FullRowCode Kol-Moeen-Tafsili).
+    ''' </summary>
+    Private Function NewAccount(ByVal Dlg As Dialogs, ByVal Group As String, ByVal Kol As String, ByVal Moeen As String, ByVal Tafsili As String) As Long
+        Dim kols = NewKol(NewGroup(Group, "Group " & Group), Kol, "Kol " & Kol)
+        SelectRow(kols.GridEX1, "RowCode", Kol)
+        ClickCell(kols.GridEX1, "btnViewDetails")
+        Dim subs = Assert.Single(OpenForms(Of AC_FrmSelectAccountTree)())
+        NewSub(Dlg, subs, Moeen, "Moeen " & Moeen)
+        SelectRow(subs.GridEX1, "RowCode", Moeen)
+        ClickCell(subs.GridEX1, "btnViewDetails2")
+        NewSub(Dlg, subs, Tafsili, "Tafsili " & Tafsili)
+        subs.Close()
+        kols.Close()
+        Return IdOf("AC_AccountTree", "FullRowCode = N'" & Kol & "-" & Moeen & "-" & Tafsili & "'")
+    End Function
+
+    <Fact>
+    Public Sub AccountTree_GroupKolMoeenTafsili_AreTypedIn_TheTreeShowsThem_AndAnEmptyCodeIsRefused()
+        Using dlg As New Dialogs(Main)
+            Dim tafsili = NewAccount(dlg, "1", "11", "01", "001")
+            Assert.Empty(dlg.Shown)
+            Assert.Equal("Kol 11-Moeen 01-Tafsili 001", CStr(F.Scalar("SELECT FullRowName FROM AC_AccountTree WHERE RowID = " & tafsili)))
+
+            Dim kols = NewKol(IdOf("AC_AccountGroup", "RowCode = N'1'"), "", "No code")
+            Assert.Equal({"خطا: کد حساب را وارد کنید"}, dlg.Shown)
+            Assert.Equal(0L, Count("AC_AccountTree", "RowName = N'No code'"))
+            For Each entry In OpenForms(Of AC_FrmNewAccountTreeKol)()
+                entry.Close()
+            Next
+            kols.Close()
+
+            Dim tree = OpenMenu(Of AC_FrmAccountTree)(101100102)
+            Dim path = {"Group 1", "Kol 11", "Moeen 01", "Tafsili 001"}
+            Dim node = tree.TreeView1.Nodes(0)
+            For Each name In path
+                node = node.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = name)
+            Next
+            Assert.Equal(tafsili.ToString(), node.Name)
+            tree.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>
+    ''' Selects the list's rows whose RowID is in Rows, clicks its batch accounting headings button
+    ''' and gives every account type of the batch screen the account through its chooser; returns
+    ''' the number of type rows the screen showed.
+    ''' </summary>
+    Private Shared Function Headings(ByVal Dlg As Dialogs, ByVal Grid As Janus.Windows.GridEX.GridEX, ByVal Button As DevComponents.DotNetBar.ButtonItem, ByVal Rows As Long(), ByVal Account As Long) As Integer
+        Dim indexes = Rows.Select(Function(r)
+                                      SelectRow(Grid, "RowID", r)
+                                      Return Grid.CurrentRow.RowIndex
+                                  End Function).ToList()
+        For Each i In indexes.Take(indexes.Count - 1)
+            Grid.SelectedItems.Add(i)
+        Next
+        Dim shown = -1
+        Dlg.Screens(GetType(AC_FrmBatchUpdateAccountTree_ForOtherParts)) =
+            Sub(f)
+                Dim frm = CType(f, AC_FrmBatchUpdateAccountTree_ForOtherParts)
+                Dim types = frm.AC_ucAccountTreeForOtherParts1.GridEX1
+                shown = types.RowCount
+                For i = 0 To types.RowCount - 1
+                    types.MoveTo(i)
+                    Dlg.Screens(GetType(AC_FrmReturnAccountLastLevel)) =
+                        Sub(s)
+                            Dim sel = CType(s, AC_FrmReturnAccountLastLevel)
+                            SelectRow(sel.GridEX1, "RowID", Account)
+                            sel.btnSelect.PerformClick()
+                        End Sub
+                    ClickCell(types, "btnAC_AccountTree_ID")
+                Next
+                frm.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+                frm.Close()
+            End Sub
+        Button.RaiseClick()
+        Application.DoEvents()
+        Return shown
+    End Function
+
+    <Fact>
+    Public Sub PersonAndCofferHeadings_OnTreeAccounts_PostACashReceipt_ThroughTheAutomaticDocumentScreen()
+        Using dlg As New Dialogs(Main)
+            Dim cash = NewAccount(dlg, "2", "21", "01", "001")
+            Dim debtors = NewAccount(dlg, "3", "31", "01", "001")
+            dlg.Shown.Clear()
+
+            ' The person list's batch headings: the person category's two types (receivable,
+            ' payable) get the debtors' account for both persons.
+            Dim persons = OpenMenu(Of GN_FrmSelectPerson)(900)
+            NewPerson(persons, "8701", "Omid", "Rostami")
+            NewPerson(persons, "8702", "Leila", "Navabi")
+            Dim ids = {IdOf("GN_Person", "RowCode = '8701'"), IdOf("GN_Person", "RowCode = '8702'")}
+            Assert.Equal(2, Headings(dlg, persons.GridEX1, persons.btnBatchUpdateAccountTree_ForOtherParts, ids, debtors))
+            Assert.Equal({"توجه: تعداد 2 رکورد با موفقیت بروزرسانی گردید "}, dlg.Shown)
+            Assert.Equal(4L, Count("AC_AccountTree_ForOtherParts", "AC_AccountTree_ID = " & debtors & " AND AC_Fix_AutoDocAccountType_ID IN (3, 4) AND OtherParts_RowID IN (" & ids(0) & ", " & ids(1) & ")"))
+            persons.Close()
+
+            ' A coffer, its cash heading through the coffer list's batch button, and a cash receipt
+            ' from the first person (the treasury's data, typed in through the layer).
+            Dim sheet = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString()
+            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Main box", 1, 0D, "", ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString())))
+            Dim coffer = IdOf("TR_Coffer", "RowName = N'Main box'")
+            Dim coffers = OpenMenu(Of TR_FrmSelectCoffer)(102100102)
+            dlg.Shown.Clear()
+            Assert.Equal(2, Headings(dlg, coffers.GridEX1, coffers.btnBatchUpdateAccountTree_ForOtherParts, {coffer}, cash))
+            coffers.Close()
+            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Treasury.TR_Cash(tr, cn).Insert_(Enums.TR_Fix_CashType.Cash_Receipt, ids(0), coffer, 750000D, "", "1404/06/10", 1, "", -1, sheet)))
+            Dim cashId = IdOf("TR_Cash", "UniqueIdentifierValue = '" & sheet & "'")
+
+            dlg.Shown.Clear()
+            Dim auto = OpenMenu(Of AC_FrmAutoDoc)(101101102)
+            auto.cboGN_Fix_Systems.SelectedValue = CLng(Enums.GN_Fix_Systems.TR)
+            auto.cboAC_Fix_AutoDoc.SelectedValue = CLng(Enums.AC_Fix_AutoDoc.TR_Cash_1)
+            Application.DoEvents()
+            SelectRow(auto.GridEX1, "RowID", cashId)
+            ' Today lies outside the financial year, so a document of today is refused.
+            auto.ucDocHSelector1.cboDocH_SelectedIndex = 2
+            auto.btnSaveAndNew.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"خطا: تاریخ روز جاری در محدوده تاریخ دوره مالی نمی باشد"}, dlg.Shown)
+            Assert.Equal(0L, Count("AC_DocD", "AutoDocID = " & cashId))
+
+            dlg.Shown.Clear()
+            auto.ucDocHSelector1.cboDocH_SelectedIndex = 0
+            auto.ucDocHSelector1.FDate = "1404/06/10"
+            auto.btnSaveAndNew.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"توجه: عملیات صدور سند برای  1 رکورد انتخاب شده با موفقیت انجام شد "}, dlg.Shown)
+            Dim lines = F.Rows("SELECT AC_AccountTree_ID, BedTot, BesTot FROM AC_DocD WHERE AutoDocID = " & cashId & " AND AC_Fix_AutoDoc_ID = 19 ORDER BY BesTot")
+            Assert.Equal({cash, 750000L, 0L, debtors, 0L, 750000L}, lines.Rows.Cast(Of DataRow)().SelectMany(Function(r) {CLng(r(0)), CLng(r(1)), CLng(r(2))}).ToArray())
+            ' The posted receipt leaves the list of what is still to post.
+            Assert.Equal(0, auto.GridEX1.RowCount)
+            auto.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>Types an article into the document screen's line editor and adds it with the line's save button.</summary>
+    Private Shared Sub Article(ByVal Doc As AC_FrmNewDocH, ByVal Account As Long, ByVal Bed As Decimal, ByVal Bes As Decimal, ByVal Desc As String)
+        Doc.AC_ucAccLastLevelSearch1.ID = Account
+        Doc.ucBedTot.Value = Bed
+        Doc.ucBesTot.Value = Bes
+        Doc.txtRowDesc_DocD.Text = Desc
+        Doc.btnSaveTempDocD.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub NewDocument_ArticlesBalanceAndSave_AndAnArticleWithoutAmountIsRefused()
+        Using dlg As New Dialogs(Main)
+            Dim cash = NewAccount(dlg, "4", "41", "01", "001")
+            Dim capital = NewAccount(dlg, "5", "51", "01", "001")
+            dlg.Shown.Clear()
+            Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+            Dim docNo = doc.txtDocNo.Text
+            doc.UcFarsiDate1.Value = "1404/07/01"
+            doc.txtRowDesc.Text = "Opening capital"
+            Article(doc, cash, 0D, 0D, "none")
+            Assert.Equal({"خطا: مبلغ بدهکار یا بستانکار مشخص نیست"}, dlg.Shown)
+            dlg.Shown.Clear()
+            Article(doc, cash, 1200000D, 0D, "cash in")
+            Article(doc, capital, 0D, 1000000D, "capital")
+            Assert.Equal(2, doc.GridEX1.RowCount)
+            Assert.Equal("200,000", doc.txtBedAndBesVariance.Text)
+            Assert.Equal("جمع بدهکار از جمع بستانکار بیشتر میباشد", doc.lblBedAndBesVariance.Text)
+            doc.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"خطا: سند تراز نیست"}, dlg.Shown)
+            Assert.Equal(0L, Count("AC_DocH", "DocNo = " & docNo))
+
+            dlg.Shown.Clear()
+            Article(doc, capital, 0D, 200000D, "capital 2")
+            Assert.Equal("0", doc.txtBedAndBesVariance.Text)
+            Assert.Equal({1200000D, 1200000D}, {CDec(doc.GridEX1.GetTotalRow().Cells("BedTot").Value), CDec(doc.GridEX1.GetTotalRow().Cells("BesTot").Value)})
+            doc.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            Assert.True(doc.IsDisposed, "the document screen stays open after save")
+            Dim lines = F.Rows("SELECT D.AC_AccountTree_ID, D.BedTot, D.BesTot, D.RowDesc FROM AC_DocH H JOIN AC_DocD D ON D.AC_DocH_ID = H.RowID WHERE H.DocNo = " & docNo & " AND H.FDate = '1404/07/01' AND H.RowDesc = N'Opening capital' ORDER BY D.BedTot DESC, D.BesTot DESC")
+            Assert.Equal({cash & " 1200000 0 cash in", capital & " 0 1000000 capital", capital & " 0 200000 capital 2"},
+                         lines.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & " " & CLng(r(1)) & " " & CLng(r(2)) & " " & CStr(r(3))).ToArray())
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>A document of balanced articles (account, debit, credit) typed into the new-document screen; returns its RowID.</summary>
+    Private Function NewDoc(ByVal FDate As String, ByVal Desc As String, ByVal ParamArray Lines As Object()()) As Long
+        Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+        doc.UcFarsiDate1.Value = FDate
+        doc.txtRowDesc.Text = Desc
+        For Each l In Lines
+            Article(doc, CLng(l(0)), CDec(l(1)), CDec(l(2)), Desc)
+        Next
+        doc.btnSaveAndClose.PerformClick()
+        Application.DoEvents()
+        Return IdOf("AC_DocH", "RowDesc = N'" & Desc & "'")
+    End Function
+
+    ''' <summary>The documents list (menu 101101101) showing the documents of Aban 1404.</summary>
+    Private Shared Function DocList() As AC_FrmSelectDocH
+        Dim list = OpenMenu(Of AC_FrmSelectDocH)(101101101)
+        list.optFDate.Checked = True
+        list.UcFarsiDate1.Value = "1404/08/01"
+        list.UcFarsiDate2.Value = "1404/08/30"
+        list.Fill_Grid()
+        Return list
+    End Function
+
+    ''' <summary>The tab names and row counts of the report preview that Click opens.</summary>
+    Private Shared Function Printed(ByVal Dlg As Dialogs, ByVal Click As Action) As String()
+        Dim tabs As String() = Nothing
+        Dim preview = GetType(FastReport.Report).Assembly.GetType("FastReport.PreviewForm")
+        Modal(Dlg, preview, Click, Sub(f) tabs = f.Controls.OfType(Of TabControl)().Single().TabPages.Cast(Of TabPage)() _
+                                                 .Select(Function(t) t.Text & " " & t.Controls.OfType(Of DataGridView)().Single().RowCount).ToArray())
+        Return tabs
+    End Function
+
+    <Fact>
+    Public Sub DocumentList_FindsByDate_ViewsByAccounts_Edits_Prints_Merges_AndDeletes()
+        Using dlg As New Dialogs(Main)
+            Dim bank = NewAccount(dlg, "6", "61", "01", "001")
+            Dim sales = NewAccount(dlg, "7", "71", "01", "001")
+            Dim sold = NewDoc("1404/08/05", "Sales of Aban", New Object() {bank, 300000D, 0D}, New Object() {sales, 0D, 300000D})
+            Dim bought = NewDoc("1404/08/06", "Purchase of Aban", New Object() {sales, 120000D, 0D}, New Object() {bank, 0D, 120000D})
+            dlg.Shown.Clear()
+
+            Dim list = DocList()
+            Assert.Equal(2, list.GridEX1.RowCount)
+            SelectRow(list.GridEX1, "RowID", sold)
+            Assert.Equal({300000D, 300000D}, {CDec(list.GridEX1.CurrentRow.Cells("Sum_BedTot").Value), CDec(list.GridEX1.CurrentRow.Cells("Sum_BesTot").Value)})
+
+            Dim kol = OpenedBy(Of AC_FrmViewDocH_AccountsKol)(list.btnViewDocH_AccountKol)
+            Assert.Equal(2, kol.GridEX1.RowCount)
+            kol.Close()
+            Dim last = OpenedBy(Of AC_FrmViewDocH_AccountsLastLevel)(list.btnViewDocH_LastLevel)
+            Assert.Equal(2, last.GridEX1.RowCount)
+            last.Close()
+
+            ' Edit: the description changes and two articles are added.
+            Dim doc = OpenedBy(Of AC_FrmNewDocH)(list.UcGridToolBar1.btnEdit)
+            Assert.Equal(2, doc.GridEX1.RowCount)
+            doc.txtRowDesc.Text = "Sales of Aban, edited"
+            Article(doc, bank, 50000D, 0D, "extra")
+            Article(doc, sales, 0D, 50000D, "extra")
+            doc.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal("Sales of Aban, edited", CStr(F.Scalar("SELECT RowDesc FROM AC_DocH WHERE RowID = " & sold)))
+            Assert.Equal(350000L, CLng(F.Scalar("SELECT SUM(BedTot) FROM AC_DocD WHERE AC_DocH_ID = " & sold)))
+
+            Assert.Equal({"سند 1", "آرتیکلهای سند 4"}, Printed(dlg, Sub() list.btnPrint.RaiseClick()))
+
+            ' Merge: one document is refused, both go into the first.
+            list.Fill_Grid()
+            SelectRow(list.GridEX1, "RowID", sold)
+            list.btnMergeDocH.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"خطا: جهت یکی کردن اسناد حداقل دو سند باید انتخاب شده باشد"}, dlg.Shown)
+            dlg.Shown.Clear()
+            list.btnSelectAll.RaiseClick()
+            Modal(Of AC_FrmMergeDocH)(dlg, Sub() list.btnMergeDocH.RaiseClick(),
+                                       Sub(m)
+                                           m.cboTarget.SelectedValue = sold
+                                           m.btnMerge.PerformClick()
+                                       End Sub)
+            Assert.Equal({"یکی کردن اسناد: آیا اسناد انتخاب شده در سند مقصد یکی شوند"}, dlg.Shown)
+            Assert.Equal(0L, Count("AC_DocH", "RowID = " & bought))
+            Assert.Equal(6L, Count("AC_DocD", "AC_DocH_ID = " & sold))
+            Assert.Equal(1, list.GridEX1.RowCount)
+
+            dlg.Shown.Clear()
+            SelectRow(list.GridEX1, "RowID", sold)
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal(0L, Count("AC_DocH", "RowID = " & sold))
+            Assert.Equal(0L, Count("AC_DocD", "AC_DocH_ID = " & sold))
+            Assert.Equal(0, list.GridEX1.RowCount)
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>The program's start again as the given user, with company 1 and the current financial year.</summary>
+    Private Shared Sub StartAs(ByVal User As String, ByVal Password As String)
+        Dim year = PublicVariables.CurrentFinancialYearInfo_.RowID
+        DisposeMainWindow()
+        Using dlg As New Dialogs()
+            LogIn(User, Password)
+            Dim sel = Forms.GN_FrmCompanySelect
+            SelectRow(sel.GridEX1, "RowID", 1L)
+            SelectRow(sel.GridEX2, "RowID", year)
+            sel.btnLogin.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AcceptanceLevel_GivenToAnAccountant_WhoAcceptsADocumentOnce_AndTakesTheAcceptanceBack()
+        Dim lent As Long
+        Using dlg As New Dialogs(Main)
+            Dim bank = NewAccount(dlg, "8", "81", "01", "001")
+            Dim loan = NewAccount(dlg, "9", "91", "01", "001")
+            lent = NewDoc("1404/08/10", "Loan of Aban", New Object() {bank, 900000D, 0D}, New Object() {loan, 0D, 900000D})
+            dlg.Shown.Clear()
+
+            ' An acceptance level (menu 101100109): the screen proposes the next number; a level
+            ' without a name is refused.
+            Dim levels = OpenMenu(Of AC_FrmSelectAcceptDocLevel)(101100109)
+            Dim level = OpenedBy(Of AC_FrmNewAcceptDocLevel)(levels.UcGridToolBar1.btnNew)
+            Assert.Equal("1", level.txtAcceptLevel.Text)
+            level.btnSaveAndClose.PerformClick()
+            Assert.Equal({"خطا: نام سطح تایید را وارد کنید"}, dlg.Shown)
+            level.txtRowName.Text = "Chief accountant"
+            level.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Equal(1, levels.GridEX1.RowCount)
+            Assert.Equal(1L, Count("AC_AcceptDocLevel", "RowName = N'Chief accountant' AND AcceptLevel = 1"))
+            levels.Close()
+
+            ' A user, given the level through the user list.
+            Dim users = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
+            users.UcGridToolBar1.btnNew.RaiseClick()
+            Application.DoEvents()
+            Dim user = Assert.Single(OpenForms(Of SC_FrmNewUserInfo)())
+            user.txtRowName.Text = "Parisa Ahmadi"
+            user.txtUserLoginName.Text = "parisa"
+            user.txtUserLoginPassword.Text = "pw"
+            user.txtUserLoginPasswordRepeat.Text = "pw"
+            user.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            SelectRow(users.GridEX1, "UserLoginName", "parisa")
+            Dim grant = OpenedBy(Of SC_FrmSelectUserInfo_AC_AcceptDocLevel)(users.btnSC_UserInfo_AC_AcceptDocLevel)
+            SelectRow(grant.GridEX1, "RowName", "Chief accountant")
+            grant.btnAdd.PerformClick()
+            Assert.Equal(1, grant.GridEX2.RowCount)
+            grant.Close()
+            users.Close()
+        End Using
+
+        StartAs("parisa", "pw")
+        Try
+            Using dlg As New Dialogs(Forms.GN_FrmMainERP)
+                Dim list = DocList()
+                SelectRow(list.GridEX1, "RowID", lent)
+                Dim accept = OpenedBy(Of AC_FrmNewAcceptDocH)(list.btnAC_AcceptDocH_1)
+                Assert.Equal("Chief accountant", accept.txtAC_AcceptDocLevel_N.Text)
+                accept.btnSave.PerformClick()
+                Application.DoEvents()
+                Assert.Empty(dlg.Shown)
+                Dim accepted = CLng(F.Scalar("SELECT RowID FROM AC_AcceptDocH WHERE AC_DocH_ID = " & lent))
+                Assert.Equal(accepted, CLng(F.Scalar("SELECT AC_AcceptDocHRowID_Last FROM AC_DocH WHERE RowID = " & lent)))
+                Assert.Equal(1, accept.GridEX1.RowCount)
+
+                ' Accepted at the last level, it has no level left to be accepted at.
+                accept.btnSave.PerformClick()
+                Application.DoEvents()
+                Assert.Equal({"خطا: سطح تایید مشخص نیست"}, dlg.Shown)
+                Assert.Equal(1L, Count("AC_AcceptDocH", "AC_DocH_ID = " & lent))
+                accept.Close()
+                list.Fill_Grid()
+                SelectRow(list.GridEX1, "RowID", lent)
+                Assert.Equal("Chief accountant", CStr(list.GridEX1.CurrentRow.Cells("AC_AcceptDocLevel_ID_N").Value))
+
+                dlg.Shown.Clear()
+                Dim undo = OpenedBy(Of AC_FrmNewAcceptDocH_Delete)(list.btnAC_AcceptDocH_2)
+                Assert.Equal(1, undo.GridEX1.RowCount)
+                undo.btnSave.PerformClick()
+                Application.DoEvents()
+                Assert.Empty(dlg.Shown)
+                Assert.Equal(0L, Count("AC_AcceptDocH", "AC_DocH_ID = " & lent))
+                Assert.Equal(0, undo.GridEX1.RowCount)
+                undo.Close()
+                list.Close()
+            End Using
+            AssertNoErrors()
+        Finally
+            StartAs("admin", "admin")
+        End Try
+    End Sub
+
+    ''' <summary>Types a code and a name into the modal expense-centre screen of the list's New button.</summary>
+    Private Shared Sub NewCentre(ByVal Dlg As Dialogs, ByVal List As AC_FrmSelectExpenseCenter, ByVal Code As String, ByVal Name As String)
+        Modal(Of AC_FrmNewExpenseCenter)(Dlg, Sub() List.UcGridToolBar1.btnNew.RaiseClick(),
+                                          Sub(f)
+                                              f.txtRowCode.Text = Code
+                                              f.txtRowName.Text = Name
+                                              f.btnSaveAndClose.PerformClick()
+                                          End Sub)
+    End Sub
+
+    ''' <summary>The paths of the tree's nodes below its root (names joined by /), sorted: the code orders no siblings.</summary>
+    Private Shared Function TreePaths(ByVal Tree As TreeView) As String()
+        Dim paths As New List(Of String)
+        Dim walk As Action(Of TreeNodeCollection, String) = Sub(nodes, prefix)
+                                                                  For Each n As TreeNode In nodes
+                                                                      paths.Add(prefix & n.Text)
+                                                                      walk(n.Nodes, prefix & n.Text & "/")
+                                                                  Next
+                                                              End Sub
+        walk(Tree.Nodes(0).Nodes, "")
+        paths.Sort(StringComparer.Ordinal)
+        Return paths.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ExpenseCentres_TypedInByLevel_ACentreIsCopiedWithItsSubCentres_AndTheTreeShowsThem()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of AC_FrmSelectExpenseCenter)(101100103)
+            NewCentre(dlg, list, "10", "Production")
+            NewCentre(dlg, list, "20", "Services")
+            NewCentre(dlg, list, "", "No code")
+            Assert.Equal({"خطا: کد مرکز هزینه را وارد کنید"}, dlg.Shown)
+            Assert.Equal(2, list.GridEX1.RowCount)
+
+            SelectRow(list.GridEX1, "RowCode", "10")
+            ClickCell(list.GridEX1, "btnViewDetails2")
+            NewCentre(dlg, list, "01", "Cutting")
+            SelectRow(list.GridEX1, "RowCode", "01")
+            ClickCell(list.GridEX1, "btnViewDetails2")
+            NewCentre(dlg, list, "001", "Blades")
+            Assert.Equal("Production-Cutting-Blades", CStr(F.Scalar("SELECT FullRowName FROM AC_ExpenseCenter WHERE RowName = N'Blades'")))
+
+            ' Cutting, with its sub-centre, is copied under Services.
+            list.btnDrillBack.RaiseClick()
+            SelectRow(list.GridEX1, "RowCode", "01")
+            list.btnCopy.RaiseClick()
+            list.btnDrillBack.RaiseClick()
+            SelectRow(list.GridEX1, "RowCode", "20")
+            ClickCell(list.GridEX1, "btnViewDetails2")
+            list.btnPaste.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal(1, list.GridEX1.RowCount)
+            Assert.Equal(1L, Count("AC_ExpenseCenter", "FullRowName = N'Services-Cutting-Blades'"))
+            list.Close()
+
+            Dim tree = OpenMenu(Of AC_FrmExpenseCenter)(101100104)
+            Assert.Equal("درختواره مراکز هزینه", tree.TreeView1.Nodes(0).Text)
+            Assert.Equal({"Production", "Production/Cutting", "Production/Cutting/Blades", "Services", "Services/Cutting", "Services/Cutting/Blades"}, TreePaths(tree.TreeView1))
+            tree.Close()
+            Assert.Single(dlg.Shown)
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>Types a code and a name into the modal project screen of the list's New button.</summary>
+    Private Shared Sub NewProject(ByVal Dlg As Dialogs, ByVal List As AC_FrmSelectProject, ByVal Code As String, ByVal Name As String)
+        Modal(Of AC_FrmNewProject)(Dlg, Sub() List.UcGridToolBar1.btnNew.RaiseClick(),
+                                    Sub(f)
+                                        f.txtRowCode.Text = Code
+                                        f.txtRowName.Text = Name
+                                        f.btnSaveAndClose.PerformClick()
+                                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Projects_TypedInByLevel_AnEmptyNameIsRefused_AndTheTreeShowsThem()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of AC_FrmSelectProject)(101100105)
+            NewProject(dlg, list, "1", "Tower")
+            NewProject(dlg, list, "2", "Bridge")
+            SelectRow(list.GridEX1, "RowCode", "1")
+            ClickCell(list.GridEX1, "btnViewDetails2")
+            NewProject(dlg, list, "01", "Foundation")
+            NewProject(dlg, list, "02", "")
+            Assert.Equal({"خطا: نام پروژه را وارد کنید"}, dlg.Shown)
+            Assert.Equal(1, list.GridEX1.RowCount)
+            Assert.Equal("Tower-Foundation", CStr(F.Scalar("SELECT FullRowName FROM AC_Project WHERE RowName = N'Foundation'")))
+            list.Close()
+
+            Dim tree = OpenMenu(Of AC_FrmProject)(101100106)
+            Assert.Equal({"Bridge", "Tower", "Tower/Foundation"}, TreePaths(tree.TreeView1))
+            tree.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+End Class
