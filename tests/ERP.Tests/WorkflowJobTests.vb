@@ -274,6 +274,50 @@ Public Class WorkflowJobTests
         list.Close()
     End Sub
 
+    <Fact>
+    Public Sub Menu700100_ANodeIsRenamed_AndTheCorrectionsRelationsAndNodeAreDeleted()
+        Dim wf = CashWorkflow("Cash receipt D")
+        Dim list = OpenMenu(Of WF_FrmSelectWorkflow)(700100)
+        SelectRow(list.GridEX1, "RowID", wf)
+        Dim correct = NodeID(wf, "Correct receipt")
+        Using dlg As New Dialogs(Main)
+            Dim nodes = OpenedBy(Of WF_FrmSelectWorkflowFix_Function)(list.btnWF_WorkflowFix_Function)
+            SelectRow(nodes.GridEX1, "RowID", correct)
+            Dim frm = OpenedBy(Of WF_FrmNewWorkflowFix_Function)(nodes.UcGridToolBar1.btnEdit)
+            Assert.Equal("Correct receipt", frm.txtRowName.Text)
+            frm.txtRowName.Text = "Fix receipt"
+            frm.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            SelectRow(nodes.GridEX1, "RowID", correct)
+            Assert.Equal("Fix receipt", nodes.GridEX1.CurrentRow.Cells("RowName").Value)
+            Assert.Equal("Fix receipt", F.Scalar("SELECT RowName FROM WF_WorkflowFix_Function WHERE RowID = " & correct))
+
+            ' The two relations of the correction, selected together, go in one delete.
+            Dim relations = OpenedBy(Of WF_FrmSelectWorkflowRelations)(list.btnWF_WorkflowRelations)
+            relations.GridEX1.SelectedItems.Clear()
+            For i = 0 To relations.GridEX1.RowCount - 1
+                Dim r = relations.GridEX1.GetRow(i)
+                If {CLng(r.Cells("WF_WorkflowFix_Function_ID_Left").Value), CLng(r.Cells("WF_WorkflowFix_Function_ID_Right").Value)}.Contains(correct) Then relations.GridEX1.SelectedItems.Add(i)
+            Next
+            relations.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal(3, relations.GridEX1.RowCount)
+            relations.Close()
+            SelectRow(nodes.GridEX1, "RowID", correct)
+            nodes.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal(4, nodes.GridEX1.RowCount)
+            nodes.Close()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 2 رکورد حذف گردید ",
+                          "تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+        End Using
+        Assert.Equal(3L, CLng(F.Scalar("SELECT COUNT(*) FROM WF_WorkflowRelations WHERE WF_Workflow_ID = " & wf)))
+        Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM WF_WorkflowFix_Function WHERE RowID = " & correct)))
+        AssertNoErrors()
+        list.Close()
+    End Sub
+
     ''' <summary>The program's start as that user, with company 1 and an existing financial year.</summary>
     Private Shared Sub StartAs(ByVal User As String, ByVal Password As String, ByVal Year As Long)
         Using dlg As New Dialogs()
