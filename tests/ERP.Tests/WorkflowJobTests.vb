@@ -538,6 +538,40 @@ Public Class WorkflowJobTests
     End Sub
 
     <Fact>
+    Public Sub Cartable_AViewStepIsMarkedSeenAndSentToTheEnd_AndItsProcessesGraphOpensFromTheCartable()
+        Dim wf = DefineWorkflow("Receipt notice",
+            {Tuple.Create(316L, "Start"), Tuple.Create(CLng(Enums.WF_Fix_Function.VIEW_TR_Cash_Rec), "See receipt"), Tuple.Create(317L, "Done")},
+            {Tuple.Create("Start", "See receipt", -1L), Tuple.Create("See receipt", "Done", -1L)})
+        Dim admin = PublicVariables.CurrentUserInfo_.RowID
+        GrantNodes(NewRole("Readers", admin), wf, "Start", "See receipt")
+        Dim cartable = OpenMenu(Of WF_FrmCartable)(902)
+        Dim process = StartProcess(cartable, wf, admin, "For your eyes")
+        Dim row = Assert.Single(StepsOf(cartable, process))
+        cartable.GridEX1.MoveTo(row)
+        Application.DoEvents()
+        Assert.True(cartable.btnViewed.Visible)
+        Assert.False(cartable.btnNotDo.Visible OrElse cartable.btnAccepted.Visible)
+
+        Dim graph = OpenedBy(Of WF_WorkflowGraph)(cartable.btnWorkflowGraph)
+        Assert.Equal("Receipt notice", graph.lblWorkflowName.Text)
+        graph.Close()
+
+        Using dlg As New Dialogs(Main)
+            cartable.btnViewed.PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"توجه: کار مشاهده شد"}, dlg.Shown)
+        End Using
+        Assert.Equal(CLng(Enums.WF_Fix_ProcessStepResult.ViewRecord), CLng(F.Scalar("SELECT WF_Fix_ProcessStepResult_ID FROM WF_ProcessStep WHERE RowID = " & CLng(row.Cells("RowID").Value))))
+        SelectRow(cartable.GridEX1, "WF_Process_ID", process)
+        Assert.False(cartable.btnViewed.Visible)
+        Assert.Equal(2, SendOn(cartable, Nothing, "Seen").Count)
+        Assert.Empty(StepsOf(cartable, process))
+        Assert.Equal(CLng(Enums.WF_Fix_ProcessStatus.Completed), CLng(F.Scalar("SELECT WF_Fix_ProcessStatus_ID FROM WF_Process WHERE RowID = " & process)))
+        AssertNoErrors()
+        cartable.Close()
+    End Sub
+
+    <Fact>
     Public Sub DisjunctCartable_ARequestsItemsAreSentOnOneByOne_EachAStepOfItsOwn()
         ' A purchase request of two items (the purchase module's data, through the layer).
         Dim store = Made("WH_Warehouse", Function(tr, cn, uid) New ERP_DatabaseLayer.Warehouse.WH_Warehouse(tr, cn).Insert_(
