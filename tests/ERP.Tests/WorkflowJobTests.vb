@@ -538,12 +538,13 @@ Public Class WorkflowJobTests
     End Sub
 
     <Fact>
-    Public Sub Cartable_AViewStepIsMarkedSeenAndSentToTheEnd_AndItsProcessesGraphOpensFromTheCartable()
+    Public Sub Cartable_AViewStepIsMarkedSeenAndSentToTheEnd_ItsGraphOpens_AndATakenBackStartNodeIsNoLongerOffered()
         Dim wf = DefineWorkflow("Receipt notice",
             {Tuple.Create(316L, "Start"), Tuple.Create(CLng(Enums.WF_Fix_Function.VIEW_TR_Cash_Rec), "See receipt"), Tuple.Create(317L, "Done")},
             {Tuple.Create("Start", "See receipt", -1L), Tuple.Create("See receipt", "Done", -1L)})
         Dim admin = PublicVariables.CurrentUserInfo_.RowID
-        GrantNodes(NewRole("Readers", admin), wf, "Start", "See receipt")
+        Dim readers = NewRole("Readers", admin)
+        GrantNodes(readers, wf, "Start", "See receipt")
         Dim cartable = OpenMenu(Of WF_FrmCartable)(902)
         Dim process = StartProcess(cartable, wf, admin, "For your eyes")
         Dim row = Assert.Single(StepsOf(cartable, process))
@@ -567,6 +568,23 @@ Public Class WorkflowJobTests
         Assert.Equal(2, SendOn(cartable, Nothing, "Seen").Count)
         Assert.Empty(StepsOf(cartable, process))
         Assert.Equal(CLng(Enums.WF_Fix_ProcessStatus.Completed), CLng(F.Scalar("SELECT WF_Fix_ProcessStatus_ID FROM WF_Process WHERE RowID = " & process)))
+
+        ' The role's Start node taken back on its workflow-functions screen: the start screen no longer offers the workflow.
+        Dim roles = OpenMenu(Of SC_FrmSelectRoles)(600101)
+        SelectRow(roles.GridEX1, "RowID", readers)
+        Dim frm = OpenedBy(Of SC_FrmSelectRolesWorkflowFix_Function)(roles.btnSC_Roles_WF_WorkflowFix_Function)
+        frm.cboWF_Workflow.SelectedValue = wf
+        Application.DoEvents()
+        SelectRow(frm.GridEX2, "WF_WorkflowFix_Function_ID_N", "Start")
+        frm.btnDelete.PerformClick()
+        Application.DoEvents()
+        Assert.Equal(1, frm.GridEX2.RowCount)
+        Assert.True(frm.GridEX1.Find(frm.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, NodeID(wf, "Start"), -1, 1))
+        frm.Close()
+        roles.Close()
+        Dim start = OpenedBy(Of WF_FrmStartNewProcess)(cartable.btnStartProcess)
+        Assert.False(start.GridEX1.Find(start.GridEX1.CurrentTable.Columns("WF_Workflow_ID"), ConditionOperator.Equal, wf, -1, 1))
+        start.Close()
         AssertNoErrors()
         cartable.Close()
     End Sub
