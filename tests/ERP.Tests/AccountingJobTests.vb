@@ -567,4 +567,51 @@ Public Class AccountingJobTests
         End Using
         AssertNoErrors()
     End Sub
+
+    ''' <summary>Types a floating account into the entry screen of the list's New button and saves it.</summary>
+    Private Shared Sub NewFloat(ByVal List As AC_FrmSelectAccountFloat, ByVal Code As String, ByVal Name As String)
+        Dim frm = OpenedBy(Of AC_FrmNewAccountFloat)(List.UcGridToolBar1.btnNew)
+        frm.txtRowCode.Text = Code
+        frm.txtRowName.Text = Name
+        frm.btnSaveAndClose.PerformClick()
+        Application.DoEvents()
+        If Not frm.IsDisposed Then frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FloatingAccountGroups_AndTheirFloatingAccounts_AreTypedIn_AndAnAccountWithoutGroupIsRefused()
+        Using dlg As New Dialogs(Main)
+            Dim groups = OpenMenu(Of AC_FrmSelectAccountFloatGroup)(101100107)
+            For Each g In {({"1", "Customers"}), ({"2", "Suppliers"})}
+                Dim frm = OpenedBy(Of AC_FrmNewAccountFloatGroup)(groups.UcGridToolBar1.btnNew)
+                frm.txtRowCode.Text = g(0)
+                frm.txtRowName.Text = g(1)
+                frm.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+            Next
+            Assert.Equal(2, groups.GridEX1.RowCount)
+
+            SelectRow(groups.GridEX1, "RowCode", "1")
+            Dim before = OpenForms(Of AC_FrmSelectAccountFloat)()
+            ClickCell(groups.GridEX1, "btnViewDetails")
+            Dim floats = Assert.Single(OpenForms(Of AC_FrmSelectAccountFloat)().Except(before))
+            NewFloat(floats, "001", "Hamid Karimi")
+            NewFloat(floats, "002", "Sara Nouri")
+            Assert.Equal(2, floats.GridEX1.RowCount)
+            Assert.Equal("Customers", CStr(floats.GridEX1.GetRow(0).Cells("AC_AccountFloatGroup_ID_N").Value))
+            floats.Close()
+            groups.Close()
+            Assert.Empty(dlg.Shown)
+
+            ' The floating-account list of the menu shows every group's accounts; without a group a new one is refused.
+            Dim all = OpenMenu(Of AC_FrmSelectAccountFloat)(101100108)
+            Assert.Equal(2, all.GridEX1.RowCount)
+            NewFloat(all, "003", "No group")
+            Assert.Equal({"خطا: گروه حساب را انتخاب کنید"}, dlg.Shown)
+            Assert.Equal(0L, Count("AC_AccountFloat", "RowName = N'No group'"))
+            Assert.Equal(2L, Count("AC_AccountFloat F JOIN AC_AccountFloatGroup G ON G.RowID = F.AC_AccountFloatGroup_ID", "G.RowName = N'Customers'"))
+            all.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
 End Class
