@@ -69,10 +69,10 @@ Partial Public Class AC_FrmNewDocH
                     With ClsGeneral.AC_Copy_Paste_DocD_(i)
 
                         .RowID = EcoRowID
-                        .AC_AccountFloat_ID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountFloat_ID")))
-                        .AC_AccountTree_ID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountTree_ID")))
-                        .AC_ExpenseCenter_ID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_ExpenseCenter_ID")))
-                        .AC_Project_ID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_Project_ID")))
+                        .AC_AccountFloat_ID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountFloat_ID"), -1))
+                        .AC_AccountTree_ID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_AccountTree_ID"), -1))
+                        .AC_ExpenseCenter_ID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_ExpenseCenter_ID"), -1))
+                        .AC_Project_ID = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("AC_Project_ID"), -1))
                         .BedTot = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("BedTot"))
                         .BesTot = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)("BesTot"))
                         .RowDesc = WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("RowDesc"))

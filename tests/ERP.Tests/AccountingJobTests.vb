@@ -78,20 +78,24 @@ Public Class AccountingJobTests
     End Function
 
     ''' <summary>Types a sub-account of the list's account into the modal entry screen of the list's New button.</summary>
-    Private Shared Sub NewSub(ByVal Dlg As Dialogs, ByVal List As AC_FrmSelectAccountTree, ByVal Code As String, ByVal Name As String)
+    Private Shared Sub NewSub(ByVal Dlg As Dialogs, ByVal List As AC_FrmSelectAccountTree, ByVal Code As String, ByVal Name As String, Optional ByVal Parts As Boolean = False)
         Modal(Of AC_FrmNewAccountTree)(Dlg, Sub() List.UcGridToolBar1.btnNew.RaiseClick(),
                                         Sub(f)
                                             f.txtRowCode.Text = Code
                                             f.txtRowName.Text = Name
+                                            f.chkHasAccountFloat.Checked = Parts
+                                            f.chkHasExpenseCenter.Checked = Parts
+                                            f.chkHasProject.Checked = Parts
                                             f.btnSaveAndClose.PerformClick()
                                         End Sub)
     End Sub
 
     ''' <summary>
     ''' A group, a kol account, a moeen under it and a tafsili under that, each typed into its own
-    ''' screen; returns the tafsili's RowID (FullRowCode Kol-Moeen-Tafsili).
+    ''' screen; returns the tafsili's RowID (FullRowCode Kol-Moeen-Tafsili). With Parts, the tafsili's
+    ''' articles carry a floating account, an expense centre and a project.
     ''' </summary>
-    Private Function NewAccount(ByVal Dlg As Dialogs, ByVal Group As String, ByVal Kol As String, ByVal Moeen As String, ByVal Tafsili As String) As Long
+    Private Function NewAccount(ByVal Dlg As Dialogs, ByVal Group As String, ByVal Kol As String, ByVal Moeen As String, ByVal Tafsili As String, Optional ByVal Parts As Boolean = False) As Long
         Dim kols = NewKol(NewGroup(Group, "Group " & Group), Kol, "Kol " & Kol)
         SelectRow(kols.GridEX1, "RowCode", Kol)
         ClickCell(kols.GridEX1, "btnViewDetails")
@@ -99,7 +103,7 @@ Public Class AccountingJobTests
         NewSub(Dlg, subs, Moeen, "Moeen " & Moeen)
         SelectRow(subs.GridEX1, "RowCode", Moeen)
         ClickCell(subs.GridEX1, "btnViewDetails2")
-        NewSub(Dlg, subs, Tafsili, "Tafsili " & Tafsili)
+        NewSub(Dlg, subs, Tafsili, "Tafsili " & Tafsili, Parts)
         subs.Close()
         kols.Close()
         Return IdOf("AC_AccountTree", "FullRowCode = N'" & Kol & "-" & Moeen & "-" & Tafsili & "'")
@@ -289,12 +293,12 @@ Public Class AccountingJobTests
         Return IdOf("AC_DocH", "RowDesc = N'" & Desc & "'")
     End Function
 
-    ''' <summary>The documents list (menu 101101101) showing the documents of Aban 1404.</summary>
-    Private Shared Function DocList() As AC_FrmSelectDocH
+    ''' <summary>The documents list (menu 101101101) showing the documents of a month of 1404 (e.g. "1404/08").</summary>
+    Private Shared Function DocList(ByVal Month As String) As AC_FrmSelectDocH
         Dim list = OpenMenu(Of AC_FrmSelectDocH)(101101101)
         list.optFDate.Checked = True
-        list.UcFarsiDate1.Value = "1404/08/01"
-        list.UcFarsiDate2.Value = "1404/08/30"
+        list.UcFarsiDate1.Value = Month & "/01"
+        list.UcFarsiDate2.Value = Month & "/30"
         list.Fill_Grid()
         Return list
     End Function
@@ -313,11 +317,11 @@ Public Class AccountingJobTests
         Using dlg As New Dialogs(Main)
             Dim bank = NewAccount(dlg, "6", "61", "01", "001")
             Dim sales = NewAccount(dlg, "7", "71", "01", "001")
-            Dim sold = NewDoc("1404/08/05", "Sales of Aban", New Object() {bank, 300000D, 0D}, New Object() {sales, 0D, 300000D})
-            Dim bought = NewDoc("1404/08/06", "Purchase of Aban", New Object() {sales, 120000D, 0D}, New Object() {bank, 0D, 120000D})
+            Dim sold = NewDoc("1404/10/05", "Sales of Dey", New Object() {bank, 300000D, 0D}, New Object() {sales, 0D, 300000D})
+            Dim bought = NewDoc("1404/10/06", "Purchase of Dey", New Object() {sales, 120000D, 0D}, New Object() {bank, 0D, 120000D})
             dlg.Shown.Clear()
 
-            Dim list = DocList()
+            Dim list = DocList("1404/10")
             Assert.Equal(2, list.GridEX1.RowCount)
             SelectRow(list.GridEX1, "RowID", sold)
             Assert.Equal({300000D, 300000D}, {CDec(list.GridEX1.CurrentRow.Cells("Sum_BedTot").Value), CDec(list.GridEX1.CurrentRow.Cells("Sum_BesTot").Value)})
@@ -332,13 +336,13 @@ Public Class AccountingJobTests
             ' Edit: the description changes and two articles are added.
             Dim doc = OpenedBy(Of AC_FrmNewDocH)(list.UcGridToolBar1.btnEdit)
             Assert.Equal(2, doc.GridEX1.RowCount)
-            doc.txtRowDesc.Text = "Sales of Aban, edited"
+            doc.txtRowDesc.Text = "Sales of Dey, edited"
             Article(doc, bank, 50000D, 0D, "extra")
             Article(doc, sales, 0D, 50000D, "extra")
             doc.btnSaveAndClose.PerformClick()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
-            Assert.Equal("Sales of Aban, edited", CStr(F.Scalar("SELECT RowDesc FROM AC_DocH WHERE RowID = " & sold)))
+            Assert.Equal("Sales of Dey, edited", CStr(F.Scalar("SELECT RowDesc FROM AC_DocH WHERE RowID = " & sold)))
             Assert.Equal(350000L, CLng(F.Scalar("SELECT SUM(BedTot) FROM AC_DocD WHERE AC_DocH_ID = " & sold)))
 
             Assert.Equal({"سند 1", "آرتیکلهای سند 4"}, Printed(dlg, Sub() list.btnPrint.RaiseClick()))
@@ -394,7 +398,7 @@ Public Class AccountingJobTests
         Using dlg As New Dialogs(Main)
             Dim bank = NewAccount(dlg, "8", "81", "01", "001")
             Dim loan = NewAccount(dlg, "9", "91", "01", "001")
-            lent = NewDoc("1404/08/10", "Loan of Aban", New Object() {bank, 900000D, 0D}, New Object() {loan, 0D, 900000D})
+            lent = NewDoc("1404/11/10", "Loan of Bahman", New Object() {bank, 900000D, 0D}, New Object() {loan, 0D, 900000D})
             dlg.Shown.Clear()
 
             ' An acceptance level (menu 101100109): the screen proposes the next number; a level
@@ -434,7 +438,7 @@ Public Class AccountingJobTests
         StartAs("parisa", "pw")
         Try
             Using dlg As New Dialogs(Forms.GN_FrmMainERP)
-                Dim list = DocList()
+                Dim list = DocList("1404/11")
                 SelectRow(list.GridEX1, "RowID", lent)
                 Dim accept = OpenedBy(Of AC_FrmNewAcceptDocH)(list.btnAC_AcceptDocH_1)
                 Assert.Equal("Chief accountant", accept.txtAC_AcceptDocLevel_N.Text)
@@ -504,7 +508,7 @@ Public Class AccountingJobTests
             NewCentre(dlg, list, "20", "Services")
             NewCentre(dlg, list, "", "No code")
             Assert.Equal({"خطا: کد مرکز هزینه را وارد کنید"}, dlg.Shown)
-            Assert.Equal(2, list.GridEX1.RowCount)
+            Assert.Equal(CInt(Count("AC_ExpenseCenter", "AC_ExpenseCenter_ID IS NULL")), list.GridEX1.RowCount)
 
             SelectRow(list.GridEX1, "RowCode", "10")
             ClickCell(list.GridEX1, "btnViewDetails2")
@@ -529,7 +533,7 @@ Public Class AccountingJobTests
 
             Dim tree = OpenMenu(Of AC_FrmExpenseCenter)(101100104)
             Assert.Equal("درختواره مراکز هزینه", tree.TreeView1.Nodes(0).Text)
-            Assert.Equal({"Production", "Production/Cutting", "Production/Cutting/Blades", "Services", "Services/Cutting", "Services/Cutting/Blades"}, TreePaths(tree.TreeView1))
+            Assert.Equal({"Production", "Production/Cutting", "Production/Cutting/Blades", "Services", "Services/Cutting", "Services/Cutting/Blades"}, TreePaths(tree.TreeView1).Where(Function(p) p.StartsWith("Production") OrElse p.StartsWith("Services")))
             tree.Close()
             Assert.Single(dlg.Shown)
         End Using
@@ -562,7 +566,7 @@ Public Class AccountingJobTests
             list.Close()
 
             Dim tree = OpenMenu(Of AC_FrmProject)(101100106)
-            Assert.Equal({"Bridge", "Tower", "Tower/Foundation"}, TreePaths(tree.TreeView1))
+            Assert.Equal({"Bridge", "Tower", "Tower/Foundation"}, TreePaths(tree.TreeView1).Where(Function(p) p.StartsWith("Bridge") OrElse p.StartsWith("Tower")))
             tree.Close()
         End Using
         AssertNoErrors()
@@ -581,36 +585,142 @@ Public Class AccountingJobTests
     <Fact>
     Public Sub FloatingAccountGroups_AndTheirFloatingAccounts_AreTypedIn_AndAnAccountWithoutGroupIsRefused()
         Using dlg As New Dialogs(Main)
-            Dim groups = OpenMenu(Of AC_FrmSelectAccountFloatGroup)(101100107)
-            For Each g In {({"1", "Customers"}), ({"2", "Suppliers"})}
-                Dim frm = OpenedBy(Of AC_FrmNewAccountFloatGroup)(groups.UcGridToolBar1.btnNew)
-                frm.txtRowCode.Text = g(0)
-                frm.txtRowName.Text = g(1)
-                frm.btnSaveAndClose.PerformClick()
-                Application.DoEvents()
-            Next
-            Assert.Equal(2, groups.GridEX1.RowCount)
-
-            SelectRow(groups.GridEX1, "RowCode", "1")
-            Dim before = OpenForms(Of AC_FrmSelectAccountFloat)()
-            ClickCell(groups.GridEX1, "btnViewDetails")
-            Dim floats = Assert.Single(OpenForms(Of AC_FrmSelectAccountFloat)().Except(before))
+            Dim floats = NewFloatGroup("1", "Customers")
             NewFloat(floats, "001", "Hamid Karimi")
             NewFloat(floats, "002", "Sara Nouri")
             Assert.Equal(2, floats.GridEX1.RowCount)
             Assert.Equal("Customers", CStr(floats.GridEX1.GetRow(0).Cells("AC_AccountFloatGroup_ID_N").Value))
             floats.Close()
-            groups.Close()
+            NewFloatGroup("2", "Suppliers").Close()
+            Assert.Equal(2L, Count("AC_AccountFloatGroup", "RowName IN (N'Customers', N'Suppliers')"))
             Assert.Empty(dlg.Shown)
 
             ' The floating-account list of the menu shows every group's accounts; without a group a new one is refused.
             Dim all = OpenMenu(Of AC_FrmSelectAccountFloat)(101100108)
-            Assert.Equal(2, all.GridEX1.RowCount)
+            Assert.Equal(CInt(Count("AC_AccountFloat", "1 = 1")), all.GridEX1.RowCount)
             NewFloat(all, "003", "No group")
             Assert.Equal({"خطا: گروه حساب را انتخاب کنید"}, dlg.Shown)
             Assert.Equal(0L, Count("AC_AccountFloat", "RowName = N'No group'"))
             Assert.Equal(2L, Count("AC_AccountFloat F JOIN AC_AccountFloatGroup G ON G.RowID = F.AC_AccountFloatGroup_ID", "G.RowName = N'Customers'"))
             all.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>A floating-account group typed into its list (menu 101100107); returns the list of its floating accounts, which the group's row button opens.</summary>
+    Private Shared Function NewFloatGroup(ByVal Code As String, ByVal Name As String) As AC_FrmSelectAccountFloat
+        Dim groups = OpenMenu(Of AC_FrmSelectAccountFloatGroup)(101100107)
+        Dim frm = OpenedBy(Of AC_FrmNewAccountFloatGroup)(groups.UcGridToolBar1.btnNew)
+        frm.txtRowCode.Text = Code
+        frm.txtRowName.Text = Name
+        frm.btnSaveAndClose.PerformClick()
+        Application.DoEvents()
+        SelectRow(groups.GridEX1, "RowCode", Code)
+        Dim before = OpenForms(Of AC_FrmSelectAccountFloat)()
+        ClickCell(groups.GridEX1, "btnViewDetails")
+        groups.Close()
+        Return Assert.Single(OpenForms(Of AC_FrmSelectAccountFloat)().Except(before))
+    End Function
+
+    <Fact>
+    Public Sub Articles_OfAnAccountWithParts_NeedItsFloatingAccountCentreAndProject_AndAreFoundInTheDocument()
+        Using dlg As New Dialogs(Main)
+            Dim site = NewAccount(dlg, "12", "121", "01", "001", True)
+            Dim cash = NewAccount(dlg, "13", "131", "01", "001")
+            Dim centres = OpenMenu(Of AC_FrmSelectExpenseCenter)(101100103)
+            NewCentre(dlg, centres, "30", "Workshop")
+            centres.Close()
+            Dim projects = OpenMenu(Of AC_FrmSelectProject)(101100105)
+            NewProject(dlg, projects, "3", "Depot")
+            projects.Close()
+            Dim floats = NewFloatGroup("3", "Contractors")
+            NewFloat(floats, "301", "Arash Builders")
+            floats.Close()
+            Dim float = IdOf("AC_AccountFloat", "RowName = N'Arash Builders'")
+            Dim centre = IdOf("AC_ExpenseCenter", "RowName = N'Workshop'")
+            Dim project = IdOf("AC_Project", "RowName = N'Depot'")
+            dlg.Shown.Clear()
+
+            Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+            doc.UcFarsiDate1.Value = "1404/09/01"
+            doc.txtRowDesc.Text = "Depot works"
+            Article(doc, site, 400000D, 0D, "site works")
+            Assert.Equal({"خطا: برای این حساب باید حساب شناور انتخاب نمایید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            doc.ucfAC_AccountFloat.ID = float
+            doc.AC_ucExpenseCenterLastLevelSearch1.ID = centre
+            doc.AC_ucProjectLastLevelSearch1.ID = project
+            Article(doc, site, 400000D, 0D, "site works")
+            doc.AC_ucProjectLastLevelSearch1.ID = project
+            Article(doc, cash, 0D, 400000D, "cash paid")
+            Assert.Equal({"خطا: برای این حساب نمیتوانید پروژه انتخاب نمایید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            doc.AC_ucProjectLastLevelSearch1.ID = -1
+            Article(doc, cash, 0D, 400000D, "cash paid")
+            Assert.Equal(2, doc.GridEX1.RowCount)
+
+            ' Find in document: the article whose description holds the text becomes the current one.
+            doc.GridEX1.MoveFirst()
+            Modal(Of AC_FrmFindInNewDocH)(dlg, Sub() doc.btnFind.PerformClick(),
+                                           Sub(f)
+                                               f.cboSearchParams.SelectedIndex = 2
+                                               f.txtSearch.Text = "cash"
+                                               f.btnFindNext.PerformClick()
+                                           End Sub)
+            Assert.Equal("cash paid", CStr(doc.GridEX1.CurrentRow.Cells("RowDesc").Value))
+
+            doc.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            Dim lines = F.Rows("SELECT D.AC_AccountFloat_ID, D.AC_ExpenseCenter_ID, D.AC_Project_ID FROM AC_DocD D JOIN AC_DocH H ON H.RowID = D.AC_DocH_ID WHERE H.RowDesc = N'Depot works' ORDER BY D.BedTot DESC")
+            Assert.Equal({float & " " & centre & " " & project, "  "}, lines.Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString() & " " & r(1).ToString() & " " & r(2).ToString()).ToArray())
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub Articles_CopiedIntoOtherDocuments_AndTheListNamesTheNumberOfADeletedOne()
+        Using dlg As New Dialogs(Main)
+            Dim rent = NewAccount(dlg, "14", "141", "01", "001")
+            Dim bank = NewAccount(dlg, "15", "151", "01", "001")
+            dlg.Shown.Clear()
+            Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+            doc.UcFarsiDate1.Value = "1404/08/20"
+            doc.txtRowDesc.Text = "Rent of Aban"
+            Article(doc, rent, 80000D, 0D, "rent")
+            Article(doc, bank, 0D, 80000D, "rent paid")
+            doc.btnSelectArticles.PerformClick()
+            doc.btnCopy.PerformClick()
+            doc.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+
+            For Each name In {"Azar", "Dey"}
+                doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+                doc.UcFarsiDate1.Value = "1404/08/21"
+                doc.txtRowDesc.Text = "Rent of " & name
+                doc.btnPaste.PerformClick()
+                Application.DoEvents()
+                Assert.Equal(2, doc.GridEX1.RowCount)
+                Assert.Equal("0", doc.txtBedAndBesVariance.Text)
+                doc.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+            Next
+            Assert.Empty(dlg.Shown)
+            Dim docs = F.Rows("SELECT H.RowID, H.DocNo, COUNT(*), SUM(D.BedTot) FROM AC_DocH H JOIN AC_DocD D ON D.AC_DocH_ID = H.RowID WHERE H.RowDesc LIKE N'Rent of %' GROUP BY H.RowID, H.DocNo ORDER BY H.DocNo").Rows.Cast(Of DataRow)().ToList()
+            Assert.Equal({"2 80000", "2 80000", "2 80000"}, docs.Select(Function(r) r(2).ToString() & " " & CLng(r(3))).ToArray())
+            Assert.Equal({CLng(docs(0)(1)) + 1, CLng(docs(0)(1)) + 2}, {CLng(docs(1)(1)), CLng(docs(2)(1))})
+
+            ' The middle one is deleted from the list; the missing-numbers window names its number.
+            Dim list = DocList("1404/08")
+            SelectRow(list.GridEX1, "RowID", CLng(docs(1)(0)))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Dim missing = OpenedBy(Of AC_FrmFindingMissingDocNo)(list.btnFindingMissingDocNo)
+            Assert.Contains(CStr(docs(1)(1)), missing.txtResult.Lines)
+            Assert.DoesNotContain(CStr(docs(0)(1)), missing.txtResult.Text)
+            missing.Close()
+            list.Close()
         End Using
         AssertNoErrors()
     End Sub
