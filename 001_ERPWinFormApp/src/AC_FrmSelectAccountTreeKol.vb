@@ -45,7 +45,7 @@ Public Class AC_FrmSelectAccountTreeKol
     ''' account and sub-account insert of one copy joins the same transaction. Only the top-level
     ''' function opens, commits or rolls back, and closes them.
     ''' </summary>
-    Dim cnInsertFromOtherFinancialYears_ As SqlConnection
+    Dim cnInsertFromOtherFinancialYears_ As New SqlConnection(ERP_Common.PublicVariables.CnString)
 
 #End Region
 

@@ -1208,11 +1208,15 @@ INSERT INTO GN_Company (RowID, RowName, IsActive) VALUES (1, N'شرکت', 1)
 SET IDENTITY_INSERT GN_Company OFF
 GO
 
--- Account group types: year closing (AC_DocD.Select_Mondeh_Fore_CloseFinancialYear) closes the
--- temporary accounts (1) and carries the permanent ones (2) forward.
+-- Account group types: in year closing the document screen's batch buttons (AC_FrmNewDocH,
+-- AC_DocD.Select_Mondeh_Fore_CloseFinancialYear) pass the closing document's type (3) for the
+-- temporary accounts, whose balances a closing-of-accounts document takes, and the opening one's (2)
+-- for the permanent accounts, which the closing document carries forward; memorandum accounts (1)
+-- neither button takes.
 SET IDENTITY_INSERT AC_Fix_AccountGroupType ON
-INSERT INTO AC_Fix_AccountGroupType (RowID, RowName) VALUES (1, N'موقت')
+INSERT INTO AC_Fix_AccountGroupType (RowID, RowName) VALUES (1, N'انتظامی')
 INSERT INTO AC_Fix_AccountGroupType (RowID, RowName) VALUES (2, N'دائم')
+INSERT INTO AC_Fix_AccountGroupType (RowID, RowName) VALUES (3, N'موقت')
 SET IDENTITY_INSERT AC_Fix_AccountGroupType OFF
 GO
 

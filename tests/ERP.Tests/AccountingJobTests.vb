@@ -52,11 +52,11 @@ Public Class AccountingJobTests
     End Sub
 
     ''' <summary>An account group typed into the group list's entry screen (menu 101100100).</summary>
-    Private Function NewGroup(ByVal Code As String, ByVal Name As String) As Long
+    Private Function NewGroup(ByVal Code As String, ByVal Name As String, Optional ByVal GroupType As Integer = 2) As Long
         Dim list = OpenMenu(Of AC_FrmSelectAccountGroup)(101100100)
         Dim frm = OpenedBy(Of AC_FrmNewAccountGroup)(list.UcGridToolBar1.btnNew)
         frm.ucfAC_Fix_AccountType_ID.ID = 1
-        frm.ucfAC_Fix_AccountGroupType.ID = 2
+        frm.ucfAC_Fix_AccountGroupType.ID = GroupType
         frm.txtRowCode.Text = Code
         frm.txtRowName.Text = Name
         frm.btnSaveAndClose.PerformClick()
@@ -95,8 +95,8 @@ Public Class AccountingJobTests
     ''' screen; returns the tafsili's RowID (FullRowCode Kol-Moeen-Tafsili). With Parts, the tafsili's
     ''' articles carry a floating account, an expense centre and a project.
     ''' </summary>
-    Private Function NewAccount(ByVal Dlg As Dialogs, ByVal Group As String, ByVal Kol As String, ByVal Moeen As String, ByVal Tafsili As String, Optional ByVal Parts As Boolean = False) As Long
-        Dim kols = NewKol(NewGroup(Group, "Group " & Group), Kol, "Kol " & Kol)
+    Private Function NewAccount(ByVal Dlg As Dialogs, ByVal Group As String, ByVal Kol As String, ByVal Moeen As String, ByVal Tafsili As String, Optional ByVal Parts As Boolean = False, Optional ByVal GroupType As Integer = 2) As Long
+        Dim kols = NewKol(NewGroup(Group, "Group " & Group, GroupType), Kol, "Kol " & Kol)
         SelectRow(kols.GridEX1, "RowCode", Kol)
         ClickCell(kols.GridEX1, "btnViewDetails")
         Dim subs = Assert.Single(OpenForms(Of AC_FrmSelectAccountTree)())
@@ -723,5 +723,147 @@ Public Class AccountingJobTests
             list.Close()
         End Using
         AssertNoErrors()
+    End Sub
+
+    ''' <summary>The program's start again as the admin, in the financial year of the name, added first on the company form for the Persian year given.</summary>
+    Private Shared Function StartIn(ByVal YearName As String, Optional ByVal Persian As String = Nothing) As Long
+        DisposeMainWindow()
+        Using dlg As New Dialogs()
+            LogIn("admin", "admin")
+            Dim sel = Forms.GN_FrmCompanySelect
+            SelectRow(sel.GridEX1, "RowID", 1L)
+            If Persian IsNot Nothing Then
+                sel.btnNew2.PerformClick()
+                Application.DoEvents()
+                Dim year = Assert.Single(OpenForms(Of AC_FrmNewFinancialYear)())
+                year.txtRowName.Text = YearName
+                year.UcFarsiDate1.Value = Persian & "/01/01"
+                year.UcFarsiDate2.Value = Persian & "/12/29"
+                year.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+            End If
+            SelectRow(sel.GridEX2, "RowName", YearName)
+            sel.btnLogin.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+        End Using
+        Return PublicVariables.CurrentFinancialYearInfo_.RowID
+    End Function
+
+    ''' <summary>Picks the year in the modal year chooser that Click opens.</summary>
+    Private Shared Sub PickYear(ByVal Dlg As Dialogs, ByVal Click As Action, ByVal Year As Long)
+        Modal(Of AC_FrmReturnFinancialYear_ID)(Dlg, Click, Sub(f)
+                                                               SelectRow(f.GridEX1, "RowID", 1L)
+                                                               SelectRow(f.GridEX2, "RowID", Year)
+                                                               f.btnSelect.PerformClick()
+                                                           End Sub)
+    End Sub
+
+    ''' <summary>A new document of the type, whose batch button's item Item adds articles; returns the screen, left open.</summary>
+    Private Shared Function BatchDoc(ByVal DocType As Integer, ByVal Desc As String, ByVal Item As Func(Of AC_FrmNewDocH, DevComponents.DotNetBar.ButtonItem)) As AC_FrmNewDocH
+        Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+        doc.UcFarsiDate1.Value = "1405/12/29"
+        doc.txtRowDesc.Text = Desc
+        doc.ucfAC_Fix_DocHType_ID.ID = DocType
+        Assert.True(doc.btnAddArticles_Batch.Visible)
+        doc.btnAddArticles_Batch.PerformClick()
+        Item(doc).RaiseClick()
+        Application.DoEvents()
+        Return doc
+    End Function
+
+    ''' <summary>The articles of the screen's grid as "account debit credit", as a set.</summary>
+    Private Shared Function Articles(ByVal Doc As AC_FrmNewDocH) As HashSet(Of String)
+        Return New HashSet(Of String)(Enumerable.Range(0, Doc.GridEX1.RowCount).Select(Function(i) Doc.GridEX1.GetRow(i)) _
+            .Select(Function(r) CLng(r.Cells("AC_AccountTree_ID").Value) & " " & CLng(r.Cells("BedTot").Value) & " " & CLng(r.Cells("BesTot").Value)))
+    End Function
+
+    <Fact>
+    Public Sub FinancialYear_ClosedThroughItsDocuments_Fixed_AndTheNextYearOpensWithItsAccountsAndBalances()
+        Dim closed = StartIn("Closed year", "1405")
+        Try
+            Using dlg As New Dialogs(Main)
+                Dim cash = NewAccount(dlg, "1", "11", "01", "001")
+                Dim capital = NewAccount(dlg, "2", "21", "01", "001")
+                Dim profit = NewAccount(dlg, "3", "31", "01", "001")
+                Dim sales = NewAccount(dlg, "4", "41", "01", "001", GroupType:=3)
+                Dim costs = NewAccount(dlg, "5", "51", "01", "001", GroupType:=3)
+                NewDoc("1405/02/01", "Capital in", New Object() {cash, 1000000D, 0D}, New Object() {capital, 0D, 1000000D})
+                NewDoc("1405/05/01", "Sales of the year", New Object() {cash, 300000D, 0D}, New Object() {sales, 0D, 300000D})
+                NewDoc("1405/06/01", "Costs of the year", New Object() {costs, 100000D, 0D}, New Object() {cash, 0D, 100000D})
+                dlg.Shown.Clear()
+
+                ' The closing screen (the main window's menu item) tells how the accounts are closed.
+                General.GN_FormManager.AC_FrmCloseFinancialYear_Show()
+                Application.DoEvents()
+                Dim closing = Assert.Single(OpenForms(Of AC_FrmCloseFinancialYear)())
+                closing.btnCloseTempoaryAccounts.PerformClick()
+                Assert.Contains("انتقال مانده حسابهای موقت", Assert.Single(dlg.Shown))
+                dlg.Shown.Clear()
+
+                ' A closing-of-accounts document: the temporary accounts' balances come in reversed,
+                ' the profit is typed in.
+                Dim doc = BatchDoc(4, "Temporary accounts closed", Function(d) d.btnAddArticles_Batch_T3)
+                Assert.Equal(New HashSet(Of String) From {costs & " 0 100000", sales & " 300000 0"}, Articles(doc))
+                Article(doc, profit, 0D, 200000D, "profit of the year")
+                doc.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+                ' The closing document: the permanent accounts' balances come in reversed.
+                doc = BatchDoc(3, "Closing document", Function(d) d.btnAddArticles_Batch_F1)
+                Assert.Equal(New HashSet(Of String) From {capital & " 1000000 0", cash & " 0 1200000", profit & " 200000 0"}, Articles(doc))
+                doc.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+                Assert.Equal({"عملیات بستن حسابها: آیا مانده حسابها منتقل شوند", "شرح آرتیکلها: ", "عملیات بستن حسابها: آیا مانده حسابها منتقل شوند", "شرح آرتیکلها: "}, dlg.Shown)
+                Assert.Equal(2L, Count("AC_DocH", "AC_FinancialYear_ID = " & closed & " AND AC_Fix_DocHType_ID IN (3, 4)"))
+                dlg.Shown.Clear()
+
+                ' The year is closed: a further document is refused; every document is fixed.
+                doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+                Article(doc, cash, 5000D, 0D, "too late")
+                Article(doc, capital, 0D, 5000D, "too late")
+                doc.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+                Assert.Equal({"خطا: سند اختتامیه صادر شده است ، امکان افزودن رکورد جدید در دوره مالی جاری وجود ندارد"}, dlg.Shown)
+                Assert.Equal(0L, Count("AC_DocD", "RowDesc = N'too late'"))
+                doc.Close()
+                dlg.Shown.Clear()
+                closing.btnFixed_1.RaiseClick()
+                Application.DoEvents()
+                Assert.Equal({"تایید عملیات قطعی کردن اسناد: آیا کلیه اسناد حسابداری قطعی گردند", "توجه: عملیات با موفقیت انجام شد"}, dlg.Shown)
+                Assert.Equal(0L, Count("AC_DocH", "AC_FinancialYear_ID = " & closed & " AND (Fixed IS NULL OR Fixed = 0)"))
+                closing.Close()
+            End Using
+
+            ' The next year takes the groups and accounts of the closed one, and its opening
+            ' document takes the closing document's balances.
+            Dim nextYear = StartIn("Next year", "1406")
+            Using dlg As New Dialogs(Main)
+                Dim groups = OpenMenu(Of AC_FrmSelectAccountGroup)(101100100)
+                PickYear(dlg, Sub() groups.btnInsertDataFromOtherFinancialYears.RaiseClick(), closed)
+                Assert.Equal(5, groups.GridEX1.RowCount)
+                groups.Close()
+                Dim kols = OpenMenu(Of AC_FrmSelectAccountTreeKol)(101100101)
+                PickYear(dlg, Sub() kols.btnInsertDataFromOtherFinancialYears.RaiseClick(), closed)
+                kols.Close()
+                Assert.Equal(15L, Count("AC_AccountTree", "AC_FinancialYear_ID = " & nextYear))
+
+                Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+                doc.UcFarsiDate1.Value = "1406/01/01"
+                doc.txtRowDesc.Text = "Opening document"
+                doc.ucfAC_Fix_DocHType_ID.ID = 2
+                doc.btnAddArticles_Batch.PerformClick()
+                PickYear(dlg, Sub() doc.btnAddArticles_Batch_E1.RaiseClick(), closed)
+                Dim code = Function(id As Long) CStr(F.Scalar("SELECT FullRowCode FROM AC_AccountTree WHERE RowID = " & id))
+                Assert.Equal(New HashSet(Of String) From {"11-01-001 1200000 0", "21-01-001 0 1000000", "31-01-001 0 200000"},
+                             Articles(doc).Select(Function(a) code(CLng(a.Split(" "c)(0))) & a.Substring(a.IndexOf(" "c))).ToHashSet())
+                doc.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+                Assert.Equal({"شرح آرتیکلها: "}, dlg.Shown)
+                Assert.Equal(3L, Count("AC_DocD D JOIN AC_DocH H ON H.RowID = D.AC_DocH_ID", "H.AC_FinancialYear_ID = " & nextYear & " AND H.AC_Fix_DocHType_ID = 2"))
+            End Using
+            AssertNoErrors()
+        Finally
+            StartIn("Menu year")
+        End Try
     End Sub
 End Class
