@@ -6,7 +6,7 @@
 Public Module Enums
 
     Public Enum AC_AccountLevel
-        Kol = 0
+        Kol = 1
     End Enum
 
     Public Enum AC_ChartMode

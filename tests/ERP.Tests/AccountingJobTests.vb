@@ -718,7 +718,7 @@ Public Class AccountingJobTests
             Application.DoEvents()
             Dim missing = OpenedBy(Of AC_FrmFindingMissingDocNo)(list.btnFindingMissingDocNo)
             Assert.Contains(CStr(docs(1)(1)), missing.txtResult.Lines)
-            Assert.DoesNotContain(CStr(docs(0)(1)), missing.txtResult.Text)
+            Assert.DoesNotContain(CStr(docs(0)(1)), missing.txtResult.Lines)
             missing.Close()
             list.Close()
         End Using
@@ -865,5 +865,111 @@ Public Class AccountingJobTests
         Finally
             StartIn("Menu year")
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' On an Excel import screen: chooses a file of Lines (tab-separated cells, captions first, as the
+    ''' program's Excel files are) through the reader's open-file dialog, shows it and saves; returns
+    ''' the error column of the screen's list of refused rows.
+    ''' </summary>
+    Private Shared Function ImportInto(ByVal Dlg As Dialogs, ByVal Screen As Form, ByVal ParamArray Lines As String()) As String()
+        Dim part = Function(name As String) Screen.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(Screen)
+        Dim reader = CType(part("UcReadExcel1"), ucReadExcel)
+        Dim file = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xls")
+        IO.File.WriteAllLines(file, Lines, Text.Encoding.Unicode)
+        Dim chooser = GetType(Form).Assembly.GetType("System.Windows.Forms.CommonDialog+DialogForm")
+        Modal(Dlg, chooser, Sub() reader.btnOpenFile.PerformClick(),
+              Sub(d)
+                  Dim owner = chooser.GetField("owner", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(d)
+                  CType(GetType(FileDialog).GetField("fileNameComboBox", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(owner), ComboBox).Text = file
+                  GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(owner, {Nothing, EventArgs.Empty})
+              End Sub)
+        reader.btnView.PerformClick()
+        Assert.Equal(Lines.Length - 1, reader.CurrentGridEX.RowCount)
+        CType(part("btnSaveAndClose"), DevComponents.DotNetBar.ButtonX).PerformClick()
+        Application.DoEvents()
+        Dim refused = CType(CType(part("GridEX1"), Janus.Windows.GridEX.GridEX).DataSource, DataTable)
+        Return refused.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(refused.Columns.Count - 1))).ToArray()
+    End Function
+
+    ''' <summary>The import screen T that Click shows modally, given the file of Lines; returns its refused rows' errors.</summary>
+    Private Shared Function Import(Of T As Form)(ByVal Dlg As Dialogs, ByVal Click As Action, ByVal ParamArray Lines As String()) As String()
+        Dim refused As String() = Nothing
+        Modal(Of T)(Dlg, Click, Sub(f) refused = ImportInto(Dlg, f, Lines))
+        Return refused
+    End Function
+
+    <Fact>
+    Public Sub Accounts_ImportedFromExcel_LevelByLevel_FromTheKolList_AndTheRowsTheyRefuseAreListed()
+        Using dlg As New Dialogs(Main)
+            Dim kols = OpenMenu(Of AC_FrmSelectAccountTreeKol)(101100101)
+            Assert.Equal({"کد حساب صحیح نمی باشد"}, Import(Of AC_FrmTransferAccountKol_ViaExcel)(dlg, Sub() kols.btnAddViaExcel1.RaiseClick(),
+                "Group" & vbTab & "Code" & vbTab & "Name", "Imported group" & vbTab & "181" & vbTab & "Imported kol", "Imported group" & vbTab & "x" & vbTab & "Bad code"))
+            Assert.Equal({"کد حساب کل در سیستم یافت نشد"}, Import(Of AC_FrmTransferAccountMoeen_ViaExcel)(dlg, Sub() kols.btnAddViaExcel2.RaiseClick(),
+                "Kol" & vbTab & "Code" & vbTab & "Name", "181" & vbTab & "01" & vbTab & "Imported moeen", "999" & vbTab & "01" & vbTab & "Orphan"))
+            Assert.Empty(Import(Of AC_FrmTransferAccountTafsili1_ViaExcel)(dlg, Sub() kols.btnAddViaExcel3.RaiseClick(),
+                "Moeen" & vbTab & "Code" & vbTab & "Name", "181-01" & vbTab & "001" & vbTab & "Imported tafsili"))
+            Assert.Equal({"کد حساب تفصیلی سطح 1 در سیستم یافت نشد"}, Import(Of AC_FrmTransferAccountTafsili2_ViaExcel)(dlg, Sub() kols.btnAddViaExcel4.RaiseClick(),
+                "Tafsili" & vbTab & "Code" & vbTab & "Name", "181-01-001" & vbTab & "0001" & vbTab & "Imported tafsili 2", "181-09-001" & vbTab & "0001" & vbTab & "Orphan"))
+            kols.Close()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal("Imported kol-Imported moeen-Imported tafsili-Imported tafsili 2", CStr(F.Scalar("SELECT FullRowName FROM AC_AccountTree WHERE FullRowCode = N'181-01-001-0001'")))
+            Assert.Equal(0L, Count("AC_AccountTree", "RowName IN (N'Bad code', N'Orphan')"))
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub FloatingAccounts_ImportedFromExcel_IntoTheirGroups_AndARowWithoutNameIsListed()
+        Using dlg As New Dialogs(Main)
+            Dim floats = OpenMenu(Of AC_FrmSelectAccountFloat)(101100108)
+            Assert.Equal({"نام حساب شناور ندارد"}, Import(Of AC_FrmNewAccountFloat_ViaExcel)(dlg, Sub() floats.btnAddViaExcel.RaiseClick(),
+                "Code" & vbTab & "Name" & vbTab & "Group", "401" & vbTab & "Nima Co" & vbTab & "Imported partners", "402" & vbTab & "" & vbTab & "Imported partners"))
+            floats.Close()
+            Assert.Equal(1L, Count("AC_AccountFloat F JOIN AC_AccountFloatGroup G ON G.RowID = F.AC_AccountFloatGroup_ID", "F.RowCode = N'401' AND F.RowName = N'Nima Co' AND G.RowName = N'Imported partners'"))
+            Assert.Equal(0L, Count("AC_AccountFloat", "RowCode = N'402'"))
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub Documents_ImportedFromExcel_HeadersThenArticles_AndArticlesIntoANewDocument()
+        Using dlg As New Dialogs(Main)
+            Dim stock = NewAccount(dlg, "21", "211", "01", "001")
+            Dim payable = NewAccount(dlg, "22", "221", "01", "001")
+            dlg.Shown.Clear()
+            Dim no = CLng(F.Scalar("SELECT COALESCE(MAX(DocNo), 0) + 1 FROM AC_DocH WHERE AC_FinancialYear_ID = " & PublicVariables.CurrentFinancialYearInfo_.RowID))
+            Dim list = DocList("1404/03")
+            Assert.Equal({"شماره سند تکراری می باشد"}, Import(Of AC_FrmTransferDocH_ViaExcel)(dlg, Sub() list.btnAddViaExcel1.RaiseClick(),
+                "No" & vbTab & "Date" & vbTab & "Description", no & vbTab & "1404/03/01" & vbTab & "Imported one", no + 1 & vbTab & "1404/03/02" & vbTab & "Imported two", no & vbTab & "1404/03/03" & vbTab & "Again one"))
+            Assert.Equal({"کد حساب در سیستم یافت نشد"}, Import(Of AC_FrmTransferDocD_ViaExcel)(dlg, Sub() list.btnAddViaExcel2.RaiseClick(),
+                "No" & vbTab & "Account" & vbTab & "Debit" & vbTab & "Credit" & vbTab & "Description",
+                no & vbTab & "211-01-001" & vbTab & "50000" & vbTab & "0" & vbTab & "stock in",
+                no & vbTab & "221-01-001" & vbTab & "0" & vbTab & "50000" & vbTab & "stock in",
+                no + 1 & vbTab & "211-01-001" & vbTab & "70000" & vbTab & "0" & vbTab & "stock in",
+                no + 1 & vbTab & "221-01-001" & vbTab & "0" & vbTab & "70000" & vbTab & "stock in",
+                no & vbTab & "999-99" & vbTab & "1" & vbTab & "0" & vbTab & "unknown"))
+            list.Fill_Grid()
+            Assert.Equal(2, list.GridEX1.RowCount)
+            list.Close()
+            Assert.Equal({"6 2 50000 50000", "6 2 70000 70000"}, F.Rows("SELECT H.AC_Fix_DocHType_ID, COUNT(*), SUM(D.BedTot), SUM(D.BesTot) FROM AC_DocH H JOIN AC_DocD D ON D.AC_DocH_ID = H.RowID WHERE H.RowDesc LIKE N'Imported %' GROUP BY H.RowID, H.AC_Fix_DocHType_ID ORDER BY H.RowID") _
+                         .Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CLng(v)))).ToArray())
+
+            ' The new document's own import puts the file's articles among its articles.
+            Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+            doc.UcFarsiDate1.Value = "1404/03/05"
+            doc.txtRowDesc.Text = "Stock from a file"
+            doc.btnAddViaExcel.PerformClick()
+            Dim fromFile = Assert.Single(OpenForms(Of AC_FrmNewDocD_ViaExcel)())
+            Assert.Empty(ImportInto(dlg, fromFile, "Account" & vbTab & "Debit" & vbTab & "Credit" & vbTab & "Description",
+                                    "211-01-001" & vbTab & "9000" & vbTab & "0" & vbTab & "from file", "221-01-001" & vbTab & "0" & vbTab & "9000" & vbTab & "from file"))
+            fromFile.Close()
+            Assert.Equal(New HashSet(Of String) From {stock & " 9000 0", payable & " 0 9000"}, Articles(doc))
+            doc.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(2L, Count("AC_DocD D JOIN AC_DocH H ON H.RowID = D.AC_DocH_ID", "H.RowDesc = N'Stock from a file' AND D.RowDesc = N'from file'"))
+        End Using
+        AssertNoErrors()
     End Sub
 End Class
