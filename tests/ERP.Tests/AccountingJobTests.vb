@@ -323,6 +323,7 @@ Public Class AccountingJobTests
 
             Dim list = DocList("1404/10")
             Assert.Equal(2, list.GridEX1.RowCount)
+            Assert.Equal("جمع بدهکار", list.GridEX1.CurrentTable.Columns("Sum_BedTot").Caption)
             SelectRow(list.GridEX1, "RowID", sold)
             Assert.Equal({300000D, 300000D}, {CDec(list.GridEX1.CurrentRow.Cells("Sum_BedTot").Value), CDec(list.GridEX1.CurrentRow.Cells("Sum_BesTot").Value)})
 
