@@ -329,10 +329,14 @@ Public Class AccountingJobTests
 
             Dim kol = OpenedBy(Of AC_FrmViewDocH_AccountsKol)(list.btnViewDocH_AccountKol)
             Assert.Equal(2, kol.GridEX1.RowCount)
+            Assert.Equal({300000D, 300000D}, {CDec(kol.GridEX1.GetTotalRow().Cells("SumBed").Value), CDec(kol.GridEX1.GetTotalRow().Cells("SumBes").Value)})
             kol.Close()
             Dim last = OpenedBy(Of AC_FrmViewDocH_AccountsLastLevel)(list.btnViewDocH_LastLevel)
             Assert.Equal(2, last.GridEX1.RowCount)
             last.Close()
+            Dim grouped = OpenedBy(Of AC_FrmViewDocH_AccountsLastLevelGrouped)(list.btnViewDocH_LastLevelGrouped)
+            Assert.Equal({300000D, 300000D}, {CDec(grouped.GridEX1.GetTotalRow().Cells("SumBedTot").Value), CDec(grouped.GridEX1.GetTotalRow().Cells("SumBesTot").Value)})
+            grouped.Close()
 
             ' Edit: the description changes and two articles are added.
             Dim doc = OpenedBy(Of AC_FrmNewDocH)(list.UcGridToolBar1.btnEdit)
