@@ -42,8 +42,8 @@ Public Class ucMoney
             ' formatted. "#,##0" keeps no decimals, so fractions are rounded to whole units.
             sender.Text = (CDec(sender.Text)).ToString("#,##0")
             If txtMoney.Focused = True Then
-                ' Rewriting Text moves the caret, so End puts it back after the last digit.
-                SendKeys.Send("{END}")
+                ' Rewriting Text moves the caret, so it is put back after the last digit.
+                txtMoney.Select(txtMoney.TextLength, 0)
                 ' Only fires while the box has focus, so values set from code on an unfocused
                 ' control raise nothing.
                 RaiseEvent ValueChanged()
