@@ -567,7 +567,7 @@ CREATE TABLE BN_AccountBookPage (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
     BN_AccountBook_ID bigint NULL REFERENCES BN_AccountBook (RowID),
-    Serial nvarchar(400) NULL,
+    Serial float NULL,
     IsUsed bit NOT NULL DEFAULT 0,
     IsVoid bit NOT NULL DEFAULT 0,
     IsBanned bit NOT NULL DEFAULT 0,
@@ -1948,7 +1948,7 @@ GO
 CREATE TABLE PR_BeforeInvoiceDecrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    PR_BeforeInvoiceH_ID bigint NULL REFERENCES PR_BeforeInvoiceH (RowID),
+    PR_BeforeInvoiceH_ID bigint NULL REFERENCES PR_BeforeInvoiceH (RowID) ON DELETE CASCADE,
     PR_InvoiceDecreaseType_ID bigint NULL REFERENCES PR_InvoiceDecreaseType (RowID),
     PR_Fix_PercentOrPrice_ID bigint NULL,
     DecreasePercent money NULL,
@@ -1989,7 +1989,7 @@ GO
 CREATE TABLE PR_BeforeInvoiceIncrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    PR_BeforeInvoiceH_ID bigint NULL REFERENCES PR_BeforeInvoiceH (RowID),
+    PR_BeforeInvoiceH_ID bigint NULL REFERENCES PR_BeforeInvoiceH (RowID) ON DELETE CASCADE,
     PR_InvoiceIncreaseType_ID bigint NULL REFERENCES PR_InvoiceIncreaseType (RowID),
     PR_Fix_PercentOrPrice_ID bigint NULL,
     IncreasePercent money NULL,
@@ -2113,7 +2113,7 @@ GO
 CREATE TABLE PR_InvoiceDecrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    PR_InvoiceH_ID bigint NULL REFERENCES PR_InvoiceH (RowID),
+    PR_InvoiceH_ID bigint NULL REFERENCES PR_InvoiceH (RowID) ON DELETE CASCADE,
     PR_InvoiceDecreaseType_ID bigint NULL REFERENCES PR_InvoiceDecreaseType (RowID),
     PR_Fix_PercentOrPrice_ID bigint NULL,
     DecreasePercent money NULL,
@@ -2135,7 +2135,7 @@ GO
 CREATE TABLE PR_InvoiceIncrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    PR_InvoiceH_ID bigint NULL REFERENCES PR_InvoiceH (RowID),
+    PR_InvoiceH_ID bigint NULL REFERENCES PR_InvoiceH (RowID) ON DELETE CASCADE,
     PR_InvoiceIncreaseType_ID bigint NULL REFERENCES PR_InvoiceIncreaseType (RowID),
     PR_Fix_PercentOrPrice_ID bigint NULL,
     IncreasePercent money NULL,
@@ -2218,7 +2218,7 @@ GO
 CREATE TABLE PR_InvoiceReturnDecrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    PR_InvoiceReturnH_ID bigint NULL REFERENCES PR_InvoiceReturnH (RowID),
+    PR_InvoiceReturnH_ID bigint NULL REFERENCES PR_InvoiceReturnH (RowID) ON DELETE CASCADE,
     PR_InvoiceDecreaseType_ID bigint NULL REFERENCES PR_InvoiceDecreaseType (RowID),
     PR_Fix_PercentOrPrice_ID bigint NULL,
     DecreasePercent money NULL,
@@ -2240,7 +2240,7 @@ GO
 CREATE TABLE PR_InvoiceReturnIncrease (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    PR_InvoiceReturnH_ID bigint NULL REFERENCES PR_InvoiceReturnH (RowID),
+    PR_InvoiceReturnH_ID bigint NULL REFERENCES PR_InvoiceReturnH (RowID) ON DELETE CASCADE,
     PR_InvoiceIncreaseType_ID bigint NULL REFERENCES PR_InvoiceIncreaseType (RowID),
     PR_Fix_PercentOrPrice_ID bigint NULL,
     IncreasePercent money NULL,

@@ -1093,7 +1093,6 @@ Public Module Enums
     End Enum
 
     Public Enum PR_Fix_PercentOrPrice
-        RowName = 0
         Percent = 1
         درصد = 1
         Amount = 2
@@ -1161,7 +1160,7 @@ Public Module Enums
         ShowAll = 0
         svAll = 0
         WithoutFilter = 0
-        Yes = 0
+        Yes = 1
         تاریخ = 1
         شماره_سند = 2
         همه = 0
