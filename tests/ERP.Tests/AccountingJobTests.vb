@@ -52,11 +52,11 @@ Public Class AccountingJobTests
     End Sub
 
     ''' <summary>An account group typed into the group list's entry screen (menu 101100100).</summary>
-    Private Function NewGroup(ByVal Code As String, ByVal Name As String) As Long
+    Private Function NewGroup(ByVal Code As String, ByVal Name As String, Optional ByVal GroupType As Integer = 2) As Long
         Dim list = OpenMenu(Of AC_FrmSelectAccountGroup)(101100100)
         Dim frm = OpenedBy(Of AC_FrmNewAccountGroup)(list.UcGridToolBar1.btnNew)
         frm.ucfAC_Fix_AccountType_ID.ID = 1
-        frm.ucfAC_Fix_AccountGroupType.ID = 2
+        frm.ucfAC_Fix_AccountGroupType.ID = GroupType
         frm.txtRowCode.Text = Code
         frm.txtRowName.Text = Name
         frm.btnSaveAndClose.PerformClick()
@@ -78,28 +78,32 @@ Public Class AccountingJobTests
     End Function
 
     ''' <summary>Types a sub-account of the list's account into the modal entry screen of the list's New button.</summary>
-    Private Shared Sub NewSub(ByVal Dlg As Dialogs, ByVal List As AC_FrmSelectAccountTree, ByVal Code As String, ByVal Name As String)
+    Private Shared Sub NewSub(ByVal Dlg As Dialogs, ByVal List As AC_FrmSelectAccountTree, ByVal Code As String, ByVal Name As String, Optional ByVal Parts As Boolean = False)
         Modal(Of AC_FrmNewAccountTree)(Dlg, Sub() List.UcGridToolBar1.btnNew.RaiseClick(),
                                         Sub(f)
                                             f.txtRowCode.Text = Code
                                             f.txtRowName.Text = Name
+                                            f.chkHasAccountFloat.Checked = Parts
+                                            f.chkHasExpenseCenter.Checked = Parts
+                                            f.chkHasProject.Checked = Parts
                                             f.btnSaveAndClose.PerformClick()
                                         End Sub)
     End Sub
 
     ''' <summary>
     ''' A group, a kol account, a moeen under it and a tafsili under that, each typed into its own
-    ''' screen; returns the tafsili's RowID (FullRowCode Kol-Moeen-Tafsili).
+    ''' screen; returns the tafsili's RowID (FullRowCode Kol-Moeen-Tafsili). With Parts, the tafsili's
+    ''' articles carry a floating account, an expense centre and a project.
     ''' </summary>
-    Private Function NewAccount(ByVal Dlg As Dialogs, ByVal Group As String, ByVal Kol As String, ByVal Moeen As String, ByVal Tafsili As String) As Long
-        Dim kols = NewKol(NewGroup(Group, "Group " & Group), Kol, "Kol " & Kol)
+    Private Function NewAccount(ByVal Dlg As Dialogs, ByVal Group As String, ByVal Kol As String, ByVal Moeen As String, ByVal Tafsili As String, Optional ByVal Parts As Boolean = False, Optional ByVal GroupType As Integer = 2) As Long
+        Dim kols = NewKol(NewGroup(Group, "Group " & Group, GroupType), Kol, "Kol " & Kol)
         SelectRow(kols.GridEX1, "RowCode", Kol)
         ClickCell(kols.GridEX1, "btnViewDetails")
         Dim subs = Assert.Single(OpenForms(Of AC_FrmSelectAccountTree)())
         NewSub(Dlg, subs, Moeen, "Moeen " & Moeen)
         SelectRow(subs.GridEX1, "RowCode", Moeen)
         ClickCell(subs.GridEX1, "btnViewDetails2")
-        NewSub(Dlg, subs, Tafsili, "Tafsili " & Tafsili)
+        NewSub(Dlg, subs, Tafsili, "Tafsili " & Tafsili, Parts)
         subs.Close()
         kols.Close()
         Return IdOf("AC_AccountTree", "FullRowCode = N'" & Kol & "-" & Moeen & "-" & Tafsili & "'")
@@ -289,12 +293,12 @@ Public Class AccountingJobTests
         Return IdOf("AC_DocH", "RowDesc = N'" & Desc & "'")
     End Function
 
-    ''' <summary>The documents list (menu 101101101) showing the documents of Aban 1404.</summary>
-    Private Shared Function DocList() As AC_FrmSelectDocH
+    ''' <summary>The documents list (menu 101101101) showing the documents of a month of 1404 (e.g. "1404/08").</summary>
+    Private Shared Function DocList(ByVal Month As String) As AC_FrmSelectDocH
         Dim list = OpenMenu(Of AC_FrmSelectDocH)(101101101)
         list.optFDate.Checked = True
-        list.UcFarsiDate1.Value = "1404/08/01"
-        list.UcFarsiDate2.Value = "1404/08/30"
+        list.UcFarsiDate1.Value = Month & "/01"
+        list.UcFarsiDate2.Value = Month & "/30"
         list.Fill_Grid()
         Return list
     End Function
@@ -313,32 +317,37 @@ Public Class AccountingJobTests
         Using dlg As New Dialogs(Main)
             Dim bank = NewAccount(dlg, "6", "61", "01", "001")
             Dim sales = NewAccount(dlg, "7", "71", "01", "001")
-            Dim sold = NewDoc("1404/08/05", "Sales of Aban", New Object() {bank, 300000D, 0D}, New Object() {sales, 0D, 300000D})
-            Dim bought = NewDoc("1404/08/06", "Purchase of Aban", New Object() {sales, 120000D, 0D}, New Object() {bank, 0D, 120000D})
+            Dim sold = NewDoc("1404/10/05", "Sales of Dey", New Object() {bank, 300000D, 0D}, New Object() {sales, 0D, 300000D})
+            Dim bought = NewDoc("1404/10/06", "Purchase of Dey", New Object() {sales, 120000D, 0D}, New Object() {bank, 0D, 120000D})
             dlg.Shown.Clear()
 
-            Dim list = DocList()
+            Dim list = DocList("1404/10")
             Assert.Equal(2, list.GridEX1.RowCount)
+            Assert.Equal("جمع بدهکار", list.GridEX1.CurrentTable.Columns("Sum_BedTot").Caption)
             SelectRow(list.GridEX1, "RowID", sold)
             Assert.Equal({300000D, 300000D}, {CDec(list.GridEX1.CurrentRow.Cells("Sum_BedTot").Value), CDec(list.GridEX1.CurrentRow.Cells("Sum_BesTot").Value)})
 
             Dim kol = OpenedBy(Of AC_FrmViewDocH_AccountsKol)(list.btnViewDocH_AccountKol)
             Assert.Equal(2, kol.GridEX1.RowCount)
+            Assert.Equal({300000D, 300000D}, {CDec(kol.GridEX1.GetTotalRow().Cells("SumBed").Value), CDec(kol.GridEX1.GetTotalRow().Cells("SumBes").Value)})
             kol.Close()
             Dim last = OpenedBy(Of AC_FrmViewDocH_AccountsLastLevel)(list.btnViewDocH_LastLevel)
             Assert.Equal(2, last.GridEX1.RowCount)
             last.Close()
+            Dim grouped = OpenedBy(Of AC_FrmViewDocH_AccountsLastLevelGrouped)(list.btnViewDocH_LastLevelGrouped)
+            Assert.Equal({300000D, 300000D}, {CDec(grouped.GridEX1.GetTotalRow().Cells("SumBedTot").Value), CDec(grouped.GridEX1.GetTotalRow().Cells("SumBesTot").Value)})
+            grouped.Close()
 
             ' Edit: the description changes and two articles are added.
             Dim doc = OpenedBy(Of AC_FrmNewDocH)(list.UcGridToolBar1.btnEdit)
             Assert.Equal(2, doc.GridEX1.RowCount)
-            doc.txtRowDesc.Text = "Sales of Aban, edited"
+            doc.txtRowDesc.Text = "Sales of Dey, edited"
             Article(doc, bank, 50000D, 0D, "extra")
             Article(doc, sales, 0D, 50000D, "extra")
             doc.btnSaveAndClose.PerformClick()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
-            Assert.Equal("Sales of Aban, edited", CStr(F.Scalar("SELECT RowDesc FROM AC_DocH WHERE RowID = " & sold)))
+            Assert.Equal("Sales of Dey, edited", CStr(F.Scalar("SELECT RowDesc FROM AC_DocH WHERE RowID = " & sold)))
             Assert.Equal(350000L, CLng(F.Scalar("SELECT SUM(BedTot) FROM AC_DocD WHERE AC_DocH_ID = " & sold)))
 
             Assert.Equal({"سند 1", "آرتیکلهای سند 4"}, Printed(dlg, Sub() list.btnPrint.RaiseClick()))
@@ -394,7 +403,7 @@ Public Class AccountingJobTests
         Using dlg As New Dialogs(Main)
             Dim bank = NewAccount(dlg, "8", "81", "01", "001")
             Dim loan = NewAccount(dlg, "9", "91", "01", "001")
-            lent = NewDoc("1404/08/10", "Loan of Aban", New Object() {bank, 900000D, 0D}, New Object() {loan, 0D, 900000D})
+            lent = NewDoc("1404/11/10", "Loan of Bahman", New Object() {bank, 900000D, 0D}, New Object() {loan, 0D, 900000D})
             dlg.Shown.Clear()
 
             ' An acceptance level (menu 101100109): the screen proposes the next number; a level
@@ -434,7 +443,7 @@ Public Class AccountingJobTests
         StartAs("parisa", "pw")
         Try
             Using dlg As New Dialogs(Forms.GN_FrmMainERP)
-                Dim list = DocList()
+                Dim list = DocList("1404/11")
                 SelectRow(list.GridEX1, "RowID", lent)
                 Dim accept = OpenedBy(Of AC_FrmNewAcceptDocH)(list.btnAC_AcceptDocH_1)
                 Assert.Equal("Chief accountant", accept.txtAC_AcceptDocLevel_N.Text)
@@ -504,7 +513,7 @@ Public Class AccountingJobTests
             NewCentre(dlg, list, "20", "Services")
             NewCentre(dlg, list, "", "No code")
             Assert.Equal({"خطا: کد مرکز هزینه را وارد کنید"}, dlg.Shown)
-            Assert.Equal(2, list.GridEX1.RowCount)
+            Assert.Equal(CInt(Count("AC_ExpenseCenter", "AC_ExpenseCenter_ID IS NULL")), list.GridEX1.RowCount)
 
             SelectRow(list.GridEX1, "RowCode", "10")
             ClickCell(list.GridEX1, "btnViewDetails2")
@@ -529,7 +538,7 @@ Public Class AccountingJobTests
 
             Dim tree = OpenMenu(Of AC_FrmExpenseCenter)(101100104)
             Assert.Equal("درختواره مراکز هزینه", tree.TreeView1.Nodes(0).Text)
-            Assert.Equal({"Production", "Production/Cutting", "Production/Cutting/Blades", "Services", "Services/Cutting", "Services/Cutting/Blades"}, TreePaths(tree.TreeView1))
+            Assert.Equal({"Production", "Production/Cutting", "Production/Cutting/Blades", "Services", "Services/Cutting", "Services/Cutting/Blades"}, TreePaths(tree.TreeView1).Where(Function(p) p.StartsWith("Production") OrElse p.StartsWith("Services")))
             tree.Close()
             Assert.Single(dlg.Shown)
         End Using
@@ -562,8 +571,409 @@ Public Class AccountingJobTests
             list.Close()
 
             Dim tree = OpenMenu(Of AC_FrmProject)(101100106)
-            Assert.Equal({"Bridge", "Tower", "Tower/Foundation"}, TreePaths(tree.TreeView1))
+            Assert.Equal({"Bridge", "Tower", "Tower/Foundation"}, TreePaths(tree.TreeView1).Where(Function(p) p.StartsWith("Bridge") OrElse p.StartsWith("Tower")))
             tree.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>Types a floating account into the entry screen of the list's New button and saves it.</summary>
+    Private Shared Sub NewFloat(ByVal List As AC_FrmSelectAccountFloat, ByVal Code As String, ByVal Name As String)
+        Dim frm = OpenedBy(Of AC_FrmNewAccountFloat)(List.UcGridToolBar1.btnNew)
+        frm.txtRowCode.Text = Code
+        frm.txtRowName.Text = Name
+        frm.btnSaveAndClose.PerformClick()
+        Application.DoEvents()
+        If Not frm.IsDisposed Then frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FloatingAccountGroups_AndTheirFloatingAccounts_AreTypedIn_AndAnAccountWithoutGroupIsRefused()
+        Using dlg As New Dialogs(Main)
+            Dim floats = NewFloatGroup("1", "Customers")
+            NewFloat(floats, "001", "Hamid Karimi")
+            NewFloat(floats, "002", "Sara Nouri")
+            Assert.Equal(2, floats.GridEX1.RowCount)
+            Assert.Equal("Customers", CStr(floats.GridEX1.GetRow(0).Cells("AC_AccountFloatGroup_ID_N").Value))
+            floats.Close()
+            NewFloatGroup("2", "Suppliers").Close()
+            Assert.Equal(2L, Count("AC_AccountFloatGroup", "RowName IN (N'Customers', N'Suppliers')"))
+            Assert.Empty(dlg.Shown)
+
+            ' The floating-account list of the menu shows every group's accounts; without a group a new one is refused.
+            Dim all = OpenMenu(Of AC_FrmSelectAccountFloat)(101100108)
+            Assert.Equal(CInt(Count("AC_AccountFloat", "1 = 1")), all.GridEX1.RowCount)
+            NewFloat(all, "003", "No group")
+            Assert.Equal({"خطا: گروه حساب را انتخاب کنید"}, dlg.Shown)
+            Assert.Equal(0L, Count("AC_AccountFloat", "RowName = N'No group'"))
+            Assert.Equal(2L, Count("AC_AccountFloat F JOIN AC_AccountFloatGroup G ON G.RowID = F.AC_AccountFloatGroup_ID", "G.RowName = N'Customers'"))
+            all.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>A floating-account group typed into its list (menu 101100107); returns the list of its floating accounts, which the group's row button opens.</summary>
+    Private Shared Function NewFloatGroup(ByVal Code As String, ByVal Name As String) As AC_FrmSelectAccountFloat
+        Dim groups = OpenMenu(Of AC_FrmSelectAccountFloatGroup)(101100107)
+        Dim frm = OpenedBy(Of AC_FrmNewAccountFloatGroup)(groups.UcGridToolBar1.btnNew)
+        frm.txtRowCode.Text = Code
+        frm.txtRowName.Text = Name
+        frm.btnSaveAndClose.PerformClick()
+        Application.DoEvents()
+        SelectRow(groups.GridEX1, "RowCode", Code)
+        Dim before = OpenForms(Of AC_FrmSelectAccountFloat)()
+        ClickCell(groups.GridEX1, "btnViewDetails")
+        groups.Close()
+        Return Assert.Single(OpenForms(Of AC_FrmSelectAccountFloat)().Except(before))
+    End Function
+
+    <Fact>
+    Public Sub Articles_OfAnAccountWithParts_NeedItsFloatingAccountCentreAndProject_AndAreFoundInTheDocument()
+        Using dlg As New Dialogs(Main)
+            Dim site = NewAccount(dlg, "12", "121", "01", "001", True)
+            Dim cash = NewAccount(dlg, "13", "131", "01", "001")
+            Dim centres = OpenMenu(Of AC_FrmSelectExpenseCenter)(101100103)
+            NewCentre(dlg, centres, "30", "Workshop")
+            centres.Close()
+            Dim projects = OpenMenu(Of AC_FrmSelectProject)(101100105)
+            NewProject(dlg, projects, "3", "Depot")
+            projects.Close()
+            Dim floats = NewFloatGroup("3", "Contractors")
+            NewFloat(floats, "301", "Arash Builders")
+            floats.Close()
+            Dim float = IdOf("AC_AccountFloat", "RowName = N'Arash Builders'")
+            Dim centre = IdOf("AC_ExpenseCenter", "RowName = N'Workshop'")
+            Dim project = IdOf("AC_Project", "RowName = N'Depot'")
+            dlg.Shown.Clear()
+
+            Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+            doc.UcFarsiDate1.Value = "1404/09/01"
+            doc.txtRowDesc.Text = "Depot works"
+            Article(doc, site, 400000D, 0D, "site works")
+            Assert.Equal({"خطا: برای این حساب باید حساب شناور انتخاب نمایید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            doc.ucfAC_AccountFloat.ID = float
+            doc.AC_ucExpenseCenterLastLevelSearch1.ID = centre
+            doc.AC_ucProjectLastLevelSearch1.ID = project
+            Article(doc, site, 400000D, 0D, "site works")
+            doc.AC_ucProjectLastLevelSearch1.ID = project
+            Article(doc, cash, 0D, 400000D, "cash paid")
+            Assert.Equal({"خطا: برای این حساب نمیتوانید پروژه انتخاب نمایید"}, dlg.Shown)
+            dlg.Shown.Clear()
+            doc.AC_ucProjectLastLevelSearch1.ID = -1
+            Article(doc, cash, 0D, 400000D, "cash paid")
+            Assert.Equal(2, doc.GridEX1.RowCount)
+
+            ' Find in document: the article whose description holds the text becomes the current one.
+            doc.GridEX1.MoveFirst()
+            Modal(Of AC_FrmFindInNewDocH)(dlg, Sub() doc.btnFind.PerformClick(),
+                                           Sub(f)
+                                               f.cboSearchParams.SelectedIndex = 2
+                                               f.txtSearch.Text = "cash"
+                                               f.btnFindNext.PerformClick()
+                                           End Sub)
+            Assert.Equal("cash paid", CStr(doc.GridEX1.CurrentRow.Cells("RowDesc").Value))
+
+            doc.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            Dim lines = F.Rows("SELECT D.AC_AccountFloat_ID, D.AC_ExpenseCenter_ID, D.AC_Project_ID FROM AC_DocD D JOIN AC_DocH H ON H.RowID = D.AC_DocH_ID WHERE H.RowDesc = N'Depot works' ORDER BY D.BedTot DESC")
+            Assert.Equal({float & " " & centre & " " & project, "  "}, lines.Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString() & " " & r(1).ToString() & " " & r(2).ToString()).ToArray())
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub Articles_CopiedIntoOtherDocuments_AndTheListNamesTheNumberOfADeletedOne()
+        Using dlg As New Dialogs(Main)
+            Dim rent = NewAccount(dlg, "14", "141", "01", "001")
+            Dim bank = NewAccount(dlg, "15", "151", "01", "001")
+            dlg.Shown.Clear()
+            Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+            doc.UcFarsiDate1.Value = "1404/08/20"
+            doc.txtRowDesc.Text = "Rent of Aban"
+            Article(doc, rent, 80000D, 0D, "rent")
+            Article(doc, bank, 0D, 80000D, "rent paid")
+            doc.btnSelectArticles.PerformClick()
+            doc.btnCopy.PerformClick()
+            doc.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+
+            For Each name In {"Azar", "Dey"}
+                doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+                doc.UcFarsiDate1.Value = "1404/08/21"
+                doc.txtRowDesc.Text = "Rent of " & name
+                doc.btnPaste.PerformClick()
+                Application.DoEvents()
+                Assert.Equal(2, doc.GridEX1.RowCount)
+                Assert.Equal("0", doc.txtBedAndBesVariance.Text)
+                doc.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+            Next
+            Assert.Empty(dlg.Shown)
+            Dim docs = F.Rows("SELECT H.RowID, H.DocNo, COUNT(*), SUM(D.BedTot) FROM AC_DocH H JOIN AC_DocD D ON D.AC_DocH_ID = H.RowID WHERE H.RowDesc LIKE N'Rent of %' GROUP BY H.RowID, H.DocNo ORDER BY H.DocNo").Rows.Cast(Of DataRow)().ToList()
+            Assert.Equal({"2 80000", "2 80000", "2 80000"}, docs.Select(Function(r) r(2).ToString() & " " & CLng(r(3))).ToArray())
+            Assert.Equal({CLng(docs(0)(1)) + 1, CLng(docs(0)(1)) + 2}, {CLng(docs(1)(1)), CLng(docs(2)(1))})
+
+            ' The middle one is deleted from the list; the missing-numbers window names its number.
+            Dim list = DocList("1404/08")
+            SelectRow(list.GridEX1, "RowID", CLng(docs(1)(0)))
+            list.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Dim missing = OpenedBy(Of AC_FrmFindingMissingDocNo)(list.btnFindingMissingDocNo)
+            Assert.Contains(CStr(docs(1)(1)), missing.txtResult.Lines)
+            Assert.DoesNotContain(CStr(docs(0)(1)), missing.txtResult.Lines)
+            missing.Close()
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    ''' <summary>The program's start again as the admin, in the financial year of the name, added first on the company form for the Persian year given.</summary>
+    Private Shared Function StartIn(ByVal YearName As String, Optional ByVal Persian As String = Nothing) As Long
+        DisposeMainWindow()
+        Using dlg As New Dialogs()
+            LogIn("admin", "admin")
+            Dim sel = Forms.GN_FrmCompanySelect
+            SelectRow(sel.GridEX1, "RowID", 1L)
+            If Persian IsNot Nothing Then
+                sel.btnNew2.PerformClick()
+                Application.DoEvents()
+                Dim year = Assert.Single(OpenForms(Of AC_FrmNewFinancialYear)())
+                year.txtRowName.Text = YearName
+                year.UcFarsiDate1.Value = Persian & "/01/01"
+                year.UcFarsiDate2.Value = Persian & "/12/29"
+                year.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+            End If
+            SelectRow(sel.GridEX2, "RowName", YearName)
+            sel.btnLogin.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+        End Using
+        Return PublicVariables.CurrentFinancialYearInfo_.RowID
+    End Function
+
+    ''' <summary>Picks the year in the modal year chooser that Click opens.</summary>
+    Private Shared Sub PickYear(ByVal Dlg As Dialogs, ByVal Click As Action, ByVal Year As Long)
+        Modal(Of AC_FrmReturnFinancialYear_ID)(Dlg, Click, Sub(f)
+                                                               SelectRow(f.GridEX1, "RowID", 1L)
+                                                               SelectRow(f.GridEX2, "RowID", Year)
+                                                               f.btnSelect.PerformClick()
+                                                           End Sub)
+    End Sub
+
+    ''' <summary>A new document of the type, whose batch button's item Item adds articles; returns the screen, left open.</summary>
+    Private Shared Function BatchDoc(ByVal DocType As Integer, ByVal Desc As String, ByVal Item As Func(Of AC_FrmNewDocH, DevComponents.DotNetBar.ButtonItem)) As AC_FrmNewDocH
+        Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+        doc.UcFarsiDate1.Value = "1405/12/29"
+        doc.txtRowDesc.Text = Desc
+        doc.ucfAC_Fix_DocHType_ID.ID = DocType
+        Assert.True(doc.btnAddArticles_Batch.Visible)
+        doc.btnAddArticles_Batch.PerformClick()
+        Item(doc).RaiseClick()
+        Application.DoEvents()
+        Return doc
+    End Function
+
+    ''' <summary>The articles of the screen's grid as "account debit credit", as a set.</summary>
+    Private Shared Function Articles(ByVal Doc As AC_FrmNewDocH) As HashSet(Of String)
+        Return New HashSet(Of String)(Enumerable.Range(0, Doc.GridEX1.RowCount).Select(Function(i) Doc.GridEX1.GetRow(i)) _
+            .Select(Function(r) CLng(r.Cells("AC_AccountTree_ID").Value) & " " & CLng(r.Cells("BedTot").Value) & " " & CLng(r.Cells("BesTot").Value)))
+    End Function
+
+    <Fact>
+    Public Sub FinancialYear_ClosedThroughItsDocuments_Fixed_AndTheNextYearOpensWithItsAccountsAndBalances()
+        Dim closed = StartIn("Closed year", "1405")
+        Try
+            Using dlg As New Dialogs(Main)
+                Dim cash = NewAccount(dlg, "1", "11", "01", "001")
+                Dim capital = NewAccount(dlg, "2", "21", "01", "001")
+                Dim profit = NewAccount(dlg, "3", "31", "01", "001")
+                Dim sales = NewAccount(dlg, "4", "41", "01", "001", GroupType:=3)
+                Dim costs = NewAccount(dlg, "5", "51", "01", "001", GroupType:=3)
+                NewDoc("1405/02/01", "Capital in", New Object() {cash, 1000000D, 0D}, New Object() {capital, 0D, 1000000D})
+                NewDoc("1405/05/01", "Sales of the year", New Object() {cash, 300000D, 0D}, New Object() {sales, 0D, 300000D})
+                NewDoc("1405/06/01", "Costs of the year", New Object() {costs, 100000D, 0D}, New Object() {cash, 0D, 100000D})
+                dlg.Shown.Clear()
+
+                ' The closing screen (the main window's menu item) tells how the accounts are closed.
+                General.GN_FormManager.AC_FrmCloseFinancialYear_Show()
+                Application.DoEvents()
+                Dim closing = Assert.Single(OpenForms(Of AC_FrmCloseFinancialYear)())
+                closing.btnCloseTempoaryAccounts.PerformClick()
+                Assert.Contains("انتقال مانده حسابهای موقت", Assert.Single(dlg.Shown))
+                dlg.Shown.Clear()
+
+                ' A closing-of-accounts document: the temporary accounts' balances come in reversed,
+                ' the profit is typed in.
+                Dim doc = BatchDoc(4, "Temporary accounts closed", Function(d) d.btnAddArticles_Batch_T3)
+                Assert.Equal(New HashSet(Of String) From {costs & " 0 100000", sales & " 300000 0"}, Articles(doc))
+                Article(doc, profit, 0D, 200000D, "profit of the year")
+                doc.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+                ' The closing document: the permanent accounts' balances come in reversed.
+                doc = BatchDoc(3, "Closing document", Function(d) d.btnAddArticles_Batch_F1)
+                Assert.Equal(New HashSet(Of String) From {capital & " 1000000 0", cash & " 0 1200000", profit & " 200000 0"}, Articles(doc))
+                doc.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+                Assert.Equal({"عملیات بستن حسابها: آیا مانده حسابها منتقل شوند", "شرح آرتیکلها: ", "عملیات بستن حسابها: آیا مانده حسابها منتقل شوند", "شرح آرتیکلها: "}, dlg.Shown)
+                Assert.Equal(2L, Count("AC_DocH", "AC_FinancialYear_ID = " & closed & " AND AC_Fix_DocHType_ID IN (3, 4)"))
+                dlg.Shown.Clear()
+
+                ' The year is closed: a further document is refused; every document is fixed.
+                doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+                Article(doc, cash, 5000D, 0D, "too late")
+                Article(doc, capital, 0D, 5000D, "too late")
+                doc.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+                Assert.Equal({"خطا: سند اختتامیه صادر شده است ، امکان افزودن رکورد جدید در دوره مالی جاری وجود ندارد"}, dlg.Shown)
+                Assert.Equal(0L, Count("AC_DocD", "RowDesc = N'too late'"))
+                doc.Close()
+                dlg.Shown.Clear()
+                closing.btnFixed_1.RaiseClick()
+                Application.DoEvents()
+                Assert.Equal({"تایید عملیات قطعی کردن اسناد: آیا کلیه اسناد حسابداری قطعی گردند", "توجه: عملیات با موفقیت انجام شد"}, dlg.Shown)
+                Assert.Equal(0L, Count("AC_DocH", "AC_FinancialYear_ID = " & closed & " AND (Fixed IS NULL OR Fixed = 0)"))
+                closing.Close()
+            End Using
+
+            ' The next year takes the groups and accounts of the closed one, and its opening
+            ' document takes the closing document's balances.
+            Dim nextYear = StartIn("Next year", "1406")
+            Using dlg As New Dialogs(Main)
+                Dim groups = OpenMenu(Of AC_FrmSelectAccountGroup)(101100100)
+                PickYear(dlg, Sub() groups.btnInsertDataFromOtherFinancialYears.RaiseClick(), closed)
+                Assert.Equal(5, groups.GridEX1.RowCount)
+                groups.Close()
+                Dim kols = OpenMenu(Of AC_FrmSelectAccountTreeKol)(101100101)
+                PickYear(dlg, Sub() kols.btnInsertDataFromOtherFinancialYears.RaiseClick(), closed)
+                kols.Close()
+                Assert.Equal(15L, Count("AC_AccountTree", "AC_FinancialYear_ID = " & nextYear))
+
+                Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+                doc.UcFarsiDate1.Value = "1406/01/01"
+                doc.txtRowDesc.Text = "Opening document"
+                doc.ucfAC_Fix_DocHType_ID.ID = 2
+                doc.btnAddArticles_Batch.PerformClick()
+                PickYear(dlg, Sub() doc.btnAddArticles_Batch_E1.RaiseClick(), closed)
+                Dim code = Function(id As Long) CStr(F.Scalar("SELECT FullRowCode FROM AC_AccountTree WHERE RowID = " & id))
+                Assert.Equal(New HashSet(Of String) From {"11-01-001 1200000 0", "21-01-001 0 1000000", "31-01-001 0 200000"},
+                             Articles(doc).Select(Function(a) code(CLng(a.Split(" "c)(0))) & a.Substring(a.IndexOf(" "c))).ToHashSet())
+                doc.btnSaveAndClose.PerformClick()
+                Application.DoEvents()
+                Assert.Equal({"شرح آرتیکلها: "}, dlg.Shown)
+                Assert.Equal(3L, Count("AC_DocD D JOIN AC_DocH H ON H.RowID = D.AC_DocH_ID", "H.AC_FinancialYear_ID = " & nextYear & " AND H.AC_Fix_DocHType_ID = 2"))
+            End Using
+            AssertNoErrors()
+        Finally
+            StartIn("Menu year")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' On an Excel import screen: chooses a file of Lines (tab-separated cells, captions first, as the
+    ''' program's Excel files are) through the reader's open-file dialog, shows it and saves; returns
+    ''' the error column of the screen's list of refused rows.
+    ''' </summary>
+    Private Shared Function ImportInto(ByVal Dlg As Dialogs, ByVal Screen As Form, ByVal ParamArray Lines As String()) As String()
+        Dim part = Function(name As String) Screen.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(Screen)
+        Dim reader = CType(part("UcReadExcel1"), ucReadExcel)
+        Dim file = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xls")
+        IO.File.WriteAllLines(file, Lines, Text.Encoding.Unicode)
+        Dim chooser = GetType(Form).Assembly.GetType("System.Windows.Forms.CommonDialog+DialogForm")
+        Modal(Dlg, chooser, Sub() reader.btnOpenFile.PerformClick(),
+              Sub(d)
+                  Dim owner = chooser.GetField("owner", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(d)
+                  CType(GetType(FileDialog).GetField("fileNameComboBox", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(owner), ComboBox).Text = file
+                  GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(owner, {Nothing, EventArgs.Empty})
+              End Sub)
+        reader.btnView.PerformClick()
+        Assert.Equal(Lines.Length - 1, reader.CurrentGridEX.RowCount)
+        CType(part("btnSaveAndClose"), DevComponents.DotNetBar.ButtonX).PerformClick()
+        Application.DoEvents()
+        Dim refused = CType(CType(part("GridEX1"), Janus.Windows.GridEX.GridEX).DataSource, DataTable)
+        Return refused.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(refused.Columns.Count - 1))).ToArray()
+    End Function
+
+    ''' <summary>The import screen T that Click shows modally, given the file of Lines; returns its refused rows' errors.</summary>
+    Private Shared Function Import(Of T As Form)(ByVal Dlg As Dialogs, ByVal Click As Action, ByVal ParamArray Lines As String()) As String()
+        Dim refused As String() = Nothing
+        Modal(Of T)(Dlg, Click, Sub(f) refused = ImportInto(Dlg, f, Lines))
+        Return refused
+    End Function
+
+    <Fact>
+    Public Sub Accounts_ImportedFromExcel_LevelByLevel_FromTheKolList_AndTheRowsTheyRefuseAreListed()
+        Using dlg As New Dialogs(Main)
+            Dim kols = OpenMenu(Of AC_FrmSelectAccountTreeKol)(101100101)
+            Assert.Equal({"کد حساب صحیح نمی باشد"}, Import(Of AC_FrmTransferAccountKol_ViaExcel)(dlg, Sub() kols.btnAddViaExcel1.RaiseClick(),
+                "Group" & vbTab & "Code" & vbTab & "Name", "Imported group" & vbTab & "181" & vbTab & "Imported kol", "Imported group" & vbTab & "x" & vbTab & "Bad code"))
+            Assert.Equal({"کد حساب کل در سیستم یافت نشد"}, Import(Of AC_FrmTransferAccountMoeen_ViaExcel)(dlg, Sub() kols.btnAddViaExcel2.RaiseClick(),
+                "Kol" & vbTab & "Code" & vbTab & "Name", "181" & vbTab & "01" & vbTab & "Imported moeen", "999" & vbTab & "01" & vbTab & "Orphan"))
+            Assert.Empty(Import(Of AC_FrmTransferAccountTafsili1_ViaExcel)(dlg, Sub() kols.btnAddViaExcel3.RaiseClick(),
+                "Moeen" & vbTab & "Code" & vbTab & "Name", "181-01" & vbTab & "001" & vbTab & "Imported tafsili"))
+            Assert.Equal({"کد حساب تفصیلی سطح 1 در سیستم یافت نشد"}, Import(Of AC_FrmTransferAccountTafsili2_ViaExcel)(dlg, Sub() kols.btnAddViaExcel4.RaiseClick(),
+                "Tafsili" & vbTab & "Code" & vbTab & "Name", "181-01-001" & vbTab & "0001" & vbTab & "Imported tafsili 2", "181-09-001" & vbTab & "0001" & vbTab & "Orphan"))
+            kols.Close()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal("Imported kol-Imported moeen-Imported tafsili-Imported tafsili 2", CStr(F.Scalar("SELECT FullRowName FROM AC_AccountTree WHERE FullRowCode = N'181-01-001-0001'")))
+            Assert.Equal(0L, Count("AC_AccountTree", "RowName IN (N'Bad code', N'Orphan')"))
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub FloatingAccounts_ImportedFromExcel_IntoTheirGroups_AndARowWithoutNameIsListed()
+        Using dlg As New Dialogs(Main)
+            Dim floats = OpenMenu(Of AC_FrmSelectAccountFloat)(101100108)
+            Assert.Equal({"نام حساب شناور ندارد"}, Import(Of AC_FrmNewAccountFloat_ViaExcel)(dlg, Sub() floats.btnAddViaExcel.RaiseClick(),
+                "Code" & vbTab & "Name" & vbTab & "Group", "401" & vbTab & "Nima Co" & vbTab & "Imported partners", "402" & vbTab & "" & vbTab & "Imported partners"))
+            floats.Close()
+            Assert.Equal(1L, Count("AC_AccountFloat F JOIN AC_AccountFloatGroup G ON G.RowID = F.AC_AccountFloatGroup_ID", "F.RowCode = N'401' AND F.RowName = N'Nima Co' AND G.RowName = N'Imported partners'"))
+            Assert.Equal(0L, Count("AC_AccountFloat", "RowCode = N'402'"))
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub Documents_ImportedFromExcel_HeadersThenArticles_AndArticlesIntoANewDocument()
+        Using dlg As New Dialogs(Main)
+            Dim stock = NewAccount(dlg, "21", "211", "01", "001")
+            Dim payable = NewAccount(dlg, "22", "221", "01", "001")
+            dlg.Shown.Clear()
+            Dim no = CLng(F.Scalar("SELECT COALESCE(MAX(DocNo), 0) + 1 FROM AC_DocH WHERE AC_FinancialYear_ID = " & PublicVariables.CurrentFinancialYearInfo_.RowID))
+            Dim list = DocList("1404/03")
+            Assert.Equal({"شماره سند تکراری می باشد"}, Import(Of AC_FrmTransferDocH_ViaExcel)(dlg, Sub() list.btnAddViaExcel1.RaiseClick(),
+                "No" & vbTab & "Date" & vbTab & "Description", no & vbTab & "1404/03/01" & vbTab & "Imported one", no + 1 & vbTab & "1404/03/02" & vbTab & "Imported two", no & vbTab & "1404/03/03" & vbTab & "Again one"))
+            Assert.Equal({"کد حساب در سیستم یافت نشد"}, Import(Of AC_FrmTransferDocD_ViaExcel)(dlg, Sub() list.btnAddViaExcel2.RaiseClick(),
+                "No" & vbTab & "Account" & vbTab & "Debit" & vbTab & "Credit" & vbTab & "Description",
+                no & vbTab & "211-01-001" & vbTab & "50000" & vbTab & "0" & vbTab & "stock in",
+                no & vbTab & "221-01-001" & vbTab & "0" & vbTab & "50000" & vbTab & "stock in",
+                no + 1 & vbTab & "211-01-001" & vbTab & "70000" & vbTab & "0" & vbTab & "stock in",
+                no + 1 & vbTab & "221-01-001" & vbTab & "0" & vbTab & "70000" & vbTab & "stock in",
+                no & vbTab & "999-99" & vbTab & "1" & vbTab & "0" & vbTab & "unknown"))
+            list.Fill_Grid()
+            Assert.Equal(2, list.GridEX1.RowCount)
+            list.Close()
+            Assert.Equal({"6 2 50000 50000", "6 2 70000 70000"}, F.Rows("SELECT H.AC_Fix_DocHType_ID, COUNT(*), SUM(D.BedTot), SUM(D.BesTot) FROM AC_DocH H JOIN AC_DocD D ON D.AC_DocH_ID = H.RowID WHERE H.RowDesc LIKE N'Imported %' GROUP BY H.RowID, H.AC_Fix_DocHType_ID ORDER BY H.RowID") _
+                         .Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CLng(v)))).ToArray())
+
+            ' The new document's own import puts the file's articles among its articles.
+            Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+            doc.UcFarsiDate1.Value = "1404/03/05"
+            doc.txtRowDesc.Text = "Stock from a file"
+            doc.btnAddViaExcel.PerformClick()
+            Dim fromFile = Assert.Single(OpenForms(Of AC_FrmNewDocD_ViaExcel)())
+            Assert.Empty(ImportInto(dlg, fromFile, "Account" & vbTab & "Debit" & vbTab & "Credit" & vbTab & "Description",
+                                    "211-01-001" & vbTab & "9000" & vbTab & "0" & vbTab & "from file", "221-01-001" & vbTab & "0" & vbTab & "9000" & vbTab & "from file"))
+            fromFile.Close()
+            Assert.Equal(New HashSet(Of String) From {stock & " 9000 0", payable & " 0 9000"}, Articles(doc))
+            doc.btnSaveAndClose.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(2L, Count("AC_DocD D JOIN AC_DocH H ON H.RowID = D.AC_DocH_ID", "H.RowDesc = N'Stock from a file' AND D.RowDesc = N'from file'"))
         End Using
         AssertNoErrors()
     End Sub

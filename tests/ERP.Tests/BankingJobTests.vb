@@ -22,6 +22,9 @@ Public Class BankingJobTests
     End Sub
 
 #Region "A user's steps"
+    ''' <summary>The account numbers the tests type, one after another.</summary>
+    Private Shared LastAccountNo As Integer = 70000
+
     ''' <summary>Calls the GN_FormManager method of a banking button and returns the screen it opened.</summary>
     Private Shared Function Open(Of T As Form)(ByVal Method As String) As T
         Dim before = OpenForms(Of T)()
@@ -69,7 +72,7 @@ Public Class BankingJobTests
     End Sub
 
     ''' <summary>
-    ''' Adds a customer on the new-customer screens (national number, then the person) and his
+    ''' Adds a customer on the new-customer screens (national number, then the person and his code) and his
     ''' first account (type, real person, payment type, first serial and pages of its book); returns
     ''' the account screen that follows the save.
     ''' </summary>
@@ -78,10 +81,16 @@ Public Class BankingJobTests
         search.txtNationalNumber.Text = NationalNumber
         Click(search.btnDo)
         Dim person = Assert.Single(OpenForms(Of BN_FrmNewCustomer_2)())
+        ' The proposed customer code is the highest code plus one as text compares them, which
+        ' repeats an existing code once there are ten (so does the proposed account number); the user
+        ' types his national number, and an account number of his own.
+        person.txtRowCode.Text = NationalNumber
         person.txtFirstName.Text = First
         person.txtLastName.Text = Last
         Click(person.btnDo)
         Dim account = Assert.Single(OpenForms(Of BN_FrmNewAccount_1)())
+        LastAccountNo += 1
+        account.txtAccountNo.Text = LastAccountNo.ToString()
         account.ucfBN_Fix_AccountType1.ID = AccountType
         account.ucfBN_Fix_AccountType2.ID = 1
         account.ucfBN_Fix_AccountPaymentType.ID = 1
@@ -127,14 +136,14 @@ Public Class BankingJobTests
     ''' financial year, the amount, the
     ''' slip type and its serial; Save and close. Returns the transaction screen.
     ''' </summary>
-    Private Shared Function Transaction(ByVal Code As String, ByVal AccountNo As String, ByVal Price As String, ByVal SlipType As Integer, ByVal Serial As String, Optional ByVal Dlg As Dialogs = Nothing, Optional ByVal MoreInfo As Action(Of Form) = Nothing) As BN_FrmNewAccountTransaction_2
+    Private Shared Function Transaction(ByVal Code As String, ByVal AccountNo As String, ByVal Price As String, ByVal SlipType As Integer, ByVal Serial As String, Optional ByVal Dlg As Dialogs = Nothing, Optional ByVal MoreInfo As Action(Of Form) = Nothing, Optional ByVal FDate As String = "1404/06/15") As BN_FrmNewAccountTransaction_2
         Dim before = OpenForms(Of BN_FrmNewAccountTransaction_2)()
         Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
         codes.txtBN_Fix_AccountTransactionType_RowCode.Text = Code
         Click(codes.btnDo)
         Dim frm = Assert.Single(OpenForms(Of BN_FrmNewAccountTransaction_2)().Except(before))
         frm.txtAccountNo.Text = AccountNo
-        frm.txtFDate.Text = "1404/06/15"
+        frm.txtFDate.Text = FDate
         frm.txtPrice.Text = Price
         frm.ucfBN_Fix_AccountTransactionType2.ID = SlipType
         frm.txtDocSerial.Text = Serial
@@ -172,6 +181,15 @@ Public Class BankingJobTests
                         End Sub)
         Return bank
     End Function
+    ''' <summary>Types Text into the cell of column Key in row Row, as a user edits a grid cell.</summary>
+    Private Shared Sub TypeCell(ByVal Grid As GridEX, ByVal Row As Integer, ByVal Key As String, ByVal Text As String)
+        Dim inner = Grid.Controls.OfType(Of DataGridView)().Single()
+        Dim col = inner.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) CType(c.Tag, GridEXColumn).Key = Key)
+        inner.CurrentCell = inner.Rows(Row).Cells(col.Index)
+        Assert.True(inner.BeginEdit(False), Key & " cannot be edited")
+        inner.EditingControl.Text = Text
+        inner.EndEdit()
+    End Sub
 #End Region
 
 #Region "Jobs"
@@ -292,6 +310,7 @@ Public Class BankingJobTests
             Assert.Equal("Maryam Sadeghi", accounts.txtRowName.Text)
             Click(accounts.btnNew)
             Dim frm = Assert.Single(OpenForms(Of BN_FrmNewAccount_1)())
+            frm.txtAccountNo.Text = "80001"
             frm.ucfBN_Fix_AccountType1.ID = 1
             frm.ucfBN_Fix_AccountType2.ID = 3
             frm.ucfBN_Fix_AccountPaymentType.ID = 2
@@ -365,8 +384,19 @@ Public Class BankingJobTests
             Dim shown = NewCustomer("0055555555", "Sara", "Karimi")
             Dim accountNo = shown.txtAccountNo.Text
             shown.Close()
-            Transaction("10", accountNo, "5000000", 2, "1")
-            Dim withdrawal = Transaction("20", accountNo, "1200000", 3, "2")
+            ' The operation is picked by its code from the list of operations.
+            Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
+            dlg.Screens(GetType(MelriRia.FrmForienKeySelector)) = Sub(s)
+                                                                      Dim sel = CType(s, MelriRia.FrmForienKeySelector)
+                                                                      SelectRow(sel.GridEX1, "RowID", 10L)
+                                                                      sel.btnReturn.PerformClick()
+                                                                  End Sub
+            Click(codes.btnSelect)
+            Assert.Equal("10", codes.txtBN_Fix_AccountTransactionType_RowCode.Text)
+            codes.Close()
+            Dim deposit = Transaction("10", accountNo, "5000000", 2, "1")
+            Assert.Equal("  10 واریز سایر", deposit.lblBN_Fix_AccountTransactionType_N.Text)
+            Dim withdrawal = Transaction("20", accountNo, "1200000", 1, "1001")
             Assert.Equal({"توجه: عملیات با موفقیت انجام شد", "توجه: عملیات با موفقیت انجام شد"}, dlg.Shown)
             AssertNoErrors()
             Assert.Equal("5,000,000", withdrawal.txtRemainedPrice_Old.Text)
@@ -382,6 +412,8 @@ Public Class BankingJobTests
             Assert.Equal({"5000000,0,5000000", "0,1200000,3800000"}, rows.Rows.Cast(Of DataRow)().Select(Function(r) CDec(r(1)).ToString("0") & "," & CDec(r(2)).ToString("0") & "," & CDec(r(3)).ToString("0")).ToArray())
             Assert.Equal(CLng(rows.Rows(1)(0)), CLng(F.Scalar("SELECT BN_AccountTransaction_ID_Last FROM BN_Account WHERE RowID = " & account)))
             Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_Cash WHERE TR_Coffer_ID = " & cofferID & " AND BN_AccountTransaction_ID IN (" & rows.Rows(0)(0).ToString() & "," & rows.Rows(1)(0).ToString() & ")")))
+            ' The withdrawal on the first page of the account's book uses that page up.
+            Assert.True(CBool(F.Scalar("SELECT P.IsUsed FROM BN_AccountTransaction T JOIN BN_AccountBookPage P ON P.RowID = T.BN_AccountBookPage_ID WHERE P.Serial = 1001 AND T.RowID = " & rows.Rows(1)(0).ToString())))
             ' The deposit: the coffer takes 5,000,000 in the first column, the account type's
             ' account with the account's float the same in the second; the withdrawal the reverse.
             Dim lines = F.Rows("SELECT D.AutoDocID, T.RowCode, D.AC_AccountFloat_ID, D.BedTot, D.BesTot FROM AC_DocD D JOIN AC_AccountTree T ON T.RowID = D.AC_AccountTree_ID WHERE D.AC_Fix_AutoDoc_ID IN (34, 37) AND D.AutoDocID IN (" & rows.Rows(0)(0).ToString() & "," & rows.Rows(1)(0).ToString() & ") ORDER BY D.RowID")
@@ -495,7 +527,15 @@ Public Class BankingJobTests
             codes.txtBN_Fix_AccountTransactionType_RowCode.Text = "30"
             Click(codes.btnDo)
             Dim frm = Assert.Single(OpenForms(Of BN_FrmNewChequeRecHForAccount)())
-            frm.txtAccountNo.Text = accountNo
+            ' The account is picked from the accounts and their owners.
+            dlg.Screens(GetType(BN_FrmReturnAccountOwner)) = Sub(s)
+                                                                 Dim owners = CType(s, BN_FrmReturnAccountOwner)
+                                                                 SelectRow(owners.GridEX1, "AccountNo", accountNo)
+                                                                 Assert.Equal("Nasrin Tehrani", owners.GridEX1.CurrentRow.Cells("GN_Person_ID_N").Value)
+                                                                 owners.btnSelect.PerformClick()
+                                                             End Sub
+            Click(frm.btnSelectAccountNo)
+            Assert.Equal(accountNo, frm.txtAccountNo.Text)
             frm.txtFDate.Text = "1404/06/17"
             frm.txtPrice.Text = "450000"
             frm.maskFDate2.Text = "1404/08/01"
@@ -560,7 +600,7 @@ Public Class BankingJobTests
                     booksShown = books.GridEX1.RowCount
                     SelectRow(books.GridEX1, "FirstSerial", 3001.0)
                     pagesShown = books.GridEX2.RowCount
-                    SelectRow(books.GridEX2, "Serial", "3002")
+                    SelectRow(books.GridEX2, "Serial", 3002.0)
                     ' A banned page needs its reason: refused without, saved with it.
                     dlg.Screens(GetType(BN_FrmNewAccountBookPage)) = Sub(p)
                                                                          Dim page = CType(p, BN_FrmNewAccountBookPage)
@@ -627,6 +667,259 @@ Public Class BankingJobTests
             Assert.Equal({"خطا: بدلیل مسدودی حساب حق برداشت این مقدار وجه را ندارد" & vbCrLf & "ادامه عملیات ممکن نیست"}, dlg.Shown)
             Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_AccountTransaction T JOIN BN_Account A ON A.RowID = T.BN_Account_ID WHERE A.AccountNo = '" & accountNo & "'")))
             transfer.Close()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub CustomerRelations_AreAddedBetweenCustomers_AndShownInTheirTree()
+        Using dlg As New Dialogs(Main)
+            For Each c In {("1011111111", "Akbar"), ("1022222222", "Fatemeh"), ("1033333333", "Reza")}
+                NewCustomer(c.Item1, c.Item2, "Nouri").Close()
+            Next
+            Dim customer = Function(no As String) CLng(F.Scalar("SELECT C.RowID FROM BN_Customer C JOIN GN_Person P ON P.RowID = C.GN_Person_ID WHERE P.NationalNumber = '" & no & "'"))
+            Dim pick = Sub(no As String) dlg.Screens(GetType(BN_FrmReturnCustomer)) = Sub(s)
+                                                                                         Dim sel = CType(s, BN_FrmReturnCustomer)
+                                                                                         SelectRow(sel.GridEX1, "BN_Customer_ID", customer(no))
+                                                                                         sel.btnSelect.PerformClick()
+                                                                                     End Sub
+            Dim list = Open(Of BN_FrmSelectCustomersRelations)("BN_FrmSelectCustomersRelations_Show")
+            pick("1011111111")
+            Click(list.btnSelectBN_Customer)
+            Assert.Equal("Akbar Nouri", list.txtGN_Person_ID_N.Text)
+            Assert.Equal(0, list.GridEX1.RowCount)
+
+            Dim frm = OpenedBy(Of BN_FrmNewCustomersRelations)(list.UcGridToolBar1.btnNew)
+            Assert.Equal("Akbar Nouri", frm.txtGN_Person_ID_N_1.Text)
+            ' The first customer cannot be his own relation.
+            pick("1011111111")
+            Click(frm.btnSelectBN_Customer_2)
+            frm.txtRelationToCustomer1.Text = "همسر"
+            Click(frm.btnSaveAndNew)
+            Assert.Equal({"خطا: مشتری اول و دوم نمی توانند یکی باشند"}, dlg.Shown)
+            dlg.Shown.Clear()
+            pick("1022222222")
+            Click(frm.btnSelectBN_Customer_2)
+            Assert.Equal("Fatemeh Nouri همسر Akbar Nouri می باشد", frm.lblResult.Text)
+            Click(frm.btnSaveAndNew)
+            pick("1033333333")
+            Click(frm.btnSelectBN_Customer_2)
+            frm.txtRelationToCustomer1.Text = "فرزند"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.True(frm.IsDisposed)
+            Assert.Equal(2, list.GridEX1.RowCount)
+            Assert.Equal({"فرزند", "همسر"}, F.Rows("SELECT RelationToCustomer1 FROM BN_CustomersRelations WHERE BN_Customer_ID_1 = " & customer("1011111111") & " ORDER BY RelationToCustomer1").Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString()).ToArray())
+
+            ' Fatemeh's own relation: her son; Akbar's tree then holds both, and his son under her.
+            frm = OpenedBy(Of BN_FrmNewCustomersRelations)(list.UcGridToolBar1.btnNew)
+            pick("1022222222")
+            Click(frm.btnSelectBN_Customer_1)
+            pick("1033333333")
+            Click(frm.btnSelectBN_Customer_2)
+            frm.txtRelationToCustomer1.Text = "فرزند"
+            Click(frm.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Dim tree = OpenedBy(Of BN_FrmCustomersRelations_Tree)(list.btnShowTree)
+            Dim root = Assert.Single(tree.TreeView1.Nodes.Cast(Of TreeNode)())
+            Assert.Equal("Akbar Nouri (2)", root.Text)
+            Assert.Equal({"Fatemeh Nouri (1)", "Reza Nouri (0)"}, root.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).OrderBy(Function(t) t).ToArray())
+            Assert.Equal("Reza Nouri (0)", Assert.Single(root.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text.StartsWith("Fatemeh")).Nodes.Cast(Of TreeNode)()).Text)
+            AssertNoErrors()
+            tree.Close()
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LoanRequest_IsAddedForAnAccount_AndAcceptedWithinTheRequestedAmount()
+        Using dlg As New Dialogs(Main)
+            Dim shown = NewCustomer("1044444444", "Kamran", "Abbasi")
+            Dim accountNo = shown.txtAccountNo.Text
+            shown.Close()
+            Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
+            codes.txtBN_Fix_AccountTransactionType_RowCode.Text = "50"
+            Click(codes.btnDo)
+            Dim frm = Assert.Single(OpenForms(Of BN_FrmNewLoanRequestH)())
+            Dim requestNo = frm.txtLoanRequestHNo.Text
+            frm.txtAccountNo.Text = accountNo
+            frm.txtPrice.Text = "20000000"
+            frm.txtPaymentCount.Text = "12"
+            frm.ucfBN_Fix_LoanRequestTo.ID = 1
+            frm.cboAddDays.SelectedIndex = 1
+            Click(frm.btnSaveAndClose)
+            Assert.Equal({"توجه: عملیات با موفقیت انجام شد"}, dlg.Shown)
+            AssertNoErrors()
+            Dim request = F.Rows("SELECT H.RowID, H.LoanRequestHNo, D.Tot, D.PaymentCount, D.BN_Fix_LoanRequestDType_ID FROM BN_LoanRequestH H JOIN BN_LoanRequestD D ON D.RowID = H.BN_LoanRequestD_ID_Last JOIN BN_Account A ON A.RowID = H.BN_Account_ID WHERE A.AccountNo = '" & accountNo & "'").Rows(0)
+            Assert.Equal(requestNo, request("LoanRequestHNo").ToString())
+            Assert.Equal({20000000D, 12D, 1D}, {CDec(request("Tot")), CDec(request("PaymentCount")), CDec(request("BN_Fix_LoanRequestDType_ID"))})
+
+            ' The new requests; accepting more than requested is refused, then 15,000,000 in 10.
+            dlg.Shown.Clear()
+            Dim list = Open(Of BN_FrmSelectLoanRequestH)("BN_FrmSelectLoanRequestH_Show")
+            list.ucfBN_Fix_LoanRequestDType.ID = 1
+            list.ucWhere1.btnSearch.PerformClick()
+            Application.DoEvents()
+            SelectRow(list.GridEX1, "RowID", CLng(request("RowID")))
+            Assert.Equal(1, list.GridEX2.RowCount)
+            dlg.Screens(GetType(BN_FrmNewLoanRequestD_1)) = Sub(s)
+                                                                Dim accept = CType(s, BN_FrmNewLoanRequestD_1)
+                                                                Assert.Equal("20,000,000", accept.txtTotRequst.Text)
+                                                                accept.txtTot.Text = "25000000"
+                                                                accept.txtPaymentCount.Text = "10"
+                                                                accept.ucFDate.Value = "1404/06/20"
+                                                                accept.btnSaveAndClose.PerformClick()
+                                                                accept.txtTot.Text = "15000000"
+                                                                accept.btnSaveAndClose.PerformClick()
+                                                            End Sub
+            list.btnAcceptRequest.RaiseClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Screens)
+            Assert.Equal("خطا: مبلغ تاییدی نمی تواند از مبلغ درخواست بیشتر باشد", dlg.Shown.First())
+            AssertNoErrors()
+            Dim accepted = F.Rows("SELECT D.Tot, D.PaymentCount, D.BN_Fix_LoanRequestDType_ID FROM BN_LoanRequestH H JOIN BN_LoanRequestD D ON D.RowID = H.BN_LoanRequestD_ID_Last WHERE H.RowID = " & CLng(request("RowID"))).Rows(0)
+            Assert.Equal({15000000D, 10D, 2D}, {CDec(accepted(0)), CDec(accepted(1)), CDec(accepted(2))})
+            Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_LoanRequestD WHERE BN_LoanRequestH_ID = " & CLng(request("RowID")))))
+            list.Close()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub Reports_ShowTheTransactionsTyped_TheirBalanceAndCashCount_AndADeletedTransactionIsTakenOut()
+        Dim cofferID = Coffer()
+        Using dlg As New Dialogs(Main)
+            Dim shown = NewCustomer("1055555555", "Parisa", "Kazemi")
+            Dim accountNo = shown.txtAccountNo.Text
+            shown.Close()
+            ' A deposit counted note by note: four of 500,000 and ten of 50,000.
+            Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
+            codes.txtBN_Fix_AccountTransactionType_RowCode.Text = "10"
+            Click(codes.btnDo)
+            Dim teller = Assert.Single(OpenForms(Of BN_FrmNewAccountTransaction_2)())
+            teller.txtAccountNo.Text = accountNo
+            teller.txtFDate.Text = "1404/09/09"
+            dlg.Screens(GetType(BN_FrmNewAccountTransactionSitvasion_Temp)) = Sub(s)
+                                                                                   Dim count = CType(s, BN_FrmNewAccountTransactionSitvasion_Temp)
+                                                                                   TypeCell(count.GridEX1, 0, "MoneyTypeCount", "4")
+                                                                                   TypeCell(count.GridEX1, 2, "MoneyTypeCount", "10")
+                                                                                   count.btnSaveHeader.PerformClick()
+                                                                               End Sub
+            Click(teller.btnPrice)
+            Assert.Equal("2,500,000", teller.txtPrice.Text)
+            teller.ucfBN_Fix_AccountTransactionType2.ID = 2
+            teller.txtDocSerial.Text = "1"
+            Click(teller.btnSaveAndClose)
+            Transaction("20", accountNo, "700000", 3, "2", FDate:="1404/09/09")
+            Transaction("10", accountNo, "300000", 2, "3", FDate:="1404/09/09")
+            Assert.Equal(3, dlg.Shown.Count)
+            AssertNoErrors()
+
+            ' The account's transactions with their balance; the first one's cash count.
+            Dim report = Open(Of BN_FrmReportAccountTransaction)("BN_FrmReportAccountTransaction_Show")
+            report.txtAccountNo.Text = accountNo
+            Assert.Equal(3, report.GridEX1.RowCount)
+            Assert.Equal("2,100,000", report.txtRemainedPrice.Text)
+            Assert.Equal({"2500000 0 2500000", "0 700000 1800000", "300000 0 2100000"}, Enumerable.Range(0, 3).Select(Function(i) String.Join(" ", {"InPrice", "OutPrice", "RemainedPrice"}.Select(Function(k) CDec(report.GridEX1.GetRow(i).Cells(k).Value).ToString("0")))).ToArray())
+            report.GridEX1.MoveTo(0)
+            dlg.Screens(GetType(BN_FrmReportAccountTransactionSitvasion)) = Sub(s)
+                                                                                Dim count = CType(s, BN_FrmReportAccountTransactionSitvasion)
+                                                                                Assert.Equal(2, count.GridEX1.RowCount)
+                                                                                Assert.Equal(2500000D, CDec(count.GridEX1.GetTotalRow().Cells("Total").Value))
+                                                                                count.Close()
+                                                                            End Sub
+            report.btnSitvasion.RaiseClick()
+            Application.DoEvents()
+            Assert.Empty(dlg.Screens)
+            report.chkFilter_FDateOrDocNo.Checked = True
+            report.UcFarsiDate1.Value = "1404/09/10"
+            report.UcFarsiDate2.Value = "1404/09/10"
+            Click(report.btnSearch)
+            Assert.Equal(0, report.GridEX1.RowCount)
+            report.UcFarsiDate1.Value = "1404/09/09"
+            Click(report.btnSearch)
+            Assert.Equal(3, report.GridEX1.RowCount)
+
+            ' The withdrawal is deleted: its cash record and posting go, the balances after it follow.
+            Dim withdrawal = CLng(report.GridEX1.GetRow(1).Cells("RowID").Value)
+            report.GridEX1.MoveTo(1)
+            report.GridEX1.SelectedItems.Clear()
+            report.GridEX1.SelectedItems.Add(1)
+            dlg.Shown.Clear()
+            report.UcGridToolBar1.btnDelete.RaiseClick()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(2, report.GridEX1.RowCount)
+            Assert.Equal("2,800,000", report.txtRemainedPrice.Text)
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_Cash WHERE BN_AccountTransaction_ID = " & withdrawal)))
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM AC_DocD WHERE AC_Fix_AutoDoc_ID = 37 AND AutoDocID = " & withdrawal)))
+            Assert.Equal(2800000D, CDec(F.Scalar("SELECT T.RemainedPrice FROM BN_Account A JOIN BN_AccountTransaction T ON T.RowID = A.BN_AccountTransaction_ID_Last WHERE A.AccountNo = '" & accountNo & "'")))
+            ' Its print button hands the report list the rows shown.
+            report.UcGridToolBar1.btnFastReports.RaiseClick()
+            Application.DoEvents()
+            Dim reports = Assert.Single(OpenForms(Of MelriRia.FrmTblFastReports)())
+            Assert.Equal(2, CType(reports.ReportData_, DataView).Count)
+            reports.Close()
+            report.Close()
+
+            ' The day's journal of the user: the two deposits, summed by kind.
+            Dim journal = Open(Of BN_FrmReportAccountTransactionRozname)("BN_FrmReportAccountTransactionRozname_Show")
+            journal.UcFarsiDate1.Value = "1404/09/09"
+            journal.UcFarsiDate2.Value = "1404/09/09"
+            Click(journal.btnSearch)
+            Assert.Equal(2, journal.GridEX1.RowCount)
+            SelectRow(journal.GridEX2, "BN_Fix_AccountTransactionType_ID", 10L)
+            Assert.Equal({2D, 2800000D, 0D}, {"CountRecords", "InPrice", "OutPrice"}.Select(Function(k) CDec(journal.GridEX2.CurrentRow.Cells(k).Value)).ToArray())
+            journal.Close()
+
+            ' The accounts with their last balance, and the accounts opened by day of this month.
+            Dim accounts = Open(Of BN_FrmReportAccount_1)("BN_FrmReportAccount_1_Show")
+            SelectRow(accounts.GridEX1, "AccountNo", accountNo)
+            Assert.Equal(2800000D, CDec(accounts.GridEX1.CurrentRow.Cells("RemainedPrice").Value))
+            Assert.Equal("Parisa Kazemi", accounts.GridEX1.CurrentRow.Cells("GN_Person_ID_N").Value)
+            accounts.Close()
+            Dim opened = Open(Of BN_FrmReportAccount_2)("BN_FrmReportAccount_2_Show")
+            Click(opened.btnSearch)
+            Dim today = CInt(PublicVariables.FDate_Server.Substring(8, 2))
+            Assert.Equal(CDbl(F.Scalar("SELECT COUNT(*) FROM BN_Account WHERE FDateOpen = '" & PublicVariables.FDate_Server & "'")), opened.Chart1.Series(0).Points(today - 1).YValue)
+            Assert.True(opened.Chart1.Series(0).Points(today - 1).YValue >= 1)
+            opened.Close()
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DefaultCofferOfATeller_IsSetInTheUserList_WhereTheTellersRefusalPointsTo()
+        Dim cofferID = Coffer()
+        Dim uid = Guid.NewGuid()
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Security.SC_UserInfo(tr, cn).Insert_("Teller", "teller", "t", "", False, uid)))
+        Dim teller = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("SC_UserInfo", uid.ToString()))
+        Dim users = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
+        SelectRow(users.GridEX1, "RowID", teller)
+        Assert.Empty(WithModal(Of SC_FrmEditAppUserSettings)(Sub() users.btnUserSettings.RaiseClick(),
+                                                             Sub(s)
+                                                                 Assert.Equal(-1L, CLng(s.ucfTR_Coffer_ID.ReturnId))
+                                                                 s.ucfTR_Coffer_ID.ID = cofferID
+                                                                 s.btnSaveAndClose.PerformClick()
+                                                             End Sub))
+        Assert.Equal(cofferID, CLng(F.Scalar("SELECT TR_Coffer_ID FROM SC_AppUserSettings WHERE SC_UserInfo_ID = " & teller)))
+        ' Opened again, the screen shows the teller's coffer.
+        Assert.Empty(WithModal(Of SC_FrmEditAppUserSettings)(Sub() users.btnUserSettings.RaiseClick(),
+                                                             Sub(s) Assert.Equal(cofferID, CLng(s.ucfTR_Coffer_ID.ReturnId))))
+        users.Close()
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub CofferBalanceOfTheUser_OpensTheLedgerOfTheCoffersPostingAccount()
+        Coffer()
+        Using dlg As New Dialogs(Main)
+            ERP_WinFormApp.General.GN_FormManager.BN_MojodiSandoghCurrentUser_Show()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim ledger = Assert.Single(OpenForms(Of AC_FrmReportDaftarHesab)().Where(Function(f) f.Name = "BN_MojodiSandoghCurrentUser"))
+            Assert.Equal("1101", ledger.txtAC_AccountTree_ID_C.Text)
+            Assert.False(ledger.PanelFilter.Enabled)
+            ledger.Close()
         End Using
     End Sub
 #End Region
