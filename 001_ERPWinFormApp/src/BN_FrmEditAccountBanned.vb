@@ -122,7 +122,7 @@ Public Class BN_FrmEditAccountBanned
         Try
             If IsNumeric(sender.Text) Then
                 sender.Text = CDec(sender.Text).ToString("#,##0")
-                If sender.Focused = True Then SendKeys.Send("{END}")
+                If sender.Focused = True Then sender.Select(sender.Text.Length, 0)
             End If
         Catch ex As Exception
         End Try
@@ -139,9 +139,9 @@ Public Class BN_FrmEditAccountBanned
             If IsNumeric(sender.Text) Then
                 sender.Text = CDec(sender.Text).ToString("#,##0")
                 lblPriceBeHorof.Text = WelmeviaLibrary.Fa_Money.Fa_Money(sender.Text) & " ریال "
-                ' Assigning Text puts the caret at the start, so End is sent to let the user keep
+                ' Assigning Text puts the caret at the start, so it is put back at the end to let the user keep
                 ' typing at the end of the number.
-                If sender.Focused = True Then SendKeys.Send("{END}")
+                If sender.Focused = True Then sender.Select(sender.Text.Length, 0)
             End If
         Catch ex As Exception
         End Try

@@ -102,7 +102,7 @@ Public Class BN_FrmEditAccountTransaction_1
                 sender.Text = CDec(sender.Text).ToString("#,##0")
                 lblOutPrice_Horof.Text = Fa_Money.Fa_Money(sender.Text) & " ریال "
 
-                If sender.Focused = True Then System.Windows.Forms.SendKeys.Send("{END}")
+                If sender.Focused = True Then sender.Select(sender.Text.Length, 0)
             End If
         Catch ex As Exception
 
@@ -119,7 +119,7 @@ Public Class BN_FrmEditAccountTransaction_1
                 sender.Text = CDec(sender.Text).ToString("#,##0")
                 lblPayToWage1_Horof.Text = Fa_Money.Fa_Money(sender.Text) & " ریال "
 
-                If sender.Focused = True Then System.Windows.Forms.SendKeys.Send("{END}")
+                If sender.Focused = True Then sender.Select(sender.Text.Length, 0)
             End If
         Catch ex As Exception
 
@@ -135,7 +135,7 @@ Public Class BN_FrmEditAccountTransaction_1
                 sender.Text = CDec(sender.Text).ToString("#,##0")
                 lblPayToWage2_Horof.Text = Fa_Money.Fa_Money(sender.Text) & " ریال "
 
-                If sender.Focused = True Then System.Windows.Forms.SendKeys.Send("{END}")
+                If sender.Focused = True Then sender.Select(sender.Text.Length, 0)
             End If
         Catch ex As Exception
 

@@ -98,11 +98,11 @@ Partial Public Class BN_FrmNewAccountTransaction_2
             If (Microsoft.VisualBasic.IsNumeric(sender.Text) = True) Then
                 ' Assigning Text from inside its own TextChanged handler raises the event again.
                 ' On that pass the text already holds group separators, so IsNumeric and CDec must
-                ' accept them in the current culture. Sending END puts the caret back at the end
+                ' accept them in the current culture. The caret is put back at the end
                 ' after the text is replaced.
                 sender.Text = CDec(sender.Text).ToString("#,##0")
                 If sender.Focused = True Then
-                    SendKeys.Send("{END}")
+                    sender.Select(sender.Text.Length, 0)
                 End If
             End If
         Catch ex As Exception
@@ -124,7 +124,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                 Me.lblPriceBeHorof.Text = Fa_Money.Fa_Money(sender.Text) + " ریال "
 
                 If sender.Focused = True Then
-                    SendKeys.Send("{END}")
+                    sender.Select(sender.Text.Length, 0)
                 End If
             End If
         Catch ex As Exception
@@ -141,7 +141,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                 sender.Text = CDec(sender.Text).ToString("#,##0")
                 Me.lblRemainedPrice_New_Horof.Text = Fa_Money.Fa_Money(sender.Text) + " ریال "
                 If sender.Focused = True Then
-                    SendKeys.Send("{END}")
+                    sender.Select(sender.Text.Length, 0)
                 End If
             End If
         Catch ex As Exception

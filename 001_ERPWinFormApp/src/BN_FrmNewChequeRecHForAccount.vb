@@ -151,9 +151,9 @@ Public Class BN_FrmNewChequeRecHForAccount
                 sender.Text = CDec(sender.Text).ToString("#,##0")
                 lblPriceBeHorof.Text = Fa_Money.Fa_Money(txtPrice.Text) & " ریال "
                 If sender.Focused = True Then
-                    ' Rewriting Text moves the caret to the start. END puts it back at the end so
+                    ' Rewriting Text moves the caret to the start. It is put back at the end so
                     ' typing continues in place.
-                    SendKeys.Send("{END}")
+                    sender.Select(sender.Text.Length, 0)
                 End If
             End If
         Catch ex As Exception

@@ -99,7 +99,7 @@ Public Class BN_FrmNewLoanRequestD_1
                 sender.Text = CDec(sender.Text).ToString("#,##0")
                 lblPriceBeHorof.Text = WelmeviaLibrary.Fa_Money.Fa_Money(sender.Text) & " ریال "
                 If sender.Focused = True Then
-                    SendKeys.Send("{END}")
+                    sender.Select(sender.Text.Length, 0)
                 End If
             End If
         Catch ex As Exception

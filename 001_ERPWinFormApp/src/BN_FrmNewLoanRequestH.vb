@@ -132,10 +132,10 @@ Public Class BN_FrmNewLoanRequestH
             If IsNumeric(sender.Text) Then
                 sender.Text = CDec(sender.Text).ToString("#,##0")
                 lblPriceBeHorof.Text = Fa_Money.Fa_Money(sender.Text) & " ریال "
-                ' Rewriting Text moves the caret, so END puts it back at the end while the user is
+                ' Rewriting Text moves the caret, so it is put back at the end while the user is
                 ' still typing.
                 If sender.Focused = True Then
-                    SendKeys.Send("{END}")
+                    sender.Select(sender.Text.Length, 0)
                 End If
             End If
         Catch ex As Exception

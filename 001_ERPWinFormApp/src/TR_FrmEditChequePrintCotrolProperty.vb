@@ -75,9 +75,9 @@ Public Class TR_FrmEditChequePrintCotrolProperty
                     ' example, "1234567" becomes "1,234,567". The format has no decimal places, so
                     ' any fraction is rounded away.
                     sender.Text = CDec(sender.Text).ToString("#,##0")
-                    ' Replacing the text moves the caret, so END puts it back at the end while
-                    ' typing. The Focused check keeps programmatic loads from sending keys.
-                    If sender.Focused = True Then SendKeys.Send("{END}")
+                    ' Replacing the text moves the caret, so it is put back at the end while
+                    ' typing. The Focused check leaves programmatic loads alone.
+                    If sender.Focused = True Then sender.Select(sender.Text.Length, 0)
                 End If
         End Select
 
