@@ -59,7 +59,7 @@ Public Class AccountingJobTests
         frm.ucfAC_Fix_AccountGroupType.ID = GroupType
         frm.txtRowCode.Text = Code
         frm.txtRowName.Text = Name
-        frm.btnSaveAndClose.PerformClick()
+        frm.btnSaveAndClose.Press()
         Application.DoEvents()
         list.Close()
         Return IdOf("AC_AccountGroup", "RowCode = N'" & Code & "'")
@@ -72,21 +72,21 @@ Public Class AccountingJobTests
         Dim frm = OpenedBy(Of AC_FrmNewAccountTreeKol)(list.UcGridToolBar1.btnNew)
         frm.txtRowCode.Text = Code
         frm.txtRowName.Text = Name
-        frm.btnSaveAndClose.PerformClick()
+        frm.btnSaveAndClose.Press()
         Application.DoEvents()
         Return list
     End Function
 
     ''' <summary>Types a sub-account of the list's account into the modal entry screen of the list's New button.</summary>
     Private Shared Sub NewSub(ByVal Dlg As Dialogs, ByVal List As AC_FrmSelectAccountTree, ByVal Code As String, ByVal Name As String, Optional ByVal Parts As Boolean = False)
-        Modal(Of AC_FrmNewAccountTree)(Dlg, Sub() List.UcGridToolBar1.btnNew.RaiseClick(),
+        Modal(Of AC_FrmNewAccountTree)(Dlg, Sub() List.UcGridToolBar1.btnNew.Press(),
                                         Sub(f)
                                             f.txtRowCode.Text = Code
                                             f.txtRowName.Text = Name
                                             f.chkHasAccountFloat.Checked = Parts
                                             f.chkHasExpenseCenter.Checked = Parts
                                             f.chkHasProject.Checked = Parts
-                                            f.btnSaveAndClose.PerformClick()
+                                            f.btnSaveAndClose.Press()
                                         End Sub)
     End Sub
 
@@ -161,15 +161,15 @@ Public Class AccountingJobTests
                         Sub(s)
                             Dim sel = CType(s, AC_FrmReturnAccountLastLevel)
                             SelectRow(sel.GridEX1, "RowID", Account)
-                            sel.btnSelect.PerformClick()
+                            sel.btnSelect.Press()
                         End Sub
                     ClickCell(types, "btnAC_AccountTree_ID")
                 Next
-                frm.btnSaveAndClose.PerformClick()
+                frm.btnSaveAndClose.Press()
                 Application.DoEvents()
                 frm.Close()
             End Sub
-        Button.RaiseClick()
+        Button.Press()
         Application.DoEvents()
         Return shown
     End Function
@@ -212,7 +212,7 @@ Public Class AccountingJobTests
             SelectRow(auto.GridEX1, "RowID", cashId)
             ' Today lies outside the financial year, so a document of today is refused.
             auto.ucDocHSelector1.cboDocH_SelectedIndex = 2
-            auto.btnSaveAndNew.PerformClick()
+            auto.btnSaveAndNew.Press()
             Application.DoEvents()
             Assert.Equal({"خطا: تاریخ روز جاری در محدوده تاریخ دوره مالی نمی باشد"}, dlg.Shown)
             Assert.Equal(0L, Count("AC_DocD", "AutoDocID = " & cashId))
@@ -220,7 +220,7 @@ Public Class AccountingJobTests
             dlg.Shown.Clear()
             auto.ucDocHSelector1.cboDocH_SelectedIndex = 0
             auto.ucDocHSelector1.FDate = "1404/06/10"
-            auto.btnSaveAndNew.PerformClick()
+            auto.btnSaveAndNew.Press()
             Application.DoEvents()
             Assert.Equal({"توجه: عملیات صدور سند برای  1 رکورد انتخاب شده با موفقیت انجام شد "}, dlg.Shown)
             Dim lines = F.Rows("SELECT AC_AccountTree_ID, BedTot, BesTot FROM AC_DocD WHERE AutoDocID = " & cashId & " AND AC_Fix_AutoDoc_ID = 19 ORDER BY BesTot")
@@ -238,7 +238,7 @@ Public Class AccountingJobTests
         Doc.ucBedTot.Value = Bed
         Doc.ucBesTot.Value = Bes
         Doc.txtRowDesc_DocD.Text = Desc
-        Doc.btnSaveTempDocD.PerformClick()
+        Doc.btnSaveTempDocD.Press()
         Application.DoEvents()
     End Sub
 
@@ -260,7 +260,7 @@ Public Class AccountingJobTests
             Assert.Equal(2, doc.GridEX1.RowCount)
             Assert.Equal("200,000", doc.txtBedAndBesVariance.Text)
             Assert.Equal("جمع بدهکار از جمع بستانکار بیشتر میباشد", doc.lblBedAndBesVariance.Text)
-            doc.btnSaveAndClose.PerformClick()
+            doc.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Equal({"خطا: سند تراز نیست"}, dlg.Shown)
             Assert.Equal(0L, Count("AC_DocH", "DocNo = " & docNo))
@@ -269,7 +269,7 @@ Public Class AccountingJobTests
             Article(doc, capital, 0D, 200000D, "capital 2")
             Assert.Equal("0", doc.txtBedAndBesVariance.Text)
             Assert.Equal({1200000D, 1200000D}, {CDec(doc.GridEX1.GetTotalRow().Cells("BedTot").Value), CDec(doc.GridEX1.GetTotalRow().Cells("BesTot").Value)})
-            doc.btnSaveAndClose.PerformClick()
+            doc.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Assert.True(doc.IsDisposed, "the document screen stays open after save")
@@ -288,7 +288,7 @@ Public Class AccountingJobTests
         For Each l In Lines
             Article(doc, CLng(l(0)), CDec(l(1)), CDec(l(2)), Desc)
         Next
-        doc.btnSaveAndClose.PerformClick()
+        doc.btnSaveAndClose.Press()
         Application.DoEvents()
         Return IdOf("AC_DocH", "RowDesc = N'" & Desc & "'")
     End Function
@@ -344,26 +344,26 @@ Public Class AccountingJobTests
             doc.txtRowDesc.Text = "Sales of Dey, edited"
             Article(doc, bank, 50000D, 0D, "extra")
             Article(doc, sales, 0D, 50000D, "extra")
-            doc.btnSaveAndClose.PerformClick()
+            doc.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Assert.Equal("Sales of Dey, edited", CStr(F.Scalar("SELECT RowDesc FROM AC_DocH WHERE RowID = " & sold)))
             Assert.Equal(350000L, CLng(F.Scalar("SELECT SUM(BedTot) FROM AC_DocD WHERE AC_DocH_ID = " & sold)))
 
-            Assert.Equal({"سند 1", "آرتیکلهای سند 4"}, Printed(dlg, Sub() list.btnPrint.RaiseClick()))
+            Assert.Equal({"سند 1", "آرتیکلهای سند 4"}, Printed(dlg, Sub() list.btnPrint.Press()))
 
             ' Merge: one document is refused, both go into the first.
             list.Fill_Grid()
             SelectRow(list.GridEX1, "RowID", sold)
-            list.btnMergeDocH.RaiseClick()
+            list.btnMergeDocH.Press()
             Application.DoEvents()
             Assert.Equal({"خطا: جهت یکی کردن اسناد حداقل دو سند باید انتخاب شده باشد"}, dlg.Shown)
             dlg.Shown.Clear()
-            list.btnSelectAll.RaiseClick()
-            Modal(Of AC_FrmMergeDocH)(dlg, Sub() list.btnMergeDocH.RaiseClick(),
+            list.btnSelectAll.Press()
+            Modal(Of AC_FrmMergeDocH)(dlg, Sub() list.btnMergeDocH.Press(),
                                        Sub(m)
                                            m.cboTarget.SelectedValue = sold
-                                           m.btnMerge.PerformClick()
+                                           m.btnMerge.Press()
                                        End Sub)
             Assert.Equal({"یکی کردن اسناد: آیا اسناد انتخاب شده در سند مقصد یکی شوند"}, dlg.Shown)
             Assert.Equal(0L, Count("AC_DocH", "RowID = " & bought))
@@ -372,7 +372,7 @@ Public Class AccountingJobTests
 
             dlg.Shown.Clear()
             SelectRow(list.GridEX1, "RowID", sold)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal(0L, Count("AC_DocH", "RowID = " & sold))
             Assert.Equal(0L, Count("AC_DocD", "AC_DocH_ID = " & sold))
@@ -391,7 +391,7 @@ Public Class AccountingJobTests
             Dim sel = Forms.GN_FrmCompanySelect
             SelectRow(sel.GridEX1, "RowID", 1L)
             SelectRow(sel.GridEX2, "RowID", year)
-            sel.btnLogin.PerformClick()
+            sel.btnLogin.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
         End Using
@@ -411,10 +411,10 @@ Public Class AccountingJobTests
             Dim levels = OpenMenu(Of AC_FrmSelectAcceptDocLevel)(101100109)
             Dim level = OpenedBy(Of AC_FrmNewAcceptDocLevel)(levels.UcGridToolBar1.btnNew)
             Assert.Equal("1", level.txtAcceptLevel.Text)
-            level.btnSaveAndClose.PerformClick()
+            level.btnSaveAndClose.Press()
             Assert.Equal({"خطا: نام سطح تایید را وارد کنید"}, dlg.Shown)
             level.txtRowName.Text = "Chief accountant"
-            level.btnSaveAndClose.PerformClick()
+            level.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Equal(1, levels.GridEX1.RowCount)
             Assert.Equal(1L, Count("AC_AcceptDocLevel", "RowName = N'Chief accountant' AND AcceptLevel = 1"))
@@ -422,19 +422,19 @@ Public Class AccountingJobTests
 
             ' A user, given the level through the user list.
             Dim users = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
-            users.UcGridToolBar1.btnNew.RaiseClick()
+            users.UcGridToolBar1.btnNew.Press()
             Application.DoEvents()
             Dim user = Assert.Single(OpenForms(Of SC_FrmNewUserInfo)())
             user.txtRowName.Text = "Parisa Ahmadi"
             user.txtUserLoginName.Text = "parisa"
             user.txtUserLoginPassword.Text = "pw"
             user.txtUserLoginPasswordRepeat.Text = "pw"
-            user.btnSaveAndClose.PerformClick()
+            user.btnSaveAndClose.Press()
             Application.DoEvents()
             SelectRow(users.GridEX1, "UserLoginName", "parisa")
             Dim grant = OpenedBy(Of SC_FrmSelectUserInfo_AC_AcceptDocLevel)(users.btnSC_UserInfo_AC_AcceptDocLevel)
             SelectRow(grant.GridEX1, "RowName", "Chief accountant")
-            grant.btnAdd.PerformClick()
+            grant.btnAdd.Press()
             Assert.Equal(1, grant.GridEX2.RowCount)
             grant.Close()
             users.Close()
@@ -447,7 +447,7 @@ Public Class AccountingJobTests
                 SelectRow(list.GridEX1, "RowID", lent)
                 Dim accept = OpenedBy(Of AC_FrmNewAcceptDocH)(list.btnAC_AcceptDocH_1)
                 Assert.Equal("Chief accountant", accept.txtAC_AcceptDocLevel_N.Text)
-                accept.btnSave.PerformClick()
+                accept.btnSave.Press()
                 Application.DoEvents()
                 Assert.Empty(dlg.Shown)
                 Dim accepted = CLng(F.Scalar("SELECT RowID FROM AC_AcceptDocH WHERE AC_DocH_ID = " & lent))
@@ -455,7 +455,7 @@ Public Class AccountingJobTests
                 Assert.Equal(1, accept.GridEX1.RowCount)
 
                 ' Accepted at the last level, it has no level left to be accepted at.
-                accept.btnSave.PerformClick()
+                accept.btnSave.Press()
                 Application.DoEvents()
                 Assert.Equal({"خطا: سطح تایید مشخص نیست"}, dlg.Shown)
                 Assert.Equal(1L, Count("AC_AcceptDocH", "AC_DocH_ID = " & lent))
@@ -467,7 +467,7 @@ Public Class AccountingJobTests
                 dlg.Shown.Clear()
                 Dim undo = OpenedBy(Of AC_FrmNewAcceptDocH_Delete)(list.btnAC_AcceptDocH_2)
                 Assert.Equal(1, undo.GridEX1.RowCount)
-                undo.btnSave.PerformClick()
+                undo.btnSave.Press()
                 Application.DoEvents()
                 Assert.Empty(dlg.Shown)
                 Assert.Equal(0L, Count("AC_AcceptDocH", "AC_DocH_ID = " & lent))
@@ -483,11 +483,11 @@ Public Class AccountingJobTests
 
     ''' <summary>Types a code and a name into the modal expense-centre screen of the list's New button.</summary>
     Private Shared Sub NewCentre(ByVal Dlg As Dialogs, ByVal List As AC_FrmSelectExpenseCenter, ByVal Code As String, ByVal Name As String)
-        Modal(Of AC_FrmNewExpenseCenter)(Dlg, Sub() List.UcGridToolBar1.btnNew.RaiseClick(),
+        Modal(Of AC_FrmNewExpenseCenter)(Dlg, Sub() List.UcGridToolBar1.btnNew.Press(),
                                           Sub(f)
                                               f.txtRowCode.Text = Code
                                               f.txtRowName.Text = Name
-                                              f.btnSaveAndClose.PerformClick()
+                                              f.btnSaveAndClose.Press()
                                           End Sub)
     End Sub
 
@@ -524,13 +524,13 @@ Public Class AccountingJobTests
             Assert.Equal("Production-Cutting-Blades", CStr(F.Scalar("SELECT FullRowName FROM AC_ExpenseCenter WHERE RowName = N'Blades'")))
 
             ' Cutting, with its sub-centre, is copied under Services.
-            list.btnDrillBack.RaiseClick()
+            list.btnDrillBack.Press()
             SelectRow(list.GridEX1, "RowCode", "01")
-            list.btnCopy.RaiseClick()
-            list.btnDrillBack.RaiseClick()
+            list.btnCopy.Press()
+            list.btnDrillBack.Press()
             SelectRow(list.GridEX1, "RowCode", "20")
             ClickCell(list.GridEX1, "btnViewDetails2")
-            list.btnPaste.RaiseClick()
+            list.btnPaste.Press()
             Application.DoEvents()
             Assert.Equal(1, list.GridEX1.RowCount)
             Assert.Equal(1L, Count("AC_ExpenseCenter", "FullRowName = N'Services-Cutting-Blades'"))
@@ -547,11 +547,11 @@ Public Class AccountingJobTests
 
     ''' <summary>Types a code and a name into the modal project screen of the list's New button.</summary>
     Private Shared Sub NewProject(ByVal Dlg As Dialogs, ByVal List As AC_FrmSelectProject, ByVal Code As String, ByVal Name As String)
-        Modal(Of AC_FrmNewProject)(Dlg, Sub() List.UcGridToolBar1.btnNew.RaiseClick(),
+        Modal(Of AC_FrmNewProject)(Dlg, Sub() List.UcGridToolBar1.btnNew.Press(),
                                     Sub(f)
                                         f.txtRowCode.Text = Code
                                         f.txtRowName.Text = Name
-                                        f.btnSaveAndClose.PerformClick()
+                                        f.btnSaveAndClose.Press()
                                     End Sub)
     End Sub
 
@@ -582,7 +582,7 @@ Public Class AccountingJobTests
         Dim frm = OpenedBy(Of AC_FrmNewAccountFloat)(List.UcGridToolBar1.btnNew)
         frm.txtRowCode.Text = Code
         frm.txtRowName.Text = Name
-        frm.btnSaveAndClose.PerformClick()
+        frm.btnSaveAndClose.Press()
         Application.DoEvents()
         If Not frm.IsDisposed Then frm.Close()
     End Sub
@@ -618,7 +618,7 @@ Public Class AccountingJobTests
         Dim frm = OpenedBy(Of AC_FrmNewAccountFloatGroup)(groups.UcGridToolBar1.btnNew)
         frm.txtRowCode.Text = Code
         frm.txtRowName.Text = Name
-        frm.btnSaveAndClose.PerformClick()
+        frm.btnSaveAndClose.Press()
         Application.DoEvents()
         SelectRow(groups.GridEX1, "RowCode", Code)
         Dim before = OpenForms(Of AC_FrmSelectAccountFloat)()
@@ -666,15 +666,15 @@ Public Class AccountingJobTests
 
             ' Find in document: the article whose description holds the text becomes the current one.
             doc.GridEX1.MoveFirst()
-            Modal(Of AC_FrmFindInNewDocH)(dlg, Sub() doc.btnFind.PerformClick(),
+            Modal(Of AC_FrmFindInNewDocH)(dlg, Sub() doc.btnFind.Press(),
                                            Sub(f)
                                                f.cboSearchParams.SelectedIndex = 2
                                                f.txtSearch.Text = "cash"
-                                               f.btnFindNext.PerformClick()
+                                               f.btnFindNext.Press()
                                            End Sub)
             Assert.Equal("cash paid", CStr(doc.GridEX1.CurrentRow.Cells("RowDesc").Value))
 
-            doc.btnSaveAndClose.PerformClick()
+            doc.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Dim lines = F.Rows("SELECT D.AC_AccountFloat_ID, D.AC_ExpenseCenter_ID, D.AC_Project_ID FROM AC_DocD D JOIN AC_DocH H ON H.RowID = D.AC_DocH_ID WHERE H.RowDesc = N'Depot works' ORDER BY D.BedTot DESC")
@@ -694,9 +694,9 @@ Public Class AccountingJobTests
             doc.txtRowDesc.Text = "Rent of Aban"
             Article(doc, rent, 80000D, 0D, "rent")
             Article(doc, bank, 0D, 80000D, "rent paid")
-            doc.btnSelectArticles.PerformClick()
-            doc.btnCopy.PerformClick()
-            doc.btnSaveAndClose.PerformClick()
+            doc.btnSelectArticles.Press()
+            doc.btnCopy.Press()
+            doc.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
 
@@ -704,11 +704,11 @@ Public Class AccountingJobTests
                 doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
                 doc.UcFarsiDate1.Value = "1404/08/21"
                 doc.txtRowDesc.Text = "Rent of " & name
-                doc.btnPaste.PerformClick()
+                doc.btnPaste.Press()
                 Application.DoEvents()
                 Assert.Equal(2, doc.GridEX1.RowCount)
                 Assert.Equal("0", doc.txtBedAndBesVariance.Text)
-                doc.btnSaveAndClose.PerformClick()
+                doc.btnSaveAndClose.Press()
                 Application.DoEvents()
             Next
             Assert.Empty(dlg.Shown)
@@ -719,7 +719,7 @@ Public Class AccountingJobTests
             ' The middle one is deleted from the list; the missing-numbers window names its number.
             Dim list = DocList("1404/08")
             SelectRow(list.GridEX1, "RowID", CLng(docs(1)(0)))
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Dim missing = OpenedBy(Of AC_FrmFindingMissingDocNo)(list.btnFindingMissingDocNo)
             Assert.Contains(CStr(docs(1)(1)), missing.txtResult.Lines)
@@ -738,17 +738,17 @@ Public Class AccountingJobTests
             Dim sel = Forms.GN_FrmCompanySelect
             SelectRow(sel.GridEX1, "RowID", 1L)
             If Persian IsNot Nothing Then
-                sel.btnNew2.PerformClick()
+                sel.btnNew2.Press()
                 Application.DoEvents()
                 Dim year = Assert.Single(OpenForms(Of AC_FrmNewFinancialYear)())
                 year.txtRowName.Text = YearName
                 year.UcFarsiDate1.Value = Persian & "/01/01"
                 year.UcFarsiDate2.Value = Persian & "/12/29"
-                year.btnSaveAndClose.PerformClick()
+                year.btnSaveAndClose.Press()
                 Application.DoEvents()
             End If
             SelectRow(sel.GridEX2, "RowName", YearName)
-            sel.btnLogin.PerformClick()
+            sel.btnLogin.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
         End Using
@@ -760,7 +760,7 @@ Public Class AccountingJobTests
         Modal(Of AC_FrmReturnFinancialYear_ID)(Dlg, Click, Sub(f)
                                                                SelectRow(f.GridEX1, "RowID", 1L)
                                                                SelectRow(f.GridEX2, "RowID", Year)
-                                                               f.btnSelect.PerformClick()
+                                                               f.btnSelect.Press()
                                                            End Sub)
     End Sub
 
@@ -771,8 +771,8 @@ Public Class AccountingJobTests
         doc.txtRowDesc.Text = Desc
         doc.ucfAC_Fix_DocHType_ID.ID = DocType
         Assert.True(doc.btnAddArticles_Batch.Visible)
-        doc.btnAddArticles_Batch.PerformClick()
-        Item(doc).RaiseClick()
+        doc.btnAddArticles_Batch.Press()
+        Item(doc).Press()
         Application.DoEvents()
         Return doc
     End Function
@@ -802,7 +802,7 @@ Public Class AccountingJobTests
                 General.GN_FormManager.AC_FrmCloseFinancialYear_Show()
                 Application.DoEvents()
                 Dim closing = Assert.Single(OpenForms(Of AC_FrmCloseFinancialYear)())
-                closing.btnCloseTempoaryAccounts.PerformClick()
+                closing.btnCloseTempoaryAccounts.Press()
                 Assert.Contains("انتقال مانده حسابهای موقت", Assert.Single(dlg.Shown))
                 dlg.Shown.Clear()
 
@@ -811,12 +811,12 @@ Public Class AccountingJobTests
                 Dim doc = BatchDoc(4, "Temporary accounts closed", Function(d) d.btnAddArticles_Batch_T3)
                 Assert.Equal(New HashSet(Of String) From {costs & " 0 100000", sales & " 300000 0"}, Articles(doc))
                 Article(doc, profit, 0D, 200000D, "profit of the year")
-                doc.btnSaveAndClose.PerformClick()
+                doc.btnSaveAndClose.Press()
                 Application.DoEvents()
                 ' The closing document: the permanent accounts' balances come in reversed.
                 doc = BatchDoc(3, "Closing document", Function(d) d.btnAddArticles_Batch_F1)
                 Assert.Equal(New HashSet(Of String) From {capital & " 1000000 0", cash & " 0 1200000", profit & " 200000 0"}, Articles(doc))
-                doc.btnSaveAndClose.PerformClick()
+                doc.btnSaveAndClose.Press()
                 Application.DoEvents()
                 Assert.Equal({"عملیات بستن حسابها: آیا مانده حسابها منتقل شوند", "شرح آرتیکلها: ", "عملیات بستن حسابها: آیا مانده حسابها منتقل شوند", "شرح آرتیکلها: "}, dlg.Shown)
                 Assert.Equal(2L, Count("AC_DocH", "AC_FinancialYear_ID = " & closed & " AND AC_Fix_DocHType_ID IN (3, 4)"))
@@ -826,13 +826,13 @@ Public Class AccountingJobTests
                 doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
                 Article(doc, cash, 5000D, 0D, "too late")
                 Article(doc, capital, 0D, 5000D, "too late")
-                doc.btnSaveAndClose.PerformClick()
+                doc.btnSaveAndClose.Press()
                 Application.DoEvents()
                 Assert.Equal({"خطا: سند اختتامیه صادر شده است ، امکان افزودن رکورد جدید در دوره مالی جاری وجود ندارد"}, dlg.Shown)
                 Assert.Equal(0L, Count("AC_DocD", "RowDesc = N'too late'"))
                 doc.Close()
                 dlg.Shown.Clear()
-                closing.btnFixed_1.RaiseClick()
+                closing.btnFixed_1.Press()
                 Application.DoEvents()
                 Assert.Equal({"تایید عملیات قطعی کردن اسناد: آیا کلیه اسناد حسابداری قطعی گردند", "توجه: عملیات با موفقیت انجام شد"}, dlg.Shown)
                 Assert.Equal(0L, Count("AC_DocH", "AC_FinancialYear_ID = " & closed & " AND (Fixed IS NULL OR Fixed = 0)"))
@@ -844,11 +844,11 @@ Public Class AccountingJobTests
             Dim nextYear = StartIn("Next year", "1406")
             Using dlg As New Dialogs(Main)
                 Dim groups = OpenMenu(Of AC_FrmSelectAccountGroup)(101100100)
-                PickYear(dlg, Sub() groups.btnInsertDataFromOtherFinancialYears.RaiseClick(), closed)
+                PickYear(dlg, Sub() groups.btnInsertDataFromOtherFinancialYears.Press(), closed)
                 Assert.Equal(5, groups.GridEX1.RowCount)
                 groups.Close()
                 Dim kols = OpenMenu(Of AC_FrmSelectAccountTreeKol)(101100101)
-                PickYear(dlg, Sub() kols.btnInsertDataFromOtherFinancialYears.RaiseClick(), closed)
+                PickYear(dlg, Sub() kols.btnInsertDataFromOtherFinancialYears.Press(), closed)
                 kols.Close()
                 Assert.Equal(15L, Count("AC_AccountTree", "AC_FinancialYear_ID = " & nextYear))
 
@@ -856,12 +856,12 @@ Public Class AccountingJobTests
                 doc.UcFarsiDate1.Value = "1406/01/01"
                 doc.txtRowDesc.Text = "Opening document"
                 doc.ucfAC_Fix_DocHType_ID.ID = 2
-                doc.btnAddArticles_Batch.PerformClick()
-                PickYear(dlg, Sub() doc.btnAddArticles_Batch_E1.RaiseClick(), closed)
+                doc.btnAddArticles_Batch.Press()
+                PickYear(dlg, Sub() doc.btnAddArticles_Batch_E1.Press(), closed)
                 Dim code = Function(id As Long) CStr(F.Scalar("SELECT FullRowCode FROM AC_AccountTree WHERE RowID = " & id))
                 Assert.Equal(New HashSet(Of String) From {"11-01-001 1200000 0", "21-01-001 0 1000000", "31-01-001 0 200000"},
                              Articles(doc).Select(Function(a) code(CLng(a.Split(" "c)(0))) & a.Substring(a.IndexOf(" "c))).ToHashSet())
-                doc.btnSaveAndClose.PerformClick()
+                doc.btnSaveAndClose.Press()
                 Application.DoEvents()
                 Assert.Equal({"شرح آرتیکلها: "}, dlg.Shown)
                 Assert.Equal(3L, Count("AC_DocD D JOIN AC_DocH H ON H.RowID = D.AC_DocH_ID", "H.AC_FinancialYear_ID = " & nextYear & " AND H.AC_Fix_DocHType_ID = 2"))
@@ -883,15 +883,15 @@ Public Class AccountingJobTests
         Dim file = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xls")
         IO.File.WriteAllLines(file, Lines, Text.Encoding.Unicode)
         Dim chooser = GetType(Form).Assembly.GetType("System.Windows.Forms.CommonDialog+DialogForm")
-        Modal(Dlg, chooser, Sub() reader.btnOpenFile.PerformClick(),
+        Modal(Dlg, chooser, Sub() reader.btnOpenFile.Press(),
               Sub(d)
                   Dim owner = chooser.GetField("owner", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(d)
                   CType(GetType(FileDialog).GetField("fileNameComboBox", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(owner), ComboBox).Text = file
                   GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(owner, {Nothing, EventArgs.Empty})
               End Sub)
-        reader.btnView.PerformClick()
+        reader.btnView.Press()
         Assert.Equal(Lines.Length - 1, reader.CurrentGridEX.RowCount)
-        CType(part("btnSaveAndClose"), DevComponents.DotNetBar.ButtonX).PerformClick()
+        CType(part("btnSaveAndClose"), DevComponents.DotNetBar.ButtonX).Press()
         Application.DoEvents()
         Dim refused = CType(CType(part("GridEX1"), Janus.Windows.GridEX.GridEX).DataSource, DataTable)
         Return refused.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(refused.Columns.Count - 1))).ToArray()
@@ -908,13 +908,13 @@ Public Class AccountingJobTests
     Public Sub Accounts_ImportedFromExcel_LevelByLevel_FromTheKolList_AndTheRowsTheyRefuseAreListed()
         Using dlg As New Dialogs(Main)
             Dim kols = OpenMenu(Of AC_FrmSelectAccountTreeKol)(101100101)
-            Assert.Equal({"کد حساب صحیح نمی باشد"}, Import(Of AC_FrmTransferAccountKol_ViaExcel)(dlg, Sub() kols.btnAddViaExcel1.RaiseClick(),
+            Assert.Equal({"کد حساب صحیح نمی باشد"}, Import(Of AC_FrmTransferAccountKol_ViaExcel)(dlg, Sub() kols.btnAddViaExcel1.Press(),
                 "Group" & vbTab & "Code" & vbTab & "Name", "Imported group" & vbTab & "181" & vbTab & "Imported kol", "Imported group" & vbTab & "x" & vbTab & "Bad code"))
-            Assert.Equal({"کد حساب کل در سیستم یافت نشد"}, Import(Of AC_FrmTransferAccountMoeen_ViaExcel)(dlg, Sub() kols.btnAddViaExcel2.RaiseClick(),
+            Assert.Equal({"کد حساب کل در سیستم یافت نشد"}, Import(Of AC_FrmTransferAccountMoeen_ViaExcel)(dlg, Sub() kols.btnAddViaExcel2.Press(),
                 "Kol" & vbTab & "Code" & vbTab & "Name", "181" & vbTab & "01" & vbTab & "Imported moeen", "999" & vbTab & "01" & vbTab & "Orphan"))
-            Assert.Empty(Import(Of AC_FrmTransferAccountTafsili1_ViaExcel)(dlg, Sub() kols.btnAddViaExcel3.RaiseClick(),
+            Assert.Empty(Import(Of AC_FrmTransferAccountTafsili1_ViaExcel)(dlg, Sub() kols.btnAddViaExcel3.Press(),
                 "Moeen" & vbTab & "Code" & vbTab & "Name", "181-01" & vbTab & "001" & vbTab & "Imported tafsili"))
-            Assert.Equal({"کد حساب تفصیلی سطح 1 در سیستم یافت نشد"}, Import(Of AC_FrmTransferAccountTafsili2_ViaExcel)(dlg, Sub() kols.btnAddViaExcel4.RaiseClick(),
+            Assert.Equal({"کد حساب تفصیلی سطح 1 در سیستم یافت نشد"}, Import(Of AC_FrmTransferAccountTafsili2_ViaExcel)(dlg, Sub() kols.btnAddViaExcel4.Press(),
                 "Tafsili" & vbTab & "Code" & vbTab & "Name", "181-01-001" & vbTab & "0001" & vbTab & "Imported tafsili 2", "181-09-001" & vbTab & "0001" & vbTab & "Orphan"))
             kols.Close()
             Assert.Empty(dlg.Shown)
@@ -928,7 +928,7 @@ Public Class AccountingJobTests
     Public Sub FloatingAccounts_ImportedFromExcel_IntoTheirGroups_AndARowWithoutNameIsListed()
         Using dlg As New Dialogs(Main)
             Dim floats = OpenMenu(Of AC_FrmSelectAccountFloat)(101100108)
-            Assert.Equal({"نام حساب شناور ندارد"}, Import(Of AC_FrmNewAccountFloat_ViaExcel)(dlg, Sub() floats.btnAddViaExcel.RaiseClick(),
+            Assert.Equal({"نام حساب شناور ندارد"}, Import(Of AC_FrmNewAccountFloat_ViaExcel)(dlg, Sub() floats.btnAddViaExcel.Press(),
                 "Code" & vbTab & "Name" & vbTab & "Group", "401" & vbTab & "Nima Co" & vbTab & "Imported partners", "402" & vbTab & "" & vbTab & "Imported partners"))
             floats.Close()
             Assert.Equal(1L, Count("AC_AccountFloat F JOIN AC_AccountFloatGroup G ON G.RowID = F.AC_AccountFloatGroup_ID", "F.RowCode = N'401' AND F.RowName = N'Nima Co' AND G.RowName = N'Imported partners'"))
@@ -945,9 +945,9 @@ Public Class AccountingJobTests
             dlg.Shown.Clear()
             Dim no = CLng(F.Scalar("SELECT COALESCE(MAX(DocNo), 0) + 1 FROM AC_DocH WHERE AC_FinancialYear_ID = " & PublicVariables.CurrentFinancialYearInfo_.RowID))
             Dim list = DocList("1404/03")
-            Assert.Equal({"شماره سند تکراری می باشد"}, Import(Of AC_FrmTransferDocH_ViaExcel)(dlg, Sub() list.btnAddViaExcel1.RaiseClick(),
+            Assert.Equal({"شماره سند تکراری می باشد"}, Import(Of AC_FrmTransferDocH_ViaExcel)(dlg, Sub() list.btnAddViaExcel1.Press(),
                 "No" & vbTab & "Date" & vbTab & "Description", no & vbTab & "1404/03/01" & vbTab & "Imported one", no + 1 & vbTab & "1404/03/02" & vbTab & "Imported two", no & vbTab & "1404/03/03" & vbTab & "Again one"))
-            Assert.Equal({"کد حساب در سیستم یافت نشد"}, Import(Of AC_FrmTransferDocD_ViaExcel)(dlg, Sub() list.btnAddViaExcel2.RaiseClick(),
+            Assert.Equal({"کد حساب در سیستم یافت نشد"}, Import(Of AC_FrmTransferDocD_ViaExcel)(dlg, Sub() list.btnAddViaExcel2.Press(),
                 "No" & vbTab & "Account" & vbTab & "Debit" & vbTab & "Credit" & vbTab & "Description",
                 no & vbTab & "211-01-001" & vbTab & "50000" & vbTab & "0" & vbTab & "stock in",
                 no & vbTab & "221-01-001" & vbTab & "0" & vbTab & "50000" & vbTab & "stock in",
@@ -964,13 +964,13 @@ Public Class AccountingJobTests
             Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
             doc.UcFarsiDate1.Value = "1404/03/05"
             doc.txtRowDesc.Text = "Stock from a file"
-            doc.btnAddViaExcel.PerformClick()
+            doc.btnAddViaExcel.Press()
             Dim fromFile = Assert.Single(OpenForms(Of AC_FrmNewDocD_ViaExcel)())
             Assert.Empty(ImportInto(dlg, fromFile, "Account" & vbTab & "Debit" & vbTab & "Credit" & vbTab & "Description",
                                     "211-01-001" & vbTab & "9000" & vbTab & "0" & vbTab & "from file", "221-01-001" & vbTab & "0" & vbTab & "9000" & vbTab & "from file"))
             fromFile.Close()
             Assert.Equal(New HashSet(Of String) From {stock & " 9000 0", payable & " 0 9000"}, Articles(doc))
-            doc.btnSaveAndClose.PerformClick()
+            doc.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Assert.Equal(2L, Count("AC_DocD D JOIN AC_DocH H ON H.RowID = D.AC_DocH_ID", "H.RowDesc = N'Stock from a file' AND D.RowDesc = N'from file'"))

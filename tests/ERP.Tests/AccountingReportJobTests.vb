@@ -107,7 +107,7 @@ Public Class AccountingReportJobTests
 
     ''' <summary>Clicks the search bar's button ("show all"), as the user does to fill the report.</summary>
     Private Sub Search(ByVal Screen As Form)
-        Find(Of MelriRia.ucWhereBuilder)(Screen, "ucWhere1").btnSearch.PerformClick()
+        Find(Of MelriRia.ucWhereBuilder)(Screen, "ucWhere1").btnSearch.Press()
         Application.DoEvents()
         Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
     End Sub
@@ -122,6 +122,7 @@ Public Class AccountingReportJobTests
 
     ''' <summary>Types into a search box and presses Enter, which picks the first row the box's list found.</summary>
     Private Shared Sub Pick(ByVal Box As Control, ByVal Text As String)
+        Shows(Box, Box.Name)
         Box.Text = Text
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Box, {New KeyEventArgs(Keys.Enter)})
         Application.DoEvents()
@@ -150,7 +151,7 @@ Public Class AccountingReportJobTests
     Private Function PrintAndExcel(ByVal Screen As Form) As Tuple(Of Integer, String())
         Dim bar = Find(Of MelriRia.ucGridToolBar)(Screen, "UcGridToolBar1")
         Dim before = OpenForms(Of MelriRia.FrmTblFastReports)()
-        bar.btnFastReports.RaiseClick()
+        bar.btnFastReports.Press()
         Application.DoEvents()
         Dim reports = Assert.Single(OpenForms(Of MelriRia.FrmTblFastReports)().Except(before))
         Dim count = CType(reports.ReportData_, DataView).Count
@@ -164,11 +165,11 @@ Public Class AccountingReportJobTests
                                       If box Is Nothing Then Exit Sub
                                       tick.Stop()
                                       box.Controls.OfType(Of ComboBox)().Single(Function(c) c.Text = "").Text = file
-                                      box.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
+                                      box.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Save").Press()
                                   End Sub
             tick.Start()
             Using dlg As New Dialogs(Main)
-                bar.btnSaveXLS.RaiseClick()
+                bar.btnSaveXLS.Press()
                 Application.DoEvents()
                 shown = dlg.Shown
             End Using
@@ -182,7 +183,7 @@ Public Class AccountingReportJobTests
     ''' <summary>Clicks a button of a report that opens another report screen of type T, and returns that screen.</summary>
     Private Function Opens(Of T As Form)(ByVal Screen As Form, ByVal Button As String) As T
         Dim before = OpenForms(Of T)()
-        CType(Screen.GetType().GetProperty(Button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevComponents.DotNetBar.ButtonItem).RaiseClick()
+        CType(Screen.GetType().GetProperty(Button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevComponents.DotNetBar.ButtonItem).Press()
         Application.DoEvents()
         Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
         Return Assert.Single(OpenForms(Of T)().Except(before))
@@ -261,7 +262,7 @@ Public Class AccountingReportJobTests
             Dim tafsili = Opens(Of AC_FrmReportTarazHesabha)(frm, "btnShowTarazSubLevels")
             Assert.Equal({"1-1-1 1500 300 1200 0", "1-1-2 0 1000 0 1000"}, Shown(tafsili.GridEX1, cols))
             tafsili.Close()
-            frm.btnDrillBack.RaiseClick()
+            frm.btnDrillBack.Press()
             Application.DoEvents()
             Assert.Equal({"1 1500 1300 200 0", "2 300 500 0 200"}, Shown(frm.GridEX1, cols))
 
@@ -402,7 +403,7 @@ Public Class AccountingReportJobTests
 
     ''' <summary>Picks an account in the ledger's account chooser: types its code and presses Enter.</summary>
     Private Shared Sub ChooseAccount(ByVal Ledger As AC_FrmReportDaftarHesab, ByVal Code As String)
-        WithModal(Of AC_FrmReturnAccountLastLevel)(Sub() Ledger.btnSelect_Account.PerformClick(), Sub(s) Pick(s.txtSearch, Code))
+        WithModal(Of AC_FrmReturnAccountLastLevel)(Sub() Ledger.btnSelect_Account.Press(), Sub(s) Pick(s.txtSearch, Code))
     End Sub
 
     <Fact>
@@ -413,19 +414,19 @@ Public Class AccountingReportJobTests
         Try
             Dim cols = {"DocNo", "FullRowCode", "BedTot", "BesTot", "Mondeh", "MondehType"}
             ChooseAccount(frm, "1-1")
-            frm.btnSearch.PerformClick()
+            frm.btnSearch.Press()
             Application.DoEvents()
             Assert.Equal({"1 1-1-1 1000 0 1000 بدهکار", "1 1-1-2 0 1000 0 بدون مانده", "2 1-1-1 500 0 500 بدهکار", "3 1-1-1 0 300 200 بدهکار"}, Shown(frm.GridEX1, cols))
             Assert.Equal(4, PrintAndExcel(frm).Item1)
 
-            frm.btnRemove_Account.PerformClick()
+            frm.btnRemove_Account.Press()
             ChooseAccount(frm, "1-1-1")
             Assert.Equal("Assets-Cash-Box", frm.txtAC_AccountTree_ID_N.Text)
             frm.chkFilter_FDateOrDocNo.Checked = True
             frm.optFDate.Checked = True
             frm.UcFarsiDate1.Value = "1404/03/01"
             frm.UcFarsiDate2.Value = "1404/04/31"
-            frm.btnSearch.PerformClick()
+            frm.btnSearch.Press()
             Application.DoEvents()
             Assert.Equal({"1,000", "بدهکار"}, {frm.txtMondeh.Text, frm.lblMondehType.Text})
             Assert.Equal({"2 1-1-1 500 0 1500 بدهکار", "3 1-1-1 0 300 1200 بدهکار"}, Shown(frm.GridEX1, cols))

@@ -34,7 +34,7 @@ Public Class BankingJobTests
     End Function
 
     Private Shared Sub Click(ByVal Button As Button)
-        Button.PerformClick()
+        Button.Press()
         Application.DoEvents()
     End Sub
 
@@ -64,7 +64,7 @@ Public Class BankingJobTests
                     Dim sel = CType(s, AC_FrmReturnAccountLastLevel)
                     sel.txtSearch.Text = Code
                     SelectRow(sel.GridEX1, "RowID", account)
-                    sel.btnSelect.PerformClick()
+                    sel.btnSelect.Press()
                 End Sub
             ClickCell(Grid, "btnAC_AccountTree_ID")
             Assert.Equal(Code, Grid.GetRow(r).Cells("AC_AccountTree_ID_C").Value)
@@ -210,11 +210,11 @@ Public Class BankingJobTests
                     Dim frm = CType(f, AC_FrmBatchUpdateAccountTree_ForOtherParts)
                     typesShown = frm.AC_ucAccountTreeForOtherParts1.GridEX1.RowCount
                     ChooseAccounts(dlg, frm.AC_ucAccountTreeForOtherParts1.GridEX1, "5101")
-                    frm.btnSaveAndClose.PerformClick()
+                    frm.btnSaveAndClose.Press()
                     Application.DoEvents()
                     frm.Close()
                 End Sub
-            list.UcGridToolBar1.btnEdit.RaiseClick()
+            list.UcGridToolBar1.btnEdit.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Screens)
             AssertNoErrors()
@@ -270,7 +270,7 @@ Public Class BankingJobTests
             Assert.Equal(0, list.GridEX1.RowCount)
             list.ucWhere1.cboFields.SelectedIndex = 1
             list.ucWhere1.txtSearch1.Text = "Amini"
-            list.ucWhere1.btnSearch.PerformClick()
+            list.ucWhere1.btnSearch.Press()
             Application.DoEvents()
             Assert.Equal(1, list.GridEX1.RowCount)
             Assert.Equal("0012345678", list.GridEX1.GetRow(0).Cells("NationalNumber").Value)
@@ -325,7 +325,7 @@ Public Class BankingJobTests
             dlg.Screens(GetType(BN_FrmReturnCustomer)) = Sub(s)
                                                              Dim sel = CType(s, BN_FrmReturnCustomer)
                                                              SelectRow(sel.GridEX1, "BN_Customer_ID", hamid)
-                                                             sel.btnSelect.PerformClick()
+                                                             sel.btnSelect.Press()
                                                          End Sub
             ClickCell(frm.GridEX1, "btnBN_Customer_ID")
             Assert.Equal("Hamid Sadeghi", frm.GridEX1.GetRow(1).Cells("GN_Person_ID_N").Value)
@@ -389,7 +389,7 @@ Public Class BankingJobTests
             dlg.Screens(GetType(MelriRia.FrmForienKeySelector)) = Sub(s)
                                                                       Dim sel = CType(s, MelriRia.FrmForienKeySelector)
                                                                       SelectRow(sel.GridEX1, "RowID", 10L)
-                                                                      sel.btnReturn.PerformClick()
+                                                                      sel.btnReturn.Press()
                                                                   End Sub
             Click(codes.btnSelect)
             Assert.Equal("10", codes.txtBN_Fix_AccountTransactionType_RowCode.Text)
@@ -436,7 +436,7 @@ Public Class BankingJobTests
                                                                     pos.txtPOS_Bank.Text = "Mellat"
                                                                     pos.txtPOS_CardNo.Text = "6104-3377"
                                                                     pos.txtPOS_AccountOwnerName.Text = "Ali Moradi"
-                                                                    pos.btnSaveHeader.PerformClick()
+                                                                    pos.btnSaveHeader.Press()
                                                                 End Sub)
             Transaction("12", accountNo, "700000", 2, "12", dlg, Sub(s)
                                                                     Dim draft = CType(s, BN_FrmNewAccountTransaction_Draft_Temp)
@@ -446,7 +446,7 @@ Public Class BankingJobTests
                                                                     draft.txtDraftBank.Text = "Sepah"
                                                                     draft.txtDraftBranch.Text = "Central"
                                                                     draft.txtDraftPersonName.Text = "Hasan"
-                                                                    draft.btnSaveHeader.PerformClick()
+                                                                    draft.btnSaveHeader.Press()
                                                                 End Sub)
             Transaction("22", accountNo, "100000", 3, "13", dlg, Sub(s)
                                                                     Dim cheque = CType(s, BN_FrmNewAccountTransaction_PayByChequePay_Temp)
@@ -454,7 +454,7 @@ Public Class BankingJobTests
                                                                     cheque.ucfTR_ChequeBook.ID = CDbl(F.Scalar("SELECT MAX(RowID) FROM TR_ChequeBook"))
                                                                     cheque.cboTR_ChequeBookPage_ID.SelectedIndex = 0
                                                                     cheque.maskFDate2.Text = "1404/07/01"
-                                                                    cheque.btnSaveHeader.PerformClick()
+                                                                    cheque.btnSaveHeader.Press()
                                                                 End Sub)
             Dim transfer = Transaction("21", accountNo, "200000", 3, "14", dlg, Sub(s)
                                                                                    Dim payTo = CType(s, BN_FrmNewAccountTransaction_PayToBank_Temp)
@@ -462,7 +462,7 @@ Public Class BankingJobTests
                                                                                    payTo.txtPayToBranch.Text = "North"
                                                                                    payTo.txtPayToAccountNo.Text = "998877"
                                                                                    payTo.txtPayToPersonName.Text = "Mina"
-                                                                                   payTo.btnSaveHeader.PerformClick()
+                                                                                   payTo.btnSaveHeader.Press()
                                                                                End Sub)
             Assert.Equal(4, dlg.Shown.Count)
             Assert.All(dlg.Shown, Sub(m) Assert.Equal("توجه: عملیات با موفقیت انجام شد", m))
@@ -532,7 +532,7 @@ Public Class BankingJobTests
                                                                  Dim owners = CType(s, BN_FrmReturnAccountOwner)
                                                                  SelectRow(owners.GridEX1, "AccountNo", accountNo)
                                                                  Assert.Equal("Nasrin Tehrani", owners.GridEX1.CurrentRow.Cells("GN_Person_ID_N").Value)
-                                                                 owners.btnSelect.PerformClick()
+                                                                 owners.btnSelect.Press()
                                                              End Sub
             Click(frm.btnSelectAccountNo)
             Assert.Equal(accountNo, frm.txtAccountNo.Text)
@@ -593,9 +593,9 @@ Public Class BankingJobTests
                                                                      Dim book = CType(b, BN_FrmNewAccountBook)
                                                                      book.txtFirstSerial.Text = "3001"
                                                                      book.txtCountPage.Text = "4"
-                                                                     book.btnSaveAndClose.PerformClick()
+                                                                     book.btnSaveAndClose.Press()
                                                                  End Sub
-                    books.UcGridToolBar1.btnNew.RaiseClick()
+                    books.UcGridToolBar1.btnNew.Press()
                     Application.DoEvents()
                     booksShown = books.GridEX1.RowCount
                     SelectRow(books.GridEX1, "FirstSerial", 3001.0)
@@ -605,11 +605,11 @@ Public Class BankingJobTests
                     dlg.Screens(GetType(BN_FrmNewAccountBookPage)) = Sub(p)
                                                                          Dim page = CType(p, BN_FrmNewAccountBookPage)
                                                                          page.chkIsBanned.Checked = True
-                                                                         page.btnSaveAndClose.PerformClick()
+                                                                         page.btnSaveAndClose.Press()
                                                                          page.txtBanReason.Text = "Lost"
-                                                                         page.btnSaveAndClose.PerformClick()
+                                                                         page.btnSaveAndClose.Press()
                                                                      End Sub
-                    books.btnEdit_D.PerformClick()
+                    books.btnEdit_D.Press()
                     Application.DoEvents()
                     Catch ex As Exception
                         failure = ex
@@ -630,7 +630,7 @@ Public Class BankingJobTests
             teller.txtAccountNo.Text = ""
             teller.txtAccountNo.Text = accountNo
             Assert.True(teller.btnDocSerialAlarm.Visible)
-            teller.btnDocSerialAlarm.PerformClick()
+            teller.btnDocSerialAlarm.Press()
             Assert.Equal("هشدار: این حساب دارای برگه مسدودی می باشد", dlg.Shown.Last())
             teller.Close()
         End Using
@@ -679,7 +679,7 @@ Public Class BankingJobTests
             Dim pick = Sub(no As String) dlg.Screens(GetType(BN_FrmReturnCustomer)) = Sub(s)
                                                                                          Dim sel = CType(s, BN_FrmReturnCustomer)
                                                                                          SelectRow(sel.GridEX1, "BN_Customer_ID", customer(no))
-                                                                                         sel.btnSelect.PerformClick()
+                                                                                         sel.btnSelect.Press()
                                                                                      End Sub
             Dim list = Open(Of BN_FrmSelectCustomersRelations)("BN_FrmSelectCustomersRelations_Show")
             pick("1011111111")
@@ -757,7 +757,7 @@ Public Class BankingJobTests
             dlg.Shown.Clear()
             Dim list = Open(Of BN_FrmSelectLoanRequestH)("BN_FrmSelectLoanRequestH_Show")
             list.ucfBN_Fix_LoanRequestDType.ID = 1
-            list.ucWhere1.btnSearch.PerformClick()
+            list.ucWhere1.btnSearch.Press()
             Application.DoEvents()
             SelectRow(list.GridEX1, "RowID", CLng(request("RowID")))
             Assert.Equal(1, list.GridEX2.RowCount)
@@ -767,11 +767,11 @@ Public Class BankingJobTests
                                                                 accept.txtTot.Text = "25000000"
                                                                 accept.txtPaymentCount.Text = "10"
                                                                 accept.ucFDate.Value = "1404/06/20"
-                                                                accept.btnSaveAndClose.PerformClick()
+                                                                accept.btnSaveAndClose.Press()
                                                                 accept.txtTot.Text = "15000000"
-                                                                accept.btnSaveAndClose.PerformClick()
+                                                                accept.btnSaveAndClose.Press()
                                                             End Sub
-            list.btnAcceptRequest.RaiseClick()
+            list.btnAcceptRequest.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Screens)
             Assert.Equal("خطا: مبلغ تاییدی نمی تواند از مبلغ درخواست بیشتر باشد", dlg.Shown.First())
@@ -800,7 +800,7 @@ Public Class BankingJobTests
                                                                                    Dim count = CType(s, BN_FrmNewAccountTransactionSitvasion_Temp)
                                                                                    TypeCell(count.GridEX1, 0, "MoneyTypeCount", "4")
                                                                                    TypeCell(count.GridEX1, 2, "MoneyTypeCount", "10")
-                                                                                   count.btnSaveHeader.PerformClick()
+                                                                                   count.btnSaveHeader.Press()
                                                                                End Sub
             Click(teller.btnPrice)
             Assert.Equal("2,500,000", teller.txtPrice.Text)
@@ -825,7 +825,7 @@ Public Class BankingJobTests
                                                                                 Assert.Equal(2500000D, CDec(count.GridEX1.GetTotalRow().Cells("Total").Value))
                                                                                 count.Close()
                                                                             End Sub
-            report.btnSitvasion.RaiseClick()
+            report.btnSitvasion.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Screens)
             report.chkFilter_FDateOrDocNo.Checked = True
@@ -843,7 +843,7 @@ Public Class BankingJobTests
             report.GridEX1.SelectedItems.Clear()
             report.GridEX1.SelectedItems.Add(1)
             dlg.Shown.Clear()
-            report.UcGridToolBar1.btnDelete.RaiseClick()
+            report.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             AssertNoErrors()
@@ -853,7 +853,7 @@ Public Class BankingJobTests
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM AC_DocD WHERE AC_Fix_AutoDoc_ID = 37 AND AutoDocID = " & withdrawal)))
             Assert.Equal(2800000D, CDec(F.Scalar("SELECT T.RemainedPrice FROM BN_Account A JOIN BN_AccountTransaction T ON T.RowID = A.BN_AccountTransaction_ID_Last WHERE A.AccountNo = '" & accountNo & "'")))
             ' Its print button hands the report list the rows shown.
-            report.UcGridToolBar1.btnFastReports.RaiseClick()
+            report.UcGridToolBar1.btnFastReports.Press()
             Application.DoEvents()
             Dim reports = Assert.Single(OpenForms(Of MelriRia.FrmTblFastReports)())
             Assert.Equal(2, CType(reports.ReportData_, DataView).Count)
@@ -894,15 +894,15 @@ Public Class BankingJobTests
         Dim teller = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("SC_UserInfo", uid.ToString()))
         Dim users = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
         SelectRow(users.GridEX1, "RowID", teller)
-        Assert.Empty(WithModal(Of SC_FrmEditAppUserSettings)(Sub() users.btnUserSettings.RaiseClick(),
+        Assert.Empty(WithModal(Of SC_FrmEditAppUserSettings)(Sub() users.btnUserSettings.Press(),
                                                              Sub(s)
                                                                  Assert.Equal(-1L, CLng(s.ucfTR_Coffer_ID.ReturnId))
                                                                  s.ucfTR_Coffer_ID.ID = cofferID
-                                                                 s.btnSaveAndClose.PerformClick()
+                                                                 s.btnSaveAndClose.Press()
                                                              End Sub))
         Assert.Equal(cofferID, CLng(F.Scalar("SELECT TR_Coffer_ID FROM SC_AppUserSettings WHERE SC_UserInfo_ID = " & teller)))
         ' Opened again, the screen shows the teller's coffer.
-        Assert.Empty(WithModal(Of SC_FrmEditAppUserSettings)(Sub() users.btnUserSettings.RaiseClick(),
+        Assert.Empty(WithModal(Of SC_FrmEditAppUserSettings)(Sub() users.btnUserSettings.Press(),
                                                              Sub(s) Assert.Equal(cofferID, CLng(s.ucfTR_Coffer_ID.ReturnId))))
         users.Close()
         AssertNoErrors()

@@ -50,7 +50,7 @@ Public Class CommodityJobTests
         Frm.Show()
         Application.DoEvents()
         Fill(Frm)
-        Frm.Controls.Find("btnSaveAndClose", True).Cast(Of DevComponents.DotNetBar.ButtonX)().Single().PerformClick()
+        Frm.Controls.Find("btnSaveAndClose", True).Cast(Of DevComponents.DotNetBar.ButtonX)().Single().Press()
         Application.DoEvents()
         If Not Frm.IsDisposed Then Frm.Dispose()
         Dim id = F.Scalar("SELECT MAX(RowID) FROM " & Table & " WHERE " & Where)
@@ -115,7 +115,7 @@ Public Class CommodityJobTests
             Dim frm = OpenedBy(Of CM_FrmNewMeasureGroup)(list.UcGridToolBar1.btnNew)
             frm.txtRowName.Text = "Weight"
             frm.txtRowDesc.Text = "mass"
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Assert.Contains("Weight", ListValues(list.GridEX1, "RowName"))
@@ -124,13 +124,13 @@ Public Class CommodityJobTests
             frm = OpenedBy(Of CM_FrmNewMeasureGroup)(list.UcGridToolBar1.btnEdit)
             Assert.Equal("Weight", frm.txtRowName.Text)
             frm.txtRowName.Text = "Mass"
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Assert.Equal(1L, Count("CM_MeasureGroup", "RowName = N'Mass' AND RowDesc = N'mass'"))
 
             SelectRow(list.GridEX1, "RowName", "Mass")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(0L, Count("CM_MeasureGroup", "RowName = N'Mass'"))
@@ -147,7 +147,7 @@ Public Class CommodityJobTests
             Dim frm = OpenedBy(Of CM_FrmNewMeasureUnit)(list.UcGridToolBar1.btnNew)
             frm.ucfCM_MeasureGroup.ID = group
             frm.txtRowName.Text = "Metre"
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Assert.Equal(group, CLng(F.Scalar("SELECT CM_MeasureGroup_ID FROM CM_MeasureUnit WHERE RowName = N'Metre'")))
@@ -157,13 +157,13 @@ Public Class CommodityJobTests
             frm = OpenedBy(Of CM_FrmNewMeasureUnit)(list.UcGridToolBar1.btnEdit)
             Assert.Equal(group, CLng(frm.ucfCM_MeasureGroup.ReturnId))
             frm.txtRowName.Text = "Meter"
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Assert.Contains("Meter", ListValues(list.GridEX1, "RowName"))
 
             SelectRow(list.GridEX1, "RowName", "Meter")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(0L, Count("CM_MeasureUnit", "RowName = N'Meter'"))
@@ -183,7 +183,7 @@ Public Class CommodityJobTests
             frm.ucfCM_MeasureUnit_1.ID = kg
             frm.ucfCM_MeasureUnit_2.ID = g
             frm.txtConvertValue.Text = "1000"
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
@@ -201,25 +201,25 @@ Public Class CommodityJobTests
             For Each name In {"EAN", "Shop code"}
                 Dim frm = OpenedBy(Of CM_FrmNewCodingSystems)(list.UcGridToolBar1.btnNew)
                 frm.txtRowName.Text = name
-                frm.btnSaveAndClose.PerformClick()
+                frm.btnSaveAndClose.Press()
                 Application.DoEvents()
             Next
             Assert.Empty(dlg.Shown)
             SelectRow(list.GridEX1, "RowName", "Shop code")
             Dim edit = OpenedBy(Of CM_FrmNewCodingSystems)(list.UcGridToolBar1.btnEdit)
             edit.txtRowName.Text = "Store code"
-            edit.btnSaveAndClose.PerformClick()
+            edit.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
 
             SelectRow(list.GridEX1, "RowName", "Store code")
-            list.btnUpdateIsDefault.RaiseClick()
+            list.btnUpdateIsDefault.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal("Store code", F.Scalar("SELECT RowName FROM CM_CodingSystems WHERE IsDefault = 1"))
 
             SelectRow(list.GridEX1, "RowName", "Store code")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal(0L, Count("CM_CodingSystems", "RowName = N'Store code'"))
             Assert.Contains("EAN", ListValues(list.GridEX1, "RowName"))
@@ -232,11 +232,11 @@ Public Class CommodityJobTests
     Public Sub GoodCategory_NewUnderANodeOfTheTree_ShowsInTheTreeWithItsFullCode()
         Using dlg As New Dialogs(Main)
             Dim list = OpenMenu(Of CM_FrmSelectGoodCategory)(201104)
-            Modal(Of CM_FrmNewGoodCategory)(dlg, AddressOf list.UcGridToolBar1.btnNew.RaiseClick,
+            Modal(Of CM_FrmNewGoodCategory)(dlg, Sub() list.UcGridToolBar1.btnNew.Press(),
                                             Sub(frm)
                                                 frm.txtRowCode.Text = "1"
                                                 frm.txtRowName.Text = "Food"
-                                                frm.btnSaveAndClose.PerformClick()
+                                                frm.btnSaveAndClose.Press()
                                             End Sub)
             Assert.Empty(dlg.Shown)
             Assert.Contains("Food", ListValues(list.GridEX1, "RowName"))
@@ -244,21 +244,21 @@ Public Class CommodityJobTests
 
             Dim tree = OpenMenu(Of CM_FrmGoodCategoryTree)(201105)
             tree.TreeView1.SelectedNode = AllNodes(tree.TreeView1.Nodes).Single(Function(n) n.Text = "Food")
-            tree.btnShowAccountTreeForm.RaiseClick()
+            tree.btnShowAccountTreeForm.Press()
             Application.DoEvents()
             Dim under = OpenForms(Of CM_FrmSelectGoodCategory)().Last()
-            Modal(Of CM_FrmNewGoodCategory)(dlg, AddressOf under.UcGridToolBar1.btnNew.RaiseClick,
+            Modal(Of CM_FrmNewGoodCategory)(dlg, Sub() under.UcGridToolBar1.btnNew.Press(),
                                             Sub(frm)
                                                 frm.txtRowCode.Text = "2"
                                                 frm.txtRowName.Text = "Fruit"
-                                                frm.btnSaveAndClose.PerformClick()
+                                                frm.btnSaveAndClose.Press()
                                             End Sub)
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
             Assert.Equal({"Fruit"}, ListValues(under.GridEX1, "RowName").ToArray())
             under.Close()
 
-            tree.btnFillTreeView.RaiseClick()
+            tree.btnFillTreeView.Press()
             Application.DoEvents()
             Dim food = AllNodes(tree.TreeView1.Nodes).Single(Function(n) n.Text = "Food")
             tree.TreeView1.SelectedNode = Assert.Single(food.Nodes.Cast(Of TreeNode)())
@@ -285,7 +285,7 @@ Public Class CommodityJobTests
             frm.ucfCM_MeasureUnit_2.ID = unit
             frm.chkCanSale.Checked = True
             SetBarcode(frm, "Barcode", "6260001")
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
@@ -302,14 +302,14 @@ Public Class CommodityJobTests
             Assert.Equal(category, CLng(frm.ucfCM_GoodCategory.ReturnId))
             frm.txtRowName.Text = "Claw hammer"
             SetBarcode(frm, "Barcode", "6260002")
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Assert.Equal("6260002", F.Scalar("SELECT Barcode FROM CM_GoodCodes WHERE CM_Good_ID = " & CLng(good("RowID"))))
             Assert.Equal("Claw hammer", F.Scalar("SELECT RowName FROM CM_Good WHERE RowID = " & CLng(good("RowID"))))
 
             SelectRow(list.GridEX1, "RowName", "Claw hammer")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(0L, Count("CM_Good", "RowID = " & CLng(good("RowID"))))
@@ -335,10 +335,10 @@ Public Class CommodityJobTests
             Assert.True(frm.TabItem_CM_GoodMeasureUnits.Visible)
             frm.TabControl1.SelectedTab = frm.TabItem_CM_GoodMeasureUnits
             For Each unit In {box, crate}
-                Modal(Of CM_FrmNewGoodMeasureUnits)(dlg, AddressOf frm.btnAdd_CM_GoodMeasureUnits.PerformClick,
+                Modal(Of CM_FrmNewGoodMeasureUnits)(dlg, Sub() frm.btnAdd_CM_GoodMeasureUnits.Press(),
                                                     Sub(u)
                                                         u.ucfCM_MeasureUnit.ID = unit
-                                                        u.btnSaveAndClose.PerformClick()
+                                                        u.btnSaveAndClose.Press()
                                                     End Sub)
             Next
             AssertNoErrors()
@@ -363,10 +363,10 @@ Public Class CommodityJobTests
             Dim frm = OpenedBy(Of CM_FrmNewGood)(list.UcGridToolBar1.btnEdit)
             frm.TabControl1.SelectedTab = frm.TabItem_CM_GoodTechnicalNoH
             For Each i In {1, 2}
-                Modal(Of CM_FrmNewGoodTechnicalNoH)(dlg, AddressOf frm.btnAdd_CM_GoodTechnicalNoH.PerformClick,
+                Modal(Of CM_FrmNewGoodTechnicalNoH)(dlg, Sub() frm.btnAdd_CM_GoodTechnicalNoH.Press(),
                                                     Sub(t)
                                                         t.txtTechnicalNo.Text = "TN-100"
-                                                        t.btnSaveAndClose.PerformClick()
+                                                        t.btnSaveAndClose.Press()
                                                     End Sub)
             Next
             AssertNoErrors()
@@ -405,7 +405,7 @@ Public Class CommodityJobTests
             ClickCell(list.GridEX1, "btnViewDetails2")
             Assert.Equal({"Notebooks"}, ListValues(list.GridEX1, "RowName").ToArray())
             Assert.True(list.btnDrillBack.Enabled)
-            list.btnDrillBack.RaiseClick()
+            list.btnDrillBack.Press()
             Application.DoEvents()
             Assert.Contains("Paper", ListValues(list.GridEX1, "RowName"))
             Assert.DoesNotContain("Notebooks", ListValues(list.GridEX1, "RowName"))
@@ -427,7 +427,7 @@ Public Class CommodityJobTests
             dlg.Shown.Clear()
             Dim list = OpenMenu(Of CM_FrmSelectMeasureGroup)(201100)
             SelectRow(list.GridEX1, "RowName", "Volume")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             ' The screen stops at the refused row and commits nothing else (it shows no message then).
             Assert.Equal(1L, Count("CM_MeasureGroup", "RowID = " & group))
@@ -451,7 +451,7 @@ Public Class CommodityJobTests
             dlg.Shown.Clear()
             Dim list = OpenMenu(Of CM_FrmSelectMeasureConvert)(201102)
             SelectRow(list.GridEX1, "RowID", rule)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal(0L, Count("CM_MeasureConvert", "RowID = " & rule))
             dlg.Shown.Clear()
@@ -474,7 +474,7 @@ Public Class CommodityJobTests
             dlg.Shown.Clear()
             Dim list = OpenMenu(Of CM_FrmSelectGoodCategory)(201104)
             SelectRow(list.GridEX1, "RowName", "Drinks")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.StartsWith("خطا: ", dlg.Shown.Last())
             Assert.Equal(2L, Count("CM_GoodCategory", "RowID IN (" & drinks & ", " & tea & ")"))
@@ -500,7 +500,7 @@ Public Class CommodityJobTests
             dlg.Shown.Clear()
             Dim list = OpenMenu(Of CM_FrmSelectCodingSystems)(201103)
             SelectRow(list.GridEX1, "RowName", "Rule code")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.StartsWith("خطا: ", dlg.Shown.Last())
             Assert.Equal(1L, Count("CM_CodingSystems", "RowName = N'Rule code'"))
@@ -519,18 +519,18 @@ Public Class CommodityJobTests
 
     ''' <summary>Adds a component on the good screen's components tab: picks the good in its selector, then the unit and quantity.</summary>
     Private Shared Sub AddComponent(ByVal Dlg As Dialogs, ByVal Frm As CM_FrmNewGood, ByVal Good As Long, ByVal Unit As Long, ByVal Quantity As String)
-        Modal(Of CM_FrmNewGoodComponents)(Dlg, AddressOf Frm.btnAdd_CM_GoodComponents.PerformClick,
+        Modal(Of CM_FrmNewGoodComponents)(Dlg, Sub() Frm.btnAdd_CM_GoodComponents.Press(),
                                           Sub(c)
-                                              Modal(Of CM_FrmReturnGood)(Dlg, AddressOf c.btnSelect_CM_Good.PerformClick,
+                                              Modal(Of CM_FrmReturnGood)(Dlg, Sub() c.btnSelect_CM_Good.Press(),
                                                                          Sub(sel)
-                                                                             sel.ucWhere1.btnSearch.PerformClick()
+                                                                             sel.ucWhere1.btnSearch.Press()
                                                                              Application.DoEvents()
                                                                              SelectRow(sel.GridEX1, "RowID", Good)
-                                                                             sel.btnSelect.PerformClick()
+                                                                             sel.btnSelect.Press()
                                                                          End Sub)
                                               c.ucfCM_MeasureUnit.ID = Unit
                                               c.txtComponentQuantity.Text = Quantity
-                                              c.btnSaveAndClose.PerformClick()
+                                              c.btnSaveAndClose.Press()
                                           End Sub)
     End Sub
 
@@ -565,7 +565,7 @@ Public Class CommodityJobTests
 
             ' The kit with its component is saved again.
             dlg.Shown.Clear()
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Assert.True(frm.IsDisposed, "the good screen stays open")
@@ -581,7 +581,7 @@ Public Class CommodityJobTests
             Try
                 Assert.Equal(0, list.cboIsActive_CM_MeasureGroup.SelectedIndex)
                 SelectRow(list.GridEX1, "RowID", colour)
-                list.btnUpdate_IsActive_2.RaiseClick()
+                list.btnUpdate_IsActive_2.Press()
                 Application.DoEvents()
                 AssertNoErrors()
                 Assert.Equal({"تغییر وضعیت فعال: آیا از غیر فعال کردن رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد بروزرسانی گردید "}, dlg.Shown)
@@ -599,7 +599,7 @@ Public Class CommodityJobTests
                 Assert.Contains("Shape", ListValues(list.GridEX1, "RowName"))
 
                 SelectRow(list.GridEX1, "RowID", colour)
-                list.btnUpdate_IsActive_1.RaiseClick()
+                list.btnUpdate_IsActive_1.Press()
                 Application.DoEvents()
                 Assert.True(CBool(F.Scalar("SELECT IsActive FROM CM_MeasureGroup WHERE RowID = " & colour)))
                 list.cboIsActive_CM_MeasureGroup.SelectedIndex = 1
@@ -624,12 +624,12 @@ Public Class CommodityJobTests
                 SelectRow(list.GridEX1, "RowID", office)
                 ClickCell(list.GridEX1, "btnViewDetails2")
                 SelectRow(list.GridEX1, "RowID", pens)
-                list.btnCopy.RaiseClick()
-                list.btnDrillBack.RaiseClick()
+                list.btnCopy.Press()
+                list.btnDrillBack.Press()
                 Application.DoEvents()
                 SelectRow(list.GridEX1, "RowID", school)
                 ClickCell(list.GridEX1, "btnViewDetails2")
-                list.btnPaste.RaiseClick()
+                list.btnPaste.Press()
                 Application.DoEvents()
                 AssertNoErrors()
                 Assert.Empty(dlg.Shown)
@@ -641,7 +641,7 @@ Public Class CommodityJobTests
                 Assert.Equal({"Pens"}, ListValues(list.GridEX1, "RowName").ToArray())
 
                 ' Pasted again under the same parent, the copy with its code already there is skipped.
-                list.btnPaste.RaiseClick()
+                list.btnPaste.Press()
                 Application.DoEvents()
                 Assert.Equal(1L, Count("CM_GoodCategory", "RowName = N'Pens' AND CM_GoodCategory_ID = " & school))
             Finally

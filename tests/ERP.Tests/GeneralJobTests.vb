@@ -22,7 +22,7 @@ Public Class GeneralJobTests
 
 #Region "A user's steps"
     Private Shared Sub Save(ByVal Button As Button)
-        Button.PerformClick()
+        Button.Press()
         Application.DoEvents()
     End Sub
 
@@ -49,10 +49,10 @@ Public Class GeneralJobTests
                                                             Dim frm = CType(f, GN_FrmNewPersonCategory)
                                                             frm.txtRowCode.Text = Code
                                                             frm.txtRowName.Text = Name
-                                                            frm.btnSaveAndClose.PerformClick()
+                                                            frm.btnSaveAndClose.Press()
                                                             If frm.Visible Then frm.Close()
                                                         End Sub
-        list.UcGridToolBar1.btnNew.RaiseClick()
+        list.UcGridToolBar1.btnNew.Press()
         Application.DoEvents()
         Return list
     End Function
@@ -92,12 +92,12 @@ Public Class GeneralJobTests
             ' Find: search all columns for a word of the name.
             list.ucWhere1.cboFields.SelectedIndex = 1
             list.ucWhere1.txtSearch1.Text = "Nia"
-            list.ucWhere1.btnSearch.PerformClick()
+            list.ucWhere1.btnSearch.Press()
             Application.DoEvents()
             Assert.Equal(1, list.GridEX1.RowCount)
 
             SelectRow(list.GridEX1, "RowID", id)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM GN_Person WHERE RowID = " & id)))
@@ -120,9 +120,9 @@ Public Class GeneralJobTests
                                                                more.txtFatherName.Text = "Hasan"
                                                                more.txtNationalNumber.Text = "0012345678"
                                                                more.ucfGN_Fix_Sex.ID = 2
-                                                               more.btnOK.PerformClick()
+                                                               more.btnOK.Press()
                                                            End Sub
-            frm.btnMoreInfo.PerformClick()
+            frm.btnMoreInfo.Press()
             Save(frm.btnSaveAndClose)
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
@@ -135,7 +135,7 @@ Public Class GeneralJobTests
                                                                Assert.Equal("Hasan", CType(f, GN_FrmEditPerson_Temp).txtFatherName.Text)
                                                                f.Close()
                                                            End Sub
-            edit.btnMoreInfo.PerformClick()
+            edit.btnMoreInfo.Press()
             Assert.Empty(dlg.Screens)
             AssertNoErrors()
             edit.Close()
@@ -168,9 +168,9 @@ Public Class GeneralJobTests
                                                                 Dim frm = CType(f, GN_FrmNewPersonCategory)
                                                                 frm.txtRowCode.Text = "1"
                                                                 frm.txtRowName.Text = "TIG welder"
-                                                                frm.btnSaveAndClose.PerformClick()
+                                                                frm.btnSaveAndClose.Press()
                                                             End Sub
-            categories.UcGridToolBar1.btnNew.RaiseClick()
+            categories.UcGridToolBar1.btnNew.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Assert.Equal(welderID, CLng(F.Scalar("SELECT GN_PersonCategory_ID FROM GN_PersonCategory WHERE RowName = N'TIG welder'")))
@@ -200,7 +200,7 @@ Public Class GeneralJobTests
             dlg.Screens(GetType(MelriRia.FrmForienKeySelector)) = Sub(f)
                                                                       Dim sel = CType(f, MelriRia.FrmForienKeySelector)
                                                                       SelectRow(sel.GridEX1, "RowID", categoryID)
-                                                                      sel.btnReturn.PerformClick()
+                                                                      sel.btnReturn.Press()
                                                                   End Sub
             ClickCell(frm.GridEX1, "GN_PersonCategory_ID_N")
             Assert.Equal("Night", frm.GridEX1.CurrentRow.Cells("GN_PersonCategory_ID_N").Value)
@@ -236,10 +236,10 @@ Public Class GeneralJobTests
             Dim list = OpenMenu(Of GN_FrmSelectLockedRecords)(901)
             Assert.Equal(0, list.GridEX1.RowCount)
             list.ucfGN_Fix_LockedRecordsType.ID = Enums.GN_Fix_LockedRecordsType.AC_DocH
-            list.ucWhere1.btnSearch.PerformClick()
+            list.ucWhere1.btnSearch.Press()
             Application.DoEvents()
             SelectRow(list.GridEX1, "RowID", lockID)
-            list.btnUnLockRecords.RaiseClick()
+            list.btnUnLockRecords.Press()
             Application.DoEvents()
             Assert.Equal({"تایید حذف: آیا از حذف قفل رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM GN_LockedRecords")))
@@ -256,7 +256,7 @@ Public Class GeneralJobTests
             Using dlg As New Dialogs(Main)
                 Dim frm = OpenedBy(Of GN_FrmAppGraphicalSettings)(Main.tolAppGraphicalSetting)
                 frm.cboOffice2007colorTable.SelectedIndex = 1
-                frm.btnSave.PerformClick()
+                frm.btnSave.Press()
                 Application.DoEvents()
                 Assert.Empty(dlg.Shown)
                 Assert.True(frm.IsDisposed, "the settings screen stays open after save")
@@ -328,7 +328,7 @@ Public Class GeneralJobTests
 
             persons.Fill_Grid()
             SelectRow(persons.GridEX1, "RowID", personID)
-            persons.UcGridToolBar1.btnDelete.RaiseClick()
+            persons.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal("تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", dlg.Shown.Last())
             Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM GN_Person WHERE RowID = " & personID)))

@@ -29,7 +29,7 @@ Public Class MainWindowToolJobTests
                                               dir = a.RightToLeft
                                               a.Close()
                                           End Sub
-            Button.RaiseClick()
+            Button.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
         End Using
@@ -53,8 +53,8 @@ Public Class MainWindowToolJobTests
     <Fact>
     Public Sub News_OpensOnceInsideTheMainWindow_AndKeepsItsStartUpSettingOn()
         ERP_WinFormApp.My.Settings.chkShowIxbeliaNewsInStartUp = False
-        Main.mnuIxbeliaNews.RaiseClick()
-        Main.btnIxbeliaNews.RaiseClick()
+        Main.mnuIxbeliaNews.Press()
+        Main.btnIxbeliaNews.Press()
         Application.DoEvents()
         Dim news = Assert.Single(Application.OpenForms.OfType(Of FrmIxbeliaNews)())
         Try

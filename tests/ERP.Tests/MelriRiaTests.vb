@@ -19,6 +19,7 @@ Friend Module MelriRiaHost
 
     ''' <summary>Clicks a control that has no PerformClick, such as a day label.</summary>
     Public Sub Click(ByVal c As Control)
+        Shows(c, c.Name)
         c.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub
 
@@ -85,7 +86,7 @@ Public Class FarsiDateTests
     Public Sub TheCalendar_TodayButtonReturnsToday()
         Using cal As New FrmFarsiCalendar
             cal.Show()
-            cal.cmdToday.PerformClick()
+            cal.cmdToday.Press()
             Assert.Equal(WelmeviaLibrary.FarsiDate.strFarsiDate, cal.FarsiDateForReturn)
         End Using
     End Sub
@@ -99,7 +100,7 @@ Public Class FarsiDateTests
             Dim changed As Integer = 0
             AddHandler d.ValueChanged, Sub() changed += 1
             Using WhenOpen(Of FrmFarsiCalendar)(Sub(cal) Click(cal.PanelBackground.Controls.OfType(Of Label)().First(Function(l) l.Name.StartsWith("lblDay") AndAlso l.Text = "3")))
-                d.btnSelectFarsiDate.PerformClick()
+                d.btnSelectFarsiDate.Press()
             End Using
             Assert.Equal("1398/07/03", d.Value)
             Assert.Equal(1, changed)
@@ -115,7 +116,7 @@ Public Class FarsiDateTests
             Dim changed As Integer = 0
             AddHandler d.ValueChanged, Sub() changed += 1
             Using WhenOpen(Of FrmFarsiCalendar)(Sub(cal) cal.Close())
-                d.btnSelectFarsiDate.PerformClick()
+                d.btnSelectFarsiDate.Press()
             End Using
             Assert.Equal("1398/07/15", d.Value)
             Assert.Equal(0, changed)
@@ -145,7 +146,7 @@ Public Class WhereBuilderTests
             w.txtSearch1.Text = text1
             w.txtSearch2.Text = text2
             w.chkSearch.Checked = check
-            w.btnSearch.PerformClick()
+            w.btnSearch.Press()
             Assert.Equal(w.WhereClause, got)
             Return got
         End Using
@@ -240,13 +241,13 @@ Public Class WhereBuilderTests
             setRow(0, "Contain", "O'a")
             setRow(1, "GraterThan", "3")
             setRow(2, "Contain", "x")
-            w.btnSearch.PerformClick()
+            w.btnSearch.Press()
             Assert.StartsWith(" and ((Name Like N'%O''a%' ) ", got)
             Assert.Contains(" and (Amount > 3 ) ", got)
             ' A text condition on a flag is not allowed: its row is cleared and adds nothing.
             Assert.DoesNotContain("Active", got)
             Assert.Equal("", w.GridEX1.GetRow(2).Cells("Condition").Value)
-            w.btnClearSearch.PerformClick()
+            w.btnClearSearch.Press()
             Assert.Equal("", got)
         End Using
     End Sub
@@ -263,7 +264,7 @@ Public Class WhereBuilderTests
             Dim got As String = Nothing
             AddHandler w.Search_Click, Sub(s) got = s
             w.txtSearch1.Text = "a'b"
-            w.btnSearch.PerformClick()
+            w.btnSearch.Press()
             Assert.StartsWith("and((1=0)  OR ((Name Like N'%a''b%' ) ", got)
             Assert.Contains(" OR ((Amount Like N'%a''b%' ) ", got)
             Assert.DoesNotContain("Active", got)
@@ -293,7 +294,7 @@ Public Class GridToolBarTests
             Dim tb = NewToolBar(f, NewGrid(f, {"ali", 5D, True}), events)
             f.Show()
             For Each b In {tb.btnNew, tb.btnEdit, tb.btnDelete, tb.btnView, tb.btnSearch}
-                b.RaiseClick()
+                b.Press()
             Next
             Assert.Equal({"add", "edit", "delete", "view", "search"}, events.ToArray())
         End Using
@@ -306,11 +307,11 @@ Public Class GridToolBarTests
             Dim tb = NewToolBar(f, NewGrid(f), events)
             f.Show()
             For Each b In {tb.btnNew, tb.btnEdit, tb.btnDelete, tb.btnView}
-                b.RaiseClick()
+                b.Press()
             Next
             Assert.Equal({"add"}, events.ToArray())
             tb.Grid_EX = Nothing
-            tb.btnEdit.RaiseClick()
+            tb.btnEdit.Press()
             Assert.Equal({"add"}, events.ToArray())
         End Using
     End Sub
@@ -321,13 +322,13 @@ Public Class GridToolBarTests
             Dim g = NewGrid(f, {"ali", 5D, True})
             Dim tb = NewToolBar(f, g, New List(Of String))
             f.Show()
-            tb.btnCardView.RaiseClick()
+            tb.btnCardView.Press()
             Assert.Equal(View.CardView, g.View)
-            tb.btnGridView.RaiseClick()
+            tb.btnGridView.Press()
             Assert.Equal(View.TableView, g.View)
-            tb.btnGridEXGroupByBoxVisible.RaiseClick()
+            tb.btnGridEXGroupByBoxVisible.Press()
             Assert.True(g.GroupByBoxVisible)
-            tb.btnGridEXGroupByBoxVisible.RaiseClick()
+            tb.btnGridEXGroupByBoxVisible.Press()
             Assert.False(g.GroupByBoxVisible)
         End Using
     End Sub
@@ -337,7 +338,7 @@ Public Class GridToolBarTests
         Dim f As New Form
         Dim tb = NewToolBar(f, NewGrid(f), New List(Of String))
         f.Show()
-        tb.btnExit.RaiseClick()
+        tb.btnExit.Press()
         Assert.True(f.IsDisposed)
     End Sub
 
@@ -348,12 +349,12 @@ Public Class GridToolBarTests
             Dim tb = NewToolBar(f, g, New List(Of String))
             tb.DataTableChart = CType(g.DataSource, DataTable)
             f.Show()
-            tb.btnChart.RaiseClick()
+            tb.btnChart.Press()
             Using frm = Application.OpenForms.OfType(Of FrmSummorizeDataTable)().Single()
                 frm.cboGroupByColumn.SelectedIndex = 0
                 frm.cboAggregateColumn.SelectedIndex = 1
                 frm.cboAggregateFunction.SelectedIndex = 0
-                frm.btnOK.PerformClick()
+                frm.btnOK.Press()
                 Assert.Equal(2, frm.GridEX1.RowCount)
                 Assert.Equal("a", frm.GridEX1.GetRow(0).Cells("GroupByColumn").Value)
                 Assert.Equal(7D, CDec(frm.GridEX1.GetRow(0).Cells("AggregateColumn").Value))
@@ -361,7 +362,7 @@ Public Class GridToolBarTests
                 ' A sum over a text column is refused with a message and leaves the grid alone.
                 frm.cboAggregateColumn.SelectedIndex = 0
                 Using dlg As New Dialogs(frm)
-                    frm.btnOK.PerformClick()
+                    frm.btnOK.Press()
                     Assert.Single(dlg.Shown)
                 End Using
                 Assert.Equal(2, frm.GridEX1.RowCount)
@@ -412,9 +413,9 @@ Public Class KeySelectorTests
             Using WhenOpen(Of FrmForienKeySelector)(Sub(s)
                                                         s.txtSearch.Text = "کریمی"
                                                         rows = s.GridEX1.RowCount
-                                                        s.btnReturn.PerformClick()
+                                                        s.btnReturn.Press()
                                                     End Sub)
-                k.btnSelect.PerformClick()
+                k.btnSelect.Press()
             End Using
             Assert.Equal(1, rows)
             Assert.Equal(2, k.ReturnId)

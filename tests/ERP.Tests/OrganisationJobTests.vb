@@ -25,11 +25,11 @@ Public Class OrganisationJobTests
     Private Function NewUnit(ByVal List As HO_FrmSelectOrganizationChart, ByVal Parent As Long, ByVal Code As String, ByVal Name As String) As List(Of String)
         List.ucfHO_OrganizationChart.ID = Parent
         Return WithModal(Of HO_FrmNewOrganizationChart)(
-            Sub() List.UcGridToolBar1.btnNew.RaiseClick(),
+            Sub() List.UcGridToolBar1.btnNew.Press(),
             Sub(f)
                 f.txtRowCode.Text = Code
                 f.txtRowName.Text = Name
-                f.btnSaveAndClose.PerformClick()
+                f.btnSaveAndClose.Press()
             End Sub)
     End Function
 
@@ -67,17 +67,17 @@ Public Class OrganisationJobTests
             list.Fill_Grid()
             SelectRow(list.GridEX1, "RowID", id)
             Assert.Empty(WithModal(Of HO_FrmNewOrganizationChart)(
-                Sub() list.UcGridToolBar1.btnEdit.RaiseClick(),
+                Sub() list.UcGridToolBar1.btnEdit.Press(),
                 Sub(f)
                     Assert.Equal("10", f.txtRowCode.Text)
                     f.txtRowName.Text = "Stores"
-                    f.btnSaveAndClose.PerformClick()
+                    f.btnSaveAndClose.Press()
                 End Sub))
             Assert.Equal("Stores", F.Scalar("SELECT FullRowName FROM HO_OrganizationChart WHERE RowID = " & id))
 
             SelectRow(list.GridEX1, "RowID", id)
             Using dlg As New Dialogs(Main)
-                list.UcGridToolBar1.btnDelete.RaiseClick()
+                list.UcGridToolBar1.btnDelete.Press()
                 Application.DoEvents()
                 Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             End Using
@@ -104,7 +104,7 @@ Public Class OrganisationJobTests
             list.Fill_Grid()
             SelectRow(list.GridEX1, "RowID", plant)
             Using dlg As New Dialogs(Main)
-                list.UcGridToolBar1.btnDelete.RaiseClick()
+                list.UcGridToolBar1.btnDelete.Press()
                 Application.DoEvents()
                 Assert.Equal(2, dlg.Shown.Count)
                 Assert.StartsWith("خطا: ", dlg.Shown(1))
@@ -151,11 +151,11 @@ Public Class OrganisationJobTests
             ClickCell(list.GridEX1, "btnViewDetails2")
             Assert.Equal(1, list.GridEX1.RowCount)
             SelectRow(list.GridEX1, "RowID", UnitID("Team"))
-            list.btnCopy.RaiseClick()
-            list.btnDrillBack.RaiseClick()
+            list.btnCopy.Press()
+            list.btnDrillBack.Press()
             SelectRow(list.GridEX1, "RowID", UnitID("Dept B"))
             ClickCell(list.GridEX1, "btnViewDetails2")
-            list.btnPaste.RaiseClick()
+            list.btnPaste.Press()
             Application.DoEvents()
             AssertNoErrors()
 
@@ -172,13 +172,13 @@ Public Class OrganisationJobTests
     Private Function NewPost(ByVal List As HO_FrmSelectPost, ByVal Unit As Long, ByVal Code As String, ByVal Name As String) As List(Of String)
         List.ucfHO_OrganizationChart.ID = Unit
         Using dlg As New Dialogs(Main)
-            List.UcGridToolBar1.btnNew.RaiseClick()
+            List.UcGridToolBar1.btnNew.Press()
             Application.DoEvents()
             Dim frm = OpenForms(Of HO_FrmNewPost)().Last()
             frm.txtRowCode.Text = Code
             frm.txtRowName.Text = Name
             frm.txtDutiesOfPost.Text = "Duties of " & Name
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             If Not frm.IsDisposed Then frm.Close()
             Return dlg.Shown
@@ -202,18 +202,18 @@ Public Class OrganisationJobTests
             Dim id = CLng(row("RowID"))
 
             SelectRow(list.GridEX1, "RowID", id)
-            list.UcGridToolBar1.btnEdit.RaiseClick()
+            list.UcGridToolBar1.btnEdit.Press()
             Application.DoEvents()
             Dim frm = OpenForms(Of HO_FrmNewPost)().Last()
             Assert.Equal("Foreman", frm.txtRowName.Text)
             frm.txtRowName.Text = "Head foreman"
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Equal("Head foreman", F.Scalar("SELECT RowName FROM HO_Post WHERE RowID = " & id))
 
             SelectRow(list.GridEX1, "RowID", id)
             Using dlg As New Dialogs(Main)
-                list.UcGridToolBar1.btnDelete.RaiseClick()
+                list.UcGridToolBar1.btnDelete.Press()
                 Application.DoEvents()
                 Assert.Equal("توجه: تعداد 1 رکورد حذف گردید ", dlg.Shown.Last())
             End Using
@@ -239,7 +239,7 @@ Public Class OrganisationJobTests
             units.Fill_Grid()
             SelectRow(units.GridEX1, "RowID", unit)
             Using dlg As New Dialogs(Main)
-                units.UcGridToolBar1.btnDelete.RaiseClick()
+                units.UcGridToolBar1.btnDelete.Press()
                 Application.DoEvents()
                 Assert.StartsWith("خطا: ", dlg.Shown.Last())
             End Using

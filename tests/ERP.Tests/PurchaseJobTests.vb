@@ -99,7 +99,7 @@ Public Class PurchaseJobTests
     End Sub
 
     Private Shared Sub Click(ByVal Button As Button)
-        Button.PerformClick()
+        Button.Press()
         Application.DoEvents()
     End Sub
 
@@ -122,6 +122,7 @@ Public Class PurchaseJobTests
 
     ''' <summary>Presses a key in a box, as the keyboard does (the box's KeyDown handlers run).</summary>
     Private Shared Sub Press(ByVal Box As Control, ByVal Key As Keys)
+        Shows(Box, Box.Name)
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Box, {New KeyEventArgs(Key)})
         Application.DoEvents()
     End Sub
@@ -245,7 +246,7 @@ Public Class PurchaseJobTests
             Assert.Contains("13", Column(list.GridEX1, "RowCode"))
 
             SelectRow(list.GridEX1, "RowCode", "13")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal({"11"}, Column(list.GridEX1, "RowCode").Where(Function(c) c.Length = 2).ToArray())
@@ -269,7 +270,7 @@ Public Class PurchaseJobTests
     ''' <summary>Types a name into the entry screen that the list's toolbar button shows and saves it.</summary>
     Private Shared Sub TypeName(ByVal List As Form, ByVal Button As Func(Of MelriRia.ucGridToolBar, DevComponents.DotNetBar.ButtonItem), ByVal Name As String)
         Dim before = Application.OpenForms.Cast(Of Form)().ToList()
-        Button(Find(Of MelriRia.ucGridToolBar)(List, "UcGridToolBar1")).RaiseClick()
+        Button(Find(Of MelriRia.ucGridToolBar)(List, "UcGridToolBar1")).Press()
         Application.DoEvents()
         Dim frm = Assert.Single(Application.OpenForms.Cast(Of Form)().Except(before))
         Find(Of TextBox)(frm, "txtRowName").Text = Name
@@ -308,7 +309,7 @@ Public Class PurchaseJobTests
             dlg.Shown.Clear()
 
             SelectRow(grid, "RowName", "Customs " & Code)
-            Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnDelete.RaiseClick()
+            Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM " & Table & " WHERE RowName = N'Customs " & Code & "'")))
@@ -325,7 +326,7 @@ Public Class PurchaseJobTests
     Private Function TypeWithAccounts(ByVal Dlg As Dialogs, ByVal Code As Long, ByVal Table As String, ByVal Name As String, ByVal Accounts As Dictionary(Of Long, String)) As Long
         Dim list = Opened(Code)
         Dim before = Application.OpenForms.Cast(Of Form)().ToList()
-        Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnNew.RaiseClick()
+        Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnNew.Press()
         Application.DoEvents()
         Dim frm = Assert.Single(Application.OpenForms.Cast(Of Form)().Except(before))
         Find(Of TextBox)(frm, "txtRowName").Text = Name
@@ -417,10 +418,10 @@ Public Class PurchaseJobTests
             Click(accept.ucWhere1.btnSearch)
             Assert.Equal(2, accept.GridEX1.RowCount)
             SelectRow(accept.GridEX1, "CM_Good_ID_N", "Pen")
-            accept.btnUpdate_QuantityAccepted_2.RaiseClick()
+            accept.btnUpdate_QuantityAccepted_2.Press()
             Application.DoEvents()
             SelectRow(accept.GridEX1, "CM_Good_ID_N", "Paper")
-            accept.btnUpdate_NotAccepted.RaiseClick()
+            accept.btnUpdate_NotAccepted.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(10D, CDec(F.Scalar("SELECT QuantityAccepted FROM PR_RequestForPurchaseD WHERE CM_Good_ID = " & Db.Pen & " AND PR_RequestForPurchaseH_ID = " & CLng(header(0)))))
@@ -434,12 +435,12 @@ Public Class PurchaseJobTests
             Assert.Equal(2, dlg.Shown.Where(Function(m) m = "توجه: تعداد 1 رکورد بروزرسانی گردید ").Count())
             dlg.Shown.Clear()
             SelectRow(list.GridEX1, "RowID", CLng(header(0)))
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.StartsWith("خطا: برخی از اقلام این درخواست توسط واحد تدارکات بررسی شده", Assert.Single(dlg.Shown))
             dlg.Shown.Clear()
             SelectRow(list.GridEX1, "RowID", fresh)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_RequestForPurchaseH WHERE RowID = " & fresh)))
@@ -682,7 +683,7 @@ Public Class PurchaseJobTests
             Dim list = OpenMenu(Of PR_FrmSelectInvoiceH)(203101110)
             SelectRow(list.GridEX1, "RowID", inv)
             Assert.Equal(14750D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.True(0L = CLng(F.Scalar("SELECT COUNT(*) FROM PR_InvoiceH WHERE RowID = " & inv)), String.Join(vbLf, dlg.Shown))
@@ -851,7 +852,7 @@ Public Class PurchaseJobTests
             ' Edit: the entry screen shows the document; its header's note is changed and saved.
             SelectRow(grid, "RowID", doc)
             Dim before = Application.OpenForms.Cast(Of Form)().ToList()
-            Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnEdit.RaiseClick()
+            Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnEdit.Press()
             Application.DoEvents()
             Dim frm = Assert.Single(Application.OpenForms.Cast(Of Form)().Except(before))
             Assert.Equal("801", Find(Of TextBox)(frm, "txtDocNo").Text)
@@ -865,7 +866,7 @@ Public Class PurchaseJobTests
 
             Search(list, False, "801", "801")
             SelectRow(grid, "RowID", doc)
-            Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnDelete.RaiseClick()
+            Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM " & table & " WHERE RowID = " & doc)))

@@ -93,12 +93,12 @@ Public Class ReportJobTests
             Dim tabs As Dictionary(Of String, DataTable) = Nothing
             Dim shown As List(Of String) = Nothing
             OnDialog(Of GN_FrmFix_ReportDesiner)(
-                Sub() list.UcGridToolBar1.btnEdit.RaiseClick(),
+                Sub() list.UcGridToolBar1.btnEdit.Press(),
                 Sub(d)
                     DefinitionText(d.DesignerControl1).Text = "<Report Title=""Voucher"" />"
                     DefinitionText(d.DesignerControl1).Modified = True
-                    shown = Answer(d, Sub() d.btnSaveReport.PerformClick())
-                    tabs = Preview(Sub() d.btnPrintPreview.PerformClick())
+                    shown = Answer(d, Sub() d.btnSaveReport.Press())
+                    tabs = Preview(Sub() d.btnPrintPreview.Press())
                 End Sub)
             Assert.Equal({"توجه: اطلاعات با موفقیت ذخیره شد"}, shown)
             AssertNoErrors()
@@ -108,7 +108,7 @@ Public Class ReportJobTests
 
             ' opened again, the designer shows the saved definition
             OnDialog(Of GN_FrmFix_ReportDesiner)(
-                Sub() list.UcGridToolBar1.btnEdit.RaiseClick(),
+                Sub() list.UcGridToolBar1.btnEdit.Press(),
                 Sub(d) Assert.Equal("<Report Title=""Voucher"" />", DefinitionText(d.DesignerControl1).Text))
         Finally
             list.Close()
@@ -117,23 +117,23 @@ Public Class ReportJobTests
 
     <Fact>
     Public Sub PersonListPrintButton_AReportIsAddedDesignedSavedAndShownWithTheListsRows()
-        Main.mnuGN_FrmSelectPerson.RaiseClick()
+        Main.mnuGN_FrmSelectPerson.Press()
         Application.DoEvents()
         Dim list = Assert.Single(OpenForms(Of GN_FrmSelectPerson)())
         Try
             NewPerson(list, "8101", "Sara", "Karimi")
             NewPerson(list, "8102", "Reza", "Ahmadi")
-            list.UcGridToolBar1.btnFastReports.RaiseClick()
+            list.UcGridToolBar1.btnFastReports.Press()
             Application.DoEvents()
             Dim reports = Assert.Single(OpenForms(Of FrmTblFastReports)())
 
             Dim shown As List(Of String) = Nothing
             OnDialog(Of FrmTblFastReportsNewEdit)(
-                Sub() reports.tolNew.RaiseClick(),
+                Sub() reports.tolNew.Press(),
                 Sub(f)
                     f.txtRowName.Text = "People"
                     f.txtDes.Text = "All persons"
-                    shown = Answer(f, Sub() f.btnSaveAndClose.PerformClick())
+                    shown = Answer(f, Sub() f.btnSaveAndClose.Press())
                 End Sub)
             Assert.Equal({"توجه: اطلاعات با موفقیت ثبت شد"}, shown)
             Dim id = CLng(F.Scalar("SELECT RowID FROM _WelmeviaUcSelectOtherReports WHERE UniqName = N'GN_FrmSelectPerson' AND RowName = N'People'"))
@@ -141,17 +141,17 @@ Public Class ReportJobTests
 
             Dim definition As String = Nothing
             OnDialog(Of FrmFastReportDesiner)(
-                Sub() reports.tolDesignReport.RaiseClick(),
+                Sub() reports.tolDesignReport.Press(),
                 Sub(d)
                     definition = DefinitionText(d.DesignerControl1).Text
-                    shown = Answer(d, Sub() d.btnSaveReport.PerformClick())
+                    shown = Answer(d, Sub() d.btnSaveReport.Press())
                 End Sub)
             Assert.Equal({"توجه: اطلاعات با موفقیت ذخیره شد"}, shown)
             Assert.Contains("ReportData", definition)
             Dim saved = CType(F.Scalar("SELECT ReportFile FROM _WelmeviaUcSelectOtherReports WHERE RowID = " & id), Byte())
             Assert.Equal(definition, Text.Encoding.UTF8.GetString(saved))
 
-            Dim tabs = Preview(Sub() reports.tolViewReport.RaiseClick())
+            Dim tabs = Preview(Sub() reports.tolViewReport.Press())
             Dim names = tabs("ReportData").Rows.Cast(Of DataRow)().Select(Function(r) r("RowName")).ToList()
             Assert.Contains("Sara Karimi", names)
             Assert.Contains("Reza Ahmadi", names)
@@ -169,16 +169,16 @@ Public Class ReportJobTests
         Application.DoEvents()
         Dim list = Assert.Single(OpenForms(Of GN_FrmSelectFix_Report)())
         Try
-            list.UcGridToolBar1.btnFastReports.RaiseClick()
+            list.UcGridToolBar1.btnFastReports.Press()
             Application.DoEvents()
             Dim reports = Assert.Single(OpenForms(Of FrmTblFastReports)())
             Dim shown As New List(Of String)
             For Each name In {"", "Fixed list"}
                 OnDialog(Of FrmTblFastReportsNewEdit)(
-                    Sub() reports.tolNew.RaiseClick(),
+                    Sub() reports.tolNew.Press(),
                     Sub(f)
                         f.txtRowName.Text = name
-                        shown.AddRange(Answer(f, Sub() f.btnSaveAndClose.PerformClick()))
+                        shown.AddRange(Answer(f, Sub() f.btnSaveAndClose.Press()))
                     End Sub)
             Next
             Assert.Equal({"خطا: نام گزارش صحیح نیست", "توجه: اطلاعات با موفقیت ثبت شد"}, shown)
@@ -187,15 +187,15 @@ Public Class ReportJobTests
             Dim id = CLng(reports.GridEX_FastReports.CurrentRow.Cells("RowID").Value)
 
             OnDialog(Of FrmTblFastReportsNewEdit)(
-                Sub() reports.tolEdit.RaiseClick(),
+                Sub() reports.tolEdit.Press(),
                 Sub(f)
                     Assert.Equal("Fixed list", f.txtRowName.Text)
                     f.txtRowName.Text = "Fixed reports"
-                    Answer(f, Sub() f.btnSaveAndClose.PerformClick())
+                    Answer(f, Sub() f.btnSaveAndClose.Press())
                 End Sub)
             Assert.Equal("Fixed reports", F.Scalar("SELECT RowName FROM _WelmeviaUcSelectOtherReports WHERE RowID = " & id))
 
-            Assert.Single(Answer(reports, Sub() reports.tolDelete.RaiseClick()))
+            Assert.Single(Answer(reports, Sub() reports.tolDelete.Press()))
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM _WelmeviaUcSelectOtherReports WHERE RowID = " & id)))
             Assert.Equal(0, reports.GridEX_FastReports.RowCount)
             AssertNoErrors()

@@ -25,7 +25,7 @@ Public Class SaleJobTests
     End Sub
 
     Private Shared Sub Click(ByVal Button As Button)
-        Button.PerformClick()
+        Button.Press()
         Application.DoEvents()
     End Sub
 
@@ -87,7 +87,7 @@ Public Class SaleJobTests
     Private Shared Sub PickGood(ByVal Dlg As Dialogs, ByVal Good As Long)
         OnScreen(Of CM_FrmReturnGood)(Dlg, Sub(sel)
             SelectRow(sel.GridEX1, "RowID", Good)
-            sel.btnSelect.PerformClick()
+            sel.btnSelect.Press()
         End Sub)
     End Sub
 
@@ -129,7 +129,7 @@ Public Class SaleJobTests
         OnScreen(Of GN_FrmReturnPerson_PersonType)(Dlg, Sub(sel)
             sel.cboIsActive_GN_Person_GN_Fix_PersonType.SelectedIndex = 0
             SelectRow(sel.GridEX1, "RowID", ID)
-            sel.btnSelect.PerformClick()
+            sel.btnSelect.Press()
         End Sub)
     End Sub
 
@@ -138,7 +138,7 @@ Public Class SaleJobTests
         OnScreen(Of GN_FrmReturnPercentOrTot)(Dlg, Sub(p)
             p.optPercent.Checked = True
             p.txtPercent.Text = Percent
-            p.btnSaveAndClose.PerformClick()
+            p.btnSaveAndClose.Press()
         End Sub)
     End Sub
 
@@ -150,7 +150,7 @@ Public Class SaleJobTests
             OnScreen(Of AC_FrmReturnAccountLastLevel)(Dlg, Sub(sel)
                 sel.txtSearch.Text = Code
                 SelectRow(sel.GridEX1, "RowID", Account)
-                sel.btnSelect.PerformClick()
+                sel.btnSelect.Press()
             End Sub)
             ClickCell(grid, "btnAC_AccountTree_ID")
             Assert.Equal(Code, grid.GetRow(r).Cells("AC_AccountTree_ID_C").Value)
@@ -183,9 +183,9 @@ Public Class SaleJobTests
             OnScreen(Of GN_FrmNewPersonCategory)(dlg, Sub(frm)
                 frm.txtRowCode.Text = "1"
                 frm.txtRowName.Text = "West " & Code
-                frm.btnSaveAndClose.PerformClick()
+                frm.btnSaveAndClose.Press()
             End Sub)
-            categories.UcGridToolBar1.btnNew.RaiseClick()
+            categories.UcGridToolBar1.btnNew.Press()
             Application.DoEvents()
             categories.Close()
             types.Close()
@@ -199,7 +199,7 @@ Public Class SaleJobTests
                 SelectRow(frm.GridEX1, "RowID", typeID)
                 OnScreen(Of MelriRia.FrmForienKeySelector)(dlg, Sub(sel)
                     SelectRow(sel.GridEX1, "RowID", categoryID)
-                    sel.btnReturn.PerformClick()
+                    sel.btnReturn.Press()
                 End Sub)
                 ClickCell(frm.GridEX1, "GN_PersonCategory_ID_N")
                 Click(frm.btnSaveAndClose)
@@ -252,7 +252,7 @@ Public Class SaleJobTests
             Assert.Equal(1L, Count("SL_SaleCenter", "RowCode = '2' AND RowName = N'North east'"))
 
             SelectRow(list.GridEX1, "RowName", "North east")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(0L, Count("SL_SaleCenter", "RowCode = '2'"))
@@ -282,7 +282,7 @@ Public Class SaleJobTests
             Assert.Equal("behind the store", F.Scalar("SELECT RowDesc FROM SL_DeliveryPlace WHERE RowName = N'Dock B'"))
 
             SelectRow(list.GridEX1, "RowName", "Dock B")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal({"Dock A"}, ListValues(list.GridEX1, "RowName").Where(Function(n) n.StartsWith("Dock")).ToArray())
@@ -323,7 +323,7 @@ Public Class SaleJobTests
             edit.Close()
 
             SelectRow(grid, "RowID", id)
-            toolbar.btnDelete.RaiseClick()
+            toolbar.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(0L, Count(Table, "RowID = " & id))
@@ -358,12 +358,12 @@ Public Class SaleJobTests
     Private Shared Sub AddPriceLine(ByVal Dlg As Dialogs, ByVal Frm As SL_FrmNewPriceListH, ByVal Good As Long, ByVal QuantityFrom As String, ByVal QuantityTo As String, ByVal Price As Decimal)
         OnScreen(Of SL_FrmNewPriceListD)(Dlg, Sub(line)
             PickGood(Dlg, Good)
-            line.btnSelect_CM_Good.PerformClick()
+            line.btnSelect_CM_Good.Press()
             line.txtQuantityFrom.Text = QuantityFrom
             line.txtQuantityTo.Text = QuantityTo
             line.ucfCM_MeasureUnit.ID = Unit
             line.ucmUnitPrice.Value = Price
-            line.btnSaveAndClose.PerformClick()
+            line.btnSaveAndClose.Press()
         End Sub)
         Click(Frm.btnAdd)
         Assert.Empty(Dlg.Screens)
@@ -407,7 +407,7 @@ Public Class SaleJobTests
             Assert.Equal("Summer prices", F.Scalar("SELECT RowDesc FROM SL_PriceListH WHERE RowID = " & header))
 
             SelectRow(list.GridEX1, "RowID", header)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(0L, Count("SL_PriceListH", "RowID = " & header))
@@ -420,14 +420,14 @@ Public Class SaleJobTests
     Private Shared Sub AddPreInvoiceLine(ByVal Dlg As Dialogs, ByVal Frm As SL_FrmNewBeforeInvoiceH, ByVal Good As Long, ByVal Quantity As String, ByVal Price As Decimal, ByVal Discount As String)
         OnScreen(Of SL_FrmNewBeforeInvoiceD)(Dlg, Sub(line)
             PickGood(Dlg, Good)
-            line.btnSelect_CM_Good.PerformClick()
+            line.btnSelect_CM_Good.Press()
             line.txtQuantity.Text = Quantity
             line.ucmUnitPrice.Value = Price
             If Discount <> "" Then
                 TypePercent(Dlg, Discount)
-                line.btnDiscount.PerformClick()
+                line.btnDiscount.Press()
             End If
-            line.btnSaveAndClose.PerformClick()
+            line.btnSaveAndClose.Press()
         End Sub)
         Click(Frm.btnAdd)
         Assert.Empty(Dlg.Screens)
@@ -470,7 +470,7 @@ Public Class SaleJobTests
                 inc.ucfSL_InvoiceIncreaseType.ID = freight
                 inc.optTot.Checked = True
                 inc.ucmIncreaseTot.Value = 1000D
-                inc.btnSaveHeader.PerformClick()
+                inc.btnSaveHeader.Press()
             End Sub)
             Click(frm.btnSumInvoiceIncrease)
             Assert.Single(dlg.Shown)
@@ -490,7 +490,7 @@ Public Class SaleJobTests
             Assert.Equal("42,600", edit.txtPayableTot.Text)
             edit.Close()
             SelectRow(list.GridEX1, "RowID", header)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(0L, Count("SL_BeforeInvoiceH", "RowID = " & header))
@@ -504,10 +504,10 @@ Public Class SaleJobTests
         Dim price As Decimal = -1
         OnScreen(Of SL_FrmNewInvoiceD)(Dlg, Sub(line)
             PickGood(Dlg, Good)
-            line.btnSelect_CM_Good.PerformClick()
+            line.btnSelect_CM_Good.Press()
             line.txtQuantity.Text = Quantity
             price = line.ucmUnitPrice.Value
-            line.btnSaveAndClose.PerformClick()
+            line.btnSaveAndClose.Press()
         End Sub)
         Click(Frm.btnAdd)
         Assert.Empty(Dlg.Screens)
@@ -639,7 +639,7 @@ Public Class SaleJobTests
                 d.ucfSL_InvoiceDecreaseType.ID = p.Damage
                 d.optTot.Checked = True
                 d.ucmDecreaseTot.Value = 800D
-                d.btnSaveHeader.PerformClick()
+                d.btnSaveHeader.Press()
             End Sub)
             Click(frm.btnSumInvoiceDecrease)
             Assert.Single(dlg.Shown)
@@ -665,7 +665,7 @@ Public Class SaleJobTests
             Assert.Equal("34,180", edit.txtPayableTot.Text)
             edit.Close()
             SelectRow(list.GridEX1, "RowID", header)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(0L, Count("SL_InvoiceH", "RowID = " & header))
@@ -693,10 +693,10 @@ Public Class SaleJobTests
                 sel.optFDate.Checked = True
                 sel.UcFarsiDate1.Value = "1404/02/01"
                 sel.UcFarsiDate2.Value = "1404/03/31"
-                sel.ucWhere1.btnSearch.PerformClick()
+                sel.ucWhere1.btnSearch.Press()
                 offered = sel.GridEX1.RowCount
                 SelectRow(sel.GridEX1, "RowID", pre)
-                sel.btnSelect.PerformClick()
+                sel.btnSelect.Press()
             End Sub)
             Click(frm.btnSelectSL_BeforeInvoiceH)
             Assert.Empty(dlg.Shown)
@@ -751,7 +751,7 @@ Public Class SaleJobTests
             ' The invoice's lines come over; 2 of the 5 are returned, less a damage of 300.
             OnScreen(Of SL_FrmReturnInvoiceH_ForInvoiceReturnH)(dlg, Sub(sel)
                 SelectRow(sel.GridEX1, "RowID", invoice)
-                sel.btnSelect.PerformClick()
+                sel.btnSelect.Press()
             End Sub)
             Click(frm.btnSelectSL_InvoiceH)
             Assert.Equal(invoice, CLng(F.Scalar("SELECT SL_InvoiceH_ID FROM SL_InvoiceReturnH WHERE RowID = " & header)))
@@ -760,14 +760,14 @@ Public Class SaleJobTests
             frm.GridEX1.MoveFirst()
             OnScreen(Of SL_FrmNewInvoiceReturnD)(dlg, Sub(line)
                 line.txtQuantity.Text = "2"
-                line.btnSaveAndClose.PerformClick()
+                line.btnSaveAndClose.Press()
             End Sub)
             Click(frm.btnEdit)
             OnScreen(Of SL_FrmNewInvoiceReturnDecrease)(dlg, Sub(d)
                 d.ucfSL_InvoiceDecreaseType.ID = p.Damage
                 d.optTot.Checked = True
                 d.ucmDecreaseTot.Value = 300D
-                d.btnSaveHeader.PerformClick()
+                d.btnSaveHeader.Press()
             End Sub)
             Click(frm.btnSumInvoiceDecrease)
             Assert.Single(dlg.Shown)
@@ -789,7 +789,7 @@ Public Class SaleJobTests
             Assert.Equal("3,700", edit.txtPayableTot.Text)
             edit.Close()
             SelectRow(list.GridEX1, "RowID", header)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(0L, Count("SL_InvoiceReturnH", "RowID = " & header))
@@ -818,7 +818,7 @@ Public Class SaleJobTests
         Part(Of DevComponents.DotNetBar.Controls.CheckBoxX)(frm, "optFDate").Checked = True
         Part(Of MelriRia.ucFarsiDate)(frm, "UcFarsiDate1").Value = FDate1
         Part(Of MelriRia.ucFarsiDate)(frm, "UcFarsiDate2").Value = FDate2
-        Part(Of MelriRia.ucWhereBuilder)(frm, "ucWhere1").btnSearch.PerformClick()
+        Part(Of MelriRia.ucWhereBuilder)(frm, "ucWhere1").btnSearch.Press()
         Application.DoEvents()
         Dim grid = Part(Of GridEX)(frm, "GridEX1")
         Dim rows = Enumerable.Range(0, grid.RowCount).Select(Function(i) String.Join(":", Columns.Select(Function(c) Shown(grid.GetRow(i).Cells(c).Value)))).ToArray()
@@ -826,7 +826,7 @@ Public Class SaleJobTests
             ' The toolbar's print button previews the listed grid.
             Dim printed As GridEX = Nothing
             OnScreen(Of PrintPreviewDialog)(Dlg, Sub(pv) printed = CType(pv.Document, GridEXPrintDocument).GridEX)
-            Part(Of MelriRia.ucGridToolBar)(frm, "UcGridToolBar1").btnPrintGrid.RaiseClick()
+            Part(Of MelriRia.ucGridToolBar)(frm, "UcGridToolBar1").btnPrintGrid.Press()
             Application.DoEvents()
             Assert.Same(grid, printed)
         End If
@@ -905,7 +905,7 @@ Public Class SaleJobTests
             Dim frm = NewReturn(dlg, p, center, "1404/10/15")
             OnScreen(Of SL_FrmReturnInvoiceH_ForInvoiceReturnH)(dlg, Sub(sel)
                 SelectRow(sel.GridEX1, "RowID", invoice)
-                sel.btnSelect.PerformClick()
+                sel.btnSelect.Press()
             End Sub)
             Click(frm.btnSelectSL_InvoiceH)
             frm.Close()
@@ -1090,7 +1090,7 @@ Public Class SaleJobTests
         Part(Of DevComponents.DotNetBar.Controls.CheckBoxX)(list, "optDocNo").Checked = True
         Part(Of TextBox)(list, "txtDocNo1").Text = From
         Part(Of TextBox)(list, "txtDocNo2").Text = [To]
-        Part(Of MelriRia.ucWhereBuilder)(list, "ucWhere1").btnSearch.PerformClick()
+        Part(Of MelriRia.ucWhereBuilder)(list, "ucWhere1").btnSearch.Press()
         Application.DoEvents()
         Dim numbers = ListValues(Part(Of GridEX)(list, "GridEX1"), "DocNo").ToArray()
         list.Close()
@@ -1135,7 +1135,7 @@ Public Class SaleJobTests
                 d.ucfSL_InvoiceDecreaseType.ID = p.Damage
                 d.optTot.Checked = True
                 d.ucmDecreaseTot.Value = 500D
-                d.btnSaveHeader.PerformClick()
+                d.btnSaveHeader.Press()
             End Sub)
             Click(preFrm.btnSumInvoiceDecrease)
             Assert.Equal({"500", "9,500"}, {preFrm.txtSumInvoiceDecreaseTot.Text, preFrm.txtPayableTot.Text})
@@ -1149,7 +1149,7 @@ Public Class SaleJobTests
                 d.ucfSL_InvoiceIncreaseType.ID = p.Freight
                 d.optTot.Checked = True
                 d.ucmIncreaseTot.Value = 700D
-                d.btnSaveHeader.PerformClick()
+                d.btnSaveHeader.Press()
             End Sub)
             Click(inv.btnSumInvoiceIncrease)
             Assert.Equal({"700", "10,700"}, {inv.txtSumInvoiceIncreaseTot.Text, inv.txtPayableTot.Text})
@@ -1161,17 +1161,17 @@ Public Class SaleJobTests
             Dim ret = NewReturn(dlg, p, center, "1404/06/07")
             OnScreen(Of SL_FrmNewInvoiceReturnD)(dlg, Sub(line)
                 PickGood(dlg, lamp)
-                line.btnSelect_CM_Good.PerformClick()
+                line.btnSelect_CM_Good.Press()
                 line.txtQuantity.Text = "1"
                 line.ucmUnitPrice.Value = 5000D
-                line.btnSaveAndClose.PerformClick()
+                line.btnSaveAndClose.Press()
             End Sub)
             Click(ret.btnAdd)
             OnScreen(Of SL_FrmNewInvoiceReturnIncrease)(dlg, Sub(d)
                 d.ucfSL_InvoiceIncreaseType.ID = p.Freight
                 d.optTot.Checked = True
                 d.ucmIncreaseTot.Value = 200D
-                d.btnSaveHeader.PerformClick()
+                d.btnSaveHeader.Press()
             End Sub)
             Click(ret.btnSumInvoiceIncrease)
             Assert.Equal({"200", "5,200"}, {ret.txtSumInvoiceIncreaseTot.Text, ret.txtPayableTot.Text})

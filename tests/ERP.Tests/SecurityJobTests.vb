@@ -30,7 +30,7 @@ Public Class SecurityJobTests
     End Sub
 
     Private Shared Sub Click(ByVal Item As DevComponents.DotNetBar.BaseItem)
-        Item.RaiseClick()
+        Item.Press()
         Application.DoEvents()
     End Sub
 
@@ -44,7 +44,7 @@ Public Class SecurityJobTests
             frm.txtUserLoginName.Text = Login
             frm.txtUserLoginPassword.Text = Password
             frm.txtUserLoginPasswordRepeat.Text = Repeat
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             If Not frm.IsDisposed Then frm.Dispose()
             Return dlg.Shown
@@ -57,7 +57,7 @@ Public Class SecurityJobTests
             Click(List.UcGridToolBar1.btnNew)
             Dim frm = Assert.Single(OpenForms(Of SC_FrmNewRoles)())
             frm.txtRowName.Text = Name
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Assert.True(frm.IsDisposed, "the role screen stays open after save")
@@ -74,7 +74,7 @@ Public Class SecurityJobTests
             For Each n In AllNodes(frm.TreeView1.Nodes)
                 If n.Name <> "RootNode" AndAlso Codes.Contains(CLng(n.Name)) Then n.Checked = True
             Next
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             frm.Close()
             frm.Dispose()
@@ -96,7 +96,7 @@ Public Class SecurityJobTests
             Application.DoEvents()
             Assert.Equal(CInt(F.Scalar("SELECT COUNT(*) FROM SC_Fix_AppObject WHERE SC_Fix_AppObjectType_ID = " & AppObject \ 1000)), frm.GridEX1.RowCount)
             SelectRow(frm.GridEX1, "RowID", AppObject)
-            frm.btnAdd.PerformClick()
+            frm.btnAdd.Press()
             Application.DoEvents()
             Assert.Equal(1, frm.GridEX2.RowCount)
             Assert.Empty(dlg.Shown)
@@ -112,7 +112,7 @@ Public Class SecurityJobTests
             Dim sel = Forms.GN_FrmCompanySelect
             Assert.True(sel.GridEX1.Find(sel.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, 1L, -1, 1))
             Assert.True(sel.GridEX2.Find(sel.GridEX2.CurrentTable.Columns("RowID"), ConditionOperator.Equal, Year, -1, 1))
-            sel.btnLogin.PerformClick()
+            sel.btnLogin.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
         End Using
@@ -136,7 +136,7 @@ Public Class SecurityJobTests
             Dim frm = Assert.Single(OpenForms(Of SC_FrmNewUserInfo)())
             Assert.Equal("sara", frm.txtUserLoginName.Text)
             frm.txtRowName.Text = "Sara Karimi"
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Assert.Equal("Sara Karimi", F.Scalar("SELECT RowName FROM SC_UserInfo WHERE RowID = " & id))
@@ -175,7 +175,7 @@ Public Class SecurityJobTests
             Dim frm = Assert.Single(OpenForms(Of SC_FrmNewRoles)())
             Assert.Equal("Storekeepers", frm.txtRowName.Text)
             frm.txtRowDesc.Text = "keeps the stores"
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
         End Using
@@ -205,7 +205,7 @@ Public Class SecurityJobTests
                 Click(list.UcGridToolBar1.btnNew)
                 Dim frm = Assert.Single(OpenForms(Of SC_FrmNewRoles)())
                 frm.txtRowName.Text = name
-                frm.btnSaveAndClose.PerformClick()
+                frm.btnSaveAndClose.Press()
                 Application.DoEvents()
                 Assert.Equal({If(name = "", "خطا: نام نقش را وارد کنید", "خطا: نام نقش تکراری می باشد")}, dlg.Shown)
                 frm.Dispose()
@@ -229,7 +229,7 @@ Public Class SecurityJobTests
         Dim frm = Assert.Single(OpenForms(Of SC_FrmSelectUserInfoRoles)())
         Assert.Equal("nima", frm.txtUserLoginName.Text)
         SelectRow(frm.GridEX1, "RowID", role)
-        frm.btnAdd.PerformClick()
+        frm.btnAdd.Press()
         Application.DoEvents()
         Assert.Equal(role, CLng(F.Scalar("SELECT SC_Roles_ID FROM SC_UserInfoRoles WHERE SC_UserInfo_ID = " & user)))
         Assert.False(frm.GridEX1.Find(frm.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, role, -1, 1), "a given role stays in the list of roles to give")
@@ -237,7 +237,7 @@ Public Class SecurityJobTests
 
         frm.GridEX2.SelectedItems.Clear()
         frm.GridEX2.SelectedItems.Add(0)
-        frm.btnDelete.PerformClick()
+        frm.btnDelete.Press()
         Application.DoEvents()
         Assert.Equal(0, CInt(F.Scalar("SELECT COUNT(*) FROM SC_UserInfoRoles WHERE SC_UserInfo_ID = " & user)))
         AssertNoErrors()
@@ -255,7 +255,7 @@ Public Class SecurityJobTests
                     Assert.Equal("admin", frm.txtUserLoginName.Text)
                     frm.txtUserLoginPassword.Text = "s3cret"
                     frm.txtUserLoginPasswordRepeat.Text = "s3cret"
-                    frm.btnSaveAndClose.PerformClick()
+                    frm.btnSaveAndClose.Press()
                 End Sub)
             Assert.Empty(shown)
             Assert.Equal("s3cret", F.Scalar("SELECT UserLoginPassword FROM SC_UserInfo WHERE RowID = " & admin))
@@ -267,7 +267,7 @@ Public Class SecurityJobTests
                 Sub(frm)
                     frm.txtUserLoginPassword.Text = "other"
                     frm.txtUserLoginPasswordRepeat.Text = "othr"
-                    frm.btnSaveAndClose.PerformClick()
+                    frm.btnSaveAndClose.Press()
                 End Sub)
             Assert.Single(shown, Function(s) s.StartsWith("خطا: تکرار کلمه عبور صحیح نمی باشد"))
             Assert.Equal("s3cret", F.Scalar("SELECT UserLoginPassword FROM SC_UserInfo WHERE RowID = " & admin))
@@ -313,7 +313,7 @@ Public Class SecurityJobTests
         Click(list.btnUserInfoRoles)
         Dim userRoles = Assert.Single(OpenForms(Of SC_FrmSelectUserInfoRoles)())
         SelectRow(userRoles.GridEX1, "RowID", role)
-        userRoles.btnAdd.PerformClick()
+        userRoles.btnAdd.Press()
         Application.DoEvents()
         Dim year = PublicVariables.CurrentFinancialYearInfo_.RowID
 

@@ -27,7 +27,7 @@ Friend Module StartChain
         Application.DoEvents()
         frm.txtUserLoginName.Text = User
         frm.txtUserLoginPassword.Text = Password
-        frm.btnLogin.PerformClick()
+        frm.btnLogin.Press()
         Application.DoEvents()
         Return frm
     End Function
@@ -39,18 +39,18 @@ Friend Module StartChain
     Public Function ChooseCompanyAndNewYear(ByVal Company As Long, ByVal YearName As String) As Long
         Dim sel = Forms.GN_FrmCompanySelect
         Assert.True(sel.GridEX1.Find(sel.GridEX1.CurrentTable.Columns("RowID"), Janus.Windows.GridEX.ConditionOperator.Equal, Company, -1, 1))
-        sel.btnNew2.PerformClick()
+        sel.btnNew2.Press()
         Application.DoEvents()
         Dim yearForm = Assert.Single(OpenForms(Of AC_FrmNewFinancialYear)())
         yearForm.txtRowName.Text = YearName
         yearForm.UcFarsiDate1.Value = "1404/01/01"
         yearForm.UcFarsiDate2.Value = "1404/12/29"
-        yearForm.btnSaveAndClose.PerformClick()
+        yearForm.btnSaveAndClose.Press()
         Application.DoEvents()
         Assert.True(yearForm.IsDisposed, "the year screen stays open after save")
         Dim yearID = CLng(F.Scalar("SELECT RowID FROM AC_FinancialYear WHERE RowName = N'" & YearName & "' AND GN_Company_ID = " & Company))
         Assert.True(sel.GridEX2.Find(sel.GridEX2.CurrentTable.Columns("RowID"), Janus.Windows.GridEX.ConditionOperator.Equal, yearID, -1, 1), "the new year is not in the company form's year grid")
-        sel.btnLogin.PerformClick()
+        sel.btnLogin.Press()
         Application.DoEvents()
         Return yearID
     End Function
@@ -122,6 +122,7 @@ Public Class StartChainTests
 
             ' A double click on a leaf of the tree opens its screen.
             Dim users = AllNodes(main.TreeView1.Nodes).Single(Function(n) n.Name = "600100")
+            Shows(main.TreeView1, "the menu tree")
             Dim raise = GetType(TreeView).GetMethod("OnNodeMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             raise.Invoke(main.TreeView1, {New TreeNodeMouseClickEventArgs(users, MouseButtons.Left, 2, 0, 0)})
             Application.DoEvents()

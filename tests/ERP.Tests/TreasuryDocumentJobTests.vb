@@ -63,7 +63,7 @@ Public Class TreasuryDocumentJobTests
     Private Shared Sub ListTheYear(ByVal List As Form)
         CType(List.Controls.Find("UcFarsiDate1", True).Single(), MelriRia.ucFarsiDate).Value = "1404/01/01"
         CType(List.Controls.Find("UcFarsiDate2", True).Single(), MelriRia.ucFarsiDate).Value = "1404/12/29"
-        CType(List.Controls.Find("ucWhere1", True).Single(), MelriRia.ucWhereBuilder).btnSearch.PerformClick()
+        CType(List.Controls.Find("ucWhere1", True).Single(), MelriRia.ucWhereBuilder).btnSearch.Press()
         Application.DoEvents()
     End Sub
 
@@ -100,7 +100,7 @@ Public Class TreasuryDocumentJobTests
         Frm.ucFDate.Value = Day
         Frm.ucTot.Value = Tot
         Frm.txtBabat.Text = "Rent"
-        Frm.btnSaveAndNew.PerformClick()
+        Frm.btnSaveAndNew.Press()
         Application.DoEvents()
     End Sub
 
@@ -134,13 +134,13 @@ Public Class TreasuryDocumentJobTests
             SelectRow(list.GridEX1, "RowID", first)
             Dim edit = OpenedBy(Of TR_FrmNewCash)(list.UcGridToolBar1.btnEdit)
             edit.ucTot.Value = 600000
-            edit.btnSaveAndClose.PerformClick()
+            edit.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Equal({payable & ":600000/0", cash & ":0/600000"}, Posted(Enums.AC_Fix_AutoDoc.TR_Cash_2, first))
             Assert.Equal(850000D, CDec(list.GridEX1.GetTotalRow().Cells("Tot").Value))
 
             SelectRow(list.GridEX1, "RowID", first)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({firstNo + 1}, Column(list.GridEX1, "DocNo").Select(Function(v) CLng(v)))
             Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_Cash_2, first))
@@ -196,7 +196,7 @@ Public Class TreasuryDocumentJobTests
         Frm.ucFDate2.Value = "1404/11/30"
         Frm.ucPrice.Value = Price
         Frm.ucTot.Value = Tot
-        Frm.btnSaveAndNew.PerformClick()
+        Frm.btnSaveAndNew.Press()
         Application.DoEvents()
     End Sub
 
@@ -206,7 +206,7 @@ Public Class TreasuryDocumentJobTests
         SelectRow(grid, "RowID", Surety)
         grid.CurrentRow.Cells("RowDesc_D").Value = "Settled"
         CType(Frm.Controls.Find("ucFDate", True).Single(), MelriRia.ucFarsiDate).Value = "1404/06/01"
-        CType(Frm.Controls.Find("btnSaveAndNew", True).Single(), DevComponents.DotNetBar.ButtonX).PerformClick()
+        CType(Frm.Controls.Find("btnSaveAndNew", True).Single(), DevComponents.DotNetBar.ButtonX).Press()
         Application.DoEvents()
     End Sub
 
@@ -249,22 +249,22 @@ Public Class TreasuryDocumentJobTests
 
             ' A surety with an operation on it is not deleted; cancelling the operation undoes the return and its document.
             list.cboFilterTR_Fix_SafteAction_ID.SelectedIndex = 1
-            list.ucWhere1.btnSearch.PerformClick()
+            list.ucWhere1.btnSearch.Press()
             SelectRow(list.GridEX1, "RowID", first)
             list.Fill_Grid_2()
             Assert.Equal(2, list.GridEX2.RowCount)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal("خطا: بر روی سفته انتخاب شده عملیات صورت پذیرفته است، امکان حذف وجود ندارد", dlg.Shown.Last())
-            list.btnCancelLastOperation.PerformClick()
+            list.btnCancelLastOperation.Press()
             Application.DoEvents()
             Assert.Equal(1L, CLng(F.Scalar("SELECT TR_Fix_SafteAction_ID FROM TR_SafteH WHERE RowID = " & first)))
             Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_SafteD_1, returned))
 
             list.cboFilterTR_Fix_SafteAction_ID.SelectedIndex = 0
-            list.ucWhere1.btnSearch.PerformClick()
+            list.ucWhere1.btnSearch.Press()
             SelectRow(list.GridEX1, "RowID", first)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"1002"}, Column(list.GridEX1, "Serial").Select(Function(v) CStr(v)))
             Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_SafteH_1, first))
@@ -299,7 +299,7 @@ Public Class TreasuryDocumentJobTests
             Dim edit = OpenedBy(Of TR_FrmNewSafteH)(list.UcGridToolBar1.btnEdit)
             Assert.Equal("2001", edit.txtSerial.Text)
             edit.ucTot.Value = 800000
-            edit.btnSaveAndClose.PerformClick()
+            edit.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Equal({party & ":800000/0", given & ":0/800000"}, Posted(Enums.AC_Fix_AutoDoc.TR_SafteH_2, paid))
 
@@ -324,7 +324,7 @@ Public Class TreasuryDocumentJobTests
         Frm.ucFDate2.Value = Day
         Frm.txtFishNo.Text = "5501"
         Frm.ucTot.Value = Tot
-        Frm.btnSaveAndNew.PerformClick()
+        Frm.btnSaveAndNew.Press()
         Application.DoEvents()
     End Sub
 
@@ -354,7 +354,7 @@ Public Class TreasuryDocumentJobTests
             Dim list = OpenMenu(Of TR_FrmSelectBankTransaction)(102101106103)
             ListTheYear(list)
             SelectRow(list.GridEX1, "RowID", withdrawal)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_BankTransaction_2, withdrawal))
             Assert.Equal(400000D, BankBalance(acct))
@@ -381,7 +381,7 @@ Public Class TreasuryDocumentJobTests
         Frm.ucFDate2.Value = Day
         Frm.txtFishNo.Text = "7701"
         Frm.ucTot.Value = Tot
-        Frm.btnSaveAndNew.PerformClick()
+        Frm.btnSaveAndNew.Press()
         Application.DoEvents()
     End Sub
 
@@ -415,7 +415,7 @@ Public Class TreasuryDocumentJobTests
             Assert.Equal("Interest", list.GridEX1.CurrentRow.Cells("TR_BankTransactionType_ID_N").Value)
             Dim edit = OpenedBy(Of TR_FrmNewBankTransaction_2)(list.UcGridToolBar1.btnEdit)
             edit.ucTot.Value = 95000
-            edit.btnSaveAndClose.PerformClick()
+            edit.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Equal({atBank & ":95000/0", interestAccount & ":0/95000"}, Posted(Enums.AC_Fix_AutoDoc.TR_BankTransaction_2_1, income))
             list.Close()
@@ -423,7 +423,7 @@ Public Class TreasuryDocumentJobTests
             list = OpenMenu(Of TR_FrmSelectBankTransaction_2)(102101110103)
             ListTheYear(list)
             SelectRow(list.GridEX1, "RowID", cost)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_BankTransaction_2_2, cost))
             Assert.Equal(95000D, BankBalance(acct))
@@ -436,7 +436,7 @@ Public Class TreasuryDocumentJobTests
 #Region "Transfers and drafts"
     ''' <summary>Clicks Save and close on an entry screen and lets it close.</summary>
     Private Shared Sub SaveAndClose(ByVal Frm As Form)
-        CType(Frm.Controls.Find("btnSaveAndClose", True).Single(), DevComponents.DotNetBar.ButtonX).PerformClick()
+        CType(Frm.Controls.Find("btnSaveAndClose", True).Single(), DevComponents.DotNetBar.ButtonX).Press()
         Application.DoEvents()
     End Sub
 
@@ -465,7 +465,7 @@ Public Class TreasuryDocumentJobTests
             Dim list = OpenMenu(Of TR_FrmSelectCofferToCoffer)(102101106105)
             ListTheYear(list)
             SelectRow(list.GridEX1, "RowID", move)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_CofferToCoffer_1, move))
             Assert.Equal(0D, Balance(target))
@@ -500,7 +500,7 @@ Public Class TreasuryDocumentJobTests
             Assert.Equal(-320000D, BankBalance(source))
             Assert.Equal(320000D, BankBalance(target))
             SelectRow(list.GridEX1, "RowID", move)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_BankToBank_1, move))
             list.Close()
@@ -533,7 +533,7 @@ Public Class TreasuryDocumentJobTests
             Dim list = OpenMenu(Of TR_FrmSelectDraft)(102101107101)
             ListTheYear(list)
             SelectRow(list.GridEX1, "RowID", draft)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Empty(Posted(Enums.AC_Fix_AutoDoc.TR_Draft_1, draft))
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_Draft WHERE GN_Person_ID = " & payer)))
@@ -546,20 +546,20 @@ Public Class TreasuryDocumentJobTests
 #Region "Receipts and payments"
     ''' <summary>On the receipt or payment screen: New, the header's kind, coffer, person and date typed, Save.</summary>
     Private Shared Sub NewHeader(ByVal Frm As TR_FrmNewRecPayH, ByVal Kind As Enums.TR_Fix_RecPayHType, ByVal Box As Long, ByVal Who As Long)
-        Frm.btnNewHeader.PerformClick()
+        Frm.btnNewHeader.Press()
         Frm.cboTR_Fix_RecPayHType.SelectedValue = CLng(Kind)
         Frm.ucfTR_Coffer_ID_From.ID = Box
         Frm.ucfGN_Person_ID_To.ID = Who
         Frm.ucFDate.Value = Day
         Frm.txtBabat.Text = "Settlement"
-        Frm.btnSaveHeader.PerformClick()
+        Frm.btnSaveHeader.Press()
         Application.DoEvents()
     End Sub
 
     ''' <summary>Clicks a button of a screen and returns the screen of type T that it opened.</summary>
     Private Shared Function Opened(Of T As Form)(ByVal Button As DevComponents.DotNetBar.ButtonX) As T
         Dim before = OpenForms(Of T)()
-        Button.PerformClick()
+        Button.Press()
         Application.DoEvents()
         Return Assert.Single(OpenForms(Of T)().Except(before))
     End Function
@@ -653,7 +653,7 @@ Public Class TreasuryDocumentJobTests
 
             ' Deleting a line takes its record away and posts the payment again without it.
             SelectRow(frm.GridEX1, "TR_Fix_RecPayDType_ID_N", "انتقال وجه بین صندوقها")
-            frm.btnDelete.PerformClick()
+            frm.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal(940000D, CDec(frm.GridEX1.GetTotalRow().Cells("ItemTot").Value))
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_CofferToCoffer WHERE TR_Coffer_ID_To = " & other)))
@@ -665,7 +665,7 @@ Public Class TreasuryDocumentJobTests
             Dim cashList = OpenMenu(Of TR_FrmSelectCash)(102101104101)
             ListTheYear(cashList)
             SelectRow(cashList.GridEX1, "GN_Person_ID_N", "Payment payee")
-            cashList.UcGridToolBar1.btnDelete.RaiseClick()
+            cashList.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal("خطا: این برگه از طریق اعلامیه های پرداخت یا رسیدهای دریافت ثبت شده است" & vbNewLine & "امکان حذف از این قسمت وجود ندارد", dlg.Shown.Last())
             cashList.Close()
@@ -709,7 +709,7 @@ Public Class TreasuryDocumentJobTests
             Assert.Equal({"خطا: پرداخت کننده را انتخاب کنید"}, dlg.Shown)
             Assert.False(frm.PanelDetail.Enabled)
             frm.ucfGN_Person_ID_To.ID = payer
-            frm.btnSaveHeader.PerformClick()
+            frm.btnSaveHeader.Press()
             Application.DoEvents()
             Dim head = CLng(F.Scalar("SELECT RowID FROM TR_RecPayH WHERE GN_Person_ID_To = " & payer))
 
@@ -762,9 +762,9 @@ Public Class TreasuryDocumentJobTests
             Assert.Equal(4L, CLng(list.GridEX1.CurrentRow.Cells("CountDetail").Value))
             Dim again = OpenedBy(Of TR_FrmNewRecPayH)(list.UcGridToolBar1.btnEdit)
             Assert.Equal(4, again.GridEX1.RowCount)
-            again.btnEditHeader.PerformClick()
+            again.btnEditHeader.Press()
             again.txtBabat.Text = "Settled in full"
-            again.btnSaveHeader.PerformClick()
+            again.btnSaveHeader.Press()
             Application.DoEvents()
             Assert.Equal("Settled in full", F.Scalar("SELECT Babat FROM TR_RecPayH WHERE RowID = " & head))
             again.Close()
@@ -784,7 +784,7 @@ Public Class TreasuryDocumentJobTests
         Frm.ucFDate.Value = "1404/05/11"
         Frm.ucBedTot.Value = Debit
         Frm.ucBesTot.Value = Credit
-        Frm.btnSaveAndNew.PerformClick()
+        Frm.btnSaveAndNew.Press()
         Application.DoEvents()
     End Sub
 
@@ -812,7 +812,7 @@ Public Class TreasuryDocumentJobTests
             TypeBill(frm, acct, "902", 0, 12000)
             frm.Close()
             list.ucfTR_BankAccount.ID = acct
-            list.ucWhere1.btnSearch.PerformClick()
+            list.ucWhere1.btnSearch.Press()
             Application.DoEvents()
             Assert.Equal({"901", "902"}, Column(list.GridEX1, "DocNumber").Select(Function(v) CStr(v)).OrderBy(Function(v) v))
 
@@ -822,7 +822,7 @@ Public Class TreasuryDocumentJobTests
             SaveAndClose(edit)
             Assert.Equal(15000D, CDec(F.Scalar("SELECT BesTot FROM TR_BankBill WHERE DocNumber = '902'")))
             SelectRow(list.GridEX1, "DocNumber", "902")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"901"}, Column(list.GridEX1, "DocNumber").Select(Function(v) CStr(v)))
             list.Close()
@@ -848,23 +848,23 @@ Public Class TreasuryDocumentJobTests
             match.ucfTR_BankAccount.ID = acct
             match.UcFarsiDate1.Value = "1404/01/01"
             match.UcFarsiDate2.Value = "1404/12/29"
-            match.ucWhere1_A.btnSearch.PerformClick()
-            match.ucWhere1_B.btnSearch.PerformClick()
+            match.ucWhere1_A.btnSearch.Press()
+            match.ucWhere1_B.btnSearch.Press()
             Application.DoEvents()
             Assert.Equal({deposit}, Column(match.GridEX1, "RowID").Select(Function(v) CLng(v)))
             Assert.Equal(2, match.GridEX2.RowCount)
             ' Picking the deposit leaves the bank lines of its amount; a line of another amount is refused.
             SelectRow(match.GridEX1, "RowID", deposit)
-            match.btnSelectForInsert_A.RaiseClick()
+            match.btnSelectForInsert_A.Press()
             Application.DoEvents()
             Assert.Equal({bill}, Column(match.GridEX2, "RowID").Select(Function(v) CLng(v)))
-            match.ucWhere1_B.btnSearch.PerformClick()
+            match.ucWhere1_B.btnSearch.Press()
             SelectRow(match.GridEX2, "RowID", other)
-            match.btnSave_B.RaiseClick()
+            match.btnSave_B.Press()
             Application.DoEvents()
             Assert.Equal("خطا: جمع مبالغ رکوردهای انتخاب شده در سمت بانک با رکورد انتخاب شده در خزانه برابر نمی باشد", dlg.Shown.Last())
             SelectRow(match.GridEX2, "RowID", bill)
-            match.btnSave_B.RaiseClick()
+            match.btnSave_B.Press()
             Application.DoEvents()
             Assert.Equal("توجه: تعداد 1 رکورد با موفقیت افزوده شد ", dlg.Shown.Last())
             Assert.Equal(bill, CLng(F.Scalar("SELECT TR_BankBill_ID FROM TR_BankBillContrast WHERE TR_BankTransaction_ID = " & deposit)))
@@ -875,12 +875,12 @@ Public Class TreasuryDocumentJobTests
             ' The bank side lists the matched line with its treasury item; undoing it there frees both.
             Dim bankSide = OpenMenu(Of TR_FrmSelectBankBillContrast_3)(102101113103)
             bankSide.ucfTR_BankAccount.ID = acct
-            bankSide.ucWhere1.btnSearch.PerformClick()
+            bankSide.ucWhere1.btnSearch.Press()
             Application.DoEvents()
             SelectRow(bankSide.GridEX1, "RowID", bill)
             bankSide.Fill_Grid_2()
             Assert.Equal(1, bankSide.GridEX2.RowCount)
-            bankSide.UcGridToolBar1.btnDelete.RaiseClick()
+            bankSide.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_BankBillContrast WHERE TR_BankBill_ID = " & bill)))
             bankSide.Close()
@@ -890,23 +890,23 @@ Public Class TreasuryDocumentJobTests
             match.ucfTR_BankAccount.ID = acct
             match.UcFarsiDate1.Value = "1404/01/01"
             match.UcFarsiDate2.Value = "1404/12/29"
-            match.ucWhere1_A.btnSearch.PerformClick()
+            match.ucWhere1_A.btnSearch.Press()
             SelectRow(match.GridEX1, "RowID", deposit)
-            match.btnSelectForInsert_A.RaiseClick()
+            match.btnSelectForInsert_A.Press()
             SelectRow(match.GridEX2, "RowID", bill)
-            match.btnSave_B.RaiseClick()
+            match.btnSave_B.Press()
             Application.DoEvents()
             match.Close()
             Dim treasurySide = OpenMenu(Of TR_FrmSelectBankBillContrast_2)(102101113102)
             treasurySide.ucfTR_BankAccount.ID = acct
             treasurySide.UcFarsiDate1.Value = "1404/01/01"
             treasurySide.UcFarsiDate2.Value = "1404/12/29"
-            treasurySide.ucWhere1.btnSearch.PerformClick()
+            treasurySide.ucWhere1.btnSearch.Press()
             Application.DoEvents()
             SelectRow(treasurySide.GridEX1, "RowID", deposit)
             treasurySide.Fill_Grid_2()
             Assert.Equal({bill}, Column(treasurySide.GridEX2, "TR_BankBill_ID").Select(Function(v) CLng(v)))
-            treasurySide.UcGridToolBar1.btnDelete.RaiseClick()
+            treasurySide.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_BankBillContrast")))
             treasurySide.Close()

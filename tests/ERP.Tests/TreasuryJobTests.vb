@@ -27,7 +27,7 @@ Public Class TreasuryJobTests
     End Sub
 
     Private Shared Sub Click(ByVal Button As Button)
-        Button.PerformClick()
+        Button.Press()
         Application.DoEvents()
     End Sub
 
@@ -63,7 +63,7 @@ Public Class TreasuryJobTests
                 Sub(s)
                     Dim sel = CType(s, AC_FrmReturnAccountLastLevel)
                     SelectRow(sel.GridEX1, "RowID", Account)
-                    sel.btnSelect.PerformClick()
+                    sel.btnSelect.Press()
                 End Sub
             ClickCell(Grid, "btnAC_AccountTree_ID")
             Assert.Equal(Account, CLng(Grid.GetRow(r).Cells("AC_AccountTree_ID").Value))
@@ -126,12 +126,12 @@ Public Class TreasuryJobTests
             ' Find: a word of the name in all columns.
             list.ucWhere1.cboFields.SelectedIndex = 1
             list.ucWhere1.txtSearch1.Text = "branch"
-            list.ucWhere1.btnSearch.PerformClick()
+            list.ucWhere1.btnSearch.Press()
             Application.DoEvents()
             Assert.Equal({"Saderat branch"}, Values(list.GridEX1, "RowName").ToArray())
 
             SelectRow(list.GridEX1, "RowCode", "2002-2")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal(0L, Count("TR_BankAccount", "RowCode = N'2002-2'"))
@@ -192,7 +192,7 @@ Public Class TreasuryJobTests
             pages.Close()
 
             SelectRow(list.GridEX1, "RowID", IdOf("TR_ChequeBook", "FirstSerial = '2001'"))
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal(0L, Count("TR_ChequeBook", "FirstSerial = '2001'"))
@@ -237,7 +237,7 @@ Public Class TreasuryJobTests
             Assert.Contains("Second coffer", Values(list.GridEX1, "RowName"))
 
             SelectRow(list.GridEX1, "RowName", "Second coffer")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal({"Main coffer"}, Typed(list.GridEX1))
@@ -271,7 +271,7 @@ Public Class TreasuryJobTests
             frm.txtRowName.Text = "Tender bond"
             Click(frm.btnSaveAndClose)
             SelectRow(list.GridEX1, "RowName", "Tender bond")
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal({"Contract performance"}, F.Rows("SELECT RowName FROM TR_GuarantyType WHERE RowName NOT LIKE N'Guaranty %'").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
@@ -295,7 +295,7 @@ Public Class TreasuryJobTests
             Assert.Empty(dlg.Shown)
             Assert.Equal({"Employer", "Issuing bank"}, Typed(obverses.GridEX1))
             SelectRow(obverses.GridEX1, "RowName", "Employer")
-            obverses.UcGridToolBar1.btnDelete.RaiseClick()
+            obverses.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal({"Issuing bank"}, F.Rows("SELECT RowName FROM TR_GuarantyTypeObverse WHERE RowName NOT LIKE N'Obverse %'").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
@@ -330,7 +330,7 @@ Public Class TreasuryJobTests
             frm.txtRowName.Text = "Type C" & Kind
             Click(frm.btnSaveAndClose)
             SelectRow(list.GridEX1, "RowName", "Type C" & Kind)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal({"Type A" & Kind}, Values(list.GridEX1, "RowName").ToArray())
@@ -375,7 +375,7 @@ Public Class TreasuryJobTests
                     Dim props = CType(f, TR_FrmEditChequePrintCotrolProperty)
                     left = props.nudLeft.Value
                     props.txtTextPrifix.Text = "#"
-                    props.btnSaveAndClose.PerformClick()
+                    props.btnSaveAndClose.Press()
                     If props.Visible Then props.Close()
                 End Sub
             Click(editor.btnProperties)
@@ -548,7 +548,7 @@ Public Class TreasuryJobTests
     Private Shared Sub ListTheYear(ByVal List As Form)
         CType(List.Controls.Find("UcFarsiDate1", True).Single(), MelriRia.ucFarsiDate).Value = "1404/01/01"
         CType(List.Controls.Find("UcFarsiDate2", True).Single(), MelriRia.ucFarsiDate).Value = "1404/12/29"
-        CType(List.Controls.Find("ucWhere1", True).Single(), MelriRia.ucWhereBuilder).btnSearch.PerformClick()
+        CType(List.Controls.Find("ucWhere1", True).Single(), MelriRia.ucWhereBuilder).btnSearch.Press()
         Application.DoEvents()
     End Sub
 
@@ -641,7 +641,7 @@ Public Class TreasuryJobTests
             list.cboFilterTR_Fix_ChequePayAction_ID.SelectedIndex = 1
             ListTheYear(list)
             SelectRow(list.GridEX1, "RowID", c(0))
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "خطا: بر روی چک انتخاب شده عملیات صورت پذیرفته است، امکان حذف وجود ندارد"}, dlg.Shown)
             dlg.Shown.Clear()
@@ -670,7 +670,7 @@ Public Class TreasuryJobTests
             ListTheYear(list)
             Dim first = LastPaidDetail(c(0))
             SelectRow(list.GridEX1, "RowID", c(0))
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal(0L, Count("TR_ChequePayH", "RowID = " & c(0)))
@@ -813,7 +813,7 @@ Public Class TreasuryJobTests
             list.cboFilterTR_Fix_ChequeRecAction_ID.SelectedIndex = 1
             ListTheYear(list)
             SelectRow(list.GridEX1, "RowID", c(0))
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "خطا: بر روی چک انتخاب شده عملیات صورت پذیرفته است، امکان حذف وجود ندارد"}, dlg.Shown)
             dlg.Shown.Clear()
@@ -830,7 +830,7 @@ Public Class TreasuryJobTests
             list.cboFilterTR_Fix_ChequeRecAction_ID.SelectedIndex = 0
             ListTheYear(list)
             SelectRow(list.GridEX1, "RowID", c(0))
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal(0L, Count("TR_ChequeRecH", "RowID = " & c(0)))
@@ -886,7 +886,7 @@ Public Class TreasuryJobTests
                                                            printed = TypeOf CType(f, PrintPreviewDialog).Document Is GridEXPrintDocument
                                                            f.Close()
                                                        End Sub
-            report.UcGridToolBar1.btnPrintGrid.RaiseClick()
+            report.UcGridToolBar1.btnPrintGrid.Press()
             Application.DoEvents()
             Assert.True(printed, "the report's grid was not previewed for printing")
             report.Close()

@@ -15,7 +15,7 @@ Public Class TroubleshooterTests
                 frm.optSqlServerAuthentication.Checked = True
                 frm.txtUserName.Text = "sa"
                 frm.txtPassword.Text = "pw"
-                frm.btnSave.PerformClick()
+                frm.btnSave.Press()
                 Assert.Single(dlg.Shown)
             End Using
             Assert.Equal("server=127.0.0.1;Database=ERPDB;UID=sa;PWD=pw;Connect Timeout=100;", File.ReadAllText("CnString.txt"))
@@ -40,14 +40,14 @@ Public Class TroubleshooterTests
             Data.SqlClient.SqlConnection.ClearAllPools()
             Using frm As New FrmAttachDettach, dlg As New Dialogs(frm)
                 frm.Show()
-                frm.btnDetach.PerformClick()
+                frm.btnDetach.Press()
                 Dim refused = Assert.Throws(Of Data.SqlClient.SqlException)(Sub() Server.Open("ERPDB"))
                 Assert.Equal(4060, refused.Number)
                 Data.SqlClient.SqlConnection.ClearAllPools()
-                frm.btnAttach.PerformClick()
+                frm.btnAttach.Press()
                 Server.Open("ERPDB").Dispose()
                 Data.SqlClient.SqlConnection.ClearAllPools()
-                frm.btnAttach.PerformClick()
+                frm.btnAttach.Press()
                 Assert.Equal(3, dlg.Shown.Count)
                 Assert.Contains("Attaching database file to Sql Server is failed.", dlg.Shown(2))
             End Using

@@ -1,3 +1,4 @@
+Imports System.Runtime.CompilerServices
 Imports ERP_WinFormApp
 Imports Janus.Windows.GridEX
 
@@ -14,10 +15,38 @@ Friend Module UserSteps
     ''' <summary>Clicks a button and returns the screen of type T that it opened.</summary>
     Public Function OpenedBy(Of T As Form)(ByVal Button As DevComponents.DotNetBar.ButtonItem) As T
         Dim before = OpenForms(Of T)()
-        Button.RaiseClick()
+        Button.Press()
         Application.DoEvents()
         Return Assert.Single(OpenForms(Of T)().Except(before))
     End Function
+
+    ''' <summary>Presses a bar, menu or toolbar item as a user clicks it: the item, the items it drops down from, its bar and form show and are enabled.</summary>
+    <Extension>
+    Public Sub Press(ByVal Item As DevComponents.DotNetBar.BaseItem)
+        Dim parentOf = GetType(DevComponents.DotNetBar.BaseItem).GetField("ItemParent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim owner As Object = Item
+        While TypeOf owner Is DevComponents.DotNetBar.BaseItem
+            Dim it = DirectCast(owner, DevComponents.DotNetBar.BaseItem)
+            Assert.True(it.Visible AndAlso it.Enabled, Item.Name & " can't be pressed: " & If(it Is Item, "it", "the item " & it.Name & " it drops from") & " is hidden or disabled")
+            owner = parentOf.GetValue(it)
+        End While
+        Assert.True(TypeOf owner Is Control, Item.Name & " can't be pressed: it is on no bar")
+        Shows(DirectCast(owner, Control), Item.Name)
+        Item.RaiseClick()
+    End Sub
+
+    ''' <summary>Clicks a button as a user does: it, its containers and its form show and are enabled.</summary>
+    <Extension>
+    Public Sub Press(ByVal Button As Button)
+        Shows(Button, Button.Name)
+        Button.PerformClick()
+    End Sub
+
+    ''' <summary>Refuses a control that the user can't see or use on its form (Visible and Enabled take in its containers).</summary>
+    Public Sub Shows(ByVal Control As Control, ByVal Name As String)
+        Dim form = Control.FindForm()
+        Assert.True(Control.Visible AndAlso Control.Enabled, Name & " can't be pressed: " & If(Control.Name = Name, "it", "its " & Control.GetType().Name & " " & Control.Name) & " on " & If(form Is Nothing, "no form", form.Name) & " is hidden or disabled")
+    End Sub
 
     ''' <summary>Makes the grid's row whose Column holds Value the current and only selected one, as a click on it does.</summary>
     Public Sub SelectRow(ByVal Grid As GridEX, ByVal Column As String, ByVal Value As Object)
@@ -30,6 +59,8 @@ Friend Module UserSteps
     Public Sub ClickCell(ByVal Grid As GridEX, ByVal Key As String)
         Dim inner = Grid.Controls.OfType(Of DataGridView)().Single()
         Dim col = inner.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) CType(c.Tag, GridEXColumn).Key = Key)
+        Shows(Grid, Grid.Name)
+        Assert.True(col.Visible, Key & " can't be pressed: its column is hidden")
         GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
             .Invoke(inner, {New DataGridViewCellEventArgs(col.Index, Grid.CurrentRow.RowIndex)})
         Application.DoEvents()
@@ -87,7 +118,7 @@ Friend Module UserSteps
         frm.txtRowCode.Text = Code
         frm.txtFirstName.Text = First
         frm.txtLastName.Text = Last
-        frm.btnSaveAndClose.PerformClick()
+        frm.btnSaveAndClose.Press()
         Application.DoEvents()
         Return frm
     End Function

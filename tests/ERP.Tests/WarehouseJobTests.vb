@@ -42,12 +42,12 @@ Public Class WarehouseJobTests
     End Function
 
     Private Shared Sub Click(ByVal Button As DevComponents.DotNetBar.ButtonX)
-        Button.PerformClick()
+        Button.Press()
         Application.DoEvents()
     End Sub
 
     Private Shared Sub Click(ByVal Button As DevComponents.DotNetBar.ButtonItem)
-        Button.RaiseClick()
+        Button.Press()
         Application.DoEvents()
     End Sub
 
@@ -88,10 +88,10 @@ Public Class WarehouseJobTests
     Private Shared Sub PickGood(ByVal Dlg As Dialogs, ByVal Button As DevComponents.DotNetBar.ButtonX, ByVal Good As Long)
         Dlg.Screens(GetType(CM_FrmReturnGood)) = Sub(f)
                                                      Dim sel = CType(f, CM_FrmReturnGood)
-                                                     sel.ucWhere1.btnSearch.PerformClick()
+                                                     sel.ucWhere1.btnSearch.Press()
                                                      Application.DoEvents()
                                                      SelectRow(sel.GridEX1, "RowID", Good)
-                                                     sel.btnSelect.PerformClick()
+                                                     sel.btnSelect.Press()
                                                  End Sub
         Click(Button)
     End Sub
@@ -173,7 +173,7 @@ Public Class WarehouseJobTests
 
     ''' <summary>Runs the list's search with its filters as they are, as the search button does.</summary>
     Private Shared Sub Search(ByVal Where As MelriRia.ucWhereBuilder)
-        Where.btnSearch.PerformClick()
+        Where.btnSearch.Press()
         Application.DoEvents()
     End Sub
 #End Region
@@ -648,7 +648,7 @@ Public Class WarehouseJobTests
                                                                                Dim sel = CType(f, WH_FrmReturnOutputDocH_ForWH_InputDocH)
                                                                                listed = sel.GridEX1.RowCount
                                                                                SelectRow(sel.GridEX1, "RowID", outward.RowID_)
-                                                                               sel.btnSelect.PerformClick()
+                                                                               sel.btnSelect.Press()
                                                                            End Sub
             Click(inward.btnSelectAutoDocID)
             AssertNoErrors()
@@ -689,7 +689,7 @@ Public Class WarehouseJobTests
                                                                   Dim batch = CType(f, WH_FrmNewOutputDocD_Batch)
                                                                   offered = ListValues(batch.GridEX1, "Sum_NotDelivered")
                                                                   batch.GridEX1.SelectedItems.Add(0)
-                                                                  batch.btnSelect.PerformClick()
+                                                                  batch.btnSelect.Press()
                                                                   Application.DoEvents()
                                                                   batch.Close()
                                                               End Sub

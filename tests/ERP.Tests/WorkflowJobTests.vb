@@ -34,9 +34,9 @@ Public Class WorkflowJobTests
         Dlg.Screens(GetType(MelriRia.FrmForienKeySelector)) = Sub(f)
                                                                   Dim sel = CType(f, MelriRia.FrmForienKeySelector)
                                                                   SelectRow(sel.GridEX1, "RowID", RowID)
-                                                                  sel.btnReturn.PerformClick()
+                                                                  sel.btnReturn.Press()
                                                               End Sub
-        Selector.btnSelect.PerformClick()
+        Selector.btnSelect.Press()
         Application.DoEvents()
         Assert.Equal(CDbl(RowID), Selector.ReturnId)
     End Sub
@@ -46,7 +46,7 @@ Public Class WorkflowJobTests
         Using dlg As New Dialogs(Main)
             Dim frm = OpenedBy(Of WF_FrmNewWorkflow)(List.UcGridToolBar1.btnNew)
             frm.txtRowName.Text = Name
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             If Not frm.IsDisposed Then frm.Dispose()
             Return dlg.Shown
@@ -59,7 +59,7 @@ Public Class WorkflowJobTests
             Dim frm = OpenedBy(Of WF_FrmNewWorkflowFix_Function)(Nodes.UcGridToolBar1.btnNew)
             If FixFunction <> -1 Then Pick(dlg, frm.ucfWF_Fix_Function, FixFunction)
             frm.txtRowName.Text = Name
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             If Not frm.IsDisposed Then frm.Dispose()
             Return dlg.Shown
@@ -78,7 +78,7 @@ Public Class WorkflowJobTests
             Assert.Equal(Condition <> -1, frm.ucfWF_Fix_AcceptCondition.btnSelect.Enabled)
             Pick(dlg, frm.ucfWF_WorkflowFix_Function_2, Right)
             If Condition <> -1 Then Pick(dlg, frm.ucfWF_Fix_AcceptCondition, Condition)
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             If Not frm.IsDisposed Then frm.Dispose()
             Return dlg.Shown
@@ -161,7 +161,7 @@ Public Class WorkflowJobTests
         Application.DoEvents()
         For Each n In Names
             SelectRow(frm.GridEX1, "RowID", NodeID(Workflow, n))
-            frm.btnAdd.PerformClick()
+            frm.btnAdd.Press()
             Application.DoEvents()
             ' The node leaves the list of those to give and shows among the role's.
             Assert.False(frm.GridEX1.Find(frm.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, NodeID(Workflow, n), -1, 1))
@@ -190,7 +190,7 @@ Public Class WorkflowJobTests
             Assert.Equal("Leave request", frm.txtRowName.Text)
             frm.txtRowName.Text = "Annual leave"
             frm.chkIsActive.Checked = False
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             Dim row = F.Rows("SELECT RowName, IsActive, RowUpdateVersion FROM WF_Workflow WHERE RowID = " & leave).Rows(0)
@@ -206,7 +206,7 @@ Public Class WorkflowJobTests
 
             ' Delete: the question is answered yes, the count is shown.
             SelectRow(list.GridEX1, "RowID", mission)
-            list.UcGridToolBar1.btnDelete.RaiseClick()
+            list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
         End Using
@@ -217,13 +217,13 @@ Public Class WorkflowJobTests
         list.cboIsActive_WF_Workflow.SelectedIndex = 2
         list.ucWhere1.cboFields.SelectedIndex = 1
         list.ucWhere1.txtSearch1.Text = "Annual"
-        list.ucWhere1.btnSearch.PerformClick()
+        list.ucWhere1.btnSearch.Press()
         Application.DoEvents()
         Assert.Equal(1, list.GridEX1.RowCount)
         Assert.Equal(leave, CLng(list.GridEX1.GetRow(0).Cells("RowID").Value))
         Assert.Equal("نام گردش کار", list.UcGridToolBar1.DataTableFastReport.Columns("RowName").Caption)
         Assert.Equal(1, list.UcGridToolBar1.DataTableFastReport.Rows.Count)
-        list.UcGridToolBar1.btnFastReports.RaiseClick()
+        list.UcGridToolBar1.btnFastReports.Press()
         Application.DoEvents()
         Assert.Single(OpenForms(Of MelriRia.FrmTblFastReports)()).Close()
         list.cboIsActive_WF_Workflow.SelectedIndex = 0
@@ -259,6 +259,7 @@ Public Class WorkflowJobTests
         ' a click on a node names it and lists the relations that leave it.
         Dim graph = OpenedBy(Of WF_WorkflowGraph)(list.btnWorkflowGraph)
         Assert.Equal("Cash receipt A", graph.lblWorkflowName.Text)
+        Shows(graph.PictureBox1, "the graph")
         Dim click = GetType(PictureBox).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         click.Invoke(graph.PictureBox1, {New MouseEventArgs(MouseButtons.Left, 1, 110, 60, 0)})
         Assert.Equal("Start", graph.txtFunctionInstanceName.Text)
@@ -286,7 +287,7 @@ Public Class WorkflowJobTests
             Dim frm = OpenedBy(Of WF_FrmNewWorkflowFix_Function)(nodes.UcGridToolBar1.btnEdit)
             Assert.Equal("Correct receipt", frm.txtRowName.Text)
             frm.txtRowName.Text = "Fix receipt"
-            frm.btnSaveAndClose.PerformClick()
+            frm.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
             SelectRow(nodes.GridEX1, "RowID", correct)
@@ -300,12 +301,12 @@ Public Class WorkflowJobTests
                 Dim r = relations.GridEX1.GetRow(i)
                 If {CLng(r.Cells("WF_WorkflowFix_Function_ID_Left").Value), CLng(r.Cells("WF_WorkflowFix_Function_ID_Right").Value)}.Contains(correct) Then relations.GridEX1.SelectedItems.Add(i)
             Next
-            relations.UcGridToolBar1.btnDelete.RaiseClick()
+            relations.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal(3, relations.GridEX1.RowCount)
             relations.Close()
             SelectRow(nodes.GridEX1, "RowID", correct)
-            nodes.UcGridToolBar1.btnDelete.RaiseClick()
+            nodes.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal(4, nodes.GridEX1.RowCount)
             nodes.Close()
@@ -325,7 +326,7 @@ Public Class WorkflowJobTests
             Dim sel = Forms.GN_FrmCompanySelect
             Assert.True(sel.GridEX1.Find(sel.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, 1L, -1, 1))
             Assert.True(sel.GridEX2.Find(sel.GridEX2.CurrentTable.Columns("RowID"), ConditionOperator.Equal, Year, -1, 1))
-            sel.btnLogin.PerformClick()
+            sel.btnLogin.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
         End Using
@@ -342,7 +343,7 @@ Public Class WorkflowJobTests
         SelectRow(start.GridEX2, "SC_UserInfo_ID_To", Receiver)
         start.txtRowDesc.Text = Note
         Using dlg As New Dialogs(Main)
-            start.btnSave.PerformClick()
+            start.btnSave.Press()
             Application.DoEvents()
             Assert.Equal({"ایجاد گردش کار جدید: آیا گردش کار انتخاب شده آغاز گردد", "توجه: گردش کار انتخاب شده با موفقیت آغاز شد"}, dlg.Shown)
         End Using
@@ -356,7 +357,7 @@ Public Class WorkflowJobTests
         If Receiver IsNot Nothing Then SelectRow(Cartable.GridEX2, "SC_UserInfo_ID_To", Receiver)
         Cartable.txtRowDesc.Text = Note
         Using dlg As New Dialogs(Main)
-            Cartable.btnSave.PerformClick()
+            Cartable.btnSave.Press()
             Application.DoEvents()
             Return dlg.Shown
         End Using
@@ -408,7 +409,7 @@ Public Class WorkflowJobTests
             cash.txtDocNo.Text = "1"
             cash.ucFDate.Value = "1404/02/15"
             cash.ucTot.Value = 500000D
-            cash.btnSaveAndClose.PerformClick()
+            cash.btnSaveAndClose.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Shown)
         End Using
@@ -448,11 +449,11 @@ Public Class WorkflowJobTests
                                                              Dim sel = CType(f, TR_FrmReturnCash)
                                                              ' It lists today's receipts; the auditor searches from the receipt's day.
                                                              sel.UcFarsiDate1.Value = "1404/02/15"
-                                                             sel.ucWhere1.btnSearch.PerformClick()
+                                                             sel.ucWhere1.btnSearch.Press()
                                                              SelectRow(sel.GridEX1, "RowID", receipt)
-                                                             sel.btnSelect.PerformClick()
+                                                             sel.btnSelect.Press()
                                                          End Sub
-                cartable.btnDoWork.RaiseClick()
+                cartable.btnDoWork.Press()
                 Application.DoEvents()
                 Assert.Empty(dlg.Screens)
                 Assert.Empty(dlg.Shown)
@@ -462,7 +463,7 @@ Public Class WorkflowJobTests
             ' Until he decides, no relation leaves the check.
             Assert.Equal(0, cartable.GridEX2.RowCount)
             Using dlg As New Dialogs(Main)
-                cartable.btnAccepted.PerformClick()
+                cartable.btnAccepted.Press()
                 Application.DoEvents()
                 Assert.Equal({"توجه: کار پذیرفته شد"}, dlg.Shown)
             End Using
@@ -485,11 +486,11 @@ Public Class WorkflowJobTests
         ' its check, and its handler opens the same default screen.
         Assert.True(Main.mnuWF_FrmCartable.Visible)
         Assert.False(Main.tolCartable.Visible)
-        Main.mnuWF_FrmCartable.RaiseClick()
+        Main.mnuWF_FrmCartable.Press()
         Application.DoEvents()
         Dim frm = Assert.Single(OpenForms(Of WF_FrmCartable)())
         Assert.Same(Main, frm.MdiParent)
-        Main.tolCartable.RaiseClick()
+        Main.tolCartable.Press()
         Application.DoEvents()
         Assert.Same(frm, Assert.Single(OpenForms(Of WF_FrmCartable)()))
         AssertNoErrors()
@@ -510,7 +511,7 @@ Public Class WorkflowJobTests
         Assert.Equal({"خطا: کار انجام نشده است ، امکان ارسال به نفر بعدی وجود ندارد"}, SendOn(cartable, admin, ""))
         Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM WF_ProcessStep WHERE WF_Process_ID = " & process)))
         Using dlg As New Dialogs(Main)
-            cartable.btnNotDo.PerformClick()
+            cartable.btnNotDo.Press()
             Application.DoEvents()
             Assert.Equal({"توجه: وضعیت کار به انجام نشد ، بروز رسانی گردید"}, dlg.Shown)
         End Using
@@ -522,7 +523,7 @@ Public Class WorkflowJobTests
         Dim check = CLng(Assert.Single(StepsOf(cartable, process)).Cells("RowID").Value)
         SelectRow(cartable.GridEX1, "RowID", check)
         Using dlg As New Dialogs(Main)
-            cartable.btnNotAccepted.PerformClick()
+            cartable.btnNotAccepted.Press()
             Application.DoEvents()
             Assert.Equal({"توجه: کار رد شد"}, dlg.Shown)
         End Using
@@ -558,7 +559,7 @@ Public Class WorkflowJobTests
         graph.Close()
 
         Using dlg As New Dialogs(Main)
-            cartable.btnViewed.PerformClick()
+            cartable.btnViewed.Press()
             Application.DoEvents()
             Assert.Equal({"توجه: کار مشاهده شد"}, dlg.Shown)
         End Using
@@ -576,7 +577,7 @@ Public Class WorkflowJobTests
         frm.cboWF_Workflow.SelectedValue = wf
         Application.DoEvents()
         SelectRow(frm.GridEX2, "WF_WorkflowFix_Function_ID_N", "Start")
-        frm.btnDelete.PerformClick()
+        frm.btnDelete.Press()
         Application.DoEvents()
         Assert.Equal(1, frm.GridEX2.RowCount)
         Assert.True(frm.GridEX1.Find(frm.GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, NodeID(wf, "Start"), -1, 1))
@@ -620,13 +621,13 @@ Public Class WorkflowJobTests
             dlg.Screens(GetType(PR_FrmReturnRequestForPurchaseH)) = Sub(f)
                                                                          Dim sel = CType(f, PR_FrmReturnRequestForPurchaseH)
                                                                          SelectRow(sel.GridEX1, "RowID", request)
-                                                                         sel.btnSelect.PerformClick()
+                                                                         sel.btnSelect.Press()
                                                                      End Sub
-            cartable.btnDoWork.RaiseClick()
+            cartable.btnDoWork.Press()
             Application.DoEvents()
             Assert.Empty(dlg.Screens)
             SelectRow(cartable.GridEX1, "WF_Process_ID", process)
-            cartable.btnAccepted.PerformClick()
+            cartable.btnAccepted.Press()
             Application.DoEvents()
         End Using
         SelectRow(cartable.GridEX1, "WF_Process_ID", process)
@@ -647,11 +648,11 @@ Public Class WorkflowJobTests
                                                                    Assert.Equal("Confirm item", d.GridEX2.GetRow(0).Cells("WF_WorkflowFix_Function_ID_Right_N_To").Value)
                                                                    SelectRow(d.GridEX2, "SC_UserInfo_ID_To", admin)
                                                                    d.txtRowDesc.Text = "Item " & item
-                                                                   d.btnSave.PerformClick()
+                                                                   d.btnSave.Press()
                                                                    d.Close()
                                                                End Sub
                 SelectRow(frm.GridEX1, "RowID", item)
-                frm.btnDisjunct.PerformClick()
+                frm.btnDisjunct.Press()
                 Application.DoEvents()
                 Assert.Empty(dlg.Screens)
                 Assert.Equal({"ارسال کار به نفر بعدی: آیا کار انتخاب شده به نفر بعدی ارسال گردد", "توجه: کار انتخاب شده با موفقیت به نفر بعدی ارسال شد"}, dlg.Shown)
