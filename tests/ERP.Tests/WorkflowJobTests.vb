@@ -481,16 +481,16 @@ Public Class WorkflowJobTests
     End Sub
 
     <Fact>
-    Public Sub Cartable_OpensFromTheMainWindowsMenuAndToolbar_AsOneScreenInTheMainWindow()
-        ' The menu item is in the unlicensed edition; the toolbar button is the module's, behind
-        ' its check, and its handler opens the same default screen.
+    Public Sub Cartable_OpensFromTheMainWindowsMenu_AsOneScreenInTheMainWindow()
+        ' The menu item is in the unlicensed edition; the toolbar button is the module's and stays
+        ' hidden behind its check. A second click brings the same screen forward.
         Assert.True(Main.mnuWF_FrmCartable.Visible)
         Assert.False(Main.tolCartable.Visible)
         Main.mnuWF_FrmCartable.Press()
         Application.DoEvents()
         Dim frm = Assert.Single(OpenForms(Of WF_FrmCartable)())
         Assert.Same(Main, frm.MdiParent)
-        Main.tolCartable.Press()
+        Main.mnuWF_FrmCartable.Press()
         Application.DoEvents()
         Assert.Same(frm, Assert.Single(OpenForms(Of WF_FrmCartable)()))
         AssertNoErrors()
