@@ -244,12 +244,12 @@ Public Class TR_FrmEditChequePrintPattern
             Dt = MyMAIN_.Select_By_RowID(RowID_)
             If Dt.Rows.Count > 0 Then
                 txtRowName.Text = WelmeviaValidation.Validating.GetStringValue(Dt.Rows(0).Item("RowName"), "")
-                nudMarginBottom.Text = WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0).Item("MarginBottom"), -1)
-                nudMarginLeft.Text = WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0).Item("MarginLeft"), -1)
-                nudMarginRight.Text = WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0).Item("MarginRight"), -1)
-                nudMarginTop.Text = WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0).Item("MarginTop"), -1)
-                nudPageHeight.Text = WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0).Item("PageHeight"), -1)
-                nudPageWidth.Text = WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0).Item("PageWidth"), -1)
+                nudMarginBottom.Value = WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0).Item("MarginBottom"), -1)
+                nudMarginLeft.Value = WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0).Item("MarginLeft"), -1)
+                nudMarginRight.Value = WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0).Item("MarginRight"), -1)
+                nudMarginTop.Value = WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0).Item("MarginTop"), -1)
+                nudPageHeight.Value = WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0).Item("PageHeight"), -1)
+                nudPageWidth.Value = WelmeviaValidation.Validating.GetNumericValue(Dt.Rows(0).Item("PageWidth"), -1)
                 chkIsColor.Checked = WelmeviaValidation.Validating.GetBooleanValue(Dt.Rows(0).Item("IsColor"), False)
                 chkIsLandscape.Checked = WelmeviaValidation.Validating.GetBooleanValue(Dt.Rows(0).Item("IsLandscape"), False)
             End If

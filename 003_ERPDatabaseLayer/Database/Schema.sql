@@ -3277,7 +3277,7 @@ GO
 CREATE TABLE TR_ChequePrintControls (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    TR_ChequePrintPattern_ID bigint NULL REFERENCES TR_ChequePrintPattern (RowID),
+    TR_ChequePrintPattern_ID bigint NULL REFERENCES TR_ChequePrintPattern (RowID) ON DELETE CASCADE,
     RowName nvarchar(400) NULL,
     Caption nvarchar(400) NULL,
     RowDesc nvarchar(max) NULL,
@@ -3288,7 +3288,7 @@ GO
 CREATE TABLE TR_ChequePrintControlsProperty (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     GN_Company_ID bigint NULL REFERENCES GN_Company (RowID),
-    TR_ChequePrintControls_ID bigint NULL REFERENCES TR_ChequePrintControls (RowID),
+    TR_ChequePrintControls_ID bigint NULL REFERENCES TR_ChequePrintControls (RowID) ON DELETE CASCADE,
     Control_Top int NULL,
     Control_Left int NULL,
     Control_Width int NULL,

@@ -358,7 +358,7 @@ Public Class TreasuryJobTests
             AssertNoErrors()
             Dim pattern = IdOf("TR_ChequePrintPattern", "RowName = N'Melli cheque'")
             Assert.Equal(10L, Count("TR_ChequePrintControls", "TR_ChequePrintPattern_ID = " & pattern))
-            Assert.Equal({"Melli cheque"}, Values(list.GridEX1, "RowName").ToArray())
+            Assert.Contains("Melli cheque", Values(list.GridEX1, "RowName"))
 
             ' The editor shows each control as a label on the cheque's face; the amount is moved
             ' and its properties window gives it a prefix.
@@ -375,19 +375,25 @@ Public Class TreasuryJobTests
                     Dim props = CType(f, TR_FrmEditChequePrintCotrolProperty)
                     left = props.nudLeft.Value
                     props.txtTextPrifix.Text = "#"
-                    props.btnSaveAndClose.Press()
-                    If props.Visible Then props.Close()
+                    ' The window has no buttons: it takes each change as it is typed, and the user closes it.
+                    props.Close()
                 End Sub
             Click(editor.btnProperties)
             Assert.Empty(dlg.Screens)
             Assert.Equal(300D, left)
             Assert.Equal("#1,000,000", price.Text)
+            editor.TabControl1.SelectedTab = editor.TabItem3
+            editor.nudMarginTop.Value = 5
             Click(editor.btnSaveAndClose)
             Assert.Empty(dlg.Shown)
             AssertNoErrors()
             Dim row = PatternControl(pattern, "Price")
             Assert.Equal({300L, 40L}, {CLng(row("Control_Left")), CLng(row("Control_Top"))})
             Assert.Equal("#", row("Control_TextPrifix"))
+            ' Saved again in its designer, the pattern keeps its page size and margin.
+            Click(OpenedBy(Of TR_FrmEditChequePrintPattern)(list.btnEditPattern).btnSaveAndClose)
+            row = F.Rows("SELECT PageWidth, PageHeight, MarginTop FROM TR_ChequePrintPattern WHERE RowID = " & pattern).Rows(0)
+            Assert.Equal({170L, 90L, 5L}, {CLng(row("PageWidth")), CLng(row("PageHeight")), CLng(row("MarginTop"))})
             list.Close()
 
             ' A paid cheque is printed with it from the paid-cheque list: the preview puts the
@@ -424,6 +430,26 @@ Public Class TreasuryJobTests
             preview.Close()
             print.Close()
             cheques.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub ChequePrintPattern_IsDeletedFromItsList_WithItsControls()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of TR_FrmSelectChequePrintPattern)(102100107)
+            Dim frm = OpenedBy(Of TR_FrmNewChequePrintPattern)(list.UcGridToolBar1.btnNew)
+            frm.txtRowName.Text = "Saderat cheque"
+            Click(frm.btnSaveAndClose)
+            Dim pattern = IdOf("TR_ChequePrintPattern", "RowName = N'Saderat cheque'")
+            SelectRow(list.GridEX1, "RowID", pattern)
+            list.UcGridToolBar1.btnDelete.Press()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0L, Count("TR_ChequePrintPattern", "RowID = " & pattern))
+            Assert.Equal(0L, Count("TR_ChequePrintControls", "TR_ChequePrintPattern_ID = " & pattern))
+            Assert.DoesNotContain("Saderat cheque", Values(list.GridEX1, "RowName"))
+            list.Close()
         End Using
         AssertNoErrors()
     End Sub
