@@ -31,7 +31,6 @@ Partial Class BN_FrmSelectFix_AccountType1
         Me.UcGridToolBar1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
         Me.UcGridToolBar1.TabIndex = 0
         Me.UcGridToolBar1.btnNew_Visible = False
-        Me.UcGridToolBar1.btnEdit_Visible = False
         Me.UcGridToolBar1.btnDelete_Visible = False
         Me.UcGridToolBar1.btnView_Visible = False
         Me.UcGridToolBar1.btnSearch_Visible = False
