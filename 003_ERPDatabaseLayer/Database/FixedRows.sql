@@ -289,7 +289,6 @@ INSERT INTO BN_Fix_AccountTransactionType (RowID, RowName, Caption) VALUES (64, 
 INSERT INTO BN_Fix_AccountTransactionType (RowID, RowName, Caption) VALUES (65, N'دستگاه کارت خوان', N'دستگاه کارت خوان')
 INSERT INTO BN_Fix_AccountTransactionType (RowID, RowName, Caption) VALUES (66, N'سپرده تضمین وام', N'سپرده تضمین وام')
 INSERT INTO BN_Fix_AccountTransactionType (RowID, RowName, Caption) VALUES (67, N'مانده اول دوره', N'مانده اول دوره')
-INSERT INTO BN_Fix_AccountTransactionType (RowID, RowName, Caption) VALUES (68, N'واریز', N'واریز')
 INSERT INTO BN_Fix_AccountTransactionType (RowID, RowName, Caption) VALUES (69, N'چک پرداخت شده', N'چک پرداخت شده')
 INSERT INTO BN_Fix_AccountTransactionType (RowID, RowName, Caption) VALUES (70, N'کارت عابر بانک', N'کارت عابر بانک')
 SET IDENTITY_INSERT BN_Fix_AccountTransactionType OFF

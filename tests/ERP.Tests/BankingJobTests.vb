@@ -569,7 +569,7 @@ Public Class BankingJobTests
         End Using
     End Sub
     <Fact>
-    Public Sub AccountBooks_ANewBookGetsItsPages_AndABannedPageWarnsTheTeller()
+    Public Sub AccountBooks_ANewBookGetsItsPages_ABannedPageWarnsTheTeller_AndAWithdrawalOnItOrOffTheBookIsRefused()
         Coffer()
         Using dlg As New Dialogs(Main)
             Dim shown = NewCustomer("0088888888", "Omid", "Rahimi")
@@ -633,6 +633,16 @@ Public Class BankingJobTests
             teller.btnDocSerialAlarm.Press()
             Assert.Equal("هشدار: این حساب دارای برگه مسدودی می باشد", dlg.Shown.Last())
             teller.Close()
+            ' A withdrawal on a page of the account's book (slip 1): the banned page is refused with
+            ' its reason, a serial the book doesn't hold is refused; neither is saved.
+            Transaction("10", accountNo, "500000", 2, "1")
+            dlg.Shown.Clear()
+            Transaction("20", accountNo, "100000", 1, "3002").Close()
+            Transaction("20", accountNo, "100000", 1, "3999").Close()
+            Assert.Equal({"خطا: این برگه مسدود شده است" & vbCrLf & vbCrLf & "دلیل مسدودی: Lost", "خطا: سریال برگه معتبر نمی باشد"}, dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_AccountTransaction WHERE BN_Account_ID = " & account)))
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_AccountBookPage P JOIN BN_AccountBook B ON B.RowID = P.BN_AccountBook_ID WHERE P.IsUsed = 1 AND B.BN_Account_ID = " & account)))
         End Using
     End Sub
 
