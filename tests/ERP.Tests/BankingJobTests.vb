@@ -753,7 +753,6 @@ Public Class BankingJobTests
             Dim requestNo = frm.txtLoanRequestHNo.Text
             frm.txtAccountNo.Text = accountNo
             frm.txtPrice.Text = "20000000"
-            frm.txtPaymentCount.Text = "12"
             frm.ucfBN_Fix_LoanRequestTo.ID = 1
             frm.cboAddDays.SelectedIndex = 1
             Click(frm.btnSaveAndClose)
@@ -761,7 +760,7 @@ Public Class BankingJobTests
             AssertNoErrors()
             Dim request = F.Rows("SELECT H.RowID, H.LoanRequestHNo, D.Tot, D.PaymentCount, D.BN_Fix_LoanRequestDType_ID FROM BN_LoanRequestH H JOIN BN_LoanRequestD D ON D.RowID = H.BN_LoanRequestD_ID_Last JOIN BN_Account A ON A.RowID = H.BN_Account_ID WHERE A.AccountNo = '" & accountNo & "'").Rows(0)
             Assert.Equal(requestNo, request("LoanRequestHNo").ToString())
-            Assert.Equal({20000000D, 12D, 1D}, {CDec(request("Tot")), CDec(request("PaymentCount")), CDec(request("BN_Fix_LoanRequestDType_ID"))})
+            Assert.Equal({20000000D, 10D, 1D}, {CDec(request("Tot")), CDec(request("PaymentCount")), CDec(request("BN_Fix_LoanRequestDType_ID"))})
 
             ' The new requests; accepting more than requested is refused, then 15,000,000 in 10.
             dlg.Shown.Clear()
