@@ -569,7 +569,7 @@ Public Class BankingJobTests
         End Using
     End Sub
     <Fact>
-    Public Sub AccountBooks_ANewBookGetsItsPages_AndABannedPageWarnsTheTeller()
+    Public Sub AccountBooks_ANewBookGetsItsPages_ABannedPageWarnsTheTeller_AndAWithdrawalOnItOrOffTheBookIsRefused()
         Coffer()
         Using dlg As New Dialogs(Main)
             Dim shown = NewCustomer("0088888888", "Omid", "Rahimi")
@@ -633,6 +633,16 @@ Public Class BankingJobTests
             teller.btnDocSerialAlarm.Press()
             Assert.Equal("هشدار: این حساب دارای برگه مسدودی می باشد", dlg.Shown.Last())
             teller.Close()
+            ' A withdrawal on a page of the account's book (slip 1): the banned page is refused with
+            ' its reason, a serial the book doesn't hold is refused; neither is saved.
+            Transaction("10", accountNo, "500000", 2, "1")
+            dlg.Shown.Clear()
+            Transaction("20", accountNo, "100000", 1, "3002").Close()
+            Transaction("20", accountNo, "100000", 1, "3999").Close()
+            Assert.Equal({"خطا: این برگه مسدود شده است" & vbCrLf & vbCrLf & "دلیل مسدودی: Lost", "خطا: سریال برگه معتبر نمی باشد"}, dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_AccountTransaction WHERE BN_Account_ID = " & account)))
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_AccountBookPage P JOIN BN_AccountBook B ON B.RowID = P.BN_AccountBook_ID WHERE P.IsUsed = 1 AND B.BN_Account_ID = " & account)))
         End Using
     End Sub
 
@@ -743,7 +753,6 @@ Public Class BankingJobTests
             Dim requestNo = frm.txtLoanRequestHNo.Text
             frm.txtAccountNo.Text = accountNo
             frm.txtPrice.Text = "20000000"
-            frm.txtPaymentCount.Text = "12"
             frm.ucfBN_Fix_LoanRequestTo.ID = 1
             frm.cboAddDays.SelectedIndex = 1
             Click(frm.btnSaveAndClose)
@@ -751,7 +760,7 @@ Public Class BankingJobTests
             AssertNoErrors()
             Dim request = F.Rows("SELECT H.RowID, H.LoanRequestHNo, D.Tot, D.PaymentCount, D.BN_Fix_LoanRequestDType_ID FROM BN_LoanRequestH H JOIN BN_LoanRequestD D ON D.RowID = H.BN_LoanRequestD_ID_Last JOIN BN_Account A ON A.RowID = H.BN_Account_ID WHERE A.AccountNo = '" & accountNo & "'").Rows(0)
             Assert.Equal(requestNo, request("LoanRequestHNo").ToString())
-            Assert.Equal({20000000D, 12D, 1D}, {CDec(request("Tot")), CDec(request("PaymentCount")), CDec(request("BN_Fix_LoanRequestDType_ID"))})
+            Assert.Equal({20000000D, 10D, 1D}, {CDec(request("Tot")), CDec(request("PaymentCount")), CDec(request("BN_Fix_LoanRequestDType_ID"))})
 
             ' The new requests; accepting more than requested is refused, then 15,000,000 in 10.
             dlg.Shown.Clear()
