@@ -255,6 +255,19 @@ Public Class PurchaseJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PreInvoiceList_ShowsTheCaptionsItsCodeGives_AmountsWithoutDecimals_NoIDs_203101106()
+        Dim pre = MadePreInvoice(906, 6, 2500)
+        Dim list = OpenMenu(Of PR_FrmSelectBeforeInvoiceH)(203101106)
+        SelectRow(list.GridEX1, "RowID", pre)
+        Dim inner = list.GridEX1.Controls.OfType(Of DataGridView)().Single()
+        Dim shown = inner.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).ToDictionary(Function(c) c.HeaderText, Function(c) inner.Rows(list.GridEX1.CurrentRow.RowIndex).Cells(c.Index).FormattedValue)
+        Assert.Equal({"906", "7001", "Kaveh Supplies", "8001", "15,000"}, {shown("شماره"), shown("کد فروشنده"), shown("نام فروشنده"), shown("کد کارپرداز"), shown("مبلغ قابل پرداخت فاکتور")})
+        Assert.DoesNotContain("RowID", shown.Keys)
+        Assert.DoesNotContain("GN_Company_ID", shown.Keys)
+        list.Close()
+    End Sub
+
     ''' <summary>Runs a menu code as the tree does and returns the one screen it opened.</summary>
     Private Shared Function Opened(ByVal Code As Long) As Form
         Dim before = Application.OpenForms.Cast(Of Form)().ToList()
