@@ -222,6 +222,19 @@ Public Class SaleJobTests
     End Sub
 
     <Fact>
+    Public Sub SaleCenterList_ShowsTheCaptionsItsCodeGives_NoIDs_204100104()
+        Dim center = NewSaleCenter("12")
+        Dim list = OpenMenu(Of SL_FrmSelectSaleCenter)(204100104)
+        SelectRow(list.GridEX1, "RowID", center)
+        Dim inner = list.GridEX1.Controls.OfType(Of DataGridView)().Single()
+        Dim shown = inner.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).ToDictionary(Function(c) c.HeaderText, Function(c) inner.Rows(list.GridEX1.CurrentRow.RowIndex).Cells(c.Index).Value)
+        Assert.Equal({"12", "Centre 12", True}, {shown("کد مرکز فروش"), shown("نام مرکز فروش"), shown("فعال")})
+        Assert.DoesNotContain("RowID", shown.Keys)
+        Assert.DoesNotContain("RowCodeSort", shown.Keys)
+        list.Close()
+    End Sub
+
+    <Fact>
     Public Sub Marketer_WithACategoryOfItsType_204100102_204100103()
         PersonsOfType(204100102, 204100103, Enums.GN_Fix_PersonType.Marketer, "72", "Sadeghi")
     End Sub
