@@ -186,7 +186,7 @@ GO
 
 CREATE TABLE AC_AccountTreePath (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    AC_AccountTree_ID bigint NULL REFERENCES AC_AccountTree (RowID),
+    AC_AccountTree_ID bigint NULL REFERENCES AC_AccountTree (RowID) ON DELETE CASCADE,
     RowLevel int NULL,
     AC_AccountTree_ID_RowLevel bigint NULL,
     UniqueIdentifierValue uniqueidentifier NULL DEFAULT NEWID()
@@ -287,7 +287,7 @@ GO
 
 CREATE TABLE AC_ExpenseCenterPath (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    AC_ExpenseCenter_ID bigint NULL REFERENCES AC_ExpenseCenter (RowID),
+    AC_ExpenseCenter_ID bigint NULL REFERENCES AC_ExpenseCenter (RowID) ON DELETE CASCADE,
     RowLevel int NULL,
     AC_ExpenseCenter_ID_RowLevel bigint NULL,
     UniqueIdentifierValue uniqueidentifier NULL DEFAULT NEWID()
@@ -340,7 +340,7 @@ GO
 
 CREATE TABLE AC_ProjectPath (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    AC_Project_ID bigint NULL REFERENCES AC_Project (RowID),
+    AC_Project_ID bigint NULL REFERENCES AC_Project (RowID) ON DELETE CASCADE,
     RowLevel int NULL,
     AC_Project_ID_RowLevel bigint NULL,
     UniqueIdentifierValue uniqueidentifier NULL DEFAULT NEWID()
@@ -1622,7 +1622,7 @@ GO
 
 CREATE TABLE GN_PersonCategoryPath (
     RowID bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    GN_PersonCategory_ID bigint NULL REFERENCES GN_PersonCategory (RowID),
+    GN_PersonCategory_ID bigint NULL REFERENCES GN_PersonCategory (RowID) ON DELETE CASCADE,
     RowLevel int NULL,
     GN_PersonCategory_ID_RowLevel bigint NULL,
     UniqueIdentifierValue uniqueidentifier NULL DEFAULT NEWID()

@@ -577,6 +577,42 @@ Public Class AccountingJobTests
         AssertNoErrors()
     End Sub
 
+    <Fact>
+    Public Sub UnusedAccount_ExpenseCentre_AndProject_AreDeletedFromTheirLists_WithTheirPaths()
+        Using dlg As New Dialogs(Main)
+            Dim tafsili = NewAccount(dlg, "41", "411", "01", "001")
+            Dim centres = OpenMenu(Of AC_FrmSelectExpenseCenter)(101100103)
+            NewCentre(dlg, centres, "50", "Unused centre")
+            Dim projects = OpenMenu(Of AC_FrmSelectProject)(101100105)
+            NewProject(dlg, projects, "5", "Unused project")
+            dlg.Shown.Clear()
+
+            ' The account, in the list of its moeen's sub-accounts that the account tree opens.
+            Dim tree = OpenMenu(Of AC_FrmAccountTree)(101100102)
+            Dim node = tree.TreeView1.Nodes(0)
+            For Each name In {"Group 41", "Kol 411", "Moeen 01"}
+                node = node.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = name)
+            Next
+            tree.TreeView1.SelectedNode = node
+            Dim subs = OpenedBy(Of AC_FrmSelectAccountTree)(tree.btnShowAccountTreeForm)
+            SelectRow(subs.GridEX1, "RowID", tafsili)
+            subs.UcGridToolBar1.btnDelete.Press()
+            subs.Close()
+            tree.Close()
+            SelectRow(centres.GridEX1, "RowCode", "50")
+            centres.UcGridToolBar1.btnDelete.Press()
+            centres.Close()
+            SelectRow(projects.GridEX1, "RowCode", "5")
+            projects.UcGridToolBar1.btnDelete.Press()
+            projects.Close()
+            Application.DoEvents()
+            Assert.Equal(Enumerable.Repeat({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, 3).SelectMany(Function(m) m), dlg.Shown)
+            Assert.Equal(0L, Count("AC_AccountTree", "RowID = " & tafsili) + Count("AC_AccountTreePath", "AC_AccountTree_ID = " & tafsili))
+            Assert.Equal(0L, Count("AC_ExpenseCenter", "RowName = N'Unused centre'") + Count("AC_Project", "RowName = N'Unused project'"))
+        End Using
+        AssertNoErrors()
+    End Sub
+
     ''' <summary>Types a floating account into the entry screen of the list's New button and saves it.</summary>
     Private Shared Sub NewFloat(ByVal List As AC_FrmSelectAccountFloat, ByVal Code As String, ByVal Name As String)
         Dim frm = OpenedBy(Of AC_FrmNewAccountFloat)(List.UcGridToolBar1.btnNew)

@@ -144,7 +144,7 @@ Public Class GeneralJobTests
     End Sub
 
     <Fact>
-    Public Sub CategoryType_AndItsCategory_AreAdded_Through401104()
+    Public Sub CategoryType_AndItsCategory_AreAdded_AndAnUnusedOneDeleted_Through401104()
         Using dlg As New Dialogs(Main)
             Dim types = NewCategoryType("Skill")
             Dim typeID = IdOf("GN_PersonCategoryType", "RowName = N'Skill'")
@@ -175,6 +175,15 @@ Public Class GeneralJobTests
             Assert.Empty(dlg.Shown)
             Assert.Equal(welderID, CLng(F.Scalar("SELECT GN_PersonCategory_ID FROM GN_PersonCategory WHERE RowName = N'TIG welder'")))
             Assert.Equal(1, categories.GridEX1.RowCount)
+
+            ' Unused, the sub-category is deleted with its path.
+            Dim tigID = IdOf("GN_PersonCategory", "RowName = N'TIG welder'")
+            SelectRow(categories.GridEX1, "RowID", tigID)
+            categories.UcGridToolBar1.btnDelete.Press()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal(0, categories.GridEX1.RowCount)
+            Assert.Equal(0, CInt(F.Scalar("SELECT COUNT(*) FROM GN_PersonCategory WHERE RowID = " & tigID)) + CInt(F.Scalar("SELECT COUNT(*) FROM GN_PersonCategoryPath WHERE GN_PersonCategory_ID = " & tigID)))
             categories.Close()
             types.Close()
         End Using
