@@ -946,7 +946,7 @@ Public Module Enums
     End Enum
 
     Public Enum GN_Fix_Systems
-        No = 0
+        No = 1
         None = 0
         A_C = 1
         AC = 1

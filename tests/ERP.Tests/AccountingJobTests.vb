@@ -280,6 +280,30 @@ Public Class AccountingJobTests
         AssertNoErrors()
     End Sub
 
+    <Fact>
+    Public Sub AnArticle_DeletedOnTheDocumentScreen_IsNotSavedWithTheDocument()
+        Using dlg As New Dialogs(Main)
+            Dim cash = NewAccount(dlg, "42", "421", "01", "001")
+            Dim capital = NewAccount(dlg, "43", "431", "01", "001")
+            dlg.Shown.Clear()
+            Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+            doc.UcFarsiDate1.Value = "1404/07/02"
+            doc.txtRowDesc.Text = "An article deleted"
+            Article(doc, cash, 90000D, 0D, "cash in")
+            Article(doc, cash, 4000D, 0D, "typed by mistake")
+            Article(doc, capital, 0D, 90000D, "capital")
+            SelectRow(doc.GridEX1, "RowDesc", "typed by mistake")
+            doc.btnDelete_TempDocD.Press()
+            Application.DoEvents()
+            Assert.Equal(2, doc.GridEX1.RowCount)
+            doc.btnSaveAndClose.Press()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید" & vbCrLf & vbCrLf & "توجه" & vbCrLf & "فقط آرتیکلهایی که از سیستم حسابداری ایجاد شده اند امکان حذف خواهند داشت", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal({"cash in", "capital"}, F.Rows("SELECT D.RowDesc FROM AC_DocD D JOIN AC_DocH H ON H.RowID = D.AC_DocH_ID WHERE H.RowDesc = N'An article deleted' ORDER BY D.BedTot DESC").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
+        End Using
+        AssertNoErrors()
+    End Sub
+
     ''' <summary>A document of balanced articles (account, debit, credit) typed into the new-document screen; returns its RowID.</summary>
     Private Function NewDoc(ByVal FDate As String, ByVal Desc As String, ByVal ParamArray Lines As Object()()) As Long
         Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
