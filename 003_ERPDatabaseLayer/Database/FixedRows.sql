@@ -10,16 +10,12 @@
 --  * the banking rows whose RowIDs the screens test, and the rows the code finds by FixRecordID;
 --  * the first user, who can log in and create the rest (name and password: see the README).
 
+-- A group's account type (AC_FrmNewAccountGroup): the closing document's batch buttons take the revenue (2)
+-- and the expense (1) groups' balances; 8, the plain type, is the one a group imported from Excel gets.
 SET IDENTITY_INSERT AC_Fix_AccountType ON
-INSERT INTO AC_Fix_AccountType (RowID, RowName) VALUES (1, N'AC Fix FreeType')
-INSERT INTO AC_Fix_AccountType (RowID, RowName) VALUES (2, N'BN Fix Account')
-INSERT INTO AC_Fix_AccountType (RowID, RowName) VALUES (3, N'BN Fix AccountType1')
-INSERT INTO AC_Fix_AccountType (RowID, RowName) VALUES (4, N'GN Person')
-INSERT INTO AC_Fix_AccountType (RowID, RowName) VALUES (5, N'TR Bank')
-INSERT INTO AC_Fix_AccountType (RowID, RowName) VALUES (6, N'TR BankTransactionType')
-INSERT INTO AC_Fix_AccountType (RowID, RowName) VALUES (7, N'TR BankTransactionType 2')
-INSERT INTO AC_Fix_AccountType (RowID, RowName) VALUES (8, N'TR Coffer')
-INSERT INTO AC_Fix_AccountType (RowID, RowName) VALUES (9, N'TR Fix Place')
+INSERT INTO AC_Fix_AccountType (RowID, RowName) VALUES (1, N'هزینه')
+INSERT INTO AC_Fix_AccountType (RowID, RowName) VALUES (2, N'درآمد')
+INSERT INTO AC_Fix_AccountType (RowID, RowName) VALUES (8, N'عادی')
 SET IDENTITY_INSERT AC_Fix_AccountType OFF
 GO
 

@@ -52,10 +52,19 @@ Public Class AccountingJobTests
     End Sub
 
     ''' <summary>An account group typed into the group list's entry screen (menu 101100100).</summary>
-    Private Function NewGroup(ByVal Code As String, ByVal Name As String, Optional ByVal GroupType As Integer = 2) As Long
+    Private Function NewGroup(ByVal Code As String, ByVal Name As String, Optional ByVal GroupType As Integer = 2, Optional ByVal Dlg As Dialogs = Nothing, Optional ByVal AccountType As String = Nothing) As Long
         Dim list = OpenMenu(Of AC_FrmSelectAccountGroup)(101100100)
         Dim frm = OpenedBy(Of AC_FrmNewAccountGroup)(list.UcGridToolBar1.btnNew)
-        frm.ucfAC_Fix_AccountType_ID.ID = 1
+        If AccountType Is Nothing Then
+            frm.ucfAC_Fix_AccountType_ID.ID = 8
+        Else
+            ' Found by its name in the list of the type's selector.
+            Modal(Of MelriRia.FrmForienKeySelector)(Dlg, Sub() frm.ucfAC_Fix_AccountType_ID.btnSelect.Press(),
+                                                    Sub(s)
+                                                        s.txtSearch.Text = AccountType
+                                                        s.btnReturn.Press()
+                                                    End Sub)
+        End If
         frm.ucfAC_Fix_AccountGroupType.ID = GroupType
         frm.txtRowCode.Text = Code
         frm.txtRowName.Text = Name
@@ -93,10 +102,11 @@ Public Class AccountingJobTests
     ''' <summary>
     ''' A group, a kol account, a moeen under it and a tafsili under that, each typed into its own
     ''' screen; returns the tafsili's RowID (FullRowCode Kol-Moeen-Tafsili). With Parts, the tafsili's
-    ''' articles carry a floating account, an expense centre and a project.
+    ''' articles carry a floating account, an expense centre and a project. The group is of the
+    ''' account type named, or of the plain type.
     ''' </summary>
-    Private Function NewAccount(ByVal Dlg As Dialogs, ByVal Group As String, ByVal Kol As String, ByVal Moeen As String, ByVal Tafsili As String, Optional ByVal Parts As Boolean = False, Optional ByVal GroupType As Integer = 2) As Long
-        Dim kols = NewKol(NewGroup(Group, "Group " & Group, GroupType), Kol, "Kol " & Kol)
+    Private Function NewAccount(ByVal Dlg As Dialogs, ByVal Group As String, ByVal Kol As String, ByVal Moeen As String, ByVal Tafsili As String, Optional ByVal Parts As Boolean = False, Optional ByVal GroupType As Integer = 2, Optional ByVal AccountType As String = Nothing) As Long
+        Dim kols = NewKol(NewGroup(Group, "Group " & Group, GroupType, Dlg, AccountType), Kol, "Kol " & Kol)
         SelectRow(kols.GridEX1, "RowCode", Kol)
         ClickCell(kols.GridEX1, "btnViewDetails")
         Dim subs = Assert.Single(OpenForms(Of AC_FrmSelectAccountTree)())
@@ -827,7 +837,7 @@ Public Class AccountingJobTests
     ''' <summary>A new document of the type, whose batch button's item Item adds articles; returns the screen, left open.</summary>
     Private Shared Function BatchDoc(ByVal DocType As Integer, ByVal Desc As String, ByVal Item As Func(Of AC_FrmNewDocH, DevComponents.DotNetBar.ButtonItem)) As AC_FrmNewDocH
         Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
-        doc.UcFarsiDate1.Value = "1405/12/29"
+        doc.UcFarsiDate1.Value = PublicVariables.CurrentFinancialYearInfo_.FDateEnd
         doc.txtRowDesc.Text = Desc
         doc.ucfAC_Fix_DocHType_ID.ID = DocType
         Assert.True(doc.btnAddArticles_Batch.Visible)
@@ -930,6 +940,36 @@ Public Class AccountingJobTests
         Finally
             StartIn("Menu year")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub RevenueAndExpenseBalances_AreTransferredEachByItsButton_IntoADocumentClosingTheAccounts()
+        Using dlg As New Dialogs(Main)
+            Dim cash = NewAccount(dlg, "44", "441", "01", "001")
+            Dim profit = NewAccount(dlg, "45", "451", "01", "001")
+            Dim fees = NewAccount(dlg, "46", "461", "01", "001", GroupType:=3, AccountType:="درآمد")
+            Dim wages = NewAccount(dlg, "47", "471", "01", "001", GroupType:=3, AccountType:="هزینه")
+            Dim rent = NewAccount(dlg, "48", "481", "01", "001", GroupType:=3)
+            NewDoc("1404/12/10", "Fees of Esfand", New Object() {cash, 80000D, 0D}, New Object() {fees, 0D, 80000D})
+            NewDoc("1404/12/11", "Wages and rent of Esfand", New Object() {wages, 30000D, 0D}, New Object() {rent, 5000D, 0D}, New Object() {cash, 0D, 35000D})
+            dlg.Shown.Clear()
+
+            ' The revenue button brings the revenue accounts' balances reversed, the expense button
+            ' the expense accounts'; a temporary account of neither type is left out.
+            Dim doc = BatchDoc(4, "Revenue and expenses closed", Function(d) d.btnAddArticles_Batch_T1)
+            Assert.Equal(New HashSet(Of String) From {fees & " 80000 0"}, Articles(doc))
+            doc.btnAddArticles_Batch.Press()
+            doc.btnAddArticles_Batch_T2.Press()
+            Application.DoEvents()
+            Assert.Equal(New HashSet(Of String) From {fees & " 80000 0", wages & " 0 30000"}, Articles(doc))
+            Article(doc, profit, 0D, 50000D, "profit")
+            doc.btnSaveAndClose.Press()
+            Application.DoEvents()
+            Assert.Equal({"عملیات بستن حسابها: آیا مانده حسابها منتقل شوند", "شرح آرتیکلها: ", "عملیات بستن حسابها: آیا مانده حسابها منتقل شوند", "شرح آرتیکلها: "}, dlg.Shown)
+            Assert.Equal({fees & " 80000 0", profit & " 0 50000", wages & " 0 30000"}, F.Rows("SELECT D.AC_AccountTree_ID, D.BedTot, D.BesTot FROM AC_DocD D JOIN AC_DocH H ON H.RowID = D.AC_DocH_ID WHERE H.RowDesc = N'Revenue and expenses closed' AND H.AC_Fix_DocHType_ID = 4 ORDER BY D.BedTot DESC, D.BesTot DESC") _
+                         .Rows.Cast(Of DataRow)().Select(Function(r) r(0) & " " & CLng(r(1)) & " " & CLng(r(2))))
+        End Using
+        AssertNoErrors()
     End Sub
 
     ''' <summary>
