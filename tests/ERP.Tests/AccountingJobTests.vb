@@ -52,10 +52,19 @@ Public Class AccountingJobTests
     End Sub
 
     ''' <summary>An account group typed into the group list's entry screen (menu 101100100).</summary>
-    Private Function NewGroup(ByVal Code As String, ByVal Name As String, Optional ByVal GroupType As Integer = 2) As Long
+    Private Function NewGroup(ByVal Code As String, ByVal Name As String, Optional ByVal GroupType As Integer = 2, Optional ByVal Dlg As Dialogs = Nothing, Optional ByVal AccountType As String = Nothing) As Long
         Dim list = OpenMenu(Of AC_FrmSelectAccountGroup)(101100100)
         Dim frm = OpenedBy(Of AC_FrmNewAccountGroup)(list.UcGridToolBar1.btnNew)
-        frm.ucfAC_Fix_AccountType_ID.ID = 1
+        If AccountType Is Nothing Then
+            frm.ucfAC_Fix_AccountType_ID.ID = 8
+        Else
+            ' Found by its name in the list of the type's selector.
+            Modal(Of MelriRia.FrmForienKeySelector)(Dlg, Sub() frm.ucfAC_Fix_AccountType_ID.btnSelect.Press(),
+                                                    Sub(s)
+                                                        s.txtSearch.Text = AccountType
+                                                        s.btnReturn.Press()
+                                                    End Sub)
+        End If
         frm.ucfAC_Fix_AccountGroupType.ID = GroupType
         frm.txtRowCode.Text = Code
         frm.txtRowName.Text = Name
@@ -93,10 +102,11 @@ Public Class AccountingJobTests
     ''' <summary>
     ''' A group, a kol account, a moeen under it and a tafsili under that, each typed into its own
     ''' screen; returns the tafsili's RowID (FullRowCode Kol-Moeen-Tafsili). With Parts, the tafsili's
-    ''' articles carry a floating account, an expense centre and a project.
+    ''' articles carry a floating account, an expense centre and a project. The group is of the
+    ''' account type named, or of the plain type.
     ''' </summary>
-    Private Function NewAccount(ByVal Dlg As Dialogs, ByVal Group As String, ByVal Kol As String, ByVal Moeen As String, ByVal Tafsili As String, Optional ByVal Parts As Boolean = False, Optional ByVal GroupType As Integer = 2) As Long
-        Dim kols = NewKol(NewGroup(Group, "Group " & Group, GroupType), Kol, "Kol " & Kol)
+    Private Function NewAccount(ByVal Dlg As Dialogs, ByVal Group As String, ByVal Kol As String, ByVal Moeen As String, ByVal Tafsili As String, Optional ByVal Parts As Boolean = False, Optional ByVal GroupType As Integer = 2, Optional ByVal AccountType As String = Nothing) As Long
+        Dim kols = NewKol(NewGroup(Group, "Group " & Group, GroupType, Dlg, AccountType), Kol, "Kol " & Kol)
         SelectRow(kols.GridEX1, "RowCode", Kol)
         ClickCell(kols.GridEX1, "btnViewDetails")
         Dim subs = Assert.Single(OpenForms(Of AC_FrmSelectAccountTree)())
@@ -276,6 +286,30 @@ Public Class AccountingJobTests
             Dim lines = F.Rows("SELECT D.AC_AccountTree_ID, D.BedTot, D.BesTot, D.RowDesc FROM AC_DocH H JOIN AC_DocD D ON D.AC_DocH_ID = H.RowID WHERE H.DocNo = " & docNo & " AND H.FDate = '1404/07/01' AND H.RowDesc = N'Opening capital' ORDER BY D.BedTot DESC, D.BesTot DESC")
             Assert.Equal({cash & " 1200000 0 cash in", capital & " 0 1000000 capital", capital & " 0 200000 capital 2"},
                          lines.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & " " & CLng(r(1)) & " " & CLng(r(2)) & " " & CStr(r(3))).ToArray())
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub AnArticle_DeletedOnTheDocumentScreen_IsNotSavedWithTheDocument()
+        Using dlg As New Dialogs(Main)
+            Dim cash = NewAccount(dlg, "42", "421", "01", "001")
+            Dim capital = NewAccount(dlg, "43", "431", "01", "001")
+            dlg.Shown.Clear()
+            Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
+            doc.UcFarsiDate1.Value = "1404/07/02"
+            doc.txtRowDesc.Text = "An article deleted"
+            Article(doc, cash, 90000D, 0D, "cash in")
+            Article(doc, cash, 4000D, 0D, "typed by mistake")
+            Article(doc, capital, 0D, 90000D, "capital")
+            SelectRow(doc.GridEX1, "RowDesc", "typed by mistake")
+            doc.btnDelete_TempDocD.Press()
+            Application.DoEvents()
+            Assert.Equal(2, doc.GridEX1.RowCount)
+            doc.btnSaveAndClose.Press()
+            Application.DoEvents()
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید" & vbCrLf & vbCrLf & "توجه" & vbCrLf & "فقط آرتیکلهایی که از سیستم حسابداری ایجاد شده اند امکان حذف خواهند داشت", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
+            Assert.Equal({"cash in", "capital"}, F.Rows("SELECT D.RowDesc FROM AC_DocD D JOIN AC_DocH H ON H.RowID = D.AC_DocH_ID WHERE H.RowDesc = N'An article deleted' ORDER BY D.BedTot DESC").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
         End Using
         AssertNoErrors()
     End Sub
@@ -577,6 +611,42 @@ Public Class AccountingJobTests
         AssertNoErrors()
     End Sub
 
+    <Fact>
+    Public Sub UnusedAccount_ExpenseCentre_AndProject_AreDeletedFromTheirLists_WithTheirPaths()
+        Using dlg As New Dialogs(Main)
+            Dim tafsili = NewAccount(dlg, "41", "411", "01", "001")
+            Dim centres = OpenMenu(Of AC_FrmSelectExpenseCenter)(101100103)
+            NewCentre(dlg, centres, "50", "Unused centre")
+            Dim projects = OpenMenu(Of AC_FrmSelectProject)(101100105)
+            NewProject(dlg, projects, "5", "Unused project")
+            dlg.Shown.Clear()
+
+            ' The account, in the list of its moeen's sub-accounts that the account tree opens.
+            Dim tree = OpenMenu(Of AC_FrmAccountTree)(101100102)
+            Dim node = tree.TreeView1.Nodes(0)
+            For Each name In {"Group 41", "Kol 411", "Moeen 01"}
+                node = node.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = name)
+            Next
+            tree.TreeView1.SelectedNode = node
+            Dim subs = OpenedBy(Of AC_FrmSelectAccountTree)(tree.btnShowAccountTreeForm)
+            SelectRow(subs.GridEX1, "RowID", tafsili)
+            subs.UcGridToolBar1.btnDelete.Press()
+            subs.Close()
+            tree.Close()
+            SelectRow(centres.GridEX1, "RowCode", "50")
+            centres.UcGridToolBar1.btnDelete.Press()
+            centres.Close()
+            SelectRow(projects.GridEX1, "RowCode", "5")
+            projects.UcGridToolBar1.btnDelete.Press()
+            projects.Close()
+            Application.DoEvents()
+            Assert.Equal(Enumerable.Repeat({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, 3).SelectMany(Function(m) m), dlg.Shown)
+            Assert.Equal(0L, Count("AC_AccountTree", "RowID = " & tafsili) + Count("AC_AccountTreePath", "AC_AccountTree_ID = " & tafsili))
+            Assert.Equal(0L, Count("AC_ExpenseCenter", "RowName = N'Unused centre'") + Count("AC_Project", "RowName = N'Unused project'"))
+        End Using
+        AssertNoErrors()
+    End Sub
+
     ''' <summary>Types a floating account into the entry screen of the list's New button and saves it.</summary>
     Private Shared Sub NewFloat(ByVal List As AC_FrmSelectAccountFloat, ByVal Code As String, ByVal Name As String)
         Dim frm = OpenedBy(Of AC_FrmNewAccountFloat)(List.UcGridToolBar1.btnNew)
@@ -767,7 +837,7 @@ Public Class AccountingJobTests
     ''' <summary>A new document of the type, whose batch button's item Item adds articles; returns the screen, left open.</summary>
     Private Shared Function BatchDoc(ByVal DocType As Integer, ByVal Desc As String, ByVal Item As Func(Of AC_FrmNewDocH, DevComponents.DotNetBar.ButtonItem)) As AC_FrmNewDocH
         Dim doc = OpenMenu(Of AC_FrmNewDocH)(101101100)
-        doc.UcFarsiDate1.Value = "1405/12/29"
+        doc.UcFarsiDate1.Value = PublicVariables.CurrentFinancialYearInfo_.FDateEnd
         doc.txtRowDesc.Text = Desc
         doc.ucfAC_Fix_DocHType_ID.ID = DocType
         Assert.True(doc.btnAddArticles_Batch.Visible)
@@ -870,6 +940,36 @@ Public Class AccountingJobTests
         Finally
             StartIn("Menu year")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub RevenueAndExpenseBalances_AreTransferredEachByItsButton_IntoADocumentClosingTheAccounts()
+        Using dlg As New Dialogs(Main)
+            Dim cash = NewAccount(dlg, "44", "441", "01", "001")
+            Dim profit = NewAccount(dlg, "45", "451", "01", "001")
+            Dim fees = NewAccount(dlg, "46", "461", "01", "001", GroupType:=3, AccountType:="درآمد")
+            Dim wages = NewAccount(dlg, "47", "471", "01", "001", GroupType:=3, AccountType:="هزینه")
+            Dim rent = NewAccount(dlg, "48", "481", "01", "001", GroupType:=3)
+            NewDoc("1404/12/10", "Fees of Esfand", New Object() {cash, 80000D, 0D}, New Object() {fees, 0D, 80000D})
+            NewDoc("1404/12/11", "Wages and rent of Esfand", New Object() {wages, 30000D, 0D}, New Object() {rent, 5000D, 0D}, New Object() {cash, 0D, 35000D})
+            dlg.Shown.Clear()
+
+            ' The revenue button brings the revenue accounts' balances reversed, the expense button
+            ' the expense accounts'; a temporary account of neither type is left out.
+            Dim doc = BatchDoc(4, "Revenue and expenses closed", Function(d) d.btnAddArticles_Batch_T1)
+            Assert.Equal(New HashSet(Of String) From {fees & " 80000 0"}, Articles(doc))
+            doc.btnAddArticles_Batch.Press()
+            doc.btnAddArticles_Batch_T2.Press()
+            Application.DoEvents()
+            Assert.Equal(New HashSet(Of String) From {fees & " 80000 0", wages & " 0 30000"}, Articles(doc))
+            Article(doc, profit, 0D, 50000D, "profit")
+            doc.btnSaveAndClose.Press()
+            Application.DoEvents()
+            Assert.Equal({"عملیات بستن حسابها: آیا مانده حسابها منتقل شوند", "شرح آرتیکلها: ", "عملیات بستن حسابها: آیا مانده حسابها منتقل شوند", "شرح آرتیکلها: "}, dlg.Shown)
+            Assert.Equal({fees & " 80000 0", profit & " 0 50000", wages & " 0 30000"}, F.Rows("SELECT D.AC_AccountTree_ID, D.BedTot, D.BesTot FROM AC_DocD D JOIN AC_DocH H ON H.RowID = D.AC_DocH_ID WHERE H.RowDesc = N'Revenue and expenses closed' AND H.AC_Fix_DocHType_ID = 4 ORDER BY D.BedTot DESC, D.BesTot DESC") _
+                         .Rows.Cast(Of DataRow)().Select(Function(r) r(0) & " " & CLng(r(1)) & " " & CLng(r(2))))
+        End Using
+        AssertNoErrors()
     End Sub
 
     ''' <summary>
