@@ -384,6 +384,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
         End If
 
         If oRet = False Then
+            RowID_ = -1
             PublicVariables.Err_.MsgErr()
         End If
 

@@ -382,6 +382,7 @@ Partial Public Class SL_FrmNewInvoiceH
             Cn.Close()
         End If
         If INSERT_ = False Then
+            RowID_ = -1
             ERP_Common.PublicVariables.Err_.MsgErr()
         End If
     End Function

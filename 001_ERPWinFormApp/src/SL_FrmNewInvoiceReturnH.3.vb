@@ -467,6 +467,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
         ' Err_ was cleared at the start, so the message shown holds only the errors from this
         ' attempt, such as the one set for an already linked workflow step.
         If Not AllIsOk Then
+            Me.RowID_ = -1
             ERP_Common.PublicVariables.Err_.MsgErr()
         End If
         Return AllIsOk

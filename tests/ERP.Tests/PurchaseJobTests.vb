@@ -748,6 +748,53 @@ Public Class PurchaseJobTests
             list.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Menu203101111_Return_RefusedForTheVendorsPostingAccount_IsSavedInTheSameWindowOnceItIsGiven()
+        Dim person = PurchaseFixture.Person("7003", "Nader", "Papers")
+        Using dlg As New Dialogs(Main)
+            Dim vendors = OpenMenu(Of GN_FrmSelectPerson_PersonType)(203100100)
+            AddToType(vendors, person, "7003")
+            vendors.Close()
+            Dim frm = OpenMenu(Of PR_FrmNewInvoiceReturnH)(203101111)
+            Pick(Of GN_FrmReturnPerson_PersonType)(dlg, IdOf("GN_Person_GN_Fix_PersonType", "GN_Person_ID = " & person))
+            Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Vendor)
+            Pick(Of GN_FrmReturnPerson_PersonType)(dlg, Db.Supplier)
+            Click(frm.btnSelect_GN_Person_GN_Fix_PersonType_Supplier)
+            frm.ucFDate.Value = "1404/05/25"
+            frm.ucfPR_AccDocPatternType_InvoiceReturnH.ID = Db.ReturnPattern
+            Click(frm.btnSaveHeader)
+            Assert.Equal({"خطا: سر فصل مربوط به حسابهای دریافتنی اشخاص یا شرکتها یافت نشد"}, dlg.Shown)
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_InvoiceReturnH WHERE FDate = '1404/05/25'")))
+
+            ' The vendor's accounts are given on his person screen; the return is saved again in its window.
+            Dim persons = OpenMenu(Of GN_FrmSelectPerson)(900)
+            SelectRow(persons.GridEX1, "RowID", person)
+            Dim edit = OpenedBy(Of GN_FrmNewPerson)(persons.UcGridToolBar1.btnEdit)
+            Dim types = edit.AC_ucAccountTreeForOtherParts1.GridEX1
+            For r = 0 To types.RowCount - 1
+                types.MoveTo(r)
+                Dim account = Db.Account(If(CLng(types.GetRow(r).Cells("RowID").Value) = 3, "Receivables", "Payables"))
+                Fill(Of AC_FrmReturnAccountLastLevel)(dlg, Sub(sel)
+                                                              SelectRow(sel.GridEX1, "RowID", account)
+                                                              Click(sel.btnSelect)
+                                                          End Sub)
+                ClickCell(types, "btnAC_AccountTree_ID")
+            Next
+            Click(edit.btnSaveAndClose)
+            persons.Close()
+            dlg.Shown.Clear()
+            Click(frm.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Dim ret = IdOf("PR_InvoiceReturnH", "FDate = '1404/05/25'")
+            AddLine(Of PR_FrmNewInvoiceReturnD)(dlg, frm.btnAdd, "5002", "2", 500)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(1000D, CDec(F.Scalar("SELECT Quantity * UnitPrice FROM PR_InvoiceReturnD WHERE PR_InvoiceReturnH_ID = " & ret)))
+            Assert.Equal({"Receivables 1000 0", "Returns 0 1000"}, Posted(31, ret))
+            frm.Close()
+        End Using
+    End Sub
 #End Region
 #Region "Reports"
     ''' <summary>

@@ -1018,6 +1018,65 @@ Public Class SaleJobTests
     End Sub
 
     <Fact>
+    Public Sub InvoiceAndReturn_RefusedForTheCustomersPostingAccount_AreSavedInTheirWindowsOnceItIsGiven()
+        Dim center = NewSaleCenter("58")
+        Dim honey = NewGood("Honey")
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "58")
+            NewPriceList(dlg, center, "1404/01/10", {honey, "1", "100", 6000D})
+            Dim customer = NewCustomer(dlg, "7558", "Bahrami")
+
+            ' The customer has no posting accounts yet: the postings refuse both headers (his receivable, his payable).
+            Dim inv = OpenMenu(Of SL_FrmNewInvoiceH)(204101104)
+            Dim ret = OpenMenu(Of SL_FrmNewInvoiceReturnH)(204101106)
+            For Each frm As Form In {inv, ret}
+                PickPerson(dlg, customer)
+                Click(Part(Of Button)(frm, "btnSelect_GN_Person_GN_Fix_PersonType_Customer"))
+                Part(Of MelriRia.ucFKSelector)(frm, "ucfSL_SaleCenter").ID = center
+                Part(Of MelriRia.ucFarsiDate)(frm, "ucFDate").Value = "1404/06/06"
+            Next
+            inv.ucfSL_AccDocPatternType_InvoiceH.ID = p.Pattern
+            ret.ucfSL_AccDocPatternType_InvoiceReturnH.ID = p.ReturnPattern
+            Click(inv.btnSaveHeader)
+            Click(ret.btnSaveHeader)
+            Assert.Equal({"خطا: سر فصل مربوط به حسابهای دریافتنی اشخاص یا شرکتها یافت نشد", "خطا: سر فصل مربوط به حسابهای پرداختنی اشخاص یا شرکتها یافت نشد"}, dlg.Shown)
+            Assert.Equal(0L, Count("SL_InvoiceH", "DocNo = " & inv.txtDocNo.Text))
+            Assert.Equal(0L, Count("SL_InvoiceReturnH", "DocNo = " & ret.txtDocNo.Text))
+
+            ' Its accounts picked on its person screen, each window saves its header again.
+            Dim persons = OpenMenu(Of GN_FrmSelectPerson)(900)
+            SelectRow(persons.GridEX1, "RowCode", "7558")
+            Dim person = OpenedBy(Of GN_FrmNewPerson)(persons.UcGridToolBar1.btnEdit)
+            PickAccounts(dlg, person.AC_ucAccountTreeForOtherParts1, "1358", p.Receivable)
+            Click(person.btnSaveAndClose)
+            persons.Close()
+            dlg.Shown.Clear()
+            Click(inv.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            AddInvoiceLine(dlg, inv, honey, "3")
+            Dim invoice = IdOf("SL_InvoiceH", "DocNo = " & inv.txtDocNo.Text)
+            Assert.Equal(18000D, CDec(F.Scalar("SELECT Quantity * UnitPrice FROM SL_InvoiceD WHERE SL_InvoiceH_ID = " & invoice)))
+            Assert.Equal({p.Receivable & ":18000:0", p.Sale & ":0:18000"}, Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceH, invoice).Rows.Cast(Of DataRow)().
+                         Select(Function(r) r(0) & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+            inv.Close()
+            Click(ret.btnSaveHeader)
+            Assert.Empty(dlg.Shown)
+            Dim header = IdOf("SL_InvoiceReturnH", "DocNo = " & ret.txtDocNo.Text)
+            OnScreen(Of SL_FrmReturnInvoiceH_ForInvoiceReturnH)(dlg, Sub(sel)
+                SelectRow(sel.GridEX1, "RowID", invoice)
+                sel.btnSelect.Press()
+            End Sub)
+            Click(ret.btnSelectSL_InvoiceH)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(1L, Count("SL_InvoiceReturnD", "SL_InvoiceReturnH_ID = " & header))
+            Assert.Equal({p.Sale & ":18000:0", p.Receivable & ":0:18000"}, Posted(Enums.AC_Fix_AutoDoc.SL_InvoiceReturnH_1, header).Rows.Cast(Of DataRow)().
+                         Select(Function(r) r(0) & ":" & CDec(r(1)).ToString("0") & ":" & CDec(r(2)).ToString("0")).ToArray())
+            ret.Close()
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DocumentNumbers_AreTheNextOnes_AndATakenNumberIsRefused()
         Dim center = NewSaleCenter("54")
         Using dlg As New Dialogs(Main)
