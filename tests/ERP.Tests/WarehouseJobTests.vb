@@ -212,6 +212,38 @@ Public Class WarehouseJobTests
     End Sub
 
     <Fact>
+    Public Sub Lists_ShowTheCaptionsTheirCodeGives_AmountsInWholeNumbers_NoRowID_AndATypesButtonListsItsWarehouses()
+        Using dlg As New Dialogs(Main)
+            Dim house = NewWarehouse("Cellar")
+            Dim good = NewGood("Salt", NewUnit("sack"))
+            Dim doc = Receipt(dlg, house, good, "3", 250000D)
+            Dim list = OpenMenu(Of WH_FrmSelectInputDocH)(202101101)
+            list.ucfWH_Warehouse.ID = house
+            Search(list.ucWhere1)
+            SelectRow(list.GridEX1, "RowID", doc)
+            Dim inner = list.GridEX1.Controls.OfType(Of DataGridView)().Single()
+            Dim headers = inner.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+            Assert.Equal({"شماره", "تاریخ", "نوع رسید"}, headers.Take(3))
+            Assert.DoesNotContain("RowID", headers)
+            Dim total = inner.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) c.HeaderText = "جمع مبلغ")
+            Assert.Equal("750,000", inner.Rows(list.GridEX1.CurrentRow.RowIndex).Cells(total.Index).FormattedValue)
+            list.Close()
+
+            Dim types = OpenMenu(Of WH_FrmSelectWarehouseType)(202100100)
+            SelectRow(types.GridEX1, "RowName", "Cellar type")
+            Assert.Equal("نوع انبار", types.GridEX1.CurrentTable.Columns("RowName").Caption)
+            Dim before = OpenForms(Of WH_FrmSelectWarehouse)()
+            ClickCell(types.GridEX1, "btnViewDetails")
+            Dim houses = Assert.Single(OpenForms(Of WH_FrmSelectWarehouse)().Except(before))
+            Assert.Equal({"Cellar"}, ListValues(houses.GridEX1, "RowName").ToArray())
+            Assert.Equal("نام انبار", houses.GridEX1.CurrentTable.Columns("RowName").Caption)
+            AssertNoErrors()
+            houses.Close()
+            types.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Warehouses_202100101_NewEditDelete_AndOneWithoutATypeRefused()
         Using dlg As New Dialogs(Main)
             F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Warehouse.WH_WarehouseType(tr, cn).Insert_("Cold", "", Guid.NewGuid().ToString())))
