@@ -232,6 +232,19 @@ Public Class WorkflowJobTests
     End Sub
 
     <Fact>
+    Public Sub Menu700100_TheListShowsTheCaptionsItsCodeGives_AndNoRowID()
+        Dim list = OpenMenu(Of WF_FrmSelectWorkflow)(700100)
+        Assert.Empty(NewWorkflow(list, "Travel request"))
+        SelectRow(list.GridEX1, "RowName", "Travel request")
+        Dim headers = list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+        Assert.Equal({"نام گردش کار", "فعال", "توضیحات"}, headers.Take(3))
+        Assert.DoesNotContain("RowID", headers)
+        Assert.DoesNotContain("GN_Company_ID", headers)
+        AssertNoErrors()
+        list.Close()
+    End Sub
+
+    <Fact>
     Public Sub Menu700100_NodesAndRelations_AreDefined_WithTheScreensRefusals_AndTheGraphDrawsThemFromTheStart()
         Dim wf = CashWorkflow("Cash receipt A")
         AssertNoErrors()
