@@ -108,6 +108,21 @@ Public Class GeneralJobTests
     End Sub
 
     <Fact>
+    Public Sub PersonList_ShowsTheCaptionsItsCodeGives_TheOpeningBalanceInWholeNumbers_AndNoCompanyID()
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.General.GN_Person(tr, cn).Insert_(Enums.GN_Fix_PersonOrCompany.شخص, "8100", "Nader Sadri", "Nader", "Sadri", 1, 1500000D, "", -1, Guid.NewGuid().ToString())))
+        Dim list = OpenMenu(Of GN_FrmSelectPerson)(900)
+        SelectRow(list.GridEX1, "RowCode", "8100")
+        Dim inner = list.GridEX1.Controls.OfType(Of DataGridView)().Single()
+        Dim headers = inner.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+        Assert.Equal({"کد سیستمی", "کد شخص/شرکت", "نام شخص/شرکت", "مانده اول دوره"}, headers.Take(4))
+        Assert.DoesNotContain("GN_Company_ID", headers)
+        Dim balance = inner.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) c.HeaderText = "مانده اول دوره")
+        Assert.Equal("1,500,000", inner.Rows(list.GridEX1.CurrentRow.RowIndex).Cells(balance.Index).FormattedValue)
+        AssertNoErrors()
+        list.Close()
+    End Sub
+
+    <Fact>
     Public Sub PersonsMoreInfo_IsSavedWithThePerson_AndShownOnEdit()
         Using dlg As New Dialogs(Main)
             Dim list = OpenMenu(Of GN_FrmSelectPerson)(900)
