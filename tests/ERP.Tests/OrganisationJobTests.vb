@@ -58,6 +58,25 @@ Public Class OrganisationJobTests
             list.Close()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Menu401103_ThePostListShowsTheCaptionsItsCodeGives_AndNoRowID()
+        Dim units = OpenMenu(Of HO_FrmSelectOrganizationChart)(401100)
+        Assert.Empty(NewUnit(units, -1, "60", "Stores"))
+        units.Close()
+        Dim list = OpenMenu(Of HO_FrmSelectPost)(401103)
+        Try
+            Assert.Empty(NewPost(list, UnitID("Stores"), "601", "Storekeeper"))
+            SelectRow(list.GridEX1, "RowName", "Storekeeper")
+            Dim headers = list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+            Assert.Equal({"کد پست", "نام پست", "شرح وظایف پست", "کد چارت سازمانی", "نام چارت سازمانی"}, headers.Take(5))
+            Assert.DoesNotContain("RowID", headers)
+            Assert.DoesNotContain("RowCodeSort", headers)
+            AssertNoErrors()
+        Finally
+            list.Close()
+        End Try
+    End Sub
     <Fact>
     Public Sub Menu401100_AUnitIsEditedThenDeleted()
         Dim list = OpenMenu(Of HO_FrmSelectOrganizationChart)(401100)
