@@ -154,6 +154,16 @@ Public Class SecurityJobTests
     End Sub
 
     <Fact>
+    Public Sub UserList_ShowsTheCaptionsItsCodeGives_AndNoRowID()
+        Dim list = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
+        Assert.Empty(NewUser(list, "Nima Rad", "nima", "pw1", "pw1"))
+        SelectRow(list.GridEX1, "RowName", "Nima Rad")
+        Assert.Equal({"نام و نام خانوادگی", "نام کاربری", "مدیر", "فعال", "توضیحات"}, list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList())
+        AssertNoErrors()
+        list.Close()
+    End Sub
+
+    <Fact>
     Public Sub NewUser_IsRefused_WithoutName_WithATakenLogin_OrAMistypedRepeat()
         Dim list = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
         Assert.Equal({"خطا: نام را وارد کنید"}, NewUser(list, "", "nobody", "a", "a"))
