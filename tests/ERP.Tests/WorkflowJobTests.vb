@@ -353,6 +353,10 @@ Public Class WorkflowJobTests
         Dim start = OpenedBy(Of WF_FrmStartNewProcess)(Cartable.btnStartProcess)
         SelectRow(start.GridEX1, "WF_Workflow_ID", Workflow)
         Assert.Equal("Start", start.GridEX1.CurrentRow.Cells("WF_WorkflowFix_Function_ID_Left_N").Value)
+        ' The start screen's graph button draws the chosen workflow under its name.
+        Dim graph = OpenedBy(Of WF_WorkflowGraph)(start.btnWorkflowGraph)
+        Assert.Equal(F.Scalar("SELECT RowName FROM WF_Workflow WHERE RowID = " & Workflow), graph.lblWorkflowName.Text)
+        graph.Close()
         SelectRow(start.GridEX2, "SC_UserInfo_ID_To", Receiver)
         start.txtRowDesc.Text = Note
         Using dlg As New Dialogs(Main)
