@@ -141,15 +141,15 @@ Public Class CommodityJobTests
 
     <Fact>
     Public Sub MeasureUnitList_ShowsTheCaptionsItsCodeGives_AndNoRowID()
-        Dim group = NewGroup("Volume")
-        NewUnit(group, "Litre")
+        Dim group = NewGroup("Energy")
+        NewUnit(group, "Kilowatt hour")
         Dim list = OpenMenu(Of CM_FrmSelectMeasureUnit)(201101)
-        SelectRow(list.GridEX1, "RowName", "Litre")
+        SelectRow(list.GridEX1, "RowName", "Kilowatt hour")
         Dim headers = list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
         Assert.Equal({"نام واحد اندازه گیری", "نام گروه اندازه گیری", "فعال"}, headers.Take(3))
         Assert.DoesNotContain("RowID", headers)
         Assert.DoesNotContain("CM_MeasureGroup_ID", headers)
-        Assert.Equal("Volume", list.GridEX1.CurrentRow.Cells("CM_MeasureGroup_ID_N").Value)
+        Assert.Equal("Energy", list.GridEX1.CurrentRow.Cells("CM_MeasureGroup_ID_N").Value)
         AssertNoErrors()
         list.Close()
     End Sub

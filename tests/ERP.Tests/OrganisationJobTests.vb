@@ -62,12 +62,12 @@ Public Class OrganisationJobTests
     <Fact>
     Public Sub Menu401103_ThePostListShowsTheCaptionsItsCodeGives_AndNoRowID()
         Dim units = OpenMenu(Of HO_FrmSelectOrganizationChart)(401100)
-        Assert.Empty(NewUnit(units, -1, "60", "Stores"))
+        Assert.Empty(NewUnit(units, -1, "78", "Dispatch"))
         units.Close()
         Dim list = OpenMenu(Of HO_FrmSelectPost)(401103)
         Try
-            Assert.Empty(NewPost(list, UnitID("Stores"), "601", "Storekeeper"))
-            SelectRow(list.GridEX1, "RowName", "Storekeeper")
+            Assert.Empty(NewPost(list, UnitID("Dispatch"), "781", "Dispatcher"))
+            SelectRow(list.GridEX1, "RowName", "Dispatcher")
             Dim headers = list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
             Assert.Equal({"کد پست", "نام پست", "شرح وظایف پست", "کد چارت سازمانی", "نام چارت سازمانی"}, headers.Take(5))
             Assert.DoesNotContain("RowID", headers)

@@ -156,7 +156,7 @@ Public Class SecurityJobTests
     <Fact>
     Public Sub UserList_ShowsTheCaptionsItsCodeGives_AndNoRowID()
         Dim list = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
-        Assert.Empty(NewUser(list, "Nima Rad", "nima", "pw1", "pw1"))
+        Assert.Empty(NewUser(list, "Nima Rad", "nrad", "pw1", "pw1"))
         SelectRow(list.GridEX1, "RowName", "Nima Rad")
         Assert.Equal({"نام و نام خانوادگی", "نام کاربری", "مدیر", "فعال", "توضیحات"}, list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList())
         AssertNoErrors()

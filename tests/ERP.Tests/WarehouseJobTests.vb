@@ -215,7 +215,7 @@ Public Class WarehouseJobTests
     Public Sub Lists_ShowTheCaptionsTheirCodeGives_AmountsInWholeNumbers_NoRowID_AndATypesButtonListsItsWarehouses()
         Using dlg As New Dialogs(Main)
             Dim house = NewWarehouse("Cellar")
-            Dim good = NewGood("Salt", NewUnit("sack"))
+            Dim good = NewGood("Pepper", NewUnit("jar"))
             Dim doc = Receipt(dlg, house, good, "3", 250000D)
             Dim list = OpenMenu(Of WH_FrmSelectInputDocH)(202101101)
             list.ucfWH_Warehouse.ID = house
