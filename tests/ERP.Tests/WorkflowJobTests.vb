@@ -232,6 +232,19 @@ Public Class WorkflowJobTests
     End Sub
 
     <Fact>
+    Public Sub Menu700100_TheListShowsTheCaptionsItsCodeGives_AndNoRowID()
+        Dim list = OpenMenu(Of WF_FrmSelectWorkflow)(700100)
+        Assert.Empty(NewWorkflow(list, "Travel request"))
+        SelectRow(list.GridEX1, "RowName", "Travel request")
+        Dim headers = list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+        Assert.Equal({"نام گردش کار", "فعال", "توضیحات"}, headers.Take(3))
+        Assert.DoesNotContain("RowID", headers)
+        Assert.DoesNotContain("GN_Company_ID", headers)
+        AssertNoErrors()
+        list.Close()
+    End Sub
+
+    <Fact>
     Public Sub Menu700100_NodesAndRelations_AreDefined_WithTheScreensRefusals_AndTheGraphDrawsThemFromTheStart()
         Dim wf = CashWorkflow("Cash receipt A")
         AssertNoErrors()
@@ -340,6 +353,10 @@ Public Class WorkflowJobTests
         Dim start = OpenedBy(Of WF_FrmStartNewProcess)(Cartable.btnStartProcess)
         SelectRow(start.GridEX1, "WF_Workflow_ID", Workflow)
         Assert.Equal("Start", start.GridEX1.CurrentRow.Cells("WF_WorkflowFix_Function_ID_Left_N").Value)
+        ' The start screen's graph button draws the chosen workflow under its name.
+        Dim graph = OpenedBy(Of WF_WorkflowGraph)(start.btnWorkflowGraph)
+        Assert.Equal(F.Scalar("SELECT RowName FROM WF_Workflow WHERE RowID = " & Workflow), graph.lblWorkflowName.Text)
+        graph.Close()
         SelectRow(start.GridEX2, "SC_UserInfo_ID_To", Receiver)
         start.txtRowDesc.Text = Note
         Using dlg As New Dialogs(Main)
