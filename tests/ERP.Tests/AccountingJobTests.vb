@@ -136,6 +136,20 @@ Public Class AccountingJobTests
         AssertNoErrors()
     End Sub
 
+    <Fact>
+    Public Sub FloatingAccountList_ShowsItsColumnsUnderTheCaptionsOfItsCode()
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountFloatGroup(tr, cn).Insert_("88", "Staff", "", ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString())))
+        Dim group = IdOf("AC_AccountFloatGroup", "RowCode = N'88'")
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountFloat(tr, cn).Insert_(group, "8801", "Nima Sharifi", "", ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString())))
+        Dim list = OpenMenu(Of AC_FrmSelectAccountFloat)(101100108)
+        SelectRow(list.GridEX1, "RowCode", "8801")
+        Dim shown = list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToArray()
+        Assert.Equal({"کد حساب شناور", "نام حساب شناور", "گروه حساب شناور", "توضیحات", "فعال"}, shown)
+        Assert.Equal("Staff", list.GridEX1.CurrentRow.Cells("AC_AccountFloatGroup_ID_N").Text)
+        list.Close()
+        AssertNoErrors()
+    End Sub
+
     ''' <summary>
     ''' Selects the list's rows whose RowID is in Rows, clicks its batch accounting headings button
     ''' and gives every account type of the batch screen the account through its chooser; returns

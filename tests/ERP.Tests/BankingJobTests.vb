@@ -227,6 +227,27 @@ Public Class BankingJobTests
     End Sub
 
     <Fact>
+    Public Sub CustomerList_ShowsItsColumnsUnderTheCaptionsOfItsCode()
+        Using dlg As New Dialogs(Main)
+            NewCustomer("1066666666", "Babak", "Sharifi").Close()
+            Dim list = Open(Of BN_FrmSelectCustomer)("BN_FrmSelectCustomer_Show")
+            list.ucWhere1.cboFields.SelectedIndex = 1
+            list.ucWhere1.txtSearch1.Text = "Sharifi"
+            list.ucWhere1.btnSearch.Press()
+            Application.DoEvents()
+            Assert.Equal(1, list.GridEX1.RowCount)
+            Dim shown = list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+            Assert.Contains("نام مشتری", shown)
+            Assert.Contains("کد ملی", shown)
+            Assert.DoesNotContain("RowID", shown)
+            Assert.DoesNotContain("BN_Customer_ID", shown)
+            Assert.Equal("Babak Sharifi", list.GridEX1.GetRow(0).Cells("RowName").Text)
+            list.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
     Public Sub SpecialAccountsOfBanking_TakeTheirPostingAccount()
         Using dlg As New Dialogs(Main)
             ' The main window's menu item calls the manager with the banking system.
