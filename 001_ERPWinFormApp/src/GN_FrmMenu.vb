@@ -850,6 +850,7 @@ Public Class GN_FrmMenu
                 .FunctionName = WelmeviaValidation.Validating.GetStringValue(dt_for_Parent.Rows(0)("RowName"), "")
                 .FunctionCaption = WelmeviaValidation.Validating.GetStringValue(dt_for_Parent.Rows(0)("RowName"), "")
                 .FunctionDesc = WelmeviaValidation.Validating.GetStringValue(dt_for_Parent.Rows(0)("RowDesc"), "")
+                .BrushIcon = BrushIcon_Default_Parent
                 ' Paint recomputes this from the box width before it is used.
                 .LocationIcon = _
                     New Point(Me.PictureBox1.Width - IconWidth_Nodes, 10)

@@ -3,7 +3,8 @@ Imports ERP_WinFormApp
 
 ''' <summary>
 ''' The main window's own tools that open a screen of the program in the unlicensed edition: About
-''' (the product name and version buttons) and the news screen (its menu item and toolbar button).
+''' (the product name and version buttons), the news screen (its menu item and toolbar button) and
+''' the floating menu (tolMenues, GN_FrmMenu).
 ''' The other visible tools start a browser or another program, or belong to other screens' tests.
 ''' </summary>
 Public Class MainWindowToolJobTests
@@ -65,6 +66,36 @@ Public Class MainWindowToolJobTests
             Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
         Finally
             news.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FloatingMenu_ShowsItsLevel_AndAClickDrillsIntoAModuleAndOpensALeafsScreen()
+        ' The pointer rests off the menu, so its first paint comes before any mouse move over it.
+        Cursor.Position = Drawing.Point.Empty
+        Main.tolMenues.Press()
+        Application.DoEvents()
+        Dim menu = Assert.Single(Application.OpenForms.OfType(Of GN_FrmMenu)())
+        Try
+            ' Its first icon sits 160 pixels in from the right, 140 down: the security module
+            ' (60), then its first leaf, the users (600100).
+            Dim clickFirst = Sub()
+                                 menu.PictureBox1.Refresh()
+                                 Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
+                                 Shows(menu.PictureBox1, "the floating menu")
+                                 GetType(PictureBox).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                                     .Invoke(menu.PictureBox1, {New MouseEventArgs(MouseButtons.Left, 1, menu.PictureBox1.Width - 110, 190, 0)})
+                                 Application.DoEvents()
+                             End Sub
+            clickFirst()
+            Assert.Empty(Application.OpenForms.OfType(Of SC_FrmSelectUserInfo)())
+            clickFirst()
+            Dim users = Assert.Single(Application.OpenForms.OfType(Of SC_FrmSelectUserInfo)())
+            users.Close()
+            Assert.False(menu.Visible, "the menu stays over the screen it opened")
+            Assert.True(Main.Visible AndAlso Errors.Count = 0, String.Join(vbLf, Errors))
+        Finally
+            menu.Close()
         End Try
     End Sub
 
