@@ -259,9 +259,9 @@ SET IDENTITY_INSERT AC_Fix_DocHType OFF
 GO
 
 SET IDENTITY_INSERT AC_Fix_RemainedType ON
-INSERT INTO AC_Fix_RemainedType (RowID, RowName) VALUES (1, N'None')
+INSERT INTO AC_Fix_RemainedType (RowID, RowName) VALUES (1, N'بدون مانده')
 INSERT INTO AC_Fix_RemainedType (RowID, RowName) VALUES (2, N'بدهکار')
-INSERT INTO AC_Fix_RemainedType (RowID, RowName) VALUES (3, N'Creditor')
+INSERT INTO AC_Fix_RemainedType (RowID, RowName) VALUES (3, N'بستانکار')
 SET IDENTITY_INSERT AC_Fix_RemainedType OFF
 GO
 

@@ -524,7 +524,9 @@ Public Module Enums
     Public Enum AC_Fix_RemainedType
         None = 1
         Zero = 1
-        بدهکار = 2
+        ' The unset type as the person screen uses it (a zero amount takes it, an amount with it
+        ' is refused); the debtor's row is 2.
+        بدهکار = 1
         Creditor = 3
     End Enum
 

@@ -292,6 +292,31 @@ Public Class GeneralJobTests
     End Sub
 
     <Fact>
+    Public Sub PersonsOpeningBalance_IsRefusedWithoutAType_AndSavedAsDebtor()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of GN_FrmSelectPerson)(900)
+            Dim frm = OpenedBy(Of GN_FrmNewPerson)(list.UcGridToolBar1.btnNew)
+            frm.txtRowCode.Text = "8601"
+            frm.txtFirstName.Text = "Hamid"
+            frm.txtLastName.Text = "Rostami"
+            frm.ucmRemainedTot.Value = 2500000
+            Assert.Equal("بدون مانده", frm.cboAC_Fix_RemainedType.Text)
+            Save(frm.btnSaveAndClose)
+            Assert.Equal("خطا: نوع مانده اول دوره را مشخص سازید", Assert.Single(dlg.Shown))
+            frm.cboAC_Fix_RemainedType.SelectedIndex = frm.cboAC_Fix_RemainedType.FindStringExact("بدهکار")
+            Save(frm.btnSaveAndClose)
+            Assert.Single(dlg.Shown)
+            AssertNoErrors()
+            Assert.True(frm.IsDisposed, "the person screen stays open after save")
+            Dim row = F.Rows("SELECT RemainedTot, AC_Fix_RemainedType_ID FROM GN_Person WHERE RowCode = '8601'").Rows(0)
+            Assert.Equal({2500000D, 2D}, {CDec(row(0)), CDec(row(1))})
+            SelectRow(list.GridEX1, "RowCode", "8601")
+            Assert.Equal("بدهکار", list.GridEX1.CurrentRow.Cells("AC_Fix_RemainedType_ID_N").Value)
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CompanyEntry_AsksForTheCompanyName_AndSavesIt()
         Using dlg As New Dialogs(Main)
             Dim list = OpenMenu(Of GN_FrmSelectPerson)(900)

@@ -96,7 +96,7 @@ Public Class TreasuryJobTests
 
             frm.txtRowCode.Text = "1001-1"
             frm.ucmRemainedTot.Value = 5000000
-            frm.cboAC_Fix_RemainedType.SelectedValue = CInt(Enums.AC_Fix_RemainedType.بدهکار)
+            frm.cboAC_Fix_RemainedType.SelectedIndex = frm.cboAC_Fix_RemainedType.FindStringExact("بدهکار")
             Assert.True(frm.AC_ucAccountTreeForOtherParts1.GridEX1.RowCount > 0, "the bank account lists no posting-account types")
             PickAccounts(dlg, frm.AC_ucAccountTreeForOtherParts1.GridEX1, account)
             Click(frm.btnSaveAndClose)
@@ -110,7 +110,7 @@ Public Class TreasuryJobTests
             AssertNoErrors()
             Dim melli = IdOf("TR_BankAccount", "RowCode = N'1001-1'")
             Assert.Equal(5000000D, CDec(F.Scalar("SELECT RemainedTot FROM TR_BankAccount WHERE RowID = " & melli)))
-            Assert.Equal(CLng(Enums.AC_Fix_RemainedType.بدهکار), CLng(F.Scalar("SELECT AC_Fix_RemainedType_ID FROM TR_BankAccount WHERE RowID = " & melli)))
+            Assert.Equal("بدهکار", F.Scalar("SELECT RT.RowName FROM TR_BankAccount A JOIN AC_Fix_RemainedType RT ON A.AC_Fix_RemainedType_ID = RT.RowID WHERE A.RowID = " & melli))
             Assert.True(Count("AC_AccountTree_ForOtherParts", "OtherParts_RowID = " & melli & " AND AC_AccountTree_ID = " & account) > 0)
             Assert.Equal({"Melli central", "Saderat"}, Typed(list.GridEX1))
 
@@ -216,7 +216,7 @@ Public Class TreasuryJobTests
             Click(frm.btnSaveAndClose)
             Assert.Equal({"خطا: نوع مانده اول دوره را مشخص سازید"}, dlg.Shown)
             dlg.Shown.Clear()
-            frm.cboAC_Fix_RemainedType.SelectedValue = CInt(Enums.AC_Fix_RemainedType.بدهکار)
+            frm.cboAC_Fix_RemainedType.SelectedIndex = frm.cboAC_Fix_RemainedType.FindStringExact("بدهکار")
             PickAccounts(dlg, frm.AC_ucAccountTreeForOtherParts1.GridEX1, account)
             Click(frm.btnSaveAndClose)
             frm = OpenedBy(Of TR_FrmNewCoffer)(list.UcGridToolBar1.btnNew)
