@@ -153,7 +153,7 @@ Public Class AccountingJobTests
         F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Accounting.AC_AccountFloat(tr, cn).Insert_(group, "8801", "Nima Sharifi", "", ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier().ToString())))
         Dim list = OpenMenu(Of AC_FrmSelectAccountFloat)(101100108)
         SelectRow(list.GridEX1, "RowCode", "8801")
-        Dim shown = list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToArray()
+        Dim shown = Headers(list.GridEX1)
         Assert.Equal({"کد حساب شناور", "نام حساب شناور", "گروه حساب شناور", "توضیحات", "فعال"}, shown)
         Assert.Equal("Staff", list.GridEX1.CurrentRow.Cells("AC_AccountFloatGroup_ID_N").Text)
         list.Close()

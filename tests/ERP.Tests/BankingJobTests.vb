@@ -236,7 +236,7 @@ Public Class BankingJobTests
             list.ucWhere1.btnSearch.Press()
             Application.DoEvents()
             Assert.Equal(1, list.GridEX1.RowCount)
-            Dim shown = list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+            Dim shown = Headers(list.GridEX1)
             Assert.Contains("نام مشتری", shown)
             Assert.Contains("کد ملی", shown)
             Assert.DoesNotContain("RowID", shown)

@@ -145,7 +145,7 @@ Public Class CommodityJobTests
         NewUnit(group, "Kilowatt hour")
         Dim list = OpenMenu(Of CM_FrmSelectMeasureUnit)(201101)
         SelectRow(list.GridEX1, "RowName", "Kilowatt hour")
-        Dim headers = list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+        Dim headers = UserSteps.Headers(list.GridEX1)
         Assert.Equal({"نام واحد اندازه گیری", "نام گروه اندازه گیری", "فعال"}, headers.Take(3))
         Assert.DoesNotContain("RowID", headers)
         Assert.DoesNotContain("CM_MeasureGroup_ID", headers)

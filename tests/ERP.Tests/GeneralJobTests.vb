@@ -113,7 +113,7 @@ Public Class GeneralJobTests
         Dim list = OpenMenu(Of GN_FrmSelectPerson)(900)
         SelectRow(list.GridEX1, "RowCode", "8100")
         Dim inner = list.GridEX1.Controls.OfType(Of DataGridView)().Single()
-        Dim headers = inner.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+        Dim headers = UserSteps.Headers(list.GridEX1)
         Assert.Equal({"کد سیستمی", "کد شخص/شرکت", "نام شخص/شرکت", "مانده اول دوره"}, headers.Take(4))
         Assert.DoesNotContain("GN_Company_ID", headers)
         Dim balance = inner.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) c.HeaderText = "مانده اول دوره")

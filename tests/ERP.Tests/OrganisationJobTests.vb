@@ -68,7 +68,7 @@ Public Class OrganisationJobTests
         Try
             Assert.Empty(NewPost(list, UnitID("Dispatch"), "781", "Dispatcher"))
             SelectRow(list.GridEX1, "RowName", "Dispatcher")
-            Dim headers = list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+            Dim headers = UserSteps.Headers(list.GridEX1)
             Assert.Equal({"کد پست", "نام پست", "شرح وظایف پست", "کد چارت سازمانی", "نام چارت سازمانی"}, headers.Take(5))
             Assert.DoesNotContain("RowID", headers)
             Assert.DoesNotContain("RowCodeSort", headers)

@@ -158,7 +158,7 @@ Public Class SecurityJobTests
         Dim list = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
         Assert.Empty(NewUser(list, "Nima Rad", "nrad", "pw1", "pw1"))
         SelectRow(list.GridEX1, "RowName", "Nima Rad")
-        Assert.Equal({"نام و نام خانوادگی", "نام کاربری", "مدیر", "فعال", "توضیحات"}, list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList())
+        Assert.Equal({"نام و نام خانوادگی", "نام کاربری", "مدیر", "فعال", "توضیحات"}, Headers(list.GridEX1))
         AssertNoErrors()
         list.Close()
     End Sub

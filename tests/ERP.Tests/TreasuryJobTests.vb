@@ -146,7 +146,7 @@ Public Class TreasuryJobTests
         Inserted("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Shown coffer 1", Enums.AC_Fix_RemainedType.Creditor, 750000D, "", uid))
         Dim list = OpenMenu(Of TR_FrmSelectCoffer)(102100102)
         SelectRow(list.GridEX1, "RowName", "Shown coffer 1")
-        Dim shown = list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+        Dim shown = Headers(list.GridEX1)
         Assert.Equal({"نام صندوق", "مانده اول دوره", "نوع مانده اول دوره", "فعال"}, shown.Take(4))
         Assert.DoesNotContain("RowID", shown)
         Assert.DoesNotContain("GN_Company_ID", shown)

@@ -55,6 +55,11 @@ Friend Module UserSteps
         Grid.SelectedItems.Add(Grid.CurrentRow.RowIndex)
     End Sub
 
+    ''' <summary>The captions of the grid's columns that show, in the grid's column order.</summary>
+    Public Function Headers(ByVal Grid As GridEX) As List(Of String)
+        Return Grid.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+    End Function
+
     ''' <summary>Clicks the button cell of the column Key in the grid's current row.</summary>
     Public Sub ClickCell(ByVal Grid As GridEX, ByVal Key As String)
         Dim inner = Grid.Controls.OfType(Of DataGridView)().Single()

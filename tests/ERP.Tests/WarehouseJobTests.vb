@@ -222,7 +222,7 @@ Public Class WarehouseJobTests
             Search(list.ucWhere1)
             SelectRow(list.GridEX1, "RowID", doc)
             Dim inner = list.GridEX1.Controls.OfType(Of DataGridView)().Single()
-            Dim headers = inner.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+            Dim headers = UserSteps.Headers(list.GridEX1)
             Assert.Equal({"شماره", "تاریخ", "نوع رسید"}, headers.Take(3))
             Assert.DoesNotContain("RowID", headers)
             Dim total = inner.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) c.HeaderText = "جمع مبلغ")

@@ -236,7 +236,7 @@ Public Class WorkflowJobTests
         Dim list = OpenMenu(Of WF_FrmSelectWorkflow)(700100)
         Assert.Empty(NewWorkflow(list, "Travel request"))
         SelectRow(list.GridEX1, "RowName", "Travel request")
-        Dim headers = list.GridEX1.Controls.OfType(Of DataGridView)().Single().Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList()
+        Dim headers = UserSteps.Headers(list.GridEX1)
         Assert.Equal({"نام گردش کار", "فعال", "توضیحات"}, headers.Take(3))
         Assert.DoesNotContain("RowID", headers)
         Assert.DoesNotContain("GN_Company_ID", headers)
