@@ -498,6 +498,53 @@ Public Class WorkflowJobTests
     End Sub
 
     <Fact>
+    Public Sub Cartable_ADeleteStepDeletesAPostedCashReceipt_AndItsArticlesLeaveTheAccountingDocument()
+        Dim wf = DefineWorkflow("Cash receipt E",
+            {Tuple.Create(316L, "Start"), Tuple.Create(CLng(Enums.WF_Fix_Function.INSERT_TR_Cash_Rec), "Receive cash"),
+             Tuple.Create(CLng(Enums.WF_Fix_Function.TR_Cash_Rec), "Delete receipt")},
+            {Tuple.Create("Start", "Receive cash", -1L), Tuple.Create("Receive cash", "Delete receipt", -1L)})
+        Dim admin = PublicVariables.CurrentUserInfo_.RowID
+        GrantNodes(NewRole("Cashiers E", admin), wf, "Start", "Receive cash", "Delete receipt")
+        Dim person = Made("GN_Person", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person(tr, cn).Insert_(Enums.GN_Fix_PersonOrCompany.شخص, "7005", "Sara", "Amini", "", Enums.AC_Fix_RemainedType.None, 0, "", -1, uid))
+        Dim coffer = Made("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Box E", 1, 0D, "", uid))
+        PostingAccount("1105", coffer, Enums.GN_Fix_AC_AccountTreeType.Machin_Cash)
+        PostingAccount("2105", person, Enums.GN_Fix_AC_AccountTreeType.AccountsReceivable)
+        Dim cartable = OpenMenu(Of WF_FrmCartable)(902)
+        Dim process = StartProcess(cartable, wf, admin, "Wrong receipt")
+        cartable.GridEX1.MoveTo(Assert.Single(StepsOf(cartable, process)))
+        Dim cash = OpenedBy(Of TR_FrmNewCash)(cartable.btnDoWork)
+        Using dlg As New Dialogs(Main)
+            Pick(dlg, cash.ucfTR_Coffer, coffer)
+            cash.ucfGN_Person.ID = person
+            cash.txtDocNo.Text = "5"
+            cash.ucFDate.Value = "1404/02/25"
+            cash.ucTot.Value = 70000D
+            cash.btnSaveAndClose.Press()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+        End Using
+        Dim receipt = CLng(F.Scalar("SELECT RowID FROM TR_Cash WHERE GN_Person_ID = " & person))
+        Dim articles = "SELECT COUNT(*) FROM AC_DocD WHERE AC_Fix_AutoDoc_ID = " & CLng(Enums.AC_Fix_AutoDoc.TR_Cash_1) & " AND AutoDocID = " & receipt
+        Assert.Equal(2L, CLng(F.Scalar(articles)))
+        SelectRow(cartable.GridEX1, "WF_Process_ID", process)
+        Assert.Equal(2, SendOn(cartable, admin, "Delete it").Count)
+
+        ' The delete step holds the receipt; its button deletes it with its articles.
+        Dim deleteStep = CLng(Assert.Single(StepsOf(cartable, process)).Cells("RowID").Value)
+        SelectRow(cartable.GridEX1, "RowID", deleteStep)
+        Using dlg As New Dialogs(Main)
+            cartable.btnDeleteRecord.Press()
+            Application.DoEvents()
+            Assert.Equal({"توجه: رکورد گزینش شده با موفقیت حذف گردید"}, dlg.Shown)
+        End Using
+        Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM TR_Cash WHERE RowID = " & receipt)))
+        Assert.Equal(0L, CLng(F.Scalar(articles)))
+        Assert.Equal(CLng(Enums.WF_Fix_ProcessStepResult.Deleted), CLng(F.Scalar("SELECT WF_Fix_ProcessStepResult_ID FROM WF_ProcessStep WHERE RowID = " & deleteStep)))
+        AssertNoErrors()
+        cartable.Close()
+    End Sub
+
+    <Fact>
     Public Sub Cartable_OpensFromTheMainWindowsMenu_AsOneScreenInTheMainWindow()
         ' The menu item is in the unlicensed edition; the toolbar button is the module's and stays
         ' hidden behind its check. A second click brings the same screen forward.
