@@ -720,6 +720,65 @@ Public Class TreasuryJobTests
         AssertNoErrors()
     End Sub
 
+    ''' <summary>Shows a list's year, presses its Edit on the row of RowID and closes it; returns the message boxes' texts.</summary>
+    Private Shared Function EditFrom(ByVal Dlg As Dialogs, ByVal List As Form, ByVal Grid As GridEX, ByVal Bar As MelriRia.ucGridToolBar, ByVal Row As Long) As List(Of String)
+        ListTheYear(List)
+        SelectRow(Grid, "RowID", Row)
+        Dlg.Shown.Clear()
+        Bar.btnEdit.Press()
+        Application.DoEvents()
+        List.Close()
+        Return Dlg.Shown.ToList()
+    End Function
+
+    <Fact>
+    Public Sub CashReceiptPaidChequeAndCofferTransfer_AreNotEditedFromTheirLists_WhileTheirDocumentIsOpenForEditing()
+        Dim d = NewDesk("66")
+        Dim box = Inserted("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Coffer 66b", Enums.AC_Fix_RemainedType.None, 0, "", uid))
+        Account("6605", box, 5)
+        Using dlg As New Dialogs(Main)
+            Dim cheque = IssueCheques(d, 900000)(0)
+            Dim cash = OpenMenu(Of TR_FrmNewCash)(102101105100)
+            cash.ucfTR_Coffer.ID = d.Coffer
+            cash.ucfGN_Person.ID = d.Person
+            cash.ucFDate.Value = Day
+            cash.ucTot.Value = 400000
+            Click(cash.btnSaveAndClose)
+            Dim move = OpenMenu(Of TR_FrmNewCofferToCoffer)(102101106104)
+            move.ucfTR_Coffer_ID_1.ID = d.Coffer
+            move.ucfTR_Coffer_ID_2.ID = box
+            move.ucFDate.Value = Day
+            move.ucTot.Value = 70000
+            Click(move.btnSaveAndClose)
+            Assert.Empty(dlg.Shown)
+            Dim received = IdOf("TR_Cash", "TR_Coffer_ID = " & d.Coffer)
+            Dim moved = IdOf("TR_CofferToCoffer", "TR_Coffer_ID_From = " & d.Coffer)
+
+            ' The day's automatic document, which all three posted into, is opened for editing from the documents list.
+            Dim docs = OpenMenu(Of AC_FrmSelectDocH)(101101101)
+            docs.optFDate.Checked = True
+            ListTheYear(docs)
+            SelectRow(docs.GridEX1, "RowID", CLng(F.Scalar("SELECT AC_DocH_ID FROM AC_DocD WHERE AC_Fix_AutoDoc_ID = 19 AND AutoDocID = " & received)))
+            Dim doc = OpenedBy(Of AC_FrmNewDocH)(docs.UcGridToolBar1.btnEdit)
+            Try
+                Dim refused = {"خطا: سند حسابداری انتخاب شده در دست ویرایش می باشد، امکان ادامه عملیات بر روی این سند وجود ندارد"}
+                Dim cashes = OpenMenu(Of TR_FrmSelectCash)(102101105101)
+                Assert.Equal(refused, EditFrom(dlg, cashes, cashes.GridEX1, cashes.UcGridToolBar1, received))
+                Dim cheques = OpenMenu(Of TR_FrmSelectChequePayH)(102101100101)
+                cheques.ucfTR_BankAccount.ID = d.Bank
+                Assert.Equal(refused, EditFrom(dlg, cheques, cheques.GridEX1, cheques.UcGridToolBar1, cheque))
+                Dim moves = OpenMenu(Of TR_FrmSelectCofferToCoffer)(102101106105)
+                Assert.Equal(refused, EditFrom(dlg, moves, moves.GridEX1, moves.UcGridToolBar1, moved))
+                Assert.Equal(0, OpenForms(Of TR_FrmNewCash)().Count + OpenForms(Of TR_FrmNewChequePayH)().Count + OpenForms(Of TR_FrmNewCofferToCoffer)().Count)
+                Assert.Equal(400000D, CDec(F.Scalar("SELECT Tot FROM TR_Cash WHERE RowID = " & received)))
+            Finally
+                doc.Close()
+            End Try
+            docs.Close()
+        End Using
+        AssertNoErrors()
+    End Sub
+
     ''' <summary>Types a cash cheque received from the desk's person into the open received-cheque screen.</summary>
     Private Shared Sub TypeChequeReceived(ByVal Frm As TR_FrmNewChequeRecH, ByVal D As Desk, ByVal Serial As String, ByVal Tot As Decimal)
         Frm.cboTR_Fix_ChequeType.SelectedValue = CLng(Enums.TR_Fix_ChequeType.Pecuniary)
