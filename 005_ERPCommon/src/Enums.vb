@@ -791,7 +791,7 @@ Public Module Enums
     End Enum
 
     Public Enum GN_Access
-        SL_FrmNewInvoiceH_Insert = 0
+        SL_FrmNewInvoiceH_Insert = 63013
     End Enum
 
     Public Enum GN_Fix_AC_AccountTreeType
@@ -802,8 +802,8 @@ Public Module Enums
     End Enum
 
     Public Enum GN_Fix_Access_Items
-        حوالجات_انتقال_وجه_بین_حسابهای_بستب_کردن_برای_حذف = 1
-        حوالجات_انتقال_وجه_بین_حسابهای_بستب_کردن_برای_ویرایش = 2
+        حوالجات_انتقال_وجه_بین_حسابهای_بستب_کردن_برای_حذف = 13017
+        حوالجات_انتقال_وجه_بین_حسابهای_بستب_کردن_برای_ویرایش = 12017
     End Enum
 
     Public Enum GN_Fix_AccountTreeEffectOnOtherPart
@@ -1122,7 +1122,7 @@ Public Module Enums
     End Enum
 
     Public Enum SL_Permissions
-        NewInvoiceReturnH = 0
+        NewInvoiceReturnH = 63014
     End Enum
 
     Public Enum SearchDocs

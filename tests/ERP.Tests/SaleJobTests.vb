@@ -1256,4 +1256,76 @@ Public Class SaleJobTests
     End Sub
 #End Region
 
+    <Fact>
+    Public Sub InvoiceAndReturn_AreSavedByAUserWhoseRoleHasTheirRights_AndRefusedToOneWithout_204101104_204101106()
+        Dim center = NewSaleCenter("59")
+        Dim year = PublicVariables.CurrentFinancialYearInfo_.RowID
+        Using dlg As New Dialogs(Main)
+            Dim p = NewPosting(dlg, "59")
+            ' On the security screens: a role given both rights (system فروش, all its types), a user with that role and one without.
+            Dim roles = OpenMenu(Of SC_FrmSelectRoles)(600101)
+            Dim roleFrm = OpenedBy(Of SC_FrmNewRoles)(roles.UcGridToolBar1.btnNew)
+            roleFrm.txtRowName.Text = "Sellers"
+            Click(roleFrm.btnSaveAndClose)
+            SelectRow(roles.GridEX1, "RowName", "Sellers")
+            Dim rights = OpenedBy(Of SC_FrmSelectRolesFix_AppObject)(roles.btnRolesFix_AppObject)
+            rights.cboSC_Fix_Systems.SelectedIndex = rights.cboSC_Fix_Systems.FindStringExact("فروش")
+            rights.chkAllFix_AppObjectType.Checked = True
+            For Each code In {63013L, 63014L}
+                SelectRow(rights.GridEX1, "RowID", code)
+                Click(rights.btnAdd)
+            Next
+            rights.Close()
+            roles.Close()
+            Dim users = OpenMenu(Of SC_FrmSelectUserInfo)(600100)
+            For Each who In {"seller", "clerk"}
+                Dim u = OpenedBy(Of SC_FrmNewUserInfo)(users.UcGridToolBar1.btnNew)
+                u.txtRowName.Text = who
+                u.txtUserLoginName.Text = who
+                u.txtUserLoginPassword.Text = "pw"
+                u.txtUserLoginPasswordRepeat.Text = "pw"
+                Click(u.btnSaveAndClose)
+            Next
+            Dim seller = IdOf("SC_UserInfo", "UserLoginName = 'seller'")
+            SelectRow(users.GridEX1, "RowID", seller)
+            Dim userRoles = OpenedBy(Of SC_FrmSelectUserInfoRoles)(users.btnUserInfoRoles)
+            SelectRow(userRoles.GridEX1, "RowName", "Sellers")
+            Click(userRoles.btnAdd)
+            Assert.Empty(dlg.Shown)
+
+            ' Each logs in and types a full invoice and return header; the seller saves both, the clerk is refused both.
+            Dim startAs = Sub(who As String, password As String)
+                              DisposeMainWindow()
+                              LogIn(who, password)
+                              SelectRow(Forms.GN_FrmCompanySelect.GridEX1, "RowID", 1L)
+                              SelectRow(Forms.GN_FrmCompanySelect.GridEX2, "RowID", year)
+                              Forms.GN_FrmCompanySelect.btnLogin.Press()
+                              Application.DoEvents()
+                          End Sub
+            Try
+                For Each who In {"seller", "clerk"}
+                    startAs(who, "pw")
+                    Dim inv = OpenMenu(Of SL_FrmNewInvoiceH)(204101104)
+                    Dim ret = OpenMenu(Of SL_FrmNewInvoiceReturnH)(204101106)
+                    inv.ucfSL_AccDocPatternType_InvoiceH.ID = p.Pattern
+                    ret.ucfSL_AccDocPatternType_InvoiceReturnH.ID = p.ReturnPattern
+                    For Each frm As Form In {inv, ret}
+                        PickPerson(dlg, p.Customer)
+                        Click(Part(Of Button)(frm, "btnSelect_GN_Person_GN_Fix_PersonType_Customer"))
+                        Part(Of MelriRia.ucFKSelector)(frm, "ucfSL_SaleCenter").ID = center
+                        Part(Of MelriRia.ucFarsiDate)(frm, "ucFDate").Value = "1404/06/09"
+                        Click(Part(Of Button)(frm, "btnSaveHeader"))
+                        frm.Close()
+                    Next
+                Next
+            Finally
+                startAs("admin", "admin")
+            End Try
+            Assert.Equal(Enumerable.Repeat("عدم مجوز دسترسی: کاربر گرامی شما مجوز استفاده از این قسمت را ندارید", 2), dlg.Shown)
+            For Each table In {"SL_InvoiceH", "SL_InvoiceReturnH"}
+                Assert.Equal({seller}, F.Rows("SELECT InsertedBy FROM " & table & " WHERE GN_Person_GN_Fix_PersonType_ID_Customer = " & p.Customer).Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))))
+            Next
+            AssertNoErrors()
+        End Using
+    End Sub
 End Class
