@@ -457,7 +457,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
     Private Sub btnTR_RecPayH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTR_RecPayH.Click
         Try
 
-            ' The general edit permission is needed even just to view the payment, because this
+            ' The general edit permission is needed even just to view the receipt, because this
             ' check comes before the mode test.
             If ERP_WinFormApp.General.GN_Validation.CanEdit(True) = False Then Exit Sub
             Dim RowID_TR_RecPayH_ As Int64 = -1
@@ -470,8 +470,8 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                     Dim DB_ As New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH()
                     If Not DB_.CanEdit(RowID_, True) Then Exit Sub
 
-                    ' -1 means no payment is linked yet, so a new Rec_Pay payment is opened for
-                    ' this return. Otherwise the existing payment opens in edit mode.
+                    ' -1 means no receipt is linked yet, so a new Rec_Pay receipt is opened for
+                    ' this return. Otherwise the existing receipt opens in edit mode.
                     If RowID_TR_RecPayH_ = -1 Then
                         ' Add_Mode
                         Dim NewForm As New TR_FrmNewRecPayH
@@ -498,8 +498,8 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                     End If
 
 
-                ' In show mode, only an existing payment can be opened, and only read-only. With
-                ' no payment linked, nothing happens.
+                ' In show mode, only an existing receipt can be opened, and only read-only. With
+                ' no receipt linked, nothing happens.
                 Case FrmNewEditModes.FormModeShow
                     If RowID_TR_RecPayH_ <> -1 Then
                         Dim NewForm As New TR_FrmNewRecPayH

@@ -440,7 +440,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                     If total_.CanEdit(RowID_, True) = False Then Exit Sub
 
                     If TR_RecPayH_ID = -1 Then
-                        ' With no linked document, a new cash receipt is opened already tied to
+                        ' With no linked document, a new cash payment is opened already tied to
                         ' this return through SL_InvoiceReturnH_ID_.
                         Dim frm As New TR_FrmNewRecPayH
                         With frm

@@ -1262,7 +1262,7 @@ Public Module Enums
         BankDeposit = 1
         BankPayment = BankDeposit
         ByBankDeposit = BankDeposit
-        Daryaft = BankDeposit
+        Daryaft = BankWithdrawal
         DEPOSIT = BankDeposit
         Deposit_Type = BankDeposit
         FromCofferToBank = BankDeposit
@@ -1533,7 +1533,7 @@ Public Module Enums
         Daryaft = Receive
         Fix_Const_RecPayType_Daryafti = Receive
         Rec = Receive
-        RecCash = Receive
+        RecCash = pay
         RecDoc = Receive
         receipt = Receive
         Receipts = Receive
@@ -1557,12 +1557,12 @@ Public Module Enums
         CofferExchange = 3
         Issue = 4
         MOSTAGHIM = 5
-        MOSTAGHIM2 = 6
+        MOSTAGHIM2 = pay
         Neqd = Receive
-        Rec_Pay = 8
+        Rec_Pay = Receive
         Recpay = 9
         Riz = pay
-        Write = 11
+        Write = pay
     End Enum
 
     Public Enum TR_Fix_SafteAction

@@ -773,6 +773,100 @@ Public Class TreasuryDocumentJobTests
             AssertNoErrors()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Payment_ItsPaidChequeAndBankLineScreens_SayWhichPaymentTheyBelongTo()
+        Dim box = Coffer("Label box")
+        Dim payee = Person("7502", "Label payee")
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewRecPayH)(102101111100)
+            NewHeader(frm, Enums.TR_Fix_RecPayHType.Coffer_To_Others, box, payee)
+            Dim label = "مربوط به اعلامیه پرداخت شماره " & frm.txtDocNo.Text
+            Dim cheque = AddLine(Of TR_FrmNewChequePayH)(frm, Enums.TR_Fix_RecPayDType.ChequePay)
+            Assert.Equal(label, cheque.lblTR_RecPayH_Desc.Text)
+            cheque.Close()
+            Dim deposit = AddLine(Of TR_FrmNewBankTransaction)(frm, Enums.TR_Fix_RecPayDType.bank_dpst)
+            Assert.Equal(label, deposit.lblTR_RecPayH_Desc.Text)
+            deposit.Close()
+            frm.Close()
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+        End Using
+    End Sub
+#End Region
+
+#Region "Refunds of returns"
+    ''' <summary>A person of a type (vendor, supplier, customer) with its code, as the type's list adds it.</summary>
+    Private Shared Function OfType(ByVal Who As Long, ByVal Type As Enums.GN_Fix_PersonType, ByVal Code As String) As Long
+        Return Inserted("GN_Person_GN_Fix_PersonType", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType(tr, cn).Insert_(Who, Type, Code, "", uid))
+    End Function
+
+    <Fact>
+    Public Sub PurchaseReturn_ItsRefundIsAReceipt_WithACashLine_ListedAmongReceiptsAndPosted()
+        Dim box = Coffer("Refund box")
+        Dim vendor = Person("7601", "Refunding vendor")
+        Dim cash = Account("131", box, Enums.AC_Fix_AccountType.TR_Coffer)
+        Dim receivable = Account("231", vendor, Enums.GN_Fix_AC_AccountTreeType.AccountsReceivable)
+        Dim pattern = Inserted("PR_AccDocPatternType_InvoiceReturnH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceReturnH(tr, cn).Insert_("Refund returns", "", uid))
+        Dim ret = Inserted("PR_InvoiceReturnH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH(tr, cn).Insert_(pattern, OfType(vendor, Enums.GN_Fix_PersonType.Vendor, "7601"), OfType(vendor, Enums.GN_Fix_PersonType.Supplier, "7601"), 9601, Day, "", "", uid))
+        Using dlg As New Dialogs(Main)
+            Dim returns = OpenMenu(Of PR_FrmSelectInvoiceReturnH)(203101112)
+            SelectRow(returns.GridEX1, "RowID", ret)
+            Dim back = OpenedBy(Of PR_FrmNewInvoiceReturnH)(returns.UcGridToolBar1.btnEdit)
+            Dim frm = Opened(Of TR_FrmNewRecPayH)(back.btnTR_RecPayH)
+            Assert.Equal("افزودن رسید دریافت", frm.Text)
+            NewHeader(frm, Enums.TR_Fix_RecPayHType.Others_To_Coffer, box, vendor)
+            Dim head = CLng(F.Scalar("SELECT TR_RecPayH_ID FROM PR_InvoiceReturnH WHERE RowID = " & ret))
+            Dim line = AddLine(Of TR_FrmNewCash)(frm, Enums.TR_Fix_RecPayDType.CashRec)
+            line.ucFDate.Value = Day
+            line.ucTot.Value = 250000
+            SaveAndClose(line)
+            frm.Close()
+            Assert.Equal("رسید دریافت شماره " & CStr(F.Scalar("SELECT DocNo FROM TR_RecPayH WHERE RowID = " & head)) & " بتاریخ " & Day, back.lblTR_RecPayH_Info.Text)
+            Assert.Equal({cash & ":250000/0", receivable & ":0/250000"}, Posted(Enums.AC_Fix_AutoDoc.TR_RecPayH_1, head))
+            back.Close()
+            returns.Close()
+
+            Dim list = OpenMenu(Of TR_FrmSelectRecPayH)(102101112101)
+            ListTheYear(list)
+            SelectRow(list.GridEX1, "RowID", head)
+            Assert.Equal("دریافت از اشخاص به صندوق", list.GridEX1.CurrentRow.Cells("TR_Fix_RecPayHType_ID_N").Value)
+            Assert.Equal(1L, CLng(list.GridEX1.CurrentRow.Cells("CountDetail").Value))
+            list.Close()
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaleReturn_ItsRefundIsAPayment_ItsCashLinePostedToTheCustomerFromTheCoffer()
+        Dim box = Coffer("Sale refund box")
+        Dim customer = Person("7602", "Refunded customer")
+        Dim cash = Account("132", box, Enums.AC_Fix_AccountType.TR_Coffer)
+        Dim debtors = Account("232", customer, Enums.GN_Fix_AC_AccountTreeType.AccountPayable)
+        Dim pattern = Inserted("SL_AccDocPatternType_InvoiceReturnH", Function(tr, cn, uid) New ERP_DatabaseLayer.Sale.SL_AccDocPatternType_InvoiceReturnH(tr, cn).Insert_("Refund returns", "", uid))
+        Dim ret = Inserted("SL_InvoiceReturnH", Function(tr, cn, uid) New ERP_DatabaseLayer.Sale.SL_InvoiceReturnH(tr, cn).Insert_(pattern, OfType(customer, Enums.GN_Fix_PersonType.Customer, "7602"), -1, -1, -1, 9602, Day, "", "", uid))
+        Using dlg As New Dialogs(Main)
+            Dim returns = OpenMenu(Of SL_FrmSelectInvoiceReturnH)(204101107)
+            SelectRow(returns.GridEX1, "RowID", ret)
+            Dim back = OpenedBy(Of SL_FrmNewInvoiceReturnH)(returns.UcGridToolBar1.btnEdit)
+            Dim frm = Opened(Of TR_FrmNewRecPayH)(back.btnTR_RecPayH)
+            Assert.Equal("افزودن اعلامیه پرداخت", frm.Text)
+            NewHeader(frm, Enums.TR_Fix_RecPayHType.Coffer_To_Others, box, customer)
+            Dim head = CLng(F.Scalar("SELECT TR_RecPayH_ID FROM SL_InvoiceReturnH WHERE RowID = " & ret))
+            Dim line = AddLine(Of TR_FrmNewCash)(frm, Enums.TR_Fix_RecPayDType.CashPay)
+            line.ucFDate.Value = Day
+            line.ucTot.Value = 18000
+            SaveAndClose(line)
+            frm.Close()
+            Assert.Equal(2L, CLng(F.Scalar("SELECT TR_Fix_RecPayType_ID FROM TR_RecPayH WHERE RowID = " & head)))
+            Assert.Equal({debtors & ":18000/0", cash & ":0/18000"}, Posted(Enums.AC_Fix_AutoDoc.TR_RecPayH_2, head))
+            back.Close()
+            returns.Close()
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+        End Using
+    End Sub
 #End Region
 
 #Region "Bank bills"
