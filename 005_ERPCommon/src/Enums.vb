@@ -823,8 +823,8 @@ Public Module Enums
         PurchaseOrderH = 3
         PR_BeforeInvoiceH = 4
         Purchase_BeforeInvoice = 4
-        SL_BeforeInvoiceH = 4
-        SL_BeforeInvoiceH_Document = 4
+        SL_BeforeInvoiceH = 19
+        SL_BeforeInvoiceH_Document = 19
         PR_BeforeInvoiceD = 5
         Pr_OrderToBuyH = 6
         PR_Invoice = 7
@@ -835,7 +835,7 @@ Public Module Enums
         PR_InvoiceReturnD = 9
         AttachedToFrm_SL_FrmNewPriceListH = 10
         SL_PriceListH = 10
-        _GN_SaleDB_Appendix = 12
+        _GN_SaleDB_Appendix = 10
         Invoice_Sale = 12
         SL_InvoiceH = 12
         SL_InvoiceH_ExternalSources = 12
@@ -845,7 +845,7 @@ Public Module Enums
         WH_OutputDocH = 15
         WH_RequestFromWarehouse = 16
         WH_RequestFromWarehouseH = 16
-        PR_Fix_ExchangeRequest = 17
+        PR_Fix_ExchangeRequest = 2
         _نامه = 18
     End Enum
 
@@ -1024,7 +1024,7 @@ Public Module Enums
         Deleted = 1
         DisActive = 1
         False_ = 1
-        HasNotValue = 1
+        HasNotValue = 2
         Inactive = 1
         InActive_Items = 1
         InActiveItems = 1

@@ -416,6 +416,7 @@ Public Class PurchaseJobTests
             Dim list = OpenMenu(Of PR_FrmSelectRequestForPurchaseH)(203101101)
             SelectRow(list.GridEX1, "RowID", CLng(header(0)))
             Assert.Equal(2, CInt(list.GridEX1.CurrentRow.Cells("Count_DocD").Value))
+            Attach(dlg, list.btnGN_Appendix, "Quotation")
             list.Close()
 
             ' Acceptance (203101102): the pen's line is accepted in full, the paper's refused.
@@ -423,6 +424,11 @@ Public Class PurchaseJobTests
             Assert.Equal("معاملات جزئی", accept.cboPR_Fix_PurchaseType.Text)
             Search(accept, False, docNo, docNo)
             Assert.Equal(2, accept.GridEX1.RowCount)
+            ' A line's مشاهده ضمائم shows its request's attachment.
+            SelectRow(accept.GridEX1, "CM_Good_ID_N", "Pen")
+            Dim attachments = OpenedBy(Of GN_FrmSelectAppendix)(accept.btnGN_Appendix)
+            Assert.Equal(1, attachments.GridEX1.RowCount)
+            attachments.Close()
             ' The large purchases' band (over 1,000,000,000) holds neither line.
             accept.cboPR_Fix_PurchaseType.SelectedValue = 3L
             Click(accept.ucWhere1.btnSearch)
@@ -581,6 +587,56 @@ Public Class PurchaseJobTests
             Dim list = OpenMenu(Of PR_FrmSelectBeforeInvoiceH)(203101106)
             SelectRow(list.GridEX1, "RowID", pre)
             Assert.Equal(39200D, CDec(list.GridEX1.CurrentRow.Cells("PayableTot").Value))
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Menu203101106_PreInvoiceAttachment_StaysWhenTheSalePreInvoiceOfItsRowIDIsDeleted()
+        ' A purchase and a sale pre-invoice with one RowID (the vendor also buys), each given an attachment from its list.
+        Dim pre = MadePreInvoice(905, 1, 100)
+        Dim sale As Long
+        Do
+            sale = PurchaseFixture.Made("SL_BeforeInvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Sale.SL_BeforeInvoiceH(tr, cn).Insert_(Db.Vendor, -1, -1, -1, 10, "1404/02/11", 900 + sale, "1404/02/01", "", "", uid))
+        Loop While sale < pre
+        Assert.Equal(pre, sale)
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of PR_FrmSelectBeforeInvoiceH)(203101106)
+            SelectRow(list.GridEX1, "RowID", pre)
+            Attach(dlg, list.btnGN_Appendix, "Vendor's quote")
+            list.Close()
+            Dim sales = OpenMenu(Of SL_FrmSelectBeforeInvoiceH)(204101103)
+            SelectRow(sales.GridEX1, "RowID", sale)
+            Attach(dlg, sales.btnGN_Appendix, "Customer's order")
+            SelectRow(sales.GridEX1, "RowID", sale)
+            sales.UcGridToolBar1.btnDelete.Press()
+            Application.DoEvents()
+            AssertNoErrors()
+            sales.Close()
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM SL_BeforeInvoiceH WHERE RowID = " & sale)))
+            Assert.Equal("Vendor's quote", F.Scalar("SELECT RowDesc FROM GN_Appendix WHERE DocumentID = " & pre))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Menu203100106_PatternList_ShowsTheActiveTheInactiveOrAll_AsChosen()
+        Dim old = PurchaseFixture.Made("PR_AccDocPatternType_InvoiceH", Function(tr, cn, uid) New ERP_DatabaseLayer.Purchase.PR_AccDocPatternType_InvoiceH(tr, cn).Insert_("Old stationery", "", uid))
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of PR_FrmSelectAccDocPatternType_InvoiceH)(203100106)
+            list.cboIsActive_PR_AccDocPatternType_InvoiceH.SelectedIndex = 0
+            SelectRow(list.GridEX1, "RowID", old)
+            list.btnUpdate_IsActive_2.Press()
+            Application.DoEvents()
+            AssertNoErrors()
+            ' فعال, غیرفعال, همه
+            list.cboIsActive_PR_AccDocPatternType_InvoiceH.SelectedIndex = 0
+            Assert.DoesNotContain(old.ToString(), Column(list.GridEX1, "RowID"))
+            list.cboIsActive_PR_AccDocPatternType_InvoiceH.SelectedIndex = 1
+            Assert.Equal({old.ToString()}, Column(list.GridEX1, "RowID"))
+            list.cboIsActive_PR_AccDocPatternType_InvoiceH.SelectedIndex = 2
+            Assert.Contains(old.ToString(), Column(list.GridEX1, "RowID"))
+            Assert.Contains(Db.InvoicePattern.ToString(), Column(list.GridEX1, "RowID"))
+            list.cboIsActive_PR_AccDocPatternType_InvoiceH.SelectedIndex = 0
             list.Close()
         End Using
     End Sub

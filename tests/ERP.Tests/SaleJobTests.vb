@@ -419,12 +419,17 @@ Public Class SaleJobTests
             edit.Close()
             Assert.Equal("Summer prices", F.Scalar("SELECT RowDesc FROM SL_PriceListH WHERE RowID = " & header))
 
+            ' Its attachment, added from the list, goes with it.
+            SelectRow(list.GridEX1, "RowID", header)
+            Attach(dlg, list.btnGN_Appendix, "Price sheet")
+            Assert.Equal(1L, Count("GN_Appendix", "DocumentID = " & header))
             SelectRow(list.GridEX1, "RowID", header)
             list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             AssertNoErrors()
             Assert.Equal(0L, Count("SL_PriceListH", "RowID = " & header))
             Assert.Equal(0L, Count("SL_PriceListD", "SL_PriceListH_ID = " & header))
+            Assert.Equal(0L, Count("GN_Appendix", "DocumentID = " & header))
             list.Close()
         End Using
     End Sub

@@ -127,4 +127,33 @@ Friend Module UserSteps
         Application.DoEvents()
         Return frm
     End Function
+
+    ''' <summary>
+    ''' Adds a file as an attachment in the attachments window that Button opens: its New button, the
+    ''' file's path typed into the file dialog and opened, the description, save and close.
+    ''' </summary>
+    Public Sub Attach(ByVal Dlg As Dialogs, ByVal Button As DevComponents.DotNetBar.ButtonItem, ByVal Desc As String)
+        Dim window = OpenedBy(Of GN_FrmSelectAppendix)(Button)
+        Dim file = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(file, Desc)
+        Const Hidden = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dlg.Screens(GetType(CommonDialog).GetNestedType("DialogForm", Hidden)) =
+            Sub(picker)
+                Dim box = picker.GetType().GetField("owner", Hidden).GetValue(picker)
+                CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(box), ComboBox).Text = file
+                CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(box), Button).PerformClick()
+            End Sub
+        Dlg.Screens(GetType(GN_FrmNewAppendix)) =
+            Sub(f)
+                Dim frm = CType(f, GN_FrmNewAppendix)
+                frm.btnSelectFilePath.Press()
+                frm.txtRowDesc.Text = Desc
+                frm.btnSaveAndClose.Press()
+            End Sub
+        window.UcGridToolBar1.btnNew.Press()
+        Application.DoEvents()
+        Assert.Empty(Dlg.Screens)
+        window.Close()
+        IO.File.Delete(file)
+    End Sub
 End Module
