@@ -898,7 +898,7 @@ SET IDENTITY_INSERT WF_Fix_ProcessStepResult OFF
 GO
 
 SET IDENTITY_INSERT WH_Fix_InputDocHType ON
-INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (9, N'PR InvoiceH', N'PR InvoiceH')
+INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (9, N'رسید مالی فیزیکی', N'رسید مالی فیزیکی')
 INSERT INTO WH_Fix_InputDocHType (RowID, RowName, Caption) VALUES (10, N'Return from sale Invoice', N'Return from sale Invoice')
 SET IDENTITY_INSERT WH_Fix_InputDocHType OFF
 GO

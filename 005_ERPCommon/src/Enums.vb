@@ -2083,12 +2083,12 @@ Public Module Enums
     End Enum
 
     Public Enum WH_Fix_InputDocHType
-        PR_InvoiceH = 9
+        PR_InvoiceH = 3
         Return_from_sale_Invoice = 10
     End Enum
 
     Public Enum WH_Fix_InputDocType
-        PR_Invoice = 9
+        PR_Invoice = 3
     End Enum
 
     Public Enum WH_Fix_ObjectType

@@ -762,6 +762,70 @@ Public Class PurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub Menu202101100_AnInvoiceLinkedToAReceipt_IsOfferedNoMore_AndItsListRefusesToDeleteIt()
+        Dim received = MadeDocument(4, 821, "1404/10/01", 2, 3)
+        Dim other = MadeDocument(4, 822, "1404/10/02", 1, 1)
+        Using dlg As New Dialogs(Main)
+            Dim receipt = OpenMenu(Of WH_FrmNewInputDocH)(202101100)
+            receipt.ucfWH_Warehouse.ID = Db.Warehouse
+            receipt.cboWH_StockClerk.SelectedIndex = 0
+            receipt.ucfWH_Fix_InputDocHType.ID = 3
+            receipt.ucfWH_Fix_InputDocHType_2.ID = 1
+            Click(receipt.btnSaveHeader)
+            Pick(Of PR_FrmReturnInvoiceH_ForWH_InputDocH)(dlg, received)
+            Click(receipt.btnSelectAutoDocID)
+            AssertNoErrors()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(2, receipt.GridEX1.RowCount)
+
+            ' Once received, the invoice is not offered again; the other one still is.
+            Dim offered As New List(Of String)
+            Fill(Of PR_FrmReturnInvoiceH_ForWH_InputDocH)(dlg, Sub(sel) offered = Column(sel.GridEX1, "RowID"))
+            Click(receipt.btnSelectAutoDocID)
+            Assert.Contains(other.ToString(), offered)
+            Assert.DoesNotContain(received.ToString(), offered)
+            receipt.Close()
+
+            ' Its list refuses to delete it.
+            Dim list = OpenMenu(Of PR_FrmSelectInvoiceH)(203101110)
+            SelectRow(list.GridEX1, "RowID", received)
+            list.UcGridToolBar1.btnDelete.Press()
+            Application.DoEvents()
+            Assert.Equal({"خطا: برای این فاکتور رسید انبار ثبت شده است، امکان حذف وجود ندارد"}, dlg.Shown)
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM PR_InvoiceH WHERE RowID = " & received)))
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Menu203101109_Invoice_SavedWithItsAutomaticReceipt_ShowsItsReceiptButton()
+        F.Scalar("UPDATE GN_AppSetting SET IsWH_AutoDocWith_PR_InvoiceH = 1 WHERE GN_Company_ID = 1")
+        Try
+            Using dlg As New Dialogs(Main)
+                Dim frm = OpenMenu(Of PR_FrmNewInvoiceH)(203101109)
+                PickVendorAndSupplier(dlg, frm)
+                frm.ucFDate.Value = "1404/10/05"
+                frm.ucfPR_AccDocPatternType_InvoiceH.ID = Db.InvoicePattern
+                Fill(Of WH_FrmNewInputDocH_Temp)(dlg, Sub(r)
+                                                          r.ucfWH_Warehouse.ID = Db.Warehouse
+                                                          r.cboWH_StockClerk.SelectedIndex = 0
+                                                          r.ucfWH_Fix_InputDocHType_2.ID = 1
+                                                          Click(r.btnSaveHeader)
+                                                      End Sub)
+                Click(frm.btnWH_InputDocH)
+                Click(frm.btnSaveHeader)
+                Assert.Empty(dlg.Shown)
+                AssertNoErrors()
+                Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM WH_InputDocH WHERE WH_Fix_InputDocHType_ID = 3 AND AutoDocID = " & frm.RowID_)))
+                Assert.True(frm.btnWH_InputDocH.Visible, "the invoice's warehouse receipt button is hidden")
+                frm.Close()
+            End Using
+        Finally
+            F.Scalar("UPDATE GN_AppSetting SET IsWH_AutoDocWith_PR_InvoiceH = 0 WHERE GN_Company_ID = 1")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Menu203101111_Return_TakesAnInvoicesLinesAndATypedLine_IncreaseAndDecrease_PostsItsDocument()
         Using dlg As New Dialogs(Main)
             Dim freight = TypeWithAccounts(dlg, 203100102, "PR_InvoiceIncreaseType", "Return freight", New Dictionary(Of Long, String) From {{15, "Freight"}, {20, "Freight"}})
