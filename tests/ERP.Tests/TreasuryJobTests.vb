@@ -336,7 +336,7 @@ Public Class TreasuryJobTests
             frm.txtRowName.Text = "Type B" & Kind
             Click(frm.btnSaveAndClose)
             Assert.Empty(dlg.Shown)
-            Assert.Equal({"Type A" & Kind, "Type B" & Kind}, Values(list.GridEX1, "RowName").OrderBy(Function(n) n).ToArray())
+            Assert.Equal({"Type A" & Kind, "Type B" & Kind}, Values(list.GridEX1, "RowName").Where(Function(n) n.StartsWith("Type")).OrderBy(Function(n) n).ToArray())
             Assert.Equal(2L, Count("TR_BankTransactionType", "TR_Fix_BankTransactionType_ID = " & Kind & " AND RowName LIKE N'Type%'"))
 
             SelectRow(list.GridEX1, "RowName", "Type B" & Kind)
@@ -347,7 +347,7 @@ Public Class TreasuryJobTests
             list.UcGridToolBar1.btnDelete.Press()
             Application.DoEvents()
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
-            Assert.Equal({"Type A" & Kind}, Values(list.GridEX1, "RowName").ToArray())
+            Assert.Equal({"Type A" & Kind}, Values(list.GridEX1, "RowName").Where(Function(n) n.StartsWith("Type")).ToArray())
             list.Close()
         End Using
         AssertNoErrors()
@@ -732,10 +732,12 @@ Public Class TreasuryJobTests
     End Function
 
     <Fact>
-    Public Sub CashReceiptPaidChequeAndCofferTransfer_AreNotEditedFromTheirLists_WhileTheirDocumentIsOpenForEditing()
+    Public Sub CashReceiptPaidChequeCofferTransferAndBankWithdrawal_AreNotEditedFromTheirLists_WhileTheirDocumentIsOpenForEditing()
         Dim d = NewDesk("66")
         Dim box = Inserted("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Coffer 66b", Enums.AC_Fix_RemainedType.None, 0, "", uid))
         Account("6605", box, 5)
+        Dim fee = Inserted("TR_BankTransactionType", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_BankTransactionType(tr, cn).Insert_(Enums.TR_Fix_BankTransactionType.Pay, "Fee 66", "", uid))
+        Account("6611", fee, 11)
         Using dlg As New Dialogs(Main)
             Dim cheque = IssueCheques(d, 900000)(0)
             Dim cash = OpenMenu(Of TR_FrmNewCash)(102101105100)
@@ -750,11 +752,19 @@ Public Class TreasuryJobTests
             move.ucFDate.Value = Day
             move.ucTot.Value = 70000
             Click(move.btnSaveAndClose)
+            Dim drawn = OpenMenu(Of TR_FrmNewBankTransaction_2)(102101110102)
+            drawn.ucfTR_BankTransactionType.ID = fee
+            drawn.ucfTR_BankAccount.ID = d.Bank
+            drawn.ucFDate.Value = Day
+            drawn.ucFDate2.Value = Day
+            drawn.ucTot.Value = 350000
+            Click(drawn.btnSaveAndClose)
             Assert.Empty(dlg.Shown)
             Dim received = IdOf("TR_Cash", "TR_Coffer_ID = " & d.Coffer)
             Dim moved = IdOf("TR_CofferToCoffer", "TR_Coffer_ID_From = " & d.Coffer)
+            Dim withdrawal = IdOf("TR_BankTransaction_2", "TR_BankAccount_ID = " & d.Bank)
 
-            ' The day's automatic document, which all three posted into, is opened for editing from the documents list.
+            ' The day's automatic document, which all four posted into, is opened for editing from the documents list.
             Dim docs = OpenMenu(Of AC_FrmSelectDocH)(101101101)
             docs.optFDate.Checked = True
             ListTheYear(docs)
@@ -769,7 +779,9 @@ Public Class TreasuryJobTests
                 Assert.Equal(refused, EditFrom(dlg, cheques, cheques.GridEX1, cheques.UcGridToolBar1, cheque))
                 Dim moves = OpenMenu(Of TR_FrmSelectCofferToCoffer)(102101106105)
                 Assert.Equal(refused, EditFrom(dlg, moves, moves.GridEX1, moves.UcGridToolBar1, moved))
-                Assert.Equal(0, OpenForms(Of TR_FrmNewCash)().Count + OpenForms(Of TR_FrmNewChequePayH)().Count + OpenForms(Of TR_FrmNewCofferToCoffer)().Count)
+                Dim withdrawals = OpenMenu(Of TR_FrmSelectBankTransaction_2)(102101110103)
+                Assert.Equal(refused, EditFrom(dlg, withdrawals, withdrawals.GridEX1, withdrawals.UcGridToolBar1, withdrawal))
+                Assert.Equal(0, OpenForms(Of TR_FrmNewCash)().Count + OpenForms(Of TR_FrmNewChequePayH)().Count + OpenForms(Of TR_FrmNewCofferToCoffer)().Count + OpenForms(Of TR_FrmNewBankTransaction_2)().Count)
                 Assert.Equal(400000D, CDec(F.Scalar("SELECT Tot FROM TR_Cash WHERE RowID = " & received)))
             Finally
                 doc.Close()

@@ -622,7 +622,7 @@ Namespace Treasury
                 Case TR_Fix_BankTransactionType.Receipt
                     AC_DocH_ID = DD.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.BankReceipt, RowID_)
                 Case TR_Fix_BankTransactionType.Payment
-                    AC_DocH_ID = DD.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.BankPayment, RowID_)
+                    AC_DocH_ID = DD.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.TR_BankTransaction_2_2, RowID_)
             End Select
             If AC_DocH_ID <> -1 Then
                 Dim DocHDT As DataTable = DH.Select_By_RowID(AC_DocH_ID)
@@ -673,7 +673,7 @@ x:
                 Case TR_Fix_BankTransactionType.Receipt
                     AC_DocH_ID = DD.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.BankReceipt, RowID_)
                 Case TR_Fix_BankTransactionType.Payment
-                    AC_DocH_ID = DD.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.BankPayment, RowID_)
+                    AC_DocH_ID = DD.Get_AC_DocH_ID(ERP_Common.Enums.AC_Fix_AutoDoc.TR_BankTransaction_2_2, RowID_)
             End Select
             If AC_DocH_ID <> -1 Then
                 Dim DocHDT As DataTable = DH.Select_By_RowID(AC_DocH_ID)
