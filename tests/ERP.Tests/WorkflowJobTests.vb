@@ -544,6 +544,87 @@ Public Class WorkflowJobTests
         cartable.Close()
     End Sub
 
+    ''' <summary>
+    ''' A workflow Start → Insert → Delete of a cheque: the insert step's screen (T), typed by Type
+    ''' and saved, posts two articles to the given accounts; the delete step's حذف رکورد deletes
+    ''' the cheque (Table's row) and its articles.
+    ''' </summary>
+    Private Shared Sub DeleteStepTakesTheArticles(Of T As Form)(ByVal Name As String, ByVal Insert As Enums.WF_Fix_Function, ByVal Delete As Enums.WF_Fix_Function, ByVal Type As Action(Of T), ByVal Table As String, ByVal Accounts As Long())
+        Dim wf = DefineWorkflow(Name, {Tuple.Create(316L, "Start"), Tuple.Create(CLng(Insert), "Insert"), Tuple.Create(CLng(Delete), "Delete")},
+                                {Tuple.Create("Start", "Insert", -1L), Tuple.Create("Insert", "Delete", -1L)})
+        Dim admin = PublicVariables.CurrentUserInfo_.RowID
+        GrantNodes(NewRole(Name, admin), wf, "Start", "Insert", "Delete")
+        Dim cartable = OpenMenu(Of WF_FrmCartable)(902)
+        Dim process = StartProcess(cartable, wf, admin, Name)
+        cartable.GridEX1.MoveTo(Assert.Single(StepsOf(cartable, process)))
+        Dim frm = OpenedBy(Of T)(cartable.btnDoWork)
+        Using dlg As New Dialogs(Main)
+            Type(frm)
+            CType(frm.Controls.Find("btnSaveAndClose", True).Single(), Button).Press()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+        End Using
+        Dim articles = "SELECT COUNT(*) FROM AC_DocD WHERE AC_AccountTree_ID IN (" & String.Join(",", Accounts) & ")"
+        Assert.Equal(2L, CLng(F.Scalar(articles)))
+        SelectRow(cartable.GridEX1, "WF_Process_ID", process)
+        Assert.Equal(2, SendOn(cartable, admin, "Delete it").Count)
+        Dim deleteStep = Assert.Single(StepsOf(cartable, process))
+        Dim cheque = CLng(deleteStep.Cells("RecordRowID").Value)
+        SelectRow(cartable.GridEX1, "RowID", deleteStep.Cells("RowID").Value)
+        Using dlg As New Dialogs(Main)
+            cartable.btnDeleteRecord.Press()
+            Application.DoEvents()
+            Assert.Equal({"توجه: رکورد گزینش شده با موفقیت حذف گردید"}, dlg.Shown)
+        End Using
+        Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM " & Table & " WHERE RowID = " & cheque)))
+        Assert.Equal(0L, CLng(F.Scalar(articles)))
+        cartable.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Cartable_ADeleteStepDeletesAPaidCheque_AndItsArticles()
+        Dim bank = Made("TR_BankAccount", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_BankAccount(tr, cn).Insert_("3001", "Bank P", Enums.AC_Fix_RemainedType.None, 0, "", uid))
+        Dim book = Made("TR_ChequeBook", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_ChequeBook(tr, cn).Insert_(bank, "Book P", 5001, "X", 1, "", uid))
+        F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Treasury.TR_ChequeBookPage(tr, cn).Insert_(book, 5001)))
+        Dim person = Made("GN_Person", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person(tr, cn).Insert_(Enums.GN_Fix_PersonOrCompany.شخص, "7006", "Nima", "Rahimi", "", Enums.AC_Fix_RemainedType.None, 0, "", -1, uid))
+        Dim coffer = Made("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Box P", 1, 0D, "", uid))
+        Dim accounts = {PostingAccount("1106", bank, 2), PostingAccount("2106", person, Enums.GN_Fix_AC_AccountTreeType.AccountPayable)}
+        DeleteStepTakesTheArticles(Of TR_FrmNewChequePayH)("Paid cheque", Enums.WF_Fix_Function.INSERT_TR_ChequePayH, Enums.WF_Fix_Function.TR_ChequePayH,
+            Sub(frm)
+                frm.cboTR_Fix_ChequeType.SelectedValue = CLng(Enums.TR_Fix_ChequeType.Pecuniary)
+                frm.ucfTR_Coffer.ID = coffer
+                frm.ucfTR_BankAccount.ID = bank
+                frm.ucfTR_ChequeBook.ID = book
+                frm.cboTR_ChequeBookPage_ID.SelectedValue = CLng(F.Scalar("SELECT RowID FROM TR_ChequeBookPage WHERE TR_ChequeBook_ID = " & book))
+                frm.ucfGN_Person.ID = person
+                frm.ucFDate1.Value = "1404/02/26"
+                frm.ucFDate2.Value = "1404/04/10"
+                frm.ucTot.Value = 2500000D
+            End Sub, "TR_ChequePayH", accounts)
+        AssertNoErrors()
+    End Sub
+
+    <Fact>
+    Public Sub Cartable_ADeleteStepDeletesAReceivedCheque_AndItsArticles()
+        Dim person = Made("GN_Person", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person(tr, cn).Insert_(Enums.GN_Fix_PersonOrCompany.شخص, "7007", "Leila", "Navabi", "", Enums.AC_Fix_RemainedType.None, 0, "", -1, uid))
+        Dim coffer = Made("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Box R", 1, 0D, "", uid))
+        Dim accounts = {PostingAccount("1107", coffer, 6), PostingAccount("2107", person, Enums.GN_Fix_AC_AccountTreeType.AccountsReceivable)}
+        DeleteStepTakesTheArticles(Of TR_FrmNewChequeRecH)("Received cheque", Enums.WF_Fix_Function.INSERT_TR_ChequeRecH, Enums.WF_Fix_Function.TR_ChequeRecH,
+            Sub(frm)
+                frm.cboTR_Fix_ChequeType.SelectedValue = CLng(Enums.TR_Fix_ChequeType.Pecuniary)
+                frm.ucfTR_Coffer.ID = coffer
+                frm.ucfGN_Person.ID = person
+                frm.txtBankName.Text = "Mellat"
+                frm.txtShobeName.Text = "Central"
+                frm.txtBankAccountNo.Text = "55-7"
+                frm.txtSerial.Text = "7007"
+                frm.ucFDate1.Value = "1404/02/26"
+                frm.ucFDate2.Value = "1404/04/20"
+                frm.ucTot.Value = 1800000D
+            End Sub, "TR_ChequeRecH", accounts)
+        AssertNoErrors()
+    End Sub
+
     <Fact>
     Public Sub Cartable_OpensFromTheMainWindowsMenu_AsOneScreenInTheMainWindow()
         ' The menu item is in the unlicensed edition; the toolbar button is the module's and stays

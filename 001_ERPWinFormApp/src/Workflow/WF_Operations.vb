@@ -456,10 +456,10 @@ Namespace Workflow
                 Dim myAC_DocH_ID As Long
 
                 myAC_DocH_ID = -1
-                ' Looks up the voucher for this cheque, keyed by the TR_ChequePayD auto-document
-                ' type and the header RowID. -1 means no voucher, and the lock and financial-year
-                ' checks are skipped.
-                myAC_DocH_ID = AC_DocD_.Get_AC_DocH_ID(AC_Fix_AutoDoc.TR_ChequePayD, _WF_WorkParams.RecordRowID)
+                ' Looks up the voucher for this cheque, keyed by the TR_Chequepay auto-document
+                ' type and the detail row read above, as the cheque screen posts it. -1 means no
+                ' voucher, and the lock and financial-year checks are skipped.
+                myAC_DocH_ID = AC_DocD_.Get_AC_DocH_ID(AC_Fix_AutoDoc.TR_Chequepay, lngMinDetailRowID)
 
                 If myAC_DocH_ID <> -1 Then
 
@@ -489,14 +489,14 @@ Namespace Workflow
 
 
                 ' Rows go in this order: detail row, header, then the voucher lines keyed by the
-                ' same type and header RowID as the lookup above. The step is unlinked only after
+                ' same type and detail RowID as the lookup above. The step is unlinked only after
                 ' all three succeed, all in one transaction.
                 If TR_ChequePayD_.Delete_(lngMinDetailRowID) = False Then Exit Try
 
                 If TR_ChequePayH_.Delete_(_WF_WorkParams.RecordRowID) = False Then Exit Try
 
                 '---------- Clear AC_DocD in Document
-                If AC_DocD_.Delete_2(AC_Fix_AutoDoc.TR_ChequePayD, _WF_WorkParams.RecordRowID) = False Then Exit Try
+                If AC_DocD_.Delete_2(AC_Fix_AutoDoc.TR_Chequepay, lngMinDetailRowID) = False Then Exit Try
 
                 '---------- Update RecordRowID in WF_ProcessStep
                 Dim WF_ProcessStep_ As New ERP_DatabaseLayer.Workflow.WF_ProcessStep(sqlTrans, sqlcn)
@@ -654,9 +654,9 @@ Namespace Workflow
                 Dim myAC_DocH_ID As Long
 
                 myAC_DocH_ID = -1
-                ' Same lookup as for paid cheques, but keyed by the TR_ChequeRecD auto-document
-                ' type. -1 skips the lock and year checks.
-                myAC_DocH_ID = AC_DocD_.Get_AC_DocH_ID(AC_Fix_AutoDoc.TR_ChequeRecD, _WF_WorkParams.RecordRowID)
+                ' Same lookup as for paid cheques, but keyed by the TR_RecCheque type and the header
+                ' RowID, as the cheque screen posts it. -1 skips the lock and year checks.
+                myAC_DocH_ID = AC_DocD_.Get_AC_DocH_ID(AC_Fix_AutoDoc.TR_RecCheque, _WF_WorkParams.RecordRowID)
 
                 If myAC_DocH_ID <> -1 Then
 
@@ -690,7 +690,7 @@ Namespace Workflow
                 If TR_ChequeRecH_.Delete_(_WF_WorkParams.RecordRowID) = False Then Exit Try
 
                 '---------- Clear AC_DocD in Document
-                If AC_DocD_.Delete_2(AC_Fix_AutoDoc.TR_ChequeRecD, _WF_WorkParams.RecordRowID) = False Then Exit Try
+                If AC_DocD_.Delete_2(AC_Fix_AutoDoc.TR_RecCheque, _WF_WorkParams.RecordRowID) = False Then Exit Try
 
                 '---------- Update RecordRowID in WF_ProcessStep
                 Dim WF_ProcessStep_ As New ERP_DatabaseLayer.Workflow.WF_ProcessStep(sqlTrans, sqlcn)
