@@ -586,6 +586,8 @@ Public Class WorkflowJobTests
         Dim bank = Made("TR_BankAccount", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_BankAccount(tr, cn).Insert_("3001", "Bank P", Enums.AC_Fix_RemainedType.None, 0, "", uid))
         Dim book = Made("TR_ChequeBook", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_ChequeBook(tr, cn).Insert_(bank, "Book P", 5001, "X", 1, "", uid))
         F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.Treasury.TR_ChequeBookPage(tr, cn).Insert_(book, 5001)))
+        ' A detail row more than headers, as a cheque's later operations leave: the cheque's detail RowID, which its posting is keyed by, is not its header's.
+        F.Scalar("INSERT INTO TR_ChequePayD (Tot) VALUES (0)")
         Dim person = Made("GN_Person", Function(tr, cn, uid) New ERP_DatabaseLayer.General.GN_Person(tr, cn).Insert_(Enums.GN_Fix_PersonOrCompany.شخص, "7006", "Nima", "Rahimi", "", Enums.AC_Fix_RemainedType.None, 0, "", -1, uid))
         Dim coffer = Made("TR_Coffer", Function(tr, cn, uid) New ERP_DatabaseLayer.Treasury.TR_Coffer(tr, cn).Insert_("Box P", 1, 0D, "", uid))
         Dim accounts = {PostingAccount("1106", bank, 2), PostingAccount("2106", person, Enums.GN_Fix_AC_AccountTreeType.AccountPayable)}
