@@ -62,6 +62,7 @@ Public Class AC_FrmAccountTree
         End With
 
         Fill_TreeView()
+        If Me.IsDisposed Then Exit Sub
         ' Nodes.Clear drops the old selection, so the info panel is refreshed to match the rebuilt
         ' tree.
         Show_Selected_Node_Info()
@@ -120,7 +121,7 @@ Public Class AC_FrmAccountTree
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         Finally
 
         End Try
@@ -193,6 +194,7 @@ Public Class AC_FrmAccountTree
                 .Text = GetStringValue(drGropeRow.Item("RowName"))
             End With
 
+            If Me.IsDisposed Then Exit Sub
             Me.ProgressBarItem1.Value += 1
             ' Repaints the progress bar between groups; it also processes pending clicks
             ' mid-build.
@@ -207,6 +209,7 @@ Public Class AC_FrmAccountTree
 
 
         'Set Root Node
+        If Me.IsDisposed Then Exit Sub
         Me.TreeView1.Nodes.Add(nodeOfFather)
         ' Looked up by Name, so this relies on the root's Name being RootNode. Only the root is
         ' expanded; groups start collapsed.
@@ -361,6 +364,9 @@ Public Class AC_FrmAccountTree
                         End If
                     End If
 
+                    Me.txtFullRowCode.Text = ""
+                    Me.txtFullRowName.Text = ""
+
                     Dim acFL As New AC_AccountTree
                     Dim dt As DataTable = acFL.Select_By_RowID(rowID)
 
@@ -373,6 +379,7 @@ Public Class AC_FrmAccountTree
             Exit Sub
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
