@@ -90,6 +90,7 @@ Public Class AC_FrmAccountTree
     Private Sub btnFillTreeView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFillTreeView.Click
         btnFillTreeView.Enabled = False
         Fill_TreeView()
+        If Me.IsDisposed Then Exit Sub
         Show_Selected_Node_Info()
         btnFillTreeView.Enabled = True
     End Sub
@@ -98,7 +99,7 @@ Public Class AC_FrmAccountTree
     ''' Opens a separate selection form chosen by the selected node's Tag, passing it the RowID
     ''' parsed from the node's Name. The root opens the group list with no ID. A group opens its
     ''' general accounts by group ID. Any account node opens the account form by its own ID. A Tag
-    ''' outside these cases opens nothing, and any exception is caught and discarded.
+    ''' outside these cases opens nothing, and any exception is shown in a message box.
     ''' </summary>
     Private Sub btnShowAccountTreeForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShowAccountTreeForm.Click
         Try
@@ -139,6 +140,7 @@ Public Class AC_FrmAccountTree
             End Select
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
         End Try
     End Sub
@@ -218,6 +220,7 @@ Public Class AC_FrmAccountTree
             ' The group's subtree is filled in completely before the group node is attached to the
             ' root.
             TreeNodeT = AddNodesKol(TreeNodeT, WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Row.Item("RowID"), -1D))
+            If Me.IsDisposed Then Exit Sub
 
             root.Nodes.Add(TreeNodeT)
 
@@ -252,6 +255,7 @@ Public Class AC_FrmAccountTree
             TreeNodeT.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Row.Item("RowName"), "")
 
             Application.DoEvents()
+            If Me.IsDisposed Then Exit For
 
             TreeNodeT = AddNodes(TreeNodeT, WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Row.Item("RowID"), -1D))
 
@@ -282,6 +286,7 @@ Public Class AC_FrmAccountTree
             TreeNodeT.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Row.Item("RowName"), "")
 
             Application.DoEvents()
+            If Me.IsDisposed Then Exit For
 
             TreeNodeT = AddNodes(TreeNodeT, WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Row.Item("RowID"), -1D))
 
@@ -417,6 +422,8 @@ Public Class AC_FrmAccountTree
                         End If
                     End If
 
+                    txtFullRowCode.Text = ""
+                    txtFullRowName.Text = ""
                     Dim RecordT As New AC_AccountTree
                     Dim Table As DataTable = RecordT.Select_By_RowID(RowID)
                     If Table.Rows.Count > 0 Then
@@ -427,6 +434,7 @@ Public Class AC_FrmAccountTree
                     End If
             End Select
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
