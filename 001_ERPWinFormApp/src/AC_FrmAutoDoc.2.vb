@@ -203,8 +203,9 @@ Partial Public Class AC_FrmAutoDoc
             R = True
 
         Catch ex As Exception
-            ' Exceptions are swallowed. The method returns False, Commit is skipped, and no error
-            ' message is shown here.
+            ' The method returns False, Commit is skipped, and SaveData shows the exception's
+            ' message through Err_.
+            PublicVariables.Err_.ErrDesc = ex.Message
             GoTo EndProc
         End Try
 
