@@ -18,6 +18,7 @@ Public Class AC_FrmBatchUpdateAccountTree_ForOtherParts
     ''' </summary>
     Public CalledForm_ As Windows.Forms.Form = Nothing
     Dim AC_Fix_AutoDocAccountTypeCategory_ID_ As Enums.AC_Fix_AutoDocAccountTypeCategory = Nothing
+    Private IsSaving_ As Boolean = False
     ''' <summary>
     ''' Only read in FormLoadEvents, so it must be set before the form is shown to reach the
     ''' account-tree control.
@@ -39,6 +40,10 @@ Public Class AC_FrmBatchUpdateAccountTree_ForOtherParts
     End Sub
 
     Private Sub ThisForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If IsSaving_ AndAlso e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Exit Sub
+        End If
         SaveSettings()
     End Sub
 
@@ -65,6 +70,8 @@ Public Class AC_FrmBatchUpdateAccountTree_ForOtherParts
         If Not Validating_() Then Exit Sub
         If Not UPDATE_() Then
             Err_.MsgErr()
+        ElseIf IsCloseAfterSave_ Then
+            Me.Close()
         End If
     End Sub
 
@@ -83,6 +90,7 @@ Public Class AC_FrmBatchUpdateAccountTree_ForOtherParts
         Try
             ' Disabled before DoEvents runs inside the loops, so clicks while saving cannot start
             ' a second update, close the form, or change the chosen accounts midway.
+            IsSaving_ = True
             btnSaveAndClose.Enabled = False
             btnExit.Enabled = False
             AC_ucAccountTreeForOtherParts1.Enabled = False
@@ -504,10 +512,11 @@ Public Class AC_FrmBatchUpdateAccountTree_ForOtherParts
             tr.Commit()
             UPDATE_ = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
 
-        ' After a skipped Commit or a swallowed exception, the transaction is still pending.
+        ' After a skipped Commit or a caught exception, the transaction is still pending.
         ' Closing the connection makes SqlClient roll it back.
         If cn.State = ConnectionState.Open Then cn.Close()
         tr = Nothing
@@ -518,6 +527,7 @@ Public Class AC_FrmBatchUpdateAccountTree_ForOtherParts
         btnSaveAndClose.Enabled = True
         btnExit.Enabled = True
         AC_ucAccountTreeForOtherParts1.Enabled = True
+        IsSaving_ = False
         ' The count is reported only when the whole batch was committed. A failed batch shows only
         ' the error from SaveData, even if some rows had saved before the failure.
         If UPDATE_ AndAlso CountSuccessCall > 0 Then

@@ -205,6 +205,7 @@ Public Class BankingJobTests
             list.GridEX1.SelectedItems.Add(second)
 
             Dim typesShown = -1
+            Dim closedBySave = False
             dlg.Screens(GetType(AC_FrmBatchUpdateAccountTree_ForOtherParts)) =
                 Sub(f)
                     Dim frm = CType(f, AC_FrmBatchUpdateAccountTree_ForOtherParts)
@@ -212,6 +213,7 @@ Public Class BankingJobTests
                     ChooseAccounts(dlg, frm.AC_ucAccountTreeForOtherParts1.GridEX1, "5101")
                     frm.btnSaveAndClose.Press()
                     Application.DoEvents()
+                    closedBySave = Not frm.Visible
                     frm.Close()
                 End Sub
             list.UcGridToolBar1.btnEdit.Press()
@@ -220,6 +222,7 @@ Public Class BankingJobTests
             AssertNoErrors()
             Assert.Equal(1, typesShown)
             Assert.Equal({"توجه: تعداد 2 رکورد با موفقیت بروزرسانی گردید "}, dlg.Shown)
+            Assert.True(closedBySave, "the batch screen stays open after save and close")
             Dim saved = F.Rows("SELECT OtherParts_RowID FROM AC_AccountTree_ForOtherParts WHERE AC_Fix_AutoDocAccountType_ID = 32 AND AC_AccountTree_ID = " & TreeAccount("5101") & " ORDER BY OtherParts_RowID")
             Assert.Equal({1L, 2L}, saved.Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray())
             list.Close()
