@@ -192,6 +192,7 @@ Public Class AC_FrmCloseFinancialYear
             TR.Commit()
             Result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
         ' Closing an open connection with an uncommitted transaction rolls it back, so a failed
@@ -237,6 +238,7 @@ Public Class AC_FrmCloseFinancialYear
             TR.Commit()
             Result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
         If CN.State = ConnectionState.Open Then CN.Close()
