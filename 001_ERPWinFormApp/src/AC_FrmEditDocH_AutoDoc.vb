@@ -205,6 +205,7 @@ Public Class AC_FrmEditDocH_AutoDoc
             ' leaves it False, and the error is reported through Err_.MsgErr below.
             Cancel_ = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         Finally
 
@@ -283,6 +284,7 @@ Public Class AC_FrmEditDocH_AutoDoc
             ' This is reached only when nothing threw. An empty result still counts as valid.
             IsValidData_ = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         Finally
 
