@@ -216,13 +216,17 @@ Public Class AC_FrmExpenseCenter
                     Me.lblNodeType.Text = "مرکز هزینه"
                     Dim acExpenseCenter As New AC_ExpenseCenter
                     Dim tblResult As DataTable = acExpenseCenter.Select_By_RowID(selectedNodeNo)
-                    ' A center with no matching row leaves the code and name boxes unchanged.
                     If tblResult.Rows.Count > 0 Then
                         Me.txtFullRowCode.Text = WelmeviaValidation.Validating.GetStringValue(tblResult.Rows(0)("FullRowCode"), "")
                         Me.txtFullRowName.Text = WelmeviaValidation.Validating.GetStringValue(tblResult.Rows(0)("FullRowName"), "")
+                    Else
+                        Me.txtFullRowCode.Text = ""
+                        Me.txtFullRowName.Text = ""
                     End If
             End Select
         Catch ex As Exception
+            Me.txtFullRowCode.Text = ""
+            Me.txtFullRowName.Text = ""
         Finally
 
         End Try
