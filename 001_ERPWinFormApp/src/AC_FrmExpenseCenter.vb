@@ -126,6 +126,7 @@ Public Class AC_FrmExpenseCenter
             End Select
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         Finally
 
@@ -310,15 +311,21 @@ Public Class AC_FrmExpenseCenter
                     ' selection costs one database query.
                     Dim CCD As New AC_ExpenseCenter
                     Dim dt As DataTable = CCD.Select_By_RowID(SelectedNode_RowID)
-                    ' The text boxes are filled only when a row comes back for the RowID.
+                    ' The text boxes are filled when a row comes back for the RowID, and cleared otherwise.
                     If dt.Rows.Count > 0 Then
                         txtFullRowCode.Text = GetStringValue(dt.Rows(0).Item("FullRowCode"), "")
                         txtFullRowName.Text = GetStringValue(dt.Rows(0).Item("FullRowName"), "")
+                    Else
+                        txtFullRowCode.Text = ""
+                        txtFullRowName.Text = ""
                     End If
 
             End Select
 
         Catch ex As Exception
+            txtFullRowCode.Text = ""
+            txtFullRowName.Text = ""
+            MessageBox.Show(ex.Message)
 
         Finally
 
