@@ -85,7 +85,7 @@ Public Class AC_FrmFindingMissingDocNo
                 End If
             Next i
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
