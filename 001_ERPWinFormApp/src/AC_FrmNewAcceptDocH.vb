@@ -81,7 +81,10 @@ Public Class AC_FrmNewAcceptDocH
 
     Private Sub SaveData(ByVal IsCloseAfterSave_ As Boolean)
         If Not Validating_() Then Exit Sub
-        If Not INSERT_() Then Exit Sub
+        If Not INSERT_() Then
+            Err_.MsgErr()
+            Exit Sub
+        End If
         ' In workflow mode the form closes after a successful approval. The cartable below is then
         ' refreshed and its row for the processed step is selected again.
         If WorkflowMode Then Close()
@@ -193,7 +196,7 @@ Public Class AC_FrmNewAcceptDocH
                 Dim WF_ProcessStep_ As New ERP_DatabaseLayer.Workflow.WF_ProcessStep(Tr, Cn)
                 Dim _Dt As DataTable = WF_ProcessStep_.Select_By_RowID(WF_WorkParams_.WF_ProcessStep_ID)
                 '---
-                If _Dt.Rows.Count > 0 AndAlso WF_WorkParams_.WF_Fix_ProcessStepResult_ID = WF_Fix_ProcessStepResult.Approved Then
+                If _Dt.Rows.Count > 0 AndAlso CInt(GetNumericValue(_Dt.Rows(0).Item("WF_Fix_ProcessStepResult_ID"), -1)) = WF_Fix_ProcessStepResult.Approved Then
                     Err_.ErrDesc = "سند انتخاب شده قبلآ تایید شده است" & vbCrLf & "این کار قبلآ انجام شده است"
                     res = False
                     Exit Try
@@ -213,9 +216,9 @@ Public Class AC_FrmNewAcceptDocH
             Tr.Commit()
             res = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
-        ' The connection is closed on both success and failure, because the Catch above swallows
+        ' The connection is closed on both success and failure, because the Catch above handles
         ' every exception.
         If Cn.State = ConnectionState.Open Then Cn.Close()
 
