@@ -220,12 +220,12 @@ Public Class AC_FrmNewAcceptDocH_Delete
             _Result = True
 
         Catch ex As Exception
-
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
         End Try
 
         ' Every path out of the Try reaches this close, including Exit Try and a caught exception.
-        ' Any failure returns False and shows no message.
+        ' Any failure returns False, and a caught exception is also shown to the user.
         If Conn.State = ConnectionState.Open Then
             Conn.Close()
         End If
