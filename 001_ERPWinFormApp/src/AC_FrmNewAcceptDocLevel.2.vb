@@ -219,6 +219,7 @@ Public Class AC_FrmNewAcceptDocLevel
             IsSuccessfull = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
@@ -256,6 +257,7 @@ Public Class AC_FrmNewAcceptDocLevel
             IsSuccessfull = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
