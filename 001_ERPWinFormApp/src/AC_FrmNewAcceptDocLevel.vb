@@ -327,7 +327,7 @@ Public Class AC_FrmNewAcceptDocLevel
             result = True
 
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
@@ -371,6 +371,7 @@ Public Class AC_FrmNewAcceptDocLevel
             result = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
@@ -573,6 +574,7 @@ Public Class AC_FrmNewAcceptDocLevel
 
                     btnSaveAndNew.Text = "Save and New"
                     btnSaveAndClose.Text = "Save and Close"
+                    btnExit.Text = "Exit"
 
                     lblRowName.Location = lblRowName_Left_Location
                     lblRowNameStar.Location = lblRowNameStar_Left_Location
