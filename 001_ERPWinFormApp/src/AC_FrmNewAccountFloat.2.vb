@@ -206,6 +206,7 @@ Public Class AC_FrmNewAccountFloat
                 Result_ = False
             End If
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
             Cn.Close()
             Tr = Nothing
@@ -238,6 +239,7 @@ Public Class AC_FrmNewAccountFloat
                 Result_ = False
             End If
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
             Cn.Close()
             Tr = Nothing
