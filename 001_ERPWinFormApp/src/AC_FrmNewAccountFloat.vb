@@ -359,7 +359,7 @@ Public Class AC_FrmNewAccountFloat
                 IsSuccess = False
             End If
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "Error")
         Finally
             ' Runs on success, failure and exception alike, so the connection is always closed
             ' before returning.
@@ -393,6 +393,7 @@ Public Class AC_FrmNewAccountFloat
                 IsSuccess = False
             End If
         Catch ex As Exception
+            Msg.Err(ex.Message, "Error")
         Finally
             Cn.Close()
             Trans = Nothing
