@@ -203,7 +203,7 @@ Public Class AC_FrmNewAccountFloatGroup
             End If
 
         Catch ex As Exception
-
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             cn.Close()
             tr = Nothing
@@ -237,7 +237,7 @@ Public Class AC_FrmNewAccountFloatGroup
             End If
 
         Catch ex As Exception
-
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             cn.Close()
             tr = Nothing
