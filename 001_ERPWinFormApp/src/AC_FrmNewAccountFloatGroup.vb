@@ -246,7 +246,7 @@ Public Class AC_FrmNewAccountFloatGroup
     End Function
     ''' <summary>
     ''' The return value starts as False and is set True only after Commit, so an exception,
-    ''' swallowed by the empty Catch, leaves False and SaveData keeps the form open. The connection
+    ''' whose message the Catch shows, leaves False and SaveData keeps the form open. The connection
     ''' is closed in Finally on every path.
     ''' </summary>
     Private Function INSERT_() As Boolean
@@ -279,6 +279,7 @@ Public Class AC_FrmNewAccountFloatGroup
                 Trans.Rollback() : INSERT_ = False
             End If
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "Error")
         Finally
             cn.Close() : Trans = Nothing : cn = Nothing
         End Try
@@ -309,6 +310,7 @@ Public Class AC_FrmNewAccountFloatGroup
                 Trans.Rollback() : UPDATE_ = False
             End If
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "Error")
         Finally
             cn.Close() : Trans = Nothing : cn = Nothing
         End Try
