@@ -36,6 +36,7 @@ Public Class AC_FrmNewAccountFloat_ViaExcel
         Try
             JanusGridEX.Save_In_XLS(Me.GridEX1)
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -182,6 +183,7 @@ Public Class AC_FrmNewAccountFloat_ViaExcel
                     End If
 
                 Catch ex As Exception
+                    DtError.Rows.Add("", "", "", "", (i + 1).ToString & " - " & ex.Message)
                 Finally
                     ' This runs on every iteration, including after Continue For, so the
                     ' connection is closed after each row and reopened at the top of the next one.
