@@ -225,7 +225,7 @@ Public Class AC_FrmNewAccountGroup
                 Res = False
             End If
         Catch ex As Exception
-
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             ' Runs on success, failure and exception alike, so each save opens and closes its own
             ' connection.
@@ -262,7 +262,7 @@ Public Class AC_FrmNewAccountGroup
             End If
 
         Catch ex As Exception
-
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             Open_Connection_.Close()
             Trans_ = Nothing
