@@ -101,12 +101,10 @@ Public Class AC_FrmNewAccountTree
         Select Case FormMode_
             Case Enums.FrmNewEditModes.NEW_
                 If Not INSERT_() Then
-                    Err_.MsgErr()
                     Exit Sub
                 End If
             Case Enums.FrmNewEditModes.EDIT_
                 If Not UPDATE_() Then
-                    Err_.MsgErr()
                     Exit Sub
                 End If
         End Select
@@ -164,8 +162,8 @@ Public Class AC_FrmNewAccountTree
             Return False
         End If
 
-        ' The code must be numeric, above zero and without a decimal point; "5" passes, while "0",
-        ' "-3" and "2.5" are refused.
+        ' The code must be numeric, above zero and of digits only; "5" passes, while "0", "-3",
+        ' "2.5", "1E3" and "&H1F" are refused.
         If Not IsNumeric(txtRowCode.Text) Then
             Msg.Err("کد حساب صحیح نمی باشد", "خطا")
             txtRowCode.Focus()
@@ -177,7 +175,7 @@ Public Class AC_FrmNewAccountTree
                 Return False
             End If
 
-            If txtRowCode.Text.Trim.Contains(".") Then
+            If txtRowCode.Text.Trim.Contains(".") OrElse Not System.Text.RegularExpressions.Regex.IsMatch(txtRowCode.Text, "^\d+$") Then
                 Msg.Err("کد حساب صحیح نمی باشد", "خطا")
                 txtRowCode.Focus()
                 Return False
@@ -276,7 +274,7 @@ Public Class AC_FrmNewAccountTree
             Flag = True
 
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
@@ -321,7 +319,7 @@ Public Class AC_FrmNewAccountTree
             Flag = True
 
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
