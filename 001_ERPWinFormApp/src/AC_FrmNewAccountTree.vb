@@ -148,12 +148,10 @@ Public Class AC_FrmNewAccountTree
         Select Case FormMode_
             Case Enums.FrmNewEditModes.Add
                 If INSERT_() = False Then
-                    PublicVariables.Err_.MsgErr()
                     Return
                 End If
             Case Enums.FrmNewEditModes.Edit
                 If UPDATE_() = False Then
-                    PublicVariables.Err_.MsgErr()
                     Return
                 End If
         End Select
@@ -233,10 +231,9 @@ Public Class AC_FrmNewAccountTree
             txtRowCode.Focus()
             Return False
         End If
-        ' The code must be a positive whole number, checked in three steps. IsNumeric rejects
-        ' "ab". The next check rejects "0" and "-3". The dot check rejects "12.5", which passes
-        ' the first two.
-        If IsNumeric(txtRowCode.Text) = False Then
+        ' The code must be a positive whole number. IsNumeric and the digits-only pattern reject
+        ' "ab", "-3", "12.5", "1E3" and "&H1F"; the next check rejects "0".
+        If IsNumeric(txtRowCode.Text) = False OrElse System.Text.RegularExpressions.Regex.IsMatch(txtRowCode.Text, "^\d+$") = False Then
             Select Case PublicVariables.CurrentLanguage
                 Case Enums.Language.Farsi_Language
                     Msg.Err("کد حساب صحیح نمی باشد", "خطا")
@@ -416,7 +413,7 @@ Public Class AC_FrmNewAccountTree
             TR.Commit()
             INSERT_ISSUCCESSFULL = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         ' Runs on success, on Exit Try and after an exception, so the connection is closed on
         ' every path.
@@ -451,7 +448,7 @@ Public Class AC_FrmNewAccountTree
             TR.Commit()
             UPDATE_ISSUCCESSFULL = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then Cn.Close()
         If UPDATE_ISSUCCESSFULL = False Then

@@ -132,6 +132,12 @@ Public Class AccountingJobTests
             For Each entry In OpenForms(Of AC_FrmNewAccountTreeKol)()
                 entry.Close()
             Next
+            SelectRow(kols.GridEX1, "RowCode", "11")
+            ClickCell(kols.GridEX1, "btnViewDetails")
+            NewSub(dlg, Assert.Single(OpenForms(Of AC_FrmSelectAccountTree)()), "1E2", "Exponent")
+            Assert.Equal("خطا: کد حساب صحیح نمی باشد", dlg.Shown.Last())
+            Assert.Equal(0L, Count("AC_AccountTree", "RowName = N'Exponent'"))
+            OpenForms(Of AC_FrmSelectAccountTree)().Single().Close()
             kols.Close()
 
             Dim tree = OpenMenu(Of AC_FrmAccountTree)(101100102)
