@@ -146,9 +146,9 @@ Public Class AC_FrmNewAccountTreeKol
             Return False
         End If
 
-        ' IsNumeric accepts decimals, so "12.5" passes both checks above and is only rejected
-        ' here.
-        If txtRowCode.Text.Trim.Contains(".") Then
+        ' IsNumeric accepts decimals, exponents and hexadecimal, so "12.5", "1E3" and "&H1F" pass
+        ' both checks above and are only rejected here.
+        If txtRowCode.Text.Trim.Contains(".") OrElse Not System.Text.RegularExpressions.Regex.IsMatch(txtRowCode.Text, "^\d+$") Then
             Msg.Err("کد حساب صحیح نمی باشد", "خطا")
             txtRowCode.Focus()
             Return False
@@ -205,6 +205,7 @@ Public Class AC_FrmNewAccountTreeKol
                 Result = False
             End If
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
             Cn.Close()
             Tr = Nothing
@@ -240,6 +241,7 @@ Public Class AC_FrmNewAccountTreeKol
             Result = True
 
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
         End Try
 
