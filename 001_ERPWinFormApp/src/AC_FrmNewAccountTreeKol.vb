@@ -227,9 +227,9 @@ Public Class AC_FrmNewAccountTreeKol
             Return False
         End If
 
-        ' A number such as "12.5" passes IsNumeric and the positive check, so decimal codes are
-        ' turned away here.
-        If txtRowCode.Text.Trim.Contains(".") = True Then
+        ' A number such as "12.5", "1E3" or "&H1F" passes IsNumeric and the positive check, so
+        ' only a code of digits passes here.
+        If txtRowCode.Text.Trim.Contains(".") = True OrElse System.Text.RegularExpressions.Regex.IsMatch(txtRowCode.Text, "^\d+$") = False Then
             Select Case PublicVariables.CurrentLanguage
                 Case Enums.Language.Persian : Msg.Err("کد حساب صحیح نمی باشد", "خطا")
                 Case Enums.Language.English : Msg.Err("Account code is not correct.", "Error")
@@ -313,8 +313,13 @@ Public Class AC_FrmNewAccountTreeKol
             End If
 
         Catch ex As Exception
-            ' An exception becomes False with no message, so SaveData just stops and the window
+            ' An exception is shown to the user and becomes False, so SaveData stops and the window
             ' stays open with the user's input.
+            Select Case PublicVariables.CurrentLanguage
+                Case Enums.Language.Persian : Msg.Err(ex.Message, "خطا")
+                Case Enums.Language.English : Msg.Err(ex.Message, "Error")
+                Case Enums.Language.Arabic : Msg.Err(ex.Message, "خطأ")
+            End Select
             Return False
         Finally
             ' Runs on every path, including the early Returns, so the connection is closed whether
@@ -363,6 +368,11 @@ Public Class AC_FrmNewAccountTreeKol
             ' so the connection clean-up below still runs.
             UPDATE_ = True
         Catch ex As Exception
+            Select Case PublicVariables.CurrentLanguage
+                Case Enums.Language.Persian : Msg.Err(ex.Message, "خطا")
+                Case Enums.Language.English : Msg.Err(ex.Message, "Error")
+                Case Enums.Language.Arabic : Msg.Err(ex.Message, "خطأ")
+            End Select
         Finally
         End Try
 
