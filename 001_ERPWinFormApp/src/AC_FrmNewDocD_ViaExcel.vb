@@ -54,7 +54,7 @@ Public Class AC_FrmNewDocD_ViaExcel
             WelmeviaLibrary.JanusGridEX.Save_In_XLS(GridEX1)
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -247,13 +247,16 @@ AddLogOKWithoutError:
 
 
                 Catch ex As Exception
-
+                    DT.Rows.Add("", "", "", "", "", ex.Message)
+                    Dim GridExStyle_Exception As New Janus.Windows.GridEX.GridEXFormatStyle
+                    GridExStyle_Exception.BackColor = UcReadExcel1.NotInserted_Color
+                    UcReadExcel1.CurrentGridEX.GetRow(X).RowStyle = GridExStyle_Exception
 
                 Finally
                 End Try
             Next
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         Finally
             Me.btnSaveAndClose.Enabled = True
             UcReadExcel1.Enabled = True
