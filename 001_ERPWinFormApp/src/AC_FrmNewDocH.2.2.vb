@@ -107,6 +107,7 @@ Partial Public Class AC_FrmNewDocH
             Me.chkAC_Project.Checked = SecDoc.Get_HasProject(Me.AC_ucAccLastLevelSearch1.AC_AccountTree_ID)
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
         ' Focus moves on only when the change came from the account search box or its grid. A
@@ -481,6 +482,7 @@ Partial Public Class AC_FrmNewDocH
             Next
 
         Catch ex
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         Finally
 
@@ -531,6 +533,8 @@ Partial Public Class AC_FrmNewDocH
         If Update_TempDocD_SortInDocH(CurRowID, NextSortInDocH) Then
             If Update_TempDocD_SortInDocH(NextRowID, CurSortInDocH) Then
                 Fill_Grid()
+            Else
+                Update_TempDocD_SortInDocH(CurRowID, CurSortInDocH)
             End If
         End If
     End Sub
@@ -565,6 +569,8 @@ Partial Public Class AC_FrmNewDocH
         If Update_TempDocD_SortInDocH(CurRowID, NextSortInDocH) Then
             If Update_TempDocD_SortInDocH(NextRowID, CurSortInDocH) Then
                 Fill_Grid()
+            Else
+                Update_TempDocD_SortInDocH(CurRowID, CurSortInDocH)
             End If
         End If
     End Sub
