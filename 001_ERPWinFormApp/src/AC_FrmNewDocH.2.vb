@@ -107,8 +107,7 @@ Partial Public Class AC_FrmNewDocH
     ''' <summary>
     ''' When a new account is picked, its float, expense-center and project flags are loaded into
     ''' the checkboxes, which then steer the focus chain used by the project and expense-center
-    ''' handlers. If any lookup throws, the error is swallowed and the checkboxes keep whatever
-    ''' values they had reached.
+    ''' handlers. If any lookup throws, the checkboxes are cleared and the error is shown.
     ''' </summary>
     Private Sub AC_ucAccLastLevelSearch1_SelectedAccount_Changed() Handles AC_ucAccLastLevelSearch1.SelectedAccount_Changed
         Try
@@ -118,6 +117,10 @@ Partial Public Class AC_FrmNewDocH
             chkAC_Project.Checked = obj.Get_HasProject(AC_ucAccLastLevelSearch1.AC_AccountTree_ID)
 
         Catch ex As Exception
+            chkAC_AccountFloat.Checked = False
+            chkAC_ExpenseCenter.Checked = False
+            chkAC_Project.Checked = False
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         ' Focus jumps to the line description only when the change came while the user was in the
@@ -448,6 +451,7 @@ Partial Public Class AC_FrmNewDocH
         Catch ex As Exception
             ' An exception stops the loop at that row. The Finally block still runs, so rows
             ' already deleted are still reported.
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             Exit Sub
 
         Finally
@@ -493,10 +497,12 @@ Partial Public Class AC_FrmNewDocH
         Dim Sort_CurrentRow As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("SortInDocH").Value, -1))
         Dim Sort_NewIndex As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.GetRow(Index_NewIndex).Cells("SortInDocH").Value, -1))
 
-        ' Because of AndAlso, the second update is tried only after the first succeeds. The grid
-        ' is refilled only when both succeed.
-        If Update_TempDocD_SortInDocH(RowID_CurrentRow, Sort_NewIndex) = True AndAlso _
-            Update_TempDocD_SortInDocH(RowID_NewIndex, Sort_CurrentRow) = True Then
+        ' The second update is tried only after the first succeeds. If it fails, the first row
+        ' gets its old sort value back. The grid is refilled whenever the first update succeeded.
+        If Update_TempDocD_SortInDocH(RowID_CurrentRow, Sort_NewIndex) = True Then
+            If Update_TempDocD_SortInDocH(RowID_NewIndex, Sort_CurrentRow) = False Then
+                Update_TempDocD_SortInDocH(RowID_CurrentRow, Sort_CurrentRow)
+            End If
             Fill_Grid()
         End If
 
@@ -523,9 +529,11 @@ Partial Public Class AC_FrmNewDocH
         Dim Sort_CurrentRow As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("SortInDocH").Value, -1))
         Dim Sort_NewIndex As Long = CLng(WelmeviaValidation.Validating.GetNumericValue(GridEX1.GetRow(Index_NewIndex).Cells("SortInDocH").Value, -1))
 
-        ' As in the up handler, the grid is reloaded only when both sort updates succeed.
-        If Update_TempDocD_SortInDocH(RowID_CurrentRow, Sort_NewIndex) = True AndAlso _
-            Update_TempDocD_SortInDocH(RowID_NewIndex, Sort_CurrentRow) = True Then
+        ' As in the up handler, a failed second update gives the first row its old sort value back.
+        If Update_TempDocD_SortInDocH(RowID_CurrentRow, Sort_NewIndex) = True Then
+            If Update_TempDocD_SortInDocH(RowID_NewIndex, Sort_CurrentRow) = False Then
+                Update_TempDocD_SortInDocH(RowID_CurrentRow, Sort_CurrentRow)
+            End If
             Fill_Grid()
         End If
     End Sub
