@@ -81,7 +81,8 @@ Partial Public Class AC_FrmNewDocH
             Next
 
         Catch ex As Exception
-
+            ReDim ClsGeneral.AC_Copy_Paste_DocD_(SelectedRowCount_)
+            MessageBox.Show(ex.Message)
         Finally
             ProgressBar_TempDocD.Visible = False
             btnCopy.Enabled = True
@@ -91,7 +92,7 @@ Partial Public Class AC_FrmNewDocH
     End Sub
 
     ''' <summary>
-    ''' Any failure during paste is swallowed. Finally still hides the bar and restores the form.
+    ''' Any failure during paste is reported. Finally still hides the bar and restores the form.
     ''' </summary>
     Private Sub btnPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPaste.Click
         Dim NoEmpty_ As Boolean = False
@@ -123,7 +124,7 @@ Partial Public Class AC_FrmNewDocH
             Next
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         Finally
             ProgressBar_TempDocD.Visible = False
             ' The grid is refilled only when something was inserted. MoveLast is guarded because
@@ -208,9 +209,10 @@ Partial Public Class AC_FrmNewDocH
 
     Private Sub btnSaveExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveExcel.Click
         Try
-            ' Export failures are silently ignored.
+            ' Export failures are reported to the user.
             JanusGridEX.Save_In_XLS(GridEX1)
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 #End Region
@@ -312,7 +314,7 @@ Partial Public Class AC_FrmNewDocH
             ' InsertBatch_CloseFinancialYear.
             InsertBatch_CloseFinancialYear(AC_Fix_DocDType.Temp, AC_Fix_DocHType.Bastan, Row_Desc)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -368,7 +370,7 @@ Partial Public Class AC_FrmNewDocH
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
