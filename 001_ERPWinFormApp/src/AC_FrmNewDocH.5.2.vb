@@ -547,9 +547,10 @@ Partial Public Class AC_FrmNewDocH
 
 
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         End Try
 
-        ' Exceptions in the batch are swallowed. Lines inserted before a failure remain and are
+        ' Exceptions in the batch are shown to the user. Lines inserted before a failure remain and are
         ' still loaded into the grid.
         If c > 0 Then
             Me.Fill_Grid()
@@ -663,9 +664,9 @@ Partial Public Class AC_FrmNewDocH
                 AC_ExpenseCenter_ID_ = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("AC_ExpenseCenter_ID"), -1)
                 AC_Project_ID_ = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("AC_Project_ID"), -1)
                 ' Debit and credit are copied exactly as they are on the closing line. A missing
-                ' amount becomes -1, not 0.
-                BedTot_ = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("BedTot"), -1)
-                BesTot_ = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("BesTot"), -1)
+                ' amount becomes 0.
+                BedTot_ = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("BedTot"), 0)
+                BesTot_ = WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i).Item("BesTot"), 0)
 
 
                 Me.Insert_TempDocD(AC_AccountTree_ID_, AC_AccountFloat_ID_, AC_ExpenseCenter_ID_, AC_Project_ID_, _
@@ -680,6 +681,7 @@ Partial Public Class AC_FrmNewDocH
 
 
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         End Try
 
         If c > 0 Then
