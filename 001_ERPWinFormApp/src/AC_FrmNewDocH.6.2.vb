@@ -123,8 +123,11 @@ Partial Public Class AC_FrmNewDocH
             Da.Dispose()
         End Try
 
-        ' If the fill failed, the message is shown and Ds holds no table, so this indexer throws
-        ' instead of returning an empty table.
+        ' If the fill failed, the message is shown and Ds holds no table, so an empty table is
+        ' returned instead.
+        If Ds.Tables.Count = 0 Then
+            Return New DataTable
+        End If
         Return Ds.Tables(0)
     End Function
 
@@ -156,6 +159,7 @@ Partial Public Class AC_FrmNewDocH
             Da = Nothing
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
     End Function
 
@@ -350,7 +354,7 @@ Partial Public Class AC_FrmNewDocH
                     res = True
                 End If
             Catch ex As SqlException
-
+                Msg.ErrSql(Msg.GetFarsiException(ex))
             End Try
         Finally
             cmd = Nothing
@@ -509,6 +513,7 @@ Partial Public Class AC_FrmNewDocH
             Da.Dispose()
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
     End Function
 
@@ -558,6 +563,7 @@ Partial Public Class AC_FrmNewDocH
             Da.Dispose()
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
     End Function
 
@@ -607,6 +613,7 @@ Partial Public Class AC_FrmNewDocH
             Da.Dispose()
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
     End Function
 
@@ -656,6 +663,7 @@ Partial Public Class AC_FrmNewDocH
             Da.Dispose()
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
     End Function
 
@@ -705,6 +713,7 @@ Partial Public Class AC_FrmNewDocH
             Da.Dispose()
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
     End Function
 
