@@ -430,7 +430,7 @@ Partial Public Class AC_FrmNewDocH
         Dim AC_DocD_ As AC_DocD
         Dim AC_AccountFloat_ID_, AC_AccountTree_ID_, AC_ExpenseCenter_ID_, AC_Project_ID_ As Int64
         Dim Mon_BesTot, Mon_BedTot As Decimal
-        Dim i As Integer, Mon_ As Int64
+        Dim i As Integer, Mon_ As Decimal
         Dim MonType_ As String
         Try
             AC_DocD_ = New AC_DocD
@@ -448,7 +448,7 @@ Partial Public Class AC_FrmNewDocH
                 AC_AccountFloat_ID_ = CType(GetNumericValue(dt_.Rows(i)("AC_AccountFloat_ID"), -1), Int64)
                 AC_ExpenseCenter_ID_ = CType(GetNumericValue(dt_.Rows(i)("AC_ExpenseCenter_ID"), -1), Int64)
                 AC_Project_ID_ = CType(GetNumericValue(dt_.Rows(i)("AC_Project_ID"), -1), Int64)
-                Mon_ = CType(GetNumericValue(dt_.Rows(i)("Mon"), 0), Int64)
+                Mon_ = CType(GetNumericValue(dt_.Rows(i)("Mon"), 0), Decimal)
                 MonType_ = GetStringValue(dt_.Rows(i)("MonType"), "")
                 Mon_BesTot = 0
                 Mon_BedTot = 0
@@ -471,8 +471,9 @@ Partial Public Class AC_FrmNewDocH
             Next
         Catch ex As Exception
 
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         End Try
-        ' Any exception ends the loop with no message. Lines inserted before it stay in the temp
+        ' Any exception ends the loop with a message. Lines inserted before it stay in the temp
         ' table, and the grid is refreshed if at least one line was added.
         If AddedCount_ > 0 Then Fill_Grid()
         ProgressBar_TempDocD.Visible = False
@@ -584,8 +585,8 @@ Partial Public Class AC_FrmNewDocH
                 Dim BedTot_, BesTot_ As Decimal
                 ' Amounts keep the side they had on the closing voucher. They are passed credit
                 ' first, in the same order InsertBatch_CloseFinancialYear uses.
-                BedTot_ = GetNumericValue(dt_.Rows(i)("BedTot"), -1)
-                BesTot_ = GetNumericValue(dt_.Rows(i)("BesTot"), -1)
+                BedTot_ = GetNumericValue(dt_.Rows(i)("BedTot"), 0)
+                BesTot_ = GetNumericValue(dt_.Rows(i)("BesTot"), 0)
                 Insert_TempDocD(RowID_, AC_AccountFloat_ID_, AC_ExpenseCenter_ID_, AC_Project_ID_, _
                                 BesTot_, BedTot_, RowDesc_, _
                                 Enums.GN_Fix_Systems.AC, -1, -1, -1)
@@ -595,8 +596,9 @@ Partial Public Class AC_FrmNewDocH
             Next
         Catch ex As Exception
 
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         End Try
-        ' As in the closing batch, an exception stops the loop without a message, and the grid
+        ' As in the closing batch, an exception stops the loop with a message, and the grid
         ' shows whatever lines were added up to that point.
         If AddedCount_ > 0 Then Fill_Grid()
         ProgressBar_TempDocD.Visible = False
