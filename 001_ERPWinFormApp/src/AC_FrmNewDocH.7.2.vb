@@ -50,6 +50,7 @@ Partial Public Class AC_FrmNewDocH
             da.Dispose()
         End Try
 
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
     End Function
     ''' <summary>
@@ -91,6 +92,7 @@ Partial Public Class AC_FrmNewDocH
             da.Dispose()
         End Try
 
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
     End Function
 
