@@ -64,6 +64,7 @@ Partial Public Class AC_FrmNewDocH
             da.Dispose()
         End Try
 
+        If ds.Tables.Count = 0 Then ds.Tables.Add()
         Return ds.Tables(0)
     End Function
 
@@ -92,6 +93,7 @@ Partial Public Class AC_FrmNewDocH
             da = Nothing
         End Try
 
+        If ds.Tables.Count = 0 Then ds.Tables.Add()
         Return ds.Tables(0)
     End Function
 
@@ -237,6 +239,7 @@ Partial Public Class AC_FrmNewDocH
                 End If
             End With
         Catch ex As SqlException
+            Msg.ErrSql(Msg.GetFarsiException(ex))
         Finally
             cmd = Nothing
         End Try
@@ -364,6 +367,7 @@ Partial Public Class AC_FrmNewDocH
             da.Fill(ds)
         Catch ex As SqlException
             Msg.ErrSql(Msg.GetFarsiException(ex))
+            Throw
         Finally
             cmd.Dispose()
             da.Dispose()
@@ -409,6 +413,7 @@ Partial Public Class AC_FrmNewDocH
             da.Fill(ds)
         Catch ex As SqlException
             Msg.ErrSql(Msg.GetFarsiException(ex))
+            Throw
         Finally
             cmd.Dispose()
             da.Dispose()
@@ -451,6 +456,7 @@ Partial Public Class AC_FrmNewDocH
             da.Fill(ds)
         Catch ex As SqlException
             Msg.ErrSql(Msg.GetFarsiException(ex))
+            Throw
         Finally
             cmd.Dispose()
             da.Dispose()
@@ -495,6 +501,7 @@ Partial Public Class AC_FrmNewDocH
             da.Fill(ds)
         Catch ex As SqlException
             Msg.ErrSql(Msg.GetFarsiException(ex))
+            Throw
         Finally
             cmd.Dispose()
             da.Dispose()
@@ -535,6 +542,7 @@ Partial Public Class AC_FrmNewDocH
             da.Fill(ds)
         Catch ex As SqlException
             Msg.ErrSql(Msg.GetFarsiException(ex))
+            Throw
         Finally
             cmd.Dispose()
             da.Dispose()
@@ -580,6 +588,7 @@ Partial Public Class AC_FrmNewDocH
             da.Fill(ds)
         Catch ex As SqlException
             Msg.ErrSql(Msg.GetFarsiException(ex))
+            Throw
         Finally
             cmd.Dispose()
             da.Dispose()
