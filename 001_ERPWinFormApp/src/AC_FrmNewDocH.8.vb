@@ -68,10 +68,11 @@ Partial Public Class AC_FrmNewDocH
             da.Fill(ds)
 
         Catch ex As SqlClient.SqlException
-            ' A SQL error is shown to the user in Persian and then swallowed, so the caller gets
-            ' no exception for it. Other exception types are not caught and still propagate after
+            ' A SQL error is shown to the user in Persian and then rethrown, so the caller gets
+            ' the original exception. Other exception types are not caught and still propagate after
             ' the Finally block runs.
             Msg.ErrSql(Msg.GetFarsiException(ex))
+            Throw
         Finally
             ' Disposing the command and adapter does not close cn_Temp, so the session and its
             ' #AC_DocD survive for the later copy into AC_DocD.
