@@ -193,7 +193,7 @@ Public Class AC_FrmNewExpenseCenter
     End Function
 
     ''' <summary>
-    ''' Any exception is swallowed and the result stays False. Closing the connection without a
+    ''' Any exception is shown to the user and the result stays False. Closing the connection without a
     ''' commit rolls back the open transaction.
     ''' </summary>
     Private Function INSERT_() As Boolean
@@ -215,7 +215,7 @@ Public Class AC_FrmNewExpenseCenter
                 IsSuccess = False
             End If
         Catch ex As Exception
-
+            Err(ex.Message, "خطا")
         Finally
             cn.Close()
             cmd = Nothing
@@ -242,7 +242,7 @@ Public Class AC_FrmNewExpenseCenter
                 IsSuccess = False
             End If
         Catch ex As Exception
-
+            Err(ex.Message, "خطا")
         Finally
             cn.Close()
             cmd = Nothing
