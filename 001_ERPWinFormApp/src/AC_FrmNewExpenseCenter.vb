@@ -297,8 +297,8 @@ Public Class AC_FrmNewExpenseCenter
     ''' <summary>
     ''' Opens a fresh connection, begins a transaction, generates a unique identifier string and
     ''' inserts the parent id, code, name and description. It commits only when Insert_ returns True
-    ''' and rolls back otherwise. Any exception is caught here, so RowInserted stays False and
-    ''' SaveData stops without a message. IsActive is not passed, which matches its checkbox being
+    ''' and rolls back otherwise. Any exception is caught here and its message shown, so RowInserted
+    ''' stays False and SaveData stops. IsActive is not passed, which matches its checkbox being
     ''' hidden in Insert mode.
     ''' </summary>
     Private Function INSERT_() As Boolean
@@ -319,6 +319,7 @@ Public Class AC_FrmNewExpenseCenter
                 RowInserted = False
             End If
         Catch ex As Exception
+            Msg.Err(ex.Message, "Error")
         Finally
             ' Runs on every path; if an exception struck after BeginTransaction, the transaction
             ' was never committed, and closing the connection ends it.
@@ -350,6 +351,7 @@ Public Class AC_FrmNewExpenseCenter
                 RowUpdated = False
             End If
         Catch ex As Exception
+            Msg.Err(ex.Message, "Error")
         Finally
             ConnectionObject.Close()
             TransactionObject = Nothing
