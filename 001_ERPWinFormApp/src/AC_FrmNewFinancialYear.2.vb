@@ -203,7 +203,7 @@ Public Class AC_FrmNewFinancialYear
                 _Res = False
             End If
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
         Finally
             ' The Finally block closes the connection on every path, including after an exception.
             cn_.Close()
@@ -238,7 +238,7 @@ Public Class AC_FrmNewFinancialYear
                 _Res = False
             End If
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
         Finally
             cn_.Close()
             tr_ = Nothing
