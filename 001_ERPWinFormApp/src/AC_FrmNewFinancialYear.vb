@@ -357,6 +357,7 @@ Public Class AC_FrmNewFinancialYear
                 ReturnValue = False
             End If
         Catch ex As Exception
+            Msg.Err(ex.Message, "Error")
         Finally
             ' Any exception skips the assignments to ReturnValue, so the function returns False
             ' and SaveData leaves the form open with its data.
@@ -387,6 +388,7 @@ Public Class AC_FrmNewFinancialYear
                 ReturnValue = False
             End If
         Catch ex As Exception
+            Msg.Err(ex.Message, "Error")
         Finally
             Con.Close()
             Tr = Nothing
