@@ -169,7 +169,7 @@ Public Class AC_FrmNewProject
 
         Dim cn As New SqlConnection(CnString)
         Dim sq As SqlTransaction
-        ' Any exception is caught silently and the function keeps the False it was given, so
+        ' Any exception is shown to the user and the function keeps the False it was given, so
         ' SaveData neither closes nor clears the form.
         Try
             cn.Open()
@@ -189,6 +189,7 @@ Public Class AC_FrmNewProject
             End If
 
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
             cn.Close()
             sq = Nothing
@@ -215,6 +216,7 @@ Public Class AC_FrmNewProject
             End If
 
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
             cn.Close()
             sq = Nothing
