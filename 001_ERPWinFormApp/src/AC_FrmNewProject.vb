@@ -320,7 +320,7 @@ Public Class AC_FrmNewProject
                 IsDone = False
             End If
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "Error")
         Finally
             ' The Finally block closes the connection whether the insert succeeded, was rolled
             ' back or threw.
@@ -356,7 +356,7 @@ Public Class AC_FrmNewProject
                 IsDone = False
             End If
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "Error")
         Finally
             Cn.Close()
             tr = Nothing
