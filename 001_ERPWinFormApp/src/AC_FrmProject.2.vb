@@ -50,6 +50,7 @@ Public Class AC_FrmProject
     Private Sub btnFillTreeView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFillTreeView.Click
         Me.btnFillTreeView.Enabled = False
         Fill_TreeView()
+        If Me.IsDisposed Then Exit Sub
         ' Clearing the nodes drops the selection. This call then finds no selected node and blanks
         ' the info panel instead of leaving the old project's code shown.
         Show_Selected_Node_Info()
@@ -137,7 +138,9 @@ Public Class AC_FrmProject
             ' DoEvents keeps the window painting during the load, but it also lets clicks run
             ' mid-fill. That is why the refresh button is disabled while the tree is rebuilt.
             Application.DoEvents()
+            If Me.IsDisposed Then Exit Sub
             node = AddNodes(node, Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dr("RowID"), -1)))
+            If Me.IsDisposed Then Exit Sub
             root.Nodes.Add(node)
         Next
         TreeView1.Nodes.Add(root)
@@ -165,6 +168,7 @@ Public Class AC_FrmProject
             m.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr("RowName"), "")
 
             Application.DoEvents()
+            If Me.IsDisposed Then Return node_
             m = AddNodes(m, Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dr("RowID"), -1)))
             node_.Nodes.Add(m)
         Next
@@ -215,9 +219,11 @@ Public Class AC_FrmProject
                     Me.txtFullRowName.Visible = True
                     Me.lblNodeType.Text = "پروژه"
 
+                    Me.txtFullRowCode.Text = ""
+                    Me.txtFullRowName.Text = ""
                     Dim AC As New AC_Project
                     Dim dt As DataTable = AC.Select_By_RowID(RowID)
-                    ' With no row found, the text boxes keep whatever they showed before.
+                    ' With no row found, the text boxes stay empty.
                     If dt.Rows.Count > 0 Then
                         Me.txtFullRowCode.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FullRowCode"), "")
                         Me.txtFullRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0)("FullRowName"), "")
@@ -225,7 +231,7 @@ Public Class AC_FrmProject
             End Select
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
