@@ -166,7 +166,7 @@ Public Class AC_FrmReportDaftarHesab
     ''' </summary>
     Private Sub btnSelect_Account_Click(sender As Object, e As EventArgs) Handles btnSelect_Account.Click
         Try
-            Dim CFrm_AC_Account As New AC_FrmReturnAccountLastLevel
+            Using CFrm_AC_Account As New AC_FrmReturnAccountLastLevel
             With CFrm_AC_Account
                 .OnlyShowLastNodes = False
                 .ShowDialog()
@@ -176,6 +176,7 @@ Public Class AC_FrmReportDaftarHesab
                     Me.txtAC_AccountTree_ID_N.Text = .FullRowName
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -286,10 +287,11 @@ Public Class AC_FrmReportDaftarHesab
 
         GridEX1.DataSource = dt_
         SetFastReportDataTable()
-        ' Find looks up the saved RowID in the RowID column. MoveLast then runs whenever there are
-        ' rows, so the current row always ends up on the last row.
-        GridEX1.Find(GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, current_RowID, -1, 1)
-        If Me.GridEX1.RowCount > 0 Then Me.GridEX1.MoveLast()
+        ' Find looks up the saved RowID in the RowID column. MoveLast runs only when it is not
+        ' found and there are rows, so the current row then ends up on the last row.
+        If Not GridEX1.Find(GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, current_RowID, -1, 1) Then
+            If Me.GridEX1.RowCount > 0 Then Me.GridEX1.MoveLast()
+        End If
     End Sub
 
     ''' <summary>
