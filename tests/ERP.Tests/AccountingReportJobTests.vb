@@ -201,6 +201,8 @@ Public Class AccountingReportJobTests
             Assert.Equal(7, result.Item1)
             Assert.Equal(8, result.Item2.Length)
             Assert.Contains("شماره سند", result.Item2(0))
+            ' Unfiltered, the report's header shows no date or number range.
+            Assert.Equal("", String.Concat(frm.UcGridToolBar1.DataTableFastReportParams.Rows(0).ItemArray))
 
             Filter(frm, "1404/03/01", "1404/03/31")
             Assert.Equal({"2 1-1-1 500 0", "2 2-1 0 300", "2 2-1 0 200"}, Shown(frm.GridEX1, "DocNo", "AC_AccountTree_ID_C", "BedTot", "BesTot"))
