@@ -110,7 +110,7 @@ Public Class AC_FrmReturnAccountLastLevel
                 btnSelect.PerformClick()
             Case Keys.Up
                 ' Up on the first row returns focus to the search box.
-                If GridEX1.CurrentRow.RowIndex = 0 Then
+                If Not IsNothing(GridEX1.CurrentRow) AndAlso GridEX1.CurrentRow.RowIndex = 0 Then
                     txtSearch.Focus()
                 End If
             Case Else
@@ -150,9 +150,9 @@ Public Class AC_FrmReturnAccountLastLevel
                 e.SuppressKeyPress = True
                 btnSelect.PerformClick()
             Case Keys.Down
-                If GridEX1.RowCount > 1 Then
+                If GridEX1.RowCount > 0 Then
                     GridEX1.Focus()
-                    GridEX1.MoveTo(1)
+                    GridEX1.MoveTo(0)
                 End If
             Case Else
         End Select
