@@ -300,6 +300,7 @@ Public Class AC_FrmSelectAcceptDocLevel
       T.Commit()
 
     Catch ex As Exception
+      Errors = True
 
     Finally
       If cn.State = ConnectionState.Open Then cn.Close()
