@@ -415,6 +415,8 @@ BeforeReturn:
             Exit Sub
 
         Catch ex As Exception
+            Number_Of_AffectedRows = 0
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
