@@ -429,6 +429,7 @@ Public Class AC_FrmSelectAccountFloat
             Next
 
         Catch ex As Exception
+            With_Error = True
             Exit Try
         Finally
             If With_Error = False Then
@@ -469,8 +470,10 @@ Public Class AC_FrmSelectAccountFloat
         Dim tr As SqlClient.SqlTransaction = cn.BeginTransaction()
         Dim dl As New ERP_DatabaseLayer.Accounting.AC_AccountFloat(tr, cn)
 
+        Dim dt As DataTable = Nothing
+        Try
         ' Reads every account of the source company and year, active or not, with no extra filter.
-        Dim dt As DataTable = dl.Select_All(ERP_Common.Enums.IsActive.HamePrm, GN_Company_ID_, AC_FinancialYear_ID_, "")
+        dt = dl.Select_All(ERP_Common.Enums.IsActive.HamePrm, GN_Company_ID_, AC_FinancialYear_ID_, "")
 
         With ProgressBarItem1
             .Visible = True
@@ -481,7 +484,6 @@ Public Class AC_FrmSelectAccountFloat
             .Value = 0
         End With
 
-        Try
             Dim AC_AccountFloatGroup_ID As Integer, RowCode As String, RowName As String, RowDesc As String
 
             For Each Row As DataRow In dt.Rows
@@ -512,6 +514,7 @@ Public Class AC_FrmSelectAccountFloat
             ' skipped.
             Is_Inserted = True
         Catch ex As Exception
+            With_Error = True
             Exit Try
         Finally
             If With_Error = False Then
