@@ -623,6 +623,7 @@ Public Class AC_FrmSelectAccountFloat
 
 
         Catch ex As Exception
+            ErrorOccured = True
 
         Finally
 
@@ -696,6 +697,7 @@ Public Class AC_FrmSelectAccountFloat
         ' The one object that holds the transaction and connection serves the source query, the
         ' uniqueness checks and the inserts.
         AccountFloat = New ERP_DatabaseLayer.Accounting.AC_AccountFloat(tran, con)
+        Try
         dt = AccountFloat.Select_All(IsActive.All, GN_Company_ID_, AC_FinancialYear_ID_, "")
 
         With ProgressBarItem1
@@ -706,7 +708,6 @@ Public Class AC_FrmSelectAccountFloat
             .Minimum = 0
             .Value = 0
         End With
-        Try
 
             Dim row As DataRow
 
@@ -746,6 +747,7 @@ Public Class AC_FrmSelectAccountFloat
             Result = True
 
         Catch ex As Exception
+            ErrorOccured = True
 
         Finally
 
