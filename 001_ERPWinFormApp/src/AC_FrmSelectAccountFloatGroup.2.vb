@@ -320,6 +320,8 @@ Public Class AC_FrmSelectAccountFloatGroup
                 ProgressBarItem1.Value += 1 : Bar1.Refresh() : My.Application.DoEvents()
             Next
         Catch ex As Exception
+            HasError = True
+            MsgBox(ex.Message)
 
         Finally
             If HasError = False Then
@@ -351,13 +353,15 @@ Public Class AC_FrmSelectAccountFloatGroup
         Dim _Tn As SqlClient.SqlTransaction = _Cn.BeginTransaction()
         Dim _AC_AccountFloatGroup As New ERP_DatabaseLayer.Accounting.AC_AccountFloatGroup(_Tn, _Cn)
 
-        Dim dt As DataTable = _AC_AccountFloatGroup.Select_All(ERP_Common.Enums.IsActive.All, GN_Company_ID_, AC_FinancialYear_ID_, "")
-        With ProgressBarItem1
-            .Visible = True
-            .Maximum = dt.Rows.Count : .Minimum = 0 : .Value = 0
-        End With
+        Dim dt As DataTable = Nothing
 
         Try
+            dt = _AC_AccountFloatGroup.Select_All(ERP_Common.Enums.IsActive.All, GN_Company_ID_, AC_FinancialYear_ID_, "")
+            With ProgressBarItem1
+                .Visible = True
+                .Maximum = dt.Rows.Count : .Minimum = 0 : .Value = 0
+            End With
+
             For Each dr As DataRow In dt.Rows
                 Dim AC_AccountFloatGroup_Code As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr("RowCode"), String.Empty)
                 Dim AC_AccountFloatGroup_Name As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr("RowName"), String.Empty)
@@ -374,6 +378,8 @@ Public Class AC_FrmSelectAccountFloatGroup
             Next
             HasSuccess = True
         Catch ex As Exception
+            HasError = True
+            MsgBox(ex.Message)
 
         Finally
             If HasError = False Then
