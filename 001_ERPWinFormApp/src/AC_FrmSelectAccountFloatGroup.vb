@@ -384,8 +384,11 @@ Public Class AC_FrmSelectAccountFloatGroup
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            HaveError = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
-            ' Rollback happens only when HaveError was set by a Delete_ call that returned False.
+            ' Rollback happens only when HaveError was set by a Delete_ call that returned False
+            ' or by an exception.
             ' After a commit the grid is reloaded and a count is shown, and only when at least one
             ' row was deleted.
             If HaveError = False Then
@@ -425,16 +428,17 @@ Public Class AC_FrmSelectAccountFloatGroup
         cn.Open()
         Dim tr As SqlClient.SqlTransaction = cn.BeginTransaction
         Dim cagc As New Accounting.AC_AccountFloatGroup(tr, cn)
+        Dim dt As DataTable = Nothing
+        Try
         ' This overload reads the groups of the selected company and year with all statuses and no
         ' extra filter, using the same transaction-bound object that does the inserts.
-        Dim dt As DataTable = cagc.Select_All(IsActive.All, GN_Company_ID_, AC_FinancialYear_ID_, "")
+        dt = cagc.Select_All(IsActive.All, GN_Company_ID_, AC_FinancialYear_ID_, "")
         With ProgressBarItem1
             .Visible = True
             .Maximum = dt.Rows.Count
             .Minimum = 0
             .Value = 0
         End With
-        Try
             For Each dr As DataRow In dt.Rows
                 Dim RowCode As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr("RowCode"), "")
                 Dim RowName As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr("RowName"), "")
@@ -455,6 +459,8 @@ Public Class AC_FrmSelectAccountFloatGroup
             Next
             IsSucceed = True
         Catch ex As Exception
+            HaveError = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             If HaveError = False Then
                 tr.Commit()
