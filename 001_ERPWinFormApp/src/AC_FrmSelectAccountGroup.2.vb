@@ -385,6 +385,8 @@ Public Class AC_FrmSelectAccountGroup
             Next
 
         Catch ex As Exception
+            HasError = True
+            MessageBox.Show(ex.Message)
 
 
         Finally
@@ -419,10 +421,12 @@ Public Class AC_FrmSelectAccountGroup
         CN.Open()
         Dim tr As SqlTransaction = CN.BeginTransaction
         Dim Obj As New AC_AccountGroup(tr, CN)
+        Dim dt_from_other_financialyears As DataTable = Nothing
 
+        Try
 
         ' 2 is the index of the third combo item, the same value Fill_Grid passes for that choice.
-        Dim dt_from_other_financialyears As DataTable = Obj.Select_All(2, GN_Company_ID_, AC_FinancialYear_ID_, "")
+        dt_from_other_financialyears = Obj.Select_All(2, GN_Company_ID_, AC_FinancialYear_ID_, "")
         Dim AC_Fix_AccountType_ID_ As Integer
         Dim AC_Fix_AccountGroupType_ID_ As Integer
         Dim RowCode_ As String
@@ -437,7 +441,6 @@ Public Class AC_FrmSelectAccountGroup
             .Value = 0
         End With
 
-        Try
 
             For Each dr As DataRow In dt_from_other_financialyears.Rows
 
@@ -472,6 +475,8 @@ Public Class AC_FrmSelectAccountGroup
             Result = True
 
         Catch ex As Exception
+            HasError = True
+            MessageBox.Show(ex.Message)
 
 
         Finally
