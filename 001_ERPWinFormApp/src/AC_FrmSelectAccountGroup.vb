@@ -527,7 +527,7 @@ Public Class AC_FrmSelectAccountGroup
             Next
 
         Catch ex As Exception
-            Exit Try
+            IsRollBack = True
         Finally
 
             ' The list is reloaded and a count message shown only after a commit that removed at
@@ -575,9 +575,11 @@ Public Class AC_FrmSelectAccountGroup
 
         Dim obj As New AC_AccountGroup(tr, cn)
 
+        Dim dt As DataTable = Nothing
+        Try
         ' Index 2 is the same value the combo passes for its All item, so both active and inactive
         ' groups are copied.
-        Dim dt As DataTable = obj.Select_All(2, GN_Company_ID_, AC_FinancialYear_ID_, "")
+        dt = obj.Select_All(2, GN_Company_ID_, AC_FinancialYear_ID_, "")
 
         With ProgressBarItem1
             .Visible = True
@@ -586,7 +588,6 @@ Public Class AC_FrmSelectAccountGroup
             .Value = 0
         End With
 
-        Try
             For Each dr As DataRow In dt.Rows
 
                 Dim AC_Fix_AccountType_ID_ As Integer = GetNumericValue(dr("AC_Fix_AccountType_ID"))
@@ -624,7 +625,7 @@ Public Class AC_FrmSelectAccountGroup
             Result = True
 
         Catch ex As Exception
-            Exit Try
+            IsRollBack = True
         Finally
             If IsRollBack = False Then
                 tr.Commit()
