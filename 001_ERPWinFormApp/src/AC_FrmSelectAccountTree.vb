@@ -611,8 +611,9 @@ Public Class AC_FrmSelectAccountTree
             Next
 
         Catch ex As Exception
+            ErrorOccured = True
         Finally
-            ' Commits only when no delete returned False; the grid is refilled and the count
+            ' Commits only when no delete returned False or threw; the grid is refilled and the count
             ' reported only if at least one row was deleted. For example, with 3 rows selected and
             ' all deletes succeeding, the user sees 3 rows deleted.
             If ErrorOccured = False Then
@@ -706,9 +707,8 @@ Public Class AC_FrmSelectAccountTree
                             Dim New_AC_AccountTree_ID_ As Int64 = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", UniqueIdentifierValue_))
 
                             ' With one slot, the first ID goes into index 0 without growing the
-                            ' array; the array grows only once it already holds more than one
-                            ' element.
-                            If Inserted_RowIds.Length > 1 Then
+                            ' array; the array grows once that first slot is already used.
+                            If Inserted_RowIds.Length > 1 OrElse Inserted_RowIds(0) <> 0 Then
                                 ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
                             End If
                             Inserted_RowIds(UBound(Inserted_RowIds)) = New_AC_AccountTree_ID_
@@ -737,6 +737,7 @@ Public Class AC_FrmSelectAccountTree
             Result_ = True
 
         Catch ex As Exception
+            ErrorOccured = True
         Finally
             If ErrorOccured = False Then
                 Tran_.Commit()
@@ -802,6 +803,8 @@ Public Class AC_FrmSelectAccountTree
                             ErrorOccured = True
                             Exit Try
                         End If
+                    Else
+                        Continue For
                     End If
 
 
