@@ -378,6 +378,7 @@ Public Class AC_FrmSelectAccountTreeKol
 
     Private Sub ShowEditForm()
         If Not General.Functions.IsAccess(2002, True) Then Exit Sub
+        If IsNothing(GridEX1.CurrentRow) Then Exit Sub
 
         Dim frm As New AC_FrmNewAccountTreeKol
         With frm
@@ -389,6 +390,7 @@ Public Class AC_FrmSelectAccountTreeKol
     End Sub
 
     Private Sub ShowViewForm()
+        If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         Dim frm As New AC_FrmNewAccountTreeKol
         With frm
             .CalledForm_ = Me
@@ -443,6 +445,7 @@ Public Class AC_FrmSelectAccountTreeKol
             Next
 
         Catch ex As Exception
+            OperationHasError = True
         Finally
             If OperationHasError Then
                 tran.Rollback()
@@ -531,6 +534,7 @@ Public Class AC_FrmSelectAccountTreeKol
 
         Catch ex As Exception
             ResultSuccess = False
+            OperationHasError = True
         Finally
             If Not OperationHasError Then
                 tranInsertFromOtherFinancialYears_.Commit()
