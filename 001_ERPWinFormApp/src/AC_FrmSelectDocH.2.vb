@@ -281,6 +281,7 @@ Public Class AC_FrmSelectDocH
         If Not IsAccess(CodeAccessRecordEnum.AC_ACCESS_MERGE_DocH, True) Then Return
 
         If GridEX1.RowCount = 0 Then Exit Sub
+        If IsNothing(GridEX1.CurrentRow) Then Exit Sub 'اگر روی شبکه جدولی در حال اضافه کردن رکورد جدید هستیم
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         If GridEX1.SelectedItems.Count < 2 Then
@@ -551,7 +552,7 @@ Public Class AC_FrmSelectDocH
                 End If
             Next
         Catch ex As Exception
-
+            ErrorRaised = True
         Finally
             If ErrorRaised = False Then
                 tr.Commit()
