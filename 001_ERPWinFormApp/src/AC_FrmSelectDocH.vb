@@ -726,6 +726,8 @@ Public Class AC_FrmSelectDocH
 
             Exit Sub
         Catch ex As System.Exception
+            RollBack_ = True
+            Msg.Err(ex.Message, "Error")
         Finally
             If RollBack_ = False Then
                 Tx.Commit()
@@ -801,6 +803,7 @@ Public Class AC_FrmSelectDocH
             Result = True
 
         Catch ex As System.Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Cn.State = ConnectionState.Open Then
