@@ -155,6 +155,7 @@ Public Class AC_FrmSelectExpenseCenter
 
         If ucfAC_ExpenseCenter.ReturnId = -1 Then
             Msg.Err("امکان کپی کردن مرکزهزینه های سطح یک وجود ندارد", "خطا")
+            Exit Sub
         End If
 
         Dim SelectedCount As Integer = GridEX1.SelectedItems.Count
@@ -323,6 +324,7 @@ Public Class AC_FrmSelectExpenseCenter
 
     Private Sub ShowEditForm()
         If IsAccess(2003, True) = False Then Exit Sub
+        If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         Dim frmNew As New AC_FrmNewExpenseCenter
         With frmNew
             .CalledForm_ = Me
@@ -333,6 +335,7 @@ Public Class AC_FrmSelectExpenseCenter
     End Sub
 
     Private Sub ShowViewForm()
+        If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         Dim frmNew As New AC_FrmNewExpenseCenter
         With frmNew
             .CalledForm_ = Me
@@ -384,6 +387,8 @@ Public Class AC_FrmSelectExpenseCenter
             Next
 
         Catch ex As Exception
+            TransactionFailed = True
+            Msg.Err(ex.Message, "خطا")
         Finally
             If TransactionFailed = False Then
                 tran.Commit()
@@ -451,7 +456,7 @@ Public Class AC_FrmSelectExpenseCenter
                             Exit Try
                         Else
                             LastInsertedRowID = Get_RowID_By_UniqueIdentifier("AC_ExpenseCenter", UniqueIdentifierValue)
-                            If Inserted_RowIds.Length > 1 Then ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
+                            ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
                             Inserted_RowIds(UBound(Inserted_RowIds)) = LastInsertedRowID
                             If Insert_From_Copied_Data_SubItems(tran, cn, Copied_ID, LastInsertedRowID) = False Then
                                 TransactionFailed = True
@@ -469,6 +474,8 @@ Public Class AC_FrmSelectExpenseCenter
             Var_Result = True
 
         Catch ex As Exception
+            TransactionFailed = True
+            Msg.Err(ex.Message, "خطا")
         Finally
             If TransactionFailed = False Then
                 tran.Commit()
