@@ -149,6 +149,7 @@ Public Class AC_FrmSelectProject
         If GridEX1.SelectedItems.Count = 0 Then Exit Sub
         If ucfAC_Project.ReturnId = -1 Then
             WelmeviaLibrary.Msg.Err("امکان کپی کردن پروژه های سطح یک وجود ندارد", "خطا")
+            Exit Sub
         End If
 
         Dim Icount_ As Integer = GridEX1.SelectedItems.Count
@@ -319,6 +320,7 @@ Public Class AC_FrmSelectProject
     End Sub
     Private Sub ShowEditForm()
         If ERP_DatabaseLayer.General.Functions.IsAccess(2004, True) = False Then Exit Sub
+        If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         Dim f As New AC_FrmNewProject
         With f
             .CalledForm_ = Me
@@ -376,6 +378,7 @@ Public Class AC_FrmSelectProject
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            HasError = True
         Finally
             If HasError = False Then
                 tran.Commit()
@@ -441,8 +444,8 @@ Public Class AC_FrmSelectProject
                             ' identifier passed in with the row.
                             Dim Inserted_Parent_RowID As Long = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_Project", UniqueIdentifierValue_))
                             ' The first ID fills slot 0 instead of appending. Later IDs grow the
-                            ' array once it holds more than one entry.
-                            If Inserted_RowIds.Length > 1 Then
+                            ' array once slot 0 is filled.
+                            If Inserted_RowIds.Length > 1 OrElse Inserted_RowIds(0) <> 0 Then
                                 ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
                             End If
                             Inserted_RowIds(UBound(Inserted_RowIds)) = Inserted_Parent_RowID
@@ -461,6 +464,7 @@ Public Class AC_FrmSelectProject
             Next
             ROK_ = True
         Catch ex As Exception
+            HasErr_ = True
         Finally
             ' Every insert, including the recursive ones, runs in this one transaction. Any failed
             ' insert rolls back the whole paste.
@@ -518,15 +522,15 @@ Public Class AC_FrmSelectProject
                                 HasErr_ = True
                                 Exit Try
                             End If
-                        End If
-                    End If
-                    Dim Inserted_Parent_RowID As Long = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_Project", UniqueIdentifierValue_))
-                    ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
-                    Inserted_RowIds(UBound(Inserted_RowIds)) = Inserted_Parent_RowID
+                            Dim Inserted_Parent_RowID As Long = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_Project", UniqueIdentifierValue_))
+                            ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
+                            Inserted_RowIds(UBound(Inserted_RowIds)) = Inserted_Parent_RowID
 
-                    If Insert_From_Copied_Data_SubItems(tran_, cn_, intRowID_, Inserted_Parent_RowID) = False Then
-                        HasErr_ = True
-                        Exit Try
+                            If Insert_From_Copied_Data_SubItems(tran_, cn_, intRowID_, Inserted_Parent_RowID) = False Then
+                                HasErr_ = True
+                                Exit Try
+                            End If
+                        End If
                     End If
 
                 End If
