@@ -434,6 +434,7 @@ Public Class AC_FrmSelectProject
     Private Sub ShowEditForm()
         ' Permission 2004. The form opens modally, for the grid's current row.
         If Not ERP_DatabaseLayer.General.Functions.IsAccess(2004, True) Then Exit Sub
+        If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         With New AC_FrmNewProject
             .ApplyLanguage()
             .CalledForm_ = Me
@@ -447,6 +448,7 @@ Public Class AC_FrmSelectProject
     ''' windows can be open alongside this one.
     ''' </summary>
     Private Sub ShowViewForm()
+        If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         With New AC_FrmNewProject
             .ApplyLanguage()
             .CalledForm_ = Me
@@ -521,9 +523,9 @@ Public Class AC_FrmSelectProject
             Next
 
         Catch ex As Exception
+            HasError = True
         Finally
-            ' Exceptions are caught without setting HasError, so after one the deletions already
-            ' made are committed. Only a False from Delete_ leads to the rollback.
+            ' A False from Delete_ or an exception sets HasError and leads to the rollback.
             If HasError = False Then
                 tran.Commit()
                 ' Example: three rows selected and all deleted gives a commit, a refill and the
@@ -615,10 +617,9 @@ Public Class AC_FrmSelectProject
                         Else
                             Dim New_AC_Project_ID_ As Long = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_Project", UniqueIdentifierValue_)
 
-                            ' With a Length of 1 the new ID goes into slot 0 without growing the
-                            ' array. The array grows here only after sub-item copies have
-                            ' lengthened it.
-                            If Inserted_RowIds.Length > 1 Then
+                            ' While slot 0 is still empty the new ID goes into it without growing
+                            ' the array; once it is filled, every later ID gets a new slot.
+                            If Inserted_RowIds(0) <> 0 Then
                                 ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
                             End If
                             Inserted_RowIds(UBound(Inserted_RowIds)) = New_AC_Project_ID_
@@ -640,9 +641,11 @@ Public Class AC_FrmSelectProject
             Next
 
             ' An exception skips this line, so Result_ stays False and btnPaste does not refill
-            ' the grid. Finally still commits in that case, because HasError stays False.
+            ' the grid. The handler sets HasError, so Finally rolls the paste back.
             Result_ = True
         Catch ex As Exception
+            HasError = True
+            Msg.Err(ex.Message, "Error")
         Finally
             If HasError = False Then
                 tran.Commit()
@@ -703,18 +706,18 @@ Public Class AC_FrmSelectProject
                                 HasError = True
                                 Exit Try
                             End If
-                        End If
-                    End If
 
-                    ' Appends the new child's RowID, so deeper levels skip it as well, and then
-                    ' recurses with the source child as the new source and the new child as the
-                    ' new parent.
-                    Dim New_AC_Project_ID_Child As Long = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_Project", UniqueIdentifierValue_)
-                    ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
-                    Inserted_RowIds(UBound(Inserted_RowIds)) = New_AC_Project_ID_Child
-                    If Insert_From_Copied_Data_SubItems(tran_, cn_, RowID_, New_AC_Project_ID_Child) = False Then
-                        HasError = True
-                        Exit Try
+                            ' Appends the new child's RowID, so deeper levels skip it as well, and then
+                            ' recurses with the source child as the new source and the new child as the
+                            ' new parent.
+                            Dim New_AC_Project_ID_Child As Long = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_Project", UniqueIdentifierValue_)
+                            ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
+                            Inserted_RowIds(UBound(Inserted_RowIds)) = New_AC_Project_ID_Child
+                            If Insert_From_Copied_Data_SubItems(tran_, cn_, RowID_, New_AC_Project_ID_Child) = False Then
+                                HasError = True
+                                Exit Try
+                            End If
+                        End If
                     End If
 
                 End If
