@@ -78,7 +78,7 @@ Public Class AC_FrmTransferAccountKol_ViaExcel
         Try
             WelmeviaLibrary.JanusGridEX.Save_In_XLS(Me.GridEX1)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
 
@@ -311,6 +311,10 @@ Inserted_Corectly:
 Continue_For:
 
                 Catch ex As Exception
+                    dt.Rows.Add("", "", "", "", ex.Message)
+                    Dim I_G_Ex As New Janus.Windows.GridEX.GridEXFormatStyle
+                    I_G_Ex.BackColor = Me.UcReadExcel1.NotInserted_Color
+                    UcReadExcel1.CurrentGridEX.GetRow(I).RowStyle = I_G_Ex
 
                 Finally
                     ' The connection is closed after every row, whatever the outcome. The next
@@ -322,7 +326,7 @@ Continue_For:
             Next
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         Finally
             ' The buttons are re-enabled even when the loop throws.
             btnSaveAndClose.Enabled = True
