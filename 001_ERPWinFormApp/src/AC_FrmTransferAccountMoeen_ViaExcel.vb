@@ -43,6 +43,7 @@ Public Class AC_FrmTransferAccountMoeen_ViaExcel
         Try
             WelmeviaLibrary.JanusGridEX.Save_In_XLS(GridEX1)
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
             Return
         End Try
     End Sub
@@ -215,7 +216,11 @@ Correct:
                     Continue For
 
                 Catch ex As Exception
-                    ' A row that throws gets no colour and no entry in the rejection list.
+                    ' A row that throws is listed with the error and coloured as not inserted.
+                    dt.Rows.Add("", "", "", "", ex.Message)
+                    Dim e_style As New Janus.Windows.GridEX.GridEXFormatStyle
+                    e_style.BackColor = UcReadExcel1.NotInserted_Color
+                    UcReadExcel1.CurrentGridEX.GetRow(i).RowStyle = e_style
                     Continue For
                 Finally
                     If cn.State = ConnectionState.Open Then cn.Close()
@@ -226,7 +231,7 @@ Correct:
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         Finally
             btnSaveAndClose.Enabled = True
             UcReadExcel1.Enabled = True
