@@ -49,6 +49,7 @@ Public Class AC_FrmTransferAccountTafsili1_ViaExcel
         Try
             Call WelmeviaLibrary.JanusGridEX.Save_In_XLS(GridEX1)
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
     End Sub
@@ -220,11 +221,14 @@ InsertedCorrectly:
                     End With
                     UcReadExcel1.CurrentGridEX.GetRow(i).RowStyle = CallStyle2
                 Catch exp As Exception
+                    RT.Rows.Add("", "", "", "", exp.Message)
+                    UcReadExcel1.CurrentGridEX.GetRow(i).RowStyle = New Janus.Windows.GridEX.GridEXFormatStyle With {.BackColor = UcReadExcel1.NotInserted_Color}
                 Finally
                     If Cn.State = ConnectionState.Open Then Cn.Close()
                 End Try
             Next
         Catch ex_ As Exception
+            MessageBox.Show(ex_.Message)
         Finally
             btnSaveAndClose.Enabled = True
             UcReadExcel1.Enabled = True
