@@ -99,10 +99,12 @@ Public Class AC_FrmTransferAccountTafsili2_ViaExcel
 
         Try
 
-            ' Export errors are ignored without a message.
+            ' Export errors are shown to the user in a message.
             JanusGridEX.Save_In_XLS(GridEX1)
 
         Catch ex As Exception
+
+            MessageBox.Show(ex.Message)
 
         End Try
 
@@ -158,8 +160,8 @@ Public Class AC_FrmTransferAccountTafsili2_ViaExcel
             ' bad row never undoes rows already committed.
             For iRow As Integer = 0 To UcReadExcel1.CurrentGridEX.RowCount - 1
 
-                ' If anything in a row throws, that row is left uncolored and is not added to the
-                ' error list; the loop goes on with the next row.
+                ' If anything in a row throws, that row is colored as not inserted and added to the
+                ' error list with the exception message; the loop goes on with the next row.
                 Try
 
                     If cn.State = ConnectionState.Closed Then cn.Open()
@@ -217,7 +219,7 @@ Public Class AC_FrmTransferAccountTafsili2_ViaExcel
                         End If
 
                         ' This test must stay before CDbl below. CDbl would throw on text such as
-                        ' "A12", and the row would then skip the error list.
+                        ' "A12", and the row would then be listed without its values.
                         If IsNumeric(level2) = False Then
                             strMsg = "کد حساب صحیح نمی باشد"
                             GoTo NextRecord
@@ -317,6 +319,11 @@ NextRecord:
 
                 Catch ex As Exception
 
+                    DT.Rows.Add("", "", "", "", ex.Message)
+                    Dim Rw_Failed As New Janus.Windows.GridEX.GridEXFormatStyle
+                    Rw_Failed.BackColor = UcReadExcel1.NotInserted_Color
+                    UcReadExcel1.CurrentGridEX.GetRow(iRow).RowStyle = Rw_Failed
+
                 Finally
 
                     If cn.State = ConnectionState.Open Then cn.Close()
@@ -327,14 +334,16 @@ NextRecord:
 
         Catch ex As Exception
 
+            MessageBox.Show(ex.Message)
+
         Finally
             btnSaveAndClose.Enabled = True
             UcReadExcel1.Enabled = True
 
         End Try
 
-        ' Bound only after the loop, so it lists just the rows rejected by the checks, each with
-        ' its reason in ErrDesc.
+        ' Bound only after the loop, so it lists the rows rejected by the checks or by an error,
+        ' each with its reason in ErrDesc.
         GridEX1.DataSource = DT
 
         Return Result
