@@ -50,6 +50,7 @@ Public Class AC_FrmTransferDocD_ViaExcel
         Try
             JanusGridEX.Save_In_XLS(Me.GridEX1)
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         End Try
     End Sub
@@ -143,7 +144,7 @@ Public Class AC_FrmTransferDocD_ViaExcel
                     ' the strings to numbers implicitly and would throw on non-numeric text.
                     If Not IsNumeric(DocNo) Then
                         ErrDesc = "شماره سند صحیح نمی باشد" : GoTo ConninueFor
-                    ElseIf DocNo <= 0 Then
+                    ElseIf DocNo <= 0 OrElse CDbl(DocNo) <> Math.Floor(CDbl(DocNo)) Then
                         ErrDesc = "شماره سند صحیح نمی باشد" : GoTo ConninueFor
                     ElseIf Not IsNumeric(BedTot) Then
                         ErrDesc = "مبلغ بدهکار صحیح نمی باشد" : GoTo ConninueFor
@@ -217,12 +218,17 @@ ConninueFor:
                     NotDone_RowStyle.BackColor = UcReadExcel1.NotInserted_Color
                     UcReadExcel1.CurrentGridEX.GetRow(i).RowStyle = NotDone_RowStyle
                 Catch ex As Exception
+                    dt.Rows.Add(Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, ex.Message)
+                    Dim Failed_RowStyle As New Janus.Windows.GridEX.GridEXFormatStyle
+                    Failed_RowStyle.BackColor = UcReadExcel1.NotInserted_Color
+                    UcReadExcel1.CurrentGridEX.GetRow(i).RowStyle = Failed_RowStyle
 
                 Finally
                     If Cnn.State = ConnectionState.Open Then Cnn.Close()
                 End Try
             Next
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         Finally
             btnSaveAndClose.Enabled = True
