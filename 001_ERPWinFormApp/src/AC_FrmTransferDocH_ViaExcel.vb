@@ -46,7 +46,7 @@ Public Class AC_FrmTransferDocH_ViaExcel
         Try
             WelmeviaLibrary.JanusGridEX.Save_In_XLS(Me.GridEX1)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -96,8 +96,8 @@ Public Class AC_FrmTransferDocH_ViaExcel
             Dim SqlCn As New SqlClient.SqlConnection(ERP_Common.PublicVariables.CnString)
             '================================= read data 
             For I As Integer = 0 To Me.UcReadExcel1.CurrentGridEX.RowCount - 1
-                ' An exception inside a row is swallowed. That row gets no colour and no entry in
-                ' the rejection list, and the loop goes on.
+                ' An exception inside a row is caught. That row is coloured as not inserted and
+                ' listed in the rejection list, and the loop goes on.
                 Try
                     If (SqlCn.State = ConnectionState.Closed) Then SqlCn.Open()
 
@@ -129,11 +129,11 @@ Public Class AC_FrmTransferDocH_ViaExcel
                     _DocNo = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(_DocNo).Trim
                     _FDate = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(_FDate)
                     _RowDescription = WelmeviaLibrary.WelmeviaValidation.Validating.GetFarsi(_RowDescription)
-                    ' IsNumeric accepts fractions. For example, "12.5" passes here and CLng later
-                    ' stores it as 12.
+                    ' IsNumeric accepts fractions. For example, "12.5" passes here and is
+                    ' rejected by the next check.
                     If (Not IsNumeric(_DocNo)) Then
                         Err_Description = "شماره سند صحیح نمی باشد"
-                    ElseIf CDbl(_DocNo) <= 0 Then
+                    ElseIf CDbl(_DocNo) <= 0 OrElse CDbl(_DocNo) <> Math.Floor(CDbl(_DocNo)) Then
                         Err_Description = "شماره سند صحیح نمی باشد"
                     ElseIf WelmeviaLibrary.FarsiDate.Test_Date(_FDate) <> "" Then
                         Err_Description = "تاریخ سند صحیح نمی باشد"
@@ -178,7 +178,11 @@ Public Class AC_FrmTransferDocH_ViaExcel
                     Dim gs As New Janus.Windows.GridEX.GridEXFormatStyle()
                     gs.BackColor = Me.UcReadExcel1.NotInserted_Color
                     Me.UcReadExcel1.CurrentGridEX.GetRow(I).RowStyle = gs
-                Catch
+                Catch rowEx As Exception
+                    _DT.Rows.Add(New Object() {WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Me.UcReadExcel1.CurrentGridEX.GetRow(I).Cells(Me.UcReadExcel1.CurrentGridEX.CurrentTable.Columns.GetColumnInPosition(0)).Value, ""), WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Me.UcReadExcel1.CurrentGridEX.GetRow(I).Cells(Me.UcReadExcel1.CurrentGridEX.CurrentTable.Columns.GetColumnInPosition(1)).Value, ""), WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(Me.UcReadExcel1.CurrentGridEX.GetRow(I).Cells(Me.UcReadExcel1.CurrentGridEX.CurrentTable.Columns.GetColumnInPosition(2)).Value, ""), rowEx.Message})
+                    Dim gsFailed As New Janus.Windows.GridEX.GridEXFormatStyle()
+                    gsFailed.BackColor = Me.UcReadExcel1.NotInserted_Color
+                    Me.UcReadExcel1.CurrentGridEX.GetRow(I).RowStyle = gsFailed
                     '-------------------
                 Finally
                     If (SqlCn.State = ConnectionState.Open) Then SqlCn.Close()
@@ -186,7 +190,7 @@ Public Class AC_FrmTransferDocH_ViaExcel
             Next
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
             '----------------------------------
         Finally
             Me.btnSaveAndClose.Enabled = True

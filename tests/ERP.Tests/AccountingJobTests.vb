@@ -1067,6 +1067,11 @@ Public Class AccountingJobTests
             Dim list = DocList("1404/03")
             Assert.Equal({"شماره سند تکراری می باشد"}, Import(Of AC_FrmTransferDocH_ViaExcel)(dlg, Sub() list.btnAddViaExcel1.Press(),
                 "No" & vbTab & "Date" & vbTab & "Description", no & vbTab & "1404/03/01" & vbTab & "Imported one", no + 1 & vbTab & "1404/03/02" & vbTab & "Imported two", no & vbTab & "1404/03/03" & vbTab & "Again one"))
+            ' A number with a fraction is refused, not rounded; a row that throws (too long a number) is listed.
+            Dim odd = Import(Of AC_FrmTransferDocH_ViaExcel)(dlg, Sub() list.btnAddViaExcel1.Press(),
+                "No" & vbTab & "Date" & vbTab & "Description", no + 2 & ".5" & vbTab & "1404/03/04" & vbTab & "Half", New String("9"c, 20) & vbTab & "1404/03/04" & vbTab & "Long")
+            Assert.Equal(2, odd.Length)
+            Assert.Equal("شماره سند صحیح نمی باشد", odd(0))
             Assert.Equal({"کد حساب در سیستم یافت نشد"}, Import(Of AC_FrmTransferDocD_ViaExcel)(dlg, Sub() list.btnAddViaExcel2.Press(),
                 "No" & vbTab & "Account" & vbTab & "Debit" & vbTab & "Credit" & vbTab & "Description",
                 no & vbTab & "211-01-001" & vbTab & "50000" & vbTab & "0" & vbTab & "stock in",
