@@ -324,6 +324,7 @@ Public Class AC_FrmViewDocH_AccountsKol
         ' Focus is remembered because disabling the box takes focus away. The Finally block
         ' re-enables the box and restores focus even when loading fails.
         Dim Search_IsFocused As Boolean = txtSearch.Focused
+        Dim Previous_RowID As Int64 = RowID_
         txtSearch.Enabled = False
         My.Application.DoEvents()
         Try
@@ -339,6 +340,14 @@ Public Class AC_FrmViewDocH_AccountsKol
             Fill_Grid()
             Exit Sub
         Catch ex As Exception
+            ' Loading failed, so the previously shown voucher is loaded again and the error is shown.
+            RowID_ = Previous_RowID
+            Try
+                SHOW_INFO_()
+                Fill_Grid()
+            Catch
+            End Try
+            MessageBox.Show(ex.Message)
         Finally
             txtSearch.Enabled = True
             If Search_IsFocused Then
