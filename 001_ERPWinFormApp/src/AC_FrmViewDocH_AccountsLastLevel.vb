@@ -336,6 +336,7 @@ Public Class AC_FrmViewDocH_AccountsLastLevel
     Private Sub Search_()
         Dim state As Boolean
         state = txtSearch.Focused
+        Dim Previous_RowID As Int64 = RowID_
         txtSearch.Enabled = False
         My.Application.DoEvents()
 
@@ -351,6 +352,14 @@ Public Class AC_FrmViewDocH_AccountsLastLevel
             Fill_Grid()
 
         Catch ex As Exception
+            ' Loading failed, so the previously shown voucher is loaded again and the error is shown.
+            RowID_ = Previous_RowID
+            Try
+                SHOW_INFO_()
+                Fill_Grid()
+            Catch
+            End Try
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             txtSearch.Enabled = True
             If state Then txtSearch.Focus()
