@@ -307,11 +307,13 @@ Public Class AC_FrmViewDocH_AccountsLastLevelGrouped
     ''' <summary>
     ''' Runs on every change to txtSearch. It maps the typed document number to a RowID, then
     ''' reloads both the header and the grid. The box is disabled during the load and DoEvents
-    ''' repaints it. Errors are swallowed, and the box is re-enabled and refocused in Finally.
+    ''' repaints it. On an error the previous voucher is loaded again and the error is shown. The
+    ''' box is re-enabled and refocused in Finally.
     ''' </summary>
     Private Sub Search_()
 
         Dim focused As Boolean = txtSearch.Focused
+        Dim Previous_RowID As Int64 = RowID_
         txtSearch.Enabled = False
         My.Application.DoEvents()
         Try
@@ -324,7 +326,14 @@ Public Class AC_FrmViewDocH_AccountsLastLevelGrouped
             SHOW_INFO_()
             Fill_Grid()
         Catch ex As Exception
-
+            ' Loading failed, so the previously shown voucher is loaded again and the error is shown.
+            RowID_ = Previous_RowID
+            Try
+                SHOW_INFO_()
+                Fill_Grid()
+            Catch
+            End Try
+            MessageBox.Show(ex.Message)
         Finally
             txtSearch.Enabled = True
             If focused Then txtSearch.Focus()
