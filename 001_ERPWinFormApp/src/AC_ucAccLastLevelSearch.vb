@@ -114,8 +114,8 @@ Public Class AC_ucAccLastLevelSearch
     ''' <summary>
     ''' Loads an account by id without the grid. The id is stored even when the lookup finds
     ''' nothing. In that case both boxes and fields become empty and the event is still raised. An
-    ''' exception from Get_FullPathInfo is not caught here. One inside Try is swallowed, and the
-    ''' event is then not raised.
+    ''' exception from Get_FullPathInfo is not caught here. One inside Try is passed on to the
+    ''' caller, and the event is then not raised.
     ''' </summary>
     WriteOnly Property ID() As Int64
         Set(ByVal value As Int64)
@@ -147,6 +147,7 @@ Public Class AC_ucAccLastLevelSearch
                 Exit Property
 
             Catch ex As Exception
+                Throw
             Finally
                 DT = Nothing
                 AC_AccountTree_Obj = Nothing
