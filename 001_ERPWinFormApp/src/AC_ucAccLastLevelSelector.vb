@@ -124,7 +124,7 @@ Public Class AC_ucAccLastLevelSelector
 
 
     Private Sub btnSelectAccount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectAccount.Click
-        Dim F As New AC_FrmReturnAccountLastLevel
+        Using F As New AC_FrmReturnAccountLastLevel
         With F
             .IsActive = IsActive_
             .OnlyShowLastNodes = OnlyShowLastNodes_
@@ -144,6 +144,7 @@ Public Class AC_ucAccLastLevelSelector
                 End Try
             End If
         End With
+        End Using
     End Sub
 
     Private Sub btnRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove.Click
