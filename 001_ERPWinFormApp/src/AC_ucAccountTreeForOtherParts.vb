@@ -68,6 +68,7 @@ Public Class AC_ucAccountTreeForOtherParts
                         GridEX1.CurrentRow.EndEdit()
                     End If
                 End With
+                frmSelect.Dispose()
 
             ' -1 with an empty code and name is the "no account" state. Save_Data stores the -1 as
             ' the account ID.
