@@ -306,6 +306,7 @@ Public Class AC_ucAutoDoc
                     GridEX1.CurrentRow.Cells("AC_AccountTree_ID_N").Value = .FullRowName
                     GridEX1.CurrentRow.EndEdit()
                 End If
+                .Dispose()
             End With
         ElseIf e.Column.Key.ToUpper = "btnAC_ExpenseCenter_ID".ToUpper Then
             Dim FrmReturn As AC_FrmReturnExpenseCenterLastLevel = New AC_FrmReturnExpenseCenterLastLevel()
@@ -320,6 +321,7 @@ Public Class AC_ucAutoDoc
                     GridEX1.CurrentRow.Cells("AC_ExpenseCenter_ID_N").Value = .FullRowName
                     GridEX1.CurrentRow.EndEdit()
                 End If
+                .Dispose()
             End With
         ElseIf e.Column.Key.ToUpper = "btnAC_Project_ID".ToUpper Then
             Dim FrmReturn As AC_FrmReturnProjectLastLevel = New AC_FrmReturnProjectLastLevel()
@@ -334,6 +336,7 @@ Public Class AC_ucAutoDoc
                     GridEX1.CurrentRow.Cells("AC_Project_ID_N").Value = .FullRowName
                     GridEX1.CurrentRow.EndEdit()
                 End If
+                .Dispose()
             End With
 
         ElseIf e.Column.Key.ToUpper = "btnAC_AccountFloat_ID".ToUpper Then
@@ -356,6 +359,7 @@ Public Class AC_ucAutoDoc
                     GridEX1.CurrentRow.Cells("AC_AccountFloat_ID_N").Value = .ReturnDesc
                     GridEX1.CurrentRow.EndEdit()
                 End If
+                .Dispose()
             End With
         End If
     End Sub
@@ -403,6 +407,7 @@ Public Class AC_ucAutoDoc
             Me.txtSumBedTot.Text = ""
             Me.txtSumBesTot.Text = ""
             Me.txtAC_FinancialYear_ID_N.Text = ""
+            AC_DocH_ID_ = -1
 
             Dim DocDClass As AC_DocD = New AC_DocD()
             ' This sets AC_DocH_ID_, which IsValid_DocData uses, so this method must run before
