@@ -287,7 +287,7 @@ Public Class AC_ucDocHSelector
 
             End Select
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
 
@@ -307,6 +307,7 @@ Public Class AC_ucDocHSelector
                 AC_DocH_ID_ = .ReturnRowID
                 Call SHOW_INFO_()
             End If
+            .Dispose()
         End With
 
         ' Recomputed whether or not the dialog returned a selection.
