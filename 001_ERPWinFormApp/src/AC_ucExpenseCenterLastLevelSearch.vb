@@ -115,6 +115,11 @@ Public Class AC_ucExpenseCenterLastLevelSearch
                 FullRowCode_ = Code
                 FullRowName_ = Name
             Catch ex As Exception
+                FullRowCode_ = ""
+                FullRowName_ = ""
+                Me.TextFullRowCode_.Text = ""
+                Me.TextFullRowName_.Text = ""
+                Throw
             Finally
                 DT = Nothing
                 ObjectDB = Nothing
