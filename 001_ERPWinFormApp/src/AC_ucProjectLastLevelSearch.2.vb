@@ -141,19 +141,21 @@ Public Class AC_ucProjectLastLevelSearch
             Try
                 Dim Code As String = ""
                 Dim Name As String = ""
+                FullRowCode_ = ""
+                FullRowName_ = ""
 
                 If dt.Rows.Count > 0 Then
                     Code = Validating.GetStringValue(dt.Rows(0).Item("FullRowCode"), "")
                     Name = Validating.GetStringValue(dt.Rows(0).Item("FullRowName"), "")
                 End If
+                FullRowCode_ = Code
+                FullRowName_ = Name
 
                 ' Setting Text raises TextChanged, which reruns the query. The list stays hidden
                 ' here because the search box does not have focus.
                 TextBoxSearch_.Text = Code
                 TextFullRowCode_.Text = Code
                 TextFullRowName_.Text = Name
-                FullRowCode_ = Code
-                FullRowName_ = Name
             Catch ex As Exception
             Finally
                 dt = Nothing
