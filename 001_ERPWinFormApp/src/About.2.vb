@@ -18,11 +18,12 @@ Public Class About
         Dim _webAppVer As String = ""
         lblUpdateInfo.Text = ""
         Try
-            Dim client As New System.Net.WebClient()
-            _webAppVer = client.DownloadString("http://sample-soft.example/Versions/Ver.html")
+            Using client As New System.Net.WebClient()
+                Dim _page As String = client.DownloadString("http://sample-soft.example/Versions/Ver.html")
 
-            Dim pattern As New System.Text.RegularExpressions.Regex("\d{1,3}\.\d{1,3}\.\d{1,3}\.\d{1,3}")
-            _webAppVer = pattern.Matches(_webAppVer)(0).ToString()
+                Dim pattern As New System.Text.RegularExpressions.Regex("\d{1,3}\.\d{1,3}\.\d{1,3}\.\d{1,3}")
+                _webAppVer = pattern.Matches(_page)(0).ToString()
+            End Using
         Catch ex As Exception
 
         End Try
