@@ -66,7 +66,8 @@ Public Class About
         ' Starts empty so that a failed download leaves an empty string and falls into the "cannot
         ' retrieve" message below.
         Dim Strings As String = ""
-        Dim appVersion, WebVersion, Ans As Double
+        Dim Ans As Double
+        Dim webVer As Version = Nothing
         ' Cleared first so an earlier message does not linger, for example when the current
         ' language matches none of the cases below.
         lblUpdateInfo.Text = ""
@@ -82,7 +83,7 @@ Public Class About
         lblLastVersionFromWeb.Text = Strings
 
         ' Whitespace-only content, such as a response holding only a newline, counts as missing.
-        If (lblLastVersionFromWeb.Text.Trim = "") Then
+        If (lblLastVersionFromWeb.Text.Trim = "") OrElse Not Version.TryParse(lblLastVersionFromWeb.Text.Trim, webVer) Then
             Select Case CurrentLanguage
                 Case Enums.Language.Farsi
                     lblUpdateInfo.Text = "نرم افزار قادر به بازیابی آخرین نسخه از اینترنت نمی باشد"
@@ -95,14 +96,12 @@ Public Class About
             Exit Sub
         End If
 
-        appVersion = CDbl(WelmeviaValidation.Validating.GetNumericValue(Replace((My.Application.Info.Version).ToString.Trim, ".", ""), -1))
-        WebVersion = CDbl(WelmeviaValidation.Validating.GetNumericValue(Replace((lblLastVersionFromWeb.Text.Trim), ".", ""), -1))
-        Ans = WebVersion - appVersion
+        Ans = webVer.CompareTo(My.Application.Info.Version)
 
 
-        ' Any non-zero difference, positive or negative, takes this branch, so a web version lower
-        ' than the running one also shows the update message.
-        If Ans <> 0 Then
+        ' Only a web version higher than the running one takes this branch and shows the update
+        ' message.
+        If Ans > 0 Then
             Select Case CurrentLanguage
                 Case Enums.Language.Farsi
                     lblUpdateInfo.Text = "نرم افزار نیاز به بروز رسانی دارد"
