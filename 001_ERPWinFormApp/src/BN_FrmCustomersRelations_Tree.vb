@@ -60,13 +60,13 @@ Public Class BN_FrmCustomersRelations_Tree
     Private Sub btnFillTreeView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFillTreeView.Click
         btnFillTreeView.Enabled = False
         Fill_TreeView()
+        If Me.IsDisposed Then Exit Sub
         Show_Selected_Node_Info()
         btnFillTreeView.Enabled = True
     End Sub
     Private Sub btnShowAccountTreeForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShowAccountTreeForm.Click
         Try
-        ' Any exception from here on is caught and ignored, so a failed lookup or form open shows
-        ' nothing to the user.
+        ' Any exception from here on is caught and its message is shown to the user.
         If IsNothing(TreeView1.SelectedNode) = True Then Exit Sub
         Dim SelectedNode As TreeNode
         SelectedNode = TreeView1.SelectedNode
@@ -90,6 +90,7 @@ Public Class BN_FrmCustomersRelations_Tree
                 End With
         End Select
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
 
         End Try
@@ -154,6 +155,7 @@ Public Class BN_FrmCustomersRelations_Tree
             ' so other handlers can run in the middle of the build.
             Application.DoEvents()
             newNode_ = AddNodes(newNode_, BN_Customer_ID_2_)
+            If Me.IsDisposed Then Exit Sub
             rootNode_.Nodes.Add(newNode_)
         Next
         TreeView1.Nodes.Add(rootNode_)
@@ -249,6 +251,9 @@ Public Class BN_FrmCustomersRelations_Tree
                 Case Else
             End Select
         Catch ex As Exception
+            txtFullRowCode.Text = ""
+            txtFullRowName.Text = ""
+            MessageBox.Show(ex.Message)
         Finally
         End Try
     End Sub
@@ -290,13 +295,19 @@ Public Class BN_FrmCustomersRelations_Tree
                 Case Node
                     ' Adds children directly to the selected node. Expand runs only when at least
                     ' one relation was found, so a customer with no relations stays a plain leaf.
-                    AddNodes(SelectedNode, SelectedNodeName_Type_Long)
+                    Try
+                        AddNodes(SelectedNode, SelectedNodeName_Type_Long)
+                    Catch
+                        SelectedNode.Nodes.Clear()
+                        Throw
+                    End Try
                     If TreeView1.SelectedNode.Nodes.Count > 0 Then
                         TreeView1.SelectedNode.Expand()
                     End If
 
             End Select
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
 
         End Try
