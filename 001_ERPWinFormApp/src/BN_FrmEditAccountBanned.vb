@@ -182,6 +182,7 @@ Public Class BN_FrmEditAccountBanned
                 If .IsSelected Then
                     txtAccountNo.Text = .ReturnAccountNo
                 End If
+                .Dispose()
             End With
             SendKeys.Send("{TAB}")
 
@@ -392,6 +393,7 @@ Public Class BN_FrmEditAccountBanned
             myProcess.StartInfo.WorkingDirectory = Path_
             myProcess.StartInfo.FileName = FileName_
             myProcess.Start()
+            myProcess.Dispose()
 
         Catch ex As Exception
             WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
@@ -428,6 +430,7 @@ Public Class BN_FrmEditAccountBanned
             myProcess.StartInfo.WorkingDirectory = Path_
             myProcess.StartInfo.FileName = FileName_
             myProcess.Start()
+            myProcess.Dispose()
 
         Catch ex As Exception
             WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
@@ -492,7 +495,6 @@ Public Class BN_FrmEditAccountBanned
             WelmeviaLibrary.Msg.Info("عملیات با موفقیت انجام شد", "توجه")
             txtAccountNo.Text = ""
         Else
-            ERP_Common.PublicVariables.Err_.MsgErr()
             Exit Sub
         End If
 
