@@ -178,7 +178,7 @@ Public Class BN_FrmEditAccountBookPage_1
     ''' <summary>
     ''' Writes the returned flag as True, with the masked date text and the description. The commit
     ''' happens only when the data layer reports success. Otherwise, and on any exception, which is
-    ''' caught silently, no commit is made and False is returned.
+    ''' caught and shown as an error message, no commit is made and False is returned.
     ''' </summary>
     Private Function UPDATE_IsReturned() As Boolean
         Dim Success_ As Boolean = False
@@ -196,6 +196,7 @@ Public Class BN_FrmEditAccountBookPage_1
             End If
 
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
         End Try
         ' This sits outside the Try, so the connection is closed on both success and failure.
@@ -226,6 +227,7 @@ Public Class BN_FrmEditAccountBookPage_1
             End If
 
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
         End Try
         If SqlCn.State = ConnectionState.Open Then SqlCn.Close()
