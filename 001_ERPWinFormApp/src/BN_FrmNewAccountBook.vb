@@ -260,6 +260,7 @@ Public Class BN_FrmNewAccountBook
             Tr.Commit()
             IsSuccessfull = True
         Catch ex As Exception
+            Err(ex.Message, "خطا")
         End Try
 
         ' Runs on success and on failure, so the connection is always closed before returning.
@@ -307,6 +308,7 @@ Public Class BN_FrmNewAccountBook
             Tr.Commit()
             IsSuccessfull = True
         Catch ex As Exception
+            Err(ex.Message, "خطا")
         End Try
 
         If Cn.State = ConnectionState.Open Then Cn.Close()
