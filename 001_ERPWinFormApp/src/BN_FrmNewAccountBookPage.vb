@@ -163,7 +163,7 @@ Public Class BN_FrmNewAccountBookPage
 
         If db.Get_IsUsed(RowID_) = True And chkIsBanned.Checked = True Then
             Msg.Err("این برگه استفاده شده است.امکان مسدود کردن آن وجود ندارد", "خطا")
-            chkIsVoid.Focus()
+            chkIsBanned.Focus()
             Return False
         End If
 
@@ -180,7 +180,7 @@ Public Class BN_FrmNewAccountBookPage
 
     ''' <summary>
     ''' Opens its own connection so that the page update and the book update share one transaction.
-    ''' On a False result Exit Try skips Commit, and any exception is swallowed, so every failure
+    ''' On a False result Exit Try skips Commit, and any exception is shown and not rethrown, so every failure
     ''' path returns False with the work uncommitted.
     ''' </summary>
     Private Function UPDATE_() As Boolean
@@ -211,6 +211,7 @@ Public Class BN_FrmNewAccountBookPage
             b = True
 
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
         End Try
 
