@@ -141,7 +141,7 @@ Public Class BN_FrmNewAccountTransactionSitvasion_Temp
     ''' Rebuilds the caller's array from scratch, taking only rows whose Total is above zero, in
     ''' grid order. The array starts with one slot. The first match fills it, and each later match
     ''' grows it by one. Rows with totals 0, 5000, 0 and 2000 give two entries at indexes 0 and 1.
-    ''' If no row qualifies, the single slot keeps its default value.
+    ''' If no row qualifies, the array is set to Nothing.
     ''' </summary>
     Private Sub SaveData()
         If Not (Validating_()) Then Exit Sub
@@ -164,6 +164,7 @@ Public Class BN_FrmNewAccountTransactionSitvasion_Temp
                 End With
             End If
         Next
+        If _Count = 0 Then CalledForm_.Sitvasion = Nothing
 
         ' Set only after the array is filled, so a caller that checks IsSelected after the dialog
         ' closes sees complete data.
