@@ -104,7 +104,7 @@ Public Class BN_FrmNewAccountTransaction_1
                     ShowNewForm_3(CInt(txtBN_Fix_AccountTransactionType_RowCode.Text))
             End Select
         Catch ex As Exception
-
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
     Private Sub txtBN_Fix_AccountTransactionType_RowCode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtBN_Fix_AccountTransactionType_RowCode.KeyDown
@@ -121,7 +121,7 @@ Public Class BN_FrmNewAccountTransaction_1
         Try
 
 
-            Dim Frm As New FrmForienKeySelector
+            Using Frm As New FrmForienKeySelector
             With Frm
                 .ConnectionString = PublicVariables.CnString
                 .TableName = "BN_Fix_AccountTransactionType"
@@ -137,8 +137,9 @@ Public Class BN_FrmNewAccountTransaction_1
                 ' ready for Enter.
                 If .ReturnId <> -1 Then txtBN_Fix_AccountTransactionType_RowCode.Text = .ReturnCode : txtBN_Fix_AccountTransactionType_RowCode.Focus()
             End With
+            End Using
         Catch ex As Exception
-
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
