@@ -185,6 +185,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                     Me.txtAccountNo.Text = .ReturnAccountNo
 
                 End If
+                .Dispose()
             End With
             SendKeys.Send("{TAB}")
         Catch ex As Exception
@@ -221,12 +222,11 @@ Partial Public Class BN_FrmNewAccountTransaction_2
     End Sub
     Private Sub btnMoreInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMoreInfo.Click
         Try
-            ' A VB Select Case does not fall through. Case labels with no body, such as the plain
-            ' card-reader type, اینترنتی and چک_پرداخت_شده, open nothing. Each other case opens
+            ' A VB Select Case does not fall through. Case labels with no body, such as
+            ' اینترنتی and چک_پرداخت_شده, open nothing. Each other case opens
             ' its own detail form in edit mode, seeded with the current record.
             Select Case BN_Fix_AccountTransactionType_ID_
-                Case Enums.BN_Fix_AccountTransactionType.دستگاه_کارت_خوان
-                Case Enums.BN_Fix_AccountTransactionType.دستگاه_کارت_خوان_شتاب
+                Case Enums.BN_Fix_AccountTransactionType.دستگاه_کارت_خوان, Enums.BN_Fix_AccountTransactionType.دستگاه_کارت_خوان_شتاب
                     Dim FORM_ As New BN_FrmNewAccountTransaction_POS_Temp
                     With FORM_
                         .FormMode_ = Enums.FrmNewEditModes.Edit
