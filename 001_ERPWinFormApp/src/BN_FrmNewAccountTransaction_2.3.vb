@@ -13,8 +13,8 @@ Partial Public Class BN_FrmNewAccountTransaction_2
     '================================================================================
     Private Sub SHOW_INFO_()
 
-        ' Stays False unless every step inside the Try completes. Any exception is swallowed by
-        ' the empty Catch, which leaves it False and leads to the shared error message at the end.
+        ' Stays False unless every step inside the Try completes. Any exception is shown to the
+        ' user by the Catch, which then leaves the method.
         Dim Succeed As Boolean = False
         ' Clears the shared error object first, so MsgErr reports only what this lookup recorded.
         ERP_Common.PublicVariables.Err_.ClearErr()
@@ -130,7 +130,8 @@ Partial Public Class BN_FrmNewAccountTransaction_2
             Succeed = True
 
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
+            Return
         End Try
 
         ' Shows whatever error the data layer recorded in the shared Err_ object, then leaves the
@@ -275,12 +276,13 @@ Partial Public Class BN_FrmNewAccountTransaction_2
 
             '----
 
-            Dim proc As New Process
-            proc.StartInfo.WorkingDirectory = _tmpDirectory
-            proc.StartInfo.FileName = _tmpFileName
-            ' Only a file name and working directory are set, so the operating system opens the
-            ' file with whatever program is associated with its extension.
-            proc.Start()
+            Using proc As New Process
+                proc.StartInfo.WorkingDirectory = _tmpDirectory
+                proc.StartInfo.FileName = _tmpFileName
+                ' Only a file name and working directory are set, so the operating system opens the
+                ' file with whatever program is associated with its extension.
+                proc.Start()
+            End Using
 
         Catch ex As Exception
             ' Unlike the picture methods, failures here are reported to the user with the
@@ -316,10 +318,11 @@ Partial Public Class BN_FrmNewAccountTransaction_2
 
             '----
 
-            Dim proc As New Process
-            proc.StartInfo.WorkingDirectory = _tmpDirectory
-            proc.StartInfo.FileName = _tmpFileName
-            proc.Start()
+            Using proc As New Process
+                proc.StartInfo.WorkingDirectory = _tmpDirectory
+                proc.StartInfo.FileName = _tmpFileName
+                proc.Start()
+            End Using
 
         Catch ex As Exception
             Msg.Err(ex.Message, "خطا")
