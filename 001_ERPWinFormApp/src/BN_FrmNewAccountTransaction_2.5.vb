@@ -360,6 +360,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                 RetVal = True
             End If
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 ' Reached by GoTo from a failed step, by falling through after Commit, and after a caught
 ' exception; RetVal tells these cases apart.
