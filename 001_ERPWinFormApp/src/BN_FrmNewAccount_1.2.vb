@@ -220,7 +220,7 @@ Partial Public Class BN_FrmNewAccount_1
     Private Sub btnSelectBN_Customer_ID_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelectBN_Customer_ID.Click
 
         Try
-            Dim frmReturn As New BN_FrmReturnCustomer
+            Using frmReturn As New BN_FrmReturnCustomer
             With frmReturn
                 .ShowDialog()
                 If .IsSelected = True Then
@@ -230,6 +230,7 @@ Partial Public Class BN_FrmNewAccount_1
                     System.Windows.Forms.SendKeys.Send("{TAB}")
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -252,7 +253,7 @@ Partial Public Class BN_FrmNewAccount_1
                 ' address that row by index rather than through CurrentRow.
                 Dim CRI As Integer = GridEX1.CurrentRow.RowIndex
 
-                Dim frmReturn As New BN_FrmReturnCustomer
+                Using frmReturn As New BN_FrmReturnCustomer
                 With frmReturn
                     .ShowDialog()
                     If .IsSelected Then
@@ -269,6 +270,7 @@ Partial Public Class BN_FrmNewAccount_1
                     Else
                     End If
                 End With
+                End Using
 
             Catch ex As Exception
             End Try
@@ -285,7 +287,7 @@ Partial Public Class BN_FrmNewAccount_1
             Try
                 Dim CRI As Integer = GridEX2.CurrentRow.RowIndex
 
-                Dim frmReturn As New BN_FrmReturnCustomer
+                Using frmReturn As New BN_FrmReturnCustomer
                 With frmReturn
                     .ShowDialog()
                     If .IsSelected Then
@@ -299,6 +301,7 @@ Partial Public Class BN_FrmNewAccount_1
                     Else
                     End If
                 End With
+                End Using
 
             Catch ex As Exception
             End Try
@@ -312,7 +315,7 @@ Partial Public Class BN_FrmNewAccount_1
     Private Sub btnSelectBN_LegalAccountType_ID_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelectBN_LegalAccountType_ID.Click
         Try
 
-            Dim frmReturn As New BN_FrmNewReturnLegalAccountType
+            Using frmReturn As New BN_FrmNewReturnLegalAccountType
             With frmReturn
                 .ShowDialog()
                 If .IsSelected Then
@@ -320,6 +323,7 @@ Partial Public Class BN_FrmNewAccount_1
                     Me.Show_BN_LegalAccountType_Info()
                 End If
             End With
+            End Using
             ' Unlike the customer picker, this Tab is sent even when the dialog is cancelled, so
             ' focus always moves on.
             System.Windows.Forms.SendKeys.Send("{TAB}")
