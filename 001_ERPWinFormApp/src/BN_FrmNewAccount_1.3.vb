@@ -146,7 +146,7 @@ Partial Public Class BN_FrmNewAccount_1
                 Return False
             End If
 
-            If ucfBN_Fix_LegalAccountType.ReturnId = -1 Then
+            If ucfBN_Fix_LegalAccountType.ReturnId = ERP_WinFormApp.Banking.BN_LegalAccountType.Company_1 Then
 
                 If txtLegalAccActivityType.Text.Trim.Length = 0 Then
                     Msg.Err("نوع فعالیت حساب حقوقی را وارد کنید", "خطا")
@@ -502,10 +502,6 @@ exit_:
         If Cn.State = ConnectionState.Open Then
             Cn.Close()
         End If
-        If IsOK = False Then
-            PublicVariables.Err_.MsgErr()
-        End If
-
         Return IsOK
     End Function
 

@@ -383,6 +383,30 @@ Public Class BankingJobTests
             Assert.Equal(3L, CLng(F.Scalar("SELECT BN_Fix_AccountPaymentType_ID FROM BN_Account WHERE RowID = " & id)))
             Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_AccountOwner WHERE BN_Account_ID = " & id)))
             Assert.Single(OpenForms(Of BN_FrmNewAccount_2)()).Close()
+
+            ' A company's account needs its activity, its place and its register number.
+            search = Open(Of BN_FrmNewCustomer_1)("BN_FrmNewCustomer_1_Show")
+            search.txtNationalNumber.Text = "0044444444"
+            Click(search.btnDo)
+            Click(Assert.Single(OpenForms(Of BN_FrmNewCustomer_2)()).btnDo)
+            Click(Assert.Single(OpenForms(Of BN_FrmCustomerAccounts)()).btnNew)
+            frm = Assert.Single(OpenForms(Of BN_FrmNewAccount_1)())
+            frm.txtAccountNo.Text = "80002"
+            frm.ucfBN_Fix_AccountType1.ID = 1
+            frm.ucfBN_Fix_AccountType2.ID = 2
+            frm.ucfBN_Fix_AccountPaymentType.ID = 1
+            dlg.Screens(GetType(BN_FrmNewReturnLegalAccountType)) = Sub(s)
+                                                                         Dim sel = CType(s, BN_FrmNewReturnLegalAccountType)
+                                                                         sel.txtSearch.Text = "Trade"
+                                                                         sel.btnSave.Press()
+                                                                         sel.btnSelect.Press()
+                                                                     End Sub
+            frm.btnSelectBN_LegalAccountType_ID.Press()
+            frm.ucfBN_Fix_LegalAccountType.ID = 1
+            frm.txtLegalAccCaption.Text = "Sadeghi Trading"
+            Click(frm.btnDo)
+            Assert.Equal({"خطا: نوع فعالیت حساب حقوقی را وارد کنید"}, dlg.Shown)
+            frm.Close()
         End Using
     End Sub
 
