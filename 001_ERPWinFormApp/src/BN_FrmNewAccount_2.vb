@@ -165,8 +165,8 @@ Public Class BN_FrmNewAccount_2
                 Try
 
                     Dim fileName As String = F_.FileName
-                    Dim Stream_ As New FileStream(fileName, FileMode.Open)
-                    Me.FileBuffer_ = New Byte(Stream_.Length) {}
+                    Dim Stream_ As New FileStream(fileName, FileMode.Open, FileAccess.Read)
+                    Me.FileBuffer_ = New Byte(Stream_.Length - 1) {}
                     Stream_.Read(Me.FileBuffer_, 0, Stream_.Length)
                     Stream_.Close()
                     ' Only the extension is taken from the path here; the image bytes come from
@@ -174,7 +174,7 @@ Public Class BN_FrmNewAccount_2
                     Me.INSERT_BN_Customer_Photo(fileName)
 
                 Catch ex As Exception
-
+                    Msg.Err(ex.Message, "خطا")
                 End Try
 
             End If
@@ -226,14 +226,14 @@ Public Class BN_FrmNewAccount_2
                 Try
 
                     Dim fileName As String = F_.FileName
-                    Dim Stream_ As New FileStream(fileName, FileMode.Open)
-                    Me.FileBuffer_ = New Byte(Stream_.Length) {}
+                    Dim Stream_ As New FileStream(fileName, FileMode.Open, FileAccess.Read)
+                    Me.FileBuffer_ = New Byte(Stream_.Length - 1) {}
                     Stream_.Read(Me.FileBuffer_, 0, Stream_.Length)
                     Stream_.Close()
                     Me.INSERT_BN_Customer_Sign(fileName)
 
                 Catch ex As Exception
-
+                    Msg.Err(ex.Message, "خطا")
                 End Try
 
             End If
@@ -533,6 +533,7 @@ Public Class BN_FrmNewAccount_2
             proc.StartInfo.WorkingDirectory = TmpFolder_
             proc.StartInfo.FileName = TmpFileName_
             proc.Start()
+            proc.Dispose()
 
         Catch ex As System.Exception
 
@@ -653,6 +654,7 @@ Public Class BN_FrmNewAccount_2
             proc.StartInfo.WorkingDirectory = TmpFolder_
             proc.StartInfo.FileName = TmpFileName_
             proc.Start()
+            proc.Dispose()
 
         Catch ex As System.Exception
 
