@@ -189,13 +189,14 @@ Public Class BN_FrmNewChequeRecHForAccount
     ''' </summary>
     Private Sub btnSelectAccountNo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectAccountNo.Click
         Try
-            Dim FindForm As New BN_FrmReturnAccountOwner
-            With FindForm
-                .ShowDialog()
-                If .IsSelected Then
-                    txtAccountNo.Text = .ReturnAccountNo
-                End If
-            End With
+            Using FindForm As New BN_FrmReturnAccountOwner
+                With FindForm
+                    .ShowDialog()
+                    If .IsSelected Then
+                        txtAccountNo.Text = .ReturnAccountNo
+                    End If
+                End With
+            End Using
             SendKeys.Send("{TAB}")
         Catch ex As Exception
         End Try
@@ -419,6 +420,7 @@ Public Class BN_FrmNewChequeRecHForAccount
             foo.StartInfo.WorkingDirectory = path
             foo.StartInfo.FileName = File
             foo.Start()
+            foo.Dispose()
         Catch ex As Exception
             Msg.Err(ex.Message, "خطا")
 
@@ -455,6 +457,7 @@ Public Class BN_FrmNewChequeRecHForAccount
             foo.StartInfo.WorkingDirectory = path
             foo.StartInfo.FileName = File
             foo.Start()
+            foo.Dispose()
         Catch ex As Exception
             Msg.Err(ex.Message, "خطا")
 
@@ -596,7 +599,6 @@ Public Class BN_FrmNewChequeRecHForAccount
         If INSERT_() Then
             Msg.Info("عملیات با موفقیت انجام شد", "توجه")
         Else
-            PublicVariables.Err_.MsgErr()
             Exit Sub
         End If
 
