@@ -70,7 +70,7 @@ Public Class BN_FrmNewCustomer_1
     ''' <summary>
     ''' The lookup runs only after Validating_ has cleaned the text. If no person has the number,
     ''' the new-customer form opens. Otherwise the person's customer row is created if it is
-    ''' missing, and then the view form opens. An exception ends the click with nothing shown.
+    ''' missing, and then the view form opens. An exception ends the click with its message shown.
     ''' </summary>
     Private Sub btnDo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDo.Click
         Try
@@ -103,6 +103,7 @@ Public Class BN_FrmNewCustomer_1
                 ShowViewForm()
             End If
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
 
@@ -126,7 +127,7 @@ Public Class BN_FrmNewCustomer_1
     ''' </summary>
     Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
         Try
-            Dim frm As BN_FrmReturnCustomer = New BN_FrmReturnCustomer
+            Using frm As BN_FrmReturnCustomer = New BN_FrmReturnCustomer
             With frm
                 .ShowDialog()
                 If .IsSelected Then
@@ -140,6 +141,7 @@ Public Class BN_FrmNewCustomer_1
                     btnDo.Focus()
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -294,6 +296,7 @@ Public Class BN_FrmNewCustomer_1
             sqlTrans.Commit()
             Flag = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 ' Reached on success, after any GoTo, and after a caught exception. Closing the connection with
 ' the transaction still open rolls it back. Err_.MsgErr runs only when Flag is False, for example
