@@ -223,7 +223,7 @@ Partial Public Class BN_FrmNewCustomer_2
 
             ucfGN_Fix_MaritalStatus.ButtonEnabled = True
 
-            ucfGN_Fix_MilitaryStatus.ButtonEnabled = True
+            ucfGN_Fix_MilitaryStatus.ButtonEnabled = (ucfGN_Fix_Sex.ReturnId <> 2)
 
             ucfGN_Fix_Sex.ButtonEnabled = True
 
@@ -417,7 +417,7 @@ Partial Public Class BN_FrmNewCustomer_2
     ''' </summary>
     Private Sub btnSelectGN_Jobs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectGN_Jobs.Click
         Try
-            Dim frm As New GN_FrmNewReturnJobs
+            Using frm As New GN_FrmNewReturnJobs
 
             With frm
                 .ShowDialog()
@@ -430,6 +430,7 @@ Partial Public Class BN_FrmNewCustomer_2
 
                 End If
             End With
+            End Using
 
             ' This Tab is sent whether or not a job was chosen. The referrer picker below sends it
             ' only after a selection.
@@ -459,7 +460,7 @@ Partial Public Class BN_FrmNewCustomer_2
     Private Sub btnSelectGN_Person_ID_Reagent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectGN_Person_ID_Reagent.Click
         Try
 
-            Dim frm As New BN_FrmReturnCustomer
+            Using frm As New BN_FrmReturnCustomer
 
             With frm
                 .ShowDialog()
@@ -470,6 +471,7 @@ Partial Public Class BN_FrmNewCustomer_2
                     SendKeys.Send("{TAB}")
                 End If
             End With
+            End Using
 
 
         Catch ex As Exception
