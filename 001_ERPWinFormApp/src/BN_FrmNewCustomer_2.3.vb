@@ -480,7 +480,6 @@ Partial Public Class BN_FrmNewCustomer_2
                 ' On a failed insert or update the form stays open with the entered data, so the
                 ' user can correct it and save again.
                 If INSERT_() = False Then
-                    PublicVariables.Err_.MsgErr()
                     Exit Sub
                 End If
 
@@ -564,6 +563,7 @@ Partial Public Class BN_FrmNewCustomer_2
             ' The commit happens only after both inserts succeed and both RowIDs have been read
             ' back. Any earlier Exit Try or exception reaches the code below without committing.
             Tr_.Commit()
+            Me.GN_Person_ID_ = GN_Person_ID
             ReturnValue = True
 
         Catch ex As Exception
