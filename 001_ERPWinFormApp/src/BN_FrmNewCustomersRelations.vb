@@ -111,9 +111,10 @@ Public Class BN_FrmNewCustomersRelations
                     '------ Make Result
                     Show_Result()
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
     Private Sub btnRemoveBN_Customer_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveBN_Customer_1.Click
@@ -145,9 +146,10 @@ Public Class BN_FrmNewCustomersRelations
                     '------ Make Result
                     Show_Result()
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
     ''' <summary>
@@ -284,7 +286,7 @@ Public Class BN_FrmNewCustomersRelations
                     INSERT_ = True
                 End If
             Catch ex As Exception
-
+                Msg.Err(ex.Message, "خطا")
             End Try
         Finally
 
@@ -313,6 +315,7 @@ Public Class BN_FrmNewCustomersRelations
                 UPDATE_ = True
             End If
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
         End Try
         If _CN.State = ConnectionState.Open Then _CN.Close()
