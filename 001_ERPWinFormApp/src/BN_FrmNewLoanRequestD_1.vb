@@ -247,6 +247,7 @@ Public Class BN_FrmNewLoanRequestD_1
             Res_Boolean = True
 L_INSERT_Exit:
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         End Try
         ' The connection is closed whether or not the save succeeded.
         If SqlConnection.State = ConnectionState.Open Then SqlConnection.Close()
