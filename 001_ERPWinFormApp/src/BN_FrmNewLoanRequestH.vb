@@ -175,6 +175,7 @@ Public Class BN_FrmNewLoanRequestH
                 If .IsSelected Then
                     txtAccountNo.Text = .ReturnAccountNo
                 End If
+                .Dispose()
             End With
             SendKeys.Send("{TAB}")
         Catch ex As Exception
@@ -597,17 +598,16 @@ Public Class BN_FrmNewLoanRequestH
         If Not Validating_() Then
             Exit Sub
         End If
+        Dim account_ As String = txtAccountNo.Text
         If INSERT_() Then
             WelmeviaLibrary.Msg.Info("عملیات با موفقیت انجام شد", "توجه")
             txtAccountNo.Text = ""
         Else
-            Err_.MsgErr()
             Exit Sub
         End If
         If IsCloseAfterSave_ Then
             Me.Close()
         Else
-            Dim account_ As String = txtAccountNo.Text
             CLEAR_DATA_()
             txtAccountNo.Text = ""
             txtAccountNo.Text = account_

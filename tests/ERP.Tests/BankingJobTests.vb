@@ -837,6 +837,20 @@ Public Class BankingJobTests
             Assert.Equal({15000000D, 10D, 2D}, {CDec(accepted(0)), CDec(accepted(1)), CDec(accepted(2))})
             Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM BN_LoanRequestD WHERE BN_LoanRequestH_ID = " & CLng(request("RowID")))))
             list.Close()
+
+            ' Save and new keeps the account on the screen for its next request.
+            codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
+            codes.txtBN_Fix_AccountTransactionType_RowCode.Text = "50"
+            Click(codes.btnDo)
+            frm = Assert.Single(OpenForms(Of BN_FrmNewLoanRequestH)())
+            frm.txtAccountNo.Text = accountNo
+            frm.txtPrice.Text = "5000000"
+            frm.ucfBN_Fix_LoanRequestTo.ID = 1
+            frm.cboAddDays.SelectedIndex = 1
+            Click(frm.btnSaveAndNew)
+            AssertNoErrors()
+            Assert.Equal(accountNo, frm.txtAccountNo.Text)
+            frm.Close()
         End Using
     End Sub
     <Fact>
