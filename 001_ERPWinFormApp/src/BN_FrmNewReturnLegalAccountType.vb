@@ -301,6 +301,7 @@ Public Class BN_FrmNewReturnLegalAccountType
             tr.Commit()
             INSERT_ = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 ' Both the success path and the failure path arrive here, so an open connection is closed either
 ' way.
