@@ -150,6 +150,7 @@ Public Class BN_FrmReportAccountTransaction
                 If .IsSelected = True Then
                     txtAccountNo.Text = .ReturnAccountNo
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
         End Try
@@ -288,6 +289,7 @@ Public Class BN_FrmReportAccountTransaction
             ' number, and opens the dialog modally.
             .BN_AccountTransaction_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     '==============================================================
@@ -344,10 +346,11 @@ Public Class BN_FrmReportAccountTransaction
         dt_ = TR_Draft_.Select_All(ERP_Common.Enums.IsActive.All, BN_Account_ID_, _SearchDocs, UcFarsiDate1.Value, UcFarsiDate2.Value, WhereCondition_)
         Me.GridEX1.DataSource = dt_
         SetFastReportDataTable()
-        ' Searches for the saved RowID and selects it if found. The MoveLast that follows then
-        ' moves to the last row whenever any rows exist.
-        GridEX1.Find(GridEX1.CurrentTable.Columns("RowID"), Janus.Windows.GridEX.ConditionOperator.Equal, current_RowID, -1, 1)
-        If GridEX1.RowCount > 0 Then GridEX1.MoveLast()
+        ' Searches for the saved RowID and selects it if found. Only when no row matches does it
+        ' move to the last row, provided any rows exist.
+        If GridEX1.Find(GridEX1.CurrentTable.Columns("RowID"), Janus.Windows.GridEX.ConditionOperator.Equal, current_RowID, -1, 1) = False Then
+            If GridEX1.RowCount > 0 Then GridEX1.MoveLast()
+        End If
     End Sub
     ''' <summary>
     ''' Records the current row's RowID. It resets to -1 first, so any early return leaves -1 and
