@@ -137,6 +137,7 @@ Public Class BN_FrmReportAccountTransactionRozname
             .BN_AccountTransaction_ID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
             .ShowDialog()
         End With
+        frmSitvasion.Dispose()
     End Sub
 
 #End Region
