@@ -198,7 +198,7 @@ Public Class BN_FrmReportAccount_2
 
             Next
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -225,7 +225,7 @@ Public Class BN_FrmReportAccount_2
 
             Next
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -256,7 +256,7 @@ Public Class BN_FrmReportAccount_2
 
             Next
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
