@@ -552,6 +552,8 @@ Public Class BN_FrmSelectAccountBook
                 Call My.Application.DoEvents()
             Next
         Catch ex As Exception
+            error_ = True
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
             ' Commit happens only when error_ is still False, and the grid reloads and the count
             ' message appears only when at least one book was deleted.
@@ -617,6 +619,7 @@ Public Class BN_FrmSelectAccountBook
             End With
 
         Catch ex As Exception
+            Call WelmeviaLibrary.Msg.Info(ex.Message, "توجه")
             Exit Try
         Finally
 
@@ -626,8 +629,8 @@ Public Class BN_FrmSelectAccountBook
         trn = Nothing
         cnn = Nothing
 
-        ' False covers both a refused update and any exception, which is swallowed without a
-        ' message.
+        ' False covers both a refused update and any exception, whose message is shown to the
+        ' user.
         Return Success_
     End Function
     Private Function Validating_UPDATE_IsEliminateAdverseEffect(ByVal RowID__ As Int64) As Boolean
@@ -663,6 +666,7 @@ Public Class BN_FrmSelectAccountBook
             End With
 
         Catch ex As Exception
+            Call WelmeviaLibrary.Msg.Info(ex.Message, "توجه")
             Exit Try
         Finally
 
