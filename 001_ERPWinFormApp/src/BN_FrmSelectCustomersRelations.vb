@@ -200,6 +200,7 @@ Public Class BN_FrmSelectCustomersRelations
                               Show_CustomerInfo()
                               Call Fill_Grid()
                         End If
+                        .Dispose()
                   End With
             Catch ex As Exception
             End Try
@@ -393,6 +394,8 @@ Public Class BN_FrmSelectCustomersRelations
                         My.Application.DoEvents()
                   Next
             Catch ex As Exception
+                  RollBack = True
+                  Msg.Info(ex.Message, "توجه")
             Finally
                   ' Commits only when no Delete_ returned False; the reload and the count message
                   ' appear only when at least one row went. Example: with five rows selected and
