@@ -209,6 +209,7 @@ Public Class BN_FrmSelectLoanRequestH
             SetFastReportDataTable()
 
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
             ProgressBarItem1.Visible = False
         End Try
