@@ -114,6 +114,7 @@ Public Class CM_FrmGoodCategoryTree
             End Select
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
         End Try
 
@@ -310,6 +311,9 @@ Public Class CM_FrmGoodCategoryTree
             End Select
 
         Catch ex As Exception
+            txtFullRowCode.Text = ""
+            txtFullRowName.Text = ""
+            MessageBox.Show(ex.Message)
 
         End Try
 
