@@ -165,10 +165,10 @@ Public Class CM_FrmNewCodingSystems
             End If
 
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
-        ' Reached whether or not an exception occurred, because the catch swallows it.
+        ' Reached whether or not an exception occurred, because the catch keeps it in Err_.
         If cn.State = ConnectionState.Open Then cn.Close()
         If Not IsSaved_ Then PublicVariables.Err_.MsgErr()
 
@@ -196,7 +196,7 @@ Public Class CM_FrmNewCodingSystems
                 IsSaved_ = True
             End If
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If cn.State = ConnectionState.Open Then cn.Close()
@@ -225,7 +225,7 @@ Public Class CM_FrmNewCodingSystems
             End If
             IsSaved_ = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Not IsSaved_ Then PublicVariables.Err_.MsgErr()
 
