@@ -326,10 +326,10 @@ Partial Public Class CM_FrmNewGood
 			_Result = True
 
 		Catch ex As Exception
-
+			ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 		End Try
 ' A GoTo jumps here on failure with the transaction uncommitted, and closing the connection rolls
-' it back. Exceptions are swallowed, so the only report is whatever Err_ collected since ClearErr.
+' it back. An exception's message is kept in Err_, which shows what was collected since ClearErr.
 ExitTry:
 		If cn.State = ConnectionState.Open Then cn.Close()
 
@@ -391,7 +391,7 @@ ExitTry:
 			_Result = True
 
 		Catch ex As Exception
-
+			ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 		End Try
 ExitTry:
 		If cn.State = ConnectionState.Open Then cn.Close()
