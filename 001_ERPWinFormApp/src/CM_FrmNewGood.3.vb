@@ -427,7 +427,7 @@ Partial Public Class CM_FrmNewGood
     ''' <summary>
     ''' Deletes every selected component in one SqlTransaction. When the first Delete_ returns
     ''' False, the grid moves to that row and Exit Try skips Commit, so ExecuteDelete stays False
-    ''' and Err_.MsgErr runs. Any exception takes the same path through the empty Catch.
+    ''' and Err_.MsgErr runs. Any exception's message is kept in Err_ and takes the same path.
     ''' </summary>
     Private Sub DeleteRecord_CM_GoodComponents()
         Dim Total_Count As Int32 = GridEX_CM_GoodComponents.SelectedItems.Count
@@ -482,6 +482,7 @@ Partial Public Class CM_FrmNewGood
             Tx.Commit()
             ExecuteDelete = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
 
@@ -539,10 +540,14 @@ Partial Public Class CM_FrmNewGood
         End Select
     End Sub
     ''' <summary>
-    ''' A double-click opens the edit form, not the view form.
+    ''' A double-click opens the edit form, or the view form when this form is in view mode.
     ''' </summary>
     Private Sub GridEX_CM_GoodComponents_RowDoubleClick(ByVal sender As System.Object, ByVal e As Janus.Windows.GridEX.RowActionEventArgs) Handles GridEX_CM_GoodComponents.RowDoubleClick
-        ShowEditForm_CM_GoodComponents()
+        If FormMode_ = FrmNewEditModes.ModeView Then
+            ShowViewForm_CM_GoodComponents()
+        Else
+            ShowEditForm_CM_GoodComponents()
+        End If
     End Sub
 
 
@@ -667,6 +672,7 @@ Partial Public Class CM_FrmNewGood
             Tx.Commit()
             ExecuteDelete = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
 
