@@ -10,7 +10,7 @@ Partial Public Class CM_FrmNewGood
 
 #Region "GridEX_CM_GoodMeasureUnits"
     Private Sub GridEX_CM_GoodMeasureUnits_RowDoubleClick(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.RowActionEventArgs) Handles GridEX_CM_GoodMeasureUnits.RowDoubleClick
-        ShowEditForm_CM_GoodMeasureUnits()
+        If FormMode_ = Enums.FrmNewEditModes.ViewMode Then ShowViewForm_CM_GoodMeasureUnits() Else ShowEditForm_CM_GoodMeasureUnits()
     End Sub
 #End Region
 
@@ -153,11 +153,11 @@ Partial Public Class CM_FrmNewGood
             IsSuccessfull = True
 
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
-        ' This runs on every path because the Catch swallows all exceptions. Closing the
+        ' This runs on every path because the Catch keeps any exception in Err_. Closing the
         ' connection without Commit discards the open transaction.
         If Conn.State = ConnectionState.Open Then Conn.Close()
 
@@ -205,10 +205,10 @@ Partial Public Class CM_FrmNewGood
         End Select
     End Sub
     ''' <summary>
-    ''' A double-click opens the record in edit mode, not view mode.
+    ''' A double-click opens the record in edit mode, or in view mode when this form is in view mode.
     ''' </summary>
     Private Sub GridEX_CM_GoodTechnicalNoH_RowDoubleClick(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.RowActionEventArgs) Handles GridEX_CM_GoodTechnicalNoH.RowDoubleClick
-        ShowEditForm_CM_GoodTechnicalNoH()
+        If FormMode_ = Enums.FrmNewEditModes.ViewMode Then ShowViewForm_CM_GoodTechnicalNoH() Else ShowEditForm_CM_GoodTechnicalNoH()
     End Sub
 #End Region
 
