@@ -232,9 +232,9 @@ Public Class CM_FrmNewGoodCategory
 
     ''' <summary>
     ''' Uses its own connection and one transaction. If Insert_ returns False, Exit Try skips
-    ''' Commit. An exception is caught here as well. In both cases result stays False and the error
-    ''' held in Err_ is shown. Closing the connection without Commit discards the transaction's
-    ''' work.
+    ''' Commit and the error held in Err_ is shown. An exception is caught here as well and its
+    ''' message is shown. In both cases the result is False. Closing the connection without Commit
+    ''' discards the transaction's work.
     ''' </summary>
     Private Function INSERT_() As Boolean
         Dim result As Boolean = False
@@ -265,7 +265,9 @@ Public Class CM_FrmNewGoodCategory
             result = True
             '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         Catch ex_ As Exception
-
+            If cn.State = ConnectionState.Open Then cn.Close()
+            WelmeviaLibrary.Msg.Err(ex_.Message, "خطا")
+            Return False
         End Try
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         If cn.State = ConnectionState.Open Then cn.Close()
@@ -276,7 +278,7 @@ Public Class CM_FrmNewGoodCategory
 
     ''' <summary>
     ''' Same pattern as INSERT_: nothing is committed unless Update_ returns True, and any failure
-    ''' shows the error held in Err_.
+    ''' shows an error message.
     ''' </summary>
     Private Function UPDATE_() As Boolean
         Dim result As Boolean = False
@@ -304,7 +306,9 @@ Public Class CM_FrmNewGoodCategory
             DBTrans_.Commit()
             result = True
         Catch ex_ As Exception
-
+            If cn.State = ConnectionState.Open Then cn.Close()
+            WelmeviaLibrary.Msg.Err(ex_.Message, "خطا")
+            Return False
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
         If Not result Then ERP_Common.PublicVariables.Err_.MsgErr()
@@ -337,7 +341,8 @@ Public Class CM_FrmNewGoodCategory
             End If
             result = True
         Catch ex_ As Exception
-
+            WelmeviaLibrary.Msg.Err(ex_.Message, "خطا")
+            Exit Sub
         End Try
         If Not result Then ERP_Common.PublicVariables.Err_.MsgErr()
     End Sub
