@@ -78,7 +78,7 @@ Public Class CM_FrmNewGoodComponents
             End With
 
         Catch ex As Exception
-
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
     ''' <summary>
@@ -156,7 +156,7 @@ Public Class CM_FrmNewGoodComponents
         ' A ReturnId of -1 means no unit has been chosen.
         If Me.ucfCM_MeasureUnit.ReturnId = -1 Then
             WelmeviaLibrary.Msg.Err("واحد اندازه گیری را انتخاب کنید", "خطا")
-            Me.txtCM_Good_ID_N.Focus()
+            Me.ucfCM_MeasureUnit.Focus()
             Return False
         End If
 
