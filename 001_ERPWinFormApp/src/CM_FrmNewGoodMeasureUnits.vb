@@ -185,12 +185,14 @@ Public Class CM_FrmNewGoodMeasureUnits
             Result = True
 
         Catch ex As Exception
-
+            If C_.State = ConnectionState.Open Then C_.Close()
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            Return False
         End Try
 
 Excep:
         If C_.State = ConnectionState.Open Then C_.Close()
-        ' Exceptions are caught without a message, so failures are reported only through the
+        ' Exceptions show their own message. A false result is reported through the
         ' shared Err_, which is cleared at the start.
         If Result = False Then ERP_Common.PublicVariables.Err_.MsgErr()
         Return Result
@@ -216,7 +218,9 @@ Excep:
             Result = True
 
         Catch ex As Exception
-
+            If C_.State = ConnectionState.Open Then C_.Close()
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            Return False
         End Try
 
 Excep:
@@ -249,7 +253,8 @@ Excep:
 
             Result = True
         Catch ex As Exception
-
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            Exit Sub
         End Try
 
         If Result = False Then ERP_Common.PublicVariables.Err_.MsgErr()
