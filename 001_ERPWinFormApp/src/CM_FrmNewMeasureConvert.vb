@@ -160,11 +160,11 @@ Public Class CM_FrmNewMeasureConvert
         ' یعنی اگر مثلا دانه برابر بود با گرم
         ' شما کاربر محترم مجبور نباشید که رابطه گرم برابر باشه با دانه را نیز ایجاد کنید
         ' سیستم اینکار را برای شما انجام خواهد داد
-        If Obj_.IsExist_(CLng(ucfCM_MeasureUnit_2.ReturnId), CLng(ucfCM_MeasureUnit_1.ReturnId)) Then
+        If Me.FormMode_ = Enums.FrmNewEditModes.NewMode AndAlso Obj_.IsExist_(CLng(ucfCM_MeasureUnit_2.ReturnId), CLng(ucfCM_MeasureUnit_1.ReturnId)) Then
             Dim DVal_ As Decimal = 0
             Dim ConvertValue_ As Decimal = Obj_.Get_ConvertValue(CLng(ucfCM_MeasureUnit_2.ReturnId), CLng(ucfCM_MeasureUnit_1.ReturnId))
-            ' The entered value must exactly equal the inverse of the stored reverse rule. If the
-            ' reverse rule is 1000, only 0.001 is accepted here.
+            ' When adding, the entered value must exactly equal the inverse of the stored reverse
+            ' rule. If the reverse rule is 1000, only 0.001 is accepted here.
             DVal_ = 1 / ConvertValue_
             If CDec(Me.txtConvertValue.Text) <> DVal_ Then
                 Dim S_ As String = ""
@@ -184,6 +184,7 @@ Public Class CM_FrmNewMeasureConvert
     Private Function INSERT_() As Boolean
         Dim cnn As SqlClient.SqlConnection
         Dim b_Result As Boolean = False
+        Dim Caught_ As Exception = Nothing
         PublicVariables.Err_.ClearErr()
         cnn = New SqlClient.SqlConnection(PublicVariables.CnString)
         Dim tran As SqlClient.SqlTransaction
@@ -212,22 +213,24 @@ Public Class CM_FrmNewMeasureConvert
                 If Not Obj_.Insert_(CLng(ucfCM_MeasureUnit_2.ReturnId), CLng(ucfCM_MeasureUnit_1.ReturnId), DVal_, "", UID2_) Then Exit Try
             End If
 
-            ' Reached only when every Insert_ succeeded. Exceptions are swallowed and end with
+            ' Reached only when every Insert_ succeeded. Exceptions are kept and end with
             ' b_Result False.
             tran.Commit()
             b_Result = True
         Catch ex As Exception
+            Caught_ = ex
         End Try
         If cnn.State = ConnectionState.Open Then cnn.Close()
-        ' All failures are reported here through Err_, not through the caught exception.
+        ' Failures are reported here, through the caught exception if any, otherwise through Err_.
         If b_Result = False Then
-            PublicVariables.Err_.MsgErr()
+            If Caught_ IsNot Nothing Then Msg.Err(Caught_.Message, "خطا") Else PublicVariables.Err_.MsgErr()
         End If
         Return b_Result
     End Function
     Private Function UPDATE_() As Boolean
         Dim cnn As SqlClient.SqlConnection
         Dim b_Result As Boolean = False
+        Dim Caught_ As Exception = Nothing
         PublicVariables.Err_.ClearErr()
         cnn = New SqlClient.SqlConnection(PublicVariables.CnString)
         Try
@@ -241,10 +244,11 @@ Public Class CM_FrmNewMeasureConvert
             tran.Commit()
             b_Result = True
         Catch ex As Exception
+            Caught_ = ex
         End Try
         If cnn.State = ConnectionState.Open Then cnn.Close()
         If b_Result = False Then
-            PublicVariables.Err_.MsgErr()
+            If Caught_ IsNot Nothing Then Msg.Err(Caught_.Message, "خطا") Else PublicVariables.Err_.MsgErr()
         End If
         Return b_Result
     End Function

@@ -206,6 +206,18 @@ Public Class CommodityJobTests
             Assert.Equal(0.001D, CDec(F.Scalar("SELECT ConvertValue FROM CM_MeasureConvert WHERE CM_MeasureUnit_ID_From = " & g & " AND CM_MeasureUnit_ID_To = " & kg)))
             Assert.Equal({"Gram", "Kilogram"}, ListValues(list.GridEX1, "CM_MeasureUnit_ID_From_N").Where(Function(n) n = "Gram" OrElse n = "Kilogram").OrderBy(Function(n) n).ToArray())
             list.Close()
+
+            ' A rule whose inverse is held rounded (1 / 3) is edited and saved again.
+            Dim rule = NewConvert(group, NewUnit(group, "Stone"), kg, "3")
+            list = OpenMenu(Of CM_FrmSelectMeasureConvert)(201102)
+            SelectRow(list.GridEX1, "RowID", rule)
+            frm = OpenedBy(Of CM_FrmNewMeasureConvert)(list.UcGridToolBar1.btnEdit)
+            frm.txtRowDesc.Text = "Edited"
+            frm.btnSaveAndClose.Press()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(1L, Count("CM_MeasureConvert", "RowDesc = N'Edited' AND RowID = " & rule))
+            list.Close()
         End Using
     End Sub
 
