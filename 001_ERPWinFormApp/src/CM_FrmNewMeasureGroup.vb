@@ -136,9 +136,10 @@ Public Class CM_FrmNewMeasureGroup
             Tr_.Commit()
             _Res = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
-        ' Closed on both success and failure, because the Catch swallows every exception.
+        ' Closed on both success and failure, because the Catch keeps every exception in Err_.
         If Cn_.State = ConnectionState.Open Then Cn_.Close()
         If _Res = False Then Err_.MsgErr()
 
@@ -159,6 +160,7 @@ Public Class CM_FrmNewMeasureGroup
             Tr_.Commit()
             _Res = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If Cn_.State = ConnectionState.Open Then Cn_.Close()
