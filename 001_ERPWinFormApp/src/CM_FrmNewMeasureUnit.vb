@@ -168,6 +168,7 @@ Public Class CM_FrmNewMeasureUnit
             IsDone_ = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If SQLConnection_.State = ConnectionState.Open Then SQLConnection_.Close()
@@ -197,6 +198,7 @@ Public Class CM_FrmNewMeasureUnit
             IsDone_ = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If SQLConnection_.State = ConnectionState.Open Then SQLConnection_.Close()
@@ -291,13 +293,6 @@ Public Class CM_FrmNewMeasureUnit
             Select Case FormMode_
                 Case FrmNewEditModes.NewMode
                     wStr &= "AND (IsActive=1)" & vbCrLf
-
-                    ' In new mode the caller's CM_MeasureGroup_ID_ preselects the group, and once
-                    ' it resolves the group is locked for the rest of the session.
-                    .ID = CM_MeasureGroup_ID_
-                    If ucfCM_MeasureGroup.ReturnId <> -1 Then
-                        ucfCM_MeasureGroup.ButtonEnabled = False
-                    End If
                 Case FrmNewEditModes.EditMode
                     Dim MU_MG_ID As Int64 = -1
                     Dim objMU As New ERP_DatabaseLayer.CommodityManagement.CM_MeasureUnit
@@ -312,6 +307,15 @@ Public Class CM_FrmNewMeasureUnit
             End Select
 
             .WhereClause = wStr
+
+            If FormMode_ = FrmNewEditModes.NewMode Then
+                ' In new mode the caller's CM_MeasureGroup_ID_ preselects the group, and once
+                ' it resolves the group is locked for the rest of the session.
+                .ID = CM_MeasureGroup_ID_
+                If ucfCM_MeasureGroup.ReturnId <> -1 Then
+                    ucfCM_MeasureGroup.ButtonEnabled = False
+                End If
+            End If
         End With
     End Sub
 
