@@ -269,6 +269,8 @@ Public Class CM_FrmReturnGood
 
             ClsGeneral.SetDatagridviewStyle(GridEX1)
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
+            ClsGeneral.SetDatagridviewStyle(GridEX1)
         End Try
     End Sub
 
