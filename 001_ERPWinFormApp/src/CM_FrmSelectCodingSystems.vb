@@ -363,7 +363,7 @@ Public Class CM_FrmSelectCodingSystems
             End If
         Else
             ' Err_ was cleared before the batch started, so only this run's error is reported.
-            Call PublicVariables.Err_.MsgErr()
+            If Ex IsNot Nothing Then MsgBox(Ex.Message, MsgBoxStyle.Critical) Else Call PublicVariables.Err_.MsgErr()
         End If
         ProgressBarItem1.Visible = False
     End Sub
@@ -445,7 +445,7 @@ Public Class CM_FrmSelectCodingSystems
                 Call Msg.Info("تعداد " & NumOfUpdatedRows.ToString & " رکورد بروزرسانی گردید ")
             End If
         Else
-            Call PublicVariables.Err_.MsgErr()
+            If Ex IsNot Nothing Then MsgBox(Ex.Message, MsgBoxStyle.Critical) Else Call PublicVariables.Err_.MsgErr()
         End If
         ProgressBarItem1.Visible = False
     End Sub
@@ -491,7 +491,7 @@ Public Class CM_FrmSelectCodingSystems
             Call Fill_Grid()
             Call Msg.Info("عملیات تعیین سیستم کدینگ جاری با موفقیت انجام شد")
         Else
-            Call PublicVariables.Err_.MsgErr()
+            If Ex IsNot Nothing Then MsgBox(Ex.Message, MsgBoxStyle.Critical) Else Call PublicVariables.Err_.MsgErr()
         End If
     End Sub
 
