@@ -422,6 +422,7 @@ Public Class CM_FrmSelectGood
 
         Dim cn As New System.Data.SqlClient.SqlConnection(PublicVariables.CnString)
         Dim countDeleted As Integer = 0
+        Dim ex_ As Exception = Nothing
 
         With ProgressBarItem1
             .Visible = True
@@ -460,11 +461,11 @@ Public Class CM_FrmSelectGood
             b_result = True
 
         Catch ex As Exception
-
+            ex_ = ex
         End Try
 
 ' Reached after a commit, a failed delete, or an exception. In the last two cases b_result stays
-' False and the stored error is shown.
+' False and the error is shown.
 jump_:  If cn.State = ConnectionState.Open Then cn.Close()
 
         If b_result Then
@@ -473,6 +474,8 @@ jump_:  If cn.State = ConnectionState.Open Then cn.Close()
 
                 Msg.Info("تعداد " & countDeleted.ToString & " رکورد حذف گردید ")
             End If
+        ElseIf ex_ IsNot Nothing Then
+            MsgBox(ex_.Message, MsgBoxStyle.Critical)
         Else
             PublicVariables.Err_.MsgErr()
         End If
@@ -508,6 +511,7 @@ jump_:  If cn.State = ConnectionState.Open Then cn.Close()
 
         Dim cn As New System.Data.SqlClient.SqlConnection(PublicVariables.CnString)
         Dim countUpdate As Integer = 0
+        Dim ex_ As Exception = Nothing
 
         With ProgressBarItem1
             .Visible = True
@@ -541,7 +545,7 @@ jump_:  If cn.State = ConnectionState.Open Then cn.Close()
             b_result = True
 
         Catch ex As Exception
-
+            ex_ = ex
         End Try
 
 jump_:  If cn.State = ConnectionState.Open Then cn.Close()
@@ -552,6 +556,8 @@ jump_:  If cn.State = ConnectionState.Open Then cn.Close()
 
                 Msg.Info("تعداد " & countUpdate.ToString & " رکورد بروزرسانی گردید ")
             End If
+        ElseIf ex_ IsNot Nothing Then
+            MsgBox(ex_.Message, MsgBoxStyle.Critical)
         Else
             PublicVariables.Err_.MsgErr()
         End If
