@@ -176,6 +176,7 @@ Public Class CM_FrmSelectGoodCategory
 		If GridEX1.SelectedItems.Count = 0 Then Exit Sub
 		If ucfCM_GoodCategory.ReturnId = -1 Then
 			WelmeviaLibrary.Msg.Err("امکان کپی کردن طبقه بندی های سطح یک وجود ندارد", "خطا")
+			Exit Sub
 		End If
 
 
@@ -218,6 +219,7 @@ Public Class CM_FrmSelectGoodCategory
 		If Not ERP_DatabaseLayer.General.Functions.IsAccess(67005, True) Then Exit Sub
 		If ucfCM_GoodCategory.ReturnId = -1 Then
 			WelmeviaLibrary.Msg.Err("امکان کپی کردن طبقه بندی های سطح یک وجود ندارد", "خطا")
+			Exit Sub
 		End If
 		If Insert_From_Copied_Data() Then
 			Fill_Grid()
@@ -497,8 +499,8 @@ Public Class CM_FrmSelectGoodCategory
 							' the unique identifier that was generated for this insert.
 							Dim RowID_ As Long = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("CM_GoodCategory", UniqueIdentifierValue_)
 							' Slot 0 starts as the placeholder 0, so the first new id is written
-							' there and the array only grows once it holds more than one entry.
-							If Inserted_RowIds.Length > 1 Then
+							' there and the array grows once slot 0 holds an id.
+							If Inserted_RowIds.Length > 1 OrElse Inserted_RowIds(0) <> 0 Then
 								ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
 							End If
 							Inserted_RowIds(UBound(Inserted_RowIds)) = RowID_
@@ -518,9 +520,11 @@ Public Class CM_FrmSelectGoodCategory
 			Result_ = True
 
 		Catch ex As Exception
+			TransactionsErr = True
+			WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
 		Finally
-			' Only a failed insert or sub-copy sets the flag and rolls back; every other exit
-			' commits what has been inserted so far.
+			' A failed insert or sub-copy, or an exception, sets the flag and rolls back; every
+			' other exit commits what has been inserted so far.
 			If TransactionsErr = False Then
 				tran_.Commit()
 			Else
@@ -576,11 +580,11 @@ Public Class CM_FrmSelectGoodCategory
 						If CM_GoodCategory_tbl_.Insert_(New_CM_GoodCategory_ID_, RowCode_, RowName_, RowDesc_, UniqueIdentifierValue_) = False Then
 							TransactionsErr = True : Exit Try
 						End If
+						Dim RowID_ As Long = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("CM_GoodCategory", UniqueIdentifierValue_)
+						ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
+						Inserted_RowIds(UBound(Inserted_RowIds)) = RowID_
+						If Not Insert_From_Copied_Data_SubItems(tran_, cn_, CM_GoodCategory_ID__, RowID_) Then TransactionsErr = True : Exit Try
 					End If
-					Dim RowID_ As Long = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("CM_GoodCategory", UniqueIdentifierValue_)
-					ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
-					Inserted_RowIds(UBound(Inserted_RowIds)) = RowID_
-					If Not Insert_From_Copied_Data_SubItems(tran_, cn_, CM_GoodCategory_ID__, RowID_) Then TransactionsErr = True : Exit Try
 
 
 				End If
@@ -588,6 +592,7 @@ Public Class CM_FrmSelectGoodCategory
 			Next
 			Result_ = True
 		Catch ex As Exception
+			WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
 		Finally
 			CM_GoodCategory_tbl_ = Nothing
 			dt_ = Nothing
