@@ -337,6 +337,7 @@ Public Class CM_FrmSelectMeasureConvert
             trn.Commit()
             FlagOK = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
