@@ -370,6 +370,7 @@ Public Class CM_FrmSelectMeasureUnit
 
             Success = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
             GoTo ExitPoint
         End Try
 ExitPoint:
@@ -438,6 +439,7 @@ ExitPoint:
 
             Success = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
             GoTo ExitPoint
         End Try
 ExitPoint:
