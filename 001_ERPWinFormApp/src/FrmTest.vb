@@ -12,9 +12,9 @@ Public Class FrmTest
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim cdColor As New ColorDialog
-        cdColor.ShowDialog()
-
-        Label1.BackColor = cdColor.Color
+        If cdColor.ShowDialog() = DialogResult.OK Then
+            Label1.BackColor = cdColor.Color
+        End If
     End Sub
 
     Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
