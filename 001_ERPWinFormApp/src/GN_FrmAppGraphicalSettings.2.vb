@@ -29,7 +29,9 @@ Public Class GN_FrmAppGraphicalSettings
             With Me.picBackGrndPreview
                 ' Errors are ignored, so an empty or unreadable path leaves the previous preview
                 ' in place.
+                Dim oldImage As Image = .BackgroundImage
                 .BackgroundImage = Image.FromFile(txtBackGrndPicpath.Text)
+                If oldImage IsNot Nothing Then oldImage.Dispose()
                 .BackgroundImageLayout = ImageLayout.Stretch
             End With
         Catch ex As Exception
@@ -47,7 +49,7 @@ Public Class GN_FrmAppGraphicalSettings
 
     Private Sub btnSelectBackGrndPic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectBackGrndPic.Click
         Try
-            Dim ofd As New OpenFileDialog
+            Using ofd As New OpenFileDialog
             With ofd
                 .FileName = ""
                 .Filter = "*.jpg|*.jpg"
@@ -58,6 +60,7 @@ Public Class GN_FrmAppGraphicalSettings
                 End If
 
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -145,7 +148,9 @@ Public Class GN_FrmAppGraphicalSettings
             ' follow that enum's order. This line runs before the picture is loaded, so a bad
             ' picture path cannot stop the colour from applying.
             ERP_WinFormApp.GN_FrmMainERP.RibbonControl1.Office2007ColorTable = cboOffice2007colorTable.SelectedIndex
+            Dim oldBackImage As Image = GN_FrmMainERP.BackgroundImage
             GN_FrmMainERP.BackgroundImage = Image.FromFile(My.Settings.BackGrnImgPath)
+            If oldBackImage IsNot Nothing Then oldBackImage.Dispose()
             ' The layout index is stored and applied directly as an ImageLayout value, so the item
             ' order in FillComboBoxBackgrndPicLayout must follow that enum's order, 0 to 4.
             GN_FrmMainERP.BackgroundImageLayout = My.Settings.BackGrnImgLayout
