@@ -38,6 +38,9 @@ Public Class GN_FrmAppGraphicalSettings
     ''' </summary>
     Private Sub This_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         btnExit.Focus()
+        Dim previewImage As Image = picBackGrndPreview.BackgroundImage
+        picBackGrndPreview.BackgroundImage = Nothing
+        If previewImage IsNot Nothing Then previewImage.Dispose()
         Me.Dispose()
     End Sub
 
@@ -69,7 +72,11 @@ Public Class GN_FrmAppGraphicalSettings
         Try
             ' Any load failure (missing file, unreadable image, empty path) is absorbed by the
             ' empty Catch, and the preview keeps whatever image it showed before.
-            picBackGrndPreview.BackgroundImage = Image.FromFile(txtBackGrndPicpath.Text)
+            Dim oldPreviewImage As Image = picBackGrndPreview.BackgroundImage
+            Using loadedPreviewImage As Image = Image.FromFile(txtBackGrndPicpath.Text)
+                picBackGrndPreview.BackgroundImage = New Bitmap(loadedPreviewImage)
+            End Using
+            If oldPreviewImage IsNot Nothing Then oldPreviewImage.Dispose()
             ' Stretch fills the preview box whatever layout is chosen in cboBackgrndPicLayout;
             ' that layout is applied only to the main window on save.
             picBackGrndPreview.BackgroundImageLayout = ImageLayout.Stretch
@@ -222,14 +229,24 @@ Public Class GN_FrmAppGraphicalSettings
             GN_FrmMainERP.RibbonControl1.Office2007ColorTable = CType(cboOffice2007colorTable.SelectedIndex, DevComponents.DotNetBar.Rendering.eOffice2007ColorScheme)
             ' The picture is loaded from the stored path. An empty, missing or unreadable path
             ' throws here, and the layout step is skipped.
-            GN_FrmMainERP.BackgroundImage = Image.FromFile(My.Settings.BackGrnImgPath)
+            Dim oldBackImage As Image = GN_FrmMainERP.BackgroundImage
+            Using loadedBackImage As Image = Image.FromFile(My.Settings.BackGrnImgPath)
+                GN_FrmMainERP.BackgroundImage = New Bitmap(loadedBackImage)
+            End Using
+            If oldBackImage IsNot Nothing Then oldBackImage.Dispose()
             ' The index maps straight to ImageLayout by value: 1 ("Tile") gives Tile and 2
-            ' ("Center screen") gives Center.
-            GN_FrmMainERP.BackgroundImageLayout = CType(My.Settings.BackGrnImgLayout, ImageLayout)
+            ' ("Center screen") gives Center; 4 ("Actual size") gives None.
+            If My.Settings.BackGrnImgLayout = 4 Then
+                GN_FrmMainERP.BackgroundImageLayout = ImageLayout.None
+            Else
+                GN_FrmMainERP.BackgroundImageLayout = CType(My.Settings.BackGrnImgLayout, ImageLayout)
+            End If
         Catch ex As Exception
             ' Any failure while applying the picture leaves the main window with no background
             ' image rather than the previous one.
+            Dim failedBackImage As Image = GN_FrmMainERP.BackgroundImage
             GN_FrmMainERP.BackgroundImage = Nothing
+            If failedBackImage IsNot Nothing Then failedBackImage.Dispose()
         End Try
         ' Closing raises FormClosed, which disposes this form.
         Me.Close()
