@@ -149,7 +149,7 @@ Public Class GN_FrmCompanySelect
 
             Dim cls As New ERP_DatabaseLayer.General.GN_Company(tr, cn)
             ' The delete is committed only when Delete_ reports success; otherwise it is rolled
-            ' back. Exceptions are swallowed, and Finally always closes the connection.
+            ' back. Exceptions are shown to the user, and Finally always closes the connection.
             If cls.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)) = True Then
                 tr.Commit()
                 Fill_Grid()
@@ -158,7 +158,7 @@ Public Class GN_FrmCompanySelect
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             cn.Close()
             tr = Nothing
@@ -242,7 +242,7 @@ Public Class GN_FrmCompanySelect
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             cn.Close()
             tr = Nothing
