@@ -249,6 +249,11 @@ Public Class GN_FrmCompanySelect
 
             End If
         Catch ex As Exception
+            Try
+                If tr IsNot Nothing Then tr.Rollback()
+            Catch
+            End Try
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         Finally
             cn.Close()
@@ -342,6 +347,11 @@ Public Class GN_FrmCompanySelect
 
             End If
         Catch ex As Exception
+            Try
+                If tr IsNot Nothing Then tr.Rollback()
+            Catch
+            End Try
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         Finally
             cn.Close()
