@@ -571,6 +571,7 @@ Partial Public Class GN_FrmMainERP
         ' ShowDialog is modal. This handler does not return until the password dialog closes, and
         ' the main window cannot be used in the meantime.
         FRM.ShowDialog()
+        FRM.Dispose()
     End Sub
 
     'GN_FrmIxbeliaNews
