@@ -571,6 +571,8 @@ Partial Public Class GN_FrmMainERP
 
                     Dim GN_Menue_ID_ As Int64
 
+                    ' The root is no menu item, so Enter on it (or on no node) does nothing.
+                    If TreeView1.SelectedNode Is Nothing OrElse Not IsNumeric(TreeView1.SelectedNode.Name) Then Exit Sub
                     GN_Menue_ID_ = CType(TreeView1.SelectedNode.Name, Int64)
 
                     If Not ERP_DatabaseLayer.General.Functions.IsAccessMenue(GN_Menue_ID_, True) Then
@@ -584,6 +586,8 @@ Partial Public Class GN_FrmMainERP
             End Select
 
         Catch ex As Exception
+
+            MessageBox.Show(ex.Message)
 
         End Try
 
@@ -606,6 +610,7 @@ Partial Public Class GN_FrmMainERP
 
                     Dim MI_ID_ As Int64
 
+                    If Not IsNumeric(e.Node.Name) Then Exit Sub
                     MI_ID_ = CType(e.Node.Name, Int64)
 
                     If Not ERP_DatabaseLayer.General.Functions.IsAccessMenue(MI_ID_, True) Then
@@ -620,6 +625,8 @@ Partial Public Class GN_FrmMainERP
             End Select
 
         Catch ex As Exception
+
+            MessageBox.Show(ex.Message)
 
         End Try
 
