@@ -125,6 +125,8 @@ Partial Public Class GN_FrmMainERP
                 GridEX1.Visible = False
             End If
         Catch ex As Exception
+            GridEX1.DataSource = Nothing
+            GridEX1.Visible = False
         End Try
     End Sub
 
@@ -187,7 +189,9 @@ Partial Public Class GN_FrmMainERP
             Dim rowid As Int64 = GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D)
             General.GN_MenuClickEvent.Do_Functions(rowid)
 
-        Catch ex As Exception : End Try
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
     End Sub
 #End Region
 
