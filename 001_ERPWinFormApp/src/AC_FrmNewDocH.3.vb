@@ -95,7 +95,8 @@ Partial Public Class AC_FrmNewDocH
             Next
 
         Catch ex As Exception
-
+            ReDim ClsGeneral.AC_Copy_Paste_DocD_(SelectItemsCount)
+            Msg.Err(ex.Message, "خطا")
         Finally
             ' Runs on success and on error alike, so the form never stays disabled and the
             ' progress bar never stays visible.
@@ -154,6 +155,7 @@ Partial Public Class AC_FrmNewDocH
             Next
 
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
             ProgressBar_TempDocD.Visible = False
             ' Refilling the grid only when something was inserted avoids a needless reload after
@@ -259,11 +261,9 @@ Partial Public Class AC_FrmNewDocH
 
     Private Sub btnSaveExcel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSaveExcel.Click
         Try
-            ' Any error from the export is caught and ignored here, so the button has no visible
-            ' effect when the save fails.
             JanusGridEX.Save_In_XLS(GridEX1)
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
 
