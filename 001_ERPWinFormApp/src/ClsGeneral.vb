@@ -47,6 +47,7 @@ Public Class ClsGeneral
         Try
             GN_FrmMainERP.BackgroundImage = System.Drawing.Bitmap.FromFile(My.Settings.BackGrnImgPath)
             GN_FrmMainERP.BackgroundImageLayout = My.Settings.BackGrnImgLayout
+            If My.Settings.BackGrnImgLayout = 4 Then GN_FrmMainERP.BackgroundImageLayout = ImageLayout.None
         Catch ex As Exception
 
         End Try
