@@ -122,10 +122,11 @@ Public Class CM_FrmNewGoodTechnicalNoH
             TR.Commit()
             IsOK_ = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 EndProc:
         If SQLCn_.State = ConnectionState.Open Then SQLCn_.Close()
-        ' Exceptions are caught silently, so the user sees only what was recorded in Err_.
+        ' An exception's message is kept in Err_, so the user sees it with what was recorded there.
         If IsOK_ = False Then ERP_Common.PublicVariables.Err_.MsgErr()
         Return IsOK_
     End Function
@@ -141,6 +142,7 @@ EndProc:
             TR.Commit()
             IsOK_ = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 EndProc:
         If SQLCn_.State = ConnectionState.Open Then SQLCn_.Close()
@@ -163,6 +165,7 @@ EndProc:
             ' shown.
             IsOK_ = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If IsOK_ = False Then ERP_Common.PublicVariables.Err_.MsgErr()
     End Sub
