@@ -359,7 +359,7 @@ Public Class CM_FrmSelectMeasureGroup
             ' instead.
             Successfully = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
@@ -423,7 +423,7 @@ Public Class CM_FrmSelectMeasureGroup
             Tr.Commit()
             Successfully = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
