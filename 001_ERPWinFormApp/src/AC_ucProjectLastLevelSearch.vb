@@ -140,6 +140,11 @@ Public Class AC_ucProjectLastLevelSearch
                 FullRowName_ = sName
 
             Catch ex As Exception
+                FullRowCode_ = ""
+                FullRowName_ = ""
+                TextFullRowCode_.Text = ""
+                TextFullRowName_.Text = ""
+                Throw
             Finally
                 dtResult = Nothing
                 objAC_Project = Nothing
