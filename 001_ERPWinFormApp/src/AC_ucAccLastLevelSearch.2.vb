@@ -91,7 +91,7 @@ Public Class AC_ucAccLastLevelSearch
             Dim _AC_AccountTree As New AC_AccountTree
 
             ' This call is outside the Try, so its failures reach the caller; failures after it
-            ' are caught and the event is not raised.
+            ' reach it too, and the event is not raised.
             DT = _AC_AccountTree.Get_FullPathInfo(value)
 
             Try
@@ -112,6 +112,7 @@ Public Class AC_ucAccLastLevelSearch
                 RaiseEvent SelectedAccount_Changed()
 
             Catch ex As Exception
+                Throw
             Finally
                 DT = Nothing
                 _AC_AccountTree = Nothing
