@@ -150,11 +150,11 @@ Public Class AC_FrmReturnProjectLastLevel
                 e.SuppressKeyPress = True
                 btnSelect.PerformClick()
             Case Keys.Down
-                If GridEX1.RowCount > 1 Then
+                If GridEX1.RowCount > 0 Then
                     GridEX1.Focus()
-                    ' Focus goes to the second row, and only when at least two rows exist;
-                    ' otherwise focus stays in the search box.
-                    GridEX1.MoveTo(1)
+                    ' Focus goes to the first row, and only when a row exists; otherwise
+                    ' focus stays in the search box.
+                    GridEX1.MoveTo(0)
                 End If
         End Select
     End Sub
