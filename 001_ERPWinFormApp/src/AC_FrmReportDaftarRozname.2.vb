@@ -313,10 +313,12 @@ Public Class AC_FrmReportDaftarRozname
                 .Columns.Item("FDate_2").Caption = "تا تاریخ"
                 .Columns.Item("DocNo_1").Caption = "از شماره"
                 .Columns.Item("DocNo_2").Caption = "تا شماره"
-                If optFDate.Checked Then
+                If optFDate.Checked And chkFilter_FDateOrDocNo.Checked Then
                     .Rows.Add({UcFarsiDate1.Value, UcFarsiDate2.Value, "", ""})
-                ElseIf optDocNo.Checked Then
+                ElseIf optDocNo.Checked And chkFilter_FDateOrDocNo.Checked Then
                     .Rows.Add({"", "", txtDocNo1.Text, txtDocNo2.Text})
+                Else
+                    .Rows.Add({"", "", "", ""})
                 End If
             End With
         Catch ex As Exception
