@@ -310,6 +310,7 @@ Public Class AC_FrmSelectExpenseCenter
         Case Enums.Language.Arabic
           Msg.Err("ليس هناك إمكانية نسخ مراكز التكلفة مستوى واحد", "خطأ")
       End Select
+      Exit Sub
     End If
 
     Dim SelectedItemsCount As Integer = GridEX1.SelectedItems.Count
@@ -604,6 +605,7 @@ Public Class AC_FrmSelectExpenseCenter
     If (ERP_DatabaseLayer.General.Functions.IsAccess(2003, True) = False) Then
       Exit Sub
     End If
+    If (GridEX1.CurrentRow Is Nothing) Then Exit Sub
 
     Dim frm As New AC_FrmNewExpenseCenter
     With frm
@@ -620,6 +622,7 @@ Public Class AC_FrmSelectExpenseCenter
   ''' once.
   ''' </summary>
   Private Sub ShowViewForm()
+    If (GridEX1.CurrentRow Is Nothing) Then Exit Sub
 
     Dim frm As New AC_FrmNewExpenseCenter
     With frm
@@ -703,6 +706,7 @@ Public Class AC_FrmSelectExpenseCenter
       Next
 
     Catch ex As Exception
+      IsAnyError = True
     Finally
       ' Commits only when no delete failed. The grid is refilled and the count reported only when
       ' at least one row was removed.
@@ -803,9 +807,9 @@ Public Class AC_FrmSelectExpenseCenter
               ' Insert_.
               Copied_AC_ExpenseCenter_ID = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("AC_ExpenseCenter", UniqueIdentifier)
 
-              ' The first id goes into the single slot made by ReDim (0); once the array has more
-              ' than one element, each new id is appended.
-              If (Inserted_RowIds.Length > 1) Then
+              ' The first id goes into the single slot made by ReDim (0); once that slot is
+              ' filled, each new id is appended.
+              If (Inserted_RowIds.Length > 1 OrElse Inserted_RowIds(0) <> 0) Then
                 ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
               End If
               Inserted_RowIds(UBound(Inserted_RowIds)) = Copied_AC_ExpenseCenter_ID
@@ -831,6 +835,7 @@ Public Class AC_FrmSelectExpenseCenter
       ResultBoolean = True
 
     Catch ex As Exception
+      IsAnyError = True
     Finally
 
       ' Commit or rollback covers every row inserted by this method and by the recursive calls.
@@ -899,6 +904,8 @@ Public Class AC_FrmSelectExpenseCenter
               Exit Try
             End If
 
+          Else
+            Continue For
           End If
 
           ' Looks up the new RowID by the identifier created for this child.
