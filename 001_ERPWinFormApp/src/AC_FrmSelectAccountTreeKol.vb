@@ -493,6 +493,7 @@ Public Class AC_FrmSelectAccountTreeKol
 
     Private Sub ShowEditForm()
         If Functions.IsAccess(2002, True) = False Then Exit Sub
+        If IsNothing(GridEX1.CurrentRow) Then Exit Sub
 
         Dim Frm As New AC_FrmNewAccountTreeKol
         With Frm
@@ -508,6 +509,7 @@ Public Class AC_FrmSelectAccountTreeKol
 
     Private Sub ShowViewForm()
         ' View mode opens without an IsAccess check, unlike new, edit and delete.
+        If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         Dim Frm As New AC_FrmNewAccountTreeKol
         With Frm
             .ApplyLanguage()
@@ -591,11 +593,10 @@ Public Class AC_FrmSelectAccountTreeKol
             Next
 
         Catch ex As Exception
-
+            Rollbacked = True
         Finally
             ' The grid reloads and the count message shows only when at least one row was
-            ' deactivated. An exception caught above leaves Rollbacked False, so rows finished
-            ' before it are committed.
+            ' deactivated. An exception caught above sets Rollbacked, so nothing is committed.
             If Rollbacked = False Then
                 Tran.Commit()
                 If rowCount > 0 Then
@@ -629,8 +630,7 @@ Public Class AC_FrmSelectAccountTreeKol
 
     ''' <summary>
     ''' Returns True only when the loop finishes without Exit Try or an exception. The transaction
-    ''' is still committed whenever Rollbacked stays False, so an exception commits the rows copied
-    ''' before it while the function returns False.
+    ''' is committed only then; an exception sets Rollbacked and rolls the copy back.
     ''' </summary>
     Private Function Insert_From_Other_FinancialYears(ByVal GN_Company_ID_ As Integer, ByVal AC_FinancialYear_ID_ As Integer) As Boolean
         Insert_From_Other_FinancialYears = False
@@ -719,7 +719,7 @@ Public Class AC_FrmSelectAccountTreeKol
             Insert_From_Other_FinancialYears = True
 
         Catch ex As Exception
-
+            Rollbacked = True
         Finally
             If Rollbacked = False Then
                 tranInsertFromOtherFinancialYears_.Commit()
