@@ -326,6 +326,7 @@ Public Class AC_FrmSelectAccountTree
     End Sub
     Private Sub ShowEditForm()
         If Not (General.Functions.IsAccess(2002, True)) Then Exit Sub
+        If IsNothing(GridEX1.CurrentRow) Then Exit Sub
 
         Dim NewForm As New AC_FrmNewAccountTree
         With NewForm
@@ -337,6 +338,7 @@ Public Class AC_FrmSelectAccountTree
         End With
     End Sub
     Private Sub ShowViewForm()
+        If IsNothing(GridEX1.CurrentRow) Then Exit Sub
         Dim NewForm As New AC_FrmNewAccountTree
         With NewForm
             .CalledForm_ = Me
@@ -391,6 +393,7 @@ Public Class AC_FrmSelectAccountTree
             Next
 
         Catch ex As Exception
+            HasError = True
         Finally
             If HasError Then
                 tran.Rollback()
@@ -457,7 +460,7 @@ Public Class AC_FrmSelectAccountTree
                     ' Insert_ returns only success, so the new RowID is looked up through the
                     ' unique identifier made for this row just before the insert.
                     NewRowID_ = General.Functions.Get_RowID_By_UniqueIdentifier("AC_AccountTree", UniqueIdentifier_)
-                    If Inserted_RowIds.Length > 1 Then ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
+                    If Inserted_RowIds.Length > 1 OrElse Inserted_RowIds(0) <> 0 Then ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
                     Inserted_RowIds(UBound(Inserted_RowIds)) = NewRowID_
 
                     If Not Insert_From_Copied_Data_SubItems(tran, cn, CurrentRowID_, NewRowID_) Then HasError = True : Exit Try
@@ -470,6 +473,7 @@ NextRowCopyData:
 
             Result_ = True
         Catch ex As Exception
+            HasError = True
         Finally
             If HasError Then
                 tran.Rollback()
@@ -517,6 +521,8 @@ NextRowCopyData:
                     Dim UniqueIdentifier_ As String = General.Functions.Get_UniqueIdentifier().ToString
                     If AC_AccountTree_.IsUnique_RowCode(RowCode_.Trim, -1, CType(New_AC_AccountTree_ID_, Int64)) AndAlso AC_AccountTree_.IsUnique_RowName(RowName_.Trim, -1, CType(New_AC_AccountTree_ID_, Int64)) Then
                         If Not AC_AccountTree_.Insert_(-1, New_AC_AccountTree_ID_, RowCode_, RowName_, RowDesc_, UniqueIdentifier_) Then HasError = True : Exit Try
+                    Else
+                        Continue For
                     End If
 
                     Dim NewRowID_ As Int64
