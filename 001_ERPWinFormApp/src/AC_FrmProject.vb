@@ -85,6 +85,7 @@ Public Class AC_FrmProject
     Private Sub btnFillTreeView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFillTreeView.Click
         btnFillTreeView.Enabled = False
         Fill_TreeView()
+        If Me.IsDisposed Then Exit Sub
         Show_Selected_Node_Info()
         btnFillTreeView.Enabled = True
     End Sub
@@ -210,7 +211,9 @@ Public Class AC_FrmProject
             ' Lets the window repaint and the progress bar update during a long load, but also
             ' runs any other queued events mid-fill.
             Application.DoEvents()
+            If Me.IsDisposed Then Exit Sub
             D_N = AddNodes(D_N, GetNumericValue(D_R("RowID"), -1))
+            If Me.IsDisposed Then Exit Sub
             RootN.Nodes.Add(D_N)
         Next
         TreeView1.Nodes.Add(RootN)
@@ -241,6 +244,7 @@ Public Class AC_FrmProject
             D_N.Tag = PR
             D_N.Text = GetStringValue(D_R("RowName"), "")
             Application.DoEvents()
+            If Me.IsDisposed Then Return node_
             D_N = AddNodes(D_N, GetNumericValue(D_R("RowID"), -1))
             node_.Nodes.Add(D_N)
         Next
@@ -312,10 +316,11 @@ Public Class AC_FrmProject
                             Me.lblNodeType.Text = "مشروع"
                     End Select
 
+                    Me.txtFullRowCode.Text = ""
+                    Me.txtFullRowName.Text = ""
                     Dim Project_ As New ERP_DatabaseLayer.Accounting.AC_Project
                     Dim dt = Project_.Select_By_RowID(RowID_)
-                    ' If the RowID matches no row, the text boxes are shown but keep the previous
-                    ' node's values.
+                    ' If the RowID matches no row, the text boxes are shown empty.
                     If dt.Rows.Count > 0 Then
                         Me.txtFullRowCode.Text = GetStringValue(dt.Rows(0)("FullRowCode"), "")
                         Me.txtFullRowName.Text = GetStringValue(dt.Rows(0)("FullRowName"), "")
@@ -324,6 +329,7 @@ Public Class AC_FrmProject
             End Select
 
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
 
         End Try
