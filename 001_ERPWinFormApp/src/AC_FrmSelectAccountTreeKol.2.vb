@@ -480,7 +480,9 @@ Public Class AC_FrmSelectAccountTreeKol
         Dim dbACT As New ERP_DatabaseLayer.Accounting.AC_AccountTree(tranInsertFromOtherFinancialYears_, cnInsertFromOtherFinancialYears_)
         Dim dbACG As New ERP_DatabaseLayer.Accounting.AC_AccountGroup
 
-        Dim dtSelectedItems As DataTable = dbACT.Select_All_Kol(CType(Enums.IsActive.All, Enums.IsActive), GN_Company_ID_, AC_FinancialYear_ID_, "")
+        Dim dtSelectedItems As DataTable = Nothing
+        Try
+        dtSelectedItems = dbACT.Select_All_Kol(CType(Enums.IsActive.All, Enums.IsActive), GN_Company_ID_, AC_FinancialYear_ID_, "")
 
         With ProgressBarItem1
             .Visible = True
@@ -489,7 +491,6 @@ Public Class AC_FrmSelectAccountTreeKol
             .Value = 0
         End With
 
-        Try
 
 
             For Each dtrow As DataRow In dtSelectedItems.Rows

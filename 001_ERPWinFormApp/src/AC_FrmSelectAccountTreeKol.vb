@@ -644,6 +644,7 @@ Public Class AC_FrmSelectAccountTreeKol
         tranInsertFromOtherFinancialYears_ = cnInsertFromOtherFinancialYears_.BeginTransaction
         Dim objAccountTree_New As New ERP_DatabaseLayer.Accounting.AC_AccountTree(tranInsertFromOtherFinancialYears_, cnInsertFromOtherFinancialYears_)
         Dim objAccountGroup_New As New ERP_DatabaseLayer.Accounting.AC_AccountGroup
+        Try
         ' Reads every top-level account of the chosen company and year, passing
         ' IsActive.NotSelected instead of the combo index, through the transaction-bound object.
         dt = objAccountTree_New.Select_All_Kol(IsActive.NotSelected, GN_Company_ID_, AC_FinancialYear_ID_, "")
@@ -657,7 +658,6 @@ Public Class AC_FrmSelectAccountTreeKol
             .Value = 0
         End With
 
-        Try
             Dim AC_AccountGroup_ID_N_C_ As String       'کد گروه حساب
             Dim AC_AccountGroup_ID_N_N_ As String       'نام گروه حساب
             Dim RowID_ As Long
