@@ -268,7 +268,7 @@ Public Class AC_FrmNewAccountFloat
             Return False
         End If
         '-----------------------------
-        If txtRowCode.Text.Trim.Contains(".") Then
+        If txtRowCode.Text.Trim.Contains(".") OrElse Not System.Text.RegularExpressions.Regex.IsMatch(txtRowCode.Text.Trim, "^\d+$") Then
             ' Rejects decimal forms that got through the earlier checks; for example "12.0" is
             ' numeric and greater than 0 but contains a dot.
             Select Case PublicVariables.CurrentLanguage

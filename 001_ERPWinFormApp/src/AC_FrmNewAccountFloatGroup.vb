@@ -202,7 +202,7 @@ Public Class AC_FrmNewAccountFloatGroup
         ' Rejects a decimal point anywhere, so "12.0" fails even though its value is a whole
         ' number; together with the two checks above, only positive whole numbers of up to 10
         ' characters (the MaxLength) reach the uniqueness check.
-        If txtRowCode.Text.Trim.Contains(".") Then
+        If txtRowCode.Text.Trim.Contains(".") OrElse Not System.Text.RegularExpressions.Regex.IsMatch(txtRowCode.Text.Trim, "^\d+$") Then
             Select Case CurrentLanguage
                 Case Enums.Language.FarsiLanguage : WelmeviaLibrary.Msg.Err("کد گروه صحیح نمی باشد", "خطا")
                 Case Enums.Language.EnglishLanguage : WelmeviaLibrary.Msg.Err("Account group code is not correct", "Error")

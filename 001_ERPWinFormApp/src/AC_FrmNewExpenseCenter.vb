@@ -239,7 +239,7 @@ Public Class AC_FrmNewExpenseCenter
         End If
         ' Rejects decimals that passed the two checks above: "2.5" is numeric and positive but
         ' stops here.
-        If (txtRowCode.Text.Trim.Contains(".") = True) Then
+        If (txtRowCode.Text.Trim.Contains(".") = True) OrElse Not System.Text.RegularExpressions.Regex.IsMatch(txtRowCode.Text.Trim, "^\d+$") Then
             Select Case PublicVariables.CurrentLanguage
                 Case Enums.Language.Farsi
                     Msg.Err("کد مرکز هزینه صحیح نمی باشد", "خطا")

@@ -235,7 +235,7 @@ Public Class AC_FrmNewProject
             txtRowCode.Focus()
             Return False
         End If
-        If txtRowCode.Text.Trim.Contains(".") Then
+        If txtRowCode.Text.Trim.Contains(".") OrElse Not System.Text.RegularExpressions.Regex.IsMatch(txtRowCode.Text.Trim, "^\d+$") Then
             Select Case PublicVariables.CurrentLanguage
                 Case Enums.Language.Farsi
                     Msg.Err("کد پروژه صحیح نمی باشد", "خطا")

@@ -232,7 +232,7 @@ NoProblem:
         End If
 
         ' Fractional codes such as "12.5" pass the numeric check above and are rejected here.
-        If txtRowCode.Text.Trim.Contains(".") Then
+        If txtRowCode.Text.Trim.Contains(".") OrElse Not System.Text.RegularExpressions.Regex.IsMatch(txtRowCode.Text.Trim, "^\d+$") Then
             Msg.Err("کد صحیح نمی باشد", "خطا")
             txtRowCode.Focus()
             Return False

@@ -140,7 +140,7 @@ ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' IsNumeric and CDbl accept fractions, so "2.5" or "2.0" would pass the checks above. This
         ' dot test keeps the code a whole number.
-        If txtRowCode.Text.Trim.Contains(".") = True Then
+        If txtRowCode.Text.Trim.Contains(".") = True OrElse Not System.Text.RegularExpressions.Regex.IsMatch(txtRowCode.Text.Trim, "^\d+$") Then
             WelmeviaLibrary.Msg.Err("کد طبقه بندی صحیح نمی باشد", "خطا")
             txtRowCode.Focus()
             Return False

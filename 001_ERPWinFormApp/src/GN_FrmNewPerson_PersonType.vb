@@ -201,7 +201,7 @@ Public Class GN_FrmNewPerson_PersonType
             Msg.Err("کد صحیح نمی باشد", "خطا") : txtRowCode.Focus() : Return False
         End If
         ' IsNumeric accepts values like "12.5", so this check limits the code to whole numbers.
-        If txtRowCode.Text.Trim.Contains(".") Then
+        If txtRowCode.Text.Trim.Contains(".") OrElse Not System.Text.RegularExpressions.Regex.IsMatch(txtRowCode.Text.Trim, "^\d+$") Then
             Msg.Err("کد صحیح نمی باشد", "خطا") : txtRowCode.Focus() : Return False
         End If
 

@@ -164,7 +164,7 @@ Public Class HO_FrmNewOrganizationChart
 
         ' A value such as "12.0" passes the two checks above and is rejected only by this dot
         ' test.
-        If txtRowCode.Text.Trim.Contains(".") Then
+        If txtRowCode.Text.Trim.Contains(".") OrElse Not System.Text.RegularExpressions.Regex.IsMatch(txtRowCode.Text.Trim, "^\d+$") Then
 
             Msg.Err("کد صحیح نمی باشد", "خطا")
             txtRowCode.Focus()

@@ -143,7 +143,7 @@ Public Class SL_FrmNewSaleCenter
             Msg.Err("کد صحیح نمی باشد", "خطا")
             txtRowCode.Focus()
             Return False
-        ElseIf txtRowCode.Text.Trim.Contains(".") = True Then
+        ElseIf txtRowCode.Text.Trim.Contains(".") = True OrElse Not System.Text.RegularExpressions.Regex.IsMatch(txtRowCode.Text.Trim, "^\d+$") Then
             Msg.Err("کد صحیح نمی باشد", "خطا")
             txtRowCode.Focus()
             Return False
