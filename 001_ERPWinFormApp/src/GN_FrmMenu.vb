@@ -260,8 +260,9 @@ Public Class GN_FrmMenu
                     e.Graphics.DrawString(FuncIcon_Nodes(i).FunctionCaption, _
                                           My.MySettings.Default.MnuCaptionFont, _
                                           Brushes.White, _
-                                          New Point(Me.Left + 10, Me.Bottom - 100), _
+                                          New Point(10, PictureBox1.Height - 100), _
                                           stringFormat_ToolTip)
+                    stringFormat_ToolTip.Dispose()
                 End If
                 '------------------------------------------------------------------------------------
                 '------------------------------------------------------------------------------------
@@ -286,8 +287,10 @@ Public Class GN_FrmMenu
                 e.Graphics.DrawString(strDateTime, _
                                       My.MySettings.Default.DateTimeFont, _
                                       Brushes.White, _
-                                      New Point(Me.Left + 10, Me.Top + 150), _
+                                      New Point(10, 150), _
                                       stringDateTime)
+                stringDateTime.Dispose()
+                stringFormat_Do.Dispose()
 
                 '------------------------------------------------------------------------------------
             End With
@@ -344,6 +347,7 @@ Public Class GN_FrmMenu
                               BrushIcon_Font_Parent, _
                               textRectangle_Up, _
                               stringFormat_Up)
+        stringFormat_Up.Dispose()
 
         '------------------------------------------------------------------------------------
         '*******************************************************
@@ -390,6 +394,7 @@ Public Class GN_FrmMenu
                                       BrushIcon_Font_Path, _
                                       textRectangle, _
                                       stringFormat_path)
+                stringFormat_path.Dispose()
 
                 '------------------------------------------------------------------------------------
                 If idx > LBound(FuncIcon_Path) Then
@@ -803,6 +808,7 @@ Public Class GN_FrmMenu
         Dim idx_temp As Integer = 0
         ' With no rows this is ReDim to -1, an empty array with UBound -1, so every loop over the
         ' nodes does nothing.
+        DisposeBitmaps(Bitmap_Nodes)
         ReDim FuncIcon_Nodes(dt_for_Nodes.Rows.Count - 1)
         ReDim Bitmap_Nodes(dt_for_Nodes.Rows.Count - 1)
         For idx As Integer = idx_temp To dt_for_Nodes.Rows.Count - 1
@@ -860,6 +866,7 @@ Public Class GN_FrmMenu
             '---------Load Image for Parent---------------
             Dim ms_parent As System.IO.MemoryStream = _
                 objGN_Menue.GetImage(WelmeviaValidation.Validating.GetNumericValue(dt_for_Parent.Rows(0)("RowID"), -1))
+            DisposeBitmaps(New Bitmap() {Bitmap_Parent})
             Try
                 Bitmap_Parent = _
                         Bitmap.FromStream(ms_parent, True)
@@ -885,8 +892,8 @@ Public Class GN_FrmMenu
                 IsStop = True
             End If
 
-            ' The walk ends only when an id equal to GN_Menue_ID_ROOT is reached, so every chain
-            ' of GN_Menue_ID parent links must lead there. A missing row leaves its slot Nothing,
+            ' The walk ends when an id equal to GN_Menue_ID_ROOT is reached or when a row is not
+            ' found. A missing row leaves its slot Nothing,
             ' and paint skips it.
             Dim dt As DataTable = objGN_Menue.Select_By_RowID(GN_Menu_FatherID)
             If dt.Rows.Count > 0 Then
@@ -910,6 +917,8 @@ Public Class GN_FrmMenu
                 Catch ex As Exception
                     Temp_Bitmap_Path(Cnt) = BitmapErrorLoadingImageFromDB
                 End Try
+            Else
+                IsStop = True
             End If
             If Not IsStop Then
                 Cnt = Cnt + 1
@@ -918,6 +927,7 @@ Public Class GN_FrmMenu
             End If
         End While
         FuncIcon_Path = Temp_FuncIcon_Path
+        DisposeBitmaps(Bitmap_Path)
         Bitmap_Path = Temp_Bitmap_Path
         '----------------------------------------------
 
@@ -1131,6 +1141,14 @@ Public Class GN_FrmMenu
             Me.Font = My.MySettings.Default.DesktopFont
         Catch ex As Exception
         End Try
+    End Sub
+    Private Sub DisposeBitmaps(ByVal bitmaps() As Bitmap)
+        If bitmaps Is Nothing Then Exit Sub
+        For Each bmp As Bitmap In bitmaps
+            If bmp IsNot Nothing AndAlso bmp IsNot BitmapErrorLoadingImageFromDB Then
+                bmp.Dispose()
+            End If
+        Next
     End Sub
     Private Sub SaveSettings()
         Try
