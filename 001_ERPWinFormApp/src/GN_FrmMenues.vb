@@ -29,6 +29,7 @@ Public Class GN_FrmMenues
         PicCurrentSystem.Image = SideBarPanelItem_FRM.Image
 
         ' PanelUserControls holds only one menu at a time.
+        DisposeMenuControls()
         PanelUserControls.Controls.Clear()
         Dim ucMenu As New GN_ucSideBar_FRM()
         With ucMenu
@@ -55,6 +56,7 @@ Public Class GN_FrmMenues
         ' Accounting and Treasury both sit under the finance group, so they share its icon.
         PicCurrentSystem.Image = SideBarPanelItem_FRM.Image
 
+        DisposeMenuControls()
         PanelUserControls.Controls.Clear()
         Dim ucMenu As New GN_ucMenueAccounting()
         With ucMenu
@@ -75,6 +77,7 @@ Public Class GN_FrmMenues
         lblCurrentSystem.Text = sender.Text
         PicCurrentSystem.Image = SideBarPanelItem_FRM.Image
 
+        DisposeMenuControls()
         PanelUserControls.Controls.Clear()
         Dim ucMenu As New GN_ucMenueTreasury()
         With ucMenu
@@ -99,6 +102,7 @@ Public Class GN_FrmMenues
         lblCurrentSystem.Text = sender.Text
         PicCurrentSystem.Image = SideBarPanelItem_GN.Image
 
+        DisposeMenuControls()
         PanelUserControls.Controls.Clear()
         Dim ucMenu As New GN_ucMenueGeneral()
         With ucMenu
@@ -119,6 +123,7 @@ Public Class GN_FrmMenues
         lblCurrentSystem.Text = sender.Text
         PicCurrentSystem.Image = SideBarPanelItem_SC.Image
 
+        DisposeMenuControls()
         PanelUserControls.Controls.Clear()
         Dim ucMenu As New GN_ucMenueSecurity()
         With ucMenu
@@ -139,6 +144,7 @@ Public Class GN_FrmMenues
         lblCurrentSystem.Text = sender.Text
         PicCurrentSystem.Image = SideBarPanelItem_WF.Image
 
+        DisposeMenuControls()
         PanelUserControls.Controls.Clear()
         Dim ucMenu As New GN_ucMenueWorkflow()
         With ucMenu
@@ -159,6 +165,7 @@ Public Class GN_FrmMenues
         lblCurrentSystem.Text = sender.Text
         PicCurrentSystem.Image = SideBarPanelItem_CONFIG.Image
 
+        DisposeMenuControls()
         PanelUserControls.Controls.Clear()
         Dim ucMenu As New GN_ucMenueSetting()
         With ucMenu
@@ -169,5 +176,11 @@ Public Class GN_FrmMenues
             .UserControl_Load()
         End With
         PanelUserControls.Controls.Add(ucMenu)
+    End Sub
+
+    Private Sub DisposeMenuControls()
+        For i As Integer = PanelUserControls.Controls.Count - 1 To 0 Step -1
+            PanelUserControls.Controls(i).Dispose()
+        Next
     End Sub
 End Class
