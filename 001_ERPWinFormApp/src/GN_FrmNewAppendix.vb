@@ -70,14 +70,16 @@ Public Class GN_FrmNewAppendix
             If .FileName.Trim.Length > 0 Then
                 Me.txtFilePath.Text = .FileName
                 Try
-                    Dim fs As New FileStream(Me.txtFilePath.Text, FileMode.Open)
+                    Using fs As New FileStream(Me.txtFilePath.Text, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                     ' The buffer is sized to the file length, e.g. a 1,024-byte file fills indices
                     ' 0 to 1023. CInt throws above Int32.MaxValue bytes, and the Catch below
                     ' reports that.
                     ReDim FileBuffer_(CInt(fs.Length) - 1)
                     fs.Read(FileBuffer_, 0, CInt(fs.Length))
                     fs.Close()
+                    End Using
                 Catch ex As Exception
+                    Me.txtFilePath.Text = ""
                     WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
                 End Try
                 Me.txtRowDesc.Focus()
@@ -179,9 +181,10 @@ Public Class GN_FrmNewAppendix
         Dim cn As New SqlClient.SqlConnection(ERP_Common.PublicVariables.CnString)
         Dim TF_IN_PROCESS As Boolean = False
 
-        cn.Open()
-        Dim tr As SqlClient.SqlTransaction = cn.BeginTransaction
+        Dim tr As SqlClient.SqlTransaction = Nothing
         Try
+            cn.Open()
+            tr = cn.BeginTransaction
             Dim ClassObject_ As New ERP_DatabaseLayer.General.GN_Appendix(tr, cn)
 
             If ClassObject_.Update_(Me.RowID_, Me.txtRowDesc.Text) Then
@@ -202,6 +205,7 @@ Public Class GN_FrmNewAppendix
             End If
 
         Catch ex As Exception
+            TF_IN_PROCESS = False
             WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             ' Commit or rollback is decided here. Exit Try from either failing step arrives with
@@ -210,7 +214,7 @@ Public Class GN_FrmNewAppendix
                 tr.Commit()
                 TF = True
             Else
-                tr.Rollback()
+                If tr IsNot Nothing Then tr.Rollback()
                 TF = False
             End If
             cn.Close()
