@@ -132,6 +132,7 @@ Public Class GN_FrmNewCompany
                 Return False
             End If
         Catch ex As Exception
+            Err(ex.Message, "خطا")
         Finally
             Cn_.Close()
             Tr_ = Nothing
@@ -156,6 +157,7 @@ Public Class GN_FrmNewCompany
                 Return False
             End If
         Catch ex As Exception
+            Err(ex.Message, "خطا")
         Finally
             Cn_.Close()
             Tr_ = Nothing
