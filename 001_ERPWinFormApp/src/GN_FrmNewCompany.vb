@@ -282,6 +282,7 @@ Public Class GN_FrmNewCompany
             End If
 
         Catch ex As Exception
+            Msg.Err(ex.Message, "Error")
         Finally
             ' The connection is closed on every path. After an exception, Result stays False and
             ' the caller stops its save sequence.
@@ -321,6 +322,7 @@ Public Class GN_FrmNewCompany
             End If
 
         Catch ex As Exception
+            Msg.Err(ex.Message, "Error")
         Finally
             CN.Close()
             TR = Nothing
