@@ -191,7 +191,7 @@ Public Class GN_FrmNewFix_SpecialAccounts
             T.Commit()
             Result_ = True
         Catch expEx As Exception
-
+            Err_.ErrDesc = expEx.Message
         End Try
 
 ' Reached on success, on a failed Save_Data and after an exception; Result_ decides whether Err_
