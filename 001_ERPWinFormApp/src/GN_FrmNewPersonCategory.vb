@@ -190,6 +190,7 @@ ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
             trn.Commit()
             Result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
         If Cn.State = ConnectionState.Open Then Cn.Close()
@@ -221,6 +222,7 @@ ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
             trn.Commit()
             Result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
         If Cn.State = ConnectionState.Open Then Cn.Close()
