@@ -152,8 +152,12 @@ Public Class GN_FrmNewPersonCategoryType
             _Tr.Commit()
             _OK = True
         Catch ex As Exception
+            If _Tr IsNot Nothing AndAlso _Tr.Connection IsNot Nothing Then _Tr.Rollback()
+            If _Cn.State = ConnectionState.Open Then _Cn.Close()
+            Msg.Err(ex.Message, "خطا")
+            Return False
         End Try
-' Reached on success, on failure and after an exception. Commit happens only on the success path,
+' Reached on success and on failure. Commit happens only on the success path,
 ' and _OK stays False unless Commit returned.
 Err:
 
@@ -181,6 +185,9 @@ Err:
             _Tr.Commit()
             _OK = True
         Catch ex As Exception
+            If _Cn.State = ConnectionState.Open Then _Cn.Close()
+            Msg.Err(ex.Message, "خطا")
+            Return False
         End Try
 Err:
         If _Cn.State = ConnectionState.Open Then
@@ -280,6 +287,9 @@ Err:
             End Select
 
         Catch ex As Exception
+            Me.btnSaveAndClose.Enabled = False
+            Me.btnSaveAndNew.Enabled = False
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
     Private Sub CLEAR_DATA_()
