@@ -264,6 +264,7 @@ Public Class GN_FrmNewPerson_PersonType
             Tr.Commit()
             Result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
 ' Any failure, whether a False return or a caught exception, reaches here without Commit, and
@@ -320,6 +321,7 @@ Err_Sql:
             Tr.Commit()
             Result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
 Err_Sql:
@@ -508,7 +510,11 @@ Err_Sql:
             Next
 
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
+            If FormMode_ = Enums.FrmNewEditModes.Edit Then
+                btnSaveAndClose.Enabled = False
+                btnSaveAndNew.Enabled = False
+            End If
         End Try
     End Sub
 
