@@ -286,7 +286,7 @@ Public Class GN_FrmNewReturnJobs
 
     ''' <summary>
     ''' The insert runs in its own transaction and is committed only when Insert_ returns True; a
-    ''' False result or an exception skips the commit, and the failure is reported through Err_.
+    ''' False result or an exception skips the commit, and the failure is reported to the user.
     ''' </summary>
     Private Function INSERT_() As Boolean
         Dim bRes_ As Boolean = False
@@ -310,8 +310,9 @@ Public Class GN_FrmNewReturnJobs
             t_Transaction.Commit()
             bRes_ = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
-        ' Runs on every path, including after a swallowed exception, so the connection is never
+        ' Runs on every path, including after a caught exception, so the connection is never
         ' left open.
         If t_Connection.State = ConnectionState.Open Then t_Connection.Close()
         If Not bRes_ Then Err_.MsgErr()
