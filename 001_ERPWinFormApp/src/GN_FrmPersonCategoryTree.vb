@@ -103,6 +103,7 @@ Public Class GN_FrmPersonCategoryTree
             End Select
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
         End Try
     End Sub
@@ -258,6 +259,8 @@ Public Class GN_FrmPersonCategoryTree
                     txtFullRowCode.Visible = True
                     txtFullRowName.Visible = True
                     lblNodeType.Text = "طبقه بندی شخص"
+                    txtFullRowCode.Text = ""
+                    txtFullRowName.Text = ""
 
                     Dim GN_PersonCategory As New ERP_DatabaseLayer.General.GN_PersonCategory
                     Dim DT As DataTable = GN_PersonCategory.Select_By_RowID(Node_ID)
@@ -269,6 +272,7 @@ Public Class GN_FrmPersonCategoryTree
             End Select
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
