@@ -229,6 +229,7 @@ Public Class GN_FrmSelectAppendix
             Case Enums.GN_Fix_AppendixType._نامه
                 If Not ERP_DatabaseLayer.General.Functions.IsAccess(2009, True) Then Exit Sub
         End Select
+        If IsNothing(GridEX1.CurrentRow) OrElse GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         With New GN_FrmNewAppendix()
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.EditMode
@@ -239,6 +240,7 @@ Public Class GN_FrmSelectAppendix
     End Sub
 
     Private Sub ShowViewForm()
+        If IsNothing(GridEX1.CurrentRow) OrElse GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         With New GN_FrmNewAppendix()
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.ViewMode
@@ -273,6 +275,7 @@ Public Class GN_FrmSelectAppendix
                 sqltr.Rollback()
             End If
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             ' The connection is closed on every path, including after an exception.
             sqlcn.Close()
