@@ -84,9 +84,9 @@ Public Class GN_FrmSelectFix_Report
             .ConnectionString = ERP_Common.PublicVariables.CnString
         End With
 
-        ' Every filter string begins with "and", so the starting condition is an "and" clause that
-        ' matches every row until the user searches.
-        WhereCondition_ = "and (1=1)"
+        ' Every filter string begins with "and", so when no condition was set the starting condition
+        ' is an "and" clause that matches every row until the user searches.
+        If String.IsNullOrEmpty(WhereCondition_) Then WhereCondition_ = "and (1=1)"
         Fill_Grid()
 
         ucWhere1.UserControl_Load()
@@ -135,12 +135,13 @@ Public Class GN_FrmSelectFix_Report
         ' as -1.
         If Not ERP_DatabaseLayer.General.Functions.IsAccess(52001, True) Then Return
         If IsNothing(GridEX1.CurrentRow) Then Return
-        Dim Frm As New GN_FrmFix_ReportDesiner
+        Using Frm As New GN_FrmFix_ReportDesiner
 
         With Frm
             .RowID_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1D))
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     Private Sub LoadSettings()
