@@ -209,6 +209,7 @@ Public Class GN_FrmSelectLockedRecords
         Dim Rowscount As Integer = 0
         Dim IsError As Boolean = False
         currentConnection.Open()
+        Try
 
         Dim currentTransaction As SqlTransaction = currentConnection.BeginTransaction
         Dim clsDB As New ERP_DatabaseLayer.General.GN_LockedRecords(currentTransaction, currentConnection)
@@ -249,6 +250,8 @@ Public Class GN_FrmSelectLockedRecords
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            IsError = True
+            MessageBox.Show(ex.Message)
         Finally
             ' The grid is reloaded only after a commit that removed at least one row. After a
             ' rollback it still shows every record.
@@ -268,6 +271,9 @@ Public Class GN_FrmSelectLockedRecords
             clsDB = Nothing
             ' The progress bar is hidden on every path, including the declined confirmation.
             ProgressBarItem1.Visible = False
+        End Try
+        Finally
+            If currentConnection IsNot Nothing Then currentConnection.Close()
         End Try
     End Sub
     Private Sub LoadSettings()
