@@ -282,11 +282,13 @@ Public Class GN_FrmSelectLockedRecords
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            bError = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             ' Outcome of a batch, e.g. five selected rows: if all succeed, the transaction
             ' commits, the grid refills and the count 5 is reported; if the third returns False,
-            ' everything rolls back, including the first two. An exception is discarded by the
-            ' empty Catch and leaves bError False, so deletions done before it are committed.
+            ' everything rolls back, including the first two. An exception is shown and sets
+            ' bError as well, so deletions done before it are rolled back too.
             If bError = False Then
                 sqlTransACtion.Commit()
                 ' The grid is refilled only when at least one lock was removed.
@@ -305,7 +307,7 @@ Public Class GN_FrmSelectLockedRecords
                 sqlTransACtion.Rollback()
             End If
             ' Connection is closed and the progress bar hidden on every path, including rollback
-            ' and a swallowed exception.
+            ' and an exception.
             sqlConnection.Close()
             sqlConnection = Nothing
             sqlTransACtion = Nothing
