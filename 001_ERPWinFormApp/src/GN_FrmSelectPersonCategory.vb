@@ -552,7 +552,7 @@ Public Class GN_FrmSelectPersonCategory
                                 Exit Try
                             End If
                             Dim New_RowId As Long = Get_RowID_By_UniqueIdentifier("GN_PersonCategory", UniqueIdentifierValue_)
-                            If Inserted_RowIds.Length > 1 Then
+                            If Inserted_RowIds(0) <> 0 Then
                                 ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
                             End If
                             Inserted_RowIds(UBound(Inserted_RowIds)) = New_RowId
@@ -571,7 +571,7 @@ Public Class GN_FrmSelectPersonCategory
             Next
             bTestCompleted_ = True
         Catch ex As Exception
-
+            bFatalError_ = True
         Finally
             If bFatalError_ = False Then
                 SqlTran.Commit()
@@ -643,7 +643,7 @@ Public Class GN_FrmSelectPersonCategory
             Next
             bTestCompleted_ = True
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
         Finally
             obj_ = Nothing
             dt = Nothing
