@@ -166,7 +166,7 @@ Public Class GN_FrmSelectPerson_PersonType
             End With
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -358,6 +358,7 @@ Public Class GN_FrmSelectPerson_PersonType
             IsOK = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
         If SourceCon.State = ConnectionState.Open Then SourceCon.Close()
@@ -431,6 +432,7 @@ Public Class GN_FrmSelectPerson_PersonType
             IsOK = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
         If SourceCon.State = ConnectionState.Open Then SourceCon.Close()
