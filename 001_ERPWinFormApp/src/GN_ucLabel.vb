@@ -101,9 +101,9 @@ Public Class GN_ucLabel
 
     End Sub
     Private Sub lblResize1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp, lblMain.MouseUp, lblResize1.MouseUp, lblResize2.MouseUp, lblResize3.MouseUp, lblResize4.MouseUp, lblResize5.MouseUp, lblResize6.MouseUp, lblResize7.MouseUp, lblResize8.MouseUp
-        ' e.Location is relative to whichever control raised MouseUp, shifted by 40 on each axis,
-        ' yet it is compared with Me.Left below.
-        Dim NewX As Integer = e.Location.X + 40
+        ' NewX is the mouse X mapped from whichever control raised MouseUp into the parent's
+        ' coordinates and is compared with Me.Right below; NewY is e.Location.Y shifted by 40.
+        Dim NewX As Integer = Me.Parent.PointToClient(DirectCast(sender, Control).PointToScreen(e.Location)).X
         Dim NewY As Integer = e.Location.Y + 40
         If SelectedResizeLabel IsNot Nothing Then
             Select Case SelectedResizeLabel.Name.ToUpper
@@ -111,21 +111,21 @@ Public Class GN_ucLabel
 
                 ' Only the right-hand handle changes the size, and only the width.
                 Case lblResize2.Name.ToUpper
-                    If NewX > Me.Left Then
-                        Dim NewWidth As Integer = Me.Width + (NewX - Me.Left)
+                    If NewX > Me.Right Then
+                        Dim NewWidth As Integer = Me.Width + (NewX - Me.Right)
                         ' OwnerForm must be set before a widening drag reaches here. Example: Left
-                        ' 100, Width 234, mouse X 80 gives NewX 120 and NewWidth 254, capped at
+                        ' 100, Width 234, NewX 354 gives NewWidth 254, capped at
                         ' OwnerForm.Right - 20.
                         If NewWidth > OwnerForm_.Right Then
                             NewWidth = OwnerForm_.Right - 20
                         End If
                         Me.Width = NewWidth
-                    ElseIf NewX < Me.Left Then
-                        ' Example: Left 100, Width 234, mouse X 20 gives NewX 60 and NewWidth 194,
-                        ' floored at Left + 20.
-                        Dim NewWidth As Integer = Me.Width - (Me.Left - NewX)
-                        If NewWidth < Me.Left Then
-                            NewWidth = Me.Left + 20
+                    ElseIf NewX < Me.Right Then
+                        ' Example: Left 100, Width 234, NewX 294 gives NewWidth 194,
+                        ' floored at 20.
+                        Dim NewWidth As Integer = Me.Width - (Me.Right - NewX)
+                        If NewWidth < 20 Then
+                            NewWidth = 20
                         End If
                         Me.Width = NewWidth
                     End If
