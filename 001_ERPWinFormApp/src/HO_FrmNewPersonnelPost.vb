@@ -82,7 +82,7 @@ Public Class HO_FrmNewPersonnelPost
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType.Click
         Try
-            Dim Frm As New GN_FrmReturnPerson_PersonType
+            Using Frm As New GN_FrmReturnPerson_PersonType
 
             With Frm
                 ' The picker is limited to person type 4. Only a confirmed selection replaces the
@@ -91,17 +91,22 @@ Public Class HO_FrmNewPersonnelPost
                 .ShowDialog()
 
                 If .IsSelected Then
-                    GN_Person_GN_Fix_PersonType_ID_ = .ReturnRowID
+                    Dim NewID_ As Int64 = .ReturnRowID
                     Dim GN_Person_GN_Fix_PersonType As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
 
-                    txtGN_Person_GN_Fix_PersonType_RowCode.Text = GN_Person_GN_Fix_PersonType.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_)
-                    txtGN_Person_ID_N.Text = GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_)
+                    Dim RowCode_ As String = GN_Person_GN_Fix_PersonType.Get_RowCode(NewID_)
+                    Dim PersonID_N_ As String = GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(NewID_)
+                    GN_Person_GN_Fix_PersonType_ID_ = NewID_
+                    txtGN_Person_GN_Fix_PersonType_RowCode.Text = RowCode_
+                    txtGN_Person_ID_N.Text = PersonID_N_
                     txtRowDesc.Focus()
                 End If
 
             End With
+            End Using
 
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
 
