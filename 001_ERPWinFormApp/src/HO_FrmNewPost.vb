@@ -214,6 +214,7 @@ Public Class HO_FrmNewPost
             SqTran.Commit()
             ReturnValue_ = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         ' The connection is closed on every path, including after a swallowed exception.
         If SqConnection.State = ConnectionState.Open Then SqConnection.Close()
@@ -247,6 +248,7 @@ Public Class HO_FrmNewPost
             SqTran.Commit()
             ReturnValue_ = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If SqConnection.State = ConnectionState.Open Then SqConnection.Close()
 
@@ -283,6 +285,8 @@ Public Class HO_FrmNewPost
 
             ReturnValue_ = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
+            btnSaveAndClose.Enabled = False
         End Try
 
         If Not ReturnValue_ Then Err_.MsgErr()
