@@ -66,6 +66,7 @@ Public Class HO_FrmOrganizationChartTree
         ' Keeps the button disabled while the load runs, so a click handled inside DoEvents cannot
         ' start a second refill over a half-built tree.
         btnFillTreeView.Enabled = False
+        Try
 
         Fill_TreeView()
 
@@ -73,7 +74,9 @@ Public Class HO_FrmOrganizationChartTree
         ' tree.
         Show_Selected_Node_Info()
 
-        btnFillTreeView.Enabled = True
+        Finally
+            btnFillTreeView.Enabled = True
+        End Try
     End Sub
 
     Private Sub btnShowAccountTreeForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShowAccountTreeForm.Click
@@ -111,7 +114,7 @@ Public Class HO_FrmOrganizationChartTree
             End Select
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         Finally
 
         End Try
@@ -260,7 +263,7 @@ Public Class HO_FrmOrganizationChartTree
                     End If
             End Select
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         Finally
 
         End Try
