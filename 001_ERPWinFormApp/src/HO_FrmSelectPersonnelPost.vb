@@ -346,8 +346,9 @@ Public Class HO_FrmSelectPersonnelPost
             Res_ = True
             '------------------------------------------   
         Catch ex As Exception
-            ' Any exception leaves Res_ False, so the error recorded in Err_ is shown below
+            ' Any exception leaves Res_ False; its message is shown here, and Err_ is shown below
             ' instead of the count.
+            PublicVariables.Err_.ErrDesc = ex.Message
             Exit Try
         Finally
         End Try
@@ -416,6 +417,7 @@ Public Class HO_FrmSelectPersonnelPost
             Res_ = True
             '------------------------------------------   
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
             Exit Try
         Finally
         End Try
