@@ -369,7 +369,8 @@ Public Class HO_FrmSelectPost
         End With
         ' All deletes share one transaction. The first failed delete moves the grid to that row
         ' and leaves the Try before Commit, so none of the selected rows are deleted. An exception
-        ' also skips Commit and is swallowed; flag_Success stays False and Err_.MsgErr reports it.
+        ' also skips Commit and is traced; flag_Success stays False and Err_.MsgErr reports it.
+        Me.Enabled = False
         Try
             sqlConnection.Open()
             SQLTrans = sqlConnection.BeginTransaction()
@@ -396,7 +397,9 @@ Public Class HO_FrmSelectPost
             flag_Success = True
 
         Catch Ex As Exception
+            Err_.ErrDesc = Ex.Message
         Finally
+            Me.Enabled = True
         End Try
 
         ' Closing the connection with the transaction still open rolls it back, which is how the
@@ -477,6 +480,7 @@ Public Class HO_FrmSelectPost
             flag_Success = True
 
         Catch Ex As Exception
+            Err_.ErrDesc = Ex.Message
         Finally
         End Try
 
