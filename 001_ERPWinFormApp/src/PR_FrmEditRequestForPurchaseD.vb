@@ -147,7 +147,7 @@ Public Class PR_FrmEditRequestForPurchaseD
             Result = True
 FinishUp:
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
         ' An exception caught above also ends here with Result False; the message comes from
         ' whatever Err_ holds.
@@ -234,7 +234,7 @@ FinishUp:
             If dt.Rows.Count > 0 Then
                 ' The clerk's name comes from the person record, so the clerk row is only used to
                 ' reach GN_Person_ID.
-                GN_Person_ID = CLng(WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("GN_Person_ID"), ""))
+                GN_Person_ID = CLng(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0).Item("GN_Person_ID"), -1))
             End If
             Dim objPerson As New ERP_DatabaseLayer.General.GN_Person
             dt = objPerson.Select_By_RowID(GN_Person_ID)
@@ -244,7 +244,7 @@ FinishUp:
 
             Result = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
         ' An exception part way leaves the fields filled so far and shows the stored error; the
         ' form still opens.
