@@ -174,6 +174,7 @@ Public Class PR_FrmNewAccDocPatternType_InvoiceH
             Trans.Commit()
             Res_ = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Cn.State = ConnectionState.Open Then Cn.Close()
@@ -209,7 +210,7 @@ Public Class PR_FrmNewAccDocPatternType_InvoiceH
             Trans.Commit()
             Res_ = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then Cn.Close()
         If Res_ = False Then ERP_Common.PublicVariables.Err_.MsgErr()
