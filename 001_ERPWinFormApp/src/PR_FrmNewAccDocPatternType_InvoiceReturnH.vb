@@ -163,6 +163,7 @@ Public Class PR_FrmNewAccDocPatternType_InvoiceReturnH
             Tr_.Commit()
             IsSuccessfull_ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 ExitForm:
         If Cn_.State = ConnectionState.Open Then Cn_.Close()
@@ -193,6 +194,7 @@ ExitForm:
             Tr_.Commit()
             IsSuccessfull_ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 ExitForm:
         If Cn_.State = ConnectionState.Open Then Cn_.Close()
