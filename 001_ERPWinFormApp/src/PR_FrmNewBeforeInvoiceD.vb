@@ -85,7 +85,7 @@ Public Class PR_FrmNewBeforeInvoiceD
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
     Handles btnSelect_CM_Good.Click
         Try
-            Dim _Form As New CM_FrmReturnGood
+            Using _Form As New CM_FrmReturnGood
             With _Form
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.All
                 .CanPurchase = ERP_Common.Enums.BolThreeState.True
@@ -101,6 +101,7 @@ Public Class PR_FrmNewBeforeInvoiceD
                     End If
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -189,6 +190,7 @@ Public Class PR_FrmNewBeforeInvoiceD
             End If
         End With
         btnTax.Focus()
+        _Form.Dispose()
         _Form = Nothing
     End Sub
 
@@ -208,6 +210,7 @@ Public Class PR_FrmNewBeforeInvoiceD
             End If
         End With
         txtRowDesc.Focus()
+        _Form.Dispose()
         _Form = Nothing
     End Sub
 
