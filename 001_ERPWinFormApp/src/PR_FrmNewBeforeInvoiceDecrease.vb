@@ -256,7 +256,7 @@ Public Class PR_FrmNewBeforeInvoiceDecrease
 
             If Not PR_BeforeInvoiceDecrease_.Insert_(PR_BeforeInvoiceH_ID_, CLng(ucfPR_InvoiceDecreaseType.ReturnId), _
                                             PR_DType_ID, _
-                                            CType(txtDecreasePercent.Text, Decimal), _
+                                            CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtDecreasePercent.Text, 0), Decimal), _
                                             ucmDecreaseTot.Value, txtRowDesc.Text, UDID) Then
 
                 ' Jumping past Commit leaves the transaction uncommitted. Closing the connection
@@ -268,7 +268,7 @@ Public Class PR_FrmNewBeforeInvoiceDecrease
             trn.Commit()
             result = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
 
@@ -297,6 +297,7 @@ End_:
 
             result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Not result Then PublicVariables.Err_.MsgErr()
