@@ -65,7 +65,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
             sqlTrans.Commit()
             res = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
         If res = False Then Err_.MsgErr()
@@ -116,7 +116,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
             sqlTrans.Commit()
             res = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
         If res = False Then Err_.MsgErr()
@@ -180,7 +180,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
 
             res = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
         If res = False Then Err_.MsgErr()
     End Sub
@@ -347,8 +347,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
     End Sub
 
     ''' <summary>
-    ''' Toggles only the header fields. txtExpirationDate is never made editable here, and
-    ''' txtDocNo's TabStop is set only in ViewMode.
+    ''' Toggles only the header fields. txtExpirationDate is never made editable here.
     ''' </summary>
     Private Sub Set_FormMode_Header(ByVal _FormModeHeader As ERP_Common.Enums.FrmNewEditModes)
         Select Case _FormModeHeader
@@ -363,6 +362,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
                 Me.txtRowDesc.TabStop = True
                 Me.txtRowDesc.BackColor = SystemColors.Window
                 Me.txtDocNo.ReadOnly = False
+                Me.txtDocNo.TabStop = True
                 Me.txtDocNo.BackColor = SystemColors.Window
                 Me.txtConditions.ReadOnly = False
                 Me.txtConditions.TabStop = True
@@ -381,6 +381,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
                 Me.txtRowDesc.TabStop = True
                 Me.txtRowDesc.BackColor = SystemColors.Window
                 Me.txtDocNo.ReadOnly = False
+                Me.txtDocNo.TabStop = True
                 Me.txtDocNo.BackColor = SystemColors.Window
                 Me.txtConditions.ReadOnly = False
                 Me.txtConditions.TabStop = True
