@@ -449,6 +449,9 @@ Public Class PR_FrmNewBeforeInvoiceIncrease
             .Value = 0
         End With
 
+        btnDelete.Enabled = False
+        GridEX1.Enabled = False
+
         Try
 
             SqlCn.Open()
@@ -483,6 +486,9 @@ Public Class PR_FrmNewBeforeInvoiceIncrease
 
         End Try
         If SqlCn.State = ConnectionState.Open Then SqlCn.Close()
+
+        GridEX1.Enabled = True
+        btnDelete.Enabled = True
 
         If result Then
             ' The grid and the parent summary are refreshed only after a committed delete of at
