@@ -261,6 +261,7 @@ Public Class PR_FrmNewInvoiceDecrease
             TR.Commit()
             _Is_ok = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 Line_Err:
         If CN.State = ConnectionState.Open Then CN.Close()
@@ -284,6 +285,7 @@ Line_Err:
             '---------------------
             _Is_ok = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Not _Is_ok Then PublicVariables.Err_.MsgErr()
     End Sub
@@ -514,6 +516,7 @@ Line_Err:
             TR.Commit()
             _Is_ok = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
 Line_Err:
