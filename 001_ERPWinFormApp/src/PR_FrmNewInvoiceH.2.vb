@@ -231,17 +231,20 @@ Partial Public Class PR_FrmNewInvoiceH
                 ' Fields change only on a confirmed pick. Cancelling the dialog keeps the previous
                 ' vendor.
                 If .IsSelected = True Then
-                    GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
-
                     Dim GN_Person_GN_Fix_PersonType As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = GN_Person_GN_Fix_PersonType.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Vendor_)
-                    txtGN_Person_ID_N_Vendor.Text = GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
+                    Dim RowCode_Vendor As String = GN_Person_GN_Fix_PersonType.Get_RowCode(.ReturnRowID)
+                    Dim Person_ID_N_Vendor As String = GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(.ReturnRowID)
+
+                    GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
+                    txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = RowCode_Vendor
+                    txtGN_Person_ID_N_Vendor.Text = Person_ID_N_Vendor
 
                     btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Focus()
                 End If
 
             End With
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
 
 
@@ -263,11 +266,13 @@ Partial Public Class PR_FrmNewInvoiceH
                 .ShowDialog()
 
                 If .IsSelected = True Then
-                    GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID
-
                     Dim GN_Person_GN_Fix_PersonType As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = GN_Person_GN_Fix_PersonType.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Supplier_)
-                    txtGN_Person_ID_N_Supplier.Text = GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
+                    Dim RowCode_Supplier As String = GN_Person_GN_Fix_PersonType.Get_RowCode(.ReturnRowID)
+                    Dim Person_ID_N_Supplier As String = GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(.ReturnRowID)
+
+                    GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID
+                    txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = RowCode_Supplier
+                    txtGN_Person_ID_N_Supplier.Text = Person_ID_N_Supplier
 
                     ucfPR_AccDocPatternType_InvoiceH.Focus()
 
@@ -276,6 +281,7 @@ Partial Public Class PR_FrmNewInvoiceH
 
             End With
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -446,7 +452,7 @@ Partial Public Class PR_FrmNewInvoiceH
 
             End With
         Catch ex As Exception
-            'Do Nothing
+            MessageBox.Show(ex.Message)
         End Try
 
 
@@ -570,7 +576,7 @@ Partial Public Class PR_FrmNewInvoiceH
             End Select
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -601,7 +607,7 @@ Partial Public Class PR_FrmNewInvoiceH
             End With
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub btnGN_Appendix_Click(sender As System.Object, e As System.EventArgs) Handles btnGN_Appendix.Click
