@@ -16,7 +16,7 @@ Partial Public Class PR_FrmNewInvoiceH
     ''' <summary>
     ''' Opens the receipt dialog in a mode that follows this form's state. It only collects receipt
     ''' data into WH_InputDocH_INFO_, and nothing is written until the header is saved. Any
-    ''' exception is swallowed, so a failure here shows no message.
+    ''' exception is shown as an error message.
     ''' </summary>
     Private Sub btnWH_InputDocH_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles btnWH_InputDocH.Click
         Try
@@ -97,7 +97,7 @@ Partial Public Class PR_FrmNewInvoiceH
             End If
 
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
     ''' <summary>
@@ -142,14 +142,12 @@ Partial Public Class PR_FrmNewInvoiceH
                 If RowID_ = -1 Then
 
                     If Not INSERT_() Then
-                        Err_.MsgErr()
                         Exit Sub
                     End If
 
                 ElseIf RowID_ <> -1 Then
 
                     If Not UPDATE_() Then
-                        Err_.MsgErr()
                         Exit Sub
                     End If
                 End If
@@ -400,6 +398,7 @@ Partial Public Class PR_FrmNewInvoiceH
             INSERT_ = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 ' Every failure path jumps here. A transaction that was never committed is rolled back when its
 ' connection is closed.
@@ -486,6 +485,7 @@ A1:
             UPDATE_ = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 A1:
         If _Cn.State = ConnectionState.Open Then _Cn.Close()
