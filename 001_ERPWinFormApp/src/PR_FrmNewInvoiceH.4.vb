@@ -264,9 +264,10 @@ Partial Public Class PR_FrmNewInvoiceH
                 txtRowDesc.BackColor = Drawing.SystemColors.Window
 
 
-                ' TabStop on txtDocNo is never set back to True here. After a read-only pass it
-                ' stays out of the tab order.
+                ' TabStop on txtDocNo is set back to True here. After a read-only pass it
+                ' returns to the tab order.
                 txtDocNo.ReadOnly = False
+                txtDocNo.TabStop = True
                 txtDocNo.BackColor = Drawing.SystemColors.Window
 
                 txtConditions.ReadOnly = False
@@ -304,6 +305,7 @@ Partial Public Class PR_FrmNewInvoiceH
 
 
                 txtDocNo.ReadOnly = False
+                txtDocNo.TabStop = True
                 txtDocNo.BackColor = Drawing.SystemColors.Window
 
 
