@@ -265,11 +265,11 @@ Public Class PR_FrmNewInvoiceIncrease
             End If
 
             sql_Tr.Commit()
-            ' flag_ becomes True only after a commit. The empty Catch leaves it False, so any
+            ' flag_ becomes True only after a commit. The Catch sets it to False, so any
             ' exception ends in the error message below.
             flag_ = True
         Catch ex As Exception
-
+            flag_ = False
         End Try
 ' Reached both after normal completion and through GoTo on a failed step.
 Err_Handler:
@@ -538,6 +538,7 @@ Err_Handler:
             sql_Tr.Commit()
             flag_ = True
         Catch ex As Exception
+            flag_ = False
         End Try
 Err_Handler:
         If sql_c.State = ConnectionState.Open Then sql_c.Close()
