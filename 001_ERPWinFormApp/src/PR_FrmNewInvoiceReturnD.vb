@@ -260,7 +260,7 @@ Public Class PR_FrmNewInvoiceReturnD
         ' A unit price of zero is accepted. Only a negative price is refused.
         If ucmUnitPrice.Value < 0 Then
             Msg.Err("بهای واحد صحیح نمی باشد", "خطا")
-            txtQuantity.Focus()
+            ucmUnitPrice.Focus()
             Return False
         End If
         If PR_InvoiceReturnH_.CanEdit(PR_InvoiceReturnH_ID_, True) = False Then Return False
@@ -366,6 +366,7 @@ Line_End:
             Tr.Commit()
             RetVal = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 Line_End:
         If Cnn.State = ConnectionState.Open Then Cnn.Close()
@@ -415,6 +416,9 @@ Line_End:
 
             RetVal = True
         Catch ex As Exception
+            btnSaveAndClose.Enabled = False
+            btnSaveAndNew.Enabled = False
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If RetVal = False Then ERP_Common.PublicVariables.Err_.MsgErr()
     End Sub
