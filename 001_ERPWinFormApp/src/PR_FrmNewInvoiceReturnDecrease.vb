@@ -285,8 +285,11 @@ Public Class PR_FrmNewInvoiceReturnDecrease
             Res_ = True
 
         Catch ex As Exception
+            If Cn.State = ConnectionState.Open Then Cn.Close()
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            Return Res_
         End Try
-' Both failure paths and the empty Catch arrive here with Res_ still False, so the stored error is
+' Both failure paths arrive here with Res_ still False, so the stored error is
 ' shown once.
 LabelExit:
         If Cn.State = ConnectionState.Open Then Cn.Close()
@@ -310,6 +313,8 @@ LabelExit:
 
             Result = True
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            Exit Sub
         End Try
 
         If Result = False Then ERP_Common.PublicVariables.Err_.MsgErr()
@@ -562,6 +567,10 @@ LabelExit:
             Result = True
 
         Catch ex As Exception
+            If Cn.State = ConnectionState.Open Then Cn.Close()
+            ProgressBarItem1.Visible = False
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            Exit Sub
         Finally
         End Try
 LabelExit:
