@@ -221,20 +221,20 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                 ' Cancelling the picker keeps the previous vendor.
                 If Not .IsSelected Then Exit Sub
 
-                GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
-
-
-
                 Dim DB As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = DB.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Vendor_)
-                txtGN_Person_ID_N_Vendor.Text = DB.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
+                Dim RowCode_ As String = DB.Get_RowCode(.ReturnRowID)
+                Dim PersonName_ As String = DB.Get_GN_Person_ID_N(.ReturnRowID)
+
+                GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
+                txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = RowCode_
+                txtGN_Person_ID_N_Vendor.Text = PersonName_
                 ' Focus continues from vendor to supplier, then to the accounting pattern
                 ' selector.
                 btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Focus()
 
             End With
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
 
@@ -261,18 +261,20 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                 ' Cancelling the picker keeps the previous supplier.
                 If Not .IsSelected Then Exit Sub
 
+                Dim DB As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
+                Dim RowCode_ As String = DB.Get_RowCode(.ReturnRowID)
+                Dim PersonName_ As String = DB.Get_GN_Person_ID_N(.ReturnRowID)
+
                 GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID
 
-                Dim DB As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-
                 txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = _
-                        DB.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Supplier_)
-                txtGN_Person_ID_N_Supplier.Text = DB.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
+                        RowCode_
+                txtGN_Person_ID_N_Supplier.Text = PersonName_
                 ucfPR_AccDocPatternType_InvoiceReturnH.Focus()
 
             End With
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub btnRemove_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, _
@@ -405,7 +407,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             End With
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub btnRemovePR_InvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemovePR_InvoiceH.Click
@@ -424,7 +426,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -517,7 +519,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -551,7 +553,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             End With
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
