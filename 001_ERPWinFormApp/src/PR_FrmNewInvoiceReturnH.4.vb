@@ -384,6 +384,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                 txtRowDesc.TabStop = True
                 txtRowDesc.BackColor = System.Drawing.SystemColors.Window
                 txtDocNo.ReadOnly = False
+                txtDocNo.TabStop = True
                 txtDocNo.BackColor = System.Drawing.SystemColors.Window
                 txtConditions.ReadOnly = False
                 txtConditions.TabStop = True
