@@ -236,8 +236,9 @@ Public Class PR_FrmNewInvoiceReturnIncrease
             sq_tr.Commit()
             bResult = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
-' This point is reached on success, on a failed step, and after a swallowed exception. bResult is
+' This point is reached on success, on a failed step, and after a caught exception. bResult is
 ' True only if Commit ran.
 RoleBack:
         If cn.State = ConnectionState.Open Then cn.Close()
@@ -480,6 +481,7 @@ RoleBack:
 ' The label sits inside Try so the jump stays within the block. bResult stays False on this path.
 RoleBack:
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
