@@ -291,7 +291,7 @@ Public Class PR_FrmNewOrderToBuyD
             result = True
 
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If cn_.State = ConnectionState.Open Then cn_.Close()
@@ -326,7 +326,7 @@ Public Class PR_FrmNewOrderToBuyD
             result = True
 
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If cn_.State = ConnectionState.Open Then cn_.Close()
@@ -384,7 +384,8 @@ Public Class PR_FrmNewOrderToBuyD
             End If
             result = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+            btnSaveAndClose.Enabled = False
         End Try
 
         If result = False Then
