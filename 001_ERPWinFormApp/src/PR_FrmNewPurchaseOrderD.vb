@@ -274,7 +274,7 @@ Public Class PR_FrmNewPurchaseOrderD
             Trans.Commit()
             IsInsertComplete_ = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 Line_Exit:
         ' The connection is closed on every path. Err_ is reported only when the completion flag
@@ -307,7 +307,7 @@ Line_Exit:
             Trans.Commit()
             IsUpdateComplete_ = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 Line_Exit:
         If Cn.State = ConnectionState.Open Then Cn.Close()
