@@ -100,7 +100,7 @@ Public Class PR_FrmNewRequestForPurchaseD
 
         Try
             ' The picker shows only goods marked as purchasable.
-            Dim Frm As New CM_FrmReturnGood
+            Using Frm As New CM_FrmReturnGood
             With Frm
                 .FilterGoods_ = CM_Good.FilterGoods.None
                 .CanPurchase = Enums.BolThreeState.Yes
@@ -120,8 +120,9 @@ Public Class PR_FrmNewRequestForPurchaseD
 
                 End If
             End With
+            End Using
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
     Private Sub txtTotalPrice_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTotalPrice.TextChanged
@@ -579,7 +580,7 @@ ExitTry:
             End If
 
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
 
