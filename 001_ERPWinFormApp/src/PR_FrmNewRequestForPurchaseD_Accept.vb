@@ -493,7 +493,7 @@ Public Class PR_FrmNewRequestForPurchaseD_Accept
             tr.Commit()
             finalRetVal_ = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
@@ -589,7 +589,7 @@ lblCallSP:
             tr.Commit()
             finalRetVal_ = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
