@@ -395,7 +395,7 @@ Public Class PR_FrmReportBeforeInvoiceD
                                   "", _
                                   txtBarcode.Text, _
                                   txtCM_Good_ID_N.Text, _
-                                  ucfCM_GoodTechnicalNoH.ReturnId(), _
+                                  ucfCM_GoodTechnicalNoH.ReturnDesc(), _
                                   ucfCM_GoodCategory.ReturnCode(), _
                                   ucfCM_GoodCategory.ReturnDesc(), _
                                   txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text, _
@@ -409,7 +409,7 @@ Public Class PR_FrmReportBeforeInvoiceD
                                   txtDocNo2.Text, _
                                   txtBarcode.Text, _
                                   txtCM_Good_ID_N.Text, _
-                                  ucfCM_GoodTechnicalNoH.ReturnId(), _
+                                  ucfCM_GoodTechnicalNoH.ReturnDesc(), _
                                   ucfCM_GoodCategory.ReturnCode(), _
                                   ucfCM_GoodCategory.ReturnDesc(), _
                                   txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text, _
@@ -424,7 +424,7 @@ Public Class PR_FrmReportBeforeInvoiceD
                               "", _
                               txtBarcode.Text, _
                               txtCM_Good_ID_N.Text, _
-                              ucfCM_GoodTechnicalNoH.ReturnId(), _
+                              ucfCM_GoodTechnicalNoH.ReturnDesc(), _
                               ucfCM_GoodCategory.ReturnCode(), _
                               ucfCM_GoodCategory.ReturnDesc(), _
                               txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text, _
