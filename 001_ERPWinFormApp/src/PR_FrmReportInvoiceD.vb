@@ -411,7 +411,7 @@ Public Class PR_FrmReportInvoiceD
                                                "", _
                                                txtBarcode.Text, _
                                                txtCM_Good_ID_N.Text, _
-                                               ucfCM_GoodTechnicalNoH.ReturnId, _
+                                               ucfCM_GoodTechnicalNoH.ReturnDesc, _
                                                ucfCM_GoodCategory.ReturnCode, _
                                                ucfCM_GoodCategory.ReturnDesc, _
                                                txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text, _
@@ -427,7 +427,7 @@ Public Class PR_FrmReportInvoiceD
                                                txtDocNo2.Text, _
                                                txtBarcode.Text, _
                                                txtCM_Good_ID_N.Text, _
-                                               ucfCM_GoodTechnicalNoH.ReturnId, _
+                                               ucfCM_GoodTechnicalNoH.ReturnDesc, _
                                                ucfCM_GoodCategory.ReturnCode, _
                                                ucfCM_GoodCategory.ReturnDesc, _
                                                txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text, _
@@ -443,7 +443,7 @@ Public Class PR_FrmReportInvoiceD
                                            "", _
                                            txtBarcode.Text, _
                                                txtCM_Good_ID_N.Text, _
-                                               ucfCM_GoodTechnicalNoH.ReturnId, _
+                                               ucfCM_GoodTechnicalNoH.ReturnDesc, _
                                                ucfCM_GoodCategory.ReturnCode, _
                                                ucfCM_GoodCategory.ReturnDesc, _
                                                txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text, _
