@@ -426,20 +426,20 @@ Public Class PR_FrmReportPurchaseOrderD
                         ' Values follow the column order added above. The unused date or number
                         ' pair is sent as empty strings.
                         .Rows.Add(Me.UcFarsiDate1.Value, Me.UcFarsiDate2.Value, "", "", _
-                                 Me.txtBarcode.Text, Me.txtCM_Good_ID_N.Text, Me.ucfCM_GoodTechnicalNoH.ReturnId, _
+                                 Me.txtBarcode.Text, Me.txtCM_Good_ID_N.Text, Me.ucfCM_GoodTechnicalNoH.ReturnDesc, _
                                  Me.ucfCM_GoodCategory.ReturnCode, Me.ucfCM_GoodCategory.ReturnDesc, _
                                  Me.txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text, Me.txtGN_Person_ID_N_Vendor.Text, _
                                  Me.txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text, Me.txtGN_Person_ID_N_Supplier.Text)
                     ElseIf Me.optDocNo.Checked Then
                         .Rows.Add("", "", Me.txtDocNo1.Text, Me.txtDocNo2.Text, _
-                        Me.txtBarcode.Text, Me.txtCM_Good_ID_N.Text, Me.ucfCM_GoodTechnicalNoH.ReturnId, _
+                        Me.txtBarcode.Text, Me.txtCM_Good_ID_N.Text, Me.ucfCM_GoodTechnicalNoH.ReturnDesc, _
                                  Me.ucfCM_GoodCategory.ReturnCode, Me.ucfCM_GoodCategory.ReturnDesc, _
                         Me.txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text, Me.txtGN_Person_ID_N_Vendor.Text, _
                                  Me.txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text, Me.txtGN_Person_ID_N_Supplier.Text)
                     End If
                 Else
                     .Rows.Add("", "", "", "", _
-                        Me.txtBarcode.Text, Me.txtCM_Good_ID_N.Text, Me.ucfCM_GoodTechnicalNoH.ReturnId, _
+                        Me.txtBarcode.Text, Me.txtCM_Good_ID_N.Text, Me.ucfCM_GoodTechnicalNoH.ReturnDesc, _
                                  Me.ucfCM_GoodCategory.ReturnCode, Me.ucfCM_GoodCategory.ReturnDesc, _
                         Me.txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text, Me.txtGN_Person_ID_N_Vendor.Text, _
                                  Me.txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text, Me.txtGN_Person_ID_N_Supplier.Text)
