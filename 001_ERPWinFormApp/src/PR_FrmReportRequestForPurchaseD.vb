@@ -136,7 +136,7 @@ Public Class PR_FrmReportRequestForPurchaseD
 
   Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
     Try
-      Dim FormObj As New CM_FrmReturnGood
+      Using FormObj As New CM_FrmReturnGood
       With FormObj
         .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.ALL
         .ShowDialog()
@@ -146,6 +146,7 @@ Public Class PR_FrmReportRequestForPurchaseD
           ShowSelectedGood_Info()
         End If
       End With
+      End Using
     Catch ex As Exception
     End Try
   End Sub
