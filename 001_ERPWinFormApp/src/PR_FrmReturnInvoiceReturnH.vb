@@ -220,21 +220,24 @@ Public Class PR_FrmReturnInvoiceReturnH
     ''' <remarks></remarks>
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 ' The vendor and supplier pickers differ only in the person type ID passed here
                 ' and the fields they fill.
                 .GN_Fix_PersonType_ID_ = 3
                 .ShowDialog()
                 If .IsSelected Then
-                    GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
                     Dim GNPersonTypeDL As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = GNPersonTypeDL.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Vendor_)
-                    txtGN_Person_ID_N_Vendor.Text = GNPersonTypeDL.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
+                    Dim RowCode As String = CStr(GNPersonTypeDL.Get_RowCode(.ReturnRowID))
+                    Dim PersonName As String = CStr(GNPersonTypeDL.Get_GN_Person_ID_N(.ReturnRowID))
+                    GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
+                    txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = RowCode
+                    txtGN_Person_ID_N_Vendor.Text = PersonName
                 End If
             End With
+            End Using
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -253,19 +256,22 @@ Public Class PR_FrmReturnInvoiceReturnH
     ''' <remarks></remarks>
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 5
                 .ShowDialog()
                 If .IsSelected Then
-                    GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID
                     Dim GNPersonTypeDL As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = GNPersonTypeDL.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Supplier_)
-                    txtGN_Person_ID_N_Supplier.Text = GNPersonTypeDL.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
+                    Dim RowCode As String = CStr(GNPersonTypeDL.Get_RowCode(.ReturnRowID))
+                    Dim PersonName As String = CStr(GNPersonTypeDL.Get_GN_Person_ID_N(.ReturnRowID))
+                    GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID
+                    txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = RowCode
+                    txtGN_Person_ID_N_Supplier.Text = PersonName
                 End If
             End With
+            End Using
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -315,7 +321,7 @@ Public Class PR_FrmReturnInvoiceReturnH
         '
         'default ExtraWhere
         '
-        WhereCondition_ = "and (1=1)"
+        If String.IsNullOrEmpty(WhereCondition_) Then WhereCondition_ = "and (1=1)"
 
         '
         ' Fill Data
