@@ -132,7 +132,7 @@ Public Class PR_FrmReturnPurchaseOrderH
    
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType()
+            Using frm As New GN_FrmReturnPerson_PersonType()
             With frm
                 .GN_Fix_PersonType_ID_ = 3
                 .ShowDialog()
@@ -145,6 +145,7 @@ Public Class PR_FrmReturnPurchaseOrderH
                     txtGN_Person_ID_N_Vendor.Text = obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -158,7 +159,7 @@ Public Class PR_FrmReturnPurchaseOrderH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType()
+            Using frm As New GN_FrmReturnPerson_PersonType()
             With frm
                 .GN_Fix_PersonType_ID_ = 5
                 .ShowDialog()
@@ -169,6 +170,7 @@ Public Class PR_FrmReturnPurchaseOrderH
                     txtGN_Person_ID_N_Supplier.Text = obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
