@@ -173,14 +173,16 @@ Public Class PR_FrmReturnPurchaseOrderH_ForBeforeInvoiceH
                 .GN_Fix_PersonType_ID_ = 3
                 .ShowDialog()
                 If frm.IsSelected Then
-                    GN_Person_GN_Fix_PersonType_ID_Vendor_ = frm.ReturnRowID
                     Dim ObjPerson As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = ObjPerson.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Vendor_)
-                    txtGN_Person_ID_N_Vendor.Text = ObjPerson.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
+                    Dim RowCode_ As String = ObjPerson.Get_RowCode(frm.ReturnRowID)
+                    Dim ID_N_ As String = ObjPerson.Get_GN_Person_ID_N(frm.ReturnRowID)
+                    GN_Person_GN_Fix_PersonType_ID_Vendor_ = frm.ReturnRowID
+                    txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = RowCode_
+                    txtGN_Person_ID_N_Vendor.Text = ID_N_
                 End If
             End With
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub btnRemove_GN_Person_GN_Fix_PersonType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove_GN_Person_GN_Fix_PersonType_Vendor.Click
@@ -198,14 +200,16 @@ Public Class PR_FrmReturnPurchaseOrderH_ForBeforeInvoiceH
                 .GN_Fix_PersonType_ID_ = 5
                 .ShowDialog()
                 If frm.IsSelected Then
-                    GN_Person_GN_Fix_PersonType_ID_Supplier_ = frm.ReturnRowID
                     Dim ObjPerson As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = ObjPerson.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Supplier_)
-                    txtGN_Person_ID_N_Supplier.Text = ObjPerson.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
+                    Dim RowCode_ As String = ObjPerson.Get_RowCode(frm.ReturnRowID)
+                    Dim ID_N_ As String = ObjPerson.Get_GN_Person_ID_N(frm.ReturnRowID)
+                    GN_Person_GN_Fix_PersonType_ID_Supplier_ = frm.ReturnRowID
+                    txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = RowCode_
+                    txtGN_Person_ID_N_Supplier.Text = ID_N_
                 End If
             End With
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub btnRemove_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove_GN_Person_GN_Fix_PersonType_Supplier.Click
