@@ -377,6 +377,7 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceH
       Tr.Commit()
       IsOk = True
     Catch ex As Exception
+      PublicVariables.Err_.ErrDesc = ex.Message
     Finally
     End Try
     If Con.State = ConnectionState.Open Then Con.Close()
@@ -441,6 +442,7 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceH
       Tr.Commit()
       IsOk = True
     Catch ex As Exception
+      PublicVariables.Err_.ErrDesc = ex.Message
     Finally
     End Try
     If Con.State = ConnectionState.Open Then Con.Close()
