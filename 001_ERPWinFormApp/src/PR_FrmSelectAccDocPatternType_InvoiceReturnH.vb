@@ -336,6 +336,7 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceReturnH
 
 
         Dim IsOK As Boolean = False
+        Dim ExMsg As String = ""
         Err_.ClearErr()
 
         Dim cn As New SqlClient.SqlConnection(CnString)
@@ -390,6 +391,7 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceReturnH
             IsOK = True
 
         Catch ex As Exception
+            ExMsg = ex.Message
         Finally
         End Try
 
@@ -405,7 +407,7 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceReturnH
                 WelmeviaLibrary.Msg.Info("تعداد " & CountRowAffected.ToString & " رکورد حذف گردید ")
             End If
         Else
-            Err_.MsgErr()
+            If ExMsg <> "" Then MsgBox(ExMsg, MsgBoxStyle.Critical) Else Err_.MsgErr()
         End If
 
 
@@ -431,6 +433,7 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceReturnH
         If WelmeviaLibrary.Msg.Question(Msg__, "تغییر وضعیت فعال") = MsgBoxResult.No Then Exit Sub
 
         Dim IsOK As Boolean = False
+        Dim ExMsg As String = ""
         Err_.ClearErr()
 
         Dim cn As New SqlClient.SqlConnection(CnString)
@@ -474,6 +477,7 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceReturnH
             IsOK = True
 
         Catch ex As Exception
+            ExMsg = ex.Message
         Finally
         End Try
 
@@ -485,7 +489,7 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceReturnH
                 WelmeviaLibrary.Msg.Info("تعداد " & CountRowAffected.ToString & " رکورد بروزرسانی گردید ")
             End If
         Else
-            Err_.MsgErr()
+            If ExMsg <> "" Then MsgBox(ExMsg, MsgBoxStyle.Critical) Else Err_.MsgErr()
         End If
         ProgressBarItem1.Visible = False
     End Sub
