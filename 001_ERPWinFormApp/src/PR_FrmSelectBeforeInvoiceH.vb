@@ -538,6 +538,7 @@ Public Class PR_FrmSelectBeforeInvoiceH
             .Minimum = 0    'start value
             .Value = 0      'Current Value
         End With
+        Me.Enabled = False
         Try
             cn.Open()
             ' Every Delete_ call goes through this transaction. Nothing is saved until Commit.
@@ -567,14 +568,15 @@ Public Class PR_FrmSelectBeforeInvoiceH
             cm.Commit()
             IsDone = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
-        ' Reached on success, on a failed delete, and after an exception, which is swallowed
+        ' Reached on success, on a failed delete, and after an exception, which is shown
         ' above. The connection is always closed here.
         If cn.State = ConnectionState.Open Then
             cn.Close()
         End If
+        Me.Enabled = True
         ' The grid is reloaded only after a commit that removed at least one row.
         If (IsDone = True) Then
             If (DelRecCount > 0) Then
