@@ -377,7 +377,7 @@ Public Class PR_FrmSelectInvoiceH
             .Item("CountDetail").Caption = "تعداد اقلام"
             .Item("GN_Person_GN_Fix_PersonType_ID_Vendor_C").Caption = "کد فروشنده"
             .Item("GN_Person_ID_Vendor_N").Caption = "نام فروشنده"
-            .Item("GN_Person_GN_Fix_PersonType_ID_Vendor_C").Caption = "کد کارپرداز"
+            .Item("GN_Person_GN_Fix_PersonType_ID_Supplier_C").Caption = "کد کارپرداز"
             .Item("GN_Person_ID_Supplier_N").Caption = "نام کارپرداز"
             .Item("SumItemTot").Caption = "جمع مبلغ کالاهای فاکتور"
             .Item("SumDiscountItemTot").Caption = "جمع مبلغ تخفیف اقلام فاکتور"
