@@ -540,6 +540,7 @@ L0:
 
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
@@ -649,6 +650,7 @@ L0:
 
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
