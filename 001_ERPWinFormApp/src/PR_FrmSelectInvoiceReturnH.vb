@@ -399,7 +399,7 @@ Public Class PR_FrmSelectInvoiceReturnH
             .Item("CountDetail").Caption = "تعداد اقلام"
             .Item("GN_Person_GN_Fix_PersonType_ID_Vendor_C").Caption = "کد فروشنده"
             .Item("GN_Person_ID_Vendor_N").Caption = "نام فروشنده"
-            .Item("GN_Person_GN_Fix_PersonType_ID_Vendor_C").Caption = "کد کارپرداز"
+            .Item("GN_Person_GN_Fix_PersonType_ID_Supplier_C").Caption = "کد کارپرداز"
             .Item("GN_Person_ID_Supplier_N").Caption = "نام کارپرداز"
 
             .Item("SumItemTot").Caption = "جمع مبلغ کالاهای فاکتور"
@@ -584,6 +584,10 @@ Public Class PR_FrmSelectInvoiceReturnH
             .Value = 0
         End With
 
+        UcGridToolBar1.Enabled = False
+        btnSelectAll.Enabled = False
+        GridEX1.Enabled = False
+
         Try
             cn.Open()
             Dim trn As SqlClient.SqlTransaction
@@ -659,11 +663,14 @@ Public Class PR_FrmSelectInvoiceReturnH
             DeleteRes = True
 
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         Finally
+            UcGridToolBar1.Enabled = True
+            btnSelectAll.Enabled = True
+            GridEX1.Enabled = True
         End Try
 
-        ' Runs on both success and failure, because the Catch swallows the exception and execution
+        ' Runs on both success and failure, because the Catch reports the exception and execution
         ' continues here.
         If cn.State = ConnectionState.Open Then
             cn.Close()
