@@ -482,7 +482,7 @@ Public Class PR_FrmSelectOrderToBuyH
             _tSt = True
 
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
             If Cn.State = ConnectionState.Open Then Cn.Close()
 
