@@ -446,7 +446,7 @@ Public Class PR_FrmSelectPurchaseOrderH
         cols("GN_Person_GN_Fix_PersonType_ID_Vendor_C").Caption = "کد فروشنده"
         cols("GN_Person_ID_Vendor_N").Caption = "نام فروشنده"
 
-        cols("GN_Person_GN_Fix_PersonType_ID_Vendor_C").Caption = "کد کارپرداز"
+        cols("GN_Person_GN_Fix_PersonType_ID_Supplier_C").Caption = "کد کارپرداز"
         cols("GN_Person_ID_Supplier_N").Caption = "نام کارپرداز"
 
         cols("Count_DocD").Caption = "تعداد اقلام"
@@ -681,6 +681,7 @@ Public Class PR_FrmSelectPurchaseOrderH
             IsOK = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
        
