@@ -183,6 +183,7 @@ Public Class SC_FrmChangePassword
             End If
 
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
             sqlConnection1.Close()
             sqlTransaction1 = Nothing
@@ -209,6 +210,7 @@ Public Class SC_FrmChangePassword
             DT.Dispose()
             UserInfo = Nothing
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
 
         End Try
     End Sub
