@@ -169,7 +169,7 @@ Ends:
             ' designer default ID of -1.
             dt_ = AppSet.Select_By_RowID(SC_AppUserSettings_ID_)
 
-            If dt_.Rows.Count > 0 Then
+            If dt_.Rows.Count > 0 AndAlso Not IsDBNull(dt_.Rows(0).Item("TR_Coffer_ID")) Then
                 Me.ucfTR_Coffer_ID.ID = GetStringValue(dt_.Rows(0).Item("TR_Coffer_ID"), "")
             End If
 
