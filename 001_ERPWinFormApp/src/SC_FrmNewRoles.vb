@@ -188,6 +188,7 @@ Public Class SC_FrmNewRoles
                 SQLResult_ = False
             End If
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
             SQLCn_.Close()
             SQLTrans_ = Nothing
@@ -221,6 +222,7 @@ Public Class SC_FrmNewRoles
                 SQLResult_ = False
             End If
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
             SQLCn_.Close()
             SQLTrans_ = Nothing
@@ -247,6 +249,9 @@ Public Class SC_FrmNewRoles
             Dt_.Dispose()
             DBCode_ = Nothing
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
+            btnSaveAndClose.Enabled = False
+            btnSaveAndNew.Enabled = False
             Exit Sub
         End Try
     End Sub
