@@ -261,6 +261,7 @@ Public Class SC_FrmNewUserInfo
             End If
             '---------------------
         Catch Ex As Exception
+            Msg.Err(Ex.Message, "خطا")
         Finally
             New_Connection.Close()
             New_Transaction = Nothing
@@ -296,6 +297,7 @@ Public Class SC_FrmNewUserInfo
                 The_Result = False
             End If
         Catch Ex As Exception
+            Msg.Err(Ex.Message, "خطا")
         Finally
             New_Connection.Close()
             New_Transaction = Nothing
@@ -328,6 +330,8 @@ Public Class SC_FrmNewUserInfo
             Call The_Table.Dispose()
             TempClass = Nothing
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
+            btnSaveAndClose.Enabled = False
         End Try
     End Sub
 
