@@ -226,6 +226,7 @@ Public Class SC_FrmSelectRoles
             LoadSettings()
             SetUserAccess()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -354,6 +355,8 @@ Public Class SC_FrmSelectRoles
             Next
 
         Catch ex As Exception
+            HasTransactionError = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             ' RollBack if has error
             If HasTransactionError = False Then
