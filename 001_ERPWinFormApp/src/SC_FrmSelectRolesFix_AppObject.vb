@@ -156,6 +156,7 @@ Public Class SC_FrmSelectRolesFix_AppObject
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
             ' An exception is caught without a commit. Closing the connection then rolls back the
             ' open transaction.
@@ -201,6 +202,7 @@ Public Class SC_FrmSelectRolesFix_AppObject
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
             trn = Nothing : cn = Nothing
