@@ -117,7 +117,11 @@ Public Class SC_FrmSelectRolesMenue
 #Region "Method"
     Private Sub SaveData(ByVal IsCloseAfterSave_ As Boolean)
         If Not Validating_() Then Exit Sub
-        If Not INSERT_() Then PublicVariables.Err_.MsgErr()
+        If Not INSERT_() Then
+            PublicVariables.Err_.MsgErr()
+        ElseIf IsCloseAfterSave_ Then
+            Me.Close()
+        End If
     End Sub
 
     Private Function Validating_() As Boolean
@@ -224,6 +228,7 @@ Success:
             Next
 
         Catch ex As Exception
+            ErrInRecursiveInsert_ = True
         End Try
     End Sub
 
