@@ -150,6 +150,7 @@ Public Class SC_FrmSelectRolesWorkflowFix_Function
 
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
@@ -193,6 +194,7 @@ Public Class SC_FrmSelectRolesWorkflowFix_Function
 
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
@@ -247,6 +249,8 @@ Public Class SC_FrmSelectRolesWorkflowFix_Function
             Call LoadSettings()
 
         Catch ex As Exception
+            Is_Fill_Grid_On_ComboBox_Selection_Change = True
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         End Try
     End Sub
