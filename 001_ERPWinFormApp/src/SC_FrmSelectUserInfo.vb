@@ -336,6 +336,8 @@ Partial Public Class SC_FrmSelectUserInfo
             Next
 
         Catch ex As Exception
+            IsRollBack = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             ' The grid is refilled only after a commit that removed at least one row. After a
             ' rollback the grid keeps the failed row current.
