@@ -136,7 +136,7 @@ Public Class SC_FrmSelectUserInfoRoles
                 Tr.Rollback()
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' The connection is closed whether the batch committed, rolled back or threw.
             If cn.State = ConnectionState.Open Then cn.Close()
@@ -180,7 +180,7 @@ Public Class SC_FrmSelectUserInfoRoles
                 Tr.Rollback()
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
             Tr = Nothing
@@ -232,7 +232,7 @@ Public Class SC_FrmSelectUserInfoRoles
             SetUserAccess()
             LoadSettings()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
