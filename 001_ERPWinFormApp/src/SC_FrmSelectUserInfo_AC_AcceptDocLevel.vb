@@ -128,6 +128,7 @@ Public Class SC_FrmSelectUserInfo_AC_AcceptDocLevel
                 Tr.Rollback()
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' If an exception is thrown, neither Commit nor Rollback runs. Closing the connection
             ' then ends the uncommitted transaction.
@@ -172,6 +173,7 @@ Public Class SC_FrmSelectUserInfo_AC_AcceptDocLevel
                 Tr.Rollback()
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If Cn.State = ConnectionState.Open Then Cn.Close()
             Tr = Nothing
@@ -225,6 +227,7 @@ Public Class SC_FrmSelectUserInfo_AC_AcceptDocLevel
             Call SetUserAccess()
             Call LoadSettings()
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
