@@ -174,7 +174,7 @@ Public Class SL_FrmNewAccDocPatternType_InvoiceH
             trn.Commit()
             ReturnValue = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 ' Both the GoTo failure paths and the fall-through after Try/Catch arrive here, so the connection
 ' is closed on every path.
@@ -217,7 +217,7 @@ Line_ExitFunction:
             trn.Commit()
             ReturnValue = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 Line_ExitFunction:
         If sqlConn.State = ConnectionState.Open Then
