@@ -178,7 +178,7 @@ Public Class SL_FrmNewAccDocPatternType_InvoiceReturnH
             IsOK = True
 
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 ' Every failure, whether by GoTo or by a caught exception, arrives here without Commit. Closing
 ' the connection then discards the uncommitted row and links together. IsOK is True only after
@@ -221,7 +221,7 @@ e1:
             IsOK = True
 
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 ' As in INSERT_, a failed step never reaches Commit, so the name change and the account links are
 ' kept or lost together.
