@@ -234,7 +234,7 @@ Public Class SL_FrmNewBeforeInvoiceD
             Return False
         ElseIf ucmUnitPrice.Value < 0 Then
             Err("بهای واحد صحیح نمی باشد", "خطا")
-            txtQuantity.Focus()
+            ucmUnitPrice.Focus()
             Return False
         End If
         Return True
