@@ -278,6 +278,7 @@ Public Class SL_FrmNewBeforeInvoiceDecrease
             trn.Commit()
             res = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         ' The connection is closed whether the insert succeeded or not.
@@ -406,7 +407,7 @@ Public Class SL_FrmNewBeforeInvoiceDecrease
 
     Private Sub CLEAR_DATA_()
         txtRowDesc.Text = ""
-        txtDecreasePercent.Text = ""
+        txtDecreasePercent.Text = "0"
         ucmDecreaseTot.Value = 0
         ' The type selector is reset so the next deduction starts with no type chosen.
         ucfSL_InvoiceDecreaseType.ID = -1
@@ -546,6 +547,7 @@ Public Class SL_FrmNewBeforeInvoiceDecrease
             trn.Commit()
             res = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If cn.State = ConnectionState.Open Then cn.Close()
