@@ -200,14 +200,16 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
 
                 ' If the picker is closed without a choice, the current customer is kept.
                 If Not .IsSelected Then Exit Sub
-                GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
                 Dim obj As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType()
-                txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = obj.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Customer_)
-                txtGN_Person_ID_N_Customer.Text = obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
+                Dim tmpRowCode As String = obj.Get_RowCode(.ReturnRowID)
+                Dim tmpPersonName As String = obj.Get_GN_Person_ID_N(.ReturnRowID)
+                GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
+                txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = tmpRowCode
+                txtGN_Person_ID_N_Customer.Text = tmpPersonName
                 btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Focus()
             End With
         Catch ex As Exception
-
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
 
@@ -375,6 +377,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
 
         If Not Validating_() Then Exit Sub
 
+        Dim SavedMode_ As FrmNewEditModes = FormMode_
         Select Case FormMode_
             Case FrmNewEditModes.NewMode
                 ' In new mode a RowID other than -1 means a row already exists for this header, so
@@ -411,7 +414,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
                 Dim frm As SL_FrmSelectBeforeInvoiceH = CalledForm_
                 If frm.Visible Then
                     frm.Fill_Grid()
-                    If FormMode_ = FrmNewEditModes.EditMode Then
+                    If SavedMode_ = FrmNewEditModes.EditMode Then
                         frm.GridEX1.Find(frm.GridEX1.CurrentTable.Columns("RowID"), Janus.Windows.GridEX.ConditionOperator.Equal, RowID_, -1, 1)
                     End If
                 End If
@@ -539,10 +542,6 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
             If Not SL_BeforeInvoiceH.Insert_(GN_Person_GN_Fix_PersonType_ID_Customer_, GN_Person_GN_Fix_PersonType_ID_Marketer_, ucfSL_SaleCenter.ReturnId, ucfSL_DeliveryPlace.ReturnId, txtExpirationDays.Text, txtExpirationDate.Text, txtDocNo.Text, ucFDate.Value, txtConditions.Text, txtRowDesc.Text, UniqueIdentifier_) Then Exit Try
             Dim mRowID As Long = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("SL_BeforeInvoiceH", UniqueIdentifier_)
 
-            ' From here on RowID_ holds the new row, so later saves in new mode go through
-            ' UPDATE_.
-            RowID_ = mRowID
-
             If WorkflowMode Then
                 Dim Obj As New ERP_DatabaseLayer.Workflow.WF_ProcessStep(Tr, Cn)
                 Dim dt_ As DataTable = Obj.Select_By_RowID(WF_WorkParams_.WF_ProcessStep_ID)
@@ -566,9 +565,12 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
             ' Commit is reached only when every step above succeeded. Any early Exit Try or
             ' exception leaves result False, and the message in Err_ is shown.
             Tr.Commit()
+            ' From here on RowID_ holds the new row, so later saves in new mode go through
+            ' UPDATE_.
+            RowID_ = mRowID
             result = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then Cn.Close()
         If Not result Then Err_.MsgErr()
@@ -605,7 +607,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
             Tr.Commit()
             result = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then Cn.Close()
         If Not result Then Err_.MsgErr()
