@@ -66,6 +66,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
 
             bln_Successfull = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If bln_Successfull = False Then
             PublicVariables.Err_.MsgErr()
@@ -429,6 +430,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
                 bln_Successfull = True
             End If
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         ' The connection is closed on every path, including after a swallowed exception, because
         ' the Try has no Finally.
