@@ -70,6 +70,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
             ' default mode.
             .SL_BeforeInvoiceH_ID_ = RowID_
             .ShowDialog()
+            .Dispose()
 
 
         End With
@@ -90,6 +91,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.EditMode
             .RowID_ = SelectedID_
             .ShowDialog()
+            .Dispose()
 
 
         End With
@@ -108,6 +110,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.ViewOnly
             .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells.Item("RowID").Value, -1)
             .ShowDialog()
+            .Dispose()
 
 
         End With
@@ -141,6 +144,10 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
             .Minimum = 0
             .Value = 0
         End With
+        Dim GridEnabled As Boolean = GridEX1.Enabled
+        Dim DeleteEnabled As Boolean = btnDelete.Enabled
+        GridEX1.Enabled = False
+        btnDelete.Enabled = False
         Try
             dbConnection.Open()
             Dim trn As SqlClient.SqlTransaction = dbConnection.BeginTransaction
@@ -167,6 +174,8 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
             result = True
         Catch ex As Exception
         Finally
+            GridEX1.Enabled = GridEnabled
+            btnDelete.Enabled = DeleteEnabled
         End Try
         ' Closing a connection that still has an uncommitted transaction rolls it back, so nothing
         ' from a failed run is kept.
