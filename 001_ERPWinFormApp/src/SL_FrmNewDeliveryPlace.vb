@@ -189,6 +189,10 @@ Public Class SL_FrmNewDeliveryPlace
         Catch ex As Exception
             'Rollback Tran
             'It's automaticly done begore Connection.Close() if Commit not done.
+            System.Diagnostics.Trace.WriteLine(ex.ToString())
+            If Cn.State = ConnectionState.Open Then Cn.Close()
+            Msg.Err(ex.Message, "خطا")
+            Return False
 
         End Try
 
@@ -235,6 +239,10 @@ Public Class SL_FrmNewDeliveryPlace
         Catch ex As Exception
             'Rollback Tran
             'It's automaticly done begore Connection.Close() if Commit not done.
+            System.Diagnostics.Trace.WriteLine(ex.ToString())
+            If Cn.State = ConnectionState.Open Then Cn.Close()
+            Msg.Err(ex.Message, "خطا")
+            Return False
 
         End Try
 
@@ -273,7 +281,7 @@ Public Class SL_FrmNewDeliveryPlace
             End If
             OK = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 
         If OK = False Then Err_.MsgErr()
