@@ -73,7 +73,7 @@ Public Class SL_FrmNewInvoiceD
 
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim frmReturnGood As New CM_FrmReturnGood
+            Using frmReturnGood As New CM_FrmReturnGood
             ' Leaving the picker without a choice keeps the current good. After a choice, focus
             ' goes to the technical number when its selector is enabled, otherwise to quantity.
             With frmReturnGood
@@ -91,6 +91,7 @@ Public Class SL_FrmNewInvoiceD
                     txtQuantity.Focus()
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -158,7 +159,7 @@ Public Class SL_FrmNewInvoiceD
     End Sub
 
     Private Sub btnDiscount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDiscount.Click
-        Dim frmReturn As New GN_FrmReturnPercentOrTot
+        Using frmReturn As New GN_FrmReturnPercentOrTot
         With frmReturn
             ' The percent dialog works against the current line total. Setting the amount
             ' refreshes the payable sum through its TextChanged handler.
@@ -171,10 +172,11 @@ Public Class SL_FrmNewInvoiceD
             ' Focus moves on whether or not a value was chosen.
             btnTax.Focus()
         End With
+        End Using
     End Sub
 
     Private Sub btnTax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTax.Click
-        Dim frmReturn As New GN_FrmReturnPercentOrTot
+        Using frmReturn As New GN_FrmReturnPercentOrTot
         With frmReturn
             .TotalTot = GetNumericValue(txtTotalPrice.Text, 0) 'مبلغ کل فاکتور
             .ShowDialog()
@@ -184,6 +186,7 @@ Public Class SL_FrmNewInvoiceD
             End If
             txtRowDesc.Focus()
         End With
+        End Using
     End Sub
 
     Private Sub txtBarcode_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtBarcode.TextChanged
@@ -338,6 +341,7 @@ Public Class SL_FrmNewInvoiceD
 
             resalt = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
 
@@ -415,6 +419,7 @@ Public Class SL_FrmNewInvoiceD
             SqlTrans.Commit()
             resalt = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
 
@@ -699,6 +704,7 @@ Public Class SL_FrmNewInvoiceD
                                                                  , Quantity_)
             End If
         Catch ex As Exception
+            ucmUnitPrice.Value = 0
 
         End Try
     End Sub
