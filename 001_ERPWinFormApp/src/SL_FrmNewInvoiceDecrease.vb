@@ -254,6 +254,7 @@ Public Class SL_FrmNewInvoiceDecrease
             mySaveTransaction.Commit()
             blnRet = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If myConn.State = ConnectionState.Open Then myConn.Close()
@@ -536,6 +537,7 @@ Public Class SL_FrmNewInvoiceDecrease
             blnRet = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If myConn.State = ConnectionState.Open Then myConn.Close()
