@@ -170,6 +170,7 @@ Public Class SL_FrmNewInvoiceDecreaseType
             Res_ = True
 Exit_Try:
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If cn_.State = ConnectionState.Open Then
             cn_.Close()
@@ -201,6 +202,7 @@ Exit_Try:
             Res_ = True
 Exit_Try:
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If cn_.State = ConnectionState.Open Then
             cn_.Close()
@@ -228,6 +230,8 @@ Exit_Try:
 
             Res_ = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+            btnSaveAndClose.Enabled = False
         End Try
 
         If Res_ = False Then
