@@ -92,6 +92,8 @@ Partial Public Class SL_FrmNewInvoiceH
             Fill_Grid()
             _Result = True
         Catch ex As Exception
+            System.Diagnostics.Trace.TraceError(ex.ToString())
+            Err_.ErrDesc = ex.Message
 
         End Try
         If _Result = False Then
@@ -133,6 +135,8 @@ Partial Public Class SL_FrmNewInvoiceH
             Show_TR_RecPayH_Info()
             _Result = True
         Catch ex As Exception
+            System.Diagnostics.Trace.TraceError(ex.ToString())
+            Err_.ErrDesc = ex.Message
 
         End Try
         If _Result = False Then
