@@ -24,6 +24,7 @@ Partial Public Class SL_FrmNewInvoiceH
                 txtRowDesc.TabStop = True
                 txtRowDesc.BackColor = SystemColors.Window
                 txtDocNo.ReadOnly = False
+                txtDocNo.TabStop = True
                 txtDocNo.BackColor = SystemColors.Window
                 txtConditions.ReadOnly = False
                 txtConditions.TabStop = True
@@ -53,6 +54,7 @@ Partial Public Class SL_FrmNewInvoiceH
                 txtRowDesc.TabStop = True
                 txtRowDesc.BackColor = SystemColors.Window
                 txtDocNo.ReadOnly = False
+                txtDocNo.TabStop = True
                 txtDocNo.BackColor = SystemColors.Window
                 txtConditions.ReadOnly = False
                 txtConditions.TabStop = True
@@ -195,8 +197,9 @@ Partial Public Class SL_FrmNewInvoiceH
             End If
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
-' Both GoTo _Err and a swallowed exception reach here without Commit. Closing the connection with
+' Both GoTo _Err and a caught exception reach here without Commit. Closing the connection with
 ' the transaction still open rolls back every change made in this call.
 _Err:
         If SQLConnection1.State = ConnectionState.Open Then SQLConnection1.Close()
@@ -232,6 +235,7 @@ _Err:
             End If
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 ' Without Commit, closing the connection rolls the tax update back together with any partial
 ' accounting rebuild.
@@ -270,6 +274,7 @@ _Err:
             End If
             Result = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Result = False Then
             ERP_Common.PublicVariables.Err_.MsgErr()
@@ -323,6 +328,7 @@ _Err:
             End If
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 ' Without Commit, closing the connection rolls back the link and every line inserted so far.
 _Err:
@@ -354,6 +360,7 @@ _Err:
             End If
             Result = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Result = False Then
             ERP_Common.PublicVariables.Err_.MsgErr()
@@ -455,6 +462,7 @@ _Err:
             .Minimum = 0
             .Value = 0
         End With
+        Me.Enabled = False
         Try
             SQLConnection1.Open()
             'Call this method on the connection
@@ -503,6 +511,7 @@ _Err:
             Transaction1.Commit()
             Result = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
@@ -520,6 +529,7 @@ _Err:
         End If
         ' The progress bar is hidden on success, failure and rollback alike.
         ProgressBarItem1.Visible = False
+        Me.Enabled = True
     End Sub
 
 End Class
