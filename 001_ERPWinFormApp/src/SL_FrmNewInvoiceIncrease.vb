@@ -179,7 +179,7 @@ Public Class SL_FrmNewInvoiceIncrease
         If Me.optTot.Checked Then
             If ucmIncreaseTot.Value <= 0 Then
                 Msg.Err("مبلغ صحیح نمی باشد", "خطا")
-                txtIncreasePercent.Focus()
+                ucmIncreaseTot.Focus()
                 Return False
             End If
         End If
@@ -233,7 +233,7 @@ Public Class SL_FrmNewInvoiceIncrease
             ret = True
 
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 
 Line_Exit:
@@ -515,7 +515,7 @@ Line_Exit:
             ret = True
 
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 
 Line_Exit:
