@@ -144,7 +144,7 @@ Public Class SL_FrmNewInvoiceIncreaseType
 
             IsDoneSuccessfuly = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then Cn.Close()
         If Not IsDoneSuccessfuly Then
@@ -171,7 +171,7 @@ Public Class SL_FrmNewInvoiceIncreaseType
 
             IsDoneSuccessfuly = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then Cn.Close()
         If Not IsDoneSuccessfuly Then
@@ -198,10 +198,12 @@ Public Class SL_FrmNewInvoiceIncreaseType
             End If
             IsDoneSuccessfuly = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Not IsDoneSuccessfuly Then
             PublicVariables.Err_.MsgErr()
+            btnSaveAndClose.Enabled = False
+            btnSaveAndNew.Enabled = False
         End If
     End Sub
 
