@@ -238,7 +238,7 @@ Public Class SL_FrmNewInvoiceReturnDecrease
             ' commit happens.
             Return True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
             If cn.State = ConnectionState.Open Then cn.Close()
@@ -266,7 +266,7 @@ endline:
             End If
             result = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Not result Then
@@ -499,7 +499,7 @@ endline:
             result = True
             GoTo endline
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
