@@ -251,19 +251,19 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                 If .IsSelected = True Then
                     ' The selected id is kept in the field, and the code and ID number shown come
                     ' from the database for that id.
-                    GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
                     Dim PersonType As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text _
-                        = PersonType.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Customer_)
-                    txtGN_Person_ID_N_Customer.Text _
-                        = PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
+                    Dim RowCode_ As String = PersonType.Get_RowCode(.ReturnRowID)
+                    Dim ID_N_ As String = PersonType.Get_GN_Person_ID_N(.ReturnRowID)
+                    GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
+                    txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = RowCode_
+                    txtGN_Person_ID_N_Customer.Text = ID_N_
                     '================================
                     btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Focus()
                 End If
             End With
             '=====================================
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
         '===========================
 
@@ -292,19 +292,19 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                 .GN_Fix_PersonType_ID_ = 6
                 .ShowDialog()
                 If .IsSelected = True Then
-                    GN_Person_GN_Fix_PersonType_ID_Marketer_ = .ReturnRowID
                     Dim PersonType As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text _
-                        = PersonType.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Marketer_)
-                    txtGN_Person_ID_N_Marketer.Text _
-                        = PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
+                    Dim RowCode_ As String = PersonType.Get_RowCode(.ReturnRowID)
+                    Dim ID_N_ As String = PersonType.Get_GN_Person_ID_N(.ReturnRowID)
+                    GN_Person_GN_Fix_PersonType_ID_Marketer_ = .ReturnRowID
+                    txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = RowCode_
+                    txtGN_Person_ID_N_Marketer.Text = ID_N_
                     '================================
                     ucfSL_SaleCenter.Focus()
                 End If
             End With
             '=====================================
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
         '===========================
 
@@ -486,7 +486,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             '+++++++++++++++++++++++++++++++++++++++++++++
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
