@@ -57,6 +57,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                 txtRowDesc.TabStop = True
                 txtRowDesc.BackColor = System.Drawing.SystemColors.Window
                 txtDocNo.ReadOnly = False
+                txtDocNo.TabStop = True
                 txtDocNo.BackColor = System.Drawing.SystemColors.Window
                 txtConditions.ReadOnly = False
                 txtConditions.TabStop = True
