@@ -268,7 +268,7 @@ Public Class SL_FrmNewInvoiceReturnIncrease
             result = True
 
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         ' Closing the connection without a commit discards any uncommitted work.
@@ -401,7 +401,7 @@ Public Class SL_FrmNewInvoiceReturnIncrease
     End Sub
 
     Private Sub CLEAR_DATA_()
-        txtRowDesc.Text = "" : txtIncreasePercent.Text = "" : ucmIncreaseTot.Value = 0
+        txtRowDesc.Text = "" : txtIncreasePercent.Text = "0" : ucmIncreaseTot.Value = 0
         ucfSL_InvoiceIncreaseType.ID = -1 : ucfSL_InvoiceIncreaseType.Focus()
     End Sub
 
@@ -551,7 +551,7 @@ Public Class SL_FrmNewInvoiceReturnIncrease
             result = True
 
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
