@@ -255,8 +255,8 @@ Public Class SL_FrmNewPriceListD
 
         Dim cn As New SqlClient.SqlConnection(ERP_Common.PublicVariables.CnString)
 
-        ' Any exception is swallowed here. RetVal_ stays False and the user sees only what Err_
-        ' holds, which is why Err_ is cleared at the start.
+        ' Any exception is shown with its message and the call returns False. Otherwise the user
+        ' sees only what Err_ holds, which is why Err_ is cleared at the start.
         Try
 
             cn.Open()
@@ -280,6 +280,9 @@ Public Class SL_FrmNewPriceListD
             RetVal_ = True
 
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            If cn.State = ConnectionState.Open Then cn.Close()
+            Return False
         End Try
 
         If cn.State = ConnectionState.Open Then cn.Close()
@@ -313,6 +316,9 @@ Public Class SL_FrmNewPriceListD
             RetVal_ = True
 
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            If cn.State = ConnectionState.Open Then cn.Close()
+            Return False
         End Try
 
         If cn.State = ConnectionState.Open Then cn.Close()
