@@ -360,7 +360,7 @@ Public Class SL_FrmNewPriceListH
             Return False
         End If
 
-        If CDec(Me.txtDocNo.Text) <= 0 Then
+        If CDec(Me.txtDocNo.Text) <= 0 OrElse CDec(Me.txtDocNo.Text) > Long.MaxValue Then
             Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             Me.txtDocNo.Focus()
             Return False
@@ -422,8 +422,7 @@ Public Class SL_FrmNewPriceListH
             End If
 
             Dim RowID As Long = CLng(ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("SL_PriceListH", RowGUI))
-            ' RowID_ is assigned here, before the workflow checks and before Commit.
-            Me.RowID_ = RowID
+            ' RowID_ is assigned only after Commit.
             '--------------------------------------------------------
             If WorkflowMode Then
                 Dim DBTable_WF_ProcessStep As New ERP_DatabaseLayer.Workflow.WF_ProcessStep(tr, cn)
@@ -451,6 +450,7 @@ Public Class SL_FrmNewPriceListH
             End If
             '--------------------------------------------------------
             tr.Commit()
+            Me.RowID_ = RowID
             _return = True
 ' Reached only by GoTo on failure, after _return = True on success, or with any exception caught.
 ' In every case Finally closes the connection.
