@@ -448,14 +448,14 @@ Public Class SL_FrmReportInvoiceD
                     If optFDate.Checked = True Then
                         ' Values are positional and must follow the Columns.Add order above.
                         .Rows.Add(UcFarsiDate1.Value, UcFarsiDate2.Value, "", "", _
-                         txtBarcode.Text, txtCM_Good_ID_N.Text, ucfCM_GoodTechnicalNoH.ReturnId, ucfCM_GoodCategory.ReturnCode, ucfCM_GoodCategory.ReturnDesc, _
+                         txtBarcode.Text, txtCM_Good_ID_N.Text, ucfCM_GoodTechnicalNoH.ReturnDesc, ucfCM_GoodCategory.ReturnCode, ucfCM_GoodCategory.ReturnDesc, _
                          txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text, txtGN_Person_ID_N_Customer.Text, _
                          txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text, txtGN_Person_ID_N_Marketer.Text, _
                          ucfSL_SaleCenter.ReturnCode, ucfSL_SaleCenter.ReturnDesc, _
                          ucfSL_DeliveryPlace.ReturnDesc)
                     ElseIf optDocNo.Checked = True Then
                         .Rows.Add("", "", txtDocNo1.Text, txtDocNo2.Text, _
-                         txtBarcode.Text, txtCM_Good_ID_N.Text, ucfCM_GoodTechnicalNoH.ReturnId, ucfCM_GoodCategory.ReturnCode, ucfCM_GoodCategory.ReturnDesc, _
+                         txtBarcode.Text, txtCM_Good_ID_N.Text, ucfCM_GoodTechnicalNoH.ReturnDesc, ucfCM_GoodCategory.ReturnCode, ucfCM_GoodCategory.ReturnDesc, _
                          txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text, txtGN_Person_ID_N_Customer.Text, _
                          txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text, txtGN_Person_ID_N_Marketer.Text, _
                          ucfSL_SaleCenter.ReturnCode, ucfSL_SaleCenter.ReturnDesc, _
@@ -466,7 +466,7 @@ Public Class SL_FrmReportInvoiceD
                     ' With the filter unchecked, neither the date range nor the number range is
                     ' printed.
                     .Rows.Add("", "", "", "", _
-                     txtBarcode.Text, txtCM_Good_ID_N.Text, ucfCM_GoodTechnicalNoH.ReturnId, ucfCM_GoodCategory.ReturnCode, ucfCM_GoodCategory.ReturnDesc, _
+                     txtBarcode.Text, txtCM_Good_ID_N.Text, ucfCM_GoodTechnicalNoH.ReturnDesc, ucfCM_GoodCategory.ReturnCode, ucfCM_GoodCategory.ReturnDesc, _
                      txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text, txtGN_Person_ID_N_Customer.Text, _
                      txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text, txtGN_Person_ID_N_Marketer.Text, _
                      ucfSL_SaleCenter.ReturnCode, ucfSL_SaleCenter.ReturnDesc, _
