@@ -157,14 +157,16 @@ Public Class SL_FrmReturnBeforeInvoiceH
         .GN_Fix_PersonType_ID_ = 2
         .ShowDialog()
         If .IsSelected = True Then
-          GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
           Dim oPerson As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-          txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = oPerson.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Customer_)
-          txtGN_Person_ID_N_Customer.Text = oPerson.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
+          Dim rowCode As String = oPerson.Get_RowCode(.ReturnRowID)
+          Dim personIdN As String = oPerson.Get_GN_Person_ID_N(.ReturnRowID)
+          GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
+          txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = rowCode
+          txtGN_Person_ID_N_Customer.Text = personIdN
         End If
       End With
     Catch ex As Exception
-
+      MessageBox.Show(ex.Message)
     End Try
   End Sub
 
@@ -182,14 +184,16 @@ Public Class SL_FrmReturnBeforeInvoiceH
         .GN_Fix_PersonType_ID_ = 6
         .ShowDialog()
         If .IsSelected = True Then
-          GN_Person_GN_Fix_PersonType_ID_Marketer_ = .ReturnRowID
           Dim oPerson As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-          txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = oPerson.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Marketer_)
-          txtGN_Person_ID_N_Marketer.Text = oPerson.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
+          Dim rowCode As String = oPerson.Get_RowCode(.ReturnRowID)
+          Dim personIdN As String = oPerson.Get_GN_Person_ID_N(.ReturnRowID)
+          GN_Person_GN_Fix_PersonType_ID_Marketer_ = .ReturnRowID
+          txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = rowCode
+          txtGN_Person_ID_N_Marketer.Text = personIdN
         End If
       End With
     Catch ex As Exception
-
+      MessageBox.Show(ex.Message)
     End Try
   End Sub
 
