@@ -177,20 +177,24 @@ Public Class SL_FrmReturnInvoiceH_ForInvoiceReturnH
     '--------Return Person_PersonType
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 2   'Customer
                 .ShowDialog()
                 ' Only a confirmed pick changes the stored id and text. Cancelling keeps the
                 ' previous values.
                 If .IsSelected = True Then
-                    GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
                     Dim Obj As New GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = Obj.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Customer_)
-                    txtGN_Person_ID_N_Customer.Text = Obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
+                    Dim strRowCode As String = Obj.Get_RowCode(.ReturnRowID)
+                    Dim strName As String = Obj.Get_GN_Person_ID_N(.ReturnRowID)
+                    GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
+                    txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = strRowCode
+                    txtGN_Person_ID_N_Customer.Text = strName
                 End If
             End With
+            End Using
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -203,18 +207,22 @@ Public Class SL_FrmReturnInvoiceH_ForInvoiceReturnH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 6    'Marketer
                 .ShowDialog()
                 If .IsSelected = True Then
-                    GN_Person_GN_Fix_PersonType_ID_Marketer_ = .ReturnRowID
                     Dim Obj As New GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = Obj.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Marketer_)
-                    txtGN_Person_ID_N_Marketer.Text = Obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
+                    Dim strRowCode As String = Obj.Get_RowCode(.ReturnRowID)
+                    Dim strName As String = Obj.Get_GN_Person_ID_N(.ReturnRowID)
+                    GN_Person_GN_Fix_PersonType_ID_Marketer_ = .ReturnRowID
+                    txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = strRowCode
+                    txtGN_Person_ID_N_Marketer.Text = strName
                 End If
             End With
+            End Using
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub btnRemove_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove_GN_Person_GN_Fix_PersonType_Marketer.Click
