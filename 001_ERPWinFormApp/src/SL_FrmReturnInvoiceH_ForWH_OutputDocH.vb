@@ -130,7 +130,7 @@ Public Class SL_FrmReturnInvoiceH_ForWH_OutputDocH
   End Sub
   Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
     Try
-      Dim frm As New GN_FrmReturnPerson_PersonType
+      Using frm As New GN_FrmReturnPerson_PersonType
       With frm
         .GN_Fix_PersonType_ID_ = 2
         .ShowDialog()
@@ -141,6 +141,7 @@ Public Class SL_FrmReturnInvoiceH_ForWH_OutputDocH
           txtGN_Person_ID_N_Customer.Text = GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
         End If
       End With
+      End Using
 
     Catch ex As Exception
     End Try
@@ -156,7 +157,7 @@ Public Class SL_FrmReturnInvoiceH_ForWH_OutputDocH
   Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
     Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
     Try
-      Dim frm As New GN_FrmReturnPerson_PersonType
+      Using frm As New GN_FrmReturnPerson_PersonType
       With frm
         .GN_Fix_PersonType_ID_ = 6
         .ShowDialog()
@@ -167,6 +168,7 @@ Public Class SL_FrmReturnInvoiceH_ForWH_OutputDocH
           txtGN_Person_ID_N_Marketer.Text = GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
         End If
       End With
+      End Using
 
     Catch ex As Exception
     End Try
