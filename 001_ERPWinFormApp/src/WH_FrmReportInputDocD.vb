@@ -490,7 +490,7 @@ Public Class WH_FrmReportInputDocD
                       "", _
                       txtBarcode.Text, _
                       txtCM_Good_ID_N.Text, _
-                      ucfCM_GoodTechnicalNoH.ReturnId, _
+                      ucfCM_GoodTechnicalNoH.ReturnDesc, _
                       ucfGN_Person.ReturnCode, _
                       ucfGN_Person.ReturnDesc, _
                       ucfCM_GoodCategory.ReturnCode, _
@@ -507,7 +507,7 @@ Public Class WH_FrmReportInputDocD
                        txtDocNo2.Text, _
                       txtBarcode.Text, _
                      txtCM_Good_ID_N.Text, _
-                     ucfCM_GoodTechnicalNoH.ReturnId, _
+                     ucfCM_GoodTechnicalNoH.ReturnDesc, _
                       ucfGN_Person.ReturnCode, _
                       ucfGN_Person.ReturnDesc, _
                       ucfCM_GoodCategory.ReturnCode, _
@@ -525,7 +525,7 @@ Public Class WH_FrmReportInputDocD
                        "", _
                       txtBarcode.Text, _
                       txtCM_Good_ID_N.Text, _
-                      ucfCM_GoodTechnicalNoH.ReturnId, _
+                      ucfCM_GoodTechnicalNoH.ReturnDesc, _
                       ucfGN_Person.ReturnCode, _
                       ucfGN_Person.ReturnDesc, _
                       ucfCM_GoodCategory.ReturnCode, _
