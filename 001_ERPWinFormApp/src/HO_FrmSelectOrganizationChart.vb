@@ -527,7 +527,7 @@ Line1:
 
                             New_RowID = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("HO_OrganizationChart", UniqueIdentifierTemp_)
 
-                            If Inserted_RowIds.Length > 1 Then
+                            If Inserted_RowIds(0) <> 0 Then
                                 ReDim Preserve Inserted_RowIds(UBound(Inserted_RowIds) + 1)
                             End If
                             Inserted_RowIds(UBound(Inserted_RowIds)) = New_RowID
