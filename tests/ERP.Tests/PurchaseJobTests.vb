@@ -561,7 +561,7 @@ Public Class PurchaseJobTests
             Assert.Equal(3600D, Money(frm.txtTaxTot))
             Assert.Equal(2000D, Money(frm.txtDiscountTot))
             Assert.Equal(40000D - 3000D + 3600D - 2000D, Money(frm.txtPayableTot))
-            ' Freight of 1,000 quoted on top, a rebate of 400 off.
+            ' Freight of 1,000 quoted on top, a rebate of 400 off in two amounts saved one after the other.
             Fill(Of PR_FrmNewBeforeInvoiceIncrease)(dlg, Sub(inc)
                                                              inc.ucfPR_InvoiceIncreaseType.ID = freight
                                                              inc.optTot.Checked = True
@@ -572,7 +572,10 @@ Public Class PurchaseJobTests
             Fill(Of PR_FrmNewBeforeInvoiceDecrease)(dlg, Sub(dec)
                                                              dec.ucfPR_InvoiceDecreaseType.ID = damage
                                                              dec.optTot.Checked = True
-                                                             dec.ucmDecreaseTot.Value = 400
+                                                             dec.ucmDecreaseTot.Value = 100
+                                                             Click(dec.btnSaveHeader)
+                                                             dec.ucfPR_InvoiceDecreaseType.ID = damage
+                                                             dec.ucmDecreaseTot.Value = 300
                                                              Click(dec.btnSaveHeader)
                                                          End Sub)
             Click(frm.btnSumInvoiceDecrease)

@@ -1203,7 +1203,7 @@ Public Class SaleJobTests
             Dim p = NewPosting(dlg, "57")
             NewPriceList(dlg, center, "1404/01/10", {lamp, "1", "100", 5000D})
 
-            ' A pre-invoice less a damage of 500.
+            ' A pre-invoice less a damage of 500, in two amounts saved one after the other.
             Dim pre = NewPreInvoice(dlg, p.Customer, center, "1404/04/01", {lamp, "2", 5000D})
             Dim list = OpenMenu(Of SL_FrmSelectBeforeInvoiceH)(204101103)
             SelectRow(list.GridEX1, "RowID", pre)
@@ -1211,7 +1211,10 @@ Public Class SaleJobTests
             OnScreen(Of SL_FrmNewBeforeInvoiceDecrease)(dlg, Sub(d)
                 d.ucfSL_InvoiceDecreaseType.ID = p.Damage
                 d.optTot.Checked = True
-                d.ucmDecreaseTot.Value = 500D
+                d.ucmDecreaseTot.Value = 200D
+                d.btnSaveHeader.Press()
+                d.ucfSL_InvoiceDecreaseType.ID = p.Damage
+                d.ucmDecreaseTot.Value = 300D
                 d.btnSaveHeader.Press()
             End Sub)
             Click(preFrm.btnSumInvoiceDecrease)
