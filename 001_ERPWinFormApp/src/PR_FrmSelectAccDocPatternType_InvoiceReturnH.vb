@@ -336,7 +336,6 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceReturnH
 
 
         Dim IsOK As Boolean = False
-        Dim ExMsg As String = ""
         Err_.ClearErr()
 
         Dim cn As New SqlClient.SqlConnection(CnString)
@@ -391,7 +390,7 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceReturnH
             IsOK = True
 
         Catch ex As Exception
-            ExMsg = ex.Message
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
 
@@ -407,7 +406,7 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceReturnH
                 WelmeviaLibrary.Msg.Info("تعداد " & CountRowAffected.ToString & " رکورد حذف گردید ")
             End If
         Else
-            If ExMsg <> "" Then MsgBox(ExMsg, MsgBoxStyle.Critical) Else Err_.MsgErr()
+            Err_.MsgErr()
         End If
 
 
@@ -433,7 +432,6 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceReturnH
         If WelmeviaLibrary.Msg.Question(Msg__, "تغییر وضعیت فعال") = MsgBoxResult.No Then Exit Sub
 
         Dim IsOK As Boolean = False
-        Dim ExMsg As String = ""
         Err_.ClearErr()
 
         Dim cn As New SqlClient.SqlConnection(CnString)
@@ -477,7 +475,7 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceReturnH
             IsOK = True
 
         Catch ex As Exception
-            ExMsg = ex.Message
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
 
@@ -489,7 +487,7 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceReturnH
                 WelmeviaLibrary.Msg.Info("تعداد " & CountRowAffected.ToString & " رکورد بروزرسانی گردید ")
             End If
         Else
-            If ExMsg <> "" Then MsgBox(ExMsg, MsgBoxStyle.Critical) Else Err_.MsgErr()
+            Err_.MsgErr()
         End If
         ProgressBarItem1.Visible = False
     End Sub

@@ -424,7 +424,6 @@ optFDate.CheckedChanged, chkFilter_FDateOrDocNo.CheckedChanged, optDocNo.Checked
 
         Dim sqlCN As New System.Data.SqlClient.SqlConnection(CnString)
         Dim Deleted_Records_Count As Integer = 0
-        Dim caughtEx As Exception = Nothing
 
         '***************************
         With Me.ProgressBarItem1
@@ -474,7 +473,7 @@ optFDate.CheckedChanged, chkFilter_FDateOrDocNo.CheckedChanged, optDocNo.Checked
             success = True
 
         Catch ex As Exception
-            caughtEx = ex
+            Err_.ErrDesc = ex.Message
         End Try
 
 EndTrans:
@@ -491,8 +490,6 @@ EndTrans:
                 msg_ = "تعداد " & Deleted_Records_Count.ToString & " رکورد حذف گردید "
                 Msg.Info(msg_)
             End If
-        ElseIf caughtEx IsNot Nothing Then
-            MsgBox(caughtEx.Message, MsgBoxStyle.Critical)
         Else
             Err_.MsgErr()
         End If
