@@ -219,7 +219,7 @@ Public Class SL_FrmReturnInvoiceReturnH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
         Try
-            Dim __FrmReturn As New GN_FrmReturnPerson_PersonType
+            Using __FrmReturn As New GN_FrmReturnPerson_PersonType
             With __FrmReturn
                 .GN_Fix_PersonType_ID_ = Enums.GN_PersonType.Customer
                 .ShowDialog()
@@ -227,17 +227,21 @@ Public Class SL_FrmReturnInvoiceReturnH
                 ' The ID and text boxes change only when a person was picked, so cancelling the
                 ' dialog keeps the previous choice.
                 If .IsSelected Then
-                    GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
+                    Dim newID As Long = .ReturnRowID
 
                     Dim obj As New Db.General.GN_Person_GN_Fix_PersonType()
 
-                    Me.txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = obj.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Customer_)
-                    Me.txtGN_Person_ID_N_Customer.Text = obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
+                    Dim rowCode As String = obj.Get_RowCode(newID)
+                    Dim personName As String = obj.Get_GN_Person_ID_N(newID)
+                    GN_Person_GN_Fix_PersonType_ID_Customer_ = newID
+                    Me.txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = rowCode
+                    Me.txtGN_Person_ID_N_Customer.Text = personName
                 End If
 
             End With
+            End Using
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -250,23 +254,27 @@ Public Class SL_FrmReturnInvoiceReturnH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
         Try
-            Dim __FrmReturn As New GN_FrmReturnPerson_PersonType
+            Using __FrmReturn As New GN_FrmReturnPerson_PersonType
             With __FrmReturn
                 .GN_Fix_PersonType_ID_ = Enums.GN_PersonType.Marketer
                 .ShowDialog()
 
                 If .IsSelected Then
-                    GN_Person_GN_Fix_PersonType_ID_Marketer_ = .ReturnRowID
+                    Dim newID As Long = .ReturnRowID
 
                     Dim obj As New Db.General.GN_Person_GN_Fix_PersonType()
 
-                    Me.txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = obj.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Marketer_)
-                    Me.txtGN_Person_ID_N_Marketer.Text = obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
+                    Dim rowCode As String = obj.Get_RowCode(newID)
+                    Dim personName As String = obj.Get_GN_Person_ID_N(newID)
+                    GN_Person_GN_Fix_PersonType_ID_Marketer_ = newID
+                    Me.txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = rowCode
+                    Me.txtGN_Person_ID_N_Marketer.Text = personName
                 End If
 
             End With
+            End Using
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
