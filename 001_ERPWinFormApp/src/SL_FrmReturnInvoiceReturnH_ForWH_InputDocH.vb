@@ -145,6 +145,10 @@ Public Class SL_FrmReturnInvoiceReturnH_ForWH_InputDocH
                 End If
             End With
         Catch ex As Exception
+            GN_Person_GN_Fix_PersonType_ID_Customer_ = -1
+            txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = ""
+            txtGN_Person_ID_N_Customer.Text = ""
+            MsgBox(ex.Message)
 
         End Try
     End Sub
@@ -168,6 +172,10 @@ Public Class SL_FrmReturnInvoiceReturnH_ForWH_InputDocH
                 End If
             End With
         Catch ex As Exception
+            GN_Person_GN_Fix_PersonType_ID_Marketer_ = -1
+            txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = ""
+            txtGN_Person_ID_N_Marketer.Text = ""
+            MsgBox(ex.Message)
 
         End Try
     End Sub
