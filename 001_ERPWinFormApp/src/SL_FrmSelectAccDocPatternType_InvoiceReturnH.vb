@@ -314,6 +314,7 @@ Public Class SL_FrmSelectAccDocPatternType_InvoiceReturnH
             .Value = 0
         End With
         Try
+            Me.Enabled = False
             SQLConnection.Open()
             ' All selected rows are deleted in one transaction. Commit is reached only when every
             ' row and its account-tree entries were deleted; any failure or exception leaves
@@ -347,9 +348,9 @@ Public Class SL_FrmSelectAccDocPatternType_InvoiceReturnH
             IsSuccess = True
 Line1:
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
-
+            Me.Enabled = True
         End Try
         If SQLConnection.State = ConnectionState.Open Then SQLConnection.Close()
         If IsSuccess Then
@@ -409,7 +410,7 @@ Line1:
             IsSuccess = True
 Line1:
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
