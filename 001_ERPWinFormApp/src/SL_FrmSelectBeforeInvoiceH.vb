@@ -532,6 +532,7 @@ Public Class SL_FrmSelectBeforeInvoiceH
             oTrans.Commit()
             bol_Commit = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
