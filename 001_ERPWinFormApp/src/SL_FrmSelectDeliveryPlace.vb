@@ -360,7 +360,7 @@ Public Class SL_FrmSelectDeliveryPlace
             TransactionSuccessfull = True
 
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
@@ -438,7 +438,7 @@ Public Class SL_FrmSelectDeliveryPlace
             TransactionSuccessfull = True
 
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
