@@ -367,6 +367,7 @@ Public Class SL_FrmSelectInvoiceDecreaseType
             Trn.Commit()
             Result__ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
         ' Closing the connection before Commit runs also rolls back the open SqlClient
@@ -433,6 +434,7 @@ Public Class SL_FrmSelectInvoiceDecreaseType
             Trn.Commit()
             Result__ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
