@@ -635,6 +635,7 @@ Public Class SL_FrmSelectInvoiceH
         ' The warehouse, accounting and invoice deletes for all selected rows run on one
         ' connection and one transaction. They become permanent together, at the single Commit
         ' below.
+        Me.Enabled = False
         Try
             Cn.Open()
 
@@ -681,8 +682,8 @@ Public Class SL_FrmSelectInvoiceH
 
                 ProgressBarItem1.Value += 1
                 Bar1.Refresh()
-                ' DoEvents lets the progress bar repaint during a long loop. It also lets other UI
-                ' events run while the transaction is still open.
+                ' DoEvents lets the progress bar repaint during a long loop. The form is disabled
+                ' meanwhile, so user input cannot reach other handlers while the transaction is open.
                 My.Application.DoEvents()
             Next
 
@@ -692,8 +693,9 @@ Public Class SL_FrmSelectInvoiceH
             Result = True
 
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
+            Me.Enabled = True
         End Try
 
         If Cn.State = ConnectionState.Open Then Cn.Close()
