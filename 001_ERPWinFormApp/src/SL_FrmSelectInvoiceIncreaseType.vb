@@ -381,7 +381,7 @@ Public Class SL_FrmSelectInvoiceIncreaseType
             trans.Commit()
             res = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
@@ -392,7 +392,7 @@ Public Class SL_FrmSelectInvoiceIncreaseType
                 Msg.Info("تعداد " & RowsAffected.ToString & " رکورد حذف گردید ")
             End If
         Else
-            ' This is reached both on a failed row and on an exception swallowed above. The stored
+            ' This is reached both on a failed row and on an exception caught above. The stored
             ' error is reported in both cases.
             ERP_Common.PublicVariables.Err_.MsgErr()
         End If
@@ -454,7 +454,7 @@ Public Class SL_FrmSelectInvoiceIncreaseType
             res = True
 
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
