@@ -647,7 +647,7 @@ Public Class SL_FrmSelectInvoiceReturnH
             command.Commit()
             Result_ = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
         ' The connection is closed on every path. When Commit was never reached, ADO.NET rolls
