@@ -355,6 +355,7 @@ Public Class SL_FrmSelectSaleCenter
 ' connection is closed.
 Roolback:
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
@@ -436,6 +437,7 @@ Roolback:
 ' connection in Finally discards every update made in this run.
 Roolback:
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
