@@ -94,6 +94,7 @@ Public Class TR_FrmChequePrintPreview
             Me.PrintForm1.Print()
             Return
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             ' Finally also runs after the Return above, so the buttons come back whether printing
             ' succeeds or fails.
@@ -116,6 +117,7 @@ Public Class TR_FrmChequePrintPreview
             Me.PrintForm1.Print()
             Return
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             Me.btnExit.Visible = True
             Me.btnPrint.Visible = True
@@ -151,8 +153,9 @@ Public Class TR_FrmChequePrintPreview
                     Me.PrintForm1.PrinterSettings.DefaultPageSettings.Margins.Top = _
                     Convert.ToInt32(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ChequePrintPatternDT.Rows(0)("MarginTop"), 0))
 
-                    Me.PrintForm1.PrinterSettings.DefaultPageSettings.PaperSize.Height = _
-                    Convert.ToInt32(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ChequePrintPatternDT.Rows(0)("PageHeight"), 600))
+                    Me.PrintForm1.PrinterSettings.DefaultPageSettings.PaperSize = New System.Drawing.Printing.PaperSize("Custom", _
+                    Me.PrintForm1.PrinterSettings.DefaultPageSettings.PaperSize.Width, _
+                    Convert.ToInt32(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ChequePrintPatternDT.Rows(0)("PageHeight"), 600)))
 
                     Me.PrintForm1.PrinterSettings.DefaultPageSettings.PaperSize.Width = _
                     Convert.ToInt32(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ChequePrintPatternDT.Rows(0)("PageWidth"), 800))
@@ -227,7 +230,8 @@ Public Class TR_FrmChequePrintPreview
 
 
 
-                    ' Colours are stored as "R,G,B", for example "0,0,255" for blue. A value with
+                    ' Colours are stored as "R,G,B", for example "0,0,255" for blue. An empty back
+                    ' colour is transparent. Any other value with
                     ' fewer than three parts, or a non-numeric part, throws. That jumps to the
                     ' outer Catch, and no labels are added for any control.
                     Dim Control_ForeColor_ As String = _
@@ -237,10 +241,14 @@ Public Class TR_FrmChequePrintPreview
                     System.Drawing.Color.FromArgb(CInt(SCF(0)), CInt(SCF(1)), CInt(SCF(2)))
 
                     Dim Control_BackColor_ As String = _
-                   WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(ChequePrintControlsPropertyDT.Rows(0)("Control_BackColor"), "0,0,0")
+                   WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(ChequePrintControlsPropertyDT.Rows(0)("Control_BackColor"), "")
                     Dim SCB() As String = Control_BackColor_.Split(","c)
-                    ChequePrintControls_(B).Control_BackColor = _
-                    System.Drawing.Color.FromArgb(CInt(SCB(0)), CInt(SCB(1)), CInt(SCB(2)))
+                    If Control_BackColor_.Trim() = "" Then
+                        ChequePrintControls_(B).Control_BackColor = System.Drawing.Color.Transparent
+                    Else
+                        ChequePrintControls_(B).Control_BackColor = _
+                        System.Drawing.Color.FromArgb(CInt(SCB(0)), CInt(SCB(1)), CInt(SCB(2)))
+                    End If
 
                     ChequePrintControls_(B).Control_Visible = _
                     WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(ChequePrintControlsPropertyDT.Rows(0)("Control_Visible"), True)
