@@ -197,6 +197,7 @@ Public Class TR_FrmEditChequePayD
             Tr_.Commit()
             Success = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
@@ -324,7 +325,9 @@ Public Class TR_FrmEditChequePayD
             DT_GN_Person_ = Nothing
 
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+            ERP_Common.PublicVariables.Err_.MsgErr()
+            btnSaveAndClose.Enabled = False
         End Try
     End Sub
 
