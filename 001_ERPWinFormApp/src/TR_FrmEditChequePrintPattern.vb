@@ -94,6 +94,7 @@ Public Class TR_FrmEditChequePrintPattern
                 End If
             End With
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
     Private Sub btnRemovePicture_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRemovePicture.Click
@@ -290,7 +291,7 @@ Public Class TR_FrmEditChequePrintPattern
                     Dim FontSize As Decimal = WelmeviaValidation.Validating.GetNumericValue(Dt2.Rows(0).Item("Control_FontSize"), 8.25)
                     Dim FontStyle As Integer = Convert.ToInt32(WelmeviaValidation.Validating.GetNumericValue(Dt2.Rows(0).Item("Control_FontStyle"), 0))
                     Dim FontGdiCharSet As Integer = Convert.ToInt32(WelmeviaValidation.Validating.GetNumericValue(Dt2.Rows(0).Item("Control_FontGdiCharSet"), 178))
-                    ChequePrintControls_(I).Control_Font = New Font(FontName, Convert.ToSingle(FontSize), FontStyle, GraphicsUnit.Point)
+                    ChequePrintControls_(I).Control_Font = New Font(FontName, Convert.ToSingle(FontSize), FontStyle, GraphicsUnit.Point, Convert.ToByte(FontGdiCharSet))
 
                     Dim ForeColor As String = WelmeviaValidation.Validating.GetStringValue(Dt2.Rows(0).Item("Control_ForeColor"), "0,0,0")
                     Dim spForeColor() As String = ForeColor.Split(",")
