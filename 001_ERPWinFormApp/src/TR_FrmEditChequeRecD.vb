@@ -200,6 +200,7 @@ Public Class TR_FrmEditChequeRecD
                 Res = True
             End If
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
 
@@ -305,6 +306,9 @@ Public Class TR_FrmEditChequeRecD
             End If
             Dtbl = Nothing
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
+            Err_.MsgErr()
+            Me.btnSaveAndClose.Enabled = False
 
         End Try
 
