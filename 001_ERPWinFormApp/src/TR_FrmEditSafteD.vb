@@ -136,7 +136,7 @@ Public Class TR_FrmEditSafteD
         Return True
     End Function
     ''' <summary>
-    ''' Returns False on any failure. Exceptions are swallowed and every failure skips the Commit,
+    ''' Returns False on any failure. Exceptions are recorded in Err_ and every failure skips the Commit,
     ''' so the note row and the voucher are saved together or not at all. Closing the connection
     ''' with the transaction still open rolls it back.
     ''' </summary>
@@ -195,12 +195,12 @@ Public Class TR_FrmEditSafteD
             Trn.Commit()
             flag = True
         Catch ex As Exception
-            'do nothing
+            Err_.ErrDesc = ex.Message
         Finally
             'do nothing
         End Try
 Ext_:
-        ' Reached on success, after a GoTo on failure, and after a swallowed exception. Trn is
+        ' Reached on success, after a GoTo on failure, and after a caught exception. Trn is
         ' still uncommitted in the last two cases.
         If Cn.State = ConnectionState.Open Then Cn.Close()
         Trn = Nothing
@@ -215,8 +215,8 @@ Ext_:
 
     ''' <summary>
     ''' Each lookup depends on the IDs read before it. A missing row leaves those IDs at -1, so the
-    ''' later lookups find nothing. Any exception leaves the remaining fields blank without a
-    ''' message.
+    ''' later lookups find nothing. Any exception leaves the remaining fields blank, shows the
+    ''' error and disables saving.
     ''' </summary>
     Private Sub SHOW_INFO_()
         Try
@@ -278,7 +278,9 @@ Ext_:
             dt = Nothing
 
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
+            Err_.MsgErr()
+            btnSaveAndClose.Enabled = False
         End Try
     End Sub
 
