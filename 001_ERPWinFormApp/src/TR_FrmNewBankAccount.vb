@@ -225,6 +225,7 @@ Public Class TR_FrmNewBankAccount
 
         Catch ex As Exception
             ' An exception leaves HasError False, so SaveData stops and the form keeps its data.
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
             Exit Try
         Finally
             ' Close Connection
@@ -279,6 +280,7 @@ Public Class TR_FrmNewBankAccount
             End If
 
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
             Exit Try
         Finally
             ' Close Connection
