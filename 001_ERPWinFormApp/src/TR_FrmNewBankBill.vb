@@ -167,6 +167,7 @@ Public Class TR_FrmNewBankBill
             TRN.Commit()
             INSERTED = True
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             If CN.State = ConnectionState.Open Then CN.Close()
             TRN = Nothing
@@ -192,6 +193,7 @@ Public Class TR_FrmNewBankBill
             TRN.Commit()
             UPDATED = True
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             If CN.State = ConnectionState.Open Then CN.Close()
             TRN = Nothing
