@@ -465,6 +465,7 @@ Public Class TR_FrmNewBankTransaction
             Res_ = True
             '-------------------
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         '-------------------
         If Cn.State = ConnectionState.Open Then Cn.Close()
@@ -531,6 +532,7 @@ Public Class TR_FrmNewBankTransaction
             Res_ = True
             '-------------------
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         '-------------------
         If Cn.State = ConnectionState.Open Then Cn.Close()
