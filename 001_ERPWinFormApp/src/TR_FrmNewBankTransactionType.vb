@@ -207,6 +207,7 @@ Public Class TR_FrmNewBankTransactionType
 
             Ok = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
 
@@ -253,6 +254,7 @@ Public Class TR_FrmNewBankTransactionType
 
             Ok = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
 
