@@ -272,9 +272,9 @@ Public Class TR_FrmNewBankTransaction_2
             WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا") : txtDocNo.Focus() : Return False
         End If
 
-        ' Zero and negative slip numbers are rejected. The value is converted to Int64 again for
-        ' the uniqueness check and when saving.
-        If CType(txtDocNo.Text, Decimal) <= 0 Then
+        ' Zero, negative and out-of-Int64-range slip numbers are rejected. The value is converted
+        ' to Int64 again for the uniqueness check and when saving.
+        If CType(txtDocNo.Text, Decimal) <= 0 OrElse CType(txtDocNo.Text, Decimal) > Int64.MaxValue Then
             WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا") : txtDocNo.Focus() : Return False
         End If
 
@@ -406,6 +406,7 @@ Public Class TR_FrmNewBankTransaction_2
             INSERT_OK_ = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         Finally
 
@@ -480,6 +481,7 @@ Public Class TR_FrmNewBankTransaction_2
             UPDATE_OK_ = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         Finally
 
