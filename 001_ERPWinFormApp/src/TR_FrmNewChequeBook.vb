@@ -26,6 +26,8 @@ Public Class TR_FrmNewChequeBook
     ''' </summary>
     Public TR_BankAccount_ID_ As Int64 = -1
     Public CalledForm_ As Form = Nothing
+    ' The description the system last made, so that one the user typed is kept on save.
+    Private PreferredRowName_ As String = ""
 #End Region
 
 #Region " Form & Controls EventHandler... "
@@ -144,7 +146,8 @@ Public Class TR_FrmNewChequeBook
 
     Private Function Validating_() As Boolean
         '------------------------------------------------------------------------- 
-        btnPreferRowName.PerformClick()
+        Dim IsPreferredRowName_ As Boolean = (txtRowName.Text.Trim = "" OrElse txtRowName.Text = PreferredRowName_)
+        If IsPreferredRowName_ Then btnPreferRowName.PerformClick()
         '------------------------------------------------------------------------- 
         Dim _chequebook As New TR_ChequeBook
         'اصلاح فاصله ها و کاراکتر هایی که عدم وجود آنها الزامی است
@@ -154,6 +157,7 @@ Public Class TR_FrmNewChequeBook
 
         txtRowName.Text = WelmeviaValidation.Validating.GetFarsi(txtRowName.Text)
         txtRowDesc.Text = WelmeviaValidation.Validating.GetFarsi(txtRowDesc.Text)
+        If IsPreferredRowName_ Then PreferredRowName_ = txtRowName.Text
         '------------------------------------------------------------------------- 
         If ucfTR_BankAccount.ReturnId = -1 Then
             Msg.Err("حساب بانکی را انتخاب کنید", "خطا")
@@ -224,8 +228,8 @@ Public Class TR_FrmNewChequeBook
     End Function
 
     ''' <summary>
-    ''' Inserts the book and its pages in one transaction. Any exception is caught and gives False
-    ''' with no message, and SaveData then returns with the form's data left in place.
+    ''' Inserts the book and its pages in one transaction. Any exception is caught, its message is
+    ''' shown and False is returned, and SaveData then returns with the form's data left in place.
     ''' </summary>
     Private Function INSERT_() As Boolean
         '------------------------------------------------------------------------- 
@@ -266,6 +270,7 @@ Start:
             IsSuccessfull = True
             '............................................
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
         End Try
 Final:
@@ -316,6 +321,7 @@ Start:
             IsSuccessfull = True
             '............................................
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
         End Try
 Final:
@@ -457,6 +463,7 @@ Final:
         _rowname &= "از شماره " & _first_serial.ToString & " تا شماره " & _end_serial & " "
         '------------------------------------------------------------------------- 
         txtRowName.Text = _rowname
+        PreferredRowName_ = _rowname
         '------------------------------------------------------------------------- 
     End Sub
 
