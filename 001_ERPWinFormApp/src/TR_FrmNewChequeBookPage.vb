@@ -75,7 +75,7 @@ Public Class TR_FrmNewChequeBookPage
                 If TR_FrmSelectChequeBookPage.Visible = True Then
                     TR_FrmSelectChequeBookPage.Fill_Grid()
                     If FormMode_ = Enums.FrmNewEditModes.EditMode Then
-                        TR_FrmSelectBankAccount.GridEX1.Find(TR_FrmSelectBankAccount.GridEX1.CurrentTable.Columns("RowID"), Janus.Windows.GridEX.ConditionOperator.Equal, RowID_, -1, 1)
+                        TR_FrmSelectChequeBookPage.GridEX1.Find(TR_FrmSelectChequeBookPage.GridEX1.CurrentTable.Columns("RowID"), Janus.Windows.GridEX.ConditionOperator.Equal, RowID_, -1, 1)
                     End If
                 End If
         End Select
@@ -115,6 +115,7 @@ Public Class TR_FrmNewChequeBookPage
                 Saved = True
             End If
         Catch objException As Exception
+            Msg.Err(objException.Message, "خطا")
         Finally
         End Try
         ' The connection is closed after the Try on every path, whether or not the update
