@@ -344,6 +344,7 @@ Public Class TR_FrmNewChequePayD_2
             Exit Try
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         Finally
             If ConnectSQL_.State = ConnectionState.Open Then ConnectSQL_.Close()
@@ -354,7 +355,6 @@ Public Class TR_FrmNewChequePayD_2
         ' With nothing selected, the empty transaction still commits and True is returned. No
         ' message is shown, but SaveData still refreshes the caller and the grid.
         If Completed_ And SelectedCount_ > 0 Then Msg.Info("تعداد " & SelectedCount_.ToString & " چک با موفقیت استرداد شد ")
-        If Not Completed_ Then Err_.MsgErr()
 
         Return Completed_
     End Function
