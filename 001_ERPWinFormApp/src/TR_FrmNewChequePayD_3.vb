@@ -105,7 +105,6 @@ Public Class TR_FrmNewChequePayD_3
         Select Case FormMode_
             Case ERP_Common.Enums.FrmNewEditModes.Insert_
                 If Not INSERT_() Then
-                    Err_.MsgErr()
                     Exit Sub
                 End If
             Case ERP_Common.Enums.FrmNewEditModes.Edit_
@@ -389,7 +388,7 @@ Public Class TR_FrmNewChequePayD_3
             Res = True
 
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         Finally
 
 
