@@ -88,7 +88,6 @@ Public Class TR_FrmNewChequePayD_4
         Select Case FormMode_
             Case Enums.FrmNewEditModes.NewMode
                 If Not INSERT_() Then
-                    PublicVariables.Err_.MsgErr()
                     Exit Sub
                 End If
 
@@ -239,6 +238,7 @@ Public Class TR_FrmNewChequePayD_4
 roll_back_and_Exit:
 save_end_:
         Catch Ex As Exception
+            Err_.ErrDesc = Ex.Message
         Finally
 
         End Try
