@@ -476,6 +476,7 @@ ExitProcedure:
             SqlTransaction_1.Commit()
             Result = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
             GoTo ExitProcedure
         Finally
 
@@ -553,6 +554,7 @@ ExitProcedure:
             SqlTransaction_1.Commit()
             Result = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
             GoTo ExitProcedure
         Finally
 
@@ -1008,7 +1010,7 @@ ExitProcedure:
             IsTodayCheque = chkIsTodayCheque.Checked
             Dim AC_AccountTree_ForOtherParts_ As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts
             AC_AccountTree_ID_Dr_Cost = AC_AccountTree_ForOtherParts_.Get_AC_AccountTree_ID(ERP_Common.Enums.AC_Fix_AccountCategory.Bank, TR_BankAccount_ID)
-            AC_AccountTree_ID_Res_Cost = AC_AccountTree_ForOtherParts_.Get_AC_AccountTree_ID(ERP_Common.Enums.AC_Fix_AccountCategory.Coffer, TR_BankAccount_ID)
+            AC_AccountTree_ID_Res_Cost = AC_AccountTree_ForOtherParts_.Get_AC_AccountTree_ID(ERP_Common.Enums.AC_Fix_AccountCategory.Coffer, ucfTR_Coffer.ReturnId)
             AC_AccountTree_ID_Dr_Temp = AC_AccountTree_ForOtherParts_.Get_AC_AccountTree_ID(ERP_Common.Enums.AC_Fix_AccountCategory.Person, GN_Person_ID)
             AC_AccountTree_ID_Dr_Guaranty = AC_AccountTree_ForOtherParts_.Get_AC_AccountTree_ID(ERP_Common.Enums.AC_Fix_AccountCategory.TR_GuarrantyType, TR_GuarantyType_ID)
             AC_AccountTree_ID_Res_Guaranty = AC_AccountTree_ForOtherParts_.Get_AC_AccountTree_ID(ERP_Common.Enums.AC_Fix_AccountCategory.TR_GuarrantyTypeObverse, TR_GuarantyTypeObverse_ID)
