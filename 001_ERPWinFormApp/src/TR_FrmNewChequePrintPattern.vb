@@ -507,6 +507,8 @@ Public Class TR_FrmNewChequePrintPattern
 
         Catch ex As Exception
 
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+
         Finally
 
         End Try
@@ -556,6 +558,8 @@ Public Class TR_FrmNewChequePrintPattern
             b_ = True
 
         Catch ex As Exception
+
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
