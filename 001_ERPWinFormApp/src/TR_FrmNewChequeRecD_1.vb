@@ -79,8 +79,6 @@ Public Class TR_FrmNewChequeRecD_1
                         ' Reloads the grid so it shows each cheque's status after the save.
                         CLEAR_DATA_()
                     End If
-                Else
-                    Err_.MsgErr()
                 End If
             ' Edit and view modes write nothing here; they only close or reload the grid.
             Case Enums.FrmNewEditModes.EditRecord
@@ -242,6 +240,7 @@ Public Class TR_FrmNewChequeRecD_1
             Tr.Commit()
             Is_Operation_Done = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
 WorkDone:
