@@ -96,7 +96,6 @@ Public Class TR_FrmNewChequeRecD_2
 
             Case FrmNewEditModes.NewMode
                 If Not Me.INSERT_() Then
-                    Err_.MsgErr()
                     Exit Sub
                 End If
 
@@ -305,7 +304,7 @@ Public Class TR_FrmNewChequeRecD_2
             Flag = True
 
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
