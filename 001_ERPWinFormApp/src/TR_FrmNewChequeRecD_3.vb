@@ -84,7 +84,6 @@ Public Class TR_FrmNewChequeRecD_3
         Select Case FormMode_
             Case Enums.FrmNewEditModes.NewData
                 If Not INSERT_() Then
-                    Err_.MsgErr()
                     Exit Sub
                 End If
         End Select
@@ -341,6 +340,7 @@ Public Class TR_FrmNewChequeRecD_3
             trnERP.Commit()
             IsOK_ = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
