@@ -102,7 +102,6 @@ Public Class TR_FrmNewChequeRecD_4
 
                 If INSERT_() Then
                 Else
-                    PublicVariables.Err_.MsgErr()
                     Exit Sub
                 End If
 
@@ -369,6 +368,7 @@ Public Class TR_FrmNewChequeRecD_4
             Tran.Commit()
             INSERT_ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
