@@ -78,7 +78,6 @@ Public Class TR_FrmNewChequeRecD_5
         Select Case FormMode_
             Case Enums.FrmNewEditModes.InsertMode
                 If INSERT_() = False Then
-                    Err_.MsgErr()
                     Exit Sub
                 End If
             Case Enums.FrmNewEditModes.EditMode
@@ -303,6 +302,7 @@ Public Class TR_FrmNewChequeRecD_5
 
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
