@@ -91,7 +91,6 @@ Public Class TR_FrmNewChequeRecD_6
             Case Enums.FrmNewEditModes.None
 
                 If Not INSERT_() Then
-                    Err_.MsgErr()
                     Exit Sub
                 End If
 
@@ -275,6 +274,7 @@ Public Class TR_FrmNewChequeRecD_6
             INSERT_Rtn = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         Finally
 
