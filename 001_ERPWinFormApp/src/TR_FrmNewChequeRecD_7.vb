@@ -71,7 +71,6 @@ Public Class TR_FrmNewChequeRecD_7
                 If INSERT_() Then
 
                 Else
-                    Err_.MsgErr()
                     Exit Sub
                 End If
 
@@ -235,7 +234,7 @@ Public Class TR_FrmNewChequeRecD_7
             tr_.Commit()
             RES_ = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
