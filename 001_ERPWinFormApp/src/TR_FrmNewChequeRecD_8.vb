@@ -93,7 +93,6 @@ Public Class TR_FrmNewChequeRecD_8
         Select Case FormMode_
             Case FrmNewEditModes.NEW_MODE
                 If INSERT_() = False Then
-                    Err_.MsgErr()
                     Exit Sub
                 End If
             Case FrmNewEditModes.EDIT_MODE
@@ -347,6 +346,7 @@ Public Class TR_FrmNewChequeRecD_8
         Catch ex As Exception
             ' Any exception leaves IsOK False, so Commit is skipped and the message set in Err_ is
             ' shown below.
+            Err_.ErrDesc = ex.Message
             Exit Try
         Finally
 
