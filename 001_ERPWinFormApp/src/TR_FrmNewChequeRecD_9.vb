@@ -83,7 +83,6 @@ Public Class TR_FrmNewChequeRecD_9
         Select Case FormMode_
             Case FrmNewEditModes.New
                 If INSERT_() = False Then
-                    Err_.MsgErr()
                     Exit Sub
                 End If
 
@@ -251,7 +250,7 @@ Public Class TR_FrmNewChequeRecD_9
             Res_ = True
 
         Catch Ex As Exception
-
+            Err_.ErrDesc = Ex.Message
         Finally
         End Try
 
