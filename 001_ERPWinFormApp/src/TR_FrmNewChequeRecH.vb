@@ -425,6 +425,7 @@ Public Class TR_FrmNewChequeRecH
             Tr.Commit()
             Done_ = True
         Catch Exp_ As Exception
+            PublicVariables.Err_.ErrDesc = Exp_.Message
         Finally
             If Cn.State = ConnectionState.Open Then Cn.Close()
             Tr = Nothing
@@ -497,6 +498,7 @@ Public Class TR_FrmNewChequeRecH
             Tr.Commit()
             Done_ = True
         Catch Exp_ As Exception
+            PublicVariables.Err_.ErrDesc = Exp_.Message
         Finally
             If Cn.State = ConnectionState.Open Then Cn.Close()
             Tr = Nothing
