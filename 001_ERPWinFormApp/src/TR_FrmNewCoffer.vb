@@ -151,7 +151,7 @@ Public Class TR_FrmNewCoffer
             DBTransaction.Commit()
             IsNoErr = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
@@ -187,7 +187,7 @@ Public Class TR_FrmNewCoffer
             DBTransaction.Commit()
             IsNoErr = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
