@@ -438,6 +438,7 @@ Public Class TR_FrmNewCofferToCoffer
             GoTo ExitTry
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
@@ -528,6 +529,7 @@ ExitTry:
             GoTo ExitTry
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
