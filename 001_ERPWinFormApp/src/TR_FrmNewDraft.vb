@@ -339,6 +339,7 @@ Public Class TR_FrmNewDraft
 ' Ok_ without committing.
 Err_:
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 Ok_:
         If CN.State = ConnectionState.Open Then CN.Close()
@@ -407,6 +408,7 @@ Ok_:
             GoTo Ok_
 Err_:
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 Ok_:
         If CN.State = ConnectionState.Open Then CN.Close()
