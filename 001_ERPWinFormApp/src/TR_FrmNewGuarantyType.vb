@@ -208,6 +208,7 @@ Public Class TR_FrmNewGuarantyType
             result_ = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         Finally
 
@@ -253,6 +254,7 @@ Public Class TR_FrmNewGuarantyType
             result_ = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         Finally
 
