@@ -122,6 +122,7 @@ Public Class TR_FrmNewGuarantyTypeObverse
             tr.Commit()
             result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
         tr = Nothing
@@ -147,6 +148,7 @@ Public Class TR_FrmNewGuarantyTypeObverse
             tr.Commit()
             result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
         tr = Nothing
@@ -186,6 +188,7 @@ Public Class TR_FrmNewGuarantyTypeObverse
                 Me.Text = "ویرایش نوع طرف تضمین"
                 btnSaveAndNew.Enabled = False
                 chkIsActive.Visible = True
+                cboTR_Fix_GuarantyTypeCategory.Enabled = False
                 SHOW_INFO_()
                 AC_ucAccountTreeForOtherParts1.AllowEditInGrid = True
             Case Enums.FrmNewEditModes.Watch
