@@ -491,8 +491,11 @@ Partial Public Class TR_FrmNewRecPayH
 
             INSERT_ = True
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
         End Try
+
+        If Not INSERT_ Then RowID_ = -1
 
         ' The connection is closed on every path, whether or not the transaction was committed.
         If _Cn.State = ConnectionState.Open Then
@@ -561,6 +564,7 @@ Partial Public Class TR_FrmNewRecPayH
             _Tr.Commit()
             UPDATE_ = True
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         Finally
         End Try
 
