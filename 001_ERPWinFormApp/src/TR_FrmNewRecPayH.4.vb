@@ -515,9 +515,12 @@ Partial Public Class TR_FrmNewRecPayH
     Private Sub Show_New_DocNo()
         Try
             Dim t As New ERP_DatabaseLayer.Treasury.TR_RecPayH
-            ' On any error the current document number is left in place.
+            ' On any error the document number is cleared and the error is shown.
             Me.txtDocNo.Text = t.Get_New_DocNo(TR_Fix_RecPayType_ID_).ToString
         Catch ex As Exception
+            Me.txtDocNo.Text = ""
+            PublicVariables.Err_.ErrDesc = ex.Message
+            PublicVariables.Err_.MsgErr()
         End Try
     End Sub
     '=================================================================
