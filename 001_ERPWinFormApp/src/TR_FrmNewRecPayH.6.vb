@@ -211,12 +211,13 @@ Partial Public Class TR_FrmNewRecPayH
 
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
     ''' <summary>
     ''' If connection Open throws inside a delete method, the exception is caught by this handler's
-    ''' empty Catch and nothing is shown to the user.
+    ''' Catch and its message is shown to the user.
     ''' </summary>
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         Try
@@ -283,6 +284,7 @@ Partial Public Class TR_FrmNewRecPayH
             End Select
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -343,11 +345,13 @@ Partial Public Class TR_FrmNewRecPayH
                 Dim dateTimeString As String = (Tamp_TR_RecPayH.Get_FDate(RowID_))
                 Dim AC_Fix_AutoDoc_ As AC_Fix_AutoDoc = Tamp_TR_RecPayH.Get_AC_Fix_AutoDoc(RowID_)
                 If Tamp_AC_AutoDoc.Create_AutoDoc(RowID_, dateTimeString, AC_Fix_AutoDoc_, GN_Fix_Systems.Treasury) = False Then
-                    Exit Sub
+                    HaveError = True : Exit Sub
                 End If
             End If
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+            HaveError = True
         Finally
             ' Commit and refill happen only while HaveError is still False. Exit Sub inside Try
             ' still runs this block, so each failure step must set HaveError before it exits.
@@ -417,11 +421,13 @@ Partial Public Class TR_FrmNewRecPayH
                 Dim dateTimeString As String = (Tamp_TR_RecPayH.Get_FDate(RowID_))
                 Dim AC_Fix_AutoDoc_RecPayH As AC_Fix_AutoDoc = Tamp_TR_RecPayH.Get_AC_Fix_AutoDoc(RowID_)
                 If Tamp_AC_AutoDoc.Create_AutoDoc(RowID_, dateTimeString, AC_Fix_AutoDoc_RecPayH, GN_Fix_Systems.Treasury) = False Then
-                    Exit Sub
+                    HaveError = True : Exit Sub
                 End If
             End If
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+            HaveError = True
         Finally
             ' Commit and refill only when no step set HaveError.
             If HaveError = False Then
@@ -481,11 +487,13 @@ Partial Public Class TR_FrmNewRecPayH
                 Dim dateTimeString As String = (Tamp_TR_RecPayH.Get_FDate(RowID_))
                 Dim AC_Fix_AutoDoc_RecPayH As AC_Fix_AutoDoc = Tamp_TR_RecPayH.Get_AC_Fix_AutoDoc(RowID_)
                 If Tamp_AC_AutoDoc.Create_AutoDoc(RowID_, dateTimeString, AC_Fix_AutoDoc_RecPayH, GN_Fix_Systems.Treasury) = False Then
-                    Exit Sub
+                    HaveError = True : Exit Sub
                 End If
             End If
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+            HaveError = True
         Finally
             ' Commit and refill only when no step set HaveError.
             If HaveError = False Then
@@ -539,11 +547,13 @@ Partial Public Class TR_FrmNewRecPayH
                 Dim dateTimeString As String = (Tamp_TR_RecPayH.Get_FDate(RowID_))
                 Dim AC_Fix_AutoDoc_ As AC_Fix_AutoDoc = Tamp_TR_RecPayH.Get_AC_Fix_AutoDoc(RowID_)
                 If Tamp_AC_AutoDoc.Create_AutoDoc(RowID_, dateTimeString, AC_Fix_AutoDoc_, GN_Fix_Systems.Treasury) = False Then
-                    Exit Sub
+                    HaveError = True : Exit Sub
                 End If
             End If
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+            HaveError = True
         Finally
             ' Commit and refill only when no step set HaveError.
             If HaveError = False Then
