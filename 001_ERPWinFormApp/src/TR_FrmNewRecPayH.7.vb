@@ -185,11 +185,13 @@ Partial Public Class TR_FrmNewRecPayH
 
                 Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, ERP_Common.Enums.GN_Fix_Systems.Treasury_2)
                 If ret = False Then
+                    IsErr = True
                     Exit Sub
                 End If
             End If
         Catch ex As Exception
-
+            IsErr = True
+            Err_.ErrDesc = ex.Message
         Finally
 
             ' Commit only when no step reported an error. The grid is reloaded only after the
@@ -349,12 +351,14 @@ Partial Public Class TR_FrmNewRecPayH
 
                 Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, ERP_Common.Enums.GN_Fix_Systems.Treasury_2)
                 If ret = False Then
+                    IsErr = True
                     Exit Sub
                 End If
             End If
 
         Catch ex As Exception
-
+            IsErr = True
+            Err_.ErrDesc = ex.Message
         Finally
 
             ' Commit and grid reload happen only when no step flagged an error. Otherwise closing
@@ -576,11 +580,13 @@ Partial Public Class TR_FrmNewRecPayH
 
                 Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, ERP_Common.Enums.GN_Fix_Systems.Treasury_2)
                 If ret = False Then
+                    IsErr = True
                     Exit Sub
                 End If
             End If
         Catch ex As Exception
-
+            IsErr = True
+            Err_.ErrDesc = ex.Message
         Finally
 
             ' Commit only if no step flagged an error. Otherwise closing the connection discards
@@ -666,11 +672,13 @@ Partial Public Class TR_FrmNewRecPayH
 
                 Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, ERP_Common.Enums.GN_Fix_Systems.Treasury_2)
                 If ret = False Then
+                    IsErr = True
                     Exit Sub
                 End If
             End If
         Catch ex As Exception
-
+            IsErr = True
+            Err_.ErrDesc = ex.Message
         Finally
 
             ' Commit and refresh only on success. Otherwise the rollback on close undoes the
@@ -746,11 +754,13 @@ Partial Public Class TR_FrmNewRecPayH
 
                 Dim ret As Boolean = AC_AutoDoc_DBO.Create_AutoDoc(RowID_, FDate, AC_Fix_AutoDoc_ID, ERP_Common.Enums.GN_Fix_Systems.Treasury_2)
                 If ret = False Then
+                    IsErr = True
                     Exit Sub
                 End If
             End If
         Catch ex As Exception
-
+            IsErr = True
+            Err_.ErrDesc = ex.Message
         Finally
 
             ' Commit and refresh only when no step failed. Otherwise closing the connection rolls
