@@ -73,11 +73,14 @@ Partial Public Class TR_FrmNewRecPayH
                 Dim _FDate As String = TR_RecPayH.Get_FDate(Me.RowID_)
                 Dim _AC_Fix_AutoDoc As Integer = TR_RecPayH.Get_AC_Fix_AutoDoc(Me.RowID_)
                 If _AC_AutoDoc.Create_AutoDoc(Me.RowID_, _FDate, _AC_Fix_AutoDoc, Enums.GN_Fix_Systems.TR_Treasury) = False Then
+                    _HasErr = True
                     Exit Try
                 End If
             End If
 
         Catch ex As Exception
+            _HasErr = True
+            Err_.ErrDesc = ex.Message
 
         Finally
             ' On a flagged failure the connection closes without a commit and the grid is not
