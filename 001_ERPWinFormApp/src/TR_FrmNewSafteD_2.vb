@@ -65,7 +65,6 @@ Public Class TR_FrmNewSafteD_2
         If Me.FormMode_ = Enums.FrmNewEditModes.Add Then
             If INSERT_() = True Then
             Else
-                PublicVariables.Err_.MsgErr()
                 Return
             End If
         End If
@@ -222,6 +221,7 @@ Public Class TR_FrmNewSafteD_2
             Catch ex As Exception
                 ' A caught exception leaves Res_ False. Commit is skipped and the caller sees a
                 ' failure.
+                PublicVariables.Err_.ErrDesc = ex.Message
                 Exit Try
             End Try
         End Using
