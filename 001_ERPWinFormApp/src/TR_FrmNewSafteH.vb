@@ -488,10 +488,11 @@ Public Class TR_FrmNewSafteH
             Success_ = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
-        ' The Catch is empty, so a failure also arrives here with Success_ still False. SaveData
-        ' then shows whatever Err_ holds.
+        ' A failure also arrives here with Success_ still False. SaveData then shows whatever
+        ' Err_ holds.
         If CN.State = ConnectionState.Open Then CN.Close()
         Dbtran = Nothing
         CN = Nothing
@@ -573,6 +574,7 @@ Public Class TR_FrmNewSafteH
             Success_ = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If CN.State = ConnectionState.Open Then CN.Close()
