@@ -206,6 +206,8 @@ Public Class TR_FrmPrintChequePay
 
 
         Catch ex As Exception
+            Me.btnPrint.Enabled = False
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
 
