@@ -325,7 +325,8 @@ Public Class TR_FrmSelectBankAccount
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
-            Exit Sub
+            IsError_ = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             If IsError_ = False Then
                 tr.Commit()
