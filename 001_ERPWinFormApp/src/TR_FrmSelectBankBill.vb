@@ -343,6 +343,8 @@ Public Class TR_FrmSelectBankBill
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
+            isThereAnyError = True
         Finally
             If isThereAnyError = False Then
                 tr1.Commit()
