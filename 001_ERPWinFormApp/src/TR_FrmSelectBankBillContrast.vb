@@ -835,6 +835,7 @@ Public Class TR_FrmSelectBankBillContrast
             Tr.Commit()
             Result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
@@ -929,6 +930,7 @@ Go1:
             Tr.Commit()
             Result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
@@ -1197,7 +1199,6 @@ Go1:
         Try
 
             If Not INSERT_B() Then
-                PublicVariables.Err_.MsgErr()
                 Exit Sub
             End If
 
@@ -1327,7 +1328,6 @@ Go1:
 
 
             If Not INSERT_A() Then
-                PublicVariables.Err_.MsgErr()
                 Exit Sub
             End If
 
