@@ -487,8 +487,10 @@ Public Class TR_FrmSelectBankBillContrast_2
             Next
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+            On_Error_HappernedInTrans_ = True
         Finally
-            ' Commit or rollback depends only on the flag set by a failed Delete_.
+            ' Commit or rollback depends only on the flag set by a failed Delete_ or an exception.
             If On_Error_HappernedInTrans_ = False Then
                 Tran.Commit()
                 If DeletedCount > 0 Then
