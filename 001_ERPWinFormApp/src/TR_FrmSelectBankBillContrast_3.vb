@@ -392,9 +392,11 @@ Public Class TR_FrmSelectBankBillContrast_3
             Next
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
+            IsErr = True
         Finally
 
-            ' Commits only when no Delete_ returned False. The grid is reloaded only when at least
+            ' Commits only when no Delete_ returned False and nothing threw. The grid is reloaded only when at least
             ' one line was counted.
             If IsErr = False Then
                 tn.Commit()
