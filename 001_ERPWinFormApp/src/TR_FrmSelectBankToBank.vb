@@ -419,9 +419,12 @@ Public Class TR_FrmSelectBankToBank
 
             Next row
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+            b = True
         Finally
             ' Commits only when no row failed. The grid is refilled and the count reported only if
             ' at least one row was deleted.
+            Try
             If b = False Then
                 Tr.Commit()
                 If TotalDeletedRecordsCount > 0 Then
@@ -431,7 +434,9 @@ Public Class TR_FrmSelectBankToBank
             Else
                 Tr.Rollback()
             End If
+            Finally
             Cn.Close()
+            End Try
             Cn = Nothing
             Tr = Nothing
             objDB = Nothing
