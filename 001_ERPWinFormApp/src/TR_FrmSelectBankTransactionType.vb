@@ -409,9 +409,11 @@ Public Class TR_FrmSelectBankTransactionType
             sqlTrans.Commit()
 
         Catch ex As Exception
+            ErrorOccured = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
-            ' The grid is reloaded and the count reported only when no delete returned False.
+            ' The grid is reloaded and the count reported only when no delete failed.
             ' After a failure the grid is left on the row that failed.
             If ErrorOccured = False And TotalSucceeded > 0 Then
                 Fill_Grid()
