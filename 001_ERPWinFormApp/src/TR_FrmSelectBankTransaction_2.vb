@@ -560,18 +560,23 @@ Public Class TR_FrmSelectBankTransaction_2
 
 
     Catch ex As Exception
+      Err_.ErrDesc = ex.Message
+      _Err = True
 
     Finally
-      ' Fill_Grid and the count message run only after a commit that deleted at least one row.
-      If _Err = False Then
-        Tr.Commit()
-        If iDeleted > 0 Then
-          Fill_Grid()
-          Msg.Info("تعداد " & iDeleted.ToString & " رکورد حذف گردید ")
+      Try
+        ' Fill_Grid and the count message run only after a commit that deleted at least one row.
+        If _Err = False Then
+          Tr.Commit()
+          If iDeleted > 0 Then
+            Fill_Grid()
+            Msg.Info("تعداد " & iDeleted.ToString & " رکورد حذف گردید ")
+          End If
+        Else : Tr.Rollback()
         End If
-      Else : Tr.Rollback()
-      End If
-      Cn.Close()
+      Finally
+        Cn.Close()
+      End Try
       Cn = Nothing
       Tr = Nothing
       obj = Nothing
