@@ -405,6 +405,8 @@ Public Class TR_FrmSelectCash
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
+            hasErr_ = True
         Finally
             ' Commit runs only when no step set hasErr_. The grid is reloaded only when at least
             ' one row was actually removed.
