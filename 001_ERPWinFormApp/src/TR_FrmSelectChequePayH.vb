@@ -679,6 +679,8 @@ EndSub:
             Next
             '//-------------------------------------------
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+            Error_Occured = True
         Finally
             If Error_Occured = False Then
                 TrnM.Commit()
@@ -906,6 +908,8 @@ EndSub:
                 Exit Sub
             End If
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+            Error_Occured = True
         Finally
             If Error_Occured = False Then
                 TrnM.Commit()
