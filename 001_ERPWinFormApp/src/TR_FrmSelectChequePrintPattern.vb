@@ -337,6 +337,7 @@ Public Class TR_FrmSelectChequePrintPattern
             tr.Commit()
             StateSuccess = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
