@@ -595,6 +595,8 @@ Public Class TR_FrmSelectChequeRecH
             Next
 LabelExitDeleteRecord:
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
+            Err_ = True
         Finally
             ' Commit happens only when no row set Err_. iDeleted then equals the number of
             ' selected rows.
@@ -755,6 +757,8 @@ LabelExitDeleteRecord:
                 Exit Sub
             End If
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
+            Err_ = True
         Finally
             ' An Exit Sub inside Try still runs this Finally block. When Err_ is set, no Commit is
             ' made, and closing the connection discards the open transaction.
