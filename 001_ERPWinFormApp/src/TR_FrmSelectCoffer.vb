@@ -251,6 +251,7 @@ Public Class TR_FrmSelectCoffer
 
     Private Sub ShowEditForm()
         If Not ERP_DatabaseLayer.General.Functions.IsAccess(12003, True) Then Exit Sub
+        If IsNothing(Me.GridEX1.CurrentRow) Then Exit Sub
 
         With New TR_FrmNewCoffer
             .CalledFormName_ = Me.Name
@@ -263,6 +264,7 @@ Public Class TR_FrmSelectCoffer
     End Sub
 
     Private Sub ShowViewForm()
+        If IsNothing(Me.GridEX1.CurrentRow) Then Exit Sub
         With New TR_FrmNewCoffer
             .CalledFormName_ = Me.Name
             .FormMode_ = 2
@@ -327,6 +329,8 @@ Public Class TR_FrmSelectCoffer
 
 FINAL:
         Catch ex As Exception
+            WasError = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             If CN.State = ConnectionState.Open Then
                 CN.Close()
