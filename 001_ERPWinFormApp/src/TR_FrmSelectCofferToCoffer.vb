@@ -394,6 +394,8 @@ Public Class TR_FrmSelectCofferToCoffer
                 My.Application.DoEvents()
             Next
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+            HaveErr_ = True
         Finally
             ' Commit only when no row failed. The grid is reloaded and the count shown only when
             ' at least one row was deleted.
