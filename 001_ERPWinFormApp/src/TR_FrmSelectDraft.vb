@@ -414,7 +414,8 @@ Public Class TR_FrmSelectDraft
             Next
 
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
+            ExistsError = True
         Finally
             ' A commit happens only when no step set ExistsError, which makes the bulk delete all
             ' or nothing.
