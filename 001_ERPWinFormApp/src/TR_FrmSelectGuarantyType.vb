@@ -293,6 +293,8 @@ Public Class TR_FrmSelectGuarantyType
             MySqlTransaction.Commit()
 
         Catch ex As Exception
+            IsErrorExists = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             If cn.State = ConnectionState.Open Then
                 cn.Close()
