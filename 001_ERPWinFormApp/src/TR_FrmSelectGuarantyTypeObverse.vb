@@ -329,6 +329,8 @@ Public Class TR_FrmSelectGuarantyTypeObverse
 Exit_:
 
         Catch ex As Exception
+            ShowMsg = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             If Cn_.State = ConnectionState.Open Then Cn_.Close()
             If Not ShowMsg Then
