@@ -506,6 +506,8 @@ Public Class TR_FrmSelectRecPayH
             Next
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
+            Canceled = True
 
         Finally
 
