@@ -654,7 +654,8 @@ L0:
             Next
 L0:
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
+            bErr = True
         Finally
             ' The commit only happens when no row set bErr, so the count message is shown only for
             ' rows that were actually kept deleted.
@@ -801,7 +802,8 @@ L0:
                 End If
             End If
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
+            bErr = True
         Finally
             If bErr = False Then
                 dbTrans.Commit()
