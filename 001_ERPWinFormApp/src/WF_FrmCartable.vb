@@ -59,8 +59,6 @@ Partial Public Class WF_FrmCartable
         ' Hides all action buttons first, so no button from the previously focused row stays
         ' visible for a row of another type.
         Try
-            Fill_Grid_2() 'بارگزاری کارشناسان
-
             'Hide Buttons that related to previous current row
             btnAccepted.Visible = False
             btnNotAccepted.Visible = False
@@ -69,6 +67,8 @@ Partial Public Class WF_FrmCartable
             btnViewed.Visible = False
             btnNotDo.Visible = False
             btnSended.Visible = False
+
+            Fill_Grid_2() 'بارگزاری کارشناسان
 
             'Set Buttons Visibility
             Dim WF_Fix_FunctionType_ID_Current As Integer
@@ -551,11 +551,12 @@ Sec_:
             TR.Commit()
             RES_Boolean = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         Finally
 
         End Try
-' Sec_ is reached on success, after any GoTo, and after an exception caught by the empty Catch.
+' Sec_ is reached on success, after any GoTo, and after an exception caught by the Catch.
 ' Commit runs only on the success path, and closing a SqlConnection with an uncommitted
 ' transaction rolls it back, so a failed step leaves no partial rows.
 Sec_:
