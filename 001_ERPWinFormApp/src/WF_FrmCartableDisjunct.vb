@@ -158,7 +158,7 @@ Public Class WF_FrmCartableDisjunct
             If SC_UserInfo_ID_To_ = -1 Then SC_UserInfo_ID_To_ = DBNull.Value
 
             ' This overwrites the field itself, so later sends from this form also pass NULL.
-            If RecordRowID_ = -1 Then RecordRowID_ = DBNull.Value
+            If Not IsDBNull(RecordRowID_) AndAlso RecordRowID_ = -1 Then RecordRowID_ = DBNull.Value
 
             Dim WF_ProcessStep_ As New ERP_DatabaseLayer.Workflow.WF_ProcessStep(Transaction, IntanceConnection)
 
