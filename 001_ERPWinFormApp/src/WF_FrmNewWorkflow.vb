@@ -252,6 +252,7 @@ Public Class WF_FrmNewWorkflow
             Result = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
             ' This runs whether or not the commit was reached. It is the only place the connection
@@ -304,6 +305,7 @@ Public Class WF_FrmNewWorkflow
             Result = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
             If Cn_.State = ConnectionState.Open Then
