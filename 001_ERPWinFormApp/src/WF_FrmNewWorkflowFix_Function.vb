@@ -182,7 +182,7 @@ Public Class WF_FrmNewWorkflowFix_Function
 
             End If
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
             ' This runs on every path. The state check covers an Open call that failed.
             If ODBcn.State = ConnectionState.Open Then ODBcn.Close()
@@ -226,7 +226,7 @@ Public Class WF_FrmNewWorkflowFix_Function
 
             End If
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
             If ODBcn.State = ConnectionState.Open Then ODBcn.Close()
             OSQLTR = Nothing
