@@ -74,6 +74,7 @@ Public Class WF_FrmNewWorkflowRelations
     End Sub
 
     Private Sub ucfWF_Workflow_selectedID_Changed() Handles ucfWF_Workflow.selectedID_Changed
+        ucfWF_WorkflowFix_Function_1.ID = -1
         SET_Properties_ucfWF_WorkflowFix_Function_1()
     End Sub
 
@@ -229,6 +230,7 @@ Public Class WF_FrmNewWorkflowRelations
             End If
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
         trn = Nothing : cn = Nothing
@@ -264,6 +266,7 @@ Public Class WF_FrmNewWorkflowRelations
             End If
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
         trn = Nothing : cn = Nothing
@@ -346,8 +349,8 @@ Public Class WF_FrmNewWorkflowRelations
                 ucfWF_Workflow_2.ButtonEnabled = False
                 ucfWF_WorkflowFix_Function_1.ButtonEnabled = False
                 ucfWF_WorkflowFix_Function_2.ButtonEnabled = False
-                ucfWF_Fix_AcceptCondition.ButtonEnabled = False
                 SHOW_INFO_()
+                ucfWF_Fix_AcceptCondition.ButtonEnabled = False
 
         End Select
 
