@@ -410,6 +410,8 @@ Public Class WF_FrmSelectWorkflow
             tr.Commit()
 
         Catch ex As Exception
+            RecordsDeletedCount = 0
+            Msg.Err(ex.Message, "خطا")
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
 
