@@ -298,7 +298,7 @@ Public Class WF_FrmSelectWorkflowFix_Function
 
   ''' <summary>
   ''' Deletes every selected row inside one transaction. Any failed delete leaves the whole batch
-  ''' uncommitted. Exceptions are swallowed, so the user sees no message on failure.
+  ''' uncommitted. An exception is shown to the user as an error message.
   ''' </summary>
   Private Sub DeleteRecord()
 
@@ -347,6 +347,8 @@ Public Class WF_FrmSelectWorkflowFix_Function
       Next
       sqlTran.Commit()
     Catch ex As Exception
+      inerror = True
+      WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
     Finally
       If cn.State = ConnectionState.Open Then cn.Close()
       ' The grid is reloaded and the count is reported only after a clean commit with at least one
