@@ -509,6 +509,8 @@ Public Class WF_FrmSelectWorkflowRelations
                 Tran.Commit()
 
             Catch ex As Exception
+                IsError = True
+                Msg.Err(ex.Message, "خطا")
             Finally
                 If Cn.State = ConnectionState.Open Then
                     Cn.Close()
