@@ -280,6 +280,7 @@ Public Class WF_FrmStartNewProcess
             tr.Commit()
             Inserted = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
         ' This runs on both success and failure, so the connection is closed either way.
