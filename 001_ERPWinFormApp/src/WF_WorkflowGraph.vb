@@ -310,6 +310,9 @@ Public Class WF_WorkflowGraph
 
         Catch ex As Exception
 
+            GridEX1.DataSource = Nothing
+            Msg.Err(ex.Message, "خطا")
+
         End Try
     End Sub
 
@@ -667,6 +670,8 @@ Public Class WF_WorkflowGraph
 
 
         Catch ex As Exception
+
+            Msg.Err(ex.Message, "خطا")
 
         End Try
 
