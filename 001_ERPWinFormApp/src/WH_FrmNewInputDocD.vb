@@ -75,7 +75,7 @@ Public Class WH_FrmNewInputDocD
 
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim Frm As New CM_FrmReturnGood
+            Using Frm As New CM_FrmReturnGood
             With Frm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
@@ -92,6 +92,7 @@ Public Class WH_FrmNewInputDocD
                     End If
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -476,6 +477,7 @@ Public Class WH_FrmNewInputDocD
                 End If
             End If
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
         End Try
     End Sub
 
