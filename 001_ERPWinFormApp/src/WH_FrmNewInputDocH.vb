@@ -219,7 +219,7 @@ Public Class WH_FrmNewInputDocH
             End If
 
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
         End Try
 
     End Sub
@@ -589,9 +589,6 @@ Public Class WH_FrmNewInputDocH
                                      MaxUniqueI) = False Then Exit Try
             '----------------------------------------------------------------------------------
             Dim RowID_ As Int64 = Get_RowID_By_UniqueIdentifier("WH_InputDocH", MaxUniqueI)
-            ' The local RowID_ shadows the form field, so Me. is what stores the new ID on the
-            ' form.
-            Me.RowID_ = RowID_
 
 
             'Workflow
@@ -620,7 +617,11 @@ Public Class WH_FrmNewInputDocH
 
 
             tr.Commit() : flag = True
+            ' The local RowID_ shadows the form field, so Me. is what stores the new ID on the
+            ' form.
+            Me.RowID_ = RowID_
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
 exit_:
@@ -1028,6 +1029,7 @@ exit_:
         ucfWH_Warehouse.ID = -1
         cboWH_StockClerk.DataSource = Nothing
         txtDocNo.Text = ""
+        txtAutoDocID_Info.Text = ""
 
     End Sub
 
