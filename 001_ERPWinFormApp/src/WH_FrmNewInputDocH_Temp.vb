@@ -191,7 +191,7 @@ Public Class WH_FrmNewInputDocH_Temp
 
         ' IsNumeric also accepts signs and decimals, so zero, negatives and fractions are rejected
         ' separately. For example, "12.0" fails the dot check below even though its value is 12.
-        If CDec(txtDocNo.Text) <= 0 Then
+        If CDec(txtDocNo.Text) <= 0 OrElse CDec(txtDocNo.Text) > Long.MaxValue Then
             Err("شماره برگه صحیح نمی باشد", "خطا")
             txtDocNo.Focus()
             Return False
