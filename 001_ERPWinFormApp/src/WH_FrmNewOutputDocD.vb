@@ -81,7 +81,7 @@ Public Class WH_FrmNewOutputDocD
     '#########################################################################################
     Private Sub btnSelect_CM_Good_Click(sender As System.Object, e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim FrmReturnGood_ As New CM_FrmReturnGood
+            Using FrmReturnGood_ As New CM_FrmReturnGood
 
             With FrmReturnGood_
                 .FilterGoods_ = CM_Good.FilterGoods.نمایش_همه
@@ -103,6 +103,7 @@ Public Class WH_FrmNewOutputDocD
 
                 End If
             End With
+            End Using
 
         Catch ex As Exception
 
