@@ -308,6 +308,7 @@ Public Class WH_FrmNewOutputDocD_Batch
             IsSaveOK = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
@@ -399,6 +400,7 @@ Public Class WH_FrmNewOutputDocD_Batch
             IsSaveOK = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
