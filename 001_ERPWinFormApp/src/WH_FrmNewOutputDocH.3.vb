@@ -234,7 +234,7 @@ Partial Public Class WH_FrmNewOutputDocH
     End Sub
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 4
                 ' When no unit is chosen (-1), -2 is passed to the picker instead of -1.
@@ -250,6 +250,7 @@ Partial Public Class WH_FrmNewOutputDocH
                     txtRowDesc.Focus()
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
