@@ -41,7 +41,7 @@ Partial Public Class WH_FrmNewOutputDocH
                                         , txtDocNo.Text _
                                         , ucFDate.Value _
                                         , txtRowDesc.Text _
-                                        , _UniqueIdentifier) Then Exit Function
+                                        , _UniqueIdentifier) Then Exit Try
             ' RowID_ takes the new header id so the detail panel and grid work on the saved
             ' document.
             Dim _RowID As Int64 = Get_RowID_By_UniqueIdentifier("WH_OutputDocH", _UniqueIdentifier)
@@ -57,7 +57,7 @@ Partial Public Class WH_FrmNewOutputDocH
                     If Not _RecordRowID = -1 Then
                         Err_.ErrDesc = "این کار قبلآ انجام شده است" & vbCrLf & _
                                 "در صورت نیاز از طریق کارتابل کار مورد نظر را ویرایش کنید"
-                        Exit Function
+                        Exit Try
                     End If
                 End If
                 ' Linking the step to the new header and marking it Persisted use the same
@@ -70,6 +70,7 @@ Partial Public Class WH_FrmNewOutputDocH
             _myTrans.Commit()
             INSERT_ = True
         Catch _Ex As Exception
+            Err_.ErrDesc = _Ex.Message
 
         End Try
         If _myConnection.State = ConnectionState.Open Then _myConnection.Close()
@@ -100,7 +101,7 @@ Partial Public Class WH_FrmNewOutputDocH
                                         , GN_Person_GN_Fix_PersonType_ID_ _
                                         , txtDocNo.Text _
                                         , ucFDate.Value _
-                                        , txtRowDesc.Text) Then Exit Function
+                                        , txtRowDesc.Text) Then Exit Try
 
             If WorkflowMode = True Then
                 Dim _WF_ProcessStep As New WF_ProcessStep(_myTrans, _myConnection)
@@ -117,7 +118,7 @@ Partial Public Class WH_FrmNewOutputDocH
                 End Select
                 ' The step result is written inside the transaction, so it is committed with the
                 ' header update.
-                If Not _WF_ProcessStep.Update_WF_Fix_ProcessStepResult_ID(WF_WorkParams_.WF_ProcessStep_ID, _Fix_ProcessStepResult_ID) Then Exit Function
+                If Not _WF_ProcessStep.Update_WF_Fix_ProcessStepResult_ID(WF_WorkParams_.WF_ProcessStep_ID, _Fix_ProcessStepResult_ID) Then Exit Try
             End If
 
             _myTrans.Commit()
@@ -165,6 +166,7 @@ Partial Public Class WH_FrmNewOutputDocH
             '------------------------------------------------------------------------------
             _Result = True
         Catch _Ex As Exception
+            Err_.ErrDesc = _Ex.Message
         End Try
         If _Result = False Then Err_.MsgErr()
     End Sub
