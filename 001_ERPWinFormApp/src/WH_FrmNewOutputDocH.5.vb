@@ -16,11 +16,12 @@ Partial Public Class WH_FrmNewOutputDocH
                 CurrentRowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             End If
             Dim Obj99 As New Warehouse.WH_OutputDocD
-            ' Errors are swallowed, so on failure the second grid keeps its previous contents.
+            ' On failure the second grid is cleared and the error is shown.
             Dim Dt99 As DataTable = Obj99.Select_All_2(CurrentRowID, "")
             GridEX2.DataSource = Dt99
         Catch ex As Exception
-
+            GridEX2.DataSource = Nothing
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
