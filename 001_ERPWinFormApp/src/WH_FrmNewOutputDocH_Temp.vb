@@ -312,7 +312,7 @@ Public Class WH_FrmNewOutputDocH_Temp
 
         ' "12" passes these checks. "0" and "-4" fail on the sign check, and "2.5" fails before
         ' saving.
-        If IsNumeric(txtDocNo.Text) = False Then
+        If IsNumeric(txtDocNo.Text) = False OrElse Math.Abs(CDbl(txtDocNo.Text)) >= CDbl(Decimal.MaxValue) Then
             WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             txtDocNo.Focus()
             Return False
@@ -408,8 +408,8 @@ Public Class WH_FrmNewOutputDocH_Temp
     ''' </summary>
     Private Sub FormLoadEvents()
         txtRowDesc.MaxLength = 500
-        ' Twenty characters keep any accepted number well inside Decimal's roughly 28-digit range,
-        ' so CDec cannot overflow.
+        ' Twenty characters keep the number short; Validating_ rejects any value outside Decimal's
+        ' range before CDec, so CDec cannot overflow.
         txtDocNo.MaxLength = 20
 
         Fill_Combo_cboWH_Fix_OutputDocHDestination()
