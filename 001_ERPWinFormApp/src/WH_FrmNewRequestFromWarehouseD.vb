@@ -263,11 +263,12 @@ Public Class WH_FrmNewRequestFromWarehouseD
 
             Success = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If con.State = ConnectionState.Open Then con.Close()
 
-        ' Exceptions are swallowed. Failure shows up only as Success = False plus whatever was
-        ' gathered in Err_, which was cleared at the start.
+        ' An exception's message is recorded in Err_, which was cleared at the start, and shown
+        ' here with Success = False.
         If Success = False Then PublicVariables.Err_.MsgErr()
 
         Return Success
@@ -450,6 +451,7 @@ Public Class WH_FrmNewRequestFromWarehouseD
             Set_ucf_Properties_ucfCM_GoodTechnicalNoH()
 
 
+            txtCM_Good_ID_N.Text = ""
             Dim dt_good As DataTable
             Dim cm_good As New ERP_DatabaseLayer.CommodityManagement.CM_Good
 
