@@ -157,7 +157,7 @@ Public Class WH_FrmNewStockClerk
             Result = True
 
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         ' The connection is closed on both success and failure.
         If mSqlConnection.State = ConnectionState.Open Then mSqlConnection.Close()
@@ -187,7 +187,7 @@ Public Class WH_FrmNewStockClerk
             Result = True
 
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If mSqlConnection.State = ConnectionState.Open Then mSqlConnection.Close()
         If Result = False Then PublicVariables.Err_.MsgErr()
@@ -218,6 +218,7 @@ Public Class WH_FrmNewStockClerk
             End If
             Result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Result = False Then PublicVariables.Err_.MsgErr()
 
