@@ -142,6 +142,7 @@ Public Class WH_FrmNewWarehouse
             Tn.Commit()
             IsSuccess = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         ' The connection is closed on every path, because there is no Using block.
         If Cn.State = ConnectionState.Open Then Cn.Close()
@@ -161,6 +162,7 @@ Public Class WH_FrmNewWarehouse
             Tn.Commit()
             IsSuccess = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then Cn.Close()
         If Not IsSuccess Then PublicVariables.Err_.MsgErr()
@@ -232,6 +234,7 @@ Public Class WH_FrmNewWarehouse
             Select Case Me.FormMode_
                 Case Enums.FrmNewEditModes.Insert
                     WhereClause &= "AND (IsActive=1)" & vbNewLine
+                    .WhereClause = WhereClause
                     .ID = Me.WH_WarehouseType_ID_
                     ' If the preset type resolved, the picker is locked to it.
                     If Me.ucfWH_WarehouseType.ReturnId <> -1 Then
