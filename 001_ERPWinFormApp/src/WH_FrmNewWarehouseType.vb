@@ -154,6 +154,7 @@ Public Class WH_FrmNewWarehouseType
             _RESULT = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         ' The connection is closed on both success and failure.
@@ -217,9 +218,13 @@ Public Class WH_FrmNewWarehouseType
             _RESULT = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
-        If (_RESULT = False) Then PublicVariables.Err_.MsgErr()
+        If (_RESULT = False) Then
+            PublicVariables.Err_.MsgErr()
+            Me.btnSaveAndClose.Enabled = False
+        End If
 
     End Sub
     Private Sub FormLoadEvents()
