@@ -148,7 +148,7 @@ Public Class WH_FrmReportKardexKala
 #Region "Sub Form Sub"
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim frm As New CM_FrmReturnGood
+            Using frm As New CM_FrmReturnGood
             With frm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
@@ -159,6 +159,7 @@ Public Class WH_FrmReportKardexKala
                     Call ShowSelectedGood_Info()
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
