@@ -176,7 +176,7 @@ Public Class WH_FrmReportOutputDocD
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         '-------------------------------------
         Try
-            Dim Frm As New CM_FrmReturnGood
+            Using Frm As New CM_FrmReturnGood
             ' Any error while picking is swallowed and leaves the current selection unchanged.
             With Frm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
@@ -188,6 +188,7 @@ Public Class WH_FrmReportOutputDocD
                     ShowSelectedGood_Info()
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
         '------------------------------
