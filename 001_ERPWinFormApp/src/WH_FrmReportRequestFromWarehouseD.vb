@@ -183,10 +183,12 @@ Public Class WH_FrmReportRequestFromWarehouseD
                 .ShowDialog()
 
                 If .IsSelected = True Then
-                    GN_Person_GN_Fix_PersonType_ID_ = .ReturnRowID
                     Dim db = New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode.Text = db.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_)
-                    txtGN_Person_ID_N.Text = db.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_)
+                    Dim RowCode = db.Get_RowCode(.ReturnRowID)
+                    Dim PersonName = db.Get_GN_Person_ID_N(.ReturnRowID)
+                    GN_Person_GN_Fix_PersonType_ID_ = .ReturnRowID
+                    txtGN_Person_GN_Fix_PersonType_RowCode.Text = RowCode
+                    txtGN_Person_ID_N.Text = PersonName
                 End If
             End With
         Catch ex As Exception
