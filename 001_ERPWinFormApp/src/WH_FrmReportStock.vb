@@ -129,6 +129,7 @@ Public Class WH_FrmReportStock
                     ShowSelectedGood_Info()
                 End If
             End With
+            frm.Dispose()
         Catch ex As Exception
         End Try
     End Sub
@@ -293,6 +294,7 @@ Public Class WH_FrmReportStock
             Dim cm_goodcodes As New ERP_DatabaseLayer.CommodityManagement.CM_GoodCodes
             txtBarcode.Text = cm_goodcodes.Get_Barcode(CM_Good_ID_)
         Catch ex As Exception
+            txtBarcode.Text = ""
 
         End Try
 
@@ -309,6 +311,7 @@ Public Class WH_FrmReportStock
                 txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_Good_info.Rows(0).Item("RowName"), "")
             End If
         Catch ex As Exception
+            txtCM_Good_ID_N.Text = ""
 
         End Try
     End Sub
