@@ -158,15 +158,17 @@ Public Class WH_FrmReturnRequestFromWarehouseH
                 .ShowDialog()
                 If .IsSelected Then
                     ' A cancelled picker keeps the previous person.
-                    GN_Person_GN_Fix_PersonType_ID_ = .ReturnRowID
-
                     Dim db As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode.Text = db.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_)
-                    txtGN_Person_ID_N.Text = db.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_)
+                    Dim RowCode_ As String = CStr(db.Get_RowCode(.ReturnRowID))
+                    Dim PersonName_ As String = CStr(db.Get_GN_Person_ID_N(.ReturnRowID))
+
+                    GN_Person_GN_Fix_PersonType_ID_ = .ReturnRowID
+                    txtGN_Person_GN_Fix_PersonType_RowCode.Text = RowCode_
+                    txtGN_Person_ID_N.Text = PersonName_
                 End If
             End With
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
