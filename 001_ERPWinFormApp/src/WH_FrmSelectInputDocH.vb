@@ -484,7 +484,7 @@ Public Class WH_FrmSelectInputDocH
             tr.Commit()
             Result = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
