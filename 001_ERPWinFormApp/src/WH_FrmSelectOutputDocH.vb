@@ -577,6 +577,7 @@ Public Class WH_FrmSelectOutputDocH
             IsSucceed = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
