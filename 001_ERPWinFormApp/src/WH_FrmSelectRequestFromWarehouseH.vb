@@ -543,6 +543,7 @@ Public Class WH_FrmSelectRequestFromWarehouseH
             IsFlag = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         Finally
 
