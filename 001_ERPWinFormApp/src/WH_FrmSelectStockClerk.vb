@@ -343,6 +343,7 @@ Public Class WH_FrmSelectStockClerk
             Tr.Commit()
             Successfull = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
@@ -421,6 +422,7 @@ Public Class WH_FrmSelectStockClerk
             Tr.Commit()
             Successfull = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
 
