@@ -318,7 +318,7 @@ Public Class WH_FrmSelectWarehouseType
             OK = True
 
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
 
@@ -392,7 +392,7 @@ Public Class WH_FrmSelectWarehouseType
             OK = True
 
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
