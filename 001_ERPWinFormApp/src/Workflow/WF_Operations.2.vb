@@ -111,6 +111,7 @@ Namespace Workflow
                         ' Modal, so the chosen RowID is available as soon as the dialog closes.
                         .ShowDialog()
                         If .IsSelected Then _ReturnRowID = .ReturnRowID
+                        .Dispose()
                     End With
                     ' Cancelling leaves -1, and the step is not touched.
                     If _ReturnRowID = -1 Then Exit Sub
@@ -125,6 +126,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -227,6 +229,7 @@ Namespace Workflow
                 _Result = True
 
             Catch ex As Exception
+                Err_.ErrDesc = ex.Message
             Finally
                 ' Closing a connection with an uncommitted transaction rolls it back, which undoes
                 ' partial deletes after a refusal, a False result or an exception.
