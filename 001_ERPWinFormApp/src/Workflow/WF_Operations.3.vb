@@ -46,13 +46,14 @@ Partial Public Class WF_Operations
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
     ''' <summary>
     ''' Deletes a cash record, its automatic accounting lines and the step's link in one
-    ''' transaction. Returns True only after Commit. Err_.ErrDesc is set only by the three checks
-    ''' below, so a failing delete or update, or an exception, returns False without a message from
+    ''' transaction. Returns True only after Commit. Err_.ErrDesc is set by the three checks below
+    ''' and by an exception, so a failing delete or update returns False without a message from
     ''' here.
     ''' </summary>
     Private Function DELETE_TR_Cash_Rec(ByVal _WF_WorkParams As WF_WorkParams) As Boolean
@@ -115,6 +116,7 @@ Partial Public Class WF_Operations
             tr.Commit()
             Result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
