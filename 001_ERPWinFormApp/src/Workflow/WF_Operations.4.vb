@@ -228,7 +228,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
-
+                Err_.ErrDesc = ex.Message
             Finally
             End Try
 
@@ -435,7 +435,7 @@ ByeBye:
                 End If
 
             Catch ex As Exception
-
+                Err_.ErrDesc = ex.Message
             Finally
             End Try
 
@@ -647,7 +647,7 @@ ByeBye:
                 End If
 
             Catch ex As Exception
-
+                Err_.ErrDesc = ex.Message
             Finally
             End Try
 
