@@ -54,6 +54,7 @@ Namespace Workflow
                 Tr.Commit()
                 R_Value = True
             Catch ex As Exception
+                Err_.ErrDesc = ex.Message
             Finally
             End Try
 
@@ -99,7 +100,7 @@ Namespace Workflow
                     End If
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -193,7 +194,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
