@@ -28,6 +28,7 @@ Namespace Workflow
                         If .IsSelected Then
                             _ReturnRowID = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
 
                     ' The dialog was closed without a choice, so nothing is written to the step.
@@ -44,6 +45,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub
@@ -191,6 +193,7 @@ lExit:
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub
