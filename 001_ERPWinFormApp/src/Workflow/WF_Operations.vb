@@ -240,6 +240,7 @@ Namespace Workflow
                         If .IsSelected = True Then
                             MySelectedRowID = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
 
                     ' Closing the dialog without a pick leaves -1, so nothing is written and the
@@ -404,6 +405,7 @@ Namespace Workflow
                         If .IsSelected = True Then
                             MySelectedRowID = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
 
                     If MySelectedRowID = -1 Then Exit Sub
@@ -514,6 +516,7 @@ Namespace Workflow
 
                 myRes = True
             Catch ex As Exception
+                PublicVariables.Err_.ErrDesc = ex.Message
             Finally
             End Try
             If (sqlcn.State = ConnectionState.Open) Then sqlcn.Close()
@@ -605,6 +608,7 @@ Namespace Workflow
                         If .IsSelected = True Then
                             MySelectedRowID = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
 
                     If MySelectedRowID = -1 Then Exit Sub
@@ -705,6 +709,7 @@ Namespace Workflow
 
                 myRes = True
             Catch ex As Exception
+                PublicVariables.Err_.ErrDesc = ex.Message
             Finally
             End Try
             If (sqlcn.State = ConnectionState.Open) Then sqlcn.Close()
