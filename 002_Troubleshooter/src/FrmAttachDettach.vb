@@ -71,7 +71,7 @@ Public Class FrmAttachDettach
             msg_str &= "پوشه مربوط به فایلهای پایگاه داده در مسیر برنامه یافت نشد" & vbNewLine
             msg_str &= vbNewLine
             msg_str &= "Can not find Database directory in application startup path." & vbNewLine
-            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "خطا")
             Return False
         End If
         If Common.IsDatabase_MDF_File_Exists() = False Then
@@ -79,7 +79,7 @@ Public Class FrmAttachDettach
             msg_str &= "فایل اصلی پایگاه داده در مسیر برنامه یافت نشد" & vbNewLine
             msg_str &= vbNewLine
             msg_str &= "Can not find Database MDF file in application startup path." & vbNewLine
-            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "خطا")
             Return False
         End If
         If Common.IsDatabase_LDF_File_Exists() = False Then
@@ -87,7 +87,7 @@ Public Class FrmAttachDettach
             msg_str &= "فایل تراکنش پایگاه داده در مسیر برنامه یافت نشد" & vbNewLine
             msg_str &= vbNewLine
             msg_str &= "Can not find Database LDF file in application startup path." & vbNewLine
-            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "خطا")
             Return False
         End If
         If Common.IsConnectionStringMaster_File_Exists() = False Then
@@ -95,7 +95,7 @@ Public Class FrmAttachDettach
             msg_str &= "فایل مربوط به رشته اتصال به پایگاه داده در مسیر برنامه یافت نشد" & vbNewLine
             msg_str &= vbNewLine
             msg_str &= "Can not find Connection string to Master database file, in application startup path." & vbNewLine
-            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "خطا")
             Return False
         End If
         Return True
@@ -122,7 +122,7 @@ Public Class FrmAttachDettach
             msg_str &= vbNewLine
             msg_str &= "Can not open a connection to Master database." & vbNewLine
             msg_str &= ex.Message & vbNewLine
-            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "خطا")
         Finally
         End Try
         Return res
@@ -179,7 +179,7 @@ Public Class FrmAttachDettach
             msg_str &= vbNewLine
             msg_str &= "Attaching database file to Sql Server is failed." & vbNewLine
             msg_str &= err.Message & vbNewLine
-            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "خطا")
         Finally
             Cmd_.Dispose()
             If Cn_Master_.State = ConnectionState.Open Then
@@ -210,7 +210,7 @@ Public Class FrmAttachDettach
             msg_str &= vbNewLine
             msg_str &= "Detaching database file from Sql Server is failed." & vbNewLine
             msg_str &= err.Message & vbNewLine
-            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(msg_str, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "خطا")
         Finally
             Cmd_.Dispose()
             If Cn_Master_.State = ConnectionState.Open Then
