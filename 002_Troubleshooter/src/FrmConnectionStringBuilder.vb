@@ -56,7 +56,7 @@ Public Class FrmConnectionStringBuilder
             Dim str As String = ""
             str = "خطا در ایجاد فایل مربوط به تنظیمات اتصال به پایگاه داده" & vbCrLf & vbCrLf
             str += ex.Message
-            MsgBox(str, MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(str, MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRight, "خطا")
         Finally
             ' The form is enabled again even when saving fails.
             Me.Enabled = True
@@ -107,7 +107,7 @@ Public Class FrmConnectionStringBuilder
             Dim str As String = ""
             str = "خطا در بازیابی اسامی سرورهای پایگاه داده" & vbCrLf & vbCrLf
             str += ex.Message
-            MsgBox(str, MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRight, "خطا")
+            MsgBox(str, MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRight, "خطا")
         Finally
             cboSqlServerInstances.Enabled = True
             Me.Enabled = True
