@@ -133,6 +133,9 @@ Public Class AC_AcceptDocH
         Try
             Dim RowID_ As Object = Get_MAX_RowID(AC_DocH_ID_)
             If RowID_ = -1 Then
+                If Get_COUNT_RowID(AC_DocH_ID_) <> 0 Then
+                    Return SUCCESS
+                End If
                 RowID_ = DBNull.Value
             End If
 
@@ -181,11 +184,13 @@ Public Class AC_AcceptDocH
             Err_.ErrDesc = ex.Message
             Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
             Err_.ErrRutine = ClassFullName_
+            Throw
 
         Catch ex As Exception
             Err_.ErrDesc = Err.Description
             Err_.ErrNumber = Err.Number
             Err_.ErrRutine = ClassFullName_
+            Throw
         Finally
             CM.Dispose()
             DA.Dispose()
@@ -282,11 +287,13 @@ Public Class AC_AcceptDocH
             Err_.ErrDesc = ex.Message
             Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
             Err_.ErrRutine = ClassFullName_
+            Throw
 
         Catch ex As Exception
             Err_.ErrDesc = Err.Description
             Err_.ErrNumber = Err.Number
             Err_.ErrRutine = ClassFullName_
+            Throw
         Finally
             CM.Dispose()
             DA.Dispose()
@@ -376,11 +383,13 @@ Public Class AC_AcceptDocH
             Err_.ErrDesc = ex.Message
             Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
             Err_.ErrRutine = ClassFullName_
+            Throw
 
         Catch ex As Exception
             Err_.ErrDesc = Err.Description
             Err_.ErrNumber = Err.Number
             Err_.ErrRutine = ClassFullName_
+            Throw
         Finally
             CM = Nothing
             If CN.State = ConnectionState.Open Then
