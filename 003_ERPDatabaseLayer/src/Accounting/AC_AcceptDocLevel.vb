@@ -234,6 +234,7 @@ Namespace Accounting
                 SQLAdp_.Dispose()
                 If Connection_.State = ConnectionState.Open Then Connection_.Close()
             End Try
+            If DS_.Tables.Count = 0 Then Return New DataTable
             Return DS_.Tables(0)
         End Function
 
@@ -271,6 +272,7 @@ Namespace Accounting
                 SQLAdp_.Dispose()
                 If Connection_.State = ConnectionState.Open Then Connection_.Close()
             End Try
+            If DS_.Tables.Count = 0 Then Return New DataTable
             Return DS_.Tables(0)
         End Function
 
@@ -329,10 +331,11 @@ Namespace Accounting
             Try
                 SQLStrMain_ = ""
                 SQLStrMain_ &= " SET TRANSACTION ISOLATION LEVEL READ UNCOMMITTED; " & vbNewLine
-                SQLStrMain_ &= "SELECT MIN(A.RowID) " & vbNewLine
+                SQLStrMain_ &= "SELECT (SELECT TOP 1 A.RowID " & vbNewLine
                 SQLStrMain_ &= "FROM AC_AcceptDocLevel A" & vbNewLine
                 SQLStrMain_ &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbNewLine
                 SQLStrMain_ &= "AND (A.AcceptLevel > @AcceptLevel)" & vbNewLine
+                SQLStrMain_ &= "ORDER BY A.AcceptLevel, A.RowID) " & vbNewLine
                 SQLStrMain_ &= vbNewLine
 
                 Connection_.Open()
