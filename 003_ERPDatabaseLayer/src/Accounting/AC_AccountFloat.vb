@@ -89,6 +89,7 @@ Public Class AC_AccountFloat
                 End If
             End With
         Catch SqlExc As SqlClient.SqlException
+            ErrSql(GetFarsiException(SqlExc))
         Finally
             Insert_Command.Dispose()
         End Try
@@ -249,7 +250,7 @@ Public Class AC_AccountFloat
             da.Dispose()
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
-        Return ds.Tables(0)
+        Return If(ds.Tables.Count > 0, ds.Tables(0), New DataTable)
     End Function
     '***************************************
     Public Function Select_All(ByVal IsActive_ As Enums.IsActive, _
@@ -317,7 +318,7 @@ Public Class AC_AccountFloat
             da.Dispose()
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
-        Return ds.Tables(0)
+        Return If(ds.Tables.Count > 0, ds.Tables(0), New DataTable)
     End Function
 
     Public Function Select_All(ByVal IsActive_ As Enums.IsActive, _
