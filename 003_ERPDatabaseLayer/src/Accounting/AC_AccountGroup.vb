@@ -188,6 +188,7 @@ Public Class AC_AccountGroup
 
         Catch Ex As SqlClient.SqlException
             WelmeviaLibrary.Msg.ErrSql(WelmeviaLibrary.Msg.GetFarsiException(Ex))
+            Throw
         Finally
             Command.Dispose()
             da.Dispose()
@@ -255,6 +256,7 @@ Public Class AC_AccountGroup
 
         Catch Ex As SqlClient.SqlException
             WelmeviaLibrary.Msg.ErrSql(WelmeviaLibrary.Msg.GetFarsiException(Ex))
+            Throw
         Finally
             Command.Dispose()
             da.Dispose()
@@ -313,6 +315,7 @@ Public Class AC_AccountGroup
 
         Catch Ex As SqlClient.SqlException
             WelmeviaLibrary.Msg.ErrSql(WelmeviaLibrary.Msg.GetFarsiException(Ex))
+            Throw
         Finally
             Command.Dispose()
             da.Dispose()
@@ -519,6 +522,7 @@ Public Class AC_AccountGroup
 
         Catch Ex As SqlClient.SqlException
             WelmeviaLibrary.Msg.ErrSql(WelmeviaLibrary.Msg.GetFarsiException(Ex))
+            Throw
         Finally
             Command.Dispose()
             da.Dispose()
