@@ -149,7 +149,7 @@ Public Class AC_AccountTree
             Result_ = True
 
         Catch ex As SqlException
-
+            Err_.ErrDesc = Msg.GetFarsiException(ex)
         Finally
             SqlCommand.Dispose()
         End Try
@@ -220,7 +220,7 @@ Public Class AC_AccountTree
             End If
 
         Catch ex As SqlException
-
+            Msg.ErrSql(Msg.GetFarsiException(ex))
         Finally
             SqlCommand.Dispose()
         End Try
@@ -292,7 +292,7 @@ Public Class AC_AccountTree
             End If
 
         Catch ex As SqlException
-
+            Err_.ErrDesc = Msg.GetFarsiException(ex)
         Finally
             SqlCommand.Dispose()
         End Try
@@ -690,6 +690,8 @@ Public Class AC_AccountTree
 
             If SqlConnection.State = ConnectionState.Open Then SqlConnection.Close()
         End Try
+
+        If DataSet.Tables.Count = 0 Then Return New DataTable
 
         Return DataSet.Tables(0)
 
@@ -2103,7 +2105,7 @@ Public Class AC_AccountTree
             SqlDataAdapter.Fill(DataSet)
 
         Catch ex As SqlException
-
+            Throw
         Finally
             SqlCommand.Dispose()
 
@@ -2195,7 +2197,7 @@ Public Class AC_AccountTree
             Result_ = True
 
         Catch ex As SqlException
-
+            Err_.ErrDesc = Msg.GetFarsiException(ex)
         Finally
 
         End Try
