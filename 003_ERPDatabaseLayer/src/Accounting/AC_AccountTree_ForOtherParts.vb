@@ -223,11 +223,11 @@ Public Class AC_AccountTree_ForOtherParts
             Dim AC_FinancialYear_ID_ As Int32 = PublicVariables.CurrentFinancialYearInfo_.RowID
 
             Sqlconnection_.Open()
-            Dim Where_ As String = "(TR_BankAccount_ID=@TR_BankAccount_ID) AND (GN_Company_ID=@GN_Company_ID) AND (AC_FinancialYear_ID=@AC_FinancialYear_ID) AND (AC_Fix_AutoDocAccountType_ID=@AC_Fix_AutoDocAccountType_ID) "
+            Dim Where_ As String = "(OtherParts_RowID=@OtherParts_RowID) AND (GN_Company_ID=@GN_Company_ID) AND (AC_FinancialYear_ID=@AC_FinancialYear_ID) AND (AC_Fix_AutoDocAccountType_ID=@AC_Fix_AutoDocAccountType_ID) "
             Cmd = sql_Builder.Build_SelectAll_Command(TableName_, Where_)
             With Cmd
                 .Connection = Sqlconnection_
-                .Parameters.AddWithValue("@TR_BankAccount_ID", TR_BankAccount_ID_)
+                .Parameters.AddWithValue("@OtherParts_RowID", TR_BankAccount_ID_)
                 .Parameters.AddWithValue("@GN_Company_ID", GN_Company_ID_)
                 .Parameters.AddWithValue("@AC_FinancialYear_ID", AC_FinancialYear_ID_)
                 .Parameters.AddWithValue("@AC_Fix_AutoDocAccountType_ID", AC_Fix_AutoDocAccountType_ID_)
@@ -242,12 +242,14 @@ Public Class AC_AccountTree_ForOtherParts
                 .ErrNumber = Err.Number & "/" & sqlEx.ErrorCode
                 .ErrRutine = "Accounting.Accounting.AC_DocH.Select_By_RowID"
             End With
+            Throw
         Catch ex As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = Err.Number
                 .ErrRutine = "Accounting.Accounting.AC_DocH.Select_By_RowID"
             End With
+            Throw
         Finally
             Cmd.Dispose()
             SqlDataAdapter_.Dispose()
@@ -303,12 +305,14 @@ Public Class AC_AccountTree_ForOtherParts
                 .ErrNumber = Err.Number & "/" & sqlEx.ErrorCode
                 .ErrRutine = "Accounting.Accounting.AC_DocH.Select_All"
             End With
+            Throw
         Catch ex As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = Err.Number
                 .ErrRutine = "Accounting.Accounting.AC_DocH.Select_All"
             End With
+            Throw
         Finally
             Cmd.Dispose()
             SqlDataAdapter_.Dispose()
