@@ -374,6 +374,9 @@ Namespace Accounting
                 Dim AC_DocH_ID_ As Int64
                 'ایجاد سند خودکار و انتقال شناسه آن
                 AC_DocH_ID_ = Get_Ac_DocH_ID_IN_AutomaticMode(FDate_, GN_Fix_Systems_ID_)
+                If AC_DocH_ID_ = -1 Then
+                    Exit Try
+                End If
 
                 '3)
                 'حذف سند خودکار
@@ -663,8 +666,8 @@ Namespace Accounting
         End Function
         ''' <summary>
         ''' Returns the automatic header for this system and date, creating one with the next
-        ''' document number when none exists. Exceptions are swallowed here, so any failure reaches
-        ''' the caller only as -1.
+        ''' document number when none exists. An exception is recorded in Err_, and any failure
+        ''' reaches the caller as -1.
         ''' </summary>
         Private Function Get_Ac_DocH_ID_IN_AutomaticMode(ByVal FDate_ As String, ByVal GN_Fix_Systems_ID_ As ERP_Common.Enums.GN_Fix_Systems) As Int64
             Dim RetVal As Int64 = -1
@@ -701,7 +704,11 @@ Namespace Accounting
                     End If
 
                 Catch ex As Exception
-
+                    With ERP_Common.PublicVariables.Err_
+                        .ErrDesc = Err.Description
+                        .ErrNumber = CStr(Err.Number)
+                        .ErrRutine = "ERP_DatabaseLayer.Accounting.AC_AutoDoc.Get_Ac_DocH_ID_IN_AutomaticMode"
+                    End With
                 End Try
 
             Finally
