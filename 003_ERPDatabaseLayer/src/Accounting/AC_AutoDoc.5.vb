@@ -470,6 +470,7 @@ Exit_:
             ' Gives the existing header for this system and date or a newly inserted one; -1 is
             ' what a failed lookup and insert produce.
             AC_DocH_ID_ = Get_Ac_DocH_ID_IN_AutomaticMode(FDate_, GN_Fix_Systems_ID_)
+            If AC_DocH_ID_ = -1 Then GoTo Exit_
 
             Dim DocD_Loacal As New AC_DocD(Transaction_, Connection_)
             ' Runs before the dispatch with the same reference code and row ID that posting
@@ -685,11 +686,13 @@ E0:
             End If
 
         Catch ex As Exception
-
+            Err_.ErrDesc = Err.Description
+            Err_.ErrNumber = Err.Number
+            Err_.ErrRutine = CStr("ERP_DatabaseLayer.Accounting.AC_AutoDoc.Get_Ac_DocH_ID_IN_AutomaticMode")
         End Try
 
-        ' The empty Catch discards any exception, so the result is whatever ID was reached before
-        ' it, -1 if none.
+        ' An exception is recorded in Err_; the result is whatever ID was reached before it, -1
+        ' if none.
         Return AC_DocH_ID_
     End Function
 
