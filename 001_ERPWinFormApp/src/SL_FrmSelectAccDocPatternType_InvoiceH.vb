@@ -362,13 +362,13 @@ Public Class SL_FrmSelectAccDocPatternType_InvoiceH
             tr_.Commit()
             Result = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
 
         If Cn_.State = ConnectionState.Open Then Cn_.Close()
 
-        ' Any exception was swallowed above and leaves Result False, so it is reported through
+        ' Any exception was caught above and leaves Result False, so it is reported through
         ' Err_.
         If Result = True Then
             If DeletedCount > 0 Then
@@ -434,7 +434,7 @@ Public Class SL_FrmSelectAccDocPatternType_InvoiceH
             tr_.Commit()
             Result = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
 
