@@ -667,6 +667,7 @@ Public Class SL_FrmSelectPriceListH
             IsDeleted = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         ' The connection is closed on every path. If the transaction was never committed, closing
