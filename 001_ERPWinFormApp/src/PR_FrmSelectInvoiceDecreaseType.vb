@@ -336,7 +336,7 @@ Public Class PR_FrmSelectInvoiceDecreaseType
 ' An exception also lands here with b False.
 Exit_Try:
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
         ' Closing the connection without a commit rolls back the open transaction.
@@ -398,7 +398,7 @@ Exit_Try:
             b = True
 Exit_Try:
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
