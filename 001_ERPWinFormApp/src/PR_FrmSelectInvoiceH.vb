@@ -575,7 +575,7 @@ Public Class PR_FrmSelectInvoiceH
             Tran.Commit()
             res = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
 
