@@ -533,6 +533,28 @@ Public Class AccountingJobTests
         Finally
             StartAs("admin", "admin")
         End Try
+
+        ' The level moved up to 3, a level 2 added after it: a document is next accepted at level 2.
+        Using dlg As New Dialogs(Main)
+            Dim levels = OpenMenu(Of AC_FrmSelectAcceptDocLevel)(101100109)
+            SelectRow(levels.GridEX1, "RowName", "Chief accountant")
+            Dim level = OpenedBy(Of AC_FrmNewAcceptDocLevel)(levels.UcGridToolBar1.btnEdit)
+            level.txtAcceptLevel.Text = "3"
+            level.btnSaveAndClose.Press()
+            level = OpenedBy(Of AC_FrmNewAcceptDocLevel)(levels.UcGridToolBar1.btnNew)
+            level.txtAcceptLevel.Text = "2"
+            level.txtRowName.Text = "Auditor"
+            level.btnSaveAndClose.Press()
+            Application.DoEvents()
+            levels.Close()
+            Dim list = DocList("1404/11")
+            SelectRow(list.GridEX1, "RowID", lent)
+            Dim accept = OpenedBy(Of AC_FrmNewAcceptDocH)(list.btnAC_AcceptDocH_1)
+            Assert.Equal("Auditor", accept.txtAC_AcceptDocLevel_N.Text)
+            accept.Close()
+            list.Close()
+            Assert.Empty(dlg.Shown)
+        End Using
     End Sub
 
     ''' <summary>Types a code and a name into the modal expense-centre screen of the list's New button.</summary>
