@@ -133,7 +133,7 @@ Public Class SL_FrmReturnInvoiceReturnH_ForWH_InputDocH
     End Sub
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
         Try
-            Dim FrmReturnPerson_PersonType As New GN_FrmReturnPerson_PersonType()
+            Using FrmReturnPerson_PersonType As New GN_FrmReturnPerson_PersonType()
             With FrmReturnPerson_PersonType
                 .GN_Fix_PersonType_ID_ = 2
                 .ShowDialog()
@@ -144,6 +144,7 @@ Public Class SL_FrmReturnInvoiceReturnH_ForWH_InputDocH
                     txtGN_Person_ID_N_Customer.Text = GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
             GN_Person_GN_Fix_PersonType_ID_Customer_ = -1
             txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = ""
@@ -160,7 +161,7 @@ Public Class SL_FrmReturnInvoiceReturnH_ForWH_InputDocH
     End Sub
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
         Try
-            Dim FrmReturnPerson_PersonType As New GN_FrmReturnPerson_PersonType()
+            Using FrmReturnPerson_PersonType As New GN_FrmReturnPerson_PersonType()
             With FrmReturnPerson_PersonType
                 .GN_Fix_PersonType_ID_ = 6
                 .ShowDialog()
@@ -171,6 +172,7 @@ Public Class SL_FrmReturnInvoiceReturnH_ForWH_InputDocH
                     txtGN_Person_ID_N_Marketer.Text = GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
             GN_Person_GN_Fix_PersonType_ID_Marketer_ = -1
             txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = ""
