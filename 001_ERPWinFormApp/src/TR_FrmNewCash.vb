@@ -256,7 +256,7 @@ Public Class TR_FrmNewCash
             Return False
         End If
 
-        If CType(txtDocNo.Text, Decimal) <= 0 Then
+        If CType(txtDocNo.Text, Decimal) <= 0 OrElse CType(txtDocNo.Text, Decimal) > Long.MaxValue Then
             WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             Me.txtDocNo.Focus()
             Return False
