@@ -236,7 +236,7 @@ Public Class TR_FrmNewCofferToCoffer
 
         ' A document number must be numeric and greater than zero. Zero, negatives and empty text
         ' are rejected before the uniqueness check converts it with CLng.
-        If CDec(Me.txtDocNo.Text) <= 0 Then
+        If CDec(Me.txtDocNo.Text) <= 0 OrElse CDec(Me.txtDocNo.Text) > Long.MaxValue Then
             Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             Me.txtDocNo.Focus()
             Return False
