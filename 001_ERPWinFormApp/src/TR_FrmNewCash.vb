@@ -436,6 +436,7 @@ Public Class TR_FrmNewCash
             Ret_Val = True
 Err_:
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
             If CN.State = ConnectionState.Open Then CN.Close()
             Tran = Nothing
@@ -492,6 +493,7 @@ Err_:
             Ret_Val = True
 Err_:
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
             If CN.State = ConnectionState.Open Then CN.Close()
             Tran = Nothing
