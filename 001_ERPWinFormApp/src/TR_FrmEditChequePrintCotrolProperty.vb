@@ -204,12 +204,12 @@ Public Class TR_FrmEditChequePrintCotrolProperty
             End With
 
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
 
-        ' The catch block swallows the exception. The error set is cleared above, so only this
+        ' The catch block records the exception. The error set is cleared above, so only this
         ' save's error is shown.
         If Not Ret_Value Then ERP_Common.PublicVariables.Err_.MsgErr()
 
