@@ -226,7 +226,7 @@ Public Class TR_FrmChequePrintPreview
                     Dim Control_FontGdiCharSet_ As Integer = _
                     Convert.ToInt32(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(ChequePrintControlsPropertyDT.Rows(0)("Control_FontGdiCharSet"), 178))
                     ChequePrintControls_(B).Control_Font = _
-                    New System.Drawing.Font(Control_FontName_, System.Convert.ToSingle(Control_FontSize_), CType(Control_FontStyle_, System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point)
+                    New System.Drawing.Font(Control_FontName_, System.Convert.ToSingle(Control_FontSize_), CType(Control_FontStyle_, System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, System.Convert.ToByte(Control_FontGdiCharSet_))
 
 
 
