@@ -486,6 +486,13 @@ Public Class TreasuryDocumentJobTests
             frm.ucfTR_BankAccount_2.ID = target
             frm.ucFDate.Value = Day
             frm.ucTot.Value = 300000
+            ' A slip number of 20 digits, as the box takes, is refused with a message.
+            Dim slip = frm.txtDocNo.Text
+            frm.txtDocNo.Text = "12345678901234567890"
+            SaveAndClose(frm)
+            Assert.Equal({"خطا: شماره برگه صحیح نمی باشد"}, dlg.Shown)
+            dlg.Shown.Clear()
+            frm.txtDocNo.Text = slip
             SaveAndClose(frm)
             Dim move = CLng(F.Scalar("SELECT RowID FROM TR_BankToBank WHERE TR_BankAccount_ID_From = " & source))
             Assert.Equal({toBank & ":300000/0", fromBank & ":0/300000"}, Posted(Enums.AC_Fix_AutoDoc.TR_BankToBank_1, move))
