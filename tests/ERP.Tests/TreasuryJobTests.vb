@@ -180,9 +180,11 @@ Public Class TreasuryJobTests
             frm.txtSerialFixPart.Text = "CD"
             frm.txtFirstSerial.Text = "2001"
             frm.txtSerialCount.Text = "3"
+            frm.txtRowName.Text = "Second book"
             Click(frm.btnSaveAndClose)
             Assert.Empty(dlg.Shown)
             Assert.Equal(2, Values(list.GridEX1, "TR_BankAccount_ID_N").Where(Function(n) n = "Tejarat").Count())
+            Assert.Equal(1L, Count("TR_ChequeBook", "RowName = 'Second book'"))
 
             ' Edit: one more page; the pages are made again from the first serial.
             SelectRow(list.GridEX1, "RowID", book)
