@@ -300,9 +300,13 @@ Public Class TR_FrmEditChequePrintPattern
                     ' labels are created, because that loop has not run yet.
                     ChequePrintControls_(I).Control_ForeColor = System.Drawing.Color.FromArgb(spForeColor(0), spForeColor(1), spForeColor(2))
 
-                    Dim BackColor As String = WelmeviaValidation.Validating.GetStringValue(Dt2.Rows(0).Item("Control_BackColor"), "0,0,0")
+                    Dim BackColor As String = WelmeviaValidation.Validating.GetStringValue(Dt2.Rows(0).Item("Control_BackColor"), "")
                     Dim spBackColor() As String = BackColor.Split(",")
-                    ChequePrintControls_(I).Control_BackColor = System.Drawing.Color.FromArgb(spBackColor(0), spBackColor(1), spBackColor(2))
+                    If BackColor.Trim() = "" Then
+                        ChequePrintControls_(I).Control_BackColor = System.Drawing.Color.Transparent
+                    Else
+                        ChequePrintControls_(I).Control_BackColor = System.Drawing.Color.FromArgb(spBackColor(0), spBackColor(1), spBackColor(2))
+                    End If
 
                     ChequePrintControls_(I).Control_Visible = WelmeviaValidation.Validating.GetBooleanValue(Dt2.Rows(0).Item("Control_Visible"), True)
                     ChequePrintControls_(I).Control_Enabled = WelmeviaValidation.Validating.GetBooleanValue(Dt2.Rows(0).Item("Control_Enabled"), True)
