@@ -318,6 +318,7 @@ Public Class TR_FrmNewGuarantyType
                 ' record.
                 btnSaveAndNew.Enabled = False
                 chkIsActive.Visible = True
+                cboTR_Fix_GuarantyTypeCategory.Enabled = False
                 SHOW_INFO_()
                 AC_ucAccountTreeForOtherParts1.AllowEditInGrid = True
 
