@@ -296,6 +296,7 @@ Public Class TR_FrmSelectChequeBook
 
     Private Sub ShowEditForm()
         If ERP_DatabaseLayer.General.Functions.IsAccess(General.AccessId.Treasury_ChequeBook_RecordEdit, True) = False Then Return
+        If GridEX1.CurrentRow Is Nothing Then Return
 
         With New TR_FrmNewChequeBook
             .CalledForm_ = Me
@@ -306,6 +307,7 @@ Public Class TR_FrmSelectChequeBook
     End Sub
 
     Private Sub ShowViewForm()
+        If GridEX1.CurrentRow Is Nothing Then Return
         With New TR_FrmNewChequeBook
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
