@@ -365,6 +365,8 @@ Public Class TR_FrmSelectChequeBook
             Next
 
         Catch ex As Exception
+            HasError = True
+            Msg.Err(ex.Message, "خطا")
         Finally
             ' Commit happens only when no delete reported failure; the grid is refilled and the
             ' count shown only if something was removed.
