@@ -67,7 +67,6 @@ Public Class TR_FrmNewSafteD_1
         If Me.FormMode_ = Enums.FrmNewEditModes.Add Then
             If INSERT_() = True Then
             Else
-                PublicVariables.Err_.MsgErr()
                 Return
             End If
         End If
@@ -224,6 +223,7 @@ Public Class TR_FrmNewSafteD_1
             Catch ex As Exception
                 ' A caught exception leaves Res_ False. Commit is skipped and the caller sees a
                 ' failure.
+                PublicVariables.Err_.ErrDesc = ex.Message
                 Exit Try
             End Try
         End Using
