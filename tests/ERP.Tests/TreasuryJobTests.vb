@@ -284,6 +284,7 @@ Public Class TreasuryJobTests
             Assert.Equal({"Contract performance", "Tender"}, Typed(list.GridEX1))
             SelectRow(list.GridEX1, "RowName", "Tender")
             frm = OpenedBy(Of TR_FrmNewGuarantyType)(list.UcGridToolBar1.btnEdit)
+            Assert.False(frm.cboTR_Fix_GuarantyTypeCategory.Enabled)
             frm.txtRowName.Text = "Tender bond"
             Click(frm.btnSaveAndClose)
             SelectRow(list.GridEX1, "RowName", "Tender bond")
@@ -306,6 +307,7 @@ Public Class TreasuryJobTests
             Click(ob.btnSaveAndClose)
             SelectRow(obverses.GridEX1, "RowName", "Bank")
             ob = OpenedBy(Of TR_FrmNewGuarantyTypeObverse)(obverses.UcGridToolBar1.btnEdit)
+            Assert.False(ob.cboTR_Fix_GuarantyTypeCategory.Enabled)
             ob.txtRowName.Text = "Issuing bank"
             Click(ob.btnSaveAndClose)
             Assert.Empty(dlg.Shown)
