@@ -240,9 +240,16 @@ Public Class TreasuryDocumentJobTests
 
             ' The details screen returns the first surety to its giver; the return posts its own document.
             Dim details = OpenMenu(Of TR_FrmNewSafteD_2)(102101103102)
+            ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(102101103102)
+            Dim stale = OpenForms(Of TR_FrmNewSafteD_2)().Single(Function(f) f IsNot details)
             ReturnSurety(details, first)
             details.Close()
             Assert.Equal({"توجه: تعداد 1 سفته دریافتی با موفقیت عودت داده شد "}, dlg.Shown.Skip(1))
+            ' A second details screen, opened before the return, still lists the surety: returning it again is refused once.
+            dlg.Shown.Clear()
+            ReturnSurety(stale, first)
+            stale.Close()
+            Assert.Equal({"خطا: سفته انتخاب شده قبلآ عودت داده شده است، امکان ادامه عملیات وجود ندارد"}, dlg.Shown)
             Assert.Equal(2L, CLng(F.Scalar("SELECT TR_Fix_SafteAction_ID FROM TR_SafteH WHERE RowID = " & first)))
             Dim returned = CLng(F.Scalar("SELECT MAX(RowID) FROM TR_SafteD WHERE TR_SafteH_ID = " & first))
             Assert.Equal({party & ":2000000/0", held & ":0/2000000"}, Posted(Enums.AC_Fix_AutoDoc.TR_SafteD_1, returned))
