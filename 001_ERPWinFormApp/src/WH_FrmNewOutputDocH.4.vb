@@ -26,7 +26,7 @@ Partial Public Class WH_FrmNewOutputDocH
             ' database-assigned RowID can be read back below without relying on insert order.
             Dim _UniqueIdentifier As String = Get_UniqueIdentifier.ToString
             Dim _WH_OutputDocH As New WH_OutputDocH(_myTrans, _myConnection)
-            ' Leaving here or at any later Exit Function skips Commit, so the header insert is not
+            ' Leaving here or at any later Exit Try skips Commit, so the header insert is not
             ' committed.
             If Not _WH_OutputDocH.Insert_(ucfWH_Fix_OutputDocHType.ReturnId _
                                         , ucfWH_Warehouse.ReturnId _
@@ -46,7 +46,6 @@ Partial Public Class WH_FrmNewOutputDocH
             ' document.
             Dim _RowID As Int64 = Get_RowID_By_UniqueIdentifier("WH_OutputDocH", _UniqueIdentifier)
             '----------------------------------------------------------------------------------------------------------------
-            RowID_ = _RowID
             If WorkflowMode = True Then
                 Dim _WF_ProcessStep As New WF_ProcessStep(_myTrans, _myConnection)
                 Dim _DT_WF_ProcessStep As DataTable = _WF_ProcessStep.Select_By_RowID(WF_WorkParams_.WF_ProcessStep_ID)
@@ -62,12 +61,13 @@ Partial Public Class WH_FrmNewOutputDocH
                 End If
                 ' Linking the step to the new header and marking it Persisted use the same
                 ' transaction as the insert, so both are committed together or neither is.
-                If Not _WF_ProcessStep.Update_RecordRowID(WF_WorkParams_.WF_ProcessStep_ID, _RowID) Then Exit Function
-                If Not _WF_ProcessStep.Update_WF_Fix_ProcessStepResult_ID(WF_WorkParams_.WF_ProcessStep_ID, WF_Fix_ProcessStepResult.Persisted) Then Exit Function
+                If Not _WF_ProcessStep.Update_RecordRowID(WF_WorkParams_.WF_ProcessStep_ID, _RowID) Then Exit Try
+                If Not _WF_ProcessStep.Update_WF_Fix_ProcessStepResult_ID(WF_WorkParams_.WF_ProcessStep_ID, WF_Fix_ProcessStepResult.Persisted) Then Exit Try
             End If
             '----------------------------------------------------------------------------------------------------------------
 
             _myTrans.Commit()
+            RowID_ = _RowID
             INSERT_ = True
         Catch _Ex As Exception
             Err_.ErrDesc = _Ex.Message
@@ -124,7 +124,7 @@ Partial Public Class WH_FrmNewOutputDocH
             _myTrans.Commit()
             UPDATE_ = True
         Catch _Ex As Exception
-
+            Err_.ErrDesc = _Ex.Message
         End Try
         If _myConnection.State = ConnectionState.Open Then _myConnection.Close()
         If UPDATE_ = False Then Err_.MsgErr()
