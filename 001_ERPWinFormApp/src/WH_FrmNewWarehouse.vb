@@ -185,6 +185,7 @@ Public Class WH_FrmNewWarehouse
             End If
             IsSuccess = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Not IsSuccess Then PublicVariables.Err_.MsgErr()
     End Sub
