@@ -185,6 +185,7 @@ Public Class WH_FrmNewWarehouseType
             _RESULT = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If (CN_.State = ConnectionState.Open) Then
