@@ -249,10 +249,11 @@ Public Class WH_FrmNewInputDocD
             Tran.Commit()
             RowEff = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         ' Closing here covers every path, because the Try has no Finally.
         If Cn.State = ConnectionState.Open Then Cn.Close()
-        ' Any failure, whether a False result or a swallowed exception, is reported through Err_.
+        ' Any failure, whether a False result or an exception, is reported through Err_.
         If RowEff = False Then Err_.MsgErr()
         Return RowEff
     End Function
@@ -277,6 +278,7 @@ Public Class WH_FrmNewInputDocD
             Tran.Commit()
             RowEff = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then Cn.Close()
         If RowEff = False Then Err_.MsgErr()
@@ -325,6 +327,7 @@ Public Class WH_FrmNewInputDocD
             End If
             RowEff = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If RowEff = False Then Err_.MsgErr()
     End Sub
