@@ -675,6 +675,7 @@ exit_:
 
             tr.Commit() : flag = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
 exit_:
@@ -723,6 +724,7 @@ exit_:
             Me.Fill_Grid()
             flag = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
 exit_:
@@ -1171,6 +1173,7 @@ exit_:
             ' path by which partial work is undone here.
             tr.Commit() : flag = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
 exit_:
@@ -1241,6 +1244,7 @@ exit_:
 
             flag = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
 exit_:
@@ -1376,6 +1380,7 @@ exit_:
             tr.Commit()
             flag = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
 
