@@ -246,7 +246,7 @@ Public Class WH_FrmNewInputDocH_Temp
             All_Is_OK = True
 
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Not All_Is_OK Then
