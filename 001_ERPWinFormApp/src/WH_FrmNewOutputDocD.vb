@@ -313,7 +313,7 @@ Public Class WH_FrmNewOutputDocD
             Transaction_.Commit()
             Success_ = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 Line1:
 
@@ -352,7 +352,7 @@ Line1:
             Transaction_.Commit()
             Success_ = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 Line1:
 
@@ -427,7 +427,7 @@ Line1:
 
             Success_ = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 
         If Not Success_ Then
