@@ -86,6 +86,7 @@ Partial Public Class WH_FrmNewOutputDocH
                 Res_ = True
             End If
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
@@ -131,6 +132,7 @@ Partial Public Class WH_FrmNewOutputDocH
             ' Reached even when nothing was shown, so only an exception raises the error message.
             Res_ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Not Res_ Then PublicVariables.Err_.MsgErr()
     End Sub
@@ -258,6 +260,7 @@ Partial Public Class WH_FrmNewOutputDocH
             Tr.Commit()
             Res_ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then Cn.Close()
         ' The grid is reloaded and the count is reported only after a commit. After a failure,
