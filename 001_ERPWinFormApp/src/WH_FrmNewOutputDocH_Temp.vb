@@ -394,7 +394,7 @@ Public Class WH_FrmNewOutputDocH_Temp
             Err_ = True
 
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Err_ = False Then ERP_Common.PublicVariables.Err_.MsgErr()
