@@ -296,6 +296,7 @@ Public Class WH_FrmNewRequestFromWarehouseD
 
             Success = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If (con.State = ConnectionState.Open) Then con.Close()
 
@@ -339,6 +340,7 @@ Public Class WH_FrmNewRequestFromWarehouseD
 
             Success = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Success = False Then PublicVariables.Err_.MsgErr()
     End Sub
