@@ -493,7 +493,7 @@ Public Class WH_FrmNewRequestFromWarehouseH
             IsSaved = True
 
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
 
@@ -535,7 +535,7 @@ Public Class WH_FrmNewRequestFromWarehouseH
             IsSaved = True
 
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Connection.State = ConnectionState.Open Then Connection.Close()
@@ -578,7 +578,7 @@ Public Class WH_FrmNewRequestFromWarehouseH
             bln = True
 
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         ' The error message is shown only when an exception occurred.
@@ -995,7 +995,7 @@ Public Class WH_FrmNewRequestFromWarehouseH
             IsSaved = True
 
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
