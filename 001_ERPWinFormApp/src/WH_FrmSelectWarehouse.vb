@@ -340,6 +340,7 @@ Public Class WH_FrmSelectWarehouse
             Is_Success = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
@@ -420,6 +421,7 @@ Public Class WH_FrmSelectWarehouse
             Is_Success = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
