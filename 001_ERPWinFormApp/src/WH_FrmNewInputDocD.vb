@@ -468,6 +468,7 @@ Public Class WH_FrmNewInputDocD
             ucfCM_GoodTechnicalNoH.ID = -1
             Set_ucf_Properties_ucfCM_GoodTechnicalNoH()
 
+            txtCM_Good_ID_N.Text = ""
             Dim TmpClass As New ERP_DatabaseLayer.CommodityManagement.CM_Good
             Dim DT_CM_Good As DataTable = TmpClass.Select_By_RowID(CM_Good_ID_)
             If DT_CM_Good.Rows.Count > 0 Then
