@@ -575,6 +575,7 @@ Line1:
             Me.ucfCM_GoodTechnicalNoH.ID = -1
             Set_ucf_Properties_ucfCM_GoodTechnicalNoH()
 
+            Me.txtCM_Good_ID_N.Text = ""
             Dim CM_Good_ As New CM_Good()
             Dim tblCM_Good_ As DataTable
 
