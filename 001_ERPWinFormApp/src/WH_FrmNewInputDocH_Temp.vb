@@ -183,7 +183,7 @@ Public Class WH_FrmNewInputDocH_Temp
             Return False
         End If
         '---------------------------------------------------
-        If Not IsNumeric(txtDocNo.Text) Then
+        If Not IsNumeric(txtDocNo.Text) OrElse Math.Abs(CDbl(txtDocNo.Text)) >= CDbl(Decimal.MaxValue) Then
             Err("شماره برگه صحیح نمی باشد", "خطا")
             txtDocNo.Focus()
             Return False
