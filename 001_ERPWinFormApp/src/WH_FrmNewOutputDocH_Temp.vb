@@ -318,7 +318,7 @@ Public Class WH_FrmNewOutputDocH_Temp
             Return False
         End If
 
-        If CDec(txtDocNo.Text) <= 0 Then
+        If CDec(txtDocNo.Text) <= 0 OrElse CDec(txtDocNo.Text) > Long.MaxValue Then
             WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             txtDocNo.Focus()
             Return False
