@@ -68,7 +68,7 @@ Public Class WH_FrmNewRequestFromWarehouseD
 
     Private Sub btnSelect_CM_Good_Click(sender As System.Object, e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim Frm As New CM_FrmReturnGood
+            Using Frm As New CM_FrmReturnGood
             With Frm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
@@ -84,6 +84,7 @@ Public Class WH_FrmNewRequestFromWarehouseD
                     End If
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
