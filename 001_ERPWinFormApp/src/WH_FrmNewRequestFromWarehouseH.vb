@@ -228,7 +228,7 @@ Public Class WH_FrmNewRequestFromWarehouseH
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Click(sender As Object, e As EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType.Click
         Try
 
-            Dim _Frm As New GN_FrmReturnPerson_PersonType
+            Using _Frm As New GN_FrmReturnPerson_PersonType
 
             With _Frm
                 .GN_Fix_PersonType_ID_ = ERP_Common.Enums.GN_Fix_PersonType.HO_Personel
@@ -246,6 +246,7 @@ Public Class WH_FrmNewRequestFromWarehouseH
                     txtRowDesc.Focus()
                 End If
             End With
+            End Using
 
         Catch ex As Exception
 
