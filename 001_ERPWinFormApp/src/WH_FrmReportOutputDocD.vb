@@ -225,7 +225,7 @@ Public Class WH_FrmReportOutputDocD
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType.Click
         '---------------------------------------------------------------------
         Try
-            Dim Frm As New GN_FrmReturnPerson_PersonType
+            Using Frm As New GN_FrmReturnPerson_PersonType
             With Frm
                 .GN_Fix_PersonType_ID_ = 4 'پرسنل
                 ' When no organisational unit is chosen, ReturnId is -1 and the picker receives -2
@@ -243,6 +243,7 @@ Public Class WH_FrmReportOutputDocD
                     txtGN_Person_ID_N.Text = obj.Get_GN_Person_ID_N(Me.GN_Person_GN_Fix_PersonType_ID_)
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
         '------------------------------------
