@@ -136,7 +136,7 @@ Public Class WH_FrmReportRequestFromWarehouseD
     ''' </summary>
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim frm As New CM_FrmReturnGood
+            Using frm As New CM_FrmReturnGood
             With frm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
@@ -145,6 +145,7 @@ Public Class WH_FrmReportRequestFromWarehouseD
                     ShowSelectedGood_Info()
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -172,7 +173,7 @@ Public Class WH_FrmReportRequestFromWarehouseD
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
 
             With frm
                 .GN_Fix_PersonType_ID_ = 4
@@ -191,6 +192,7 @@ Public Class WH_FrmReportRequestFromWarehouseD
                     txtGN_Person_ID_N.Text = PersonName
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
