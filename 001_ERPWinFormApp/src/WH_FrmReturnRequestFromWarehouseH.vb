@@ -151,7 +151,7 @@ Public Class WH_FrmReturnRequestFromWarehouseH
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType.Click
 
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 4
 
@@ -167,6 +167,7 @@ Public Class WH_FrmReturnRequestFromWarehouseH
                     txtGN_Person_ID_N.Text = PersonName_
                 End If
             End With
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
