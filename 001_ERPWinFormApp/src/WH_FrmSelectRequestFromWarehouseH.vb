@@ -211,7 +211,7 @@ Public Class WH_FrmSelectRequestFromWarehouseH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Personel
                 ' The dialog is modal. Cancelling leaves the previously chosen person unchanged.
@@ -223,6 +223,7 @@ Public Class WH_FrmSelectRequestFromWarehouseH
                     txtGN_Person_ID_N.Text = objGN.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
