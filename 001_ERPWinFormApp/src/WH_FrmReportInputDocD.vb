@@ -600,7 +600,7 @@ Public Class WH_FrmReportInputDocD
       End If
 
     Catch ex As Exception
-
+      txtCM_Good_ID_N.Text = ""
     End Try
   End Sub
 
