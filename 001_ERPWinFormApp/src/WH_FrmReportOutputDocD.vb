@@ -672,7 +672,7 @@ Public Class WH_FrmReportOutputDocD
             End If
             '-----------------
         Catch ex As Exception
-
+            txtCM_Good_ID_N.Text = ""
         End Try
         '---------------------------------------
     End Sub
