@@ -504,7 +504,7 @@ Public Class WH_FrmReportRequestFromWarehouseD
                 txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
             End If
         Catch ex As Exception
-
+            txtCM_Good_ID_N.Text = ""
         End Try
     End Sub
 
