@@ -813,6 +813,13 @@ Public Class PurchaseJobTests
                                                           r.ucfWH_Warehouse.ID = Db.Warehouse
                                                           r.cboWH_StockClerk.SelectedIndex = 0
                                                           r.ucfWH_Fix_InputDocHType_2.ID = 1
+                                                          ' A 20-digit number, past a bigint, is refused as a wrong number.
+                                                          Dim docNo = r.txtDocNo.Text
+                                                          r.txtDocNo.Text = "12345678901234567890"
+                                                          Click(r.btnSaveHeader)
+                                                          Assert.Equal({"خطا: شماره برگه صحیح نمی باشد"}, dlg.Shown)
+                                                          dlg.Shown.Clear()
+                                                          r.txtDocNo.Text = docNo
                                                           Click(r.btnSaveHeader)
                                                       End Sub)
                 Click(frm.btnWH_InputDocH)
