@@ -412,7 +412,7 @@ Public Class PR_FrmNewPurchaseOrderH
             txtDocNo.Focus()
             Return False
         Else
-            If CType(txtDocNo.Text, Decimal) <= 0 Then
+            If CType(txtDocNo.Text, Decimal) <= 0 OrElse CType(txtDocNo.Text, Decimal) > Long.MaxValue Then
                 WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
                 txtDocNo.Focus()
                 Return False
