@@ -424,7 +424,7 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
 
         ' This conversion runs only after IsNumeric has passed, so non-numeric text never reaches
         ' CType.
-        If CType(txtDocNo.Text, Decimal) <= 0 Then
+        If CType(txtDocNo.Text, Decimal) <= 0 OrElse CType(txtDocNo.Text, Decimal) > Long.MaxValue Then
             WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             txtDocNo.Focus()
             Return False
