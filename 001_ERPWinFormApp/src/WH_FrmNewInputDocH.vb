@@ -526,7 +526,7 @@ Public Class WH_FrmNewInputDocH
         If IsNumeric(txtDocNo.Text) = False Then
             Msg.Err("شماره برگه صحیح نمی باشد", "خطا") : txtDocNo.Focus() : Return False
         End If
-        If CDec(txtDocNo.Text) <= 0 Then
+        If CDec(txtDocNo.Text) <= 0 OrElse CDec(txtDocNo.Text) > Long.MaxValue Then
             Msg.Err("شماره برگه صحیح نمی باشد", "خطا") : txtDocNo.Focus() : Return False
         End If
         ' "12.0" passes IsNumeric and the > 0 check, so this check is what keeps the number whole.
