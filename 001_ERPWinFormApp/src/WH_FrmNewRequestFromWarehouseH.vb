@@ -410,7 +410,7 @@ Public Class WH_FrmNewRequestFromWarehouseH
             WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             txtDocNo.Focus()
             Return False
-        ElseIf CDec(txtDocNo.Text) <= 0 Then
+        ElseIf CDec(txtDocNo.Text) <= 0 OrElse CDec(txtDocNo.Text) > Long.MaxValue Then
             WelmeviaLibrary.Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             txtDocNo.Focus()
             Return False
