@@ -396,7 +396,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             txtDocNo.Focus()
             Return False
         End If
-        If CDec(txtDocNo.Text) <= 0 Then
+        If CDec(txtDocNo.Text) <= 0 OrElse CDec(txtDocNo.Text) > Long.MaxValue Then
             Msg.Err("شماره برگه صحیح نمی باشد", "خطا")
             txtDocNo.Focus()
             Return False
