@@ -662,6 +662,7 @@ Public Class PR_FrmNewBeforeInvoiceD
 
             Dim dtInfo_CM_Good As DataTable
             Dim dtCM_Good As New ERP_DatabaseLayer.CommodityManagement.CM_Good
+            txtCM_Good_ID_N.Text = ""
             dtInfo_CM_Good = dtCM_Good.Select_By_RowID(CM_Good_ID_)
             If dtInfo_CM_Good.Rows.Count > 0 Then
                 txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dtInfo_CM_Good.Rows(0).Item("RowName"), "")
