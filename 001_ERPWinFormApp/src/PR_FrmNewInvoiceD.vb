@@ -580,6 +580,7 @@ Public Class PR_FrmNewInvoiceD
             Set_ucf_Properties_ucfCM_GoodTechnicalNoH()
 
             Dim CM_Good As New CM_Good, dt As DataTable
+            txtCM_Good_ID_N.Text = ""
             dt = CM_Good.Select_By_RowID(CM_Good_ID_)
             If dt.Rows.Count > 0 Then
                 txtCM_Good_ID_N.Text = GetStringValue(dt.Rows(0)("RowName"), "")
