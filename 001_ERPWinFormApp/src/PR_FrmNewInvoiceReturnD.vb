@@ -605,6 +605,7 @@ Line_End:
 
             Dim CM_Good_ As New CM_Good
             Dim Dt_ As DataTable
+            txtCM_Good_ID_N.Text = ""
             Dt_ = CM_Good_.Select_By_RowID(CM_Good_ID_)
             If Dt_.Rows.Count > 0 Then
                 txtCM_Good_ID_N.Text = GetStringValue(Dt_.Rows(0)("RowName"), "")
