@@ -545,6 +545,7 @@ Public Class PR_FrmNewOrderToBuyD
 
             Dim CM_Good_ As New ERP_DatabaseLayer.CommodityManagement.CM_Good()
             Dim tbl_CM_Good As DataTable
+            txtCM_Good_ID_N.Text = ""
             tbl_CM_Good = CM_Good_.Select_By_RowID(CM_Good_ID_)
             ' If the good is not found, the name and the unit selection stay cleared.
             If tbl_CM_Good.Rows.Count > 0 Then
