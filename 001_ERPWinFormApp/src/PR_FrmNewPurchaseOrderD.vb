@@ -504,6 +504,7 @@ Line_Exit:
 
             Dim _cls_G As New CommodityManagement.CM_Good
             Dim _tbl_G As DataTable
+            txtCM_Good_ID_N.Text = ""
             _tbl_G = _cls_G.Select_By_RowID(CM_Good_ID_)
             If _tbl_G.Rows.Count > 0 Then
                 txtCM_Good_ID_N.Text = WelmeviaValidation.Validating.GetStringValue(_tbl_G.Rows(0)("RowName"), "")
