@@ -566,6 +566,7 @@ ExitTry:
 
             Dim Dt As New DataTable
             Dim CM_Good_ As New CM_Good
+            txtCM_Good_ID_N.Text = ""
             Dt = CM_Good_.Select_By_RowID(CM_Good_ID_)
 
             If Dt.Rows.Count > 0 Then
