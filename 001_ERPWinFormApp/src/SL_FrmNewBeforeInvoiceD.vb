@@ -541,6 +541,7 @@ Public Class SL_FrmNewBeforeInvoiceD
             Set_ucf_Properties_ucfCM_GoodTechnicalNoH()
             Dim _Table_CM_Good As New CM_Good
             Dim DT_CM_Good As New DataTable
+            txtCM_Good_ID_N.Text = ""
             DT_CM_Good = _Table_CM_Good.Select_By_RowID(CM_Good_ID_)
             If DT_CM_Good.Rows.Count > 0 Then
                 txtCM_Good_ID_N.Text = GetStringValue(DT_CM_Good.Rows(0).Item("RowName"), "")
