@@ -661,6 +661,7 @@ Public Class SL_FrmNewInvoiceD
 
             Dim GoodObj As New CommodityManagement.CM_Good
             Dim GoodInfo As DataTable
+            txtCM_Good_ID_N.Text = ""
             GoodInfo = GoodObj.Select_By_RowID(CM_Good_ID_)
 
             If GoodInfo.Rows.Count > 0 Then
