@@ -596,6 +596,7 @@ EndOfFunction:
 
             Dim CM_Good_ As New ERP_DatabaseLayer.CommodityManagement.CM_Good
             Dim DT As DataTable
+            txtCM_Good_ID_N.Text = ""
             DT = CM_Good_.Select_By_RowID(CM_Good_ID_)
             If DT.Rows.Count > 0 Then
                 txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DT.Rows(0).Item("RowName"), "")
