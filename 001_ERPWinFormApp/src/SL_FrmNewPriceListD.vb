@@ -502,6 +502,7 @@ Public Class SL_FrmNewPriceListD
 
             Dim dTbl_CM_Good As DataTable
             Dim CM_Good_DB As New ERP_DatabaseLayer.CommodityManagement.CM_Good
+            txtCM_Good_ID_N.Text = ""
             dTbl_CM_Good = CM_Good_DB.Select_By_RowID(CM_Good_ID_)
             If dTbl_CM_Good.Rows.Count > 0 Then
                 txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dTbl_CM_Good.Rows(0)("RowName"), "")
