@@ -727,7 +727,7 @@ Public Class AC_FrmSelectDocH
             Exit Sub
         Catch ex As System.Exception
             RollBack_ = True
-            Msg.Err(ex.Message, "Error")
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
             If RollBack_ = False Then
                 Tx.Commit()
