@@ -83,7 +83,6 @@ Public Class TR_FrmEditChequeRecD
     ''' </summary>
     Private Sub SaveData(ByVal IsCloseAfterSave_ As Boolean)
         If Not Validating_() Then Exit Sub
-        Err_.MsgErr()
         If Not UPDATE_() Then
             Err_.MsgErr()
             Exit Sub
