@@ -85,8 +85,6 @@ Public Class TR_FrmEditSafteD
 
     Private Sub SaveData(ByVal IsCloseAfterSave_ As Boolean)
         If Validating_() = False Then Exit Sub
-        ' Shows whatever error is pending before the update starts.
-        Err_.MsgErr()
 
         If UPDATE_() = False Then
             Err_.MsgErr()
