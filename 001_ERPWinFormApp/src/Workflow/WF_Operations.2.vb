@@ -432,6 +432,7 @@ Namespace Workflow
                 _Result = True
 
             Catch ex As Exception
+                Err_.ErrDesc = ex.Message
             Finally
                 If _Connection.State = ConnectionState.Open Then _Connection.Close()
                 _Transaction = Nothing
@@ -621,6 +622,7 @@ Namespace Workflow
                 _Result = True
 
             Catch ex As Exception
+                Err_.ErrDesc = ex.Message
             Finally
                 If _Connection.State = ConnectionState.Open Then _Connection.Close()
                 _Transaction = Nothing

@@ -294,6 +294,7 @@ Partial Public Class WF_Operations
             tr.Commit()
             Result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
@@ -460,6 +461,7 @@ Partial Public Class WF_Operations
             tr.Commit()
             Result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
@@ -624,6 +626,7 @@ Partial Public Class WF_Operations
             tr.Commit()
             Result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try

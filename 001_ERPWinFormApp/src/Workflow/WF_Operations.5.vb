@@ -103,10 +103,11 @@ Namespace Workflow
 ' The failure checks jump to this label inside the Try. Ret_ is still False at that point.
 ERR_:
             Catch ex As Exception
+                PublicVariables.Err_.ErrDesc = ex.Message
             Finally
             End Try
             ' The connection is closed on both the success and failure paths. Any exception is
-            ' caught above and only shows up as a False result.
+            ' caught above, its message kept in Err_.ErrDesc, and shows up as a False result.
             If cn_.State = ConnectionState.Open Then cn_.Close()
             tr_ = Nothing : cn_ = Nothing
 
@@ -658,6 +659,7 @@ ERR_:
                 Ret_ = True
 ERR_:
             Catch ex As Exception
+                PublicVariables.Err_.ErrDesc = ex.Message
             Finally
             End Try
             If cn_.State = ConnectionState.Open Then cn_.Close()

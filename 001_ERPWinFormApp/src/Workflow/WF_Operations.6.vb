@@ -79,6 +79,7 @@ Partial Public Class WF_Operations
             _IsOK = True
             GoTo Finish
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
             ' An exception from any step, including Open or BeginTransaction, takes the same path
             ' as a False return.
             GoTo Abort
@@ -227,6 +228,7 @@ Finish:
             _IsOK = True
             GoTo Finish
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
             GoTo Abort
         Finally
         End Try
@@ -359,6 +361,7 @@ Finish:
             _IsOK = True
             GoTo Finish
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
             GoTo Abort
         Finally
         End Try
@@ -558,6 +561,7 @@ Finish:
             _IsOK = True
             GoTo Finish
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
             GoTo Abort
         Finally
         End Try

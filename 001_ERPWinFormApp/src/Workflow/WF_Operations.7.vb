@@ -224,6 +224,7 @@ Namespace Workflow
                 Tr.Commit()
                 R_Value = True
             Catch ex As Exception
+                Err_.ErrDesc = ex.Message
             Finally
             End Try
 
@@ -374,6 +375,7 @@ Namespace Workflow
                 Tr.Commit()
                 R_Value = True
             Catch ex As Exception
+                Err_.ErrDesc = ex.Message
             Finally
             End Try
 
@@ -524,6 +526,7 @@ Namespace Workflow
                 Tr.Commit()
                 R_Value = True
             Catch ex As Exception
+                Err_.ErrDesc = ex.Message
             Finally
             End Try
 
@@ -665,6 +668,7 @@ Namespace Workflow
                 Tr.Commit()
                 R_Value = True
             Catch ex As Exception
+                Err_.ErrDesc = ex.Message
             Finally
             End Try
 

@@ -77,6 +77,7 @@ Namespace Workflow
 
 lExit:
             Catch ex As Exception
+                Err_.ErrDesc = ex.Message
             Finally
             End Try
 
@@ -222,6 +223,7 @@ lExit:
 
 lExit:
             Catch ex As Exception
+                Err_.ErrDesc = ex.Message
             Finally
             End Try
 

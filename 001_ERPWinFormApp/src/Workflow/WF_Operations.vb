@@ -289,6 +289,7 @@ Namespace Workflow
 
                 myRes = True
             Catch ex As Exception
+                PublicVariables.Err_.ErrDesc = ex.Message
             Finally
             End Try
             If (sqlcn.State = ConnectionState.Open) Then sqlcn.Close()
