@@ -334,6 +334,7 @@ Namespace Workflow
                         .TR_Fix_SafteType_ID_ = TR_Fix_SafteType.Rec
                         .ShowDialog()
                         If .IsSelected Then _ReturnRowID = .ReturnRowID
+                        .Dispose()
                     End With
                     If _ReturnRowID = -1 Then Exit Sub
 
@@ -533,6 +534,7 @@ Namespace Workflow
                         .TR_Fix_CashType_ID_ = TR_Fix_CashType.Pay
                         .ShowDialog()
                         If .IsSelected Then _ReturnRowID = .ReturnRowID
+                        .Dispose()
                     End With
                     ' Cancelling leaves the step unchanged.
                     If _ReturnRowID = -1 Then Exit Sub

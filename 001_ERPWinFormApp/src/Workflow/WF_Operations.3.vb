@@ -28,6 +28,7 @@ Partial Public Class WF_Operations
                     If (.IsSelected) Then
                         SelectedRowID = .ReturnRowID
                     End If
+                    .Dispose()
                 End With
                 ' SelectedRowID stays -1 unless the dialog reports IsSelected, so closing the
                 ' picker leaves the step unchanged.
@@ -225,6 +226,7 @@ Partial Public Class WF_Operations
                     If (.IsSelected) Then
                         SelectedRowID = .ReturnRowID
                     End If
+                    .Dispose()
                 End With
                 If (SelectedRowID = -1) Then 'Cancel Doing
                     Exit Sub
@@ -394,6 +396,7 @@ Partial Public Class WF_Operations
                     If (.IsSelected) Then
                         SelectedRowID = .ReturnRowID
                     End If
+                    .Dispose()
                 End With
                 If (SelectedRowID = -1) Then 'Cancel Doing
                     Exit Sub
@@ -559,6 +562,7 @@ Partial Public Class WF_Operations
                     If (.IsSelected) Then
                         SelectedRowID = .ReturnRowID
                     End If
+                    .Dispose()
                 End With
                 If (SelectedRowID = -1) Then 'Cancel Doing
                     Exit Sub

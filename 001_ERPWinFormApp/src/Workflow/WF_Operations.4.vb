@@ -119,6 +119,7 @@ Namespace Workflow
                         If .IsSelected Then
                             RowID = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
                     If RowID = -1 Then
                         Exit Sub
@@ -348,6 +349,7 @@ ByeBye:
                         If .IsSelected Then
                             RowID = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
                     If RowID = -1 Then
                         Exit Sub
@@ -557,6 +559,7 @@ ByeBye:
                         If .IsSelected Then
                             RowID = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
                     If RowID = -1 Then
                         Exit Sub
@@ -770,6 +773,7 @@ ByeBye:
                         If .IsSelected Then
                             RowID = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
                     If RowID = -1 Then
                         Exit Sub

@@ -233,6 +233,7 @@ ERR_:
                         If .IsSelected Then
                             Ret = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
 
                     ' Closing the dialog without a selection keeps Ret at -1, and the step is left
@@ -429,6 +430,7 @@ ERR_:
                         If .IsSelected Then
                             Ret = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
 
                     If Ret = -1 Then Exit Sub
@@ -610,6 +612,7 @@ ERR_:
                         If .IsSelected Then
                             Ret = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
 
                     If Ret = -1 Then Exit Sub

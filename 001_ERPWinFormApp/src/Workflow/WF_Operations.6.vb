@@ -25,6 +25,7 @@ Partial Public Class WF_Operations
                     If .IsSelected Then
                         _RowID = .ReturnRowID()
                     End If
+                    .Dispose()
                 End With
 
                 ' The user closed the picker without choosing, so the step is left unchanged.
@@ -187,6 +188,7 @@ Finish:
                     If .IsSelected Then
                         _RowID = .ReturnRowID()
                     End If
+                    .Dispose()
                 End With
 
                 If _RowID = -1 Then Exit Sub
@@ -320,6 +322,7 @@ Finish:
                     If .IsSelected Then
                         _RowID = .ReturnRowID()
                     End If
+                    .Dispose()
                 End With
 
                 If _RowID = -1 Then Exit Sub
@@ -520,6 +523,7 @@ Finish:
                     If .IsSelected Then
                         _RowID = .ReturnRowID()
                     End If
+                    .Dispose()
                 End With
 
                 If _RowID = -1 Then Exit Sub
@@ -652,6 +656,7 @@ Finish:
                     If .IsSelected Then
                         _RowID = .ReturnRowID()
                     End If
+                    .Dispose()
                 End With
 
                 If _RowID = -1 Then Exit Sub

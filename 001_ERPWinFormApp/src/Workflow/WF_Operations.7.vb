@@ -179,6 +179,7 @@ Namespace Workflow
                         If .IsSelected Then
                             RecordRowID = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
                     ' The ID stays -1 when the picker is closed without a choice, and the step is
                     ' then left untouched.
@@ -336,6 +337,7 @@ Namespace Workflow
                         If .IsSelected Then
                             RecordRowID = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
                     If RecordRowID = -1 Then Exit Sub
                     If UPDATE_RecordRowID(_WF_WorkParams.WF_ProcessStep_ID, RecordRowID, WF_Fix_ProcessStepResult.ReturnData) = False Then Exit Sub
@@ -486,6 +488,7 @@ Namespace Workflow
                         If .IsSelected Then
                             RecordRowID = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
                     If RecordRowID = -1 Then Exit Sub
                     If UPDATE_RecordRowID(_WF_WorkParams.WF_ProcessStep_ID, RecordRowID, WF_Fix_ProcessStepResult.ReturnData) = False Then Exit Sub
@@ -630,6 +633,7 @@ Namespace Workflow
                         If .IsSelected Then
                             RecordRowID = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
                     If RecordRowID = -1 Then Exit Sub
                     If UPDATE_RecordRowID(_WF_WorkParams.WF_ProcessStep_ID, RecordRowID, WF_Fix_ProcessStepResult.ReturnData) = False Then Exit Sub

@@ -180,6 +180,7 @@ lExit:
                         If .IsSelected Then
                             _ReturnRowID = .ReturnRowID
                         End If
+                        .Dispose()
                     End With
 
                     If _ReturnRowID = -1 Then
