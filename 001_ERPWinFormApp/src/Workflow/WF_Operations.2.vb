@@ -346,6 +346,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -547,6 +548,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 

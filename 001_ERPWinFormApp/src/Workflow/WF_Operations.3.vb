@@ -241,6 +241,7 @@ Partial Public Class WF_Operations
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -411,6 +412,7 @@ Partial Public Class WF_Operations
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -577,6 +579,7 @@ Partial Public Class WF_Operations
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 

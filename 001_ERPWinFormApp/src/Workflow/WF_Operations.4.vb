@@ -133,6 +133,7 @@ Namespace Workflow
                     RefreshCartable(_WF_WorkParams)
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
 
             End Try
         End Sub
@@ -363,6 +364,7 @@ ByeBye:
                     RefreshCartable(_WF_WorkParams)
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
 
             End Try
         End Sub
@@ -573,6 +575,7 @@ ByeBye:
                     RefreshCartable(_WF_WorkParams)
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
 
             End Try
         End Sub
@@ -787,6 +790,7 @@ ByeBye:
                     RefreshCartable(_WF_WorkParams)
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
 
             End Try
         End Sub

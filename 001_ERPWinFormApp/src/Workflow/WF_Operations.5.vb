@@ -249,6 +249,7 @@ ERR_:
                 If _WF_WorkParams.RecordRowID > 0 Then
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub
@@ -442,6 +443,7 @@ ERR_:
                 If _WF_WorkParams.RecordRowID > 0 Then
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub
@@ -624,6 +626,7 @@ ERR_:
                 If _WF_WorkParams.RecordRowID > 0 Then
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub

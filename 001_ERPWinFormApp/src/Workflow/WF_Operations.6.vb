@@ -40,6 +40,7 @@ Partial Public Class WF_Operations
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         End Try
     End Sub
@@ -200,6 +201,7 @@ Finish:
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         End Try
     End Sub
@@ -334,6 +336,7 @@ Finish:
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         End Try
     End Sub
@@ -535,6 +538,7 @@ Finish:
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         End Try
     End Sub
@@ -668,6 +672,7 @@ Finish:
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         End Try
     End Sub

@@ -348,6 +348,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
 
             End Try
         End Sub
@@ -499,6 +500,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
 
             End Try
         End Sub
@@ -644,6 +646,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
 
             End Try
         End Sub

@@ -255,6 +255,7 @@ Namespace Workflow
 
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -417,6 +418,7 @@ Namespace Workflow
 
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -620,6 +622,7 @@ Namespace Workflow
 
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
