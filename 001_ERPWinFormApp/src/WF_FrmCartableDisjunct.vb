@@ -199,11 +199,12 @@ Public Class WF_FrmCartableDisjunct
             RetVal = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
 
-        ' This runs on success and failure alike, because the Catch swallows the exception and
-        ' returns False.
+        ' This runs on success and failure alike, because the Catch keeps the exception's message
+        ' in Err_ and returns False.
         If IntanceConnection.State = ConnectionState.Open Then IntanceConnection.Close()
         Transaction = Nothing
         IntanceConnection = Nothing
