@@ -265,6 +265,11 @@ Public Class WorkflowJobTests
         Assert.Equal({"خطا: رابطه تکراری می باشد"}, NewRelation(relations, NodeID(wf, "Receive cash"), NodeID(wf, "Check receipt"), -1))
         Assert.Equal(5, relations.GridEX1.RowCount)
         Assert.Equal(5, CInt(F.Scalar("SELECT COUNT(*) FROM WF_WorkflowRelations WHERE WF_Workflow_ID = " & wf)))
+        ' Watch mode keeps the accept condition locked, also on a relation that leaves a Condition node.
+        SelectRow(relations.GridEX1, "RowID", CLng(F.Scalar("SELECT RowID FROM WF_WorkflowRelations WHERE WF_Workflow_ID = " & wf & " AND WF_Fix_AcceptCondition_ID = 1")))
+        Dim watch = OpenedBy(Of WF_FrmNewWorkflowRelations)(relations.UcGridToolBar1.btnView)
+        Assert.False(watch.ucfWF_Fix_AcceptCondition.btnSelect.Enabled)
+        watch.Close()
         relations.Close()
         AssertNoErrors()
 
