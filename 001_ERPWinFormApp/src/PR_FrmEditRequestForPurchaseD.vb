@@ -321,6 +321,7 @@ FinishUp:
             Result = True
             GoTo FinishUp
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
             GoTo FinishUp
         Finally
         End Try
@@ -390,6 +391,7 @@ FinishUp:
             Result = True
             GoTo FinishUp
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
             GoTo FinishUp
         Finally
 
