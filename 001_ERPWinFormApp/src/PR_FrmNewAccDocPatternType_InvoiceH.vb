@@ -240,7 +240,7 @@ Public Class PR_FrmNewAccDocPatternType_InvoiceH
 
             Res_ = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Res_ = False Then ERP_Common.PublicVariables.Err_.MsgErr()
