@@ -223,6 +223,7 @@ ExitForm:
             End If
             IsSuccessfull_ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If IsSuccessfull_ = False Then PublicVariables.Err_.MsgErr()
