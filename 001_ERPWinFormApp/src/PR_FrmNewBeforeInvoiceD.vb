@@ -373,7 +373,7 @@ Public Class PR_FrmNewBeforeInvoiceD
                 _bolRet = True
             End If
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If cnLocal.State = ConnectionState.Open Then cnLocal.Close()
@@ -430,7 +430,7 @@ Public Class PR_FrmNewBeforeInvoiceD
                 _bolRet = True
             End If
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If cnLocal.State = ConnectionState.Open Then cnLocal.Close()
@@ -487,7 +487,7 @@ Public Class PR_FrmNewBeforeInvoiceD
 
             _bolRet = True
         Catch ex As Exception
-
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Not _bolRet Then ERP_Common.PublicVariables.Err_.MsgErr()
