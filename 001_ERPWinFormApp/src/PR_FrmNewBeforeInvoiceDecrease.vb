@@ -537,7 +537,7 @@ End_:
             trn.Commit()
             result = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
 
