@@ -219,7 +219,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
 
             res = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
         If res = False Then Err_.MsgErr()
     End Sub
