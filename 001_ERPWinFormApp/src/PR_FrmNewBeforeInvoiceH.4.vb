@@ -66,6 +66,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
             tr.Commit()
             result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If cn.State = ConnectionState.Open Then
             cn.Close()
@@ -90,6 +91,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
             tr.Commit()
             result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If cn.State = ConnectionState.Open Then
             cn.Close()
@@ -132,6 +134,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
             tr.Commit()
             result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         ' Closing the connection while the transaction is still open rolls it back. This is how
         ' every early exit above undoes partial work.
@@ -157,6 +160,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
             End If
             result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Not result Then
             Err_.MsgErr()
@@ -269,6 +273,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
             tr.Commit()
             result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
         If cn.State = ConnectionState.Open Then
