@@ -218,6 +218,7 @@ Public Class PR_FrmNewBeforeInvoiceIncrease
             SqlTrn.Commit()
             result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If SqlCn.State = ConnectionState.Open Then SqlCn.Close()
         ' A False result from Insert_ and an exception both end up in the same error message.
@@ -242,6 +243,7 @@ Public Class PR_FrmNewBeforeInvoiceIncrease
 
             result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Not result Then Err_.MsgErr()
     End Sub
@@ -481,7 +483,7 @@ Public Class PR_FrmNewBeforeInvoiceIncrease
             SqlTrn.Commit()
             result = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
