@@ -317,6 +317,7 @@ Public Class PR_FrmNewInvoiceD
             Trans.Commit()
             bolRes = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then Cn.Close()
         If bolRes = False Then Err_.MsgErr()
@@ -371,6 +372,7 @@ Public Class PR_FrmNewInvoiceD
             Trans.Commit()
             bolRes = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then Cn.Close()
         If bolRes = False Then Err_.MsgErr()
@@ -418,6 +420,7 @@ Public Class PR_FrmNewInvoiceD
 
             bolRes = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If bolRes = False Then Err_.MsgErr()
     End Sub
