@@ -174,7 +174,7 @@ Public Class PR_FrmNewInvoiceDecreaseType
 ' ends the uncommitted transaction.
 err_:
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 
         ' Reached on success and on every failure path, so the connection is always closed.
@@ -218,7 +218,7 @@ err_:
 
 err_:
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 
         If obj_con.State = ConnectionState.Open Then
@@ -245,7 +245,7 @@ err_:
             End If
             ReturnValue = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 
         If Not ReturnValue Then Err_.MsgErr()
