@@ -570,6 +570,7 @@ A1:
             _Success = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If _Success = False Then
