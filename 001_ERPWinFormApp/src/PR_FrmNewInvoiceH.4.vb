@@ -56,6 +56,7 @@ Partial Public Class PR_FrmNewInvoiceH
             ReturnValue = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Not ReturnValue Then Err_.MsgErr()
     End Sub
@@ -469,6 +470,7 @@ Partial Public Class PR_FrmNewInvoiceH
             ReturnValue = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         ' State is checked because Open itself may have thrown, leaving the connection closed.
@@ -513,6 +515,7 @@ Partial Public Class PR_FrmNewInvoiceH
             ReturnValue = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If SqlConn.State = ConnectionState.Open Then SqlConn.Close()
@@ -570,6 +573,7 @@ Partial Public Class PR_FrmNewInvoiceH
             ReturnValue = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If SqlConn.State = ConnectionState.Open Then SqlConn.Close()
@@ -600,6 +604,7 @@ Partial Public Class PR_FrmNewInvoiceH
             ReturnValue = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Not ReturnValue Then Err_.MsgErr()
     End Sub
