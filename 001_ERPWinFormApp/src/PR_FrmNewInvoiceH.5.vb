@@ -36,6 +36,7 @@ Partial Public Class PR_FrmNewInvoiceH
             Err_Message = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Not Err_Message Then
@@ -254,12 +255,13 @@ Partial Public Class PR_FrmNewInvoiceH
             ' rebuild all succeed; any failure jumps to EndProc, so nothing in this batch is
             ' committed.
             Mytransaction.Commit()
-            ' Set only after Commit; an exception is swallowed by the empty Catch, so this flag is
+            ' Set only after Commit; an exception is recorded by the Catch, so this flag is
             ' what decides whether the error message is shown.
             Err_Message = True
 EndProc:
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
