@@ -269,6 +269,7 @@ Public Class PR_FrmNewInvoiceIncrease
             ' exception ends in the error message below.
             flag_ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
             flag_ = False
         End Try
 ' Reached both after normal completion and through GoTo on a failed step.
@@ -292,6 +293,7 @@ Err_Handler:
             End If
             flag_ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If flag_ = False Then PublicVariables.Err_.MsgErr()
     End Sub
@@ -538,6 +540,7 @@ Err_Handler:
             sql_Tr.Commit()
             flag_ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
             flag_ = False
         End Try
 Err_Handler:
