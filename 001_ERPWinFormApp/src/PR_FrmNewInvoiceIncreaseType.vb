@@ -154,7 +154,7 @@ Public Class PR_FrmNewInvoiceIncreaseType
 
             Succeed_ = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 ' Reached both normally and by GoTo. Succeed_ is True only when Commit ran, and an exception also
 ' leaves it False.
@@ -191,7 +191,7 @@ Err_:
 
             Succeed_ = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 Err_:
         If Cnn_.State = ConnectionState.Open Then : Cnn_.Close()
@@ -219,7 +219,7 @@ Err_:
 
             Succeed_ = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
         If Succeed_ = False Then
             Err_.MsgErr()
