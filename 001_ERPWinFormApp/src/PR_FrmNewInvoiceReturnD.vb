@@ -313,6 +313,7 @@ Public Class PR_FrmNewInvoiceReturnD
             Tr.Commit()
             RetVal = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 Line_End:
         If Cnn.State = ConnectionState.Open Then Cnn.Close()
