@@ -377,7 +377,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             TRAN.Commit()
             oRet = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If CN.State = ConnectionState.Open Then
             CN.Close()
@@ -469,7 +469,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             TRAN.Commit()
             oRet = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If CN.State = ConnectionState.Open Then
             CN.Close()
