@@ -95,9 +95,10 @@ Partial Public Class PR_FrmNewInvoiceReturnH
 
             Succeed = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
-        ' Any exception is swallowed. Controls filled before the failure keep their new values,
+        ' An exception's message is kept in Err_. Controls filled before the failure keep their new values,
         ' and only the error message reports it.
         If Succeed = False Then Err_.MsgErr()
 
@@ -140,6 +141,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
 
             Succeed = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If Succeed = False Then Err_.MsgErr()
