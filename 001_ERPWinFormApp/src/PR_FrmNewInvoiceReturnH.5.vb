@@ -94,6 +94,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             ResultBol = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then
             Cn.Close()
@@ -126,6 +127,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             ResultBol = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then
             Cn.Close()
@@ -175,6 +177,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             ResultBol = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Cn.State = ConnectionState.Open Then
             Cn.Close()
@@ -201,6 +204,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             End If
             ResultBol = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Not (ResultBol) Then Err_.MsgErr()
     End Sub
@@ -228,6 +232,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             End If
             ResultBol = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Not (ResultBol) Then Err_.MsgErr()
     End Sub
@@ -413,6 +418,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             ResultBol = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         ' Closing the connection without a commit rolls back the open transaction. Any Exit Try or
         ' exception therefore leaves the database unchanged.
