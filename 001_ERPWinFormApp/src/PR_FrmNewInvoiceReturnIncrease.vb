@@ -262,6 +262,7 @@ RoleBack:
 
             bRes = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If bRes = False Then Err_.MsgErr()
