@@ -503,7 +503,7 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
             tr.Commit()
             result = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 ExitError:
         If connSQL.State = ConnectionState.Open Then connSQL.Close()
@@ -543,7 +543,7 @@ ExitError:
             tr.Commit()
             result = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 ExitError:
         If connSQL.State = ConnectionState.Open Then connSQL.Close()
@@ -581,6 +581,7 @@ ExitError:
             Fill_Grid()
             result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If result = False Then : PublicVariables.Err_.MsgErr() : End If
     End Sub
@@ -597,6 +598,7 @@ ExitError:
             End If
             result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If result = False Then : PublicVariables.Err_.MsgErr() : End If
     End Sub
@@ -839,7 +841,7 @@ ExitError:
             tr.Commit()
             result = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 ExitError:
         If connSQL.State = ConnectionState.Open Then connSQL.Close()
@@ -863,6 +865,7 @@ ExitError:
             End If
             result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If result = False Then : PublicVariables.Err_.MsgErr() : End If
     End Sub
@@ -984,7 +987,7 @@ ExitError:
             tr.Commit()
             result = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 ExitError:
 
