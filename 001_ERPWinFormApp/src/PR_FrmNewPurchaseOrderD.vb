@@ -380,7 +380,7 @@ Line_Exit:
 
             IsSelectComplete_ = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
         If IsSelectComplete_ = False Then
             Err_.MsgErr()
