@@ -510,6 +510,7 @@ Public Class PR_FrmNewPurchaseOrderH
             End If
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If CN_.State = ConnectionState.Open Then CN_.Close()
@@ -565,6 +566,7 @@ Public Class PR_FrmNewPurchaseOrderH
                 res = True
             End If
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If CN_.State = ConnectionState.Open Then CN_.Close()
@@ -609,6 +611,7 @@ Public Class PR_FrmNewPurchaseOrderH
             Fill_Grid()
             res = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If res = False Then Err_.MsgErr()
@@ -1017,6 +1020,7 @@ Public Class PR_FrmNewPurchaseOrderH
             Tr_.Commit()
             res = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If CN_.State = ConnectionState.Open Then CN_.Close()
@@ -1090,6 +1094,7 @@ Public Class PR_FrmNewPurchaseOrderH
             Tr_.Commit()
             res = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If CN_.State = ConnectionState.Open Then CN_.Close()
