@@ -314,6 +314,7 @@ Public Class PR_FrmNewRequestForPurchaseD
             Success_ = True
 
         Catch Ex As Exception
+            Err_.ErrDesc = Ex.Message
         End Try
 
 ExitTry:
@@ -360,6 +361,7 @@ ExitTry:
 
 
         Catch Ex As Exception
+            Err_.ErrDesc = Ex.Message
         End Try
 
 ExitTry:
@@ -420,6 +422,7 @@ ExitTry:
 
             Success_ = True
         Catch Ex As Exception
+            Err_.ErrDesc = Ex.Message
         End Try
 
         If Success_ = False Then
