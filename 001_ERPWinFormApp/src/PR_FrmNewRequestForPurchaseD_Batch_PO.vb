@@ -471,9 +471,10 @@ Public Class PR_FrmNewRequestForPurchaseD_Batch_PO
             Res_ = True
             GoTo ThisIsOk
 ' A failed step leaves Res_ False, so the message set in Err_ is shown below. An exception is
-' caught silently and also leaves Res_ False.
+' recorded in Err_ and also leaves Res_ False.
 ThisIsError:
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
@@ -574,6 +575,7 @@ ThisIsOk:
             GoTo ThisIsOk
 ThisIsError:
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
