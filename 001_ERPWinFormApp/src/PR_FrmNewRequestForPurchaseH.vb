@@ -501,6 +501,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             _trn.Commit()
             res = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         ' The connection is closed whether or not Commit was reached; a step that failed leaves
@@ -554,6 +555,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             _trn.Commit()
             res = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
 
@@ -590,6 +592,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             Call Fill_Grid()
             res = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If res = False Then Err_.MsgErr()
@@ -1054,6 +1057,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             res = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
 
@@ -1136,6 +1140,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             res = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
 
