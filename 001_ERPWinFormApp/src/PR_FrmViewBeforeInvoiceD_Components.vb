@@ -116,6 +116,7 @@ Public Class PR_FrmViewBeforeInvoiceD_Components
             ret_Renamed = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         ' Only an exception counts as failure. A detail line or item that is not found leaves the
