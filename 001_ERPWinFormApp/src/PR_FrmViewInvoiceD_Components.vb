@@ -91,7 +91,7 @@ Public Class PR_FrmViewInvoiceD_Components
 
             bRes = True
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
         ' bRes is still False only when an exception skipped the assignment above.
         If bRes = False Then
