@@ -97,10 +97,10 @@ Public Class PR_FrmViewInvoiceReturnD_Components
             End If
             Res_ = True
         Catch ex As Exception
-
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
-        ' Res_ is only set once all three lookups finish, so any exception shows the error that
-        ' was cleared at the start.
+        ' Res_ is only set once all three lookups finish, so any exception shows its message, which
+        ' the Catch records.
         If Res_ = False Then
             PublicVariables.Err_.MsgErr()
         End If
