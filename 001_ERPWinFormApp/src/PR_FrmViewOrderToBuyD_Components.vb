@@ -93,7 +93,7 @@ Public Class PR_FrmViewOrderToBuyD_Components
             result = True
 
         Catch ex As Exception
-
+            Err_.ErrDesc = ex.Message
         End Try
 
         ' Any exception skips the remaining fields and shows the error message; fields already
