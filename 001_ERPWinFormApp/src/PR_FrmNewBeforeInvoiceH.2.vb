@@ -162,12 +162,13 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
                 Dim Count_DocD As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("Count_DocD").Value, 0)
                 ' A row with no components has nothing to show, so no dialog opens.
                 If Count_DocD <= 0 Then Exit Sub
-                Dim F As New PR_FrmViewBeforeInvoiceD_Components
+                Using F As New PR_FrmViewBeforeInvoiceD_Components
                 With F
                     .RowID_ = RowID_
                     .CalledForm_ = Me
                     .ShowDialog()
                 End With
+                End Using
         End Select
     End Sub
 
@@ -177,7 +178,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
     ''' </summary>
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Dim F As New GN_FrmReturnPerson_PersonType
+            Using F As New GN_FrmReturnPerson_PersonType
             With F
                 .GN_Fix_PersonType_ID_ = 3
                 .ShowDialog()
@@ -191,6 +192,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
                     btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Focus()
                 End If
             End With
+            End Using
         Catch EX As Exception
 
         End Try
@@ -207,7 +209,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
-            Dim F As New GN_FrmReturnPerson_PersonType
+            Using F As New GN_FrmReturnPerson_PersonType
             With F
                 .GN_Fix_PersonType_ID_ = 5
                 .ShowDialog()
@@ -221,6 +223,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
                     txtExpirationDays.Focus()
                 End If
             End With
+            End Using
         Catch EX As Exception
 
         End Try
@@ -246,7 +249,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
     Private Sub btnDiscount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDiscount.Click
         If General.GN_Validation.CanEdit(True) = False Then Exit Sub
 
-        Dim F As New GN_FrmReturnPercentOrTot
+        Using F As New GN_FrmReturnPercentOrTot
 
         With F
             ' The sum of item totals is passed so the dialog can work from either a percent or an
@@ -258,12 +261,13 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
                 SHOW_INFO_Summurize()
             End If
         End With
+        End Using
     End Sub
 
     Private Sub btnTax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTax.Click
         If General.GN_Validation.CanEdit(True) = False Then Exit Sub
 
-        Dim F As New GN_FrmReturnPercentOrTot
+        Using F As New GN_FrmReturnPercentOrTot
 
         With F
             .TotalTot = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
@@ -273,6 +277,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
                 SHOW_INFO_Summurize()
             End If
         End With
+        End Using
     End Sub
 
     ''' <summary>
@@ -282,7 +287,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
     Private Sub btnSumInvoiceIncrease_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSumInvoiceIncrease.Click
         If RowID_ = -1 Then Exit Sub
 
-        Dim F As New PR_FrmNewBeforeInvoiceIncrease
+        Using F As New PR_FrmNewBeforeInvoiceIncrease
         With F
             .PR_BeforeInvoiceH_ID_ = RowID_
             .CalledForm_ = Me
@@ -294,12 +299,13 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
             End Select
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     Private Sub btnSumInvoiceDecrease_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSumInvoiceDecrease.Click
         If RowID_ = -1 Then Exit Sub
 
-        Dim F As New PR_FrmNewBeforeInvoiceDecrease
+        Using F As New PR_FrmNewBeforeInvoiceDecrease
         With F
             .PR_BeforeInvoiceH_ID_ = RowID_
             .CalledForm_ = Me
@@ -311,6 +317,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
             End Select
             .ShowDialog()
         End With
+        End Using
     End Sub
 
 
@@ -319,7 +326,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
         Try
 
             If General.GN_Validation.CanEdit(True) = False Then Exit Sub
-            Dim F As New PR_FrmReturnPurchaseOrderH_ForBeforeInvoiceH
+            Using F As New PR_FrmReturnPurchaseOrderH_ForBeforeInvoiceH
             With F
                 ' The current header ID is passed to the picker. After a successful link the grid
                 ' is refilled and moved to its last row.
@@ -333,6 +340,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
                     End If
                 End If
             End With
+            End Using
 
         Catch EX As Exception
 
