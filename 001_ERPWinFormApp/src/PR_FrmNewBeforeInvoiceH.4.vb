@@ -190,7 +190,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
     End Sub
 #Region "Buttons & ToolStrip"
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
-        Dim frm As New PR_FrmNewBeforeInvoiceD
+        Using frm As New PR_FrmNewBeforeInvoiceD
         With frm
             .CalledForm_ = Me
             ' No mode is set, so the detail form opens in its default mode, tied to this header's
@@ -198,6 +198,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
             .PR_BeforeInvoiceH_ID_ = Me.RowID_
             .ShowDialog()
         End With
+        End Using
     End Sub
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
         If Me.GridEX1.RowCount = 0 Then Exit Sub
@@ -212,19 +213,21 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
             .FormMode_ = FrmNewEditModes.Edit
             .RowID_ = RowID_
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     Private Sub btnView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnView.Click
         If Me.GridEX1.RowCount = 0 Then Exit Sub
         If Me.GridEX1.CurrentRow Is Nothing Then Exit Sub
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        Dim frm As New PR_FrmNewBeforeInvoiceD
+        Using frm As New PR_FrmNewBeforeInvoiceD
         With frm
             .CalledForm_ = Me
             .FormMode_ = FrmNewEditModes.View
             .RowID_ = CType(WelmeviaValidation.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
             .ShowDialog()
         End With
+        End Using
 
     End Sub
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles btnDelete.Click
