@@ -70,7 +70,7 @@ Public Class PR_FrmNewInvoiceD
 
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim FrmSel As New CM_FrmReturnGood
+            Using FrmSel As New CM_FrmReturnGood
             With FrmSel
                 .FilterGoods_ = CM_Good.FilterGoods.NoFilter
                 .CanPurchase = BolThreeState.True_
@@ -85,6 +85,7 @@ Public Class PR_FrmNewInvoiceD
                     End If
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -145,7 +146,7 @@ Public Class PR_FrmNewInvoiceD
     End Sub
 
     Private Sub btnDiscount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDiscount.Click
-        Dim FrmSel As New GN_FrmReturnPercentOrTot
+        Using FrmSel As New GN_FrmReturnPercentOrTot
         With FrmSel
             ' The dialog works from the current total; if it is cancelled both discount fields
             ' stay unchanged.
@@ -159,10 +160,11 @@ Public Class PR_FrmNewInvoiceD
             End If
             btnTax.Focus()
         End With
+        End Using
     End Sub
 
     Private Sub btnTax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTax.Click
-        Dim FrmSel As New GN_FrmReturnPercentOrTot
+        Using FrmSel As New GN_FrmReturnPercentOrTot
         With FrmSel
             .TotalTot = GetNumericValue(txtTotalPrice.Text, 0)
             .ShowDialog()
@@ -172,6 +174,7 @@ Public Class PR_FrmNewInvoiceD
             End If
             txtRowDesc.Focus()
         End With
+        End Using
     End Sub
 
 #End Region
