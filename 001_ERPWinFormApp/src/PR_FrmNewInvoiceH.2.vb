@@ -203,7 +203,7 @@ Partial Public Class PR_FrmNewInvoiceH
                 ' The components form opens only when the row reports at least one component.
                 If Count_DocD <= 0 Then Exit Sub
 
-                Dim Frm As New PR_FrmViewInvoiceD_Components
+                Using Frm As New PR_FrmViewInvoiceD_Components
                 With Frm
 
                     .RowID_ = PR_InvoiceD_ID
@@ -211,6 +211,7 @@ Partial Public Class PR_FrmNewInvoiceH
                     .ShowDialog()
 
                 End With
+                End Using
 
         End Select
 
@@ -242,6 +243,7 @@ Partial Public Class PR_FrmNewInvoiceH
                     btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Focus()
                 End If
 
+                .Dispose()
             End With
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -279,6 +281,7 @@ Partial Public Class PR_FrmNewInvoiceH
 
                 End If
 
+                .Dispose()
             End With
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -326,6 +329,7 @@ Partial Public Class PR_FrmNewInvoiceH
 
             End If
 
+            .Dispose()
         End With
 
     End Sub
@@ -358,6 +362,7 @@ Partial Public Class PR_FrmNewInvoiceH
 
             End If
 
+            .Dispose()
         End With
 
 
@@ -367,7 +372,7 @@ Partial Public Class PR_FrmNewInvoiceH
         ' Increases are stored against a saved header, so nothing opens while RowID_ is -1.
         If RowID_ = -1 Then Exit Sub
 
-        Dim Frm As New PR_FrmNewInvoiceIncrease
+        Using Frm As New PR_FrmNewInvoiceIncrease
         With Frm
             .PR_InvoiceH_ID_ = RowID_
             .CalledForm_ = Me
@@ -389,6 +394,7 @@ Partial Public Class PR_FrmNewInvoiceH
 
             .ShowDialog()
         End With
+        End Using
 
     End Sub
 
@@ -397,7 +403,7 @@ Partial Public Class PR_FrmNewInvoiceH
         ' Same rule as increases: a saved header is required.
         If RowID_ = -1 Then Exit Sub
 
-        Dim Frm As New PR_FrmNewInvoiceDecrease
+        Using Frm As New PR_FrmNewInvoiceDecrease
         With Frm
             .PR_InvoiceH_ID_ = RowID_
             .CalledForm_ = Me
@@ -417,6 +423,7 @@ Partial Public Class PR_FrmNewInvoiceH
 
             .ShowDialog()
         End With
+        End Using
 
     End Sub
     Private Sub btnSelectPR_PurchaseOrderH_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelectPR_OrderToBuyH.Click
@@ -450,6 +457,7 @@ Partial Public Class PR_FrmNewInvoiceH
                     End If
                 End If
 
+                .Dispose()
             End With
         Catch ex As Exception
             MessageBox.Show(ex.Message)
