@@ -35,7 +35,7 @@ Partial Public Class PR_FrmNewInvoiceH
                         ' The header has not been inserted yet, so there is no linked receipt to
                         ' load and the dialog starts empty.
                         If RowID_ = -1 Then
-                            Dim _frm As New WH_FrmNewInputDocH_Temp
+                            Using _frm As New WH_FrmNewInputDocH_Temp
                             With _frm
                                 .FormMode_ = Enums.FrmNewEditModes.NewMode
                                 .Return_INFO = WH_InputDocH_INFO_
@@ -46,8 +46,9 @@ Partial Public Class PR_FrmNewInvoiceH
                                     btnSaveHeader.Focus()
                                 End If
                             End With
+                            End Using
                         ElseIf RowID_ <> -1 Then
-                            Dim _frm As New WH_FrmNewInputDocH_Temp
+                            Using _frm As New WH_FrmNewInputDocH_Temp
                             With _frm
                                 .FormMode_ = Enums.FrmNewEditModes.EditMode
                                 .Return_INFO = WH_InputDocH_INFO_
@@ -59,10 +60,11 @@ Partial Public Class PR_FrmNewInvoiceH
                                     btnSaveHeader.Focus()
                                 End If
                             End With
+                            End Using
                         End If
 
                     Case Enums.FrmNewEditModes.EditMode
-                        Dim _frm As New WH_FrmNewInputDocH_Temp
+                        Using _frm As New WH_FrmNewInputDocH_Temp
                         With _frm
                             .FormMode_ = Enums.FrmNewEditModes.EditMode
                             .Return_INFO = WH_InputDocH_INFO_
@@ -74,25 +76,28 @@ Partial Public Class PR_FrmNewInvoiceH
                                 btnSaveHeader.Focus()
                             End If
                         End With
+                        End Using
 
                     Case Enums.FrmNewEditModes.ViewMode
 
-                        Dim _frm As New WH_FrmNewInputDocH_Temp
+                        Using _frm As New WH_FrmNewInputDocH_Temp
                         With _frm
                             .FormMode_ = Enums.FrmNewEditModes.ViewMode
                             .Return_INFO = WH_InputDocH_INFO_
                             .RowID_ = _WH_InputDocH_RowID
                             .ShowDialog()
                         End With
+                        End Using
                 End Select
             Else
-                Dim _frm As New WH_FrmNewInputDocH_Temp
+                Using _frm As New WH_FrmNewInputDocH_Temp
                 With _frm
                     .FormMode_ = Enums.FrmNewEditModes.ViewMode
                     .Return_INFO = WH_InputDocH_INFO_
                     .RowID_ = _WH_InputDocH_RowID
                     .ShowDialog()
                 End With
+                End Using
 
             End If
 
