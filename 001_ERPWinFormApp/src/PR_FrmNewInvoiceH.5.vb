@@ -89,12 +89,13 @@ Partial Public Class PR_FrmNewInvoiceH
             Exit Sub
         End If
 
-        Dim frm As New PR_FrmNewInvoiceD
+        Using frm As New PR_FrmNewInvoiceD
         With frm
             .CalledForm_ = Me
             .PR_InvoiceH_ID_ = Me.RowID_
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
@@ -122,13 +123,14 @@ Partial Public Class PR_FrmNewInvoiceH
         ' An empty RowID cell gives -1.
         SelectedRowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells.Item("RowID").Value, -1))
 
-        Dim frm As New PR_FrmNewInvoiceD
+        Using frm As New PR_FrmNewInvoiceD
         With frm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.EditRecord
             .RowID_ = SelectedRowID_
             .ShowDialog()
         End With
+        End Using
     End Sub
 
 
@@ -146,13 +148,14 @@ Partial Public Class PR_FrmNewInvoiceH
             Exit Sub
         End If
 
-        Dim frm As New PR_FrmNewInvoiceD
+        Using frm As New PR_FrmNewInvoiceD
         With frm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.ViewRecord
             .RowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells.Item("RowID").Value, -1))
             .ShowDialog()
         End With
+        End Using
 
     End Sub
 
