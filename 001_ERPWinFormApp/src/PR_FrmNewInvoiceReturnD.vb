@@ -90,7 +90,7 @@ Public Class PR_FrmNewInvoiceReturnD
 
     Private Sub btnSelect_CM_Good_Click(sender As Object, e As EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim ObjFrm As New CM_FrmReturnGood
+            Using ObjFrm As New CM_FrmReturnGood
             With ObjFrm
                 .FilterGoods_ = CM_Good.FilterGoods.PurchasedGoods
                 .CanPurchase = BolThreeState.Yes
@@ -105,6 +105,7 @@ Public Class PR_FrmNewInvoiceReturnD
                     End If
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -169,6 +170,7 @@ Public Class PR_FrmNewInvoiceReturnD
                 txtDiscountPercent.Text = .PercentValue
                 txtDiscountTot.Text = .TotValue.ToString("#,##0")
             End If
+            .Dispose()
         End With
         btnTax.Focus()
     End Sub
@@ -182,6 +184,7 @@ Public Class PR_FrmNewInvoiceReturnD
                 txtTaxPercent.Text = .PercentValue
                 txtTaxTot.Text = .TotValue.ToString("#,##0")
             End If
+            .Dispose()
         End With
         txtRowDesc.Focus()
     End Sub
