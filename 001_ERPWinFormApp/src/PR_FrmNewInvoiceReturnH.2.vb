@@ -200,6 +200,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                     .RowID_ = RowID__
                     .CalledForm_ = Me
                     .ShowDialog()
+                    .Dispose()
                 End With
 
         End Select
@@ -214,7 +215,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
         Try
 
 
-            Dim FrmName As New GN_FrmReturnPerson_PersonType
+            Using FrmName As New GN_FrmReturnPerson_PersonType
             With FrmName
                 .GN_Fix_PersonType_ID_ = ERP_Common.Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
@@ -233,6 +234,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                 btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Focus()
 
             End With
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -254,7 +256,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
         Try
 
 
-            Dim FrmName As New GN_FrmReturnPerson_PersonType
+            Using FrmName As New GN_FrmReturnPerson_PersonType
             With FrmName
                 .GN_Fix_PersonType_ID_ = ERP_Common.Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
@@ -273,6 +275,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                 ucfPR_AccDocPatternType_InvoiceReturnH.Focus()
 
             End With
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -294,7 +297,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
         Dim DB As New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH()
         If Not DB.CanEdit(RowID_, True) Then Exit Sub
 
-        Dim FrmName As New GN_FrmReturnPercentOrTot
+        Using FrmName As New GN_FrmReturnPercentOrTot
 
         With FrmName
             ' An empty or non-numeric sum gives 0 as the base for the percentage.
@@ -307,6 +310,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             End If
 
         End With
+        End Using
     End Sub
     Private Sub btnTax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTax.Click
         If ERP_WinFormApp.General.GN_Validation.CanEdit(True) = False Then Exit Sub
@@ -314,7 +318,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
         Dim DB As New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH()
         If Not DB.CanEdit(RowID_, True) Then Exit Sub
 
-        Dim FrmName As New GN_FrmReturnPercentOrTot
+        Using FrmName As New GN_FrmReturnPercentOrTot
 
         With FrmName
             .TotalTot = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
@@ -326,6 +330,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             End If
 
         End With
+        End Using
     End Sub
 
 
@@ -333,7 +338,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
         ' Increase and decrease rows attach to RowID_, so they need a saved header.
         If RowID_ = -1 Then Exit Sub
 
-        Dim NewForm As New PR_FrmNewInvoiceReturnIncrease
+        Using NewForm As New PR_FrmNewInvoiceReturnIncrease
         With NewForm
             .PR_InvoiceReturnH_ID_ = RowID_
             .CalledForm_ = Me
@@ -353,11 +358,12 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             End Select
             .ShowDialog()
         End With
+        End Using
     End Sub
     Private Sub btnSumInvoiceDecrease_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSumInvoiceDecrease.Click
         If RowID_ = -1 Then Exit Sub
 
-        Dim NewForm As New PR_FrmNewInvoiceReturnDecrease
+        Using NewForm As New PR_FrmNewInvoiceReturnDecrease
         With NewForm
             .PR_InvoiceReturnH_ID_ = RowID_
             .CalledForm_ = Me
@@ -373,6 +379,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             End Select
             .ShowDialog()
         End With
+        End Using
     End Sub
 
 #End Region
@@ -387,7 +394,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             Dim DB As New ERP_DatabaseLayer.Purchase.PR_InvoiceReturnH()
             If Not DB.CanEdit(RowID_, True) Then Exit Sub
 
-            Dim FrmName As New PR_FrmReturnInvoiceH_ForInvoiceReturnH
+            Using FrmName As New PR_FrmReturnInvoiceH_ForInvoiceReturnH
             With FrmName
                 .PR_InvoiceReturnH_ID_ = RowID_
                 .ShowDialog()
@@ -405,6 +412,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                 If GridEX1.RowCount > 0 Then GridEX1.MoveLast()
 
             End With
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
