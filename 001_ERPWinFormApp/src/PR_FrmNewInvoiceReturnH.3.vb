@@ -30,6 +30,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                                     lblWH_OutputDocH_SelectionMode.Visible = True
                                     btnSaveHeader.Focus()
                                 End If
+                                .Dispose()
                             End With
                         ElseIf RowID_ <> -1 Then
                             With New WH_FrmNewOutputDocH_Temp()
@@ -42,6 +43,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                                     lblWH_OutputDocH_SelectionMode.Visible = True
                                     btnSaveHeader.Focus()
                                 End If
+                                .Dispose()
                             End With
                         End If
                         Exit Select
@@ -56,6 +58,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                                 lblWH_OutputDocH_SelectionMode.Visible = True
                                 btnSaveHeader.Focus()
                             End If
+                            .Dispose()
                         End With
                         Exit Select
                     Case ERP_Common.Enums.FrmNewEditModes.GET_Info
@@ -64,6 +67,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                             .Return_INFO = WH_OutputDocH_INFO_
                             .RowID_ = InputDocH_RowID
                             .ShowDialog()
+                            .Dispose()
                         End With
                         Exit Select
                 End Select
@@ -73,6 +77,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
                     .Return_INFO = WH_OutputDocH_INFO_
                     .RowID_ = InputDocH_RowID
                     .ShowDialog()
+                    .Dispose()
                 End With
 
             End If
