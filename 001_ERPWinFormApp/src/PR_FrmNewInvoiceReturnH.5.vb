@@ -289,6 +289,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             .CalledForm_ = Me
             .PR_InvoiceReturnH_ID_ = RowID_
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -317,6 +318,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit
             .RowID_ = RowID
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -338,6 +340,7 @@ Partial Public Class PR_FrmNewInvoiceReturnH
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View
             .RowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
