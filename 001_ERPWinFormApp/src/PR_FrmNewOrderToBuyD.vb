@@ -45,7 +45,7 @@ Public Class PR_FrmNewOrderToBuyD
 
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim frm_ As New CM_FrmReturnGood
+            Using frm_ As New CM_FrmReturnGood
             With frm_
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.All
                 .CanPurchase = Enums.BolThreeState.True
@@ -62,6 +62,7 @@ Public Class PR_FrmNewOrderToBuyD
                     End If
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
