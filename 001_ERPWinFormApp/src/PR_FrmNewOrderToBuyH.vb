@@ -197,18 +197,19 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
                 ' The component view opens only for lines whose Count_DocD is above zero; an empty
                 ' or null cell counts as 0.
                 If Count_DocD <= 0 Then Exit Sub
-                Dim View_ As New PR_FrmViewOrderToBuyD_Components
+                Using View_ As New PR_FrmViewOrderToBuyD_Components
                 With View_
                     .RowID_ = RowID_
                     .CalledForm_ = Me
                     .ShowDialog()
                 End With
+                End Using
         End Select
     End Sub
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Dim SelectFrm As New GN_FrmReturnPerson_PersonType
+            Using SelectFrm As New GN_FrmReturnPerson_PersonType
             With SelectFrm
                 .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
@@ -220,6 +221,7 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
                     txtConditions.Focus()
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -236,7 +238,7 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
             ' Linking or unlinking a pre-invoice changes the header, so edit permission is
             ' required.
             If GN_Validation.CanEdit(True) = False Then Exit Sub
-            Dim SelectFrm As New PR_FrmReturnBeforeInvoiceH_ForOrderToBuyH
+            Using SelectFrm As New PR_FrmReturnBeforeInvoiceH_ForOrderToBuyH
             With SelectFrm
                 .PR_OrderToBuyH_ID_ = RowID_
                 .ShowDialog()
@@ -250,6 +252,7 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
                     End If
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -898,25 +901,27 @@ ExitError:
     End Sub
 
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
-        Dim AddFrm As New PR_FrmNewOrderToBuyD
+        Using AddFrm As New PR_FrmNewOrderToBuyD
         With AddFrm
             .CalledForm_ = Me
             .PR_OrderToBuyH_ID_ = Me.RowID_
             .ShowDialog()
         End With
+        End Using
     End Sub
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
         If GridEX1.RowCount = 0 Then Exit Sub
         If GridEX1.CurrentRow Is Nothing Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         Dim RowID_ As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
-        Dim EditFrm As New PR_FrmNewOrderToBuyD
+        Using EditFrm As New PR_FrmNewOrderToBuyD
         With EditFrm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.Edit
             .RowID_ = RowID_
             .ShowDialog()
         End With
+        End Using
 
     End Sub
 
@@ -924,13 +929,14 @@ ExitError:
         If GridEX1.RowCount = 0 Then Exit Sub
         If GridEX1.CurrentRow Is Nothing Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        Dim ViewFrm As New PR_FrmNewOrderToBuyD
+        Using ViewFrm As New PR_FrmNewOrderToBuyD
         With ViewFrm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
             .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
