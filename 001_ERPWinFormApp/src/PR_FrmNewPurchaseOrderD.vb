@@ -88,7 +88,7 @@ Public Class PR_FrmNewPurchaseOrderD
 
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim _Frm As New CM_FrmReturnGood
+            Using _Frm As New CM_FrmReturnGood
             With _Frm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.ReturnAllGoods
                 .CanPurchase = Enums.BolThreeState.YES
@@ -106,6 +106,7 @@ Public Class PR_FrmNewPurchaseOrderD
                     End If
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
