@@ -244,6 +244,7 @@ Public Class PR_FrmNewPurchaseOrderH
 
                     btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Focus()
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
         End Try
@@ -274,6 +275,7 @@ Public Class PR_FrmNewPurchaseOrderH
 
                     txtConditions.Focus()
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
         End Try
@@ -923,6 +925,7 @@ Public Class PR_FrmNewPurchaseOrderH
             .PR_PurchaseOrderH_ID_ = RowID_
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     Private Sub btnAdd_Batch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd_Batch.Click
@@ -931,6 +934,7 @@ Public Class PR_FrmNewPurchaseOrderH
             .PR_PurchaseOrderH_ID_ = RowID_
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
@@ -946,6 +950,7 @@ Public Class PR_FrmNewPurchaseOrderH
             .RowID_ = RowID_
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     Private Sub btnEdit_Batch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit_Batch.Click
@@ -962,6 +967,7 @@ Public Class PR_FrmNewPurchaseOrderH
             .RowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, decimal.MinusOne), Long)
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
@@ -1050,12 +1056,14 @@ Public Class PR_FrmNewPurchaseOrderH
         If SelectedCount = 0 Then Exit Sub
 
         Dim FDate_ As String = ""
-        With New MelriRia.FrmFarsiCalendar
+        Using FrmCalendar As New MelriRia.FrmFarsiCalendar
+        With FrmCalendar
             .ShowDialog()
             ' An empty return from the calendar means no date was chosen, and nothing is written.
             If .FarsiDateForReturn = "" Then Exit Sub
             FDate_ = .FarsiDateForReturn
         End With
+        End Using
 
         Dim res As Boolean = False
         Err_.ClearErr()
