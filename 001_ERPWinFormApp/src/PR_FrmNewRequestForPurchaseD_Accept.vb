@@ -398,12 +398,13 @@ Public Class PR_FrmNewRequestForPurchaseD_Accept
         If IsNothing(Me.GridEX1.CurrentRow) Then Exit Sub
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim fEdit As New PR_FrmEditRequestForPurchaseD
+        Using fEdit As New PR_FrmEditRequestForPurchaseD
         With fEdit
             .CalledForm_ = Me
             .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     ''' <summary>
