@@ -905,7 +905,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
             Dim o As New WorkflowDB.WF_ProcessStep
-            Dim F As New WF_FrmCartableDisjunct
+            Using F As New WF_FrmCartableDisjunct
             With F
                 .WF_WorkflowFix_Function_ID_Left_ = o.Get_WF_WorkflowFix_Function_ID_Right(WF_WorkParams_.WF_ProcessStep_ID)
                 .WF_Fix_AcceptCondition_ID_ = o.Get_WF_Fix_AcceptCondition_ID(WF_WorkParams_.WF_ProcessStep_ID)
@@ -917,6 +917,7 @@ Public Class PR_FrmNewRequestForPurchaseH
                 .ShowDialog()
 
             End With
+            End Using
 
         Catch ex As Exception
 
@@ -955,6 +956,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             ' A new line is attached to the header shown here, so a header must already be saved.
             .PR_RequestForPurchaseH_ID_ = RowID_
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -979,6 +981,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             .FormMode_ = Enums.FrmNewEditModes.Edit
             .RowID_ = RowID
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -997,6 +1000,7 @@ Public Class PR_FrmNewRequestForPurchaseH
             .FormMode_ = Enums.FrmNewEditModes.Show
             .RowID_ = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -1097,13 +1101,14 @@ Public Class PR_FrmNewRequestForPurchaseH
         If SelectedCount_ = 0 Then Exit Sub
 
         Dim FDate As String = ""
-        Dim FormCalendar As New MelriRia.FrmFarsiCalendar
+        Using FormCalendar As New MelriRia.FrmFarsiCalendar
         FormCalendar.ShowDialog()
 
         ' An empty return from the calendar is treated as cancel. Otherwise the one chosen date is
         ' applied to every selected line.
         If FormCalendar.FarsiDateForReturn = "" Then Exit Sub
         FDate = FormCalendar.FarsiDateForReturn
+        End Using
 
         Dim res As Boolean = False
         Err_.ClearErr()
