@@ -148,7 +148,7 @@ Public Class PR_FrmReportBeforeInvoiceD
     ''' </summary>
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim JMI As New CM_FrmReturnGood
+            Using JMI As New CM_FrmReturnGood
             With JMI
                 .FilterGoods_ = CommodityManagement.CM_Good.FilterGoods.All
                 .ShowDialog()
@@ -157,6 +157,7 @@ Public Class PR_FrmReportBeforeInvoiceD
                     ShowSelectedGood_Info()
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -175,7 +176,7 @@ Public Class PR_FrmReportBeforeInvoiceD
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Dim JMI As New GN_FrmReturnPerson_PersonType
+            Using JMI As New GN_FrmReturnPerson_PersonType
             With JMI
                 ' The stored ID is a person-type row, not a person. The vendor picker passes 3 and
                 ' the supplier picker passes 5.
@@ -188,6 +189,7 @@ Public Class PR_FrmReportBeforeInvoiceD
                     txtGN_Person_ID_N_Vendor.Text = GN_Person_GN_Fix_PersonType_.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -201,7 +203,7 @@ Public Class PR_FrmReportBeforeInvoiceD
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
-            Dim JMI As New GN_FrmReturnPerson_PersonType
+            Using JMI As New GN_FrmReturnPerson_PersonType
             With JMI
                 .GN_Fix_PersonType_ID_ = 5
                 .ShowDialog()
@@ -212,6 +214,7 @@ Public Class PR_FrmReportBeforeInvoiceD
                     txtGN_Person_ID_N_Supplier.Text = GN_Person_GN_Fix_PersonType_.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
