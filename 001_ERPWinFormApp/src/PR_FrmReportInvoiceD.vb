@@ -131,7 +131,7 @@ Public Class PR_FrmReportInvoiceD
     End Sub
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim frm As New CM_FrmReturnGood
+            Using frm As New CM_FrmReturnGood
             With frm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.GoodsAndServices
                 .ShowDialog()
@@ -140,6 +140,7 @@ Public Class PR_FrmReportInvoiceD
                     ShowSelectedGood_Info()
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -158,7 +159,7 @@ Public Class PR_FrmReportInvoiceD
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 ' Only the person-type ID passed to the picker differs between the vendor and
                 ' supplier selectors.
@@ -172,6 +173,7 @@ Public Class PR_FrmReportInvoiceD
                     txtGN_Person_ID_N_Vendor.Text = objGN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -184,7 +186,7 @@ Public Class PR_FrmReportInvoiceD
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 5 '5-->Supplier (بگذار کارپرداز نام دارد)
                 .ShowDialog()
@@ -196,6 +198,7 @@ Public Class PR_FrmReportInvoiceD
                     txtGN_Person_ID_N_Supplier.Text = objGN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
