@@ -148,7 +148,7 @@ Public Class PR_FrmReportInvoiceReturnD
                 CM_Good_ID_ = frm.ReturnRowID
                 ShowSelectedGood_Info()
             End If
-            frm = Nothing
+            frm.Dispose()
 
         Catch ex As Exception
         End Try
@@ -180,7 +180,7 @@ Public Class PR_FrmReportInvoiceReturnD
                 txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = dbPerson.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 txtGN_Person_ID_N_Vendor.Text = dbPerson.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
             End If
-            frm = Nothing
+            frm.Dispose()
         Catch ex As Exception
         End Try
     End Sub
@@ -204,7 +204,7 @@ Public Class PR_FrmReportInvoiceReturnD
                 txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = dbPerson.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 txtGN_Person_ID_N_Supplier.Text = dbPerson.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
             End If
-            frm = Nothing
+            frm.Dispose()
         Catch ex As Exception
         End Try
     End Sub
