@@ -157,7 +157,7 @@ Public Class PR_FrmReportOrderToBuyD
     Private Sub btnSelect_CM_Good_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
 
-            Dim frm As New CM_FrmReturnGood()
+            Using frm As New CM_FrmReturnGood()
             With frm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.Hide
                 .ShowDialog()
@@ -168,6 +168,7 @@ Public Class PR_FrmReportOrderToBuyD
                     ShowSelectedGood_Info()
                 End If
             End With
+            End Using
 
         Catch ex As Exception
 
@@ -188,7 +189,7 @@ Public Class PR_FrmReportOrderToBuyD
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
 
-            Dim frm As New GN_FrmReturnPerson_PersonType()
+            Using frm As New GN_FrmReturnPerson_PersonType()
             With frm
                 ' The picker is limited to person type 3. The vendor filter keeps the returned
                 ' GN_Person_GN_Fix_PersonType row ID.
@@ -201,6 +202,7 @@ Public Class PR_FrmReportOrderToBuyD
                     txtGN_Person_ID_N_Vendor.Text = objClass.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
             End With
+            End Using
 
         Catch ex As Exception
 
