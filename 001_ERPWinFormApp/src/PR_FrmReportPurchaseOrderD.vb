@@ -164,6 +164,7 @@ Public Class PR_FrmReportPurchaseOrderD
                     Me.CM_Good_ID_ = .ReturnRowID
                     ShowSelectedGood_Info()
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
 
@@ -198,6 +199,7 @@ Public Class PR_FrmReportPurchaseOrderD
                     txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = obj.Get_RowCode(Me.GN_Person_GN_Fix_PersonType_ID_Vendor_)
                     txtGN_Person_ID_N_Vendor.Text = obj.Get_GN_Person_ID_N(Me.GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
 
@@ -224,6 +226,7 @@ Public Class PR_FrmReportPurchaseOrderD
                     txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = obj.Get_RowCode(Me.GN_Person_GN_Fix_PersonType_ID_Supplier_)
                     txtGN_Person_ID_N_Supplier.Text = obj.Get_GN_Person_ID_N(Me.GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
 
