@@ -155,7 +155,7 @@ Public Class PR_FrmReturnInvoiceH_ForInvoiceReturnH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 3
                 .ShowDialog()
@@ -166,6 +166,7 @@ Public Class PR_FrmReturnInvoiceH_ForInvoiceReturnH
                     txtGN_Person_ID_N_Vendor.Text = objPersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -179,7 +180,7 @@ Public Class PR_FrmReturnInvoiceH_ForInvoiceReturnH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 5
                 .ShowDialog()
@@ -190,6 +191,7 @@ Public Class PR_FrmReturnInvoiceH_ForInvoiceReturnH
                     txtGN_Person_ID_N_Supplier.Text = objPersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
