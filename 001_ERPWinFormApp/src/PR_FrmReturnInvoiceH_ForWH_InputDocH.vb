@@ -154,7 +154,7 @@ Public Class PR_FrmReturnInvoiceH_ForWH_InputDocH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Dim Frm As New GN_FrmReturnPerson_PersonType
+            Using Frm As New GN_FrmReturnPerson_PersonType
             With Frm
                 ' The vendor and agent lookups differ only in this person type ID and in which
                 ' fields they fill.
@@ -169,6 +169,7 @@ Public Class PR_FrmReturnInvoiceH_ForWH_InputDocH
                     Me.txtGN_Person_ID_N_Vendor.Text = clsPer.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -180,7 +181,7 @@ Public Class PR_FrmReturnInvoiceH_ForWH_InputDocH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
-            Dim Frm As New GN_FrmReturnPerson_PersonType
+            Using Frm As New GN_FrmReturnPerson_PersonType
             With Frm
                 .GN_Fix_PersonType_ID_ = 5
                 .ShowDialog()
@@ -192,6 +193,7 @@ Public Class PR_FrmReturnInvoiceH_ForWH_InputDocH
                     Me.txtGN_Person_ID_N_Supplier.Text = clsPer.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
