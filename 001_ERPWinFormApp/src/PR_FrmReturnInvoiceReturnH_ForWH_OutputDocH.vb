@@ -155,7 +155,7 @@ Public Class PR_FrmReturnInvoiceReturnH_ForWH_OutputDocH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Dim frmSearch As New GN_FrmReturnPerson_PersonType
+            Using frmSearch As New GN_FrmReturnPerson_PersonType
             With frmSearch
                 .GN_Fix_PersonType_ID_ = 3 'فروشنده
                 .ShowDialog()
@@ -169,6 +169,7 @@ Public Class PR_FrmReturnInvoiceReturnH_ForWH_OutputDocH
                     Me.txtGN_Person_ID_N_Vendor.Text = objPersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -182,7 +183,7 @@ Public Class PR_FrmReturnInvoiceReturnH_ForWH_OutputDocH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
-            Dim frmSearch As New GN_FrmReturnPerson_PersonType
+            Using frmSearch As New GN_FrmReturnPerson_PersonType
             With frmSearch
                 .GN_Fix_PersonType_ID_ = 5 'تامین کننده
                 .ShowDialog()
@@ -194,6 +195,7 @@ Public Class PR_FrmReturnInvoiceReturnH_ForWH_OutputDocH
                     Me.txtGN_Person_ID_N_Supplier.Text = objPersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
