@@ -161,7 +161,7 @@ Public Class PR_FrmReturnOrderToBuyH
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
 
-            Dim m As New GN_FrmReturnPerson_PersonType()
+            Using m As New GN_FrmReturnPerson_PersonType()
             With m
                 .GN_Fix_PersonType_ID_ = 3
                 .ShowDialog()
@@ -174,6 +174,7 @@ Public Class PR_FrmReturnOrderToBuyH
                     txtGN_Person_ID_N_Vendor.Text = n.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
             End With
+            End Using
 
 
         Catch ex As Exception
