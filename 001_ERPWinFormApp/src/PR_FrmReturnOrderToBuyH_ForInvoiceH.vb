@@ -119,7 +119,7 @@ Public Class PR_FrmReturnOrderToBuyH_ForInvoiceH
 #Region "Select-Remove Pardakhtkonandeh"
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Dim frmOrg As New GN_FrmReturnPerson_PersonType
+            Using frmOrg As New GN_FrmReturnPerson_PersonType
             With frmOrg
                 .GN_Fix_PersonType_ID_ = 3
                 .ShowDialog()
@@ -130,6 +130,7 @@ Public Class PR_FrmReturnOrderToBuyH_ForInvoiceH
                     txtGN_Person_ID_N_Vendor.Text = GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
             End With
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
