@@ -166,7 +166,7 @@ Public Class PR_FrmReturnPurchaseOrderH_ForBeforeInvoiceH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType()
+            Using frm As New GN_FrmReturnPerson_PersonType()
             With frm
                 ' The selector dialog is modal. If the user cancels, IsSelected stays false and
                 ' the stored vendor is left unchanged.
@@ -181,6 +181,7 @@ Public Class PR_FrmReturnPurchaseOrderH_ForBeforeInvoiceH
                     txtGN_Person_ID_N_Vendor.Text = ID_N_
                 End If
             End With
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -195,7 +196,7 @@ Public Class PR_FrmReturnPurchaseOrderH_ForBeforeInvoiceH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType()
+            Using frm As New GN_FrmReturnPerson_PersonType()
             With frm
                 .GN_Fix_PersonType_ID_ = 5
                 .ShowDialog()
@@ -208,6 +209,7 @@ Public Class PR_FrmReturnPurchaseOrderH_ForBeforeInvoiceH
                     txtGN_Person_ID_N_Supplier.Text = ID_N_
                 End If
             End With
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
