@@ -192,6 +192,7 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceH
       .AC_Fix_AutoDocAccountTypeCategory_ID = AC_Fix_AutoDocAccountTypeCategory.PRInvoiceHRow
       .CalledForm_ = Me
       .ShowDialog()
+        .Dispose()
     End With
   End Sub
   Private Sub btnUpdate_IsActive_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate_IsActive_1.Click
