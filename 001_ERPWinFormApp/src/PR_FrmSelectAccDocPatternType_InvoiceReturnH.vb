@@ -166,12 +166,13 @@ Public Class PR_FrmSelectAccDocPatternType_InvoiceReturnH
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
         ' Shown modally, so the grid selection cannot change while the dialog is open.
-        Dim New_Form As New AC_FrmBatchUpdateAccountTree_ForOtherParts
+        Using New_Form As New AC_FrmBatchUpdateAccountTree_ForOtherParts
         With New_Form
             .AC_Fix_AutoDocAccountTypeCategory_ID = Enums.AC_Fix_AutoDocAccountTypeCategory.PR_AccDocPatternType_InvoiceReturnH
             .CalledForm_ = Me
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     Private Sub btnUpdate_IsActive_1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUpdate_IsActive_1.Click
