@@ -204,7 +204,7 @@ Public Class PR_FrmSelectBeforeInvoiceH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Dim f1 As New GN_FrmReturnPerson_PersonType
+            Using f1 As New GN_FrmReturnPerson_PersonType
             With f1
                 ' The picker is opened with type 3 here and with type 5 for the agent. The id
                 ' stays as it was if the user cancels.
@@ -217,6 +217,7 @@ Public Class PR_FrmSelectBeforeInvoiceH
                     Me.txtGN_Person_ID_N_Vendor.Text = obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -232,7 +233,7 @@ Public Class PR_FrmSelectBeforeInvoiceH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
-            Dim f1 As New GN_FrmReturnPerson_PersonType
+            Using f1 As New GN_FrmReturnPerson_PersonType
             With f1
                 .GN_Fix_PersonType_ID_ = 5
                 .ShowDialog()
@@ -243,6 +244,7 @@ Public Class PR_FrmSelectBeforeInvoiceH
                     Me.txtGN_Person_ID_N_Supplier.Text = obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
