@@ -158,6 +158,7 @@ Public Class PR_FrmSelectInvoiceDecreaseType
             .AC_Fix_AutoDocAccountTypeCategory_ID = Enums.AC_Fix_AutoDocAccountTypeCategory.PR_InvoiceDecreaseType
             .CalledForm_ = Me
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     Private Sub btnUpdate_IsActive_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate_IsActive_1.Click
