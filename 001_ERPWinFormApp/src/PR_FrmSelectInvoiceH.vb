@@ -220,7 +220,7 @@ Public Class PR_FrmSelectInvoiceH
     End Sub
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Dim Frm As New GN_FrmReturnPerson_PersonType
+            Using Frm As New GN_FrmReturnPerson_PersonType
             With Frm
                 ' The vendor and supplier pickers differ only in this person type ID.
                 .GN_Fix_PersonType_ID_ = 3
@@ -234,6 +234,7 @@ Public Class PR_FrmSelectInvoiceH
                     txtGN_Person_ID_N_Vendor.Text = o_GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -247,7 +248,7 @@ Public Class PR_FrmSelectInvoiceH
     End Sub
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
-            Dim Frm As New GN_FrmReturnPerson_PersonType
+            Using Frm As New GN_FrmReturnPerson_PersonType
             With Frm
                 ' The supplier picker uses a different person type ID from the vendor picker.
                 .GN_Fix_PersonType_ID_ = 5
@@ -259,6 +260,7 @@ Public Class PR_FrmSelectInvoiceH
                     txtGN_Person_ID_N_Supplier.Text = o_GN_Person_GN_Fix_PersonType.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
