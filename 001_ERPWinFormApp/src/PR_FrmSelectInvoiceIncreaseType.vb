@@ -241,12 +241,13 @@ Public Class PR_FrmSelectInvoiceIncreaseType
         End If
 
 
-        Dim frm As New AC_FrmBatchUpdateAccountTree_ForOtherParts
+        Using frm As New AC_FrmBatchUpdateAccountTree_ForOtherParts
         With frm
             .AC_Fix_AutoDocAccountTypeCategory_ID = Enums.AC_Fix_AutoDocAccountTypeCategory.PR_InvoiceIncreaseType
             .CalledForm_ = Me
             .ShowDialog()
         End With
+        End Using
 
     End Sub
 
