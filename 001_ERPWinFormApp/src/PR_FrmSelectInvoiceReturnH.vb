@@ -222,7 +222,7 @@ Public Class PR_FrmSelectInvoiceReturnH
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(sender As Object, e As EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
 
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 3
                 .ShowDialog()
@@ -236,6 +236,7 @@ Public Class PR_FrmSelectInvoiceReturnH
 
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -251,7 +252,7 @@ Public Class PR_FrmSelectInvoiceReturnH
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(sender As Object, e As EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
 
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 5
                 .ShowDialog()
@@ -264,6 +265,7 @@ Public Class PR_FrmSelectInvoiceReturnH
 
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
