@@ -192,6 +192,7 @@ Public Class PR_FrmSelectOrderToBuyH
 
                 End If
 
+                .Dispose()
             End With
         Catch ex As Exception
 
