@@ -274,7 +274,7 @@ Public Class PR_FrmSelectPurchaseOrderH
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
 
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 3
                 .ShowDialog()
@@ -287,6 +287,7 @@ Public Class PR_FrmSelectPurchaseOrderH
                     Me.txtGN_Person_ID_N_Vendor.Text = obj.Get_GN_Person_ID_N(Me.GN_Person_GN_Fix_PersonType_ID_Vendor_)
                 End If
             End With
+            End Using
 
         Catch ex As Exception
         End Try
@@ -300,7 +301,7 @@ Public Class PR_FrmSelectPurchaseOrderH
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
 
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 5
                 .ShowDialog()
@@ -311,6 +312,7 @@ Public Class PR_FrmSelectPurchaseOrderH
                     Me.txtGN_Person_ID_N_Supplier.Text = obj.Get_GN_Person_ID_N(Me.GN_Person_GN_Fix_PersonType_ID_Supplier_)
                 End If
             End With
+            End Using
 
         Catch ex As Exception
         End Try
