@@ -62,7 +62,7 @@ Public Class SL_FrmNewBeforeInvoiceD
     End Sub
     Private Sub btnSelect_CM_Good_Click(sender As System.Object, e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim Frm As New CM_FrmReturnGood
+            Using Frm As New CM_FrmReturnGood
             With Frm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .CanSale = ERP_Common.Enums.BolThreeState.True
@@ -78,6 +78,7 @@ Public Class SL_FrmNewBeforeInvoiceD
                     End If
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -134,7 +135,7 @@ Public Class SL_FrmNewBeforeInvoiceD
         CalcAndShow_PayableTot()
     End Sub
     Private Sub btnDiscount_Click(sender As System.Object, e As System.EventArgs) Handles btnDiscount.Click
-        Dim _Frm As New GN_FrmReturnPercentOrTot
+        Using _Frm As New GN_FrmReturnPercentOrTot
         With _Frm
             .TotalTot = GetNumericValue(txtTotalPrice.Text, 0)
             .ShowDialog()
@@ -147,9 +148,10 @@ Public Class SL_FrmNewBeforeInvoiceD
             End If
             btnTax.Focus()
         End With
+        End Using
     End Sub
     Private Sub btnTax_Click(sender As Object, e As EventArgs) Handles btnTax.Click
-        Dim _Frm As New GN_FrmReturnPercentOrTot
+        Using _Frm As New GN_FrmReturnPercentOrTot
         With _Frm
             .TotalTot = GetNumericValue(txtTotalPrice.Text, 0)
             .ShowDialog()
@@ -159,6 +161,7 @@ Public Class SL_FrmNewBeforeInvoiceD
             End If
             txtRowDesc.Focus()
         End With
+        End Using
     End Sub
 #End Region
 
@@ -242,7 +245,6 @@ Public Class SL_FrmNewBeforeInvoiceD
     Private Function INSERT_() As Boolean
         Dim Result As Boolean = False
         ' Earlier errors are cleared so MsgErr below shows only what this attempt recorded.
-        ' Exceptions are swallowed and show up only as a False result.
         Err_.ClearErr()
         Dim DBCn As New SqlClient.SqlConnection(CnString)
         Try
@@ -286,6 +288,7 @@ Public Class SL_FrmNewBeforeInvoiceD
                 Result = True
             End If
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If DBCn.State = ConnectionState.Open Then
             DBCn.Close()
@@ -334,6 +337,7 @@ Public Class SL_FrmNewBeforeInvoiceD
                 Result = True
             End If
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If DBCn.State = ConnectionState.Open Then
             DBCn.Close()
@@ -384,6 +388,7 @@ Public Class SL_FrmNewBeforeInvoiceD
             End If
             Result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Result = False Then
             Err_.MsgErr()
