@@ -306,6 +306,7 @@ Public Class SL_FrmNewBeforeInvoiceDecrease
 
             res = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If Not res Then Err_.MsgErr()
