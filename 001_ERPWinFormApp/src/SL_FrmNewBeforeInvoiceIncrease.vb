@@ -224,6 +224,7 @@ Public Class SL_FrmNewBeforeInvoiceIncrease
             result = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 ' This is reached after success, after an Insert_ failure and after an exception. Without a
 ' commit, the transaction is rolled back when the connection closes.
@@ -253,6 +254,7 @@ OutOfTry:
             
             result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If result = False Then PublicVariables.Err_.MsgErr()
@@ -479,6 +481,7 @@ OutOfTry:
             result = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
 
         End Try
