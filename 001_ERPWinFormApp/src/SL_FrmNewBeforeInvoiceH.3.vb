@@ -110,6 +110,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
 
             bln_Successfull = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If bln_Successfull = False Then
             PublicVariables.Err_.MsgErr()
