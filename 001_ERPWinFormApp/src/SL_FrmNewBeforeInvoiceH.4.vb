@@ -19,13 +19,13 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
             konekSQL.Open()
             Dim trn As SqlClient.SqlTransaction = konekSQL.BeginTransaction
             Dim db As New ERP_DatabaseLayer.Sale.SL_BeforeInvoiceH(trn, konekSQL)
-            ' The tax update is committed only when it reports success. Exceptions are swallowed
-            ' and show up as a false return.
+            ' The tax update is committed only when it reports success.
             If db.Update_Tax(RowID_, TaxPercent_, TaxTot_) Then
                 trn.Commit()
                 RetVal = True
             End If
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If konekSQL.State = ConnectionState.Open Then konekSQL.Close()
         If RetVal = False Then PublicVariables.Err_.MsgErr()
@@ -173,6 +173,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
             trn.Commit()
             result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
             GridEX1.Enabled = GridEnabled
             btnDelete.Enabled = DeleteEnabled
