@@ -178,12 +178,13 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
                 ' The components form opens only for rows whose count is positive.
                 If tmpCount <= 0 Then Exit Sub
 
-                Dim frm As New SL_FrmViewBeforeInvoiceD_Components
+                Using frm As New SL_FrmViewBeforeInvoiceD_Components
                 With frm
                     .RowID_ = RowID
                     .CalledForm_ = Me
                     .ShowDialog()
                 End With
+                End Using
         End Select
     End Sub
 
@@ -193,7 +194,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
         Try
-            Dim Frm As New GN_FrmReturnPerson_PersonType
+            Using Frm As New GN_FrmReturnPerson_PersonType
             With Frm
                 .GN_Fix_PersonType_ID_ = 2
                 .ShowDialog()
@@ -208,6 +209,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
                 txtGN_Person_ID_N_Customer.Text = tmpPersonName
                 btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Focus()
             End With
+            End Using
         Catch ex As Exception
             WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         End Try
@@ -222,7 +224,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
         Try
-            Dim Frm As New GN_FrmReturnPerson_PersonType
+            Using Frm As New GN_FrmReturnPerson_PersonType
             With Frm
                 .GN_Fix_PersonType_ID_ = 6
                 .ShowDialog()
@@ -234,6 +236,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
                 txtGN_Person_ID_N_Marketer.Text = obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
                 txtExpirationDays.Focus()
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -267,7 +270,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
 
     Private Sub btnDiscount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDiscount.Click
 
-        Dim frm As New GN_FrmReturnPercentOrTot
+        Using frm As New GN_FrmReturnPercentOrTot
         With frm
             ' The item total is the base the picker uses for percent and amount. A non-numeric
             ' total counts as 0.
@@ -280,11 +283,12 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
 
             SHOW_INFO_Summurize()
         End With
+        End Using
     End Sub
 
     Private Sub btnTax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTax.Click
 
-        Dim frm As New GN_FrmReturnPercentOrTot
+        Using frm As New GN_FrmReturnPercentOrTot
         With frm
             .TotalTot = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
             .ShowDialog()
@@ -294,13 +298,14 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
 
             SHOW_INFO_Summurize()
         End With
+        End Using
     End Sub
 
     Private Sub btnSumInvoiceIncrease_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSumInvoiceIncrease.Click
         ' Additions need a saved header to attach to.
         If RowID_ = -1 Then Exit Sub
 
-        Dim Frm As New SL_FrmNewBeforeInvoiceIncrease
+        Using Frm As New SL_FrmNewBeforeInvoiceIncrease
         With Frm
             .SL_BeforeInvoiceH_ID_ = RowID_
             .CalledForm_ = Me
@@ -317,13 +322,14 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
             End Select
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     Private Sub btnSumInvoiceDecrease_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSumInvoiceDecrease.Click
         ' Deductions need a saved header to attach to.
         If RowID_ = -1 Then Exit Sub
 
-        Dim Frm As New SL_FrmNewBeforeInvoiceDecrease
+        Using Frm As New SL_FrmNewBeforeInvoiceDecrease
         With Frm
             .SL_BeforeInvoiceH_ID_ = RowID_
             .CalledForm_ = Me
@@ -340,6 +346,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
             End Select
             .ShowDialog()
         End With
+        End Using
     End Sub
 
 #End Region
