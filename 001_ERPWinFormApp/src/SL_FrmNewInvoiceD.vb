@@ -484,6 +484,7 @@ Public Class SL_FrmNewInvoiceD
             resalt = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
         'Show Err
