@@ -275,6 +275,7 @@ Public Class SL_FrmNewInvoiceDecrease
             End If
             blnRet = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If Not blnRet Then Err_.MsgErr()
