@@ -263,6 +263,7 @@ Line_Exit:
             End If
             ret = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
 
