@@ -298,6 +298,7 @@ Public Class SL_FrmNewInvoiceReturnIncrease
             result = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
 
