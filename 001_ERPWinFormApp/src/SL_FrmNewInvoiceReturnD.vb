@@ -68,7 +68,7 @@ Public Class SL_FrmNewInvoiceReturnD
     End Sub
     Private Sub btnSelect_CM_Good_Click(sender As System.Object, e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim SelectForm As New ERP_WinFormApp.CM_FrmReturnGood
+            Using SelectForm As New ERP_WinFormApp.CM_FrmReturnGood
             With SelectForm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .CanSale = Enums.BolThreeState.True
@@ -84,6 +84,7 @@ Public Class SL_FrmNewInvoiceReturnD
                     End If
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -144,7 +145,7 @@ Public Class SL_FrmNewInvoiceReturnD
     ''' still moves to the tax button.
     ''' </summary>
     Private Sub btnDiscount_Click(sender As System.Object, e As System.EventArgs) Handles btnDiscount.Click
-        Dim SelectForm As New ERP_WinFormApp.GN_FrmReturnPercentOrTot
+        Using SelectForm As New ERP_WinFormApp.GN_FrmReturnPercentOrTot
         With SelectForm
             .TotalTot = WelmeviaValidation.Validating.GetNumericValue(txtTotalPrice.Text, 0)
             .ShowDialog()
@@ -153,10 +154,11 @@ Public Class SL_FrmNewInvoiceReturnD
                 txtDiscountTot.Text = .TotValue.ToString("#,##0")
             End If
         End With
+        End Using
         btnTax.Focus()
     End Sub
     Private Sub btnTax_Click(sender As System.Object, e As System.EventArgs) Handles btnTax.Click
-        Dim SelectForm As New ERP_WinFormApp.GN_FrmReturnPercentOrTot
+        Using SelectForm As New ERP_WinFormApp.GN_FrmReturnPercentOrTot
         With SelectForm
             .TotalTot = WelmeviaValidation.Validating.GetNumericValue(txtTotalPrice.Text, 0)
             .ShowDialog()
@@ -165,6 +167,7 @@ Public Class SL_FrmNewInvoiceReturnD
                 txtTaxTot.Text = .TotValue.ToString("#,##0")
             End If
         End With
+        End Using
         txtRowDesc.Focus()
     End Sub
 #End Region
@@ -313,6 +316,7 @@ Public Class SL_FrmNewInvoiceReturnD
             Trans.Commit()
             OutputValue = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 EndOfFunction:
         ' Closing here without Commit rolls back the transaction.
@@ -372,8 +376,9 @@ EndOfFunction:
             Trans.Commit()
             OutputValue = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
-' This point is reached on success, on a failed step and after a swallowed exception. OutputValue
+' This point is reached on success, on a failed step and after an exception. OutputValue
 ' tells them apart.
 EndOfFunction:
         If Cn.State = ConnectionState.Open Then Cn.Close()
@@ -425,6 +430,7 @@ EndOfFunction:
 
             OutputValue = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If OutputValue = False Then Err_.MsgErr()
     End Sub
