@@ -18,7 +18,7 @@ Partial Public Class SL_FrmNewInvoiceH
                         ' without a warehouse row id. Otherwise the header was inserted earlier in
                         ' this session, and the existing issue document is edited.
                         If RowID_ = -1 Then
-                            Dim CFORM As New WH_FrmNewOutputDocH_Temp With {.FormMode_ = ERP_Common.Enums.FrmNewEditModes.Insert, .Return_INFO = WH_OutputDocH_INFO_}
+                            Using CFORM As New WH_FrmNewOutputDocH_Temp With {.FormMode_ = ERP_Common.Enums.FrmNewEditModes.Insert, .Return_INFO = WH_OutputDocH_INFO_}
                             CFORM.ShowDialog()
                             ' Info is kept and the label shown only when the user confirms the
                             ' dialog. Closing it any other way leaves WH_OutputDocH_INFO_ and the
@@ -28,30 +28,35 @@ Partial Public Class SL_FrmNewInvoiceH
                                 Me.lblWH_OutputDocH_SelectionMode.Visible = True
                                 Me.ucfSL_DeliveryPlace.Focus()
                             End If
+                            End Using
                         ElseIf RowID_ <> -1 Then
-                            Dim CFORM As New WH_FrmNewOutputDocH_Temp With {.FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit, .Return_INFO = WH_OutputDocH_INFO_, .RowID_ = RowID_WH_OutputDocH_}
+                            Using CFORM As New WH_FrmNewOutputDocH_Temp With {.FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit, .Return_INFO = WH_OutputDocH_INFO_, .RowID_ = RowID_WH_OutputDocH_}
                             CFORM.ShowDialog()
                             If CFORM.IsSelected = True Then
                                 WH_OutputDocH_INFO_ = CFORM.Return_INFO
                                 Me.lblWH_OutputDocH_SelectionMode.Visible = True
                                 Me.ucfSL_DeliveryPlace.Focus()
                             End If
+                            End Using
                         End If
                     Case ERP_Common.Enums.FrmNewEditModes.Edit
-                        Dim CFORM As New WH_FrmNewOutputDocH_Temp With {.FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit, .Return_INFO = WH_OutputDocH_INFO_, .RowID_ = RowID_WH_OutputDocH_}
+                        Using CFORM As New WH_FrmNewOutputDocH_Temp With {.FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit, .Return_INFO = WH_OutputDocH_INFO_, .RowID_ = RowID_WH_OutputDocH_}
                         CFORM.ShowDialog()
                         If CFORM.IsSelected = True Then
                             WH_OutputDocH_INFO_ = CFORM.Return_INFO
                             Me.lblWH_OutputDocH_SelectionMode.Visible = True
                             Me.ucfSL_DeliveryPlace.Focus()
                         End If
+                        End Using
                     Case ERP_Common.Enums.FrmNewEditModes.ReadOnlyMode
-                        Dim CFORM As New WH_FrmNewOutputDocH_Temp With {.FormMode_ = ERP_Common.Enums.FrmNewEditModes.ReadOnlyMode, .Return_INFO = WH_OutputDocH_INFO_, .RowID_ = RowID_WH_OutputDocH_}
+                        Using CFORM As New WH_FrmNewOutputDocH_Temp With {.FormMode_ = ERP_Common.Enums.FrmNewEditModes.ReadOnlyMode, .Return_INFO = WH_OutputDocH_INFO_, .RowID_ = RowID_WH_OutputDocH_}
                         CFORM.ShowDialog()
+                        End Using
                 End Select
             Else
-                Dim CFORM As New WH_FrmNewOutputDocH_Temp With {.FormMode_ = ERP_Common.Enums.FrmNewEditModes.ReadOnlyMode, .Return_INFO = WH_OutputDocH_INFO_, .RowID_ = RowID_WH_OutputDocH_}
+                Using CFORM As New WH_FrmNewOutputDocH_Temp With {.FormMode_ = ERP_Common.Enums.FrmNewEditModes.ReadOnlyMode, .Return_INFO = WH_OutputDocH_INFO_, .RowID_ = RowID_WH_OutputDocH_}
                 CFORM.ShowDialog()
+                End Using
             End If
         Catch ex As Exception
         End Try
@@ -375,6 +380,7 @@ Partial Public Class SL_FrmNewInvoiceH
             INSERT_ = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
         ' The connection is closed whether the save succeeded or failed.
@@ -473,6 +479,7 @@ Partial Public Class SL_FrmNewInvoiceH
             UPDATE_ = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
         If Cn.State = ConnectionState.Open Then
