@@ -215,6 +215,7 @@ Partial Public Class SL_FrmNewInvoiceH
                     .RowID_ = RowID
                     .CalledForm_ = Me
                     .ShowDialog()
+                    .Dispose()
                 End With
         End Select
 
@@ -240,6 +241,7 @@ Partial Public Class SL_FrmNewInvoiceH
                     ' in.
                     btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Focus()
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
 
@@ -266,6 +268,7 @@ Partial Public Class SL_FrmNewInvoiceH
                     ' Moves on to the sale center selector after the marketer.
                     Me.ucfSL_SaleCenter.Focus()
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
 
@@ -294,6 +297,7 @@ Partial Public Class SL_FrmNewInvoiceH
                     SHOW_INFO_Summurize()
                 End If
             End If
+            .Dispose()
         End With
     End Sub
 
@@ -310,6 +314,7 @@ Partial Public Class SL_FrmNewInvoiceH
                     SHOW_INFO_Summurize()
                 End If
             End If
+            .Dispose()
         End With
     End Sub
 
@@ -317,7 +322,7 @@ Partial Public Class SL_FrmNewInvoiceH
         ' Increases attach to a saved header, so nothing opens while RowID_ is -1.
         If RowID_ = -1 Then Exit Sub
 
-        Dim frm As New SL_FrmNewInvoiceIncrease
+        Using frm As New SL_FrmNewInvoiceIncrease
         With frm
             .SL_InvoiceH_ID_ = RowID_
             .CalledForm_ = Me
@@ -333,13 +338,14 @@ Partial Public Class SL_FrmNewInvoiceH
             End Select
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     Private Sub btnSumInvoiceDecrease_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSumInvoiceDecrease.Click
         ' Decreases attach to a saved header, so nothing opens while RowID_ is -1.
         If RowID_ = -1 Then Exit Sub
 
-        Dim frm As New SL_FrmNewInvoiceDecrease
+        Using frm As New SL_FrmNewInvoiceDecrease
         With frm
             .SL_InvoiceH_ID_ = RowID_
             .CalledForm_ = Me
@@ -353,6 +359,7 @@ Partial Public Class SL_FrmNewInvoiceH
             End Select
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     Private Sub btnTR_RecPayH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTR_RecPayH.Click
@@ -424,6 +431,7 @@ Partial Public Class SL_FrmNewInvoiceH
                         If GridEX1.RowCount > 0 Then GridEX1.MoveLast()
                     End If
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
 
