@@ -400,12 +400,13 @@ _Err:
         Dim _SL_InvoiceH As New ERP_DatabaseLayer.Sale.SL_InvoiceH()
         ' The line form opens only while the header can still be edited.
         If Not _SL_InvoiceH.CanEdit(RowID_, True) Then Exit Sub
-        Dim frm As New SL_FrmNewInvoiceD()
+        Using frm As New SL_FrmNewInvoiceD()
         With frm
             .CalledForm_ = Me
             .SL_InvoiceH_ID_ = RowID_
             .ShowDialog()
         End With
+        End Using
     End Sub
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
         ' These guards ensure a data row is current before its RowID cell is read.
@@ -416,26 +417,28 @@ _Err:
         ' Editing a line needs the same header edit check as adding one. Viewing below skips it.
         If Not _SL_InvoiceH.CanEdit(RowID_, True) Then Exit Sub
         Dim SL_InvoiceD_RowID_ As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
-        Dim frm As New SL_FrmNewInvoiceD()
+        Using frm As New SL_FrmNewInvoiceD()
         With frm
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit
             .RowID_ = SL_InvoiceD_RowID_
             .ShowDialog()
         End With
+        End Using
     End Sub
     Private Sub btnView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnView.Click
         If GridEX1.RowCount = 0 Then Exit Sub
         If GridEX1.CurrentRow Is Nothing Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         Dim SL_InvoiceD_RowID_ As Int64 = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
-        Dim frm As New SL_FrmNewInvoiceD()
+        Using frm As New SL_FrmNewInvoiceD()
         With frm
             .CalledForm_ = Me
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View
             .RowID_ = SL_InvoiceD_RowID_
             .ShowDialog()
         End With
+        End Using
     End Sub
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         DeleteRecord()
