@@ -210,6 +210,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             Result = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         ' If Open threw, the connection is still closed and there is nothing to close.
@@ -260,6 +261,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             Result = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If cn.State = ConnectionState.Open Then
@@ -305,6 +307,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             Result = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
 
@@ -372,6 +375,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             Result = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
 
@@ -413,6 +417,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             Result = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Result = False Then
@@ -460,7 +465,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             Exit Sub
         End If
 
-        Dim frm As New SL_FrmNewInvoiceReturnD
+        Using frm As New SL_FrmNewInvoiceReturnD
         With frm
 
             .CalledForm_ = Me
@@ -468,6 +473,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
             .ShowDialog()
         End With
+        End Using
     End Sub
     Private Sub btnEdit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnEdit.Click
 
@@ -492,7 +498,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
         Dim _RowID As Int64 = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Int64)
 
-        Dim frm As New SL_FrmNewInvoiceReturnD
+        Using frm As New SL_FrmNewInvoiceReturnD
         With frm
 
             .CalledForm_ = Me
@@ -501,6 +507,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
             .ShowDialog()
         End With
+        End Using
     End Sub
     ''' <summary>
     ''' View opens the line without the CanEdit check used by Add, Edit and Delete.
@@ -519,7 +526,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             Exit Sub
         End If
 
-        Dim frm As New SL_FrmNewInvoiceReturnD
+        Using frm As New SL_FrmNewInvoiceReturnD
         With frm
 
             .CalledForm_ = Me
@@ -528,6 +535,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     ''' <summary>
@@ -619,6 +627,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             Result = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         Finally
         End Try
 
