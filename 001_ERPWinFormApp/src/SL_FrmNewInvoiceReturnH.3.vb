@@ -36,7 +36,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                         ' gets no RowID.
                         If Me.RowID_ = -1 Then ' only we come from new state
 
-                            Dim FrmNew As New WH_FrmNewInputDocH_Temp
+                            Using FrmNew As New WH_FrmNewInputDocH_Temp
                             With FrmNew
                                 .FormMode_ = ERP_Common.Enums.FrmNewEditModes.Insert
                                 .Return_INFO = Me.WH_InputDocH_INFO_
@@ -51,6 +51,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                                 End If
 
                             End With
+                            End Using
 
                             Exit Sub
 
@@ -62,7 +63,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                         ' session, so the linked receipt is edited.
                         If Me.RowID_ <> -1 Then
 
-                            Dim FrmNew As New WH_FrmNewInputDocH_Temp
+                            Using FrmNew As New WH_FrmNewInputDocH_Temp
 
                             With FrmNew
                                 .FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit
@@ -76,6 +77,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                                     ucfSL_DeliveryPlace.Focus()
                                 End If
                             End With
+                            End Using
 
                             Exit Sub
 
@@ -86,7 +88,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
                     Case ERP_Common.Enums.FrmNewEditModes.Edit
 
-                        Dim FrmNew As New WH_FrmNewInputDocH_Temp
+                        Using FrmNew As New WH_FrmNewInputDocH_Temp
                         With FrmNew
                             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit
                             .Return_INFO = Me.WH_InputDocH_INFO_
@@ -99,18 +101,20 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                                 ucfSL_DeliveryPlace.Focus()
                             End If
                         End With
+                        End Using
 
                         Exit Sub
 
                     Case ERP_Common.Enums.FrmNewEditModes.View
 
-                        Dim FrmNew As New WH_FrmNewInputDocH_Temp
+                        Using FrmNew As New WH_FrmNewInputDocH_Temp
                         With FrmNew
                             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View
                             .Return_INFO = Me.WH_InputDocH_INFO_
                             .RowID_ = RowID
                             .ShowDialog()
                         End With
+                        End Using
 
                         Exit Sub
 
@@ -123,13 +127,14 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
             ' Reached only when the save button is disabled, so the receipt can be viewed but not
             ' changed.
-            Dim FrmNew2 As New WH_FrmNewInputDocH_Temp
+            Using FrmNew2 As New WH_FrmNewInputDocH_Temp
             With FrmNew2
                 .FormMode_ = ERP_Common.Enums.FrmNewEditModes.View
                 .Return_INFO = Me.WH_InputDocH_INFO_
                 .RowID_ = RowID
                 .ShowDialog()
             End With
+            End Using
 
 
         Catch ex As Exception
@@ -461,6 +466,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             AllIsOk = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Cn.State = ConnectionState.Open Then Cn.Close()
@@ -552,6 +558,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             AllIsOk = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Cn.State = ConnectionState.Open Then Cn.Close()
