@@ -78,6 +78,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             Fill_Grid()
             b = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If b = False Then
             Err_.MsgErr()
@@ -119,6 +120,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
             b = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If b = False Then
             Err_.MsgErr()
