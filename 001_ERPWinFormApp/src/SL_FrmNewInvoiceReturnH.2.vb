@@ -223,12 +223,13 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             '=============================
             If SL_CountD <= 0 Then Exit Sub
             '=============================
-            Dim FormView As New SL_FrmViewInvoiceReturnD_Components
+            Using FormView As New SL_FrmViewInvoiceReturnD_Components
             With FormView
                 .RowID_ = RowID_
                 .CalledForm_ = Me
                 .ShowDialog()
             End With
+            End Using
             '=============================
         End If
         '=============================
@@ -243,7 +244,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
         '===================================
         Try
             '=====================================
-            Dim frmSelect As New GN_FrmReturnPerson_PersonType
+            Using frmSelect As New GN_FrmReturnPerson_PersonType
             With frmSelect
                 ' Restricts the picker to person type ID 2; the marketer picker below uses 6.
                 .GN_Fix_PersonType_ID_ = 2
@@ -261,6 +262,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                     btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Focus()
                 End If
             End With
+            End Using
             '=====================================
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -287,7 +289,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
         '===================================
         Try
             '=====================================
-            Dim frmSelect As New GN_FrmReturnPerson_PersonType
+            Using frmSelect As New GN_FrmReturnPerson_PersonType
             With frmSelect
                 .GN_Fix_PersonType_ID_ = 6
                 .ShowDialog()
@@ -302,6 +304,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                     ucfSL_SaleCenter.Focus()
                 End If
             End With
+            End Using
             '=====================================
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -329,7 +332,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
         ' Discount changes are refused on a header that CanEdit rejects.
         If _CanEdit.CanEdit(RowID_, True) = False Then Exit Sub
         '===========================
-        Dim frm As New GN_FrmReturnPercentOrTot
+        Using frm As New GN_FrmReturnPercentOrTot
         With frm
             ' The dialog gets the item total so it can turn a percentage into an amount, or an
             ' amount into a percentage.
@@ -343,6 +346,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                 SHOW_INFO_Summurize()
             End If
         End With
+        End Using
         '===========================
 
     End Sub
@@ -356,7 +360,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
         ' summary is refreshed only on success.
         If _CanEdit.CanEdit(RowID_, True) = False Then Exit Sub
         '===========================
-        Dim frm As New GN_FrmReturnPercentOrTot
+        Using frm As New GN_FrmReturnPercentOrTot
         With frm
             .TotalTot = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(txtSumItemTot.Text, 0)
             .ShowDialog()
@@ -367,6 +371,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
                 SHOW_INFO_Summurize()
             End If
         End With
+        End Using
         '===========================
     End Sub
 #End Region
@@ -377,7 +382,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
         '=========================================
         If RowID_ = -1 Then Exit Sub
         '=========================================
-        Dim frm As New SL_FrmNewInvoiceReturnIncrease
+        Using frm As New SL_FrmNewInvoiceReturnIncrease
         With frm
             .SL_InvoiceReturnH_ID_ = RowID_
             .CalledForm_ = Me
@@ -394,6 +399,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
             .ShowDialog()
         End With
+        End Using
         '+++++++++++++++++++++++++++++++++++++++++++++
     End Sub
 #End Region
@@ -404,7 +410,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
         '=========================================
         If RowID_ = -1 Then Exit Sub
         '=========================================
-        Dim frm As New SL_FrmNewInvoiceReturnDecrease
+        Using frm As New SL_FrmNewInvoiceReturnDecrease
         With frm
             .SL_InvoiceReturnH_ID_ = RowID_
             .CalledForm_ = Me
@@ -419,6 +425,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
             .ShowDialog()
         End With
+        End Using
         '+++++++++++++++++++++++++++++++++++++++++++++
     End Sub
 #End Region
@@ -502,7 +509,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             ' The linked sales invoice can be changed only on a header that passes CanEdit.
             If fSL_invoiceReturnH.CanEdit(RowID_, True) = False Then Exit Sub
             '=========================
-            Dim frmSelect As New SL_FrmReturnInvoiceH_ForInvoiceReturnH
+            Using frmSelect As New SL_FrmReturnInvoiceH_ForInvoiceReturnH
             With frmSelect
                 ' The picker gets the current return's id.
                 .SL_InvoiceReturnH_ID_ = RowID_
@@ -522,6 +529,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
                 End If
             End With
+            End Using
             '+++++++++++++++++++++++++++++++++++++++++++++
         Catch ex As Exception
 
