@@ -456,6 +456,7 @@ Public Class SL_FrmNewPriceListH
 ' In every case Finally closes the connection.
 Err_:
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
             If cn.State = ConnectionState.Open Then
@@ -512,6 +513,7 @@ Err_:
             _return = True
 Err_:
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         Finally
             If cn.State = ConnectionState.Open Then
@@ -554,6 +556,7 @@ Err_:
 
             ErrorYN = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If ErrorYN = False Then
             PublicVariables.Err_.MsgErr()
@@ -787,7 +790,7 @@ Err_:
     ' روال دکمه های مربوط به  GridD1D2 
     '=================================================================================
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
-        Dim __SL_FrmNewPriceListD As New SL_FrmNewPriceListD
+        Using __SL_FrmNewPriceListD As New SL_FrmNewPriceListD
         With __SL_FrmNewPriceListD
             .CalledForm_ = Me
             ' PanelDetail is enabled only once a header exists, so RowID_ here is a saved header's
@@ -795,6 +798,7 @@ Err_:
             .SL_PriceListH_ID_ = Me.RowID_
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
@@ -805,13 +809,14 @@ Err_:
         ' This local variable hides the form's RowID_ field. It holds the line's ID, not the
         ' header's.
         Dim RowID_ As Long = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
-        Dim __SL_FrmNewPriceListD As New SL_FrmNewPriceListD
+        Using __SL_FrmNewPriceListD As New SL_FrmNewPriceListD
         With __SL_FrmNewPriceListD
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.Edit
             .RowID_ = RowID_
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     Private Sub btnView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnView.Click
@@ -819,13 +824,14 @@ Err_:
         If Me.GridEX1.CurrentRow Is Nothing Then Exit Sub
         If Me.GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim __SL_FrmNewPriceListD As New SL_FrmNewPriceListD
+        Using __SL_FrmNewPriceListD As New SL_FrmNewPriceListD
         With __SL_FrmNewPriceListD
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
             .RowID_ = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     Private Sub btnDelete_Click(sender As System.Object, e As System.EventArgs) Handles btnDelete.Click
@@ -876,6 +882,7 @@ Err_:
             ErrorYN = True
 Err_:
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
             If cn.State = ConnectionState.Open Then
                 cn.Close()
