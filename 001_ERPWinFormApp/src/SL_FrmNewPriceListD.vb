@@ -76,7 +76,7 @@ Public Class SL_FrmNewPriceListD
 #Region "Control(s)  Events"
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim CM_FrmReturnGood As New CM_FrmReturnGood
+            Using CM_FrmReturnGood As New CM_FrmReturnGood
             With CM_FrmReturnGood
                 ' Only goods that can be sold are offered, matching the barcode search filter.
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
@@ -95,6 +95,7 @@ Public Class SL_FrmNewPriceListD
 
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -370,6 +371,7 @@ Public Class SL_FrmNewPriceListD
 
             RetVal_ = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Not RetVal_ Then ERP_Common.PublicVariables.Err_.MsgErr()
     End Sub
