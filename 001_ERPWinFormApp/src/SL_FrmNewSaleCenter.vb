@@ -205,6 +205,7 @@ Public Class SL_FrmNewSaleCenter
             IsSuccessFull = True
 
         Catch ex
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         '-----------------------------------------------
         If cn.State = ConnectionState.Open Then cn.Close()
@@ -235,6 +236,7 @@ Public Class SL_FrmNewSaleCenter
             IsSuccessFull = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         '-----------------------------------------------
         If cn.State = ConnectionState.Open Then cn.Close()
@@ -268,6 +270,7 @@ Public Class SL_FrmNewSaleCenter
             IsSuccessFull = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
             Exit Try
         End Try
         If IsSuccessFull = False Then ERP_Common.PublicVariables.Err_.MsgErr()
