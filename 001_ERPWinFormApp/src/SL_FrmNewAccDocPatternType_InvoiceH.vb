@@ -247,6 +247,7 @@ Line_ExitFunction:
             End If
             ReturnValue = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If ReturnValue = False Then
