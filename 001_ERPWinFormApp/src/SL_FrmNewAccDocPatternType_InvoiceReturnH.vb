@@ -252,6 +252,7 @@ e1:
             IsOK = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
 
