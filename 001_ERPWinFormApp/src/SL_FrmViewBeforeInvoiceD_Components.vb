@@ -69,7 +69,7 @@ Public Class SL_FrmViewBeforeInvoiceD_Components
 
         Dim Done_ As Boolean = False
 
-        ' Done_ turns true only if all three lookups finish. Any exception is swallowed and
+        ' Done_ turns true only if all three lookups finish. An exception's message is kept and
         ' reported once through Err_.MsgErr.
         Err_.ClearErr()
 
@@ -117,6 +117,7 @@ Public Class SL_FrmViewBeforeInvoiceD_Components
 
             Done_ = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If Not Done_ Then
