@@ -106,6 +106,7 @@ Public Class SL_FrmViewInvoiceD_Components
             ' exception skipped this line.
             has_err = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
 
