@@ -113,6 +113,7 @@ Public Class SL_FrmViewInvoiceReturnD_Components
             Success = True
 
         Catch ExErr As Exception
+            Err_.ErrDesc = ExErr.Message
 
         End Try
 
