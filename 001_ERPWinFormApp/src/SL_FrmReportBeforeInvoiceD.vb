@@ -198,7 +198,7 @@ Public Class SL_FrmReportBeforeInvoiceD
 
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim frm As New CM_FrmReturnGood
+            Using frm As New CM_FrmReturnGood
             With frm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
@@ -209,6 +209,7 @@ Public Class SL_FrmReportBeforeInvoiceD
                     ShowSelectedGood_Info()
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -229,7 +230,7 @@ Public Class SL_FrmReportBeforeInvoiceD
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 2
                 .ShowDialog()
@@ -243,6 +244,7 @@ Public Class SL_FrmReportBeforeInvoiceD
                     txtGN_Person_ID_N_Customer.Text = GN_Person_GN_Fix_PersonType_.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -259,7 +261,7 @@ Public Class SL_FrmReportBeforeInvoiceD
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 6
                 .ShowDialog()
@@ -271,6 +273,7 @@ Public Class SL_FrmReportBeforeInvoiceD
                     txtGN_Person_ID_N_Marketer.Text = GN_Person_GN_Fix_PersonType_.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
