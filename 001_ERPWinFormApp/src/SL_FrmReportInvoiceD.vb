@@ -160,7 +160,7 @@ Public Class SL_FrmReportInvoiceD
         Try
             ' Any exception is discarded. The selection is applied only when the dialog reports
             ' IsSelected.
-            Dim frm As New CM_FrmReturnGood
+            Using frm As New CM_FrmReturnGood
             With frm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
@@ -169,6 +169,7 @@ Public Class SL_FrmReportInvoiceD
                     ShowSelectedGood_Info()
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -187,7 +188,7 @@ Public Class SL_FrmReportInvoiceD
     'GN_Person_GN_Fix_PersonType - Customer
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             Dim GN_Person_GN_Fix_PersonType As ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
 
             With frm
@@ -203,6 +204,7 @@ Public Class SL_FrmReportInvoiceD
                 End If
 
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -217,7 +219,7 @@ Public Class SL_FrmReportInvoiceD
     'GN_Person_GN_Fix_PersonType - Marketer
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             Dim GN_Person_GN_Fix_PersonType As ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
 
             With frm
@@ -231,6 +233,7 @@ Public Class SL_FrmReportInvoiceD
                 End If
 
             End With
+            End Using
         Catch ex As Exception
 
         End Try
