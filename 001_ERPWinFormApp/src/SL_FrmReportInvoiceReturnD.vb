@@ -143,7 +143,7 @@ Public Class SL_FrmReportInvoiceReturnD
 
     Private Sub btnSelect_CM_Good_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Dim ShowForm As New CM_FrmReturnGood
+            Using ShowForm As New CM_FrmReturnGood
             With ShowForm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
@@ -153,6 +153,7 @@ Public Class SL_FrmReportInvoiceReturnD
                     ShowSelectedGood_Info()
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -170,7 +171,7 @@ Public Class SL_FrmReportInvoiceReturnD
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
         Try
-            Dim ShowForm As New GN_FrmReturnPerson_PersonType
+            Using ShowForm As New GN_FrmReturnPerson_PersonType
             With ShowForm
                 ' The picker is limited to person type 2 here; the marketer picker uses 6. The
                 ' chosen ID is stored in the customer field only.
@@ -184,6 +185,7 @@ Public Class SL_FrmReportInvoiceReturnD
                     txtGN_Person_ID_N_Customer.Text = ObjectClass.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -197,7 +199,7 @@ Public Class SL_FrmReportInvoiceReturnD
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
         Try
-            Dim ShowForm As New GN_FrmReturnPerson_PersonType
+            Using ShowForm As New GN_FrmReturnPerson_PersonType
             With ShowForm
                 .GN_Fix_PersonType_ID_ = 6
                 .ShowDialog()
@@ -208,6 +210,7 @@ Public Class SL_FrmReportInvoiceReturnD
                     txtGN_Person_ID_N_Marketer.Text = ObjectClass.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
