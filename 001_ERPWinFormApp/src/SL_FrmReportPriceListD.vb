@@ -143,7 +143,7 @@ Public Class SL_FrmReportPriceListD
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
 
         Try
-            Dim RetForm As New CM_FrmReturnGood()
+            Using RetForm As New CM_FrmReturnGood()
             With RetForm
                 .FilterGoods_ = ERP_DatabaseLayer.CommodityManagement.CM_Good.FilterGoods.نمایش_همه
                 .ShowDialog()
@@ -153,6 +153,7 @@ Public Class SL_FrmReportPriceListD
                     ShowSelectedGood_Info()
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
