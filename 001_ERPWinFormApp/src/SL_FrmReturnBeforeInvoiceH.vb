@@ -152,7 +152,7 @@ Public Class SL_FrmReturnBeforeInvoiceH
 
   Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(sender As Object, e As EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
     Try
-      Dim obj As New GN_FrmReturnPerson_PersonType
+      Using obj As New GN_FrmReturnPerson_PersonType
       With obj
         .GN_Fix_PersonType_ID_ = 2
         .ShowDialog()
@@ -165,6 +165,7 @@ Public Class SL_FrmReturnBeforeInvoiceH
           txtGN_Person_ID_N_Customer.Text = personIdN
         End If
       End With
+      End Using
     Catch ex As Exception
       MessageBox.Show(ex.Message)
     End Try
@@ -179,7 +180,7 @@ Public Class SL_FrmReturnBeforeInvoiceH
 
   Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(sender As Object, e As EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
     Try
-      Dim obj As New GN_FrmReturnPerson_PersonType
+      Using obj As New GN_FrmReturnPerson_PersonType
       With obj
         .GN_Fix_PersonType_ID_ = 6
         .ShowDialog()
@@ -192,6 +193,7 @@ Public Class SL_FrmReturnBeforeInvoiceH
           txtGN_Person_ID_N_Marketer.Text = personIdN
         End If
       End With
+      End Using
     Catch ex As Exception
       MessageBox.Show(ex.Message)
     End Try
