@@ -156,7 +156,7 @@ Public Class SL_FrmReturnBeforeInvoiceH_ForInvoiceH
     ''' <remarks></remarks>
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
         Try
-            Dim FrmGN_PersonSelect As New GN_FrmReturnPerson_PersonType
+            Using FrmGN_PersonSelect As New GN_FrmReturnPerson_PersonType
             With FrmGN_PersonSelect
                 .GN_Fix_PersonType_ID_ = 2 'مشتری
                 .ShowDialog()
@@ -167,6 +167,7 @@ Public Class SL_FrmReturnBeforeInvoiceH_ForInvoiceH
                     Me.txtGN_Person_ID_N_Customer.Text = objTemp.Get_GN_Person_ID_N(Me.GN_Person_GN_Fix_PersonType_ID_Customer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -189,7 +190,7 @@ Public Class SL_FrmReturnBeforeInvoiceH_ForInvoiceH
     ''' <remarks></remarks>
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
         Try
-            Dim FrmGN_PersonSelect As New GN_FrmReturnPerson_PersonType
+            Using FrmGN_PersonSelect As New GN_FrmReturnPerson_PersonType
             With FrmGN_PersonSelect
                 .GN_Fix_PersonType_ID_ = 6 'بازاریاب
                 .ShowDialog()
@@ -200,6 +201,7 @@ Public Class SL_FrmReturnBeforeInvoiceH_ForInvoiceH
                     Me.txtGN_Person_ID_N_Marketer.Text = objTemp.Get_GN_Person_ID_N(Me.GN_Person_GN_Fix_PersonType_ID_Marketer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
