@@ -154,7 +154,7 @@ Public Class SL_FrmReturnInvoiceH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(sender As Object, e As EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 2
                 .ShowDialog()
@@ -165,6 +165,7 @@ Public Class SL_FrmReturnInvoiceH
                     txtGN_Person_ID_N_Customer.Text = General_DL.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -178,7 +179,7 @@ Public Class SL_FrmReturnInvoiceH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(sender As Object, e As EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 6
                 .ShowDialog()
@@ -189,6 +190,7 @@ Public Class SL_FrmReturnInvoiceH
                     txtGN_Person_ID_N_Marketer.Text = General_DL.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
