@@ -173,6 +173,7 @@ Public Class SL_FrmSelectAccDocPatternType_InvoiceH
             .AC_Fix_AutoDocAccountTypeCategory_ID = ERP_Common.Enums.AC_Fix_AutoDocAccountTypeCategory.SL_AccDocPatternType_InvoiceH
             .CalledForm_ = Me
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
