@@ -151,12 +151,13 @@ Public Class SL_FrmSelectAccDocPatternType_InvoiceReturnH
         If GridEX1.RowCount = 0 Then Exit Sub
         If GridEX1.SelectedItems.Count = 0 Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
-        Dim Frm As New AC_FrmBatchUpdateAccountTree_ForOtherParts
+        Using Frm As New AC_FrmBatchUpdateAccountTree_ForOtherParts
         With Frm
             .AC_Fix_AutoDocAccountTypeCategory_ID = ERP_Common.Enums.AC_Fix_AutoDocAccountTypeCategory.SL_AccDocPatternType_InvoiceReturnH
             .CalledForm_ = Me
             .ShowDialog()
         End With
+        End Using
     End Sub
 #End Region
 
