@@ -179,7 +179,7 @@ Public Class SL_FrmSelectBeforeInvoiceH
     End Sub
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
         Try
-            Dim o As New GN_FrmReturnPerson_PersonType
+            Using o As New GN_FrmReturnPerson_PersonType
             With o
                 .GN_Fix_PersonType_ID_ = 2
                 .ShowDialog()
@@ -194,6 +194,7 @@ Public Class SL_FrmSelectBeforeInvoiceH
                     txtGN_Person_ID_N_Customer.Text = obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -206,7 +207,7 @@ Public Class SL_FrmSelectBeforeInvoiceH
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
         Try
-            Dim o As New GN_FrmReturnPerson_PersonType
+            Using o As New GN_FrmReturnPerson_PersonType
             With o
                 .GN_Fix_PersonType_ID_ = 6
                 .ShowDialog()
@@ -219,6 +220,7 @@ Public Class SL_FrmSelectBeforeInvoiceH
                     txtGN_Person_ID_N_Marketer.Text = obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
         End Try
     End Sub
