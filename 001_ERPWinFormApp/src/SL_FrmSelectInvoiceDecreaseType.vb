@@ -160,13 +160,14 @@ Public Class SL_FrmSelectInvoiceDecreaseType
         If GridEX1.SelectedItems.Count = 0 Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
 
-        Dim frm As New AC_FrmBatchUpdateAccountTree_ForOtherParts
+        Using frm As New AC_FrmBatchUpdateAccountTree_ForOtherParts
         With frm
             ' The same category is used when DeleteRecord removes mappings.
             .AC_Fix_AutoDocAccountTypeCategory_ID = Enums.AC_Fix_AutoDocAccountTypeCategory.SL_NewInvoiceDecreaseType
             .CalledForm_ = Me
             .ShowDialog()
         End With
+        End Using
     End Sub
 
     Private Sub btnUpdate_IsActive_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate_IsActive_1.Click
