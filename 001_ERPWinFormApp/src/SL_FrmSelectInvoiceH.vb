@@ -251,7 +251,7 @@ Public Class SL_FrmSelectInvoiceH
     ''' </summary>
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
         Try
-            Dim FrmInq As New GN_FrmReturnPerson_PersonType
+            Using FrmInq As New GN_FrmReturnPerson_PersonType
             With FrmInq
                 .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Customer_Sale
                 .ShowDialog()
@@ -264,6 +264,7 @@ Public Class SL_FrmSelectInvoiceH
                     txtGN_Person_ID_N_Customer.Text = obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -280,7 +281,7 @@ Public Class SL_FrmSelectInvoiceH
     ''' </summary>
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
         Try
-            Dim FrmInq As New GN_FrmReturnPerson_PersonType
+            Using FrmInq As New GN_FrmReturnPerson_PersonType
             With FrmInq
                 .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Marketer
                 .ShowDialog()
@@ -291,6 +292,7 @@ Public Class SL_FrmSelectInvoiceH
                     txtGN_Person_ID_N_Marketer.Text = obj.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
                 End If
             End With
+            End Using
         Catch ex As Exception
 
         End Try
