@@ -182,6 +182,7 @@ Public Class SL_FrmSelectInvoiceIncreaseType
             .AC_Fix_AutoDocAccountTypeCategory_ID = ERP_Common.Enums.AC_Fix_AutoDocAccountTypeCategory.SL_InvoiceIncreaseType
             .CalledForm_ = Me
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
