@@ -257,7 +257,7 @@ Public Class SL_FrmSelectInvoiceReturnH
     ''' </summary>
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Customer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Customer.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 2
                 .ShowDialog()
@@ -268,6 +268,7 @@ Public Class SL_FrmSelectInvoiceReturnH
                     txtGN_Person_ID_N_Customer.Text = clsPerson.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
                 End If
             End With
+            End Using
 
         Catch ex As Exception
 
@@ -291,7 +292,7 @@ Public Class SL_FrmSelectInvoiceReturnH
     ''' </summary>
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Marketer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Click
         Try
-            Dim frm As New GN_FrmReturnPerson_PersonType
+            Using frm As New GN_FrmReturnPerson_PersonType
             With frm
                 .GN_Fix_PersonType_ID_ = 6
                 .ShowDialog()
@@ -302,6 +303,7 @@ Public Class SL_FrmSelectInvoiceReturnH
                     txtGN_Person_ID_N_Marketer.Text = clsPerson.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
                 End If
             End With
+            End Using
 
         Catch ex As Exception
 
