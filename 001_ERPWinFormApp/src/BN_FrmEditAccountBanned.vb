@@ -274,6 +274,7 @@ Public Class BN_FrmEditAccountBanned
             End If
             ITS_OK_ = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If ITS_OK_ = False Then ERP_Common.PublicVariables.Err_.MsgErr()
     End Sub
@@ -557,6 +558,7 @@ Public Class BN_FrmEditAccountBanned
             tr.Commit()
             ITS_OK_ = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
 ' Reached on success, on GoTo and after a caught exception. In every case the connection is closed
