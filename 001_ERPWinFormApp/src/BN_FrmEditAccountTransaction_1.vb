@@ -476,6 +476,7 @@ Public Class BN_FrmEditAccountTransaction_1
             Result = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
 ' Reached on success and on every failure. Closing the connection with the transaction still
@@ -520,6 +521,7 @@ Final:
             Fill_Combo_BN_AccountOwner(BN_Account_ID_)
             Result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Not Result Then PublicVariables.Err_.MsgErr()
