@@ -224,6 +224,7 @@ Public Class BN_FrmNewAccountTransactionSitvasion_Temp
 
             IsOK = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Not IsOK Then
