@@ -201,6 +201,7 @@ Public Class BN_FrmNewAccountTransaction_Draft_Temp
             IsRecordFill_OK = True
 
         Catch Ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = Ex.Message
         End Try
 
         If IsRecordFill_OK = False Then
