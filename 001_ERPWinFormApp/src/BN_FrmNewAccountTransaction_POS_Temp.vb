@@ -180,6 +180,7 @@ Public Class BN_FrmNewAccountTransaction_POS_Temp
 
             ST_ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Not ST_ Then
