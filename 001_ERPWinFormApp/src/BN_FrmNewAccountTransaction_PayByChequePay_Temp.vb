@@ -175,6 +175,7 @@ Public Class BN_FrmNewAccountTransaction_PayByChequePay_Temp
 
             IsOk = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
         If IsOk = False Then PublicVariables.Err_.MsgErr()
