@@ -171,6 +171,7 @@ Public Class BN_FrmNewAccountTransaction_PayToBank_Temp
             txtPayToAccountNo.Text = Return_INFO_.PayToAccountNo
             Success = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Success = False Then
             Err_.MsgErr()
