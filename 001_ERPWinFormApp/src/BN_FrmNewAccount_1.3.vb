@@ -490,10 +490,11 @@ Partial Public Class BN_FrmNewAccount_1
 
 
             ' Commit is reached only if every insert above returned True. Any exception goes to
-            ' the empty Catch, so IsOK stays False.
+            ' the Catch, so IsOK stays False.
             Tr.Commit()
             IsOK = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         ' -------------------------------------------------------
 exit_:
