@@ -119,6 +119,7 @@ Partial Public Class BN_FrmNewAccount_1
             tr.Commit()
             result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
 ' Reached by GoTo on a failed call, by a caught exception, and by normal fall-through after
@@ -238,6 +239,7 @@ L0:
 
             result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
         ' Only a caught exception leads here. An account that is simply missing shows no error.
