@@ -306,6 +306,7 @@ Public Class BN_FrmNewAccount_2
 
             IsDone_ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
 #End Region
@@ -448,6 +449,7 @@ Public Class BN_FrmNewAccount_2
             IsDone_ = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
 #End Region
@@ -487,6 +489,7 @@ Public Class BN_FrmNewAccount_2
             IsDone_ = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
 #End Region
@@ -575,6 +578,7 @@ Public Class BN_FrmNewAccount_2
             IsDone_ = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
 #End Region
@@ -613,6 +617,7 @@ Public Class BN_FrmNewAccount_2
             IsDone_ = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
 #End Region
