@@ -299,6 +299,7 @@ Public Class BN_FrmNewChequeRecHForAccount
 
             Succ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Not Succ Then
             PublicVariables.Err_.MsgErr()
@@ -747,6 +748,7 @@ Public Class BN_FrmNewChequeRecHForAccount
 
             Succ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         ' Runs whether or not the transaction committed.
         If Cn.State = ConnectionState.Open Then
