@@ -567,6 +567,7 @@ Partial Public Class BN_FrmNewCustomer_2
             ReturnValue = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         ' The connection is closed on every path, whether the method ends by success, Exit Try or
