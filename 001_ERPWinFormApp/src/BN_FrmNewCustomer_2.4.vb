@@ -132,6 +132,7 @@ Partial Public Class BN_FrmNewCustomer_2
 
             Result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
 
@@ -225,6 +226,7 @@ Partial Public Class BN_FrmNewCustomer_2
 
             Result = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
         If Result = False Then
