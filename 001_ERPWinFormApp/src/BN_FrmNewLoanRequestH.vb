@@ -311,6 +311,7 @@ Public Class BN_FrmNewLoanRequestH
             End If
             Ret_ = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
         If Not Ret_ Then
@@ -701,6 +702,7 @@ Public Class BN_FrmNewLoanRequestH
                 Exit Try
             End If
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
         If cn.State = ConnectionState.Open Then
