@@ -529,6 +529,7 @@ Public Class BN_FrmReportAccountTransaction
             ' without an error message.
             _Res = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If _Res = False Then
             PublicVariables.Err_.MsgErr()
@@ -720,6 +721,7 @@ Public Class BN_FrmReportAccountTransaction
             _Transaction.Commit()
             Res = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         ' The connection is closed on both success and failure. After an early exit, the
         ' transaction has not been committed.
