@@ -442,6 +442,7 @@ ExitTry:
 			_Result = True
 
 		Catch ex As Exception
+			ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
 		End Try
 
