@@ -228,6 +228,7 @@ Public Class CM_FrmNewGoodComponents
             TR.Commit()
             IsSuccess = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         ' The connection is closed on every path, whether the insert succeeded or not.
         If CN.State = ConnectionState.Open Then CN.Close()
@@ -253,6 +254,7 @@ Public Class CM_FrmNewGoodComponents
             TR.Commit()
             IsSuccess = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If CN.State = ConnectionState.Open Then CN.Close()
         If IsSuccess = False Then ERP_Common.PublicVariables.Err_.MsgErr()
@@ -294,6 +296,7 @@ Public Class CM_FrmNewGoodComponents
 
             IsSuccess = True
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If IsSuccess = False Then ERP_Common.PublicVariables.Err_.MsgErr()
     End Sub
