@@ -285,6 +285,7 @@ Public Class CM_FrmNewMeasureConvert
 
             b_OK = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If Not b_OK Then PublicVariables.Err_.MsgErr()
     End Sub
