@@ -186,6 +186,7 @@ Public Class CM_FrmNewMeasureGroup
 
             _Res = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If _Res = False Then Err_.MsgErr()
     End Sub
