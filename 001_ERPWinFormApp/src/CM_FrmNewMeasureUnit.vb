@@ -230,6 +230,7 @@ Public Class CM_FrmNewMeasureUnit
             IsDone_ = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If IsDone_ = False Then
