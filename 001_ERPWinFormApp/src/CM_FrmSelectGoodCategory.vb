@@ -431,6 +431,7 @@ Public Class CM_FrmSelectGoodCategory
 			tran_.Commit()
 			Result_ = True
 		Catch ex As Exception
+			ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 		Finally
 		End Try
 		If cn_.State = ConnectionState.Open Then cn_.Close()
@@ -706,6 +707,7 @@ Public Class CM_FrmSelectGoodCategory
 			tran_.Commit()
 			Result_ = True
 		Catch ex As Exception
+			ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 		Finally
 		End Try
 		If cn_.State = ConnectionState.Open Then cn_.Close()
