@@ -230,6 +230,7 @@ Jmp_Exit:
 
                 Result_ = True
         Catch expEx As Exception
+            Err_.ErrDesc = expEx.Message
 
         End Try
 
