@@ -349,6 +349,7 @@ NoProblem:
             End With
 Line1:
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
             ' Every failure path jumps past Commit. Closing the connection with the transaction
             ' still open rolls it back, so the person row, details and accounts are saved together
@@ -412,6 +413,7 @@ Line1:
             End With
 Line1:
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         Finally
             If Cn_.State = ConnectionState.Open Then Cn_.Close()
 
