@@ -253,6 +253,7 @@ ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
             End If
             Result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
         If Result = False Then
