@@ -213,6 +213,7 @@ Err:
             End If
             _OK = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
         If _OK = False Then PublicVariables.Err_.MsgErr()
     End Sub
