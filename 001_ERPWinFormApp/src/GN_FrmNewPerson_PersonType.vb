@@ -351,6 +351,7 @@ Err_Sql:
 
             Result = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         If Result = False Then PublicVariables.Err_.MsgErr()
