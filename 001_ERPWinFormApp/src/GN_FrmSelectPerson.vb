@@ -410,6 +410,8 @@ Public Class GN_FrmSelectPerson
             Next
 
         Catch ex As Exception
+            Have_error = True
+            Msg.Err(ex.Message, "خطا")
 
         Finally
             If Not Have_error Then
