@@ -476,6 +476,7 @@ Public Class GN_FrmSelectPersonCategory
             bIsOk = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         Finally
 
@@ -761,6 +762,7 @@ Public Class GN_FrmSelectPersonCategory
             bIsOk = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         Finally
 
