@@ -356,6 +356,7 @@ Public Class GN_FrmSelectPersonCategoryType
             tr.Commit()
             ok = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
         ' Runs on success, on failure and on exception. Commit has already happened on success, so
@@ -421,6 +422,7 @@ Public Class GN_FrmSelectPersonCategoryType
             tr.Commit()
             ok = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
         If cn.State = ConnectionState.Open Then cn.Close()
