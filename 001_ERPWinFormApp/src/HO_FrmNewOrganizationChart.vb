@@ -239,6 +239,7 @@ Public Class HO_FrmNewOrganizationChart
             bResult = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
 
@@ -284,6 +285,7 @@ Public Class HO_FrmNewOrganizationChart
             bResult = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
 
         End Try
 
@@ -330,6 +332,7 @@ Public Class HO_FrmNewOrganizationChart
             bResult = True
 
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 
         If bResult = False Then Err_.MsgErr()
