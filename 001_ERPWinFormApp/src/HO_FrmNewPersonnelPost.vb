@@ -209,6 +209,7 @@ Public Class HO_FrmNewPersonnelPost
             Tr_.Commit()
             RetBoolean = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 Line_End:
         If Cn_.State = ConnectionState.Open Then Cn_.Close()
@@ -236,6 +237,7 @@ Line_End:
             Tr_.Commit()
             RetBoolean = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
 Line_End:
         If Cn_.State = ConnectionState.Open Then Cn_.Close()
@@ -274,6 +276,7 @@ Line_End:
             '====================================
             RetBoolean = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         End Try
         If Not RetBoolean Then Err_.MsgErr()
     End Sub
