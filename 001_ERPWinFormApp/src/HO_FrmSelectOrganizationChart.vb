@@ -451,6 +451,7 @@ Public Class HO_FrmSelectOrganizationChart
             tran.Commit()
             isSucceed_ = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
@@ -750,6 +751,7 @@ Line1:
             tran.Commit()
             isSucceed_ = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
