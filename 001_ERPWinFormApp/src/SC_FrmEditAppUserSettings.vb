@@ -133,9 +133,10 @@ Public Class SC_FrmEditAppUserSettings
             trn.Commit()
             IsSuccess_ = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
-' Reached by normal flow, by GoTo after a failed insert or update, and after a swallowed
+' Reached by normal flow, by GoTo after a failed insert or update, and after a caught
 ' exception.
 Ends:
         If CN_.State = ConnectionState.Open Then
@@ -176,6 +177,7 @@ Ends:
             IsSuccess_ = True
 
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
 
