@@ -187,6 +187,7 @@ Public Class SC_FrmSelectRolesMenue
 ' back, so the role keeps its old menus.
 Err:
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
 ' Both success and failure reach this label, so the buttons and the tree are always enabled again.
