@@ -208,6 +208,7 @@ Partial Public Class AC_FrmNewDocH
         With F
             .TargetForm_ = Me
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -543,6 +544,7 @@ Partial Public Class AC_FrmNewDocH
 
                     InsertBatch_Eftetahieh(.AC_FinancialYear_ID, InitText)
                 End If
+                .Dispose()
             End With
 
         Catch ex As Exception
