@@ -566,6 +566,7 @@ Partial Public Class AC_FrmNewDocH
                     ' ShowDialog blocks until the list is closed. Exit Try then leaves without
                     ' inserting any line.
                     .ShowDialog()
+                    .Dispose()
                 End With
                 Exit Try
             End If
