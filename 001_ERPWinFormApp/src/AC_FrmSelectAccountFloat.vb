@@ -624,6 +624,7 @@ Public Class AC_FrmSelectAccountFloat
 
         Catch ex As Exception
             ErrorOccured = True
+            Msg.Err(ex.Message, "خطا")
 
         Finally
 
