@@ -528,6 +528,7 @@ Public Class AC_FrmSelectAccountGroup
 
         Catch ex As Exception
             IsRollBack = True
+            Msg.Err(ex.Message, "خطا")
         Finally
 
             ' The list is reloaded and a count message shown only after a commit that removed at
