@@ -503,6 +503,7 @@ Public Class AC_FrmSelectAccountTree
             .AC_AccountTree_ID_ = CLng(ucfAC_AccountTree.ReturnId)
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     '----------------------------------------------------------------
@@ -520,6 +521,7 @@ Public Class AC_FrmSelectAccountTree
             .FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit
             .RowID_ = CLng(WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     '----------------------------------------------------------------
@@ -612,6 +614,7 @@ Public Class AC_FrmSelectAccountTree
 
         Catch ex As Exception
             ErrorOccured = True
+            Msg.Err(ex.Message, "خطا")
         Finally
             ' Commits only when no delete returned False or threw; the grid is refilled and the count
             ' reported only if at least one row was deleted. For example, with 3 rows selected and
