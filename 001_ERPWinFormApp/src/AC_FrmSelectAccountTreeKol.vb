@@ -308,6 +308,7 @@ Public Class AC_FrmSelectAccountTreeKol
         With Frm
             .CalledForm_ = Me
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -318,6 +319,7 @@ Public Class AC_FrmSelectAccountTreeKol
         With Frm
             .CalledForm_ = Me
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -328,6 +330,7 @@ Public Class AC_FrmSelectAccountTreeKol
         With Frm
             .CalledForm_ = Me
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -338,6 +341,7 @@ Public Class AC_FrmSelectAccountTreeKol
         With Frm
             .CalledForm_ = Me
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -594,6 +598,7 @@ Public Class AC_FrmSelectAccountTreeKol
 
         Catch ex As Exception
             Rollbacked = True
+            Msg.Err(ex.Message, "خطا")
         Finally
             ' The grid reloads and the count message shows only when at least one row was
             ' deactivated. An exception caught above sets Rollbacked, so nothing is committed.
