@@ -293,6 +293,7 @@ Public Class AC_FrmSelectDocH
         Dim frm As New AC_FrmTransferDocH_ViaExcel
         frm.CalledForm_ = Me
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub btnAddViaExcel2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddViaExcel2.Click
@@ -301,6 +302,7 @@ Public Class AC_FrmSelectDocH
         Dim frm As New AC_FrmTransferDocD_ViaExcel
         frm.CalledForm_ = Me
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub btnAC_AcceptDocH_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAC_AcceptDocH.Click
@@ -414,6 +416,7 @@ Public Class AC_FrmSelectDocH
         With frm
             .CalledForm_ = Me
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
