@@ -594,6 +594,7 @@ Public Class AC_FrmSelectExpenseCenter
       .CalledForm_ = Me
       .AC_ExpenseCenter_ID_ = ucfAC_ExpenseCenter.ReturnId
       .ShowDialog()
+      .Dispose()
     End With
 
   End Sub
@@ -614,6 +615,7 @@ Public Class AC_FrmSelectExpenseCenter
       .FormMode_ = Enums.FrmNewEditModes.Edit
       .RowID_ = CType(WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1), Long)
       .ShowDialog()
+      .Dispose()
     End With
 
   End Sub
@@ -707,6 +709,7 @@ Public Class AC_FrmSelectExpenseCenter
 
     Catch ex As Exception
       IsAnyError = True
+      Msg.Err(ex.Message, "خطا")
     Finally
       ' Commits only when no delete failed. The grid is refilled and the count reported only when
       ' at least one row was removed.
