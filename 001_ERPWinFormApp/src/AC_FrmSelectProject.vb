@@ -524,6 +524,7 @@ Public Class AC_FrmSelectProject
 
         Catch ex As Exception
             HasError = True
+            Msg.Err(ex.Message, "Error")
         Finally
             ' A False from Delete_ or an exception sets HasError and leads to the rollback.
             If HasError = False Then
