@@ -172,6 +172,7 @@ Public Class AC_ucAccountTreeForOtherParts
             Save_Data = True
 
         Catch ex As Exception
+            ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
 
         End Try
     End Function
