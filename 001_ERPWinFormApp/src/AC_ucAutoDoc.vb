@@ -605,6 +605,7 @@ Public Class AC_ucAutoDoc
 
             IsSaved = True
         Catch ex As Exception
+            PublicVariables.Err_.ErrDesc = ex.Message
         End Try
 
         Return (IsSaved)
