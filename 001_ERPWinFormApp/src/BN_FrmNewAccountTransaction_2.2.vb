@@ -216,6 +216,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                 Else
                     Me.txtPrice.Focus()
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
         End Try
@@ -235,6 +236,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                         If (.IsSelected) Then
                             POS_INFO_ = .Return_INFO
                         End If
+                        .Dispose()
                     End With
                 Case Enums.BN_Fix_AccountTransactionType.حواله_کاغذی
                     Dim FORM_ As New BN_FrmNewAccountTransaction_Draft_Temp
@@ -245,6 +247,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                         If (.IsSelected) Then
                             Draft_INFO_ = .Return_INFO
                         End If
+                        .Dispose()
                     End With
                 Case Enums.BN_Fix_AccountTransactionType.اینترنتی
                 Case Enums.BN_Fix_AccountTransactionType.چک_پرداخت_شده
@@ -257,6 +260,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                         If (.IsSelected) Then
                             PayTo_INFO_ = .Return_INFO
                         End If
+                        .Dispose()
                     End With
                 Case Enums.BN_Fix_AccountTransactionType.پرداخت_با_چک
                     Dim FORM_ As New BN_FrmNewAccountTransaction_PayByChequePay_Temp
@@ -267,6 +271,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                         If (.IsSelected) Then
                             ChequePay_INFO_ = .Return_INFO
                         End If
+                        .Dispose()
                     End With
             End Select
 
@@ -325,6 +330,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
                 .BN_Account_ID_ = BN_Account_ID_
 
                 .ShowDialog()
+                .Dispose()
             End With
         Catch ex As Exception
         End Try
