@@ -276,6 +276,7 @@ Public Class BN_FrmSelectLoanRequestH
             .BN_LoanRequestH_ID_ = RowID
             .ShowDialog()
             .Focus()
+            .Dispose()
         End With
     End Sub
 
