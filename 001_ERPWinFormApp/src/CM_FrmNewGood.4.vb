@@ -53,6 +53,7 @@ Partial Public Class CM_FrmNewGood
             .CM_Good_ID_ = RowID_
             .CalledForm_ = Me
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     ''' <summary>
@@ -73,6 +74,7 @@ Partial Public Class CM_FrmNewGood
                 Convert.ToInt64(GetNumericValue(GridEX_CM_GoodTechnicalNoH.CurrentRow.Cells("RowID").Value, -1))
 
             .ShowDialog()
+            .Dispose()
 
         End With
     End Sub
@@ -92,6 +94,7 @@ Partial Public Class CM_FrmNewGood
                 Convert.ToInt64(GetNumericValue(GridEX_CM_GoodTechnicalNoH.CurrentRow.Cells("RowID").Value, -1))
 
             .ShowDialog()
+            .Dispose()
 
         End With
     End Sub
