@@ -75,6 +75,7 @@ Public Class CM_FrmNewGoodComponents
                     Me.txtComponentQuantity.Focus()
 
                 End If
+                .Dispose()
             End With
 
         Catch ex As Exception
