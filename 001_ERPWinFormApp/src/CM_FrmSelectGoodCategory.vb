@@ -348,6 +348,7 @@ Public Class CM_FrmSelectGoodCategory
 			' The new category is created under the parent currently shown.
 			.CM_GoodCategory_ID_ = ucfCM_GoodCategory.ReturnId
 			.ShowDialog()
+			.Dispose()
 		End With
 	End Sub
 
@@ -363,6 +364,7 @@ Public Class CM_FrmSelectGoodCategory
 			.FormMode_ = ERP_Common.Enums.FrmNewEditModes.Edit
 			.RowID_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
 			.ShowDialog()
+			.Dispose()
 		End With
 	End Sub
 
