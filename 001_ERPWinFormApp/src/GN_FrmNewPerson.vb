@@ -137,6 +137,7 @@ Public Class GN_FrmNewPerson
                 If .IsSelected Then
                     GN_Person_INFO_ = .Return_INFO
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
 
