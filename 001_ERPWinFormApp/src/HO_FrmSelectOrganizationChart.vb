@@ -376,6 +376,7 @@ Public Class HO_FrmSelectOrganizationChart
             ' A new unit is created under the parent currently shown; -1 means the top level.
             .HO_OrganizationChart_ID_ = Me.ucfHO_OrganizationChart.ReturnId
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     Private Sub ShowEditForm()
@@ -391,6 +392,7 @@ Public Class HO_FrmSelectOrganizationChart
             .FormMode_ = FrmNewEditModes.Edit
             .RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     Private Sub ShowViewForm()
