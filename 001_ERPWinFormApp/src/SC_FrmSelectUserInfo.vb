@@ -155,6 +155,7 @@ Partial Public Class SC_FrmSelectUserInfo
         Dim obj As New SC_FrmEditAppUserSettings
         obj.SC_UserInfo_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         obj.ShowDialog()
+        obj.Dispose()
     End Sub
     Private Sub btnChangePassword_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnChangePassword.Click
         If ERP_DatabaseLayer.General.Functions.IsAccess(24004, True) = False Then Return
@@ -165,6 +166,7 @@ Partial Public Class SC_FrmSelectUserInfo
         obj.RowID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
         ' Password change opens modally; the roles and document-level forms open modeless.
         obj.ShowDialog()
+        obj.Dispose()
     End Sub
     Private Sub btnSC_UserInfo_AC_AcceptDocLevel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSC_UserInfo_AC_AcceptDocLevel.Click
         If ERP_DatabaseLayer.General.Functions.IsAccess(24002, True) = False Then Return
