@@ -320,7 +320,6 @@ Partial Public Class BN_FrmNewAccount_1
             Case Enums.FrmNewEditModes.Is_Update
                 ResultOK = Me.UPDATE_()
                 If ResultOK = False Then
-                    PublicVariables.Err_.MsgErr()
                     Exit Sub
                 End If
         End Select
