@@ -485,7 +485,6 @@ Partial Public Class BN_FrmNewCustomer_2
 
             Case FrmNewEditModes.UPD
                 If UPDATE_() = False Then
-                    PublicVariables.Err_.MsgErr()
                     Exit Sub
                 End If
 
