@@ -182,6 +182,7 @@ Namespace Workflow
                 End If
                 '------------ End
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -204,6 +205,7 @@ Namespace Workflow
                     .Focus()
                 End With
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -226,6 +228,7 @@ Namespace Workflow
                 End If
                 '------------ End
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -322,6 +325,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -352,6 +356,7 @@ Namespace Workflow
                 End If
                 '------------ End
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -372,6 +377,7 @@ Namespace Workflow
                     .Focus()
                 End With
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -394,6 +400,7 @@ Namespace Workflow
                 End If
                 '------------ End
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -556,6 +563,7 @@ Namespace Workflow
                 End If
                 '------------ End
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -576,6 +584,7 @@ Namespace Workflow
                     .Focus()
                 End With
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -598,6 +607,7 @@ Namespace Workflow
                 End If
                 '------------ End
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
