@@ -46,6 +46,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -69,6 +70,7 @@ Namespace Workflow
                     .Focus()
                 End With
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -92,6 +94,7 @@ Namespace Workflow
                     End With
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -274,6 +277,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -294,6 +298,7 @@ Namespace Workflow
                     .Focus()
                 End With
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -317,6 +322,7 @@ Namespace Workflow
                     End With
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -477,6 +483,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -497,6 +504,7 @@ Namespace Workflow
                     .Focus()
                 End With
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -519,6 +527,7 @@ Namespace Workflow
                     End With
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -668,6 +677,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -688,6 +698,7 @@ Namespace Workflow
                     .Focus()
                 End With
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -711,6 +722,7 @@ Namespace Workflow
                     End With
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
