@@ -161,6 +161,7 @@ Partial Public Class WF_Operations
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -186,6 +187,7 @@ Partial Public Class WF_Operations
             End With
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub VIEW_TR_BankTransaction_Rec(ByVal _WF_WorkParams As WF_WorkParams)
@@ -209,6 +211,7 @@ Partial Public Class WF_Operations
 
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -334,6 +337,7 @@ Partial Public Class WF_Operations
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -356,6 +360,7 @@ Partial Public Class WF_Operations
             End With
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -381,6 +386,7 @@ Partial Public Class WF_Operations
 
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -501,6 +507,7 @@ Partial Public Class WF_Operations
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -523,6 +530,7 @@ Partial Public Class WF_Operations
             End With
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -548,6 +556,7 @@ Partial Public Class WF_Operations
 
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
