@@ -45,7 +45,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -71,7 +71,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -100,7 +100,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -279,7 +279,7 @@ ByeBye:
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -304,7 +304,7 @@ ByeBye:
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -333,7 +333,7 @@ ByeBye:
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -489,7 +489,7 @@ ByeBye:
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -514,7 +514,7 @@ ByeBye:
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -543,7 +543,7 @@ ByeBye:
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -704,7 +704,7 @@ ByeBye:
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -729,7 +729,7 @@ ByeBye:
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -758,7 +758,7 @@ ByeBye:
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
