@@ -129,7 +129,7 @@ Finish:
                 EDIT_WH_RequestFromWarehouseH(_WF_WorkParams)
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -153,7 +153,7 @@ Finish:
             FRM.Focus()
             FRM = Nothing
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub VIEW_WH_RequestFromWarehouseH(ByVal _WF_WorkParams As WF_WorkParams)
@@ -173,7 +173,7 @@ Finish:
             FRM.Focus()
             FRM = Nothing
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -271,7 +271,7 @@ Finish:
                 EDIT_PR_RequestForPurchaseH(_WF_WorkParams)
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub EDIT_PR_RequestForPurchaseH(ByVal _WF_WorkParams As WF_WorkParams)
@@ -289,7 +289,7 @@ Finish:
             FRM.Focus()
             FRM = Nothing
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub VIEW_PR_RequestForPurchaseH(ByVal _WF_WorkParams As WF_WorkParams)
@@ -308,7 +308,7 @@ Finish:
             FRM.Focus()
             FRM = Nothing
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -401,7 +401,7 @@ Finish:
             FRM.Focus()
             FRM = Nothing
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -424,7 +424,7 @@ Finish:
             FRM.Focus()
             FRM = Nothing
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -446,7 +446,7 @@ Finish:
             FRM.Focus()
             FRM = Nothing
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 #End Region
@@ -473,7 +473,7 @@ Finish:
                 EDIT_PR_PurchaseOrderH(_WF_WorkParams)
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub EDIT_PR_PurchaseOrderH(ByVal _WF_WorkParams As WF_WorkParams)
@@ -491,7 +491,7 @@ Finish:
             FRM.Focus()
             FRM = Nothing
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub VIEW_PR_PurchaseOrderH(ByVal _WF_WorkParams As WF_WorkParams)
@@ -510,7 +510,7 @@ Finish:
             FRM.Focus()
             FRM = Nothing
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -607,7 +607,7 @@ Finish:
                 EDIT_PR_BeforeInvoiceH(_WF_WorkParams)
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub EDIT_PR_BeforeInvoiceH(ByVal _WF_WorkParams As WF_WorkParams)
@@ -625,7 +625,7 @@ Finish:
             FRM.Focus()
             FRM = Nothing
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub VIEW_PR_BeforeInvoiceH(ByVal _WF_WorkParams As WF_WorkParams)
@@ -644,7 +644,7 @@ Finish:
             FRM.Focus()
             FRM = Nothing
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
