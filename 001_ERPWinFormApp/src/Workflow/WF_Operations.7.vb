@@ -129,7 +129,7 @@ Namespace Workflow
                 End With
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub
@@ -160,7 +160,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub
@@ -263,7 +263,7 @@ Namespace Workflow
                     End If
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -289,7 +289,7 @@ Namespace Workflow
                 End With
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub
@@ -320,7 +320,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub
@@ -415,7 +415,7 @@ Namespace Workflow
                     End If
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -441,7 +441,7 @@ Namespace Workflow
                 End With
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub
@@ -472,7 +472,7 @@ Namespace Workflow
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub
@@ -569,7 +569,7 @@ Namespace Workflow
                     End If
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -594,7 +594,7 @@ Namespace Workflow
                 End With
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -619,7 +619,7 @@ Namespace Workflow
                     End With
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -713,7 +713,7 @@ Namespace Workflow
                     End If
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -738,7 +738,7 @@ Namespace Workflow
                 End With
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
         ''' <summary>
@@ -763,7 +763,7 @@ Namespace Workflow
                     End With
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
