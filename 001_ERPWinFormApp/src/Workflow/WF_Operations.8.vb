@@ -114,6 +114,7 @@ lExit:
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub
@@ -139,6 +140,7 @@ lExit:
                     .Focus()
                 End With
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub
@@ -164,6 +166,7 @@ lExit:
                     End With
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End Sub
