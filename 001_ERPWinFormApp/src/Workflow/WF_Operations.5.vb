@@ -155,6 +155,7 @@ ERR_:
                     EDIT_TR_BankTransaction_2_Rec(_WF_WorkParams)
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -180,6 +181,7 @@ ERR_:
                     .Show() : .Focus()
                 End With
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -209,6 +211,7 @@ ERR_:
 
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -318,6 +321,7 @@ ERR_:
                 Ret_ = True
 ERR_:
             Catch ex As Exception
+                PublicVariables.Err_.ErrDesc = ex.Message
             Finally
             End Try
             If cn_.State = ConnectionState.Open Then cn_.Close()
@@ -359,6 +363,7 @@ ERR_:
                     EDIT_TR_BankTransaction_2_Pay(_WF_WorkParams)
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -383,6 +388,7 @@ ERR_:
                     .Show() : .Focus()
                 End With
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -411,6 +417,7 @@ ERR_:
 
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -512,6 +519,7 @@ ERR_:
                 Ret_ = True
 ERR_:
             Catch ex As Exception
+                PublicVariables.Err_.ErrDesc = ex.Message
             Finally
             End Try
             If cn_.State = ConnectionState.Open Then cn_.Close()
@@ -550,6 +558,7 @@ ERR_:
                     EDIT_WH_InputDocH(_WF_WorkParams)
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -571,6 +580,7 @@ ERR_:
                     .Show() : .Focus()
                 End With
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -596,6 +606,7 @@ ERR_:
 
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -705,6 +716,7 @@ ERR_:
                     EDIT_WH_OutputDocH(_WF_WorkParams)
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -730,6 +742,7 @@ ERR_:
                     .Show() : .Focus()
                 End With
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
@@ -758,6 +771,7 @@ ERR_:
 
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
