@@ -201,8 +201,8 @@ Public Class TR_FrmEditChequePrintPattern
             End If
             Dim MyControls_ As New ERP_DatabaseLayer.Treasury.TR_ChequePrintControlsProperty(tr, cn)
             ' If SHOW_INFO_ found no controls, the array is empty and this loop does nothing. If
-            ' the array was never assigned, LBound throws, the Catch swallows it, and the save is
-            ' reported as failed.
+            ' the array was never assigned, LBound throws, the Catch keeps its message, and the
+            ' save is reported as failed.
             For I As Integer = LBound(ChequePrintControls_) To UBound(ChequePrintControls_)
                 ' Colours are stored as "R,G,B" text and alpha is dropped. For example, pure red
                 ' is saved as "255,0,0". SHOW_INFO_ splits this format back apart.
@@ -228,6 +228,7 @@ Public Class TR_FrmEditChequePrintPattern
             tr.Commit()
             UPDATE_ = True
         Catch ex As Exception
+            Err_.ErrDesc = ex.Message
         Finally
 
         End Try
