@@ -73,6 +73,7 @@ Partial Public Class TR_FrmNewRecPayH
             IsOK = True
 
         Catch ex As System.Exception
+            Err_.ErrDesc = ex.Message
         Finally
         End Try
 
