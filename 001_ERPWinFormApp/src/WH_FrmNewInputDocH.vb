@@ -269,6 +269,7 @@ Public Class WH_FrmNewInputDocH
                                 If GridEX1.RowCount > 0 Then GridEX1.MoveLast()
                             End If
                         End If
+                        .Dispose()
                     End With
                 Case 10 'فاکتور برگشت از فروش
                     Dim frmSelectGrid As New SL_FrmReturnInvoiceReturnH_ForWH_InputDocH
@@ -282,6 +283,7 @@ Public Class WH_FrmNewInputDocH
                                 If GridEX1.RowCount > 0 Then GridEX1.MoveLast()
                             End If
                         End If
+                        .Dispose()
                     End With
 
 
@@ -298,6 +300,7 @@ Public Class WH_FrmNewInputDocH
                                 If GridEX1.RowCount > 0 Then GridEX1.MoveLast()
                             End If
                         End If
+                        .Dispose()
                     End With
 
 
