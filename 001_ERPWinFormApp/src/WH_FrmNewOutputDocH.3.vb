@@ -331,6 +331,7 @@ Partial Public Class WH_FrmNewOutputDocH
                                 If GridEX1.RowCount > 0 Then GridEX1.MoveLast()
                             End If
                         End If
+                        .Dispose()
                     End With
 
                 Case 2
@@ -344,6 +345,7 @@ Partial Public Class WH_FrmNewOutputDocH
                                 If GridEX1.RowCount > 0 Then GridEX1.MoveLast()
                             End If
                         End If
+                        .Dispose()
                     End With
 
                 Case Else
