@@ -214,6 +214,7 @@ Public Class WH_FrmNewOutputDocH_Temp
                     Me.txtRowDesc.Focus()
                 End If
 
+                .Dispose()
             End With
         Catch ex As Exception
 
