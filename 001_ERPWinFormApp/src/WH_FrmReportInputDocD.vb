@@ -201,6 +201,7 @@ Public Class WH_FrmReportInputDocD
           CM_Good_ID_ = .ReturnRowID
           ShowSelectedGood_Info()
         End If
+        .Dispose()
       End With
     Catch ex As Exception
       Return
