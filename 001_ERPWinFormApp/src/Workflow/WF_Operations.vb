@@ -56,11 +56,12 @@ Namespace Workflow
 
                 myRes = True
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             Finally
             End Try
             ' Every Exit Try skips Commit and lands here. Closing the connection while its
             ' transaction is still pending rolls that transaction back, so a failed step leaves no
-            ' partial update. Exceptions are caught silently and also return False.
+            ' partial update. An exception's message is shown, and False is returned.
             If (sqlcn.State = ConnectionState.Open) Then sqlcn.Close()
             sqlTrans = Nothing
             sqlcn = Nothing
