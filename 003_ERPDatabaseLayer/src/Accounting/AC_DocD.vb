@@ -420,6 +420,7 @@ Public Class AC_DocD
             If Cn_.State = ConnectionState.Open Then Cn_.Close()
         End Try
 
+        If Ds_.Tables.Count = 0 Then Return New DataTable
         Return Ds_.Tables(0)
     End Function
     Public Function Get_New_SortInDocH(ByVal AC_DocH_ID_ As Long) As Long
@@ -458,7 +459,7 @@ Public Class AC_DocD
         Return Result_
     End Function
     Public Function Get_AC_DocH_ID(ByVal AC_Fix_AutoDoc_ID_ As ERP_Common.Enums.AC_Fix_AutoDoc, ByVal AutoDocID_ As Long) As Long
-        Dim Result_ As Long = 1
+        Dim Result_ As Long = -1
         Dim Cn_ As New SqlClient.SqlConnection(CnString)
         Dim Cmd_ As New SqlClient.SqlCommand
 
@@ -495,7 +496,7 @@ Public Class AC_DocD
         Return Result_
     End Function
     Public Function Get_RowID(ByVal AC_Fix_AutoDoc_ID_ As ERP_Common.Enums.AC_Fix_AutoDoc, ByVal AutoDocID_ As Long, ByVal AutoDoc_Recognition_ As Long) As Long
-        Dim Result_ As Long = 1
+        Dim Result_ As Long = -1
         Dim Cn_ As New SqlClient.SqlConnection(CnString)
         Dim Cmd_ As New SqlClient.SqlCommand
 
@@ -609,6 +610,7 @@ Public Class AC_DocD
             If Cn_.State = ConnectionState.Open Then Cn_.Close()
         End Try
 
+        If Ds_.Tables.Count = 0 Then Return New DataTable
         Return Ds_.Tables(0)
     End Function
     Public Function Select_AutoDoc_Articles_Grouped(ByVal AC_Fix_AutoDoc_ID_ As ERP_Common.Enums.AC_Fix_AutoDoc, ByVal AutoDocID_ As Long, ByVal Where_ As String) As DataTable
@@ -742,6 +744,7 @@ Public Class AC_DocD
             If Cn_.State = ConnectionState.Open Then Cn_.Close()
         End Try
 
+        If Ds_.Tables.Count = 0 Then Return New DataTable
         Return Ds_.Tables(0)
     End Function
     Public Function Select_All_2(ByVal AC_DocH_ID_ As Long, ByVal Where_ As String) As DataTable
@@ -1444,6 +1447,7 @@ Public Class AC_DocD
             If Cn_.State = ConnectionState.Open Then Cn_.Close()
         End Try
 
+        If Ds_.Tables.Count = 0 Then Return New DataTable
         Return Ds_.Tables(0)
     End Function
 
