@@ -313,6 +313,7 @@ Namespace Accounting
                 Dim Fixed_ As Boolean = True
                 Dim UpdatedBy_ As Integer = CurrentUserInfo_.RowID
                 Dim DocNoFixed_ As Int64 = Get_New_DocNoFixed()
+                If DocNoFixed_ <= 0 Then Exit Try
 
                 Dim ColumnsName_ As Object() = {Fixed, DocNoFixed, FixedBy}
                 Dim ColumnsValue_ As Object() = {Fixed_, DocNoFixed_, UpdatedBy_}
@@ -468,6 +469,7 @@ Namespace Accounting
                 If cn.State = ConnectionState.Open Then cn.Close()
             End Try
 
+            If Dt_.Tables.Count = 0 Then Return New DataTable()
             Return Dt_.Tables(0)
 
         End Function
@@ -676,7 +678,7 @@ Namespace Accounting
         End Function
 
         Public Function Get_New_DocNoFixed() As Int64
-            Dim Result As Int64 = 1
+            Dim Result As Int64 = -1
             Dim cn As New SqlConnection(CnString)
             Dim Cmd As New SqlCommand
 
@@ -721,7 +723,7 @@ Namespace Accounting
         End Function
 
         Public Function Get_RowID(ByVal DocNo_ As Int64) As Int64
-            Dim Result As Int64 = 1
+            Dim Result As Int64 = -1
             Dim cn As New SqlConnection(CnString)
             Dim Cmd As New SqlCommand
 
