@@ -219,6 +219,7 @@ Namespace Accounting
 
                 'Update all FullRowCode and FullRowName Fields with RowID
                 Dim dtAccounts As DataTable = Select_AccountAndSubAccountsForUpdateFullRowCode(MostUpperRowID)
+                If dtAccounts Is Nothing Then Exit Function
                 Dim AC_Account_ID_ As Long
                 Dim FullRowCode_ As String
                 Dim FullRowName_ As String
@@ -319,6 +320,7 @@ Namespace Accounting
 
             Catch SqlExc_ As SqlException
                 Msg.ErrSql(Msg.GetFarsiException(SqlExc_))
+                Select_By_RowID = New DataTable(SheetName)
                 Exit Function
             Finally
                 Select_Cmd.Dispose()
@@ -433,6 +435,7 @@ Namespace Accounting
                 Select_Part_1 &= ",A." & RowLevel & vbCrLf
                 Select_Part_1 &= "FROM " & SheetName & " A" & vbCrLf
                 Select_Part_1 &= "WHERE (1=1) " & vbCrLf
+                Select_Part_1 &= "AND (A." & GN_Company_ID & " = @" & GN_Company_ID & ")" & vbCrLf
                 If OnlyShowLastNodes_ Then
                     Select_Part_1 &= "AND (A." & RowID & " NOT IN (SELECT ISNULL(EC." & AC_ExpenseCenter_ID & ",-1) FROM " & SheetName & " EC))" & vbCrLf
                 End If
@@ -754,6 +757,7 @@ Namespace Accounting
                 Select_DataAdapter.Fill(Select_DataSet, SheetName)
 
             Catch SqlExc_ As SqlException
+                Msg.ErrSql(Msg.GetFarsiException(SqlExc_))
                 Exit Function
             Finally
                 Select_Cmd.Dispose()
