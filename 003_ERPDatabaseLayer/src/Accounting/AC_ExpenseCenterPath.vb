@@ -75,6 +75,7 @@ Public Class AC_ExpenseCenterPath
                 End If
             End With
         Catch ex As SqlException
+            Throw
         Finally
             Comm.Dispose()
         End Try
@@ -97,6 +98,7 @@ Public Class AC_ExpenseCenterPath
                 End If
             End With
         Catch ex As SqlException
+            Throw
         Finally
             Comm.Dispose()
         End Try
@@ -118,6 +120,7 @@ Public Class AC_ExpenseCenterPath
             Da.SelectCommand = Comm
             Da.Fill(Ds)
         Catch ex As SqlException
+            Throw
         Finally
             Comm.Dispose()
             Da.Dispose()
