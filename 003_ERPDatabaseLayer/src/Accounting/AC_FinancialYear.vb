@@ -198,6 +198,7 @@ Public Class AC_FinancialYear
             Da.Fill(Ds)
         Catch ex As SqlException
             Msg.ErrSql(Msg.GetFarsiException(ex))
+            Ds.Tables.Add(New DataTable)
         Finally
             Comm.Dispose()
             Da.Dispose()
@@ -344,12 +345,14 @@ Public Class AC_FinancialYear
                 _Return = True
             End If
         Catch ex As SqlException
+            _Return = True
             With PublicVariables.Err_
                 .ErrDesc = ex.Message
                 .ErrNumber = Err.Number & "/" & ex.ErrorCode
                 .ErrRutine = ClassFullName_ & "IsExist_FDate"
             End With
         Catch ex As Exception
+            _Return = True
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = CStr(Err.Number)
