@@ -41,6 +41,7 @@ Public Class AC_Fix_AutoDoc
                 .ErrNumber = Err.Number & "/" & ex.ErrorCode
                 .ErrRutine = ClassMethodName_
             End With
+            Throw
         Catch ex As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
@@ -93,6 +94,7 @@ Public Class AC_Fix_AutoDoc
                 .ErrNumber = Err.Number & "/" & ex.ErrorCode
                 .ErrRutine = ClassMethodName_
             End With
+            Throw
         Catch ex As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
