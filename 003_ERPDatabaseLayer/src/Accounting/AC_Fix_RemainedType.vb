@@ -50,6 +50,7 @@ Public Class AC_Fix_RemainedType
             Sql_DataAdapt.Dispose()
             If Sql_Cn.State = ConnectionState.Open Then Sql_Cn.Close()
         End Try
+        If DataSet_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return DataSet_.Tables(0)
     End Function
     Public Function Select_All(Where_ As String) As DataTable
@@ -99,6 +100,7 @@ Public Class AC_Fix_RemainedType
             Sql_DataAdapt.Dispose()
             If Sql_Cn.State = ConnectionState.Open Then Sql_Cn.Close()
         End Try
+        If DataSet_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return DataSet_.Tables(0)
     End Function
 #End Region
