@@ -46,6 +46,7 @@ Public Class AC_Print
             Sql_DataAdapt.Fill(DataSet_)
         Catch ex As SqlClient.SqlException
             WelmeviaLibrary.Msg.ErrSql(WelmeviaLibrary.Msg.GetFarsiException(ex))
+            Return New DataTable
         Finally
             Sql_Cm.Dispose()
             Sql_DataAdapt.Dispose()
@@ -107,6 +108,7 @@ Public Class AC_Print
             Sql_DataAdapt.Fill(DataSet_)
         Catch ex As SqlClient.SqlException
             WelmeviaLibrary.Msg.ErrSql(WelmeviaLibrary.Msg.GetFarsiException(ex))
+            Return New DataTable
         Finally
             Sql_Cm.Dispose()
             Sql_DataAdapt.Dispose()
