@@ -94,6 +94,7 @@ Public Class AC_Project
             If Not Insert_Path(RowID_) Then Exit Try
             Result_ = True
         Catch ex As SqlException
+            WelmeviaLibrary.Msg.ErrSql(WelmeviaLibrary.Msg.GetFarsiException(ex))
         Finally
             Command_.Dispose()
         End Try
@@ -127,6 +128,7 @@ Public Class AC_Project
             If Not Update_FullRowCode(RowID_) Then Exit Try
             Result_ = True
         Catch ex As SqlException
+            WelmeviaLibrary.Msg.ErrSql(WelmeviaLibrary.Msg.GetFarsiException(ex))
         Finally
             Command_.Dispose()
         End Try
@@ -210,6 +212,7 @@ Public Class AC_Project
             DA_.Fill(DS_)
         Catch ex As SqlException
             WelmeviaLibrary.Msg.ErrSql(WelmeviaLibrary.Msg.GetFarsiException(ex))
+            If DS_.Tables.Count = 0 Then DS_.Tables.Add(New DataTable)
         Finally
             SqlCommand_.Dispose()
             DA_.Dispose()
@@ -472,9 +475,9 @@ Public Class AC_Project
             Else
                 Sql_Where_Group_ &= "AND (A.AC_Project_ID = @AC_Project_ID)" & vbCrLf
             End If
-            Sql_Where_Group_ &= "AND ((A.RowCode LIKE N'' + @RowCode + '')" & vbCrLf
-            Sql_Where_Group_ &= "OR (A.RowCode LIKE N'' + @RowCode_Farsi + '')" & vbCrLf
-            Sql_Where_Group_ &= "OR (A.RowCode LIKE N'' + @RowCode_Arabic + ''))" & vbCrLf
+            Sql_Where_Group_ &= "AND ((A.RowCode = N'' + @RowCode + '')" & vbCrLf
+            Sql_Where_Group_ &= "OR (A.RowCode = N'' + @RowCode_Farsi + '')" & vbCrLf
+            Sql_Where_Group_ &= "OR (A.RowCode = N'' + @RowCode_Arabic + ''))" & vbCrLf
             Sql_Where_Group_ &= "AND (A.RowID <> @RowID)" & vbCrLf
             Sql_Where_Group_ &= "" & vbCrLf
             SqlConnection_.Open()
@@ -522,9 +525,9 @@ Public Class AC_Project
             Else
                 Sql_Where_Group_ &= "AND (A.AC_Project_ID = @AC_Project_ID)" & vbCrLf
             End If
-            Sql_Where_Group_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            Sql_Where_Group_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            Sql_Where_Group_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            Sql_Where_Group_ &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            Sql_Where_Group_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            Sql_Where_Group_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             Sql_Where_Group_ &= "AND (A.RowID <> @RowID)" & vbCrLf
             Sql_Where_Group_ &= "" & vbCrLf
             SqlConnection_.Open()
@@ -599,6 +602,7 @@ Public Class AC_Project
             DA_.SelectCommand = SqlCommand_
             DA_.Fill(DS_)
         Catch ex As SqlException
+            Throw
         Finally
             SqlCommand_.Dispose()
             DA_.Dispose()
@@ -667,6 +671,7 @@ Public Class AC_Project
             Loop
             Result_ = True
         Catch ex As SqlException
+            WelmeviaLibrary.Msg.ErrSql(WelmeviaLibrary.Msg.GetFarsiException(ex))
         Finally
         End Try
         Return Result_
