@@ -129,6 +129,7 @@ Public Class AC_ProjectPath
             Adapter.SelectCommand = Command
             Adapter.Fill(DS)
         Catch ex As SqlException
+            Throw
         Finally
             Command.Dispose()
             Adapter.Dispose()
