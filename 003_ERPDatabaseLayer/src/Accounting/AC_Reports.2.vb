@@ -122,6 +122,7 @@ Namespace Accounting
                 DA_Report_Detail.Fill(DS_Report_Detail)
             Catch ex As SqlException
                 Msg.ErrSql(Msg.GetFarsiException(ex))
+                Throw
             Finally
                 CMD_Report_Detail.Dispose()
                 DA_Report_Detail.Dispose()
@@ -233,6 +234,7 @@ Namespace Accounting
                 DA_Report_Detail.Fill(DS_Report_Detail)
             Catch ex As SqlException
                 Msg.ErrSql(Msg.GetFarsiException(ex))
+                Throw
             Finally
                 CMD_Report_Detail.Dispose()
                 DA_Report_Detail.Dispose()
@@ -357,6 +359,7 @@ Namespace Accounting
                 DA_Report_Detail.Fill(DS_Report_Detail)
             Catch ex As SqlException
                 Msg.ErrSql(Msg.GetFarsiException(ex))
+                Throw
             Finally
                 CMD_Report_Detail.Dispose()
                 DA_Report_Detail.Dispose()
@@ -469,6 +472,7 @@ Namespace Accounting
                 DA_Report_Detail.Fill(DS_Report_Detail)
             Catch ex As SqlException
                 Msg.ErrSql(Msg.GetFarsiException(ex))
+                Throw
             Finally
                 CMD_Report_Detail.Dispose()
                 DA_Report_Detail.Dispose()
