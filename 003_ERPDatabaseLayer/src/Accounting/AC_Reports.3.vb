@@ -163,6 +163,7 @@ Namespace Accounting
                 If Conn_.State = ConnectionState.Open Then Conn_.Close()
             End Try
 
+            If Dataset_.Tables.Count = 0 Then Return New Data.DataTable
             Return Dataset_.Tables(0)
         End Function
 
@@ -326,6 +327,7 @@ Namespace Accounting
                 If Conn_.State = ConnectionState.Open Then Conn_.Close()
             End Try
 
+            If Dataset_.Tables.Count = 0 Then Return New Data.DataTable
             Return Dataset_.Tables(0)
         End Function
 
@@ -482,6 +484,7 @@ Namespace Accounting
                 If Conn_.State = ConnectionState.Open Then Conn_.Close()
             End Try
 
+            If Dataset_.Tables.Count = 0 Then Return New Data.DataTable
             Return Dataset_.Tables(0)
         End Function
 
