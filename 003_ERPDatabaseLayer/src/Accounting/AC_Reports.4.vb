@@ -163,7 +163,7 @@ Partial Public Class AC_Reports
 
         End Try
 
-        GardeshAccountsInOneProject = ds.Tables(0)
+        If ds.Tables.Count > 0 Then GardeshAccountsInOneProject = ds.Tables(0) Else GardeshAccountsInOneProject = New DataTable
 
     End Function
 
@@ -322,7 +322,7 @@ Partial Public Class AC_Reports
 
         End Try
 
-        GardeshExpenseCentersInOneProject = ds.Tables(0)
+        If ds.Tables.Count > 0 Then GardeshExpenseCentersInOneProject = ds.Tables(0) Else GardeshExpenseCentersInOneProject = New DataTable
 
     End Function
 
@@ -474,7 +474,7 @@ Partial Public Class AC_Reports
 
         End Try
 
-        GardeshAccountFloatsInOneProject = ds.Tables(0)
+        If ds.Tables.Count > 0 Then GardeshAccountFloatsInOneProject = ds.Tables(0) Else GardeshAccountFloatsInOneProject = New DataTable
 
     End Function
 
