@@ -176,6 +176,7 @@ Partial Public Class AC_Reports
             End If
         End Try
 
+        If Ds_.Tables.Count = 0 Then Return New DataTable
         Return Ds_.Tables(0)
 
     End Function
@@ -347,6 +348,7 @@ Partial Public Class AC_Reports
             End If
         End Try
 
+        If Ds_.Tables.Count = 0 Then Return New DataTable
         Return Ds_.Tables(0)
 
     End Function
@@ -512,6 +514,7 @@ Partial Public Class AC_Reports
             End If
         End Try
 
+        If Ds_.Tables.Count = 0 Then Return New DataTable
         Return Ds_.Tables(0)
 
     End Function
