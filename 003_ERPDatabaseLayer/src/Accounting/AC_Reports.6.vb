@@ -149,6 +149,7 @@ Namespace Accounting
 
             Catch ex As SqlException
                 Msg.ErrSql(Msg.GetFarsiException(ex))
+                Throw
             Finally
                 CM.Dispose()
                 DA.Dispose()
@@ -296,6 +297,7 @@ Namespace Accounting
 
             Catch ex As SqlException
                 Msg.ErrSql(Msg.GetFarsiException(ex))
+                Throw
             Finally
                 CM.Dispose()
                 DA.Dispose()
@@ -443,6 +445,7 @@ Namespace Accounting
 
             Catch ex As SqlException
                 Msg.ErrSql(Msg.GetFarsiException(ex))
+                Throw
             Finally
                 CM.Dispose()
                 DA.Dispose()
