@@ -105,6 +105,7 @@ Partial Public Class AC_Reports
             DA.Fill(DS)
         Catch ex As SqlException
             Msg.ErrSql(Msg.GetFarsiException(ex))
+            Return New DataTable()
         Finally
             CmC.Dispose()
             DA.Dispose()
@@ -277,6 +278,7 @@ Partial Public Class AC_Reports
             DA.Fill(DS)
         Catch ex As SqlException
             Msg.ErrSql(Msg.GetFarsiException(ex))
+            Return New DataTable()
         Finally
             CmC.Dispose()
             DA.Dispose()
@@ -447,6 +449,7 @@ Partial Public Class AC_Reports
             DA.Fill(DS)
         Catch ex As SqlException
             Msg.ErrSql(Msg.GetFarsiException(ex))
+            Return New DataTable()
         Finally
             CmC.Dispose()
             DA.Dispose()
