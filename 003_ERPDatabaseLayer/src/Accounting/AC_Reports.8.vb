@@ -104,7 +104,7 @@ Namespace Accounting
                 If myCn.State = ConnectionState.Open Then myCn.Close()
 
             End Try
-            Return myDs.Tables(0)
+            Return If(myDs.Tables.Count > 0, myDs.Tables(0), New DataTable)
         End Function
 
         Public Function ViewDocD_AccountKol(ByVal AC_DocH_ID_ As Int64, ByVal Where_ As String) As DataTable
@@ -183,7 +183,7 @@ Namespace Accounting
                 If myCn.State = ConnectionState.Open Then myCn.Close()
 
             End Try
-            Return myDs.Tables(0)
+            Return If(myDs.Tables.Count > 0, myDs.Tables(0), New DataTable)
         End Function
 
 
@@ -263,7 +263,7 @@ Namespace Accounting
                 If myCn.State = ConnectionState.Open Then myCn.Close()
 
             End Try
-            Return myDs.Tables(0)
+            Return If(myDs.Tables.Count > 0, myDs.Tables(0), New DataTable)
         End Function
 
 
