@@ -116,7 +116,7 @@ Namespace Accounting
                     Cn_.Close()
                 End If
             End Try
-            Return DS_.Tables(0)
+            Return If(DS_.Tables.Count > 0, DS_.Tables(0), New DataTable)
         End Function
 
 
@@ -226,7 +226,7 @@ Namespace Accounting
                     Cn_.Close()
                 End If
             End Try
-            Return DS_.Tables(0)
+            Return If(DS_.Tables.Count > 0, DS_.Tables(0), New DataTable)
         End Function
 
 
@@ -307,7 +307,7 @@ Namespace Accounting
                     Cn_.Close()
                 End If
             End Try
-            Return DS_.Tables(0)
+            Return If(DS_.Tables.Count > 0, DS_.Tables(0), New DataTable)
         End Function
 
 
@@ -434,7 +434,7 @@ Namespace Accounting
                     Cn_.Close()
                 End If
             End Try
-            Return DS_.Tables(0)
+            Return If(DS_.Tables.Count > 0, DS_.Tables(0), New DataTable)
         End Function
 
     End Class
