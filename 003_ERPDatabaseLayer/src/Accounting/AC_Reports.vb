@@ -253,6 +253,7 @@ Namespace Accounting
                     .ErrNumber = CStr(Err.Number) & "/" & CStr(Exp.ErrorCode)
                     .ErrRutine = "ERP_DatabaseLayer.Accounting.AC_Reports.ViewDocD_AccountLastLevel_Grouped"
                 End With
+                Throw
 
             Catch ex As Exception
                 With PublicVariables.Err_
@@ -304,7 +305,7 @@ Namespace Accounting
                 SQL += ",A.AC_AccountTree_ID" & vbNewLine
                 SQL += ",A.BedTot" & vbNewLine
                 SQL += ",A.BesTot" & vbNewLine
-                SQL += ",0 AS Mondeh" & vbNewLine
+                SQL += ",A.BedTot * 0 AS Mondeh" & vbNewLine
                 SQL += ",N'' AS MondehType" & vbNewLine
                 SQL += ",A.RowDesc" & vbNewLine
                 SQL += ",DH.FDate" & vbNewLine
@@ -367,6 +368,7 @@ Namespace Accounting
                     .ErrNumber = CStr(Err.Number) & "/" & CStr(Exp.ErrorCode)
                     .ErrRutine = "ERP_DatabaseLayer.Accounting.AC_Reports.DaftarHesab"
                 End With
+                Throw
 
             Catch ex As Exception
                 With PublicVariables.Err_
@@ -491,6 +493,7 @@ Namespace Accounting
                     .ErrNumber = CStr(Err.Number) & "/" & CStr(Exp.ErrorCode)
                     .ErrRutine = "ERP_DatabaseLayer.Accounting.AC_Reports.MonbedDaftarHesab"
                 End With
+                Throw
 
             Catch ex As Exception
                 With PublicVariables.Err_
