@@ -577,6 +577,7 @@ Public Class BN_Account
             End If
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
     End Function
 
@@ -669,6 +670,7 @@ Public Class BN_Account
             End If
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
     End Function
 
@@ -919,7 +921,7 @@ Public Class BN_Account
             Dim SqlStr As String = ""
             SqlStr &= " SET TRANSACTION ISOLATION LEVEL READ UNCOMMITTED; " & vbCrLf
 
-            SqlStr &= "SELECT ISNULL(MAX(A.AccountNo),0) + 1 " & vbCrLf
+            SqlStr &= "SELECT ISNULL(MAX(CASE WHEN A.AccountNo NOT LIKE '%[^0-9]%' THEN CAST(A.AccountNo AS BIGINT) END),0) + 1 " & vbCrLf
             SqlStr &= "FROM BN_Account A" & vbCrLf
             SqlStr &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
             SqlStr &= "AND (ISNUMERIC(A.AccountNo)=1)" & vbCrLf
@@ -1559,9 +1561,9 @@ Public Class BN_Account
                 Case ERP_Common.Enums.IsActive.All
                     WhereActive = ""
                 Case ERP_Common.Enums.IsActive.IsActive
-                    WhereActive = "and (A." & BN_Account.IsActive & "=1)"
+                    WhereActive = "and (BA." & BN_Account.IsActive & "=1)"
                 Case ERP_Common.Enums.IsActive.IsNotActive
-                    WhereActive = "and (A." & BN_Account.IsActive & "=0)"
+                    WhereActive = "and (BA." & BN_Account.IsActive & "=0)"
             End Select
 
             Dim SqlSelect As String = ""
@@ -1639,6 +1641,7 @@ Public Class BN_Account
             End If
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
     End Function
 
