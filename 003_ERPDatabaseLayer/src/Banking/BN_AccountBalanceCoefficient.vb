@@ -157,7 +157,7 @@ Public Class BN_AccountBalanceCoefficient
             Da.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
-        Return ds.Tables(0)
+        Return If(ds.Tables.Count > 0, ds.Tables(0), New DataTable(TableName_))
     End Function
 
     ''' <summary>
