@@ -598,6 +598,7 @@ Public Class BN_AccountBookPage
             da_.Dispose()
             If cn_.State = ConnectionState.Open Then cn_.Close()
         End Try
+        If ds_.Tables.Count = 0 Then Return New DataTable
         Return ds_.Tables(0)
     End Function
 #End Region
@@ -665,6 +666,7 @@ Public Class BN_AccountBookPage
             da_.Dispose()
             If cn_.State = ConnectionState.Open Then cn_.Close()
         End Try
+        If ds_.Tables.Count = 0 Then Return New DataTable
         Return ds_.Tables(0)
     End Function
 #End Region
