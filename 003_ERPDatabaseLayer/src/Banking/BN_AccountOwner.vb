@@ -293,6 +293,7 @@ Public Class BN_AccountOwner
             da.Dispose()
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
+        If dsBasicInf.Tables.Count = 0 Then Return New DataTable
         Return dsBasicInf.Tables(0)
     End Function
 
@@ -378,6 +379,7 @@ Public Class BN_AccountOwner
             da.Dispose()
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
+        If dsBasicInf.Tables.Count = 0 Then Return New DataTable
         Return dsBasicInf.Tables(0)
     End Function
 
@@ -462,6 +464,7 @@ Public Class BN_AccountOwner
             da.Dispose()
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
+        If dsBasicInf.Tables.Count = 0 Then Return New DataTable
         Return dsBasicInf.Tables(0)
     End Function
 
@@ -548,6 +551,7 @@ Public Class BN_AccountOwner
             da.Dispose()
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
+        If dsBasicInf.Tables.Count = 0 Then Return New DataTable
         Return dsBasicInf.Tables(0)
     End Function
 
