@@ -313,6 +313,7 @@ Public Class BN_AccountSignatureHolder
             Da.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
+        If Ds.Tables.Count = 0 Then Ds.Tables.Add()
         Select_By_RowID = Ds.Tables(0)
     End Function
     '------------------------------------
@@ -409,6 +410,7 @@ Public Class BN_AccountSignatureHolder
             Da.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
+        If Ds.Tables.Count = 0 Then Ds.Tables.Add()
         Select_All = Ds.Tables(0)
     End Function
     '------------------------------------
@@ -505,6 +507,7 @@ Public Class BN_AccountSignatureHolder
             Da.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
+        If Ds.Tables.Count = 0 Then Ds.Tables.Add()
         Select_All_By_BN_Customer_ID = Ds.Tables(0)
     End Function
     '------------------------------------
