@@ -570,6 +570,8 @@ Public Class BN_AccountTransaction
                         If Update_RemainedPrice(RowID_BeforeDeleted_, _FirstRemainedPrice) = False Then
                             Exit Try
                         End If
+                    Else
+                        Exit Try
                     End If
                 End If
             End If
@@ -711,6 +713,7 @@ End_:
             Da.Dispose()
             If Cn_.State = ConnectionState.Open Then Cn_.Close()
         End Try
+        If Ds.Tables.Count = 0 Then Return New DataTable()
         Return Ds.Tables(0)
     End Function
 
@@ -791,6 +794,7 @@ End_:
             Da.Dispose()
             If Cn_.State = ConnectionState.Open Then Cn_.Close()
         End Try
+        If Ds.Tables.Count = 0 Then Return New DataTable()
         Return Ds.Tables(0)
     End Function
 
@@ -1542,6 +1546,9 @@ End_:
                 AllocatedLoan_ += Interest_Loan_
             Next 'i
         Catch ex As Exception
+            Err_.ErrDesc = Err.Description
+            Err_.ErrNumber = Err.Number
+            Err_.ErrRutine = ClassFullName_ & "Get_AllocatedLoan"
         End Try
         Return AllocatedLoan_
     End Function
