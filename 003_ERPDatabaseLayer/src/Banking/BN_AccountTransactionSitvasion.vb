@@ -266,6 +266,7 @@ Public Class BN_AccountTransactionSitvasion
                 .ErrNumber = CStr(Err.Number) & "/" & SqlExp.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Catch Exp As Exception
 
             With Err_
@@ -273,6 +274,7 @@ Public Class BN_AccountTransactionSitvasion
                 .ErrNumber = CStr(Err.Number)
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Finally
             DbCmd.Dispose()
             DbDataAdapter.Dispose()
@@ -350,6 +352,7 @@ Public Class BN_AccountTransactionSitvasion
                 .ErrNumber = CStr(Err.Number) & "/" & SqlExp.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Catch Exp As Exception
 
             With Err_
@@ -357,6 +360,7 @@ Public Class BN_AccountTransactionSitvasion
                 .ErrNumber = CStr(Err.Number)
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Finally
             DbCmd.Dispose()
             DbDataAdapter.Dispose()
