@@ -335,6 +335,7 @@ Namespace Banking
                 If cn.State = ConnectionState.Open Then cn.Close()
             End Try
 
+            If ds.Tables.Count = 0 Then Return New System.Data.DataTable()
             Return ds.Tables(0)
 
         End Function
@@ -440,6 +441,7 @@ Namespace Banking
                 If cn.State = ConnectionState.Open Then cn.Close()
             End Try
 
+            If ds.Tables.Count = 0 Then Return New System.Data.DataTable()
             Return ds.Tables(0)
         End Function
 
