@@ -298,6 +298,7 @@ Namespace Banking
                     Cn_.Close()
                 End If
             End Try
+            If Ds_.Tables.Count = 0 Then Return New System.Data.DataTable
             Return Ds_.Tables(0)
         End Function
 
@@ -381,6 +382,7 @@ Namespace Banking
                     Cn_.Close()
                 End If
             End Try
+            If Ds_.Tables.Count = 0 Then Return New System.Data.DataTable
             Return Ds_.Tables(0)
         End Function
 
