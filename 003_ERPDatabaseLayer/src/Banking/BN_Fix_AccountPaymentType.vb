@@ -62,7 +62,7 @@ Connection_ As SqlClient.SqlConnection
             Adptr_.Dispose()
             If CnLocal.State = ConnectionState.Open Then CnLocal.Close()
         End Try
-        Return Ds_.Tables(0)
+        Return If(Ds_.Tables.Count > 0, Ds_.Tables(0), New DataTable)
     End Function
     Public Function Select_All(ByVal IsActive_ As ERP_Common.Enums.IsActive, ByVal BN_Customer_ID_ As Long, ByVal Where_ As String) As DataTable
         Dim Adptr_ As New SqlClient.SqlDataAdapter
@@ -105,7 +105,7 @@ Connection_ As SqlClient.SqlConnection
             Adptr_.Dispose()
             If CnLocal.State = ConnectionState.Open Then CnLocal.Close()
         End Try
-        Return Ds_.Tables(0)
+        Return If(Ds_.Tables.Count > 0, Ds_.Tables(0), New DataTable)
     End Function
     Public Function Get_Caption(ByVal RowID_ As Long) As String
         Dim Cmd_ As New SqlClient.SqlCommand
@@ -131,10 +131,12 @@ Connection_ As SqlClient.SqlConnection
             ERP_Common.PublicVariables.Err_.ErrDesc = sqlexp_.Message
             ERP_Common.PublicVariables.Err_.ErrNumber = Err.Number & "/" & sqlexp_.ErrorCode
             ERP_Common.PublicVariables.Err_.ErrRutine = ClassFullName_ & "Get_Caption"
+            Str_ = ""
         Catch exp_ As Exception
             ERP_Common.PublicVariables.Err_.ErrDesc = Err.Description
             ERP_Common.PublicVariables.Err_.ErrNumber = Err.Number
             ERP_Common.PublicVariables.Err_.ErrRutine = ClassFullName_ & "Get_Caption"
+            Str_ = ""
         Finally
             Cmd_ = Nothing
             If CnLocal.State = ConnectionState.Open Then CnLocal.Close()
