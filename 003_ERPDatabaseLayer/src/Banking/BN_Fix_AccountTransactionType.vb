@@ -63,6 +63,7 @@ Connection_ As SqlClient.SqlConnection
             Adptr_.Dispose()
             If CnLocal.State = ConnectionState.Open Then CnLocal.Close()
         End Try
+        If Ds_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return Ds_.Tables(0)
     End Function
     Public Function Select_All(ByVal IsActive_ As ERP_Common.Enums.IsActive, ByVal BN_Customer_ID_ As Long, ByVal Where_ As String) As DataTable
@@ -106,6 +107,7 @@ Connection_ As SqlClient.SqlConnection
             Adptr_.Dispose()
             If CnLocal.State = ConnectionState.Open Then CnLocal.Close()
         End Try
+        If Ds_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return Ds_.Tables(0)
     End Function
     Public Function Get_Caption(ByVal RowID_ As Long) As String
@@ -132,10 +134,12 @@ Connection_ As SqlClient.SqlConnection
             ERP_Common.PublicVariables.Err_.ErrDesc = sqlexp_.Message
             ERP_Common.PublicVariables.Err_.ErrNumber = Err.Number & "/" & sqlexp_.ErrorCode
             ERP_Common.PublicVariables.Err_.ErrRutine = ClassFullName_ & "Get_Caption"
+            Str_ = ""
         Catch exp_ As Exception
             ERP_Common.PublicVariables.Err_.ErrDesc = Err.Description
             ERP_Common.PublicVariables.Err_.ErrNumber = Err.Number
             ERP_Common.PublicVariables.Err_.ErrRutine = ClassFullName_ & "Get_Caption"
+            Str_ = ""
         Finally
             Cmd_ = Nothing
             If CnLocal.State = ConnectionState.Open Then CnLocal.Close()
@@ -166,10 +170,12 @@ Connection_ As SqlClient.SqlConnection
             ERP_Common.PublicVariables.Err_.ErrDesc = sqlexp_.Message
             ERP_Common.PublicVariables.Err_.ErrNumber = Err.Number & "/" & sqlexp_.ErrorCode
             ERP_Common.PublicVariables.Err_.ErrRutine = ClassFullName_ & "Get_RowCode"
+            Str_ = ""
         Catch exp_ As Exception
             ERP_Common.PublicVariables.Err_.ErrDesc = Err.Description
             ERP_Common.PublicVariables.Err_.ErrNumber = Err.Number
             ERP_Common.PublicVariables.Err_.ErrRutine = ClassFullName_ & "Get_RowCode"
+            Str_ = ""
         Finally
             Cmd_ = Nothing
             If CnLocal.State = ConnectionState.Open Then CnLocal.Close()
