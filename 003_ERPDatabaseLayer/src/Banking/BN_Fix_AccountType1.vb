@@ -61,6 +61,7 @@ Public Class BN_Fix_AccountType1
             Adapter_.Dispose()
             If CN_.State = ConnectionState.Open Then CN_.Close()
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable
         Return DS_.Tables(0)
     End Function
     '------------------------------------------------------------------------------------------------------ 
@@ -109,6 +110,7 @@ Public Class BN_Fix_AccountType1
             Adapter_.Dispose()
             If CN_.State = ConnectionState.Open Then CN_.Close()
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable
         Return DS_.Tables(0)
     End Function
     '------------------------------------------------------------------------------------------------------------------    
