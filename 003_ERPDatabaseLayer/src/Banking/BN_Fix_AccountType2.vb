@@ -63,6 +63,7 @@ Public Class BN_Fix_AccountType2
             Adapter_.Dispose()
             If CN_.State = ConnectionState.Open Then CN_.Close()
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable
         Return DS_.Tables(0)
     End Function
     '------------------------------------------------------------------------------------------------------ 
@@ -84,7 +85,7 @@ Public Class BN_Fix_AccountType2
             SQLStr_ &= "(" & SQLC_ & ")Q" & vbCrLf
             SQLStr_ &= "WHERE (1=1) " & vbCrLf
             SQLStr_ &= Where_ & vbCrLf
-            SQLStr_ &= "ORDER BY RowCode ASC" & vbCrLf
+            SQLStr_ &= "ORDER BY RowID ASC" & vbCrLf
             SQLStr_ &= vbCrLf
             CN_.Open()
             With Command_
