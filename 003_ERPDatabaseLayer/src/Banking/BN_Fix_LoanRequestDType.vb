@@ -82,6 +82,7 @@ Public Class BN_Fix_LoanRequestDType
                 Connection_.Close()
             End If
         End Try
+        If DataSet_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return DataSet_.Tables(0)
     End Function
 
@@ -133,6 +134,7 @@ Public Class BN_Fix_LoanRequestDType
                 Connection_.Close()
             End If
         End Try
+        If DataSet_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return DataSet_.Tables(0)
     End Function
 
