@@ -70,12 +70,14 @@ Public Class BN_Fix_MoneyType
                 .ErrNumber = Information.Err().Number & "/" & ex.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Catch ex As Exception
             With Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = Err.Number
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Finally
             _Command.Dispose()
             Adapter_.Dispose()
@@ -121,12 +123,14 @@ Public Class BN_Fix_MoneyType
                 .ErrNumber = Information.Err().Number & "/" & ex.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Catch ex As Exception
             With Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = Err.Number
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Finally
             _Command.Dispose()
             Adapter_.Dispose()
