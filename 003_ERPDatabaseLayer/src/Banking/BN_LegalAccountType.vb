@@ -288,6 +288,7 @@ Public Class BN_LegalAccountType
             If sqlcnToConnect.State = ConnectionState.Open Then sqlcnToConnect.Close()
         End Try
 
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
 
     End Function
@@ -359,6 +360,7 @@ Public Class BN_LegalAccountType
             If sqlcnToConnect.State = ConnectionState.Open Then sqlcnToConnect.Close()
         End Try
 
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
 
     End Function
@@ -380,9 +382,9 @@ Public Class BN_LegalAccountType
             strSQL &= "SELECT COUNT(*) " & vbCrLf
             strSQL &= "FROM BN_LegalAccountType A" & vbCrLf
             strSQL &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            strSQL &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            strSQL &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            strSQL &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            strSQL &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            strSQL &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            strSQL &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             strSQL &= "AND (A.RowID <> @RowID)" & vbCrLf
             strSQL &= "" & vbCrLf
             sqlcnToConnect.Open()
