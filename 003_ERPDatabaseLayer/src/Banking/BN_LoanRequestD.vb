@@ -337,6 +337,7 @@ Public Class BN_LoanRequestD
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable(BN_LoanRequestD.TableName_)
         Return Ds.Tables(0)
 
     End Function
@@ -443,6 +444,7 @@ Public Class BN_LoanRequestD
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable(BN_LoanRequestD.TableName_)
         Return Ds.Tables(0)
 
     End Function
