@@ -381,6 +381,7 @@ Namespace Banking
                 If cn.State = ConnectionState.Open Then cn.Close()
             End Try
 
+            If ds.Tables.Count = 0 Then Return New DataTable
             Return ds.Tables(0)
         End Function
 
@@ -457,6 +458,7 @@ Namespace Banking
                 If cn.State = ConnectionState.Open Then cn.Close()
             End Try
 
+            If ds.Tables.Count = 0 Then Return New DataTable
             Return ds.Tables(0)
         End Function
 
@@ -782,6 +784,7 @@ Namespace Banking
                 If cn.State = ConnectionState.Open Then cn.Close()
             End Try
 
+            If ds.Tables.Count = 0 Then Return New DataTable
             Return ds.Tables(0)
         End Function
 
