@@ -174,6 +174,7 @@ Public Class CM_CodingSystems
             SQL = ""
             SQL &= "UPDATE CM_CodingSystems" & vbNewLine
             SQL &= "SET IsDefault = 0" & vbNewLine
+            SQL &= "WHERE (GN_Company_ID = (SELECT GN_Company_ID FROM CM_CodingSystems WHERE RowID = @RowID))" & vbNewLine
             SQL &= "" & vbNewLine
             SQL &= "UPDATE CM_CodingSystems" & vbNewLine
             SQL &= "SET IsDefault = 1" & vbNewLine
@@ -304,6 +305,7 @@ Public Class CM_CodingSystems
             '-------------------------------------------------
         End Try
         '-------------------------------------------------
+        If dt_Table.Tables.Count = 0 Then Return New DataTable
         Return dt_Table.Tables(0)
         '-------------------------------------------------
     End Function
@@ -384,6 +386,7 @@ Public Class CM_CodingSystems
             '-------------------------------------------------
         End Try
         '-------------------------------------------------
+        If dt_Table.Tables.Count = 0 Then Return New DataTable
         Return dt_Table.Tables(0)
         '-------------------------------------------------
     End Function
@@ -401,9 +404,9 @@ Public Class CM_CodingSystems
             SQL_Command &= "SELECT COUNT(*) " & vbNewLine
             SQL_Command &= "FROM CM_CodingSystems A" & vbNewLine
             SQL_Command &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbNewLine
-            SQL_Command &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbNewLine
-            SQL_Command &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbNewLine
-            SQL_Command &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbNewLine
+            SQL_Command &= "AND ((A.RowName = @RowName)" & vbNewLine
+            SQL_Command &= "OR (A.RowName = @RowName_Farsi)" & vbNewLine
+            SQL_Command &= "OR (A.RowName = @RowName_Arabic))" & vbNewLine
             SQL_Command &= "AND (A.RowID <> @RowID)" & vbNewLine
             SQL_Command &= "" & vbNewLine
             '---------------------------------------------------------------------------
