@@ -91,6 +91,7 @@ Public Class CM_Fix_GoodType1
             '-------------------------------------------------
         End Try
         '-------------------------------------------------
+        If dt_Table.Tables.Count = 0 Then Return New DataTable
         Return dt_Table.Tables(0)
         '-------------------------------------------------
     End Function
@@ -156,6 +157,7 @@ Public Class CM_Fix_GoodType1
             '-------------------------------------------------
         End Try
         '-------------------------------------------------
+        If dt_Table.Tables.Count = 0 Then Return New DataTable
         Return dt_Table.Tables(0)
         '-------------------------------------------------
     End Function
