@@ -404,6 +404,7 @@ Namespace CommodityManagement
                 If Cn.State = ConnectionState.Open Then Cn.Close()
 
             End Try
+            If Ds.Tables.Count = 0 Then Return New DataTable(TableName_)
             Return Ds.Tables(0)
         End Function
         Public Enum FilterGoods
@@ -561,6 +562,7 @@ Namespace CommodityManagement
                 If Cn.State = ConnectionState.Open Then Cn.Close()
 
             End Try
+            If Ds.Tables.Count = 0 Then Return New DataTable(TableName_)
             Return Ds.Tables(0)
         End Function
         Public Function IsUnique_RowName(ByVal RowName_ As String, ByVal RowID_ As Long) As Boolean
