@@ -367,6 +367,9 @@ Namespace CommodityManagement
                     cn.Close()
                 End If
             End Try
+            If ds.Tables.Count = 0 Then
+                Return New DataTable
+            End If
             Return ds.Tables(0)
         End Function
 
@@ -451,6 +454,9 @@ Namespace CommodityManagement
                     cn.Close()
                 End If
             End Try
+            If ds.Tables.Count = 0 Then
+                Return New DataTable
+            End If
             Return ds.Tables(0)
         End Function
 
@@ -479,9 +485,9 @@ Namespace CommodityManagement
                 Else
                     Sql &= "AND (A.CM_GoodCategory_ID = @CM_GoodCategory_ID)" & vbCrLf
                 End If
-                Sql &= "AND ((A.RowCode LIKE N'' + @RowCode + '')" & vbCrLf
-                Sql &= "OR (A.RowCode LIKE N'' + @RowCode_Farsi + '')" & vbCrLf
-                Sql &= "OR (A.RowCode LIKE N'' + @RowCode_Arabic + ''))" & vbCrLf
+                Sql &= "AND ((A.RowCode = N'' + @RowCode + '')" & vbCrLf
+                Sql &= "OR (A.RowCode = N'' + @RowCode_Farsi + '')" & vbCrLf
+                Sql &= "OR (A.RowCode = N'' + @RowCode_Arabic + ''))" & vbCrLf
                 Sql &= "AND (A.RowID <> @RowID)" & vbCrLf
                 Sql &= "" & vbCrLf
 
@@ -730,6 +736,8 @@ Namespace CommodityManagement
                 If dt.Rows.Count > 0 Then
                     CM_GoodCategoryPath_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)(CM_GoodCategory_ID), -1)
                     RowLevel_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)(RowLevel), -1)
+                Else
+                    Exit Try
                 End If
 
                 If cls.Insert_(CM_GoodCategory_ID_, RowLevel_, CM_GoodCategory_ID_, "" & General.Functions.Get_UniqueIdentifier.ToString) = False Then
@@ -745,6 +753,8 @@ Namespace CommodityManagement
                         NextPathID = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)(RowID), -1)
                         CM_GoodCategoryPath_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)(CM_GoodCategory_ID), -1)
                         RowLevel_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(dt.Rows(0)(RowLevel), -1)
+                    Else
+                        Exit Try
                     End If
 
                     If cls.Insert_(CM_GoodCategory_ID_, RowLevel_, NextPathID, "" & General.Functions.Get_UniqueIdentifier.ToString) = False Then
