@@ -90,7 +90,7 @@ ByVal UniqueIdentifierValue_ As String) As Boolean
         Catch SQLexp As SqlException
             Err_.ErrDesc = SQLexp.Message
             ' Holds both codes joined by a slash, as "VB number/SQL error code".
-            Err_.ErrNumber = Err.Number & "/" & SQLexp.ErrorCode
+            Err_.ErrNumber = Err.Number & "/" & SQLexp.Number
             Err_.ErrRutine = ClassFullName_ & "Insert_"
         Catch ex As Exception
             Err_.ErrDesc = Err.Description
@@ -135,7 +135,7 @@ ByVal UniqueIdentifierValue_ As String) As Boolean
 
         Catch SQLexp As SqlException
             Err_.ErrDesc = SQLexp.Message
-            Err_.ErrNumber = Err.Number & "/" & SQLexp.ErrorCode
+            Err_.ErrNumber = Err.Number & "/" & SQLexp.Number
             Err_.ErrRutine = ClassFullName_ & "Delete_"
         Catch ex As Exception
             Err_.ErrDesc = Err.Description
@@ -172,7 +172,7 @@ ByVal UniqueIdentifierValue_ As String) As Boolean
 
         Catch SQLexp As SqlException
             Err_.ErrDesc = SQLexp.Message
-            Err_.ErrNumber = Err.Number & "/" & SQLexp.ErrorCode
+            Err_.ErrNumber = Err.Number & "/" & SQLexp.Number
             Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
         Catch ex As Exception
             Err_.ErrDesc = Err.Description
@@ -187,6 +187,7 @@ ByVal UniqueIdentifierValue_ As String) As Boolean
             End If
         End Try
 
+        If dtResultTable.Tables.Count = 0 Then Return New DataTable
         Return dtResultTable.Tables(0)
     End Function
 
