@@ -230,7 +230,7 @@ Public Class CM_GoodCodes
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
 
-        Return DS.Tables(0)
+        Return If(DS.Tables.Count > 0, DS.Tables(0), New DataTable)
     End Function
     Public Function Select_All(ByVal CM_Good_ID_ As Long, ByVal Where_ As String) As DataTable
         Dim DS As New DataSet
@@ -301,7 +301,7 @@ Public Class CM_GoodCodes
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
 
-        Return DS.Tables(0)
+        Return If(DS.Tables.Count > 0, DS.Tables(0), New DataTable)
     End Function
     Public Function IsUnique_Barcode(ByVal Barcode_ As String, ByVal CM_Good_ID_ As Long) As Boolean
 
@@ -527,7 +527,7 @@ Public Class CM_GoodCodes
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
 
-        Return DS.Tables(0)
+        Return If(DS.Tables.Count > 0, DS.Tables(0), New DataTable)
     End Function
     Public Function Get_Barcode(ByVal CM_Good_ID_ As Long) As String
         Dim Res As String = ""
@@ -542,7 +542,7 @@ Public Class CM_GoodCodes
             SqlStr += "SELECT A.Barcode" & vbCrLf
             SqlStr += "FROM CM_GoodCodes A" & vbCrLf
             SqlStr += "WHERE (A.CM_Good_ID = @CM_Good_ID)" & vbCrLf
-            SqlStr += "AND (A.CM_CodingSystems_ID = (SELECT CS.RowID FROM CM_CodingSystems CS WHERE (CS.IsDefault = 1)))" & vbCrLf
+            SqlStr += "AND (A.CM_CodingSystems_ID = (SELECT CS.RowID FROM CM_CodingSystems CS WHERE (CS.IsDefault = 1) AND (CS.GN_Company_ID = A.GN_Company_ID)))" & vbCrLf
 
             SqlStr += vbCrLf
 
