@@ -302,6 +302,7 @@ Public Class CM_GoodComponents
 
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return (Ds.Tables(0))
 
     End Function
@@ -378,6 +379,7 @@ Public Class CM_GoodComponents
 
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return (Ds.Tables(0))
 
     End Function
