@@ -230,6 +230,7 @@ Namespace CommodityManagement
                 End If
             End Try
 
+            If ds_.Tables.Count = 0 Then Return New DataTable(TableName_)
             Return ds_.Tables(0)
 
         End Function
@@ -292,6 +293,7 @@ Namespace CommodityManagement
                 End If
             End Try
 
+            If ds_.Tables.Count = 0 Then Return New DataTable(TableName_)
             Return ds_.Tables(0)
 
         End Function
