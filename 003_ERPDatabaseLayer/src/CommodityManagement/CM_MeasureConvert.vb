@@ -230,6 +230,7 @@ Public Class CM_MeasureConvert
    If Connection_.State = ConnectionState.Open Then Connection_.Close()
   End Try
 
+  If DS_.Tables.Count = 0 Then Return New DataTable
   Return DS_.Tables(0)
 
  End Function
@@ -305,6 +306,7 @@ Public Class CM_MeasureConvert
    If Connection_.State = ConnectionState.Open Then Connection_.Close()
   End Try
 
+  If DS_.Tables.Count = 0 Then Return New DataTable
   Return DS_.Tables(0)
  End Function
 
