@@ -218,6 +218,7 @@ Public Class CM_MeasureGroup
             Da_.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
+        If Ds_.Tables.Count = 0 Then Return New DataTable
         Return Ds_.Tables(0)
     End Function
 #End Region
@@ -277,6 +278,7 @@ Public Class CM_MeasureGroup
             Da_.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
+        If Ds_.Tables.Count = 0 Then Return New DataTable
         Return Ds_.Tables(0)
     End Function
 #End Region
