@@ -224,6 +224,7 @@ Public Class CM_MeasureUnit
             End If
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return Ds.Tables(0)
     End Function
 
@@ -300,6 +301,7 @@ Public Class CM_MeasureUnit
             End If
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return Ds.Tables(0)
 
     End Function
