@@ -316,9 +316,13 @@ Namespace ERPFileDB
                 If (Con_.State = ConnectionState.Open) Then Con_.Close()
             End Try
 
-            ' Reads the first table after the Try block, so this line relies on Fill having
-            ' produced a table.
-            Select_By_RowID = ds.Tables(0)
+            ' Reads the first table after the Try block; when Fill produced no table, an empty
+            ' table is returned instead.
+            If ds.Tables.Count > 0 Then
+                Select_By_RowID = ds.Tables(0)
+            Else
+                Select_By_RowID = New DataTable
+            End If
         End Function
         ''' <summary>
         ''' Returns a customer's photo bytes in two steps. It first finds the photo row's RowID
