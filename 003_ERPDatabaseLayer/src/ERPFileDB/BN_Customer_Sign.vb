@@ -268,6 +268,7 @@ Public Class BN_Customer_Sign
             ' Fill throws.
             If MySqlConnection.State = ConnectionState.Open Then MySqlConnection.Close()
         End Try
+        If myDs.Tables.Count = 0 Then myDs.Tables.Add()
         Return myDs.Tables(0)
     End Function
 
