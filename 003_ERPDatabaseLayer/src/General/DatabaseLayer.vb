@@ -92,7 +92,9 @@ Namespace General
                 Command.ExecuteNonQuery()
                 Result = True
             Catch ex As SqlException
+                Msg.ErrSql(Msg.GetFarsiException(ex))
             Catch ex As Exception
+                Msg.Err(ex.Message, "خطا")
             Finally
                 Command.Dispose()
             End Try
@@ -192,7 +194,9 @@ Namespace General
                 End With
 
             Catch ex As SqlException
+                Msg.ErrSql(Msg.GetFarsiException(ex))
             Catch ex As Exception
+                Msg.Err(ex.Message, "خطا")
             Finally
                 Command.Dispose()
             End Try
@@ -219,6 +223,7 @@ Namespace General
             Catch ex As SqlException
                 Msg.ErrSql(Msg.GetFarsiException(ex))
             Catch ex As Exception
+                Msg.Err(ex.Message, "خطا")
             Finally
                 Command.Dispose()
                 ResultDs.Dispose()
@@ -390,6 +395,7 @@ Namespace Security
             Catch ex As SqlException
                 Msg.ErrSql(Msg.GetFarsiException(ex))
             Catch ex As Exception
+                Msg.Err(ex.Message, "خطا")
             Finally
                 Command.Dispose()
                 Da.Dispose()
