@@ -111,7 +111,7 @@ Public Class Functions
     Public Shared Function Get_RowID_By_UniqueIdentifier(ByVal TableName_ As String, ByVal UniqueIdentifierValue_ As String) As Double
         ' This initial value is what is returned when the lookup throws before the assignment
         ' below.
-        Dim RowID_ As Double = 1
+        Dim RowID_ As Double = -1
         Dim Cn As SqlConnection = New SqlConnection(PublicVariables.CnString)
         Dim Cmd As SqlCommand = New SqlCommand()
 
