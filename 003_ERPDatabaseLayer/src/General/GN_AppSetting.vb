@@ -214,6 +214,7 @@ Public Class GN_AppSetting
             ' The state check covers a failure in Open, where there is nothing to close.
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
     End Function
     ''' <summary>
@@ -248,6 +249,7 @@ Public Class GN_AppSetting
             sqlAdp.Dispose()
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
     End Function
     ''' <summary>
