@@ -245,6 +245,7 @@ Public Class GN_Appendix
             da.Dispose()
             If CN.State = ConnectionState.Open Then CN.Close()
         End Try
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
     End Function
     Public Function Select_All(GN_Fix_AppendixType_ID_ As ERP_Common.Enums.GN_Fix_AppendixType, DocumentID_ As Int64, Where_ As String) As DataTable
@@ -292,6 +293,7 @@ Public Class GN_Appendix
             da.Dispose()
             If CN.State = ConnectionState.Open Then CN.Close()
         End Try
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
     End Function
 
