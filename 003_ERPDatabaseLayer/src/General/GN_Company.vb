@@ -155,6 +155,7 @@ Public Class GN_Company
       dad.Dispose()
             If cn_temp.State = ConnectionState.Open Then cn_temp.Close()
         End Try
+        If dsi.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return dsi.Tables(0)
     End Function
 
@@ -183,6 +184,7 @@ Public Class GN_Company
             dad.Dispose()
             If cn_temp.State = ConnectionState.Open Then cn_temp.Close()
         End Try
+        If dsi.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return dsi.Tables(0)
     End Function
 
