@@ -71,6 +71,7 @@ Public Class GN_Fix_PersonOrCompany
       dad.Dispose()
       If cn_temp.State = ConnectionState.Open Then cn_temp.Close()
     End Try
+    If dsi.Tables.Count = 0 Then Return Nothing
     Return dsi.Tables(0)
   End Function
 
@@ -117,6 +118,7 @@ Public Class GN_Fix_PersonOrCompany
       dad.Dispose()
       If cn_temp.State = ConnectionState.Open Then cn_temp.Close()
     End Try
+    If dsi.Tables.Count = 0 Then Return Nothing
     Return dsi.Tables(0)
   End Function
 
