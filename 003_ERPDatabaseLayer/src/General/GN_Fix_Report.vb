@@ -127,6 +127,7 @@ Public Class GN_Fix_Report
       dad.Dispose()
       If cn_temp.State = ConnectionState.Open Then cn_temp.Close()
     End Try
+    If dsi.Tables.Count = 0 Then Return New DataTable
     Return dsi.Tables(0)
   End Function
 
