@@ -77,6 +77,7 @@ Namespace General
                 Da.Dispose()
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
+            If Ds.Tables.Count = 0 Then Return New DataTable(TableName_)
             Return Ds.Tables(0)
         End Function
         Public Function Select_All(ByVal GN_Fix_Systems_ID_ As ERP_Common.Enums.GN_Fix_Systems, ByVal Where_ As String) As DataTable
@@ -125,6 +126,7 @@ Namespace General
                 Da.Dispose()
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
+            If Ds.Tables.Count = 0 Then Return New DataTable(TableName_)
             Return Ds.Tables(0)
         End Function
         Public Function Get_Caption(ByVal RowID_ As Long) As String
