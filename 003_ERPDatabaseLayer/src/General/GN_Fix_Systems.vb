@@ -73,6 +73,7 @@ Namespace General
                 Da.Dispose()
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
+            If Ds.Tables.Count = 0 Then Return New DataTable(TableName_)
             Return Ds.Tables(0)
         End Function
         Public Function Select_All(ByVal Where_ As String) As DataTable
@@ -120,6 +121,7 @@ Namespace General
                 Da.Dispose()
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
+            If Ds.Tables.Count = 0 Then Return New DataTable(TableName_)
             Return Ds.Tables(0)
         End Function
 
