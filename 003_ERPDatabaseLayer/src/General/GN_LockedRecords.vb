@@ -258,6 +258,7 @@ Public Class GN_LockedRecords
                 CN_.Close()
             End If
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable()
         Return DS_.Tables(0)
     End Function
 
@@ -341,6 +342,7 @@ Public Class GN_LockedRecords
                 CN_.Close()
             End If
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable()
         Return DS_.Tables(0)
     End Function
 
