@@ -97,6 +97,7 @@ Namespace General
                     Connection_.Close()
                 End If
             End Try
+            If DataSet_.Tables.Count = 0 Then Return New DataTable
             Return DataSet_.Tables(0)
         End Function
 
