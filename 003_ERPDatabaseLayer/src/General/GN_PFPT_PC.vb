@@ -228,6 +228,7 @@ Public Class GN_PFPT_PC
             DataAdapter_.Dispose()
             If Connection_.State = ConnectionState.Open Then Connection_.Close()
         End Try
+        If Ret_.Tables.Count = 0 Then Return New DataTable
         Return Ret_.Tables(0)
     End Function
 
