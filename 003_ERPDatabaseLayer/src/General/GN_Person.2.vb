@@ -458,6 +458,7 @@ Public Class GN_Person
                 SqlCn.Close()
             End If
         End Try
+        If Result_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return Result_.Tables(0)
     End Function
 
@@ -535,6 +536,7 @@ Public Class GN_Person
                 SqlCn.Close()
             End If
         End Try
+        If Result_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return Result_.Tables(0)
     End Function
 
