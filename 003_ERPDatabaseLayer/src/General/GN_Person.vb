@@ -1089,6 +1089,7 @@ Public Class GN_Person
 
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable()
         Return Ds.Tables(0)
 
     End Function
@@ -1189,6 +1190,7 @@ Public Class GN_Person
 
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable()
         Return Ds.Tables(0)
 
     End Function
@@ -1492,7 +1494,7 @@ Public Class GN_Person
 
             Str += " SET TRANSACTION ISOLATION LEVEL READ UNCOMMITTED; " & vbCrLf
 
-            Str += "SELECT ISNULL(MAX(V.RowCode),0) + 1" & vbCrLf
+            Str += "SELECT ISNULL(MAX(CAST(V.RowCode AS BIGINT)),0) + 1" & vbCrLf
             Str += "FROM" & vbCrLf
             Str += "(" & vbCrLf
             Str += "SELECT A.RowCode" & vbCrLf
