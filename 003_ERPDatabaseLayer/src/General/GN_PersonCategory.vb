@@ -422,6 +422,7 @@ Public Class GN_PersonCategory
             If Cn_.State = ConnectionState.Open Then Cn_.Close()
         End Try
 
+        If ds_.Tables.Count = 0 Then Return New DataTable
         Return ds_.Tables(0)
 
     End Function
@@ -449,9 +450,9 @@ Public Class GN_PersonCategory
             Else
                 sSql_ &= "AND (A.GN_PersonCategory_ID = @GN_PersonCategory_ID)" & vbCrLf
             End If
-            sSql_ &= "AND ((A.RowCode LIKE N'' + @RowCode + '')" & vbCrLf
-            sSql_ &= "OR (A.RowCode LIKE N'' + @RowCode_Farsi + '')" & vbCrLf
-            sSql_ &= "OR (A.RowCode LIKE N'' + @RowCode_Arabic + ''))" & vbCrLf
+            sSql_ &= "AND ((A.RowCode = @RowCode)" & vbCrLf
+            sSql_ &= "OR (A.RowCode = @RowCode_Farsi)" & vbCrLf
+            sSql_ &= "OR (A.RowCode = @RowCode_Arabic))" & vbCrLf
             sSql_ &= "AND (A.RowID <> @RowID)" & vbCrLf
             sSql_ &= "" & vbCrLf
 
@@ -514,9 +515,9 @@ Public Class GN_PersonCategory
             Else
                 sSql_ &= "AND (A.GN_PersonCategory_ID = @GN_PersonCategory_ID)" & vbCrLf
             End If
-            sSql_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            sSql_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            sSql_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            sSql_ &= "AND ((A.RowName = @RowName)" & vbCrLf
+            sSql_ &= "OR (A.RowName = @RowName_Farsi)" & vbCrLf
+            sSql_ &= "OR (A.RowName = @RowName_Arabic))" & vbCrLf
             sSql_ &= "AND (A.RowID <> @RowID)" & vbCrLf
             sSql_ &= "" & vbCrLf
 
