@@ -182,6 +182,7 @@ Public Class GN_PersonCategoryType
                 cnTmp.Close()
             End If
         End Try
+        If (ds.Tables.Count = 0) Then Return New DataTable
         Return (ds.Tables(0))
     End Function
     Public Function Select_All(ByVal GN_Fix_PersonType_ID_ As Int64, ByVal IsActive_ As Enums.IsActive, ByVal Where_ As String) As DataTable
@@ -244,6 +245,7 @@ Public Class GN_PersonCategoryType
                 cnTmp.Close()
             End If
         End Try
+        If (ds.Tables.Count = 0) Then Return New DataTable
         Return (ds.Tables(0))
     End Function
     Public Function IsUnique_RowName(ByVal GN_Fix_PersonType_ID_ As Int64, ByVal RowName_ As String, ByVal RowID_ As Int64) As Boolean
@@ -471,6 +473,7 @@ Public Class GN_PersonCategoryType
                 cnTmp.Close()
             End If
         End Try
+        If (ds.Tables.Count = 0) Then Return New DataTable
         Return (ds.Tables(0))
     End Function
 
