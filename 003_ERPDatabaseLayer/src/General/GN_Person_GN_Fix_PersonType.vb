@@ -221,6 +221,9 @@ Namespace General
                 End If
             End Try
 
+            If DT_.Tables.Count = 0 Then
+                Return New DataTable
+            End If
             Return DT_.Tables(0)
         End Function
 
@@ -294,6 +297,9 @@ Namespace General
                 End If
             End Try
 
+            If DT_.Tables.Count = 0 Then
+                Return New DataTable
+            End If
             Return DT_.Tables(0)
         End Function
 
@@ -364,9 +370,9 @@ Namespace General
                 SqlText_ &= "FROM GN_Person_GN_Fix_PersonType A" & vbNewLine
                 SqlText_ &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbNewLine
                 SqlText_ &= "AND (A.GN_Fix_PersonType_ID = @GN_Fix_PersonType_ID)" & vbNewLine
-                SqlText_ &= "AND ((A.RowCode LIKE N'' + @RowCode + '')" & vbNewLine
-                SqlText_ &= "OR (A.RowCode LIKE N'' + @RowCode_Farsi + '')" & vbNewLine
-                SqlText_ &= "OR (A.RowCode LIKE N'' + @RowCode_Arabic + ''))" & vbNewLine
+                SqlText_ &= "AND ((A.RowCode = N'' + @RowCode + '')" & vbNewLine
+                SqlText_ &= "OR (A.RowCode = N'' + @RowCode_Farsi + '')" & vbNewLine
+                SqlText_ &= "OR (A.RowCode = N'' + @RowCode_Arabic + ''))" & vbNewLine
                 SqlText_ &= "AND (A.RowID <> @RowID)" & vbNewLine
                 SqlText_ &= vbNewLine
 
