@@ -370,6 +370,7 @@ Public Class HO_OrganizationChart
             adapter_.Dispose()
             If cn_.State = ConnectionState.Open Then cn_.Close()
         End Try
+        If ds_.Tables.Count = 0 Then Return (New DataTable)
         Return (ds_.Tables(0))
     End Function
 
@@ -389,9 +390,9 @@ Public Class HO_OrganizationChart
             Else
                 SqlStr_ += "AND (A.HO_OrganizationChart_ID = @HO_OrganizationChart_ID)" & vbNewLine
             End If
-            SqlStr_ += "AND ((A.RowCode LIKE N'' + @RowCode + '')" & vbNewLine
-            SqlStr_ += "OR (A.RowCode LIKE N'' + @RowCode_Farsi + '')" & vbNewLine
-            SqlStr_ += "OR (A.RowCode LIKE N'' + @RowCode_Arabic + ''))" & vbNewLine
+            SqlStr_ += "AND ((A.RowCode = N'' + @RowCode + '')" & vbNewLine
+            SqlStr_ += "OR (A.RowCode = N'' + @RowCode_Farsi + '')" & vbNewLine
+            SqlStr_ += "OR (A.RowCode = N'' + @RowCode_Arabic + ''))" & vbNewLine
             SqlStr_ += "AND (A.RowID <> @RowID)" & vbNewLine
             SqlStr_ += vbNewLine
 
