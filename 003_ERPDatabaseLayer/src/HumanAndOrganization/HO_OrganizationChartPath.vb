@@ -202,6 +202,7 @@ Public Class HO_OrganizationChartPath
 			If cnn.State = ConnectionState.Open Then cnn.Close()
 		End Try
 
+		If ds.Tables.Count = 0 Then Return New DataTable(TableName_)
 		Return ds.Tables(0)
 	End Function
 
