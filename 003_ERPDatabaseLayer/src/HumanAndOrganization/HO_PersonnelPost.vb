@@ -291,7 +291,7 @@ Public Class HO_PersonnelPost
             If SqlConn.State = ConnectionState.Open Then SqlConn.Close()
         End Try
 
-        Return DS.Tables(0)
+        Return If(DS.Tables.Count > 0, DS.Tables(0), New DataTable)
     End Function
     Public Function Select_All_(ByVal IsActive_ As ERP_Common.Enums.IsActive,
                                 ByVal HO_Post_ID_ As Int64,
@@ -373,7 +373,7 @@ Public Class HO_PersonnelPost
             If SqlConn.State = ConnectionState.Open Then SqlConn.Close()
         End Try
 
-        Return DS.Tables(0)
+        Return If(DS.Tables.Count > 0, DS.Tables(0), New DataTable)
     End Function
     Public Function IsUnique_GN_Person_GN_Fix_PersonType_ID(ByVal GN_Person_GN_Fix_PersonType_ID_ As Int64,
                                                    ByVal HO_Post_ID_ As Int64,
