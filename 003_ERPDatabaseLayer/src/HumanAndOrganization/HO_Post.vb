@@ -392,9 +392,9 @@ Public Class HO_Post
             Sql_ &= "SELECT COUNT(*) " & vbCrLf
             Sql_ &= "FROM " & TableName_ & " A" & vbCrLf
             Sql_ &= "WHERE (A." & GN_Company_ID & " = @" & GN_Company_ID & ")" & vbCrLf
-            Sql_ &= "AND ((A." & RowCode & " LIKE N'' + @" & RowCode & " + '')" & vbCrLf
-            Sql_ &= "OR (A." & RowCode & " LIKE N'' + @" & RowCode & "_Farsi" & " + '')" & vbCrLf
-            Sql_ &= "OR (A." & RowCode & " LIKE N'' + @" & RowCode & "_Arabic" & " + ''))" & vbCrLf
+            Sql_ &= "AND ((A." & RowCode & " = N'' + @" & RowCode & " + '')" & vbCrLf
+            Sql_ &= "OR (A." & RowCode & " = N'' + @" & RowCode & "_Farsi" & " + '')" & vbCrLf
+            Sql_ &= "OR (A." & RowCode & " = N'' + @" & RowCode & "_Arabic" & " + ''))" & vbCrLf
             Sql_ &= "AND (A.RowID <> @RowID)" & vbCrLf
             Sql_ &= "" & vbCrLf
 
@@ -453,9 +453,9 @@ Public Class HO_Post
             Sql_ &= "SELECT COUNT(*) " & vbCrLf
             Sql_ &= "FROM " & TableName_ & " A" & vbCrLf
             Sql_ &= "WHERE (A." & GN_Company_ID & " = @" & GN_Company_ID & ")" & vbCrLf
-            Sql_ &= "AND ((A." & RowName & " LIKE N'' + @" & RowName & " + '')" & vbCrLf
-            Sql_ &= "OR (A." & RowName & " LIKE N'' + @" & RowName & "_Farsi" & " + '')" & vbCrLf
-            Sql_ &= "OR (A." & RowName & " LIKE N'' + @" & RowName & "_Arabic" & " + ''))" & vbCrLf
+            Sql_ &= "AND ((A." & RowName & " = N'' + @" & RowName & " + '')" & vbCrLf
+            Sql_ &= "OR (A." & RowName & " = N'' + @" & RowName & "_Farsi" & " + '')" & vbCrLf
+            Sql_ &= "OR (A." & RowName & " = N'' + @" & RowName & "_Arabic" & " + ''))" & vbCrLf
             Sql_ &= "AND (A.RowID <> @RowID)" & vbCrLf
             Sql_ &= "" & vbCrLf
 
