@@ -201,10 +201,12 @@ Public Class PR_AccDocPatternType_InvoiceH
             Err_.ErrDesc = SqlExcp.Message
             Err_.ErrNumber = Err.Number & "/" & SqlExcp.ErrorCode
             Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+            Throw
         Catch Excp As Exception
             Err_.ErrDesc = Err.Description
             Err_.ErrNumber = Err.Number
             Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+            Throw
         Finally
             Cmd.Dispose()
             DA.Dispose()
@@ -263,10 +265,12 @@ Public Class PR_AccDocPatternType_InvoiceH
             Err_.ErrDesc = SqlExcp.Message
             Err_.ErrNumber = Err.Number & "/" & SqlExcp.ErrorCode
             Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
         Catch Excp As Exception
             Err_.ErrDesc = Err.Description
             Err_.ErrNumber = Err.Number
             Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
         Finally
             Cmd.Dispose()
             DA.Dispose()
