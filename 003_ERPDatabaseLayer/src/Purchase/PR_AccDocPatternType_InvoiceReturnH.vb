@@ -198,12 +198,14 @@ Public Class PR_AccDocPatternType_InvoiceReturnH
                 .ErrNumber = CStr(Err.Number) & "/" & CStr(SqlExp.ErrorCode)
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Catch Exp As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = CStr(Err.Number)
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Finally
             cmd.Dispose()
             da.Dispose()
@@ -271,12 +273,14 @@ Public Class PR_AccDocPatternType_InvoiceReturnH
                 .ErrNumber = CStr(Err.Number) & "/" & CStr(SqlExp.ErrorCode)
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Catch Exp As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = CStr(Err.Number)
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Finally
             cmd.Dispose()
             da.Dispose()
