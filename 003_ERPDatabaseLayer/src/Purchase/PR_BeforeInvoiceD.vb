@@ -202,11 +202,7 @@ Public Class PR_BeforeInvoiceD
                 Dim Component_ComponentQuantity_ As Decimal
 
                 Dim RowID_F As Int64 = RowID_
-                Dim PR_BeforeInvoiceH_ID_ As Int64 = -1
-                Dim Dt_F As Data.DataTable = Select_By_RowID(RowID_)
-                If Dt_F.Rows.Count > 0 Then
-                    PR_BeforeInvoiceH_ID_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Dt_F.Rows(0)(PR_BeforeInvoiceH_ID), -1)
-                End If
+                Dim PR_BeforeInvoiceH_ID_ As Int64 = Get_PR_BeforeInvoiceH_ID(RowID_)
 
                 Dim CM_GoodComponents_ As New CommodityManagement.CM_GoodComponents
                 Dim Dt_CM_GoodComponents As Data.DataTable = CM_GoodComponents_.Select_All(CM_Good_ID_, "")
@@ -636,10 +632,12 @@ Public Class PR_BeforeInvoiceD
             Err_.ErrDesc = ex.Message
             Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
             Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
         Catch ex As Exception
             Err_.ErrDesc = Err.Description
             Err_.ErrNumber = Err.Number
             Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
         Finally
             cmd.Dispose()
             Da.Dispose()
