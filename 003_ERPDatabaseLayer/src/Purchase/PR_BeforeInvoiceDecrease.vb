@@ -189,12 +189,14 @@ Public Class PR_BeforeInvoiceDecrease
                 .ErrNumber = CStr(Err.Number) & "/" & CStr(ex.ErrorCode)
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Catch ex As Exception
             With Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = CStr(Err.Number)
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Finally
             cmd_.Dispose()
             dataAdapter_.Dispose()
@@ -255,12 +257,14 @@ Public Class PR_BeforeInvoiceDecrease
                 .ErrNumber = CStr(Err.Number) & "/" & CStr(ex.ErrorCode)
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Catch ex As Exception
             With Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = CStr(Err.Number)
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Finally
             cmd_.Dispose()
             dataAdapter_.Dispose()
