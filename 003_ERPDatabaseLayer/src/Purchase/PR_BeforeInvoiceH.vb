@@ -517,7 +517,7 @@ Public Class PR_BeforeInvoiceH
 
         Try
             Dim Appendix As New General.GN_Appendix(Transaction_, Connection_)
-            IsSuccess = Appendix.Delete_(Enums.GN_Fix_AppendixType.PR_BeforeInvoiceD, RowID_)
+            IsSuccess = Appendix.Delete_(Enums.GN_Fix_AppendixType.PR_BeforeInvoiceH, RowID_)
             If IsSuccess = False Then Exit Try
 
             Dim PR_BeforeInvoiceD_ As New PR_BeforeInvoiceD(Transaction_, Connection_)
@@ -691,12 +691,14 @@ Public Class PR_BeforeInvoiceH
             PublicVariables.Err_.ErrDesc = ex.Message
             PublicVariables.Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
             PublicVariables.Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
 
         Catch ex As Exception
 
             PublicVariables.Err_.ErrDesc = Err.Description
             PublicVariables.Err_.ErrNumber = Err.Number
             PublicVariables.Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
 
         Finally
             Cmd.Dispose()
