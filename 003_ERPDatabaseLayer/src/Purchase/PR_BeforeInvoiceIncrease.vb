@@ -208,6 +208,7 @@ Namespace Purchase
                     .ErrNumber = Err.Number & "/" & SqlExc.ErrorCode
                     .ErrRutine = ClassFullName_ & "Select_By_RowID"
                 End With
+                Throw
 
             Catch Exc As Exception
                 With Err_
@@ -215,6 +216,7 @@ Namespace Purchase
                     .ErrNumber = Err.Number
                     .ErrRutine = ClassFullName_ & "Select_By_RowID"
                 End With
+                Throw
             Finally
                 Com_.Dispose()
                 Da_.Dispose()
@@ -279,6 +281,7 @@ Namespace Purchase
                     .ErrNumber = Err.Number & "/" & SqlExc.ErrorCode
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
 
             Catch Exc As Exception
                 With Err_
@@ -286,6 +289,7 @@ Namespace Purchase
                     .ErrNumber = Err.Number
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
             Finally
                 Com_.Dispose()
                 Da_.Dispose()
