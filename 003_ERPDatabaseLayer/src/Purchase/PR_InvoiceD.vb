@@ -827,11 +827,13 @@ Lable_Exit:
             Err_.ErrDesc = SqlExc.Message
             Err_.ErrNumber = Err.Number & "/" & SqlExc.ErrorCode
             Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+            Throw
 
         Catch Exc As Exception
             Err_.ErrDesc = Err.Description
             Err_.ErrNumber = Err.Number
             Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+            Throw
 
         Finally
             SqlCmd_.Dispose()
@@ -900,11 +902,13 @@ Lable_Exit:
             Err_.ErrDesc = SqlExc.Message
             Err_.ErrNumber = Err.Number & "/" & SqlExc.ErrorCode
             Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
 
         Catch Exc As Exception
             Err_.ErrDesc = Err.Description
             Err_.ErrNumber = Err.Number
             Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
 
         Finally
             SqlCmd_.Dispose()
