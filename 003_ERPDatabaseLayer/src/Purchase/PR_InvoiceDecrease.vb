@@ -167,11 +167,13 @@ again:
             PublicVariables.Err_.ErrDesc = sqlExp.Message
             PublicVariables.Err_.ErrNumber = Err.Number & "/" & sqlExp.ErrorCode
             PublicVariables.Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+            Throw
 
         Catch Exp As Exception
             PublicVariables.Err_.ErrDesc = Err.Description
             PublicVariables.Err_.ErrNumber = Err.Number
             PublicVariables.Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+            Throw
 
         Finally
             cmd.Dispose()
@@ -230,11 +232,13 @@ again:
             PublicVariables.Err_.ErrDesc = sqlExp.Message
             PublicVariables.Err_.ErrNumber = Err.Number & "/" & sqlExp.ErrorCode
             PublicVariables.Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
 
         Catch Exp As Exception
             PublicVariables.Err_.ErrDesc = Err.Description
             PublicVariables.Err_.ErrNumber = Err.Number
             PublicVariables.Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
 
         Finally
             cmd.Dispose()
