@@ -207,12 +207,14 @@ Namespace Purchase
 					.ErrNumber = Err.Number & "/" & ex.ErrorCode
 					.ErrRutine = ClassFullName_ & "Select_By_RowID"
 				End With
+				Throw
 			Catch ex As Exception
 				With PublicVariables.Err_
 					.ErrDesc = Err.Description
 					.ErrNumber = Err.Number
 					.ErrRutine = ClassFullName_ & "Select_By_RowID"
 				End With
+				Throw
 
 			Finally
 				SQL_cmd.Dispose()
@@ -275,12 +277,14 @@ Namespace Purchase
 					.ErrNumber = Err.Number & "/" & ex.ErrorCode
 					.ErrRutine = ClassFullName_ & "Select_All"
 				End With
+				Throw
 			Catch ex As Exception
 				With PublicVariables.Err_
 					.ErrDesc = Err.Description
 					.ErrNumber = Err.Number
 					.ErrRutine = ClassFullName_ & "Select_All"
 				End With
+				Throw
 			Finally
 				SQL_cmd.Dispose()
 				SQL_Da.Dispose()
