@@ -404,12 +404,14 @@ Public Class PR_InvoiceH
                 .ErrNumber = CStr(Err.Number) & "/" & CStr(Exp.ErrorCode)
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Catch Exp As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = CStr(Err.Number)
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Finally
             DbCmd.Dispose()
             Adapter.Dispose()
@@ -487,12 +489,14 @@ Public Class PR_InvoiceH
                 .ErrNumber = CStr(Err.Number) & "/" & CStr(Exp.ErrorCode)
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Catch Exp As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = CStr(Err.Number)
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Finally
             DbCmd.Dispose()
             Adapter.Dispose()
@@ -879,12 +883,14 @@ Public Class PR_InvoiceH
                 .ErrNumber = CStr(Err.Number) & "/" & CStr(Exp.ErrorCode)
                 .ErrRutine = ClassFullName_ & "Select_For_PR_InvoiceReturnH"
             End With
+            Throw
         Catch Exp As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = CStr(Err.Number)
                 .ErrRutine = ClassFullName_ & "Select_For_PR_InvoiceReturnH"
             End With
+            Throw
         Finally
             DbCmd.Dispose()
             Adapter.Dispose()
@@ -957,12 +963,14 @@ Public Class PR_InvoiceH
                 .ErrNumber = CStr(Err.Number) & "/" & CStr(Exp.ErrorCode)
                 .ErrRutine = ClassFullName_ & "Select_For_WH_InputDocH"
             End With
+            Throw
         Catch Exp As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = CStr(Err.Number)
                 .ErrRutine = ClassFullName_ & "Select_For_WH_InputDocH"
             End With
+            Throw
         Finally
             DbCmd.Dispose()
             Adapter.Dispose()
@@ -1026,12 +1034,14 @@ Public Class PR_InvoiceH
                 .ErrNumber = CStr(Err.Number) & "/" & CStr(Exp.ErrorCode)
                 .ErrRutine = ClassFullName_ & "Select_For_AutoDoc"
             End With
+            Throw
         Catch Exp As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = CStr(Err.Number)
                 .ErrRutine = ClassFullName_ & "Select_For_AutoDoc"
             End With
+            Throw
         Finally
             DbCmd.Dispose()
             Adapter.Dispose()
