@@ -144,12 +144,14 @@ Public Class PR_InvoiceIncrease
 				.ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
 				.ErrRutine = ClassFullName_ & "Select_By_RowID"
 			End With
+			Throw
 		Catch Exp As Exception
 			With PublicVariables.Err_
 				.ErrDesc = Err.Description
 				.ErrNumber = Err.Number
 				.ErrRutine = ClassFullName_ & "Select_By_RowID"
 			End With
+			Throw
 		Finally
 			Cmd.Dispose()
 			DA.Dispose()
@@ -201,12 +203,14 @@ Public Class PR_InvoiceIncrease
 				.ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
 				.ErrRutine = ClassFullName_ & "Select_All"
 			End With
+			Throw
 		Catch Exp As Exception
 			With PublicVariables.Err_
 				.ErrDesc = Err.Description
 				.ErrNumber = Err.Number
 				.ErrRutine = ClassFullName_ & "Select_All"
 			End With
+			Throw
 		Finally
 			Cmd.Dispose()
 			DA.Dispose()
