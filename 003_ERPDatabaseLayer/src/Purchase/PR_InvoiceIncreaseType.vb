@@ -255,12 +255,14 @@ Namespace Purchase
                     .ErrNumber = CStr(Err.Number) & "/" & CStr(ex.ErrorCode)
                     .ErrRutine = ClassFullName_ & "Select_By_RowID"
                 End With
+                Throw
             Catch ex As Exception
                 With ERP_Common.PublicVariables.Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = CStr(Err.Number)
                     .ErrRutine = ClassFullName_ & "Select_By_RowID"
                 End With
+                Throw
             Finally
                 Command_.Dispose()
                 DataAdapater_.Dispose()
@@ -325,12 +327,14 @@ Namespace Purchase
                     .ErrNumber = CStr(Err.Number) & "/" & CStr(ex.ErrorCode)
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
             Catch ex As Exception
                 With ERP_Common.PublicVariables.Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = CStr(Err.Number)
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
             Finally
                 Command_.Dispose()
                 DataAdapater_.Dispose()
@@ -354,9 +358,9 @@ Namespace Purchase
                 SQL_ &= "SELECT COUNT(*) " & ControlChars.NewLine
                 SQL_ &= "FROM [" & TableName_ & "] A" & ControlChars.NewLine
                 SQL_ &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & ControlChars.NewLine
-                SQL_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & ControlChars.NewLine
-                SQL_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & ControlChars.NewLine
-                SQL_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & ControlChars.NewLine
+                SQL_ &= "AND ((A.RowName = N'' + @RowName + '')" & ControlChars.NewLine
+                SQL_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & ControlChars.NewLine
+                SQL_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & ControlChars.NewLine
                 SQL_ &= "AND (A.RowID <> @RowID)" & ControlChars.NewLine
                 SQL_ &= ControlChars.NewLine
 
