@@ -190,11 +190,13 @@ Namespace Purchase
 				Err_.ErrDesc = ex1.Message
 				Err_.ErrNumber = Err.Number & "/" & ex1.ErrorCode
 				Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+				Throw
 			Catch Exp_ As Exception
 				Dim Err_ As AppErrors = PublicVariables.Err_
 				Err_.ErrDesc = Err.Description
 				Err_.ErrNumber = Err.Number
 				Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+				Throw
 			Finally
 				MyCmd.Dispose()
 				Da_.Dispose()
@@ -253,11 +255,13 @@ Namespace Purchase
 				Err_.ErrDesc = ex1.Message
 				Err_.ErrNumber = Err.Number & "/" & ex1.ErrorCode
 				Err_.ErrRutine = ClassFullName_ & "Select_All"
+				Throw
 			Catch Exp_ As Exception
 				Dim Err_ As AppErrors = PublicVariables.Err_
 				Err_.ErrDesc = Err.Description
 				Err_.ErrNumber = Err.Number
 				Err_.ErrRutine = ClassFullName_ & "Select_All"
+				Throw
 			Finally
 				MyCmd.Dispose()
 				Da_.Dispose()
