@@ -622,12 +622,14 @@ Namespace Purchase
                     .ErrNumber = Err.Number.ToString & "/" & sqlExc.ErrorCode.ToString()
                     .ErrRutine = ClassFullName_ & "Select_By_RowID"
                 End With
+                Throw
             Catch exc As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number
                     .ErrRutine = ClassFullName_ & "Select_By_RowID"
                 End With
+                Throw
             Finally
                 cm.Dispose()
                 da.Dispose()
