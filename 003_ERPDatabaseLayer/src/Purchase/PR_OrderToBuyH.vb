@@ -262,12 +262,14 @@ Namespace Purchase
                     .ErrNumber = Err.Number & "/" & Ex.ErrorCode
                     .ErrRutine = ClassFullName_ & "Select_By_RowID"
                 End With
+                Throw
             Catch ex As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number
                     .ErrRutine = ClassFullName_ & "Select_By_RowID"
                 End With
+                Throw
             Finally
                 Sql_.Dispose()
                 Da.Dispose()
@@ -348,12 +350,14 @@ Namespace Purchase
                     .ErrNumber = Err.Number & "/" & Ex.ErrorCode
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
             Catch ex As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
             Finally
                 Sql_.Dispose()
                 Da.Dispose()
@@ -655,12 +659,14 @@ Namespace Purchase
                     .ErrNumber = Err.Number & "/" & Ex.ErrorCode
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
             Catch ex As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
             Finally
                 Sql_.Dispose()
                 Da.Dispose()
