@@ -149,12 +149,14 @@ Public Class PR_POD_PR_RFPD
                 .ErrNumber = Err.Number & "/" & ex.ErrorCode
                 .ErrRutine = ClassFullName_ + "Select_By_RowID"
             End With
+            Throw
         Catch ex As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = Err.Number
                 .ErrRutine = ClassFullName_ + "Select_By_RowID"
             End With
+            Throw
         Finally
             Cmd.Dispose()
             MyDa.Dispose()
@@ -275,12 +277,14 @@ Public Class PR_POD_PR_RFPD
                 .ErrNumber = Err.Number & "/" & ex.ErrorCode
                 .ErrRutine = ClassFullName_ + "Select_All"
             End With
+            Throw
         Catch ex As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = Err.Number
                 .ErrRutine = ClassFullName_ + "Select_All"
             End With
+            Throw
         Finally
             Cmd.Dispose()
             MyDa.Dispose()
