@@ -265,12 +265,14 @@ Public Class PR_RequestForPurchaseH
                 .ErrNumber = Err.Number & "/" & ex_sql.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Catch ex As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = Err.Number
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Finally
             SelectCommand.Dispose()
             da.Dispose()
@@ -373,12 +375,14 @@ Public Class PR_RequestForPurchaseH
                 .ErrNumber = Err.Number & "/" & ex_sql.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Catch ex As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = Err.Number
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Finally
             SelectCommand.Dispose()
             da.Dispose()
