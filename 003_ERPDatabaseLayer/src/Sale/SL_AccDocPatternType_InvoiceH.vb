@@ -253,6 +253,7 @@ Namespace Sale
                 Err_.ErrDesc = ex.Message
                 Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
                 Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+                Throw
                 Err_ = Nothing
 
             Catch ex As Exception
@@ -260,6 +261,7 @@ Namespace Sale
                 Err_.ErrDesc = Err.Description
                 Err_.ErrNumber = CStr(Err.Number)
                 Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+                Throw
                 Err_ = Nothing
 
             Finally
@@ -331,6 +333,7 @@ Namespace Sale
                 Err_.ErrDesc = ex.Message
                 Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
                 Err_.ErrRutine = ClassFullName_ & "Select_All"
+                Throw
                 Err_ = Nothing
 
             Catch ex As Exception
@@ -338,6 +341,7 @@ Namespace Sale
                 Err_.ErrDesc = Err.Description
                 Err_.ErrNumber = CStr(Err.Number)
                 Err_.ErrRutine = ClassFullName_ & "Select_All"
+                Throw
                 Err_ = Nothing
 
             Finally
