@@ -201,12 +201,14 @@ Namespace Sale
                     .ErrNumber = Err.Number.ToString & "/" & SqlExcept.ErrorCode.ToString
                     .ErrRutine = MethodName_
                 End With
+                Throw
             Catch ex As Exception
                 With PublicVariables.Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number.ToString
                     .ErrRutine = MethodName_
                 End With
+                Throw
             Finally
                 Command.Dispose()
                 DataAdapter.Dispose()
@@ -270,12 +272,14 @@ Namespace Sale
                     .ErrNumber = Err.Number.ToString & "/" & SqlExcept.ErrorCode.ToString
                     .ErrRutine = MethodName_
                 End With
+                Throw
             Catch ex As Exception
                 With PublicVariables.Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number.ToString
                     .ErrRutine = MethodName_
                 End With
+                Throw
             Finally
                 Command.Dispose()
                 DataAdapter.Dispose()
