@@ -299,10 +299,7 @@ Public Class SL_BeforeInvoiceD
             If GoodType1 = 2 Then '2 اگر كالای مركب باشد
                 Dim SL_BeforeInvoiceD_ID As Long = RowID_
                 Dim SL_BeforeInvoiceH_ID As Long = -1
-                Dim DT As DataTable = Select_By_RowID(RowID_)
-                If DT.Rows.Count > 0 Then
-                    SL_BeforeInvoiceH_ID = Validating.GetNumericValue(DT.Rows(0)(SL_BeforeInvoiceD.SL_BeforeInvoiceH_ID), -1)
-                End If
+                SL_BeforeInvoiceH_ID = Get_SL_BeforeInvoiceH_ID(RowID_)
 
                 Dim GoodComponentsFunctions As New ERP_DatabaseLayer.CommodityManagement.CM_GoodComponents
                 Dim GoodComponents As DataTable = GoodComponentsFunctions.Select_All(CM_Good_ID_, "")
@@ -741,10 +738,12 @@ Public Class SL_BeforeInvoiceD
             ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
             ERP_Common.PublicVariables.Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
             ERP_Common.PublicVariables.Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+            Throw
         Catch ex As Exception
             ERP_Common.PublicVariables.Err_.ErrDesc = Err.Description
             ERP_Common.PublicVariables.Err_.ErrNumber = Err.Number
             ERP_Common.PublicVariables.Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+            Throw
         Finally
             Command.Dispose()
             SDA.Dispose()
