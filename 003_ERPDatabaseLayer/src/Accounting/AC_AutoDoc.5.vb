@@ -118,11 +118,10 @@ Partial Public Class AC_AutoDoc
                 Err_.ErrDesc = "سر فصل مربوط به نوع حساب بانکی یافت نشد"
                 GoTo Exit_
             End If
-            ' The coffer head is checked unconditionally, even when the transfer is paid from a
-            ' bank account, because the received-commission lines always post to it and the paid
-            ' commission may too.
+            ' The coffer head is required only when a line posts to it: the main pair paid from
+            ' the coffer, any received commission, or a paid commission of type 0.
             FundBankAccount_AC_AccountFloat_ID = AccountTree_T.Get_AC_AccountTree_ID(ERP_Common.Enums.AC_Fix_AccountType.TR_Fix_Place, TR_Coffer_ID)
-            If FundBankAccount_AC_AccountFloat_ID = -1 Then
+            If FundBankAccount_AC_AccountFloat_ID = -1 And (PayToBankAccountOrCoffer = 0 Or PayToWage1 > 0 Or (PayToWage2 > 0 And PayToWage2Type = 0)) Then
                 Err_.ErrDesc = "سر فصل مربوط به موجودی صندوق یافت نشد"
                 GoTo Exit_
             End If
