@@ -823,6 +823,7 @@ Namespace Accounting
                 End While
                 Insert_Path = True
             Catch SqlExc As SqlException
+                Msg.ErrSql(Msg.GetFarsiException(SqlExc))
             Finally
             End Try
         End Function
