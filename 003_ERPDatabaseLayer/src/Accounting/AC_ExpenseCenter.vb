@@ -667,9 +667,9 @@ Namespace Accounting
                 Else
                     Sql_ &= "AND (A." & AC_ExpenseCenter_ID & " = @" & AC_ExpenseCenter_ID & ")" & vbCrLf
                 End If
-                Sql_ &= "AND ((A." & RowName & " LIKE N'' + @" & RowName & " + '')" & vbCrLf
-                Sql_ &= "OR (A." & RowName & " LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-                Sql_ &= "OR (A." & RowName & " LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+                Sql_ &= "AND ((A." & RowName & " = N'' + @" & RowName & " + '')" & vbCrLf
+                Sql_ &= "OR (A." & RowName & " = N'' + @RowName_Farsi + '')" & vbCrLf
+                Sql_ &= "OR (A." & RowName & " = N'' + @RowName_Arabic + ''))" & vbCrLf
 
                 Sql_ &= "AND (A." & RowID & " <> @" & RowID & ")" & vbCrLf
                 Sql_ &= "" & vbCrLf
