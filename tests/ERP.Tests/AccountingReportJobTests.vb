@@ -437,4 +437,37 @@ Public Class AccountingReportJobTests
             frm.Close()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Ledger_RunsABalanceAboveTwoBillionRials()
+        ' A fourth document of 3,000,000,000 rials on Box, taken away again at the end.
+        Dim u = Functions.Get_UniqueIdentifier().ToString()
+        Dim id As Long = -1
+        F.InTransaction(Sub(tr, cn)
+                            Assert.True(New AC_DocH(tr, cn).Insert_(4, "1404/05/01", AC_Fix_DocHType.AC_Temp, E.GN_Fix_Systems.Accounting, "doc 4", u))
+                            id = CLng(New AC_DocH(tr, cn).Get_RowID(4))
+                            Dim d As New AC_DocD(tr, cn)
+                            Assert.True(d.Insert_(id, Fx.Acc("111"), -1, -1, -1, E.GN_Fix_Systems.Accounting, 3000000000D, 0, d.Get_New_SortInDocH(id), -1, -1, -1, "line", Functions.Get_UniqueIdentifier().ToString()))
+                            Assert.True(d.Insert_(id, Fx.Acc("21"), -1, -1, -1, E.GN_Fix_Systems.Accounting, 0, 3000000000D, d.Get_New_SortInDocH(id), -1, -1, -1, "line", Functions.Get_UniqueIdentifier().ToString()))
+                        End Sub)
+        ERP_WinFormApp.General.GN_FormManager.AC_FrmReportDaftarHesab_Show()
+        Application.DoEvents()
+        Dim frm = Assert.Single(OpenForms(Of AC_FrmReportDaftarHesab)())
+        Try
+            ChooseAccount(frm, "1-1-1")
+            frm.btnSearch.Press()
+            Application.DoEvents()
+            Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
+            Assert.Equal({"1 1000 0 1000 بدهکار", "2 500 0 1500 بدهکار", "3 0 300 1200 بدهکار", "4 3000000000 0 3000001200 بدهکار"}, Shown(frm.GridEX1, "DocNo", "BedTot", "BesTot", "Mondeh", "MondehType"))
+        Finally
+            frm.Close()
+            Dim lines = F.Rows("SELECT RowID FROM AC_DocD WHERE AC_DocH_ID = " & id).Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))).ToArray()
+            F.InTransaction(Sub(tr, cn)
+                                For Each line In lines
+                                    Assert.True(New AC_DocD(tr, cn).Delete_(line))
+                                Next
+                                Assert.True(New AC_DocH(tr, cn).Delete_(id))
+                            End Sub)
+        End Try
+    End Sub
 End Class
