@@ -470,4 +470,28 @@ Public Class AccountingReportJobTests
                             End Sub)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ExpenseCentreBox_FindsTheCentresOfTheCompanyAlone()
+        ' Another company with a centre of its own, typed in while that company is the current one.
+        F.InTransaction(Sub(tr, cn) Assert.True(New GN_Company(tr, cn).Insert_("Other company", "")))
+        Dim mine = PublicVariables.CurrentCompanyInfo_.RowID
+        PublicVariables.CurrentCompanyInfo_.RowID = CLng(F.Scalar("SELECT MAX(RowID) FROM GN_Company"))
+        Try
+            Dim u = Functions.Get_UniqueIdentifier().ToString()
+            F.InTransaction(Sub(tr, cn) Assert.True(New AC_ExpenseCenter(tr, cn).Insert_(-1, "7", "Annex", "", u)))
+        Finally
+            PublicVariables.CurrentCompanyInfo_.RowID = mine
+        End Try
+        Dim frm = OpenMenu(Of AC_FrmReportGardeshAccountsInOneExpenseCenter)(101102102106)
+        Try
+            Pick(frm.txtSearch, "Annex")
+            Assert.Equal(-1L, frm.AC_ucExpenseCenterLastLevelSearch1.AC_ExpenseCenter_ID)
+            Pick(frm.txtSearch, "Office")
+            Assert.Equal(CLng(F.Scalar("SELECT RowID FROM AC_ExpenseCenter WHERE RowName = N'Office'")), frm.AC_ucExpenseCenterLastLevelSearch1.AC_ExpenseCenter_ID)
+            Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
 End Class
