@@ -112,6 +112,7 @@ Public Class BN_Fix_AccountType2
             Adapter_.Dispose()
             If CN_.State = ConnectionState.Open Then CN_.Close()
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable
         Return DS_.Tables(0)
     End Function
     '------------------------------------------------------------------------------------------------------------------    
