@@ -74,23 +74,25 @@ Public Class BankingJobTests
     ''' <summary>
     ''' Adds a customer on the new-customer screens (national number, then the person and his code) and his
     ''' first account (type, real person, payment type, first serial and pages of its book); returns
-    ''' the account screen that follows the save.
+    ''' the account screen that follows the save. An empty AccountNo keeps the number the screen
+    ''' proposes.
     ''' </summary>
-    Private Shared Function NewCustomer(ByVal NationalNumber As String, ByVal First As String, ByVal Last As String, Optional ByVal AccountType As Integer = 3) As BN_FrmNewAccount_2
+    Private Shared Function NewCustomer(ByVal NationalNumber As String, ByVal First As String, ByVal Last As String, Optional ByVal AccountType As Integer = 3, Optional ByVal AccountNo As String = Nothing) As BN_FrmNewAccount_2
         Dim search = Open(Of BN_FrmNewCustomer_1)("BN_FrmNewCustomer_1_Show")
         search.txtNationalNumber.Text = NationalNumber
         Click(search.btnDo)
         Dim person = Assert.Single(OpenForms(Of BN_FrmNewCustomer_2)())
         ' The proposed customer code is the highest code plus one as text compares them, which
-        ' repeats an existing code once there are ten (so does the proposed account number); the user
-        ' types his national number, and an account number of his own.
+        ' repeats an existing code once there are ten; the user types his national number, and an
+        ' account number of his own.
         person.txtRowCode.Text = NationalNumber
         person.txtFirstName.Text = First
         person.txtLastName.Text = Last
         Click(person.btnDo)
         Dim account = Assert.Single(OpenForms(Of BN_FrmNewAccount_1)())
         LastAccountNo += 1
-        account.txtAccountNo.Text = LastAccountNo.ToString()
+        If AccountNo Is Nothing Then AccountNo = LastAccountNo.ToString()
+        If AccountNo <> "" Then account.txtAccountNo.Text = AccountNo
         account.ucfBN_Fix_AccountType1.ID = AccountType
         account.ucfBN_Fix_AccountType2.ID = 1
         account.ucfBN_Fix_AccountPaymentType.ID = 1
@@ -407,6 +409,21 @@ Public Class BankingJobTests
             Click(frm.btnDo)
             Assert.Equal({"خطا: نوع فعالیت حساب حقوقی را وارد کنید"}, dlg.Shown)
             frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewAccount_ProposesTheNumberAfterTheHighest_AndSavesIt()
+        Using dlg As New Dialogs(Main)
+            ' Account numbers of one and two digits, typed; the third account keeps the proposal.
+            NewCustomer("0011111111", "Nima", "Rahimi", AccountNo:="9").Close()
+            NewCustomer("0022222222", "Sara", "Rahimi", AccountNo:="10").Close()
+            Dim highest = F.Rows("SELECT AccountNo FROM BN_Account").Rows.Cast(Of DataRow)().Max(Function(r) CLng(r(0)))
+            Dim shown = NewCustomer("0010101010", "Omid", "Rahimi", AccountNo:="")
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal((highest + 1).ToString(), shown.txtAccountNo.Text)
+            shown.Close()
         End Using
     End Sub
 
