@@ -456,9 +456,9 @@ Public Class HO_OrganizationChart
             Else
                 SqlStr_ += "AND (A.HO_OrganizationChart_ID = @HO_OrganizationChart_ID)" & vbNewLine
             End If
-            SqlStr_ += "AND ((A.RowName LIKE N'' + @RowName + '')" & vbNewLine
-            SqlStr_ += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbNewLine
-            SqlStr_ += "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbNewLine
+            SqlStr_ += "AND ((A.RowName = N'' + @RowName + '')" & vbNewLine
+            SqlStr_ += "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbNewLine
+            SqlStr_ += "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbNewLine
             SqlStr_ += "AND (A.RowID <> @RowID)" & vbNewLine
             SqlStr_ += vbNewLine
 
