@@ -259,9 +259,9 @@ Public Class GN_PersonCategoryType
             strSQL_Determinor &= "FROM " & TableName_ & " A" & vbCrLf
             strSQL_Determinor &= "WHERE (A." & GN_Company_ID & " = @" & GN_Company_ID & ")" & vbCrLf
             strSQL_Determinor &= "AND (A." & GN_Fix_PersonType_ID & " = @" & GN_Fix_PersonType_ID & ")" & vbCrLf
-            strSQL_Determinor &= "AND ((A." & RowName & " LIKE N'' + @" & RowName & " + '')" & vbCrLf
-            strSQL_Determinor &= "OR (A." & RowName & " LIKE N'' + @" & RowName & "_Farsi" & " + '')" & vbCrLf
-            strSQL_Determinor &= "OR (A." & RowName & " LIKE N'' + @" & RowName & "_Arabic" & " + ''))" & vbCrLf
+            strSQL_Determinor &= "AND ((A." & RowName & " = N'' + @" & RowName & " + '')" & vbCrLf
+            strSQL_Determinor &= "OR (A." & RowName & " = N'' + @" & RowName & "_Farsi" & " + '')" & vbCrLf
+            strSQL_Determinor &= "OR (A." & RowName & " = N'' + @" & RowName & "_Arabic" & " + ''))" & vbCrLf
             strSQL_Determinor &= "AND (A." & RowID & " <> @" & RowID & ")" & vbCrLf
             strSQL_Determinor &= "" & vbCrLf
 
