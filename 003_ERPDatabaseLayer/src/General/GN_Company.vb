@@ -201,9 +201,9 @@ Public Class GN_Company
             str += "SELECT COUNT(*) " + vbNewLine
             str += "FROM " + TableName_ + " A" + vbNewLine
             str += "WHERE (A.RowID <> @RowID)" + vbNewLine
-            str += "AND ((A.RowName LIKE N'' + @RowName + '')" + vbNewLine
-            str += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" + vbNewLine
-            str += "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" + vbNewLine
+            str += "AND ((A.RowName = N'' + @RowName + '')" + vbNewLine
+            str += "OR (A.RowName = N'' + @RowName_Farsi + '')" + vbNewLine
+            str += "OR (A.RowName = N'' + @RowName_Arabic + ''))" + vbNewLine
             str += vbNewLine
 
             cn_temp.Open()
