@@ -83,7 +83,7 @@ Namespace General
             Dim _Query As String = " SET TRANSACTION ISOLATION LEVEL READ UNCOMMITTED; " & vbCrLf
             _Query &= "SELECT COUNT(*) FROM GN_Jobs A" & vbCrLf
             _Query &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            _Query &= "AND ((A.RowName LIKE N'' + @RowName + '') OR (A.RowName LIKE N'' + @RowName_Farsi + '') OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            _Query &= "AND ((A.RowName = N'' + @RowName + '') OR (A.RowName = N'' + @RowName_Farsi + '') OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             _Query &= "AND (A.RowID <> @RowID)" & vbCrLf
             Dim cmd As New SqlCommand(_Query)
             With cmd.Parameters
