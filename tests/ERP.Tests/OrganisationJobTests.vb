@@ -187,6 +187,18 @@ Public Class OrganisationJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Menu401100_AUnitNameWithAnUnderscore_IsNotTakenForASimilarName()
+        Dim list = OpenMenu(Of HO_FrmSelectOrganizationChart)(401100)
+        Try
+            Assert.Empty(NewUnit(list, -1, "70", "Site 1"))
+            Assert.Empty(NewUnit(list, -1, "71", "Site_1"))
+            Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM HO_OrganizationChart WHERE RowCode IN ('70', '71')")))
+        Finally
+            list.Close()
+        End Try
+    End Sub
+
     ''' <summary>Adds a post on a unit through the post list's New button.</summary>
     Private Function NewPost(ByVal List As HO_FrmSelectPost, ByVal Unit As Long, ByVal Code As String, ByVal Name As String) As List(Of String)
         List.ucfHO_OrganizationChart.ID = Unit
@@ -266,6 +278,22 @@ Public Class OrganisationJobTests
         Finally
             list.Close()
             units.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Menu401103_APostNameWithAnUnderscore_IsNotTakenForASimilarName()
+        Dim units = OpenMenu(Of HO_FrmSelectOrganizationChart)(401100)
+        Assert.Empty(NewUnit(units, -1, "80", "Front office"))
+        units.Close()
+        Dim unit = UnitID("Front office")
+        Dim list = OpenMenu(Of HO_FrmSelectPost)(401103)
+        Try
+            Assert.Empty(NewPost(list, unit, "801", "Clerk 1"))
+            Assert.Empty(NewPost(list, unit, "802", "Clerk_1"))
+            Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM HO_Post WHERE HO_OrganizationChart_ID = " & unit)))
+        Finally
+            list.Close()
         End Try
     End Sub
 End Class
