@@ -402,6 +402,22 @@ Public Class GeneralJobTests
     End Sub
 
     <Fact>
+    Public Sub CategoryTypeNameWithAnUnderscore_IsNotTakenForASimilarName()
+        Using dlg As New Dialogs(Main)
+            Try
+                NewCategoryType("Level 1").Close()
+                NewCategoryType("Level_1").Close()
+                Assert.Empty(dlg.Shown)
+                Assert.Equal(2L, CLng(F.Scalar("SELECT COUNT(*) FROM GN_PersonCategoryType WHERE RowName IN (N'Level 1', N'Level_1')")))
+            Finally
+                For Each frm In OpenForms(Of GN_FrmNewPersonCategoryType)()
+                    frm.Close()
+                Next
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PersonTypeLists_OfUnlicensedModulesStayHidden_WhileTheStaffListsShow()
         Assert.True(Main.mnuBaseInfo_HO.Visible AndAlso Main.mnuGN_FrmSelectPerson_PersonType_Personal.Visible AndAlso Main.mnuGN_FrmSelectPersonCategoryType_Personal.Visible)
         ' Customers and marketers sit in the sale menu, vendors and suppliers in the purchase menu.
