@@ -427,6 +427,7 @@ Namespace Security
                 Dim sqlExpMsg As String = Msg.GetFarsiException(sqlExp)
                 Msg.ErrSql(sqlExpMsg)
             Catch exp As Exception
+                Msg.Err(exp.Message, "خطا")
             Finally
                 cmd.Dispose()
                 ds.Dispose()
@@ -484,6 +485,7 @@ Namespace Security
                 Dim sqlExpMsg As String = Msg.GetFarsiException(sqlExp)
                 Msg.ErrSql(sqlExpMsg)
             Catch exp As Exception
+                Msg.Err(exp.Message, "خطا")
             Finally
                 cmd.Dispose()
                 da.Dispose()
@@ -607,6 +609,7 @@ Namespace Security
                 Dim sqlExpMsg As String = Msg.GetFarsiException(sqlExp)
                 Msg.ErrSql(sqlExpMsg)
             Catch exp As Exception
+                Msg.Err(exp.Message, "خطا")
             Finally
                 cmd.Dispose()
                 ds.Dispose()
@@ -657,6 +660,7 @@ Namespace Security
                 Dim sqlExpMsg As String = Msg.GetFarsiException(sqlExp)
                 Msg.ErrSql(sqlExpMsg)
             Catch exp As Exception
+                Msg.Err(exp.Message, "خطا")
             Finally
                 cmd.Dispose()
                 da.Dispose()
