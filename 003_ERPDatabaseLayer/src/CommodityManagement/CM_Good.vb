@@ -580,9 +580,9 @@ Namespace CommodityManagement
                 SqlStr &= "FROM CM_Good A" & vbCrLf
 
                 SqlStr &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-                SqlStr &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-                SqlStr &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-                SqlStr &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+                SqlStr &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+                SqlStr &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+                SqlStr &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
 
                 SqlStr &= "AND (A.RowID <> @RowID)" & vbCrLf
                 SqlStr &= vbCrLf
