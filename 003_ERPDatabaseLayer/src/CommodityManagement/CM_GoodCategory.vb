@@ -555,9 +555,9 @@ Namespace CommodityManagement
                 Else
                     Sql &= "AND (A.CM_GoodCategory_ID = @CM_GoodCategory_ID)" & vbCrLf
                 End If
-                Sql &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-                Sql &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-                Sql &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+                Sql &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+                Sql &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+                Sql &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
                 Sql &= "AND (A.RowID <> @RowID)" & vbCrLf
                 Sql &= "" & vbCrLf
 
