@@ -317,9 +317,9 @@ Public Class CM_GoodCodes
             SqlStr += "SELECT COUNT(*) " & vbCrLf
             SqlStr += "FROM CM_GoodCodes A" & vbCrLf
             SqlStr += "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            SqlStr += "AND ((A.Barcode LIKE N'' + @Barcode + '')" & vbCrLf
-            SqlStr += "OR (A.Barcode LIKE N'' + @Barcode_Farsi + '')" & vbCrLf
-            SqlStr += "OR (A.Barcode LIKE N'' + @Barcode_Arabic + ''))" & vbCrLf
+            SqlStr += "AND ((A.Barcode = N'' + @Barcode + '')" & vbCrLf
+            SqlStr += "OR (A.Barcode = N'' + @Barcode_Farsi + '')" & vbCrLf
+            SqlStr += "OR (A.Barcode = N'' + @Barcode_Arabic + ''))" & vbCrLf
             SqlStr += "AND (A.CM_Good_ID <> @CM_Good_ID)" & vbCrLf
 
             SqlStr += vbCrLf
