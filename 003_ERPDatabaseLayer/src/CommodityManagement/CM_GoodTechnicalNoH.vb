@@ -316,9 +316,9 @@ Namespace CommodityManagement
                 SqlStr_ &= "FROM " & TableName_ & " A" & vbCrLf
                 SqlStr_ &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
                 SqlStr_ &= "AND (A.CM_Good_ID = @CM_Good_ID)" & vbCrLf
-                SqlStr_ &= "AND ((A.TechnicalNo LIKE N'' + @RowName + '')" & vbCrLf
-                SqlStr_ &= "OR (A.TechnicalNo LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-                SqlStr_ &= "OR (A.TechnicalNo LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+                SqlStr_ &= "AND ((A.TechnicalNo = N'' + @RowName + '')" & vbCrLf
+                SqlStr_ &= "OR (A.TechnicalNo = N'' + @RowName_Farsi + '')" & vbCrLf
+                SqlStr_ &= "OR (A.TechnicalNo = N'' + @RowName_Arabic + ''))" & vbCrLf
                 SqlStr_ &= "AND (A.RowID <> @RowID)" & vbCrLf
                 SqlStr_ &= "" & vbCrLf
 
