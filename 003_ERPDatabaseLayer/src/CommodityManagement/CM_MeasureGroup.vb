@@ -294,9 +294,9 @@ Public Class CM_MeasureGroup
             Str_Cmd &= "SELECT COUNT(*) " & vbCrLf
             Str_Cmd &= "FROM " & TableName_ & " A" & vbCrLf
             Str_Cmd &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            Str_Cmd &= "AND ((A.RowName LIKE N'' + @" & RowName & " + '')" & vbCrLf
-            Str_Cmd &= "OR (A.RowName LIKE N'' + @" & RowName & "_Farsi + '')" & vbCrLf
-            Str_Cmd &= "OR (A.RowName LIKE N'' + @" & RowName & "_Arabic + ''))" & vbCrLf
+            Str_Cmd &= "AND ((A.RowName = N'' + @" & RowName & " + '')" & vbCrLf
+            Str_Cmd &= "OR (A.RowName = N'' + @" & RowName & "_Farsi + '')" & vbCrLf
+            Str_Cmd &= "OR (A.RowName = N'' + @" & RowName & "_Arabic + ''))" & vbCrLf
             Str_Cmd &= "AND (A.RowID <> @RowID)" & vbCrLf
             Str_Cmd &= "" & vbCrLf
             Cn.Open()
