@@ -320,9 +320,9 @@ Public Class CM_MeasureUnit
             SQLStr += "FROM CM_MeasureUnit A" & vbCrLf
             SQLStr += "WHERE (A." & GN_Company_ID & " = @" & GN_Company_ID & ")" & vbCrLf
             SQLStr += "AND (A." & CM_MeasureGroup_ID & " = @" & CM_MeasureGroup_ID & ")" & vbCrLf
-            SQLStr += "AND ((A." & RowName & " LIKE N'' + @" & RowName & " + '')" & vbCrLf
-            SQLStr += "OR (A." & RowName & " LIKE N'' + @" & RowName & "_Farsi + '')" & vbCrLf
-            SQLStr += "OR (A." & RowName & " LIKE N'' + @" & RowName & "_Arabic + ''))" & vbCrLf
+            SQLStr += "AND ((A." & RowName & " = N'' + @" & RowName & " + '')" & vbCrLf
+            SQLStr += "OR (A." & RowName & " = N'' + @" & RowName & "_Farsi + '')" & vbCrLf
+            SQLStr += "OR (A." & RowName & " = N'' + @" & RowName & "_Arabic + ''))" & vbCrLf
             SQLStr += "AND (A." & RowID & " <> @" & RowID & ")" & vbCrLf
             SQLStr += vbCrLf
             SQLCN.Open()
@@ -378,9 +378,9 @@ Public Class CM_MeasureUnit
             SQLStr += "SELECT RowID " & vbCrLf
             SQLStr += "FROM CM_MeasureUnit A" & vbCrLf
             SQLStr += "WHERE (A." & GN_Company_ID & " = @" & GN_Company_ID & ")" & vbCrLf
-            SQLStr += "AND ((A." & RowName & " LIKE N'' + @" & RowName & " + '')" & vbCrLf
-            SQLStr += "OR (A." & RowName & " LIKE N'' + @" & RowName & "_Farsi + '')" & vbCrLf
-            SQLStr += "OR (A." & RowName & " LIKE N'' + @" & RowName & "_Arabic + ''))" & vbCrLf
+            SQLStr += "AND ((A." & RowName & " = N'' + @" & RowName & " + '')" & vbCrLf
+            SQLStr += "OR (A." & RowName & " = N'' + @" & RowName & "_Farsi + '')" & vbCrLf
+            SQLStr += "OR (A." & RowName & " = N'' + @" & RowName & "_Arabic + ''))" & vbCrLf
             SQLStr += vbCrLf
             SQLCN.Open()
             With SQLC
