@@ -256,6 +256,30 @@ Public Class CommodityJobTests
     End Sub
 
     <Fact>
+    Public Sub CodingSystem_MadeTheDefault_LeavesTheDefaultOfAnotherCompany()
+        Using dlg As New Dialogs(Main)
+            Dim other = CLng(F.Scalar("SELECT MIN(RowID) FROM GN_Company WHERE RowID <> " & PublicVariables.CurrentCompanyInfo_.RowID))
+            F.Scalar("INSERT INTO CM_CodingSystems (GN_Company_ID, RowName, IsDefault) VALUES (" & other & ", N'Other company code', 1)")
+            Dim list = OpenMenu(Of CM_FrmSelectCodingSystems)(201103)
+            Try
+                Dim frm = OpenedBy(Of CM_FrmNewCodingSystems)(list.UcGridToolBar1.btnNew)
+                frm.txtRowName.Text = "Till code"
+                frm.btnSaveAndClose.Press()
+                Application.DoEvents()
+                SelectRow(list.GridEX1, "RowName", "Till code")
+                list.btnUpdateIsDefault.Press()
+                Application.DoEvents()
+                AssertNoErrors()
+                Assert.True(CBool(F.Scalar("SELECT IsDefault FROM CM_CodingSystems WHERE RowName = N'Till code'")))
+                Assert.True(CBool(F.Scalar("SELECT IsDefault FROM CM_CodingSystems WHERE RowName = N'Other company code'")))
+            Finally
+                list.Close()
+                F.Scalar("DELETE FROM CM_CodingSystems WHERE RowName = N'Other company code'")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GoodCategory_NewUnderANodeOfTheTree_ShowsInTheTreeWithItsFullCode()
         Using dlg As New Dialogs(Main)
             Dim list = OpenMenu(Of CM_FrmSelectGoodCategory)(201104)
