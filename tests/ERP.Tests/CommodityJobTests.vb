@@ -280,6 +280,26 @@ Public Class CommodityJobTests
     End Sub
 
     <Fact>
+    Public Sub CodingSystem_ANameWithAnUnderscore_IsNoRepeatOfAnotherName()
+        Using dlg As New Dialogs(Main)
+            Dim list = OpenMenu(Of CM_FrmSelectCodingSystems)(201103)
+            Try
+                For Each name In {"UPC-A", "UPC_A"}
+                    Dim frm = OpenedBy(Of CM_FrmNewCodingSystems)(list.UcGridToolBar1.btnNew)
+                    frm.txtRowName.Text = name
+                    frm.btnSaveAndClose.Press()
+                    Application.DoEvents()
+                    If Not frm.IsDisposed Then frm.Close()
+                Next
+                Assert.Empty(dlg.Shown)
+                Assert.Equal(1L, Count("CM_CodingSystems", "RowName = N'UPC_A'"))
+            Finally
+                list.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GoodCategory_NewUnderANodeOfTheTree_ShowsInTheTreeWithItsFullCode()
         Using dlg As New Dialogs(Main)
             Dim list = OpenMenu(Of CM_FrmSelectGoodCategory)(201104)
