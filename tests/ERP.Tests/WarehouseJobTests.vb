@@ -533,6 +533,28 @@ Public Class WarehouseJobTests
     End Sub
 
     <Fact>
+    Public Sub StockReport_202102100_ShowsThePickedGoodsBarcode_WhileAnotherCompanyHasItsOwnDefaultCodingSystem()
+        Using dlg As New Dialogs(Main)
+            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.CommodityManagement.CM_CodingSystems(tr, cn).Insert_("Shelf code", "", Guid.NewGuid().ToString())))
+            Dim coding = Id("CM_CodingSystems", "RowName = N'Shelf code'")
+            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.CommodityManagement.CM_CodingSystems(tr, cn).Update_IsDefault(coding)))
+            Dim other = CLng(F.Scalar("SELECT MIN(RowID) FROM GN_Company WHERE RowID <> " & PublicVariables.CurrentCompanyInfo_.RowID))
+            F.Scalar("INSERT INTO CM_CodingSystems (GN_Company_ID, RowName, IsDefault) VALUES (" & other & ", N'Other company code', 1)")
+            Dim rivet = NewGood("Rivet", NewUnit("carton"))
+            F.InTransaction(Sub(tr, cn) Assert.True(New ERP_DatabaseLayer.CommodityManagement.CM_GoodCodes(tr, cn).Insert_("6261234", rivet, coding, "", Guid.NewGuid().ToString())))
+
+            Dim report = OpenMenu(Of WH_FrmReportStock)(202102100)
+            Try
+                PickGood(dlg, report.btnSelect_CM_Good, rivet)
+                AssertNoErrors()
+                Assert.Equal("6261234", report.txtBarcode.Text)
+            Finally
+                report.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Reports_202102102_To_202102104_ListTheLinesOfReceiptsIssuesAndRequests()
         Using dlg As New Dialogs(Main)
             Dim house = NewWarehouse("Store G")
