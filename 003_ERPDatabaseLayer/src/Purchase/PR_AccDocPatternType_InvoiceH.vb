@@ -289,9 +289,9 @@ Public Class PR_AccDocPatternType_InvoiceH
             Command += "SELECT COUNT(*) " & vbCrLf
             Command += "FROM PR_AccDocPatternType_InvoiceH A" & vbCrLf
             Command += "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            Command += "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            Command += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            Command += "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            Command += "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            Command += "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            Command += "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             Command += "AND (A.RowID <> @RowID)" & vbCrLf
             Command += vbCrLf
 
