@@ -304,9 +304,9 @@ Public Class PR_AccDocPatternType_InvoiceReturnH
             qry &= "SELECT COUNT(*) " & vbCrLf
             qry &= "FROM PR_AccDocPatternType_InvoiceReturnH A" & vbCrLf
             qry &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            qry &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            qry &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            qry &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            qry &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            qry &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            qry &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             qry &= "AND (A.RowID <> @RowID)" & vbCrLf
             qry &= "" & vbCrLf
 
