@@ -307,9 +307,9 @@ Namespace Purchase
 				StrSQL_ += "SELECT COUNT(*) " & vbCrLf
 				StrSQL_ += "FROM PR_InvoiceDecreaseType A" & vbCrLf
 				StrSQL_ += "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-				StrSQL_ += "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-				StrSQL_ += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-				StrSQL_ += "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+				StrSQL_ += "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+				StrSQL_ += "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+				StrSQL_ += "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
 				StrSQL_ += "AND (A.RowID <> @RowID)" & vbCrLf
 				StrSQL_ += "" & vbCrLf
 				SQL_Cn.Open()
