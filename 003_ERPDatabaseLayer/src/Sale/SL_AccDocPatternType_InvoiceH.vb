@@ -372,9 +372,9 @@ Namespace Sale
                 Qr_Str &= "SELECT COUNT(*) " & vbCrLf
                 Qr_Str &= "FROM " & TableName_ & " A" & vbCrLf
                 Qr_Str &= "WHERE (A." & GN_Company_ID & " = @" & GN_Company_ID & ")" & vbCrLf
-                Qr_Str &= "AND ((A." & RowName & " LIKE N'' + @" & RowName & " + '')" & vbCrLf
-                Qr_Str &= "OR (A." & RowName & " LIKE N'' + @" & RowName & "_Farsi" & " + '')" & vbCrLf
-                Qr_Str &= "OR (A." & RowName & " LIKE N'' + @" & RowName & "_Arabic" & " + ''))" & vbCrLf
+                Qr_Str &= "AND ((A." & RowName & " = N'' + @" & RowName & " + '')" & vbCrLf
+                Qr_Str &= "OR (A." & RowName & " = N'' + @" & RowName & "_Farsi" & " + '')" & vbCrLf
+                Qr_Str &= "OR (A." & RowName & " = N'' + @" & RowName & "_Arabic" & " + ''))" & vbCrLf
                 Qr_Str &= "AND (A." & RowID & " <> @" & RowID & ")" & vbCrLf
                 Qr_Str &= "" & vbCrLf
 
