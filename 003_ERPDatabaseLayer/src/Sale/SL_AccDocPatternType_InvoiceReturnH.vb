@@ -303,9 +303,9 @@ Namespace Sale
                 SQLC += "SELECT COUNT(*) " & ControlChars.NewLine
                 SQLC += "FROM SL_AccDocPatternType_InvoiceReturnH A" & ControlChars.NewLine
                 SQLC += "WHERE (A.GN_Company_ID = @GN_Company_ID)" & ControlChars.NewLine
-                SQLC += "AND ((A.RowName LIKE N'' + @RowName + '')" & ControlChars.NewLine
-                SQLC += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & ControlChars.NewLine
-                SQLC += "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & ControlChars.NewLine
+                SQLC += "AND ((A.RowName = N'' + @RowName + '')" & ControlChars.NewLine
+                SQLC += "OR (A.RowName = N'' + @RowName_Farsi + '')" & ControlChars.NewLine
+                SQLC += "OR (A.RowName = N'' + @RowName_Arabic + ''))" & ControlChars.NewLine
                 SQLC += "AND (A.RowID <> @RowID)" & ControlChars.NewLine
                 SQLC += ControlChars.NewLine
 
