@@ -561,7 +561,7 @@ Namespace Purchase
             Dim cm As New SqlCommand
             Try
                 Dim GN_Appendix As New General.GN_Appendix(Transaction_, Connection_)
-                If Not GN_Appendix.Delete_(Enums.GN_Fix_AppendixType.PR_InvoiceReturnD, RowID_) Then Exit Try
+                If Not GN_Appendix.Delete_(Enums.GN_Fix_AppendixType.PR_InvoiceReturnH, RowID_) Then Exit Try
 
                 Dim PR_InvoiceReturnD As New PR_InvoiceReturnD(Transaction_, Connection_)
                 If Not PR_InvoiceReturnD.Delete_4(RowID_) Then Exit Try
