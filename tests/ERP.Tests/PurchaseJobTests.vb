@@ -331,6 +331,24 @@ Public Class PurchaseJobTests
         End Using
     End Sub
 
+    ''' <summary>A name with an underscore is its own name: a name it would match as a pattern is no repeat of it.</summary>
+    <Theory>
+    <InlineData(203100102L, "PR_InvoiceIncreaseType")>
+    <InlineData(203100103L, "PR_InvoiceDecreaseType")>
+    <InlineData(203100106L, "PR_AccDocPatternType_InvoiceH")>
+    <InlineData(203100107L, "PR_AccDocPatternType_InvoiceReturnH")>
+    Public Sub NamedTypeList_TakesANameWithAnUnderscore_BesideANameItWouldMatchAsAPattern(ByVal Code As Long, ByVal Table As String)
+        Using dlg As New Dialogs(Main)
+            Dim list = Opened(Code)
+            TypeName(list, Function(b) b.btnNew, "Port fee/" & Code)
+            TypeName(list, Function(b) b.btnNew, "Port_fee/" & Code)
+            list.Close()
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(1L, CLng(F.Scalar("SELECT COUNT(*) FROM " & Table & " WHERE RowName = N'Port_fee/" & Code & "'")))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Adds a type through its list's New button (203100102, 103, 106, 107): its name, then in the
     ''' entry screen's posting-account grid each type row's account through the row's chooser
