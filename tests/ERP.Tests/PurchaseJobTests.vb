@@ -1083,5 +1083,31 @@ Public Class PurchaseJobTests
             list.Close()
         End Using
     End Sub
+
+    ''' <summary>A document deleted from its list takes the attachments given to it from that list.</summary>
+    <Theory>
+    <InlineData(203101106L, 2, 4)>
+    <InlineData(203101112L, 5, 8)>
+    Public Sub DocumentList_DeletesADocumentWithItsAttachments(ByVal Code As Long, ByVal Kind As Integer, ByVal AppendixType As Integer)
+        Dim doc = MadeDocument(Kind, 811, "1404/09/05", 1, 2)
+        Dim table = {"PR_RequestForPurchaseH", "PR_PurchaseOrderH", "PR_BeforeInvoiceH", "PR_OrderToBuyH", "PR_InvoiceH", "PR_InvoiceReturnH"}(Kind)
+        Dim attachments = "SELECT COUNT(*) FROM GN_Appendix WHERE DocumentID = " & doc & " AND GN_Fix_AppendixType_ID = " & AppendixType
+        Using dlg As New Dialogs(Main)
+            Dim list = Opened(Code)
+            Dim grid = Find(Of GridEX)(list, "GridEX1")
+            Search(list, False, "811", "811")
+            SelectRow(grid, "RowID", doc)
+            Attach(dlg, CType(list.GetType().GetProperty("btnGN_Appendix", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(list), DevComponents.DotNetBar.ButtonItem), "Signed copy")
+            Assert.Equal(1L, CLng(F.Scalar(attachments)))
+
+            SelectRow(grid, "RowID", doc)
+            Find(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnDelete.Press()
+            Application.DoEvents()
+            list.Close()
+            AssertNoErrors()
+            Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM " & table & " WHERE RowID = " & doc)))
+            Assert.Equal(0L, CLng(F.Scalar(attachments)))
+        End Using
+    End Sub
 #End Region
 End Class
