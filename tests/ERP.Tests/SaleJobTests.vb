@@ -364,6 +364,29 @@ Public Class SaleJobTests
     Public Sub ReturnPatternType_KeepsItsPostingAccounts_204100109()
         TypeWithAccounts(Of SL_FrmSelectAccDocPatternType_InvoiceReturnH, SL_FrmNewAccDocPatternType_InvoiceReturnH)(204100109, "SL_AccDocPatternType_InvoiceReturnH", "Retail returns", "خطا: نوع فاکتور برگشت از فروش را وارد کنید", {27, 28, 29})
     End Sub
+
+    ''' <summary>A pattern named with an underscore is its own name: a pattern it would match as a LIKE pattern is no repeat of it.</summary>
+    <Theory>
+    <InlineData(204100108L, "SL_AccDocPatternType_InvoiceH")>
+    <InlineData(204100109L, "SL_AccDocPatternType_InvoiceReturnH")>
+    Public Sub PatternType_TakesANameWithAnUnderscore_BesideANameItWouldMatchAsAPattern(ByVal Code As Long, ByVal Table As String)
+        Using dlg As New Dialogs(Main)
+            Dim before = Application.OpenForms.Cast(Of Form)().ToList()
+            ERP_WinFormApp.General.GN_MenuClickEvent.Do_Functions(Code)
+            Application.DoEvents()
+            Dim list = Assert.Single(Application.OpenForms.Cast(Of Form)().Except(before))
+            For Each name In {"Cash sale/" & Code, "Cash_sale/" & Code}
+                Dim frm = OpenedBy(Of Form)(Part(Of MelriRia.ucGridToolBar)(list, "UcGridToolBar1").btnNew)
+                Part(Of TextBox)(frm, "txtRowName").Text = name
+                Click(Part(Of Button)(frm, "btnSaveAndClose"))
+                If Not frm.IsDisposed Then frm.Close()
+            Next
+            list.Close()
+            Assert.Empty(dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(1L, Count(Table, "RowName = N'Cash_sale/" & Code & "'"))
+        End Using
+    End Sub
 #End Region
 
 #Region "Documents"
