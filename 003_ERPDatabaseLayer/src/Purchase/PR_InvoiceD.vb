@@ -976,11 +976,13 @@ Lable_Exit:
             Err_.ErrDesc = SqlExc.Message
             Err_.ErrNumber = Err.Number & "/" & SqlExc.ErrorCode
             Err_.ErrRutine = ClassFullName_ & "Select_All_2"
+            Throw
 
         Catch Exc As Exception
             Err_.ErrDesc = Err.Description
             Err_.ErrNumber = Err.Number
             Err_.ErrRutine = ClassFullName_ & "Select_All_2"
+            Throw
 
         Finally
             SqlCmd_.Dispose()
