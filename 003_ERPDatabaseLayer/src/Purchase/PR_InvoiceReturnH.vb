@@ -726,12 +726,14 @@ Namespace Purchase
                     .ErrNumber = Err.Number.ToString & "/" & sqlExc.ErrorCode.ToString()
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
             Catch exc As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
             Finally
                 cm.Dispose()
                 da.Dispose()
@@ -1169,12 +1171,14 @@ Namespace Purchase
                     .ErrNumber = Err.Number.ToString & "/" & sqlExc.ErrorCode.ToString()
                     .ErrRutine = ClassFullName_ & "Select_For_AutoDoc"
                 End With
+                Throw
             Catch exc As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number
                     .ErrRutine = ClassFullName_ & "Select_For_AutoDoc"
                 End With
+                Throw
             Finally
                 cm.Dispose()
                 da.Dispose()
@@ -1351,12 +1355,14 @@ Namespace Purchase
                     .ErrNumber = Err.Number.ToString & "/" & sqlExc.ErrorCode.ToString()
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
             Catch exc As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
             Finally
                 cm.Dispose()
                 da.Dispose()
