@@ -815,10 +815,12 @@ Public Class SL_BeforeInvoiceD
             ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
             ERP_Common.PublicVariables.Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
             ERP_Common.PublicVariables.Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
         Catch ex As Exception
             ERP_Common.PublicVariables.Err_.ErrDesc = Err.Description
             ERP_Common.PublicVariables.Err_.ErrNumber = Err.Number
             ERP_Common.PublicVariables.Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
         Finally
             Command.Dispose()
             SDA.Dispose()
@@ -888,10 +890,12 @@ Public Class SL_BeforeInvoiceD
             ERP_Common.PublicVariables.Err_.ErrDesc = ex.Message
             ERP_Common.PublicVariables.Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
             ERP_Common.PublicVariables.Err_.ErrRutine = ClassFullName_ & "Select_All_2"
+            Throw
         Catch ex As Exception
             ERP_Common.PublicVariables.Err_.ErrDesc = Err.Description
             ERP_Common.PublicVariables.Err_.ErrNumber = Err.Number
             ERP_Common.PublicVariables.Err_.ErrRutine = ClassFullName_ & "Select_All_2"
+            Throw
         Finally
             Command.Dispose()
             SDA.Dispose()
