@@ -482,9 +482,9 @@ Namespace Accounting
                 SQLStrMain_ &= "SELECT COUNT(*) " & vbNewLine
                 SQLStrMain_ &= "FROM AC_AcceptDocLevel A" & vbNewLine
                 SQLStrMain_ &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbNewLine
-                SQLStrMain_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbNewLine
-                SQLStrMain_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbNewLine
-                SQLStrMain_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbNewLine
+                SQLStrMain_ &= "AND ((A.RowName = N'' + @RowName + '')" & vbNewLine
+                SQLStrMain_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbNewLine
+                SQLStrMain_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbNewLine
                 SQLStrMain_ &= "AND (A.RowID <> @RowID)" & vbNewLine
                 SQLStrMain_ &= vbNewLine
 
