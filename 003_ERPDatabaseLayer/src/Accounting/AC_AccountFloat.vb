@@ -433,9 +433,9 @@ Public Class AC_AccountFloat
             SqlText &= "SELECT COUNT(*) " & vbCrLf
             SqlText &= "FROM AC_AccountFloat A" & vbCrLf
             SqlText &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            SqlText &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            SqlText &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            SqlText &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            SqlText &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            SqlText &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            SqlText &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             SqlText &= "AND (A.RowID <> @RowID)" & vbCrLf
             SqlText &= vbCrLf
             '*******************************************
