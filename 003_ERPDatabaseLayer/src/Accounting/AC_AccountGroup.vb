@@ -343,9 +343,9 @@ Public Class AC_AccountGroup
             strSQL &= "AND ((A.RowCode LIKE N'' + @RowCode + '')" & vbCrLf
             strSQL &= "OR (A.RowCode LIKE N'' + @RowCode_Farsi + '')" & vbCrLf
             strSQL &= "OR (A.RowCode LIKE N'' + @RowCode_Arabic + ''))" & vbCrLf
-            strSQL &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            strSQL &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            strSQL &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            strSQL &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            strSQL &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            strSQL &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             strSQL &= "" & vbCrLf
 
             Connection.Open()
@@ -440,9 +440,9 @@ Public Class AC_AccountGroup
             strSQL &= "FROM AC_AccountGroup A" & vbCrLf
             strSQL &= "WHERE (A.AC_FinancialYear_ID = @AC_FinancialYear_ID)" & vbCrLf
             strSQL &= "AND (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            strSQL &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            strSQL &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            strSQL &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            strSQL &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            strSQL &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            strSQL &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             strSQL &= "AND (A.RowID <> @RowID)" & vbCrLf
             strSQL &= "" & vbCrLf
 
@@ -492,9 +492,9 @@ Public Class AC_AccountGroup
             FromQuery &= "WHERE (1=1)" & vbCrLf
             FromQuery &= "AND (A.AC_FinancialYear_ID = @AC_FinancialYear_ID)" & vbCrLf
             FromQuery &= "AND (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            FromQuery &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            FromQuery &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            FromQuery &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            FromQuery &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            FromQuery &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            FromQuery &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             FromQuery &= "" & vbCrLf
 
             Dim strSQL As String = ""
