@@ -1500,9 +1500,9 @@ Public Class AC_AccountTree
             Sql_ &= "OR (A.RowCode LIKE N'' + @RowCode_Farsi + '')" & vbCrLf
             Sql_ &= "OR (A.RowCode LIKE N'' + @RowCode_Arabic + ''))" & vbCrLf
 
-            Sql_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            Sql_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            Sql_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            Sql_ &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            Sql_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            Sql_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
 
             If AC_AccountTree_ID_ = -1 Then
                 Sql_ &= "AND (A.AC_AccountTree_ID IS NULL)" & vbCrLf
@@ -1624,9 +1624,9 @@ Public Class AC_AccountTree
             Sql_ &= "WHERE (A.AC_FinancialYear_ID = @AC_FinancialYear_ID)" & vbCrLf
             Sql_ &= "AND (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
 
-            Sql_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            Sql_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            Sql_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            Sql_ &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            Sql_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            Sql_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
 
             Sql_ &= "AND (A.RowID <> @RowID)" & vbCrLf
             Sql_ &= "AND (A.AC_AccountTree_ID = @AC_AccountTree_ID)" & vbCrLf
@@ -1748,9 +1748,9 @@ Public Class AC_AccountTree
             Sql_ &= "WHERE (A.AC_FinancialYear_ID = @AC_FinancialYear_ID)" & vbCrLf
             Sql_ &= "AND (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
 
-            Sql_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            Sql_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            Sql_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            Sql_ &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            Sql_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            Sql_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
 
             Sql_ &= "AND (A.RowID <> @RowID)" & vbCrLf
             Sql_ &= "AND (A.AC_AccountTree_ID IS NULL)" & vbCrLf
@@ -1876,9 +1876,9 @@ Public Class AC_AccountTree
             Sql_ &= "WHERE (A.AC_FinancialYear_ID = @AC_FinancialYear_ID)" & vbCrLf
             Sql_ &= "AND (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
 
-            Sql_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            Sql_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            Sql_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            Sql_ &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            Sql_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            Sql_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
 
             Sql_ &= "AND (A.RowID <> @RowID)" & vbCrLf
             Sql_ &= "AND (A.AC_AccountTree_ID = @AC_AccountTree_ID)" & vbCrLf
@@ -2002,9 +2002,9 @@ Public Class AC_AccountTree
             Sql_ &= "WHERE (A.AC_FinancialYear_ID = @AC_FinancialYear_ID)" & vbCrLf
             Sql_ &= "AND (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
 
-            Sql_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            Sql_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            Sql_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            Sql_ &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            Sql_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            Sql_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
 
             Sql_ &= "AND (A.RowID <> @RowID)" & vbCrLf
             Sql_ &= "AND (A.AC_AccountTree_ID IS NULL)" & vbCrLf
