@@ -222,9 +222,9 @@ Public Class AC_FinancialYear
             StrSql = StrSql & "SELECT COUNT(*) " & vbCrLf
             StrSql = StrSql & "FROM AC_FinancialYear A" & vbCrLf
             StrSql = StrSql & "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            StrSql = StrSql & "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            StrSql = StrSql & "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            StrSql = StrSql & "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            StrSql = StrSql & "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            StrSql = StrSql & "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            StrSql = StrSql & "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             StrSql = StrSql & "AND (A.RowID <> @RowID)" & vbCrLf
             StrSql = StrSql & "" & vbCrLf
 
