@@ -415,9 +415,9 @@ Namespace Sale
                 SelectCmd += "SELECT COUNT(*) " & vbCrLf
                 SelectCmd += "FROM SL_DeliveryPlace A" & vbCrLf
                 SelectCmd += "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-                SelectCmd += "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-                SelectCmd += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-                SelectCmd += "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+                SelectCmd += "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+                SelectCmd += "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+                SelectCmd += "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
                 SelectCmd += "AND (A.RowID <> @RowID)" & vbCrLf
                 '===================================================== 
                 SelectCmd += vbCrLf
