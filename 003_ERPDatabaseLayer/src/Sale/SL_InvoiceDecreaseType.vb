@@ -302,9 +302,9 @@ Public Class SL_InvoiceDecreaseType
             Query &= "SELECT COUNT(*) " & vbCrLf
             Query &= "FROM SL_InvoiceDecreaseType A" & vbCrLf
             Query &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            Query &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            Query &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            Query &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            Query &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            Query &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            Query &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             Query &= "AND (A.RowID <> @RowID)" & vbCrLf
             Query &= vbCrLf
 
