@@ -410,9 +410,9 @@ Namespace Sale
                 SqlTxt += "SELECT COUNT(*) " & vbNewLine
                 SqlTxt += "FROM SL_InvoiceIncreaseType A" & vbNewLine
                 SqlTxt += "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbNewLine
-                SqlTxt += "AND ((A.RowName LIKE N'' + @RowName + '')" & vbNewLine
-                SqlTxt += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbNewLine
-                SqlTxt += "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbNewLine
+                SqlTxt += "AND ((A.RowName = N'' + @RowName + '')" & vbNewLine
+                SqlTxt += "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbNewLine
+                SqlTxt += "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbNewLine
                 SqlTxt += "AND (A.RowID <> @RowID)" & vbNewLine
                 SqlTxt += "" & vbNewLine
                 '
