@@ -370,9 +370,9 @@ Namespace Sale
                 Str_ &= "SELECT COUNT(*) " & vbNewLine
                 Str_ &= "FROM SL_SaleCenter A" & vbNewLine
                 Str_ &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbNewLine
-                Str_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbNewLine
-                Str_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbNewLine
-                Str_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbNewLine
+                Str_ &= "AND ((A.RowName = N'' + @RowName + '')" & vbNewLine
+                Str_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbNewLine
+                Str_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbNewLine
                 Str_ &= "AND (A.RowID <> @RowID)" & vbNewLine
                 Str_ &= "" & vbNewLine
 
