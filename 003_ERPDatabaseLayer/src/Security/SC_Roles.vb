@@ -242,13 +242,13 @@ Public Class SC_Roles
             SqlStr += "SELECT COUNT(*) " + vbCrLf
             SqlStr += "FROM SC_Roles A" + vbCrLf
             SqlStr += "WHERE (A.RowID <> @RowID)" + vbCrLf
-            SqlStr += "AND ((A.RowName LIKE N'' + @RowName + '')" + vbCrLf
-            SqlStr += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" + vbCrLf
-            SqlStr += "OR (A.RowName LIKE N'' + @RowName_Farsi2 + '')" + vbCrLf
-            SqlStr += "OR (A.RowName LIKE N'' + @RowName_Farsi3 + '')" + vbCrLf
-            SqlStr += "OR (A.RowName LIKE N'' + @RowName_Arabic + '')" + vbCrLf
-            SqlStr += "OR (A.RowName LIKE N'' + @RowName_Arabic2 + '')" + vbCrLf
-            SqlStr += "OR (A.RowName LIKE N'' + @RowName_Arabic3 + ''))" + vbCrLf
+            SqlStr += "AND ((A.RowName = N'' + @RowName + '')" + vbCrLf
+            SqlStr += "OR (A.RowName = N'' + @RowName_Farsi + '')" + vbCrLf
+            SqlStr += "OR (A.RowName = N'' + @RowName_Farsi2 + '')" + vbCrLf
+            SqlStr += "OR (A.RowName = N'' + @RowName_Farsi3 + '')" + vbCrLf
+            SqlStr += "OR (A.RowName = N'' + @RowName_Arabic + '')" + vbCrLf
+            SqlStr += "OR (A.RowName = N'' + @RowName_Arabic2 + '')" + vbCrLf
+            SqlStr += "OR (A.RowName = N'' + @RowName_Arabic3 + ''))" + vbCrLf
             SqlStr += "" + vbCrLf
 
             Cn.Open()
@@ -313,13 +313,13 @@ Public Class SC_Roles
             SqlStr += "SELECT TOP 1 A.RowID " + vbCrLf
             SqlStr += "FROM SC_Roles A" + vbCrLf
             SqlStr += "WHERE (1 = 1)" + vbCrLf
-            SqlStr += "AND ((A.RowName LIKE N'' + @RowName + '')" + vbCrLf
-            SqlStr += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" + vbCrLf
-            SqlStr += "OR (A.RowName LIKE N'' + @RowName_Farsi2 + '')" + vbCrLf
-            SqlStr += "OR (A.RowName LIKE N'' + @RowName_Farsi3 + '')" + vbCrLf
-            SqlStr += "OR (A.RowName LIKE N'' + @RowName_Arabic + '')" + vbCrLf
-            SqlStr += "OR (A.RowName LIKE N'' + @RowName_Arabic2 + '')" + vbCrLf
-            SqlStr += "OR (A.RowName LIKE N'' + @RowName_Arabic3 + ''))" + vbCrLf
+            SqlStr += "AND ((A.RowName = N'' + @RowName + '')" + vbCrLf
+            SqlStr += "OR (A.RowName = N'' + @RowName_Farsi + '')" + vbCrLf
+            SqlStr += "OR (A.RowName = N'' + @RowName_Farsi2 + '')" + vbCrLf
+            SqlStr += "OR (A.RowName = N'' + @RowName_Farsi3 + '')" + vbCrLf
+            SqlStr += "OR (A.RowName = N'' + @RowName_Arabic + '')" + vbCrLf
+            SqlStr += "OR (A.RowName = N'' + @RowName_Arabic2 + '')" + vbCrLf
+            SqlStr += "OR (A.RowName = N'' + @RowName_Arabic3 + ''))" + vbCrLf
             SqlStr += Str1 + vbCrLf
             SqlStr += "" + vbCrLf
 
