@@ -291,13 +291,13 @@ Public Class SC_UserInfo
             Str &= "SELECT COUNT(*) " & vbCrLf
             Str &= "FROM " & TableName_ & " A" & vbCrLf
             Str &= "WHERE (A.RowID <> @RowID)" & vbCrLf
-            Str &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            Str &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            Str &= "OR (A.RowName LIKE N'' + @RowName_Farsi2 + '')" & vbCrLf
-            Str &= "OR (A.RowName LIKE N'' + @RowName_Farsi3 + '')" & vbCrLf
-            Str &= "OR (A.RowName LIKE N'' + @RowName_Arabic + '')" & vbCrLf
-            Str &= "OR (A.RowName LIKE N'' + @RowName_Arabic2 + '')" & vbCrLf
-            Str &= "OR (A.RowName LIKE N'' + @RowName_Arabic3 + ''))" & vbCrLf
+            Str &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            Str &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            Str &= "OR (A.RowName = N'' + @RowName_Farsi2 + '')" & vbCrLf
+            Str &= "OR (A.RowName = N'' + @RowName_Farsi3 + '')" & vbCrLf
+            Str &= "OR (A.RowName = N'' + @RowName_Arabic + '')" & vbCrLf
+            Str &= "OR (A.RowName = N'' + @RowName_Arabic2 + '')" & vbCrLf
+            Str &= "OR (A.RowName = N'' + @RowName_Arabic3 + ''))" & vbCrLf
             Str &= "" & vbCrLf
             Conn.Open()
             With Cmd
@@ -341,13 +341,13 @@ Public Class SC_UserInfo
             Str &= "SELECT COUNT(*) " & vbCrLf
             Str &= "FROM " & TableName_ & " A" & vbCrLf
             Str &= "WHERE (A.RowID <> @RowID)" & vbCrLf
-            Str &= "AND ((A.UserLoginName LIKE N'' + @RowName + '')" & vbCrLf
-            Str &= "OR (A.UserLoginName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            Str &= "OR (A.UserLoginName LIKE N'' + @RowName_Farsi2 + '')" & vbCrLf
-            Str &= "OR (A.UserLoginName LIKE N'' + @RowName_Farsi3 + '')" & vbCrLf
-            Str &= "OR (A.UserLoginName LIKE N'' + @RowName_Arabic + '')" & vbCrLf
-            Str &= "OR (A.UserLoginName LIKE N'' + @RowName_Arabic2 + '')" & vbCrLf
-            Str &= "OR (A.UserLoginName LIKE N'' + @RowName_Arabic3 + ''))" & vbCrLf
+            Str &= "AND ((A.UserLoginName = N'' + @RowName + '')" & vbCrLf
+            Str &= "OR (A.UserLoginName = N'' + @RowName_Farsi + '')" & vbCrLf
+            Str &= "OR (A.UserLoginName = N'' + @RowName_Farsi2 + '')" & vbCrLf
+            Str &= "OR (A.UserLoginName = N'' + @RowName_Farsi3 + '')" & vbCrLf
+            Str &= "OR (A.UserLoginName = N'' + @RowName_Arabic + '')" & vbCrLf
+            Str &= "OR (A.UserLoginName = N'' + @RowName_Arabic2 + '')" & vbCrLf
+            Str &= "OR (A.UserLoginName = N'' + @RowName_Arabic3 + ''))" & vbCrLf
             Str &= "" & vbCrLf
             Conn.Open()
             With Cmd
