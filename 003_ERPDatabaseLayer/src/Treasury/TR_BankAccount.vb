@@ -373,9 +373,9 @@ Namespace Treasury
                 AllStr_ &= "SELECT COUNT(*) " & vbCrLf
                 AllStr_ &= "FROM TR_BankAccount A" & vbCrLf
                 AllStr_ &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-                AllStr_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-                AllStr_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-                AllStr_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+                AllStr_ &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+                AllStr_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+                AllStr_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
                 AllStr_ &= "AND (A.RowID <> @RowID)" & vbCrLf
                 AllStr_ &= "" & vbCrLf
 
