@@ -340,9 +340,9 @@ Public Class TR_BankAccountPOS
             strSql_ &= "SELECT COUNT(*) " & vbCrLf
             strSql_ &= "FROM TR_BankAccountPOS A" & vbCrLf
             strSql_ &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            strSql_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            strSql_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            strSql_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            strSql_ &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            strSql_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            strSql_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             strSql_ &= "AND (A.RowID <> @RowID)" & vbCrLf
             strSql_ &= "" & vbCrLf
 
@@ -402,9 +402,9 @@ Public Class TR_BankAccountPOS
             strSql_ &= "SELECT RowID " & vbCrLf
             strSql_ &= "FROM TR_BankAccountPOS A" & vbCrLf
             strSql_ &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            strSql_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            strSql_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            strSql_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            strSql_ &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            strSql_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            strSql_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             strSql_ &= "" & vbCrLf
 
             cnSelect.Open()
