@@ -248,9 +248,9 @@ Public Class TR_BankTransactionType
             Sql &= "FROM TR_BankTransactionType A" & vbCrLf
             Sql &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
             Sql &= "AND (A.TR_Fix_BankTransactionType_ID = @TR_Fix_BankTransactionType_ID)" & vbCrLf
-            Sql &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            Sql &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            Sql &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            Sql &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            Sql &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            Sql &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             Sql &= "AND (A.RowID <> @RowID)" & vbCrLf
             Sql &= "" & vbCrLf
             Cn.Open()
