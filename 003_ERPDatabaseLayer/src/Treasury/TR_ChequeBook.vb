@@ -294,9 +294,9 @@ Namespace Treasury
                 SqlStr_ += "SELECT COUNT(*) " + ControlChars.NewLine
                 SqlStr_ += "FROM " & TableName_ & " A" + ControlChars.NewLine
                 SqlStr_ += "WHERE (A." & GN_Company_ID & " = @" & GN_Company_ID & ")" + ControlChars.NewLine
-                SqlStr_ += "AND ((A." & RowName & " LIKE N'' + @" & RowName & " + '')" + ControlChars.NewLine
-                SqlStr_ += "OR (A." & RowName & " LIKE N'' + @" & RowName & "_Farsi + '')" + ControlChars.NewLine
-                SqlStr_ += "OR (A." & RowName & " LIKE N'' + @" & RowName & "_Arabic + ''))" + ControlChars.NewLine
+                SqlStr_ += "AND ((A." & RowName & " = N'' + @" & RowName & " + '')" + ControlChars.NewLine
+                SqlStr_ += "OR (A." & RowName & " = N'' + @" & RowName & "_Farsi + '')" + ControlChars.NewLine
+                SqlStr_ += "OR (A." & RowName & " = N'' + @" & RowName & "_Arabic + ''))" + ControlChars.NewLine
                 SqlStr_ += "AND (A." & TR_BankAccount_ID & " = @" & TR_BankAccount_ID & ")" + ControlChars.NewLine
                 SqlStr_ += "AND (A." & RowID & " <> @" & RowID & ")" + ControlChars.NewLine
                 SqlStr_ += ControlChars.NewLine
