@@ -177,9 +177,9 @@ Namespace Treasury
                 Query_ += "FROM TR_ChequePrintControls A" + ControlChars.NewLine
                 Query_ += "WHERE (A.GN_Company_ID = @GN_Company_ID)" + ControlChars.NewLine
                 Query_ += "AND (A.TR_ChequePrintPattern_ID = @TR_ChequePrintPattern_ID)" + ControlChars.NewLine
-                Query_ += "AND ((A.RowName LIKE N'' + @RowName + '')" + ControlChars.NewLine
-                Query_ += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" + ControlChars.NewLine
-                Query_ += "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" + ControlChars.NewLine
+                Query_ += "AND ((A.RowName = N'' + @RowName + '')" + ControlChars.NewLine
+                Query_ += "OR (A.RowName = N'' + @RowName_Farsi + '')" + ControlChars.NewLine
+                Query_ += "OR (A.RowName = N'' + @RowName_Arabic + ''))" + ControlChars.NewLine
                 Query_ += "AND (A.RowID <> @RowID)" + ControlChars.NewLine
                 Query_ += ControlChars.NewLine
                 Cn.Open()
