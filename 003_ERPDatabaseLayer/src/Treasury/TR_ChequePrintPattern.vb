@@ -457,9 +457,9 @@ Public Class TR_ChequePrintPattern
             MySQL_ += "SELECT COUNT(*) " & vbCrLf
             MySQL_ += "FROM TR_ChequePrintPattern A" & vbCrLf
             MySQL_ += "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            MySQL_ += "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            MySQL_ += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            MySQL_ += "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            MySQL_ += "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            MySQL_ += "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            MySQL_ += "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             MySQL_ += "AND (A.RowID <> @RowID)" & vbCrLf
             MySQL_ += "" & vbCrLf
             SqlConnection1.Open()
