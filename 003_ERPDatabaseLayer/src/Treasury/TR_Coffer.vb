@@ -296,9 +296,9 @@ Public Class TR_Coffer
             SQL_ &= "SELECT COUNT(*) " & vbCrLf
             SQL_ &= "FROM TR_Coffer A" & vbCrLf
             SQL_ &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            SQL_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            SQL_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            SQL_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            SQL_ &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            SQL_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            SQL_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             SQL_ &= "AND (A.RowID <> @RowID)" & vbCrLf
             SQL_ &= "" & vbCrLf
 
