@@ -348,9 +348,9 @@ Public Class TR_GuarantyType
             Sql_Qry += "FROM TR_GuarantyType A" & vbNewLine
             Sql_Qry += "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbNewLine
             Sql_Qry += "AND (A.TR_Fix_GuarantyTypeCategory_ID = @TR_Fix_GuarantyTypeCategory_ID)" & vbNewLine
-            Sql_Qry += "AND ((A.RowName LIKE N'' + @RowName + '')" & vbNewLine
-            Sql_Qry += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbNewLine
-            Sql_Qry += "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbNewLine
+            Sql_Qry += "AND ((A.RowName = N'' + @RowName + '')" & vbNewLine
+            Sql_Qry += "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbNewLine
+            Sql_Qry += "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbNewLine
             Sql_Qry += "AND (A.RowID <> @RowID)" & vbNewLine
             Sql_Qry += "" & vbNewLine
 
