@@ -338,9 +338,9 @@ Namespace Treasury
                 tmpSQL_ &= "FROM TR_GuarantyTypeObverse A" & vbCrLf
                 tmpSQL_ &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
                 tmpSQL_ &= "AND (A.TR_Fix_GuarantyTypeCategory_ID = @TR_Fix_GuarantyTypeCategory_ID)" & vbCrLf
-                tmpSQL_ &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-                tmpSQL_ &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-                tmpSQL_ &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+                tmpSQL_ &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+                tmpSQL_ &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+                tmpSQL_ &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
                 tmpSQL_ &= "AND (A.RowID <> @RowID)" & vbCrLf
                 tmpSQL_ &= "" & vbCrLf
 
