@@ -322,9 +322,9 @@ Namespace Warehouse
                 Command += "SELECT COUNT(*) " & vbCrLf
                 Command += "FROM WH_Warehouse A" & vbCrLf
                 Command += "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-                Command += "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-                Command += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-                Command += "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+                Command += "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+                Command += "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+                Command += "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
                 Command += "AND (A.RowID <> @RowID)" & vbCrLf
                 Command += "" & vbCrLf
 
