@@ -319,9 +319,9 @@ Namespace Warehouse
                 _QueryStr &= "SELECT COUNT(*) " & vbCrLf
                 _QueryStr &= "FROM WH_WarehouseType A" & vbCrLf
                 _QueryStr &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-                _QueryStr &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-                _QueryStr &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-                _QueryStr &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+                _QueryStr &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+                _QueryStr &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+                _QueryStr &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
                 _QueryStr &= "AND (A.RowID <> @RowID)" & vbCrLf
                 _QueryStr &= "" & vbCrLf
 
