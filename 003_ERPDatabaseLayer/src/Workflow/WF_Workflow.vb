@@ -314,9 +314,9 @@ Public Class WF_Workflow
             Main_Query &= "SELECT COUNT(*) " & vbCrLf
             Main_Query &= "FROM WF_Workflow A" & vbCrLf
             Main_Query &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
-            Main_Query &= "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            Main_Query &= "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            Main_Query &= "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            Main_Query &= "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            Main_Query &= "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            Main_Query &= "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             Main_Query &= "AND (A.RowID <> @RowID)" & vbCrLf
             Main_Query &= vbCrLf
             Cn.Open()
