@@ -435,9 +435,9 @@ Public Class WF_WorkflowFix_Function
             Sql_ += "FROM WF_WorkflowFix_Function A" & vbCrLf
             Sql_ += "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
             Sql_ += "AND (A.WF_Workflow_ID = @WF_Workflow_ID)" & vbCrLf
-            Sql_ += "AND ((A.RowName LIKE N'' + @RowName + '')" & vbCrLf
-            Sql_ += "OR (A.RowName LIKE N'' + @RowName_Farsi + '')" & vbCrLf
-            Sql_ += "OR (A.RowName LIKE N'' + @RowName_Arabic + ''))" & vbCrLf
+            Sql_ += "AND ((A.RowName = N'' + @RowName + '')" & vbCrLf
+            Sql_ += "OR (A.RowName = N'' + @RowName_Farsi + '')" & vbCrLf
+            Sql_ += "OR (A.RowName = N'' + @RowName_Arabic + ''))" & vbCrLf
             Sql_ += "AND (A.RowID <> @RowID)" & vbCrLf
             Sql_ += vbCrLf
 
