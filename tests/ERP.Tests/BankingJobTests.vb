@@ -582,6 +582,77 @@ Public Class BankingJobTests
         End Using
     End Sub
     <Fact>
+    Public Sub TransferPaidFromTheBankWithoutCommissions_PostsItsTwoLines_ThoughTheTellersCofferHasNoPostingAccount()
+        Dim mainCoffer = Coffer()
+        Dim bank = BankAccount()
+        Dim cash = TreeAccount("1101")
+        Using dlg As New Dialogs(Main)
+            Try
+                Dim shown = NewCustomer("1088888888", "Kaveh", "Ahmadi")
+                Dim accountNo = shown.txtAccountNo.Text
+                shown.Close()
+                Transaction("10", accountNo, "1000000", 2, "1")
+                Transaction("21", accountNo, "400000", 3, "2", dlg, Sub(s)
+                                                                       Dim payTo = CType(s, BN_FrmNewAccountTransaction_PayToBank_Temp)
+                                                                       payTo.txtPayToBank.Text = "Saderat"
+                                                                       payTo.txtPayToBranch.Text = "North"
+                                                                       payTo.txtPayToAccountNo.Text = "665544"
+                                                                       payTo.txtPayToPersonName.Text = "Leila"
+                                                                       payTo.btnSaveHeader.Press()
+                                                                   End Sub)
+                Dim transfer = CLng(F.Scalar("SELECT T.RowID FROM BN_AccountTransaction T JOIN BN_Account A ON A.RowID = T.BN_Account_ID WHERE T.BN_Fix_AccountTransactionType_ID = 21 AND A.AccountNo = '" & accountNo & "'"))
+                Assert.Equal({"توجه: عملیات با موفقیت انجام شد", "توجه: عملیات با موفقیت انجام شد"}, dlg.Shown)
+                dlg.Shown.Clear()
+
+                ' In the treasury the teller's coffer loses its cash posting account.
+                Dim coffers = OpenMenu(Of TR_FrmSelectCoffer)(102100102)
+                SelectRow(coffers.GridEX1, "RowID", mainCoffer)
+                Dim edit = OpenedBy(Of TR_FrmNewCoffer)(coffers.UcGridToolBar1.btnEdit)
+                SelectRow(edit.AC_ucAccountTreeForOtherParts1.GridEX1, "RowID", CLng(Enums.AC_Fix_AccountType.TR_Fix_Place))
+                ClickCell(edit.AC_ucAccountTreeForOtherParts1.GridEX1, "btnAC_AccountTree_ID_Clear")
+                Click(edit.btnSaveAndClose)
+                coffers.Close()
+                Assert.Empty(dlg.Shown)
+                Assert.True(IsDBNull(F.Scalar("SELECT AC_AccountTree_ID FROM AC_AccountTree_ForOtherParts WHERE AC_Fix_AutoDocAccountType_ID = 5 AND OtherParts_RowID = " & mainCoffer)))
+
+                ' Code 40: the transfer is confirmed paid from the bank account, with no commission.
+                Dim codes = Open(Of BN_FrmNewAccountTransaction_1)("BN_FrmNewAccountTransaction_1_Show")
+                codes.txtBN_Fix_AccountTransactionType_RowCode.Text = "40"
+                Click(codes.btnDo)
+                Dim transfers = Assert.Single(OpenForms(Of BN_FrmNewAccountTransaction_3)())
+                SelectRow(transfers.GridEX1, "RowID", transfer)
+                Click(transfers.btnEdit)
+                Dim confirm = Assert.Single(OpenForms(Of BN_FrmEditAccountTransaction_1)())
+                Assert.Equal("Main coffer", confirm.txtTR_Coffer_ID_N.Text)
+                confirm.optFromBankAccount.Checked = True
+                confirm.ucfTR_BankAccount.ID = bank
+                confirm.maskPayToFDate.Text = "1404/06/16"
+                confirm.txtPayToNo.Text = "H-66"
+                Click(confirm.btnSaveAndClose)
+                Assert.Empty(dlg.Shown)
+                AssertNoErrors()
+                Assert.True(confirm.IsDisposed)
+                transfers.Close()
+                ' The account type's account with the account's float takes the amount, the bank
+                ' account's account gives it; nothing posts to the coffer.
+                Dim float = CLng(F.Scalar("SELECT AC_AccountFloat_ID FROM BN_Account WHERE AccountNo = '" & accountNo & "'"))
+                Dim lines = F.Rows("SELECT T.RowCode, D.AC_AccountFloat_ID, D.BedTot, D.BesTot FROM AC_DocD D JOIN AC_AccountTree T ON T.RowID = D.AC_AccountTree_ID WHERE D.AC_Fix_AutoDoc_ID = 40 AND D.AutoDocID = " & transfer & " ORDER BY D.RowID")
+                Assert.Equal({"2101 " & float & " 400000 0", "1102 - 0 400000"},
+                             lines.Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString() & " " & If(IsDBNull(r(1)), "-", r(1).ToString()) & " " & CDec(r(2)).ToString("0") & " " & CDec(r(3)).ToString("0")).ToArray())
+            Finally
+                ' A refused confirmation leaves its screens open; they are closed and the coffer's
+                ' cash account is given back for the other jobs.
+                For Each screen In OpenForms(Of BN_FrmEditAccountTransaction_1)().Cast(Of Form)().Concat(OpenForms(Of BN_FrmNewAccountTransaction_3)())
+                    screen.Close()
+                Next
+                F.InTransaction(Sub(tr, cn)
+                                    Dim postings As New ERP_DatabaseLayer.Accounting.AC_AccountTree_ForOtherParts(tr, cn)
+                                    Assert.True(postings.Update_(postings.Get_RowID(5, mainCoffer), cash))
+                                End Sub)
+            End Try
+        End Using
+    End Sub
+    <Fact>
     Public Sub ChequeReceivedForAnAccount_IsSavedWithTheAccountPostedAndListed()
         Coffer()
         Using dlg As New Dialogs(Main)
