@@ -186,11 +186,13 @@ Public Class SL_BeforeInvoiceDecrease
             Err_.ErrDesc = ex.Message
             Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
             Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+            Throw
         Catch ex As Exception
             Dim Err_ = ERP_Common.PublicVariables.Err_
             Err_.ErrDesc = Err.Description
             Err_.ErrNumber = Err.Number
             Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+            Throw
         Finally
             MyCommand.Dispose()
             MyDataAdapter.Dispose()
@@ -251,11 +253,13 @@ Public Class SL_BeforeInvoiceDecrease
             Err_.ErrDesc = ex.Message
             Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
             Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
         Catch ex As Exception
             Dim Err_ = ERP_Common.PublicVariables.Err_
             Err_.ErrDesc = Err.Description
             Err_.ErrNumber = Err.Number
             Err_.ErrRutine = ClassFullName_ & "Select_All"
+            Throw
         Finally
             MyCommand.Dispose()
             MyDataAdapter.Dispose()
@@ -298,11 +302,13 @@ Public Class SL_BeforeInvoiceDecrease
             Err_.ErrDesc = ex.Message
             Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
             Err_.ErrRutine = ClassFullName_ & "Get_SL_BeforeInvoiceH_ID"
+            Throw
         Catch ex As Exception
             Dim Err_ = ERP_Common.PublicVariables.Err_
             Err_.ErrDesc = Err.Description
             Err_.ErrNumber = Err.Number
             Err_.ErrRutine = ClassFullName_ & "Get_SL_BeforeInvoiceH_ID"
+            Throw
         Finally
             MyCommand = Nothing
             If Cn_.State = ConnectionState.Open Then
