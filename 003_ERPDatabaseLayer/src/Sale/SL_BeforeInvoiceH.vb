@@ -494,12 +494,14 @@ Namespace Sale
           .ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
           .ErrRutine = ClassFullName_ & "Select_By_RowID"
         End With
+        Throw
       Catch Exp As Exception
         With PublicVariables.Err_
           .ErrDesc = Err.Description
           .ErrNumber = Err.Number
           .ErrRutine = ClassFullName_ & "Select_By_RowID"
         End With
+        Throw
       Finally
         Cmd.Dispose()
         DA.Dispose()
@@ -601,12 +603,14 @@ Namespace Sale
           .ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
           .ErrRutine = ClassFullName_ & "Select_All"
         End With
+        Throw
       Catch Exp As Exception
         With PublicVariables.Err_
           .ErrDesc = Err.Description
           .ErrNumber = Err.Number
           .ErrRutine = ClassFullName_ & "Select_All"
         End With
+        Throw
       Finally
         Cmd.Dispose()
         DA.Dispose()
@@ -928,12 +932,14 @@ Namespace Sale
           .ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
           .ErrRutine = ClassFullName_ & "Select_All"
         End With
+        Throw
       Catch Exp As Exception
         With PublicVariables.Err_
           .ErrDesc = Err.Description
           .ErrNumber = Err.Number
           .ErrRutine = ClassFullName_ & "Select_All"
         End With
+        Throw
       Finally
         Cmd.Dispose()
         DA.Dispose()
