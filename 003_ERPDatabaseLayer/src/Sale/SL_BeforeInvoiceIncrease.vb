@@ -181,12 +181,14 @@ Public Class SL_BeforeInvoiceIncrease
       dbErr_.ErrNumber = Err.Number & "/" & CStr(ex.ErrorCode)
       dbErr_.ErrRutine = ClassFullName_ & "Select_By_RowID"
       dbErr_ = Nothing
+      Throw
     Catch ex As Exception
       Dim dbErr_ As AppErrors = PublicVariables.Err_
       dbErr_.ErrDesc = Err.Description
       dbErr_.ErrNumber = Err.Number
       dbErr_.ErrRutine = ClassFullName_ & "Select_By_RowID"
       dbErr_ = Nothing
+      Throw
     Finally
       cmd_.Dispose()
       Da_.Dispose()
@@ -241,12 +243,14 @@ Public Class SL_BeforeInvoiceIncrease
       dbErr_.ErrNumber = Err.Number & "/" & CStr(ex.ErrorCode)
       dbErr_.ErrRutine = ClassFullName_ & "Select_All"
       dbErr_ = Nothing
+      Throw
     Catch ex As Exception
       Dim dbErr_ As AppErrors = PublicVariables.Err_
       dbErr_.ErrDesc = Err.Description
       dbErr_.ErrNumber = Err.Number
       dbErr_.ErrRutine = ClassFullName_ & "Select_All"
       dbErr_ = Nothing
+      Throw
     Finally
       cmd_.Dispose()
       Da_.Dispose()
