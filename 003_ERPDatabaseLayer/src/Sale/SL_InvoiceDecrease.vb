@@ -244,6 +244,7 @@ Public Class SL_InvoiceDecrease
         .ErrNumber = Err.Number.ToString & "/" & ex.ErrorCode.ToString
         .ErrRutine = ClassFullName_ & "Select_All"
       End With
+      Throw
 
     Catch ex As Exception
       With PublicVariables.Err_
@@ -251,6 +252,7 @@ Public Class SL_InvoiceDecrease
         .ErrNumber = Err.Number.ToString
         .ErrRutine = ClassFullName_ & "Select_All"
       End With
+      Throw
     Finally
       MyCM.Dispose()
       MyDA.Dispose()
