@@ -554,12 +554,14 @@ Public Class SL_InvoiceH
         .ErrNumber = Err.Number & "/" & ex.ErrorCode
         .ErrRutine = ClassFullName_ & "Select_By_RowID"
       End With
+      Throw
     Catch ex As Exception
       With PublicVariables.Err_
         .ErrDesc = Err.Description
         .ErrNumber = Err.Number
         .ErrRutine = ClassFullName_ & "Select_By_RowID"
       End With
+      Throw
     Finally
       Sql.Dispose()
       Data_Adapter.Dispose()
@@ -654,12 +656,14 @@ Public Class SL_InvoiceH
         .ErrNumber = Err.Number & "/" & ex.ErrorCode
         .ErrRutine = ClassFullName_ & "Select_All"
       End With
+      Throw
     Catch ex As Exception
       With PublicVariables.Err_
         .ErrDesc = Err.Description
         .ErrNumber = Err.Number
         .ErrRutine = ClassFullName_ & "Select_All"
       End With
+      Throw
     Finally
       Sql.Dispose()
       Data_Adapter.Dispose()
