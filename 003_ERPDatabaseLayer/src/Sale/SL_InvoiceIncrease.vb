@@ -185,12 +185,14 @@ Namespace Sale
                 Err_.ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
                 Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
                 Err_ = Nothing
+                Throw
             Catch exp As Exception
                 Dim Err_ = PublicVariables.Err_
                 Err_.ErrDesc = Err.Description
                 Err_.ErrNumber = Err.Number
                 Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
                 Err_ = Nothing
+                Throw
             Finally
                 Row_Select_Command.Dispose()
                 Row_Select_DataAdapter.Dispose()
@@ -251,12 +253,14 @@ Namespace Sale
                 Err_.ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
                 Err_.ErrRutine = ClassFullName_ & "Select_All"
                 Err_ = Nothing
+                Throw
             Catch exp As Exception
                 Dim Err_ = PublicVariables.Err_
                 Err_.ErrDesc = Err.Description
                 Err_.ErrNumber = Err.Number
                 Err_.ErrRutine = ClassFullName_ & "Select_All"
                 Err_ = Nothing
+                Throw
             Finally
                 Row_Select_Command.Dispose()
                 Row_Select_DataAdapter.Dispose()
