@@ -351,12 +351,7 @@ Namespace Sale
                 If CM_Good.Get_CM_Fix_GoodType1_ID(CM_Good_ID_) = 2 Then
 
                     Dim SL_InvoiceReturnD_ID As Long = RowID_
-                    Dim SL_InvoiceReturnH_ID As Long = -1
-
-                    Dim DT_SL_InvoiceReturnD As DataTable = Select_By_RowID(RowID_)
-                    If DT_SL_InvoiceReturnD.Rows.Count > 0 Then
-                        SL_InvoiceReturnH_ID = Validating.GetNumericValue(DT_SL_InvoiceReturnD.Rows(0)(SL_InvoiceReturnD.SL_InvoiceReturnH_ID), Decimal.MinusOne)
-                    End If
+                    Dim SL_InvoiceReturnH_ID As Long = Get_SL_InvoiceReturnH_ID(RowID_)
 
                     Dim CM_GoodComponents As New CommodityManagement.CM_GoodComponents
 
@@ -852,12 +847,14 @@ Namespace Sale
                 Err_.ErrDesc = ex.Message
                 Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
                 Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+                Throw
 
             Catch ex As Exception
 
                 Err_.ErrDesc = Err.Description
                 Err_.ErrNumber = Err.Number
                 Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
+                Throw
 
             Finally
                 SQL_Command.Dispose()
@@ -941,12 +938,14 @@ Namespace Sale
                 Err_.ErrDesc = ex.Message
                 Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
                 Err_.ErrRutine = ClassFullName_ & "Select_All"
+                Throw
 
             Catch ex As Exception
 
                 Err_.ErrDesc = Err.Description
                 Err_.ErrNumber = Err.Number
                 Err_.ErrRutine = ClassFullName_ & "Select_All"
+                Throw
 
             Finally
                 SQL_Command.Dispose()
