@@ -550,12 +550,14 @@ Public Class SL_InvoiceReturnH
                 .ErrNumber = Information.Err.Number & "/" & Ex_Sql.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Catch Ex As Exception
             With Err_
                 .ErrDesc = Information.Err.Description
                 .ErrNumber = Information.Err.Number
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Finally
             Command_.Dispose()
             Adapter_.Dispose()
@@ -675,12 +677,14 @@ Public Class SL_InvoiceReturnH
                 .ErrNumber = Information.Err.Number & "/" & Ex_Sql.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Catch Ex As Exception
             With Err_
                 .ErrDesc = Information.Err.Description
                 .ErrNumber = Information.Err.Number
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Finally
             Command_.Dispose()
             Adapter_.Dispose()
@@ -1248,12 +1252,14 @@ Public Class SL_InvoiceReturnH
                 .ErrNumber = Information.Err.Number & "/" & Ex_Sql.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Catch Ex As Exception
             With Err_
                 .ErrDesc = Information.Err.Description
                 .ErrNumber = Information.Err.Number
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Finally
             Command_.Dispose()
             Adapter_.Dispose()
@@ -1441,12 +1447,14 @@ End_Function:
                 .ErrNumber = Information.Err.Number & "/" & Ex_Sql.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_For_WH_InputDocH"
             End With
+            Throw
         Catch Ex As Exception
             With Err_
                 .ErrDesc = Information.Err.Description
                 .ErrNumber = Information.Err.Number
                 .ErrRutine = ClassFullName_ & "Select_For_WH_InputDocH"
             End With
+            Throw
         Finally
             Command_.Dispose()
             Adapter_.Dispose()
