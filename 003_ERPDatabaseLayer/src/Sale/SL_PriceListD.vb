@@ -322,12 +322,14 @@ Namespace Sale
                     .ErrNumber = CStr(Err.Number) & "/" & CStr(SqlErr_.ErrorCode)
                     .ErrRutine = ClassFullName_ & "Select_By_RowID"
                 End With
+                Throw
             Catch Ex_ As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = CStr(Err.Number)
                     .ErrRutine = ClassFullName_ & "Select_By_RowID"
                 End With
+                Throw
             Finally
                 Cmd_.Dispose()
                 Adapter_.Dispose()
@@ -403,12 +405,14 @@ Namespace Sale
                     .ErrNumber = CStr(Err.Number) & "/" & CStr(SqlErr_.ErrorCode)
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
             Catch Ex_ As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = CStr(Err.Number)
                     .ErrRutine = ClassFullName_ & "Select_All"
                 End With
+                Throw
             Finally
                 Cmd_.Dispose()
                 Adapter_.Dispose()
@@ -485,8 +489,8 @@ Namespace Sale
                 StrSql &= "AND (ISNULL(A.CM_GoodTechnicalNoH_ID,-1) = @CM_GoodTechnicalNoH_ID)" & vbCrLf
                 StrSql &= "AND (A.CM_MeasureUnit_ID = @CM_MeasureUnit_ID)" & vbCrLf
                 StrSql &= "AND (ISNULL(A.GN_PersonCategory_ID,-1) = @GN_PersonCategory_ID)" & vbCrLf
-                StrSql &= "AND ((@QuantityFrom BETWEEN A.QuantityFrom AND A.QuantityTo) " & vbCrLf
-                StrSql &= vbTab & "OR (@QuantityTo BETWEEN A.QuantityFrom AND A.QuantityTo))" & vbCrLf
+                StrSql &= "AND ((@QuantityFrom <= A.QuantityTo) " & vbCrLf
+                StrSql &= vbTab & "AND (@QuantityTo >= A.QuantityFrom))" & vbCrLf
                 StrSql &= "" & vbCrLf
 
                 Connection_.Open()
