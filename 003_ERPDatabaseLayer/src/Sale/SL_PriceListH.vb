@@ -236,12 +236,14 @@ Public Class SL_PriceListH
                 .ErrNumber = Err.Number & "/" & SqlExc.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Catch exc As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = Err.Number
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Finally
             SQL.Dispose()
             DtAdpt.Dispose()
@@ -324,12 +326,14 @@ Public Class SL_PriceListH
                 .ErrNumber = Err.Number & "/" & SqlExc.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_All_"
             End With
+            Throw
         Catch exc As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = Err.Number
                 .ErrRutine = ClassFullName_ & "Select_All_"
             End With
+            Throw
         Finally
             SQL.Dispose()
             DtAdpt.Dispose()
