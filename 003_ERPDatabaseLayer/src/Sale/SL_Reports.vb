@@ -144,10 +144,12 @@ Namespace Sale
                 Err_.ErrDesc = SqlExp.Message
                 Err_.ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
                 Err_.ErrRutine = ClassFullName_ & "SL_PriceListD"
+                Throw
             Catch ex As Exception
                 Err_.ErrDesc = Err.Description
                 Err_.ErrNumber = Err.Number
                 Err_.ErrRutine = ClassFullName_ & "SL_PriceListD"
+                Throw
             Finally
                 _Cmd.Dispose()
                 _Da.Dispose()
@@ -320,10 +322,12 @@ Namespace Sale
                 Err_.ErrDesc = SqlExp.Message
                 Err_.ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
                 Err_.ErrRutine = ClassFullName_ & "SL_BeforeInvoiceD"
+                Throw
             Catch ex As Exception
                 Err_.ErrDesc = Err.Description
                 Err_.ErrNumber = Err.Number
                 Err_.ErrRutine = ClassFullName_ & "SL_BeforeInvoiceD"
+                Throw
             Finally
                 _Cmd.Dispose()
                 _Da.Dispose()
@@ -399,7 +403,7 @@ Namespace Sale
 
                 _Sql_Select &= ",DP.RowName AS SL_DeliveryPlace_ID_N" & vbCrLf
 
-                _Sql_Select &= ",(SELECT COUNT(*) FROM SL_BeforeInvoiceD DD WHERE (DD.SL_BeforeInvoiceD_ID = A.RowID)) AS Count_DocD" & vbCrLf
+                _Sql_Select &= ",(SELECT COUNT(*) FROM SL_InvoiceD DD WHERE (DD.SL_InvoiceD_ID = A.RowID)) AS Count_DocD" & vbCrLf
 
                 _Sql_Select &= "FROM SL_InvoiceD A " & vbCrLf
                 _Sql_Select &= "LEFT JOIN CM_Good G ON A.CM_Good_ID = G.RowID" & vbCrLf
@@ -494,10 +498,12 @@ Namespace Sale
                 Err_.ErrDesc = SqlExp.Message
                 Err_.ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
                 Err_.ErrRutine = ClassFullName_ & "SL_InvoiceD"
+                Throw
             Catch ex As Exception
                 Err_.ErrDesc = Err.Description
                 Err_.ErrNumber = Err.Number
                 Err_.ErrRutine = ClassFullName_ & "SL_InvoiceD"
+                Throw
             Finally
                 _Cmd.Dispose()
                 _Da.Dispose()
@@ -573,7 +579,7 @@ Namespace Sale
 
                 _Sql_Select &= ",DP.RowName AS SL_DeliveryPlace_ID_N" & vbCrLf
 
-                _Sql_Select &= ",(SELECT COUNT(*) FROM SL_BeforeInvoiceD DD WHERE (DD.SL_BeforeInvoiceD_ID = A.RowID)) AS Count_DocD" & vbCrLf
+                _Sql_Select &= ",(SELECT COUNT(*) FROM SL_InvoiceReturnD DD WHERE (DD.SL_InvoiceReturnD_ID = A.RowID)) AS Count_DocD" & vbCrLf
 
                 _Sql_Select &= "FROM SL_InvoiceReturnD A " & vbCrLf
                 _Sql_Select &= "LEFT JOIN CM_Good G ON A.CM_Good_ID = G.RowID" & vbCrLf
@@ -668,10 +674,12 @@ Namespace Sale
                 Err_.ErrDesc = SqlExp.Message
                 Err_.ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
                 Err_.ErrRutine = ClassFullName_ & "SL_InvoiceReturnD"
+                Throw
             Catch ex As Exception
                 Err_.ErrDesc = Err.Description
                 Err_.ErrNumber = Err.Number
                 Err_.ErrRutine = ClassFullName_ & "SL_InvoiceReturnD"
+                Throw
             Finally
                 _Cmd.Dispose()
                 _Da.Dispose()
