@@ -221,12 +221,14 @@ Namespace Sale
                     .ErrNumber = Err.Number & "/" & ex.ErrorCode
                     .ErrRutine = ClassFullName_ & "Select_By_RowID"
                 End With
+                Throw
             Catch ex As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number
                     .ErrRutine = ClassFullName_ & "Select_By_RowID"
                 End With
+                Throw
             Finally
                 _SqlCommand.Dispose()
                 _SqlDataAdapter.Dispose()
@@ -285,12 +287,14 @@ Namespace Sale
                     .ErrNumber = Err.Number & "/" & ex.ErrorCode
                     .ErrRutine = ClassFullName_ & "Select_All_"
                 End With
+                Throw
             Catch ex As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number
                     .ErrRutine = ClassFullName_ & "Select_All_"
                 End With
+                Throw
             Finally
                 _SqlCommand.Dispose()
                 _SqlDataAdapter.Dispose()
