@@ -69,6 +69,7 @@ Public Class SC_Fix_AppObjectType
         Catch Sql_exp As SqlClient.SqlException
             Msg.ErrSql(Msg.GetFarsiException(Sql_exp))
         Catch exp As Exception
+            Msg.Err(exp.Message, "خطا")
         Finally
             Cmd.Dispose()
             DS.Dispose()
@@ -119,6 +120,7 @@ Public Class SC_Fix_AppObjectType
         Catch Sql_exp As SqlClient.SqlException
             Msg.ErrSql(Msg.GetFarsiException(Sql_exp))
         Catch exp As Exception
+            Msg.Err(exp.Message, "خطا")
         Finally
             Cmd.Dispose()
             DA.Dispose()
