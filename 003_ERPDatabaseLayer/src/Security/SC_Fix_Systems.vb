@@ -80,6 +80,7 @@ Public Class SC_Fix_Systems
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
 
+        If DS.Tables.Count = 0 Then Return New DataTable
         Return DS.Tables(0)
     End Function
 
@@ -133,6 +134,7 @@ Public Class SC_Fix_Systems
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
 
+        If DS.Tables.Count = 0 Then Return New DataTable
         Return DS.Tables(0)
     End Function
 
