@@ -195,11 +195,11 @@ Public Class SecurityJobTests
         Dim menus = F.Rows("SELECT GN_Menue_ID FROM SC_RolesFix_AppObject WHERE SC_Roles_ID = " & role & " ORDER BY GN_Menue_ID").Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0)))
         Assert.Equal({90L, 900L}, menus)
 
-        ' The rights' rows use the role, so its delete is refused (rolled back) and the role stays.
+        ' The rights' rows use the role, so its delete is refused (rolled back) with the reason shown, and the role stays.
         Using dlg As New Dialogs(Main)
             SelectRow(list.GridEX1, "RowID", role)
             Click(list.UcGridToolBar1.btnDelete)
-            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید"}, dlg.Shown)
+            Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "خطا: این اطلاعات در بخش های دیگر استفاده شده است و امکان حذف آن وجود ندارد"}, dlg.Shown)
         End Using
         Assert.Equal(1, CInt(F.Scalar("SELECT COUNT(*) FROM SC_Roles WHERE RowID = " & role)))
         AssertNoErrors()

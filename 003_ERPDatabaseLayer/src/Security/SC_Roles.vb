@@ -67,6 +67,7 @@ Public Class SC_Roles
             Result = True
 
         Catch Sql_exp As SqlClient.SqlException
+            Msg.ErrSql(Msg.GetFarsiException(Sql_exp))
         Catch exp As Exception
         Finally
             Cmd.Dispose()
@@ -94,6 +95,7 @@ Public Class SC_Roles
             Result = True
 
         Catch Sql_exp As SqlClient.SqlException
+            Msg.ErrSql(Msg.GetFarsiException(Sql_exp))
         Catch exp As Exception
         Finally
             Cmd.Dispose()
@@ -120,6 +122,7 @@ Public Class SC_Roles
             Result = True
 
         Catch Sql_exp As SqlClient.SqlException
+            Msg.ErrSql(Msg.GetFarsiException(Sql_exp))
         Catch exp As Exception
         Finally
             Cmd.Dispose()
@@ -290,7 +293,7 @@ Public Class SC_Roles
         Return Result
     End Function
     Public Function Get_RowID(ByVal IsActive_ As Enums.IsActive, ByVal RowName_ As String) As Int64
-        Dim Result As Int64 = 1
+        Dim Result As Int64 = -1
 
         Dim Cn As New SqlClient.SqlConnection(PublicVariables.CnString)
         Dim Cmd As New SqlClient.SqlCommand
