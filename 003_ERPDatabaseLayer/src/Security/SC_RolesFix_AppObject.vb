@@ -282,7 +282,7 @@ Public Class SC_RolesFix_AppObject
         Return Result
     End Function
     Public Function Get_RowID(ByVal SC_Roles_ID_ As Long, ByVal SC_Fix_AppObject_ID_ As Integer) As Long
-        Dim Result As Long = 1
+        Dim Result As Long = -1
         Dim SqlConnection1 As New SqlConnection(PublicVariables.CnString)
         Dim SQL_Builder_Command As New SqlCommand
         Try
