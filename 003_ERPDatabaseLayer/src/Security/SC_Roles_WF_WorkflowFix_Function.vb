@@ -88,6 +88,7 @@ Public Class SC_Roles_WF_WorkflowFix_Function
 
             Result_ = True
         Catch S_Exp As SqlClient.SqlException
+            Msg.ErrSql(Msg.GetFarsiException(S_Exp))
         Catch Exp As Exception
         Finally
             Cmd_.Dispose()
@@ -119,6 +120,7 @@ Public Class SC_Roles_WF_WorkflowFix_Function
 
             Result_ = True
         Catch S_Exp As SqlClient.SqlException
+            Msg.ErrSql(Msg.GetFarsiException(S_Exp))
         Catch Exp As Exception
         Finally
             Cmd_.Dispose()
