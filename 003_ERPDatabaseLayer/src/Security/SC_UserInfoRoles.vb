@@ -129,7 +129,21 @@ Public Class SC_UserInfoRoles
 
         Catch SqlExp As SqlException
 
+            With ERP_Common.PublicVariables.Err_
+                .ErrDesc = SqlExp.Message
+                .ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
+                .ErrRutine = ClassFullName_ & "Delete_"
+
+            End With
+
         Catch Exp As Exception
+
+            With ERP_Common.PublicVariables.Err_
+                .ErrDesc = Err.Description
+                .ErrNumber = Err.Number
+                .ErrRutine = ClassFullName_ & "Delete_"
+
+            End With
 
         Finally
             Command.Dispose()
@@ -312,7 +326,7 @@ Public Class SC_UserInfoRoles
 
     Public Function Get_RowID(ByVal SC_Roles_ID_ As Int64, ByVal SC_UserInfo_ID_ As Int64) As Int64
 
-        Dim RowID As Int64 = 1
+        Dim RowID As Int64 = -1
 
         Dim Sqlc As New SqlClient.SqlConnection(ERP_Common.PublicVariables.CnString)
         Dim Command As New SqlClient.SqlCommand
@@ -345,6 +359,13 @@ Public Class SC_UserInfoRoles
             WelmeviaLibrary.Msg.ErrSql(WelmeviaLibrary.Msg.GetFarsiException(Sql_Error))
 
         Catch Exp As Exception
+
+            With ERP_Common.PublicVariables.Err_
+                .ErrDesc = Err.Description
+                .ErrNumber = Err.Number
+                .ErrRutine = ClassFullName_ & "Get_RowID"
+
+            End With
 
         Finally
             Command = Nothing
