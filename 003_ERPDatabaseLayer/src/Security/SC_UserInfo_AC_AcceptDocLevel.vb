@@ -166,7 +166,7 @@ Public Class SC_UserInfo_AC_AcceptDocLevel
         Finally : Cmd.Dispose() : Da.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
-        Return Ds_.Tables(0)
+        Return If(Ds_.Tables.Count > 0, Ds_.Tables(0), New DataTable)
     End Function
 
 #End Region
