@@ -237,7 +237,7 @@ Public Class TR_BankAccountPOS
             End If
         End Try
 
-        Select_By_RowID = Ds_.Tables(0)
+        If Ds_.Tables.Count > 0 Then Select_By_RowID = Ds_.Tables(0) Else Select_By_RowID = New DataTable
         Ds_.Dispose()
 
     End Function
@@ -322,7 +322,7 @@ Public Class TR_BankAccountPOS
             End If
         End Try
 
-        Select_All = Ds_.Tables(0)
+        If Ds_.Tables.Count > 0 Then Select_All = Ds_.Tables(0) Else Select_All = New DataTable
         Ds_.Dispose()
 
     End Function
