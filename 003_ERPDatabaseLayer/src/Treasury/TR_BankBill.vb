@@ -216,6 +216,7 @@ Public Class TR_BankBill
             DataAdapter_.Dispose()
             If Connection_.State = ConnectionState.Open Then Connection_.Close()
         End Try
+        If Ds_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return Ds_.Tables(0)
     End Function
 
@@ -280,6 +281,7 @@ Public Class TR_BankBill
             DataAdapter_.Dispose()
             If Connection_.State = ConnectionState.Open Then Connection_.Close()
         End Try
+        If Ds_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return Ds_.Tables(0)
     End Function
 
