@@ -166,12 +166,14 @@ Namespace Treasury
                     .ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
                     .ErrRutine = "ERP_DatabaseLayer.Treasury.TR_BankBillContrast.Select_By_RowID"
                 End With
+                Throw
             Catch ex As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number
                     .ErrRutine = "ERP_DatabaseLayer.Treasury.TR_BankBillContrast.Select_By_RowID"
                 End With
+                Throw
             Finally
                 MyCommand.Dispose()
                 MyDataAdapter.Dispose()
@@ -239,12 +241,14 @@ Namespace Treasury
                     .ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
                     .ErrRutine = "ERP_DatabaseLayer.Treasury.TR_BankBillContrast.Select_All_1"
                 End With
+                Throw
             Catch ex As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number
                     .ErrRutine = "ERP_DatabaseLayer.Treasury.TR_BankBillContrast.Select_All_1"
                 End With
+                Throw
             Finally
                 MyCommand.Dispose()
                 MyDataAdapter.Dispose()
@@ -356,12 +360,14 @@ Namespace Treasury
                     .ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
                     .ErrRutine = "ERP_DatabaseLayer.Treasury.TR_BankBillContrast.Select_All_2"
                 End With
+                Throw
             Catch ex As Exception
                 With Err_
                     .ErrDesc = Err.Description
                     .ErrNumber = Err.Number
                     .ErrRutine = "ERP_DatabaseLayer.Treasury.TR_BankBillContrast.Select_All_2"
                 End With
+                Throw
             Finally
                 MyCommand.Dispose()
                 MyDataAdapter.Dispose()
