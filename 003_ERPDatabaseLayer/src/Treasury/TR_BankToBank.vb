@@ -303,6 +303,7 @@ Public Class TR_BankToBank
             SqlDA_.Dispose()
             If Sql_Connection_.State = ConnectionState.Open Then Sql_Connection_.Close()
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable
         Return DS_.Tables(0)
 
     End Function
@@ -401,6 +402,7 @@ Public Class TR_BankToBank
             SqlDA_.Dispose()
             If Sql_Connection_.State = ConnectionState.Open Then Sql_Connection_.Close()
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable
         Return DS_.Tables(0)
 
     End Function
@@ -489,6 +491,7 @@ Public Class TR_BankToBank
             SqlDA_.Dispose()
             If Sql_Connection_.State = ConnectionState.Open Then Sql_Connection_.Close()
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable
         Return DS_.Tables(0)
 
     End Function
