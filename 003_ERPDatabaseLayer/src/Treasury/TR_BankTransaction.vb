@@ -239,6 +239,7 @@ Public Class TR_BankTransaction
 
         End Try
 
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
 
 	End Function
@@ -333,6 +334,7 @@ Public Class TR_BankTransaction
 
         End Try
 
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
 
 	End Function
@@ -420,6 +422,7 @@ Public Class TR_BankTransaction
 
         End Try
 
+        If ds.Tables.Count = 0 Then Return New DataTable
         Return ds.Tables(0)
 
     End Function
