@@ -281,6 +281,7 @@ Namespace Treasury
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
 
+            If DS.Tables.Count = 0 Then Return New DataTable
             Return DS.Tables(0)
         End Function
 
@@ -366,6 +367,7 @@ Namespace Treasury
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
 
+            If DS.Tables.Count = 0 Then Return New DataTable
             Return DS.Tables(0)
         End Function
 
@@ -445,6 +447,7 @@ Namespace Treasury
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
 
+            If DS.Tables.Count = 0 Then Return New DataTable
             Return DS.Tables(0)
         End Function
 
