@@ -246,6 +246,7 @@ Public Class TR_Cash
             End If
         End Try
 
+        If SelectDataSet_.Tables.Count = 0 Then Return New DataTable
         Return SelectDataSet_.Tables(0)
     End Function
 
@@ -340,6 +341,7 @@ Public Class TR_Cash
 
         End Try
 
+        If SelectDataSet_.Tables.Count = 0 Then Return New DataTable
         Return SelectDataSet_.Tables(0)
     End Function
 
@@ -423,6 +425,7 @@ Public Class TR_Cash
 
         End Try
 
+        If SelectDataSet_.Tables.Count = 0 Then Return New DataTable
         Return SelectDataSet_.Tables(0)
     End Function
 
