@@ -209,6 +209,7 @@ Namespace Treasury
                 End If
             End Try
 
+            If DataSet.Tables.Count = 0 Then Return New DataTable
             Return DataSet.Tables(0)
         End Function ' Select_By_RowID
 
@@ -271,6 +272,7 @@ Namespace Treasury
             End Try
 
 
+            If DataSet.Tables.Count = 0 Then Return New DataTable
             Return DataSet.Tables(0)
         End Function ' Select_All
 
