@@ -206,6 +206,7 @@ Namespace Treasury
                 If Connection_.State = ConnectionState.Open Then Connection_.Close()
             End Try
 
+            If R.Tables.Count = 0 Then Return New DataTable()
             Return R.Tables(0)
         End Function
 
@@ -263,6 +264,7 @@ Namespace Treasury
                 If Connection_.State = ConnectionState.Open Then Connection_.Close()
             End Try
 
+            If R.Tables.Count = 0 Then Return New DataTable()
             Return R.Tables(0)
         End Function
 
@@ -316,6 +318,7 @@ Namespace Treasury
                 If Connection_.State = ConnectionState.Open Then Connection_.Close()
             End Try
 
+            If R.Tables.Count = 0 Then Return New DataTable()
             Return R.Tables(0)
         End Function
 
