@@ -93,7 +93,9 @@ Namespace Treasury
             Try
                 Dim TR_ChequePayD_ID_ As Object
 
+                PublicVariables.Err_.ClearErr()
                 TR_ChequePayD_ID_ = WelmeviaLibrary.WelmeviaValidation.GetNumericValue(Get_Max_RowID(TR_ChequePayH_ID_), -1)
+                If Not String.IsNullOrEmpty(PublicVariables.Err_.ErrDesc) Then Return False
                 If TR_ChequePayD_ID_ = -1 Then TR_ChequePayD_ID_ = DBNull.Value
 
                 If GN_Person_ID_ = -1 Then GN_Person_ID_ = DBNull.Value
@@ -187,6 +189,7 @@ Namespace Treasury
             Dim Rtn As Boolean = False
             Dim SqlCmd As New SqlCommand
             Try
+                If GN_Person_ID_ = -1 Then GN_Person_ID_ = DBNull.Value
                 If TR_GuarantyType_ID_ = -1 Then TR_GuarantyType_ID_ = DBNull.Value
                 If TR_GuarantyTypeObverse_ID_ = -1 Then TR_GuarantyTypeObverse_ID_ = DBNull.Value
 
@@ -253,12 +256,11 @@ Namespace Treasury
         End Function
 
         ''' <summary>
-        ''' به روز کردن شرح و تاریخ در تمام رکوردهای جزئیات
+        ''' به روز کردن شرح و تاریخ یک رکورد جزئیات
         ''' </summary>
-        ''' <param name="RowID_">شماره ای چکهای پرداختنی - سرفصل</param>
+        ''' <param name="RowID_">شماره ردیف چکهای پرداختنی - جزئیات</param>
         ''' <param name="RowDesc_">شرح</param>
         ''' <param name="FDate_">تاریخ سند - یافتن سند حسابداری دفتر روزنامه</param>
-        ''' <remarks>برای ویرایش دسته ای</remarks>
         Public Function Update_(ByVal RowID_ As Long, ByVal RowDesc_ As String, ByVal FDate_ As String) As Boolean
 
             Dim Rtn As Boolean = False
@@ -373,6 +375,7 @@ Namespace Treasury
                 Da.Dispose()
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
+            If Ds.Tables.Count = 0 Then Return New DataTable
             Return Ds.Tables(0)
 
         End Function
@@ -470,6 +473,7 @@ Namespace Treasury
                 Da.Dispose()
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
+            If Ds.Tables.Count = 0 Then Return New DataTable
             Return Ds.Tables(0)
 
         End Function
@@ -663,7 +667,8 @@ Namespace Treasury
                         Str1 &= "LEFT JOIN AC_DocD DD ON A.RowID = DD.AutoDocID AND DD.AC_Fix_AutoDoc_ID = 10 AND DD.AutoDoc_Recognition = 1" & vbCrLf
                     Case "5"
                         Str1 &= "LEFT JOIN AC_DocD DD ON A.RowID = DD.AutoDocID AND DD.AC_Fix_AutoDoc_ID = 11 AND DD.AutoDoc_Recognition = 1" & vbCrLf
-                    Case "6"
+                    Case Else
+                        Str1 &= "LEFT JOIN AC_DocD DD ON 1 = 0" & vbCrLf
                 End Select
                 Str1 &= "WHERE (DD.RowID IS NULL)" & vbCrLf
                 Str1 &= "AND (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
