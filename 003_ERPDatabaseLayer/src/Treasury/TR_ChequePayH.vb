@@ -440,6 +440,7 @@ Namespace Treasury
                     Cn_.Close()
                 End If
             End Try
+            If Ds_.Tables.Count = 0 Then Ds_.Tables.Add()
             Return Ds_.Tables(0)
         End Function
 
@@ -531,6 +532,7 @@ Namespace Treasury
                     Cn_.Close()
                 End If
             End Try
+            If Ds_.Tables.Count = 0 Then Ds_.Tables.Add()
             Return Ds_.Tables(0)
         End Function
 
@@ -650,6 +652,7 @@ Namespace Treasury
                     Cn_.Close()
                 End If
             End Try
+            If Ds_.Tables.Count = 0 Then Ds_.Tables.Add()
             Return Ds_.Tables(0)
         End Function
 
@@ -724,6 +727,7 @@ Namespace Treasury
                     Cn_.Close()
                 End If
             End Try
+            If Ds_.Tables.Count = 0 Then Ds_.Tables.Add()
             Return Ds_.Tables(0)
         End Function
 
