@@ -223,7 +223,7 @@ Public Class TR_ChequePrintControlsProperty
                 End Try
             End Using
         End Using
-        Ret_DataTable = Ds_Main.Tables(0)
+        Ret_DataTable = If(Ds_Main.Tables.Count > 0, Ds_Main.Tables(0), New DataTable(TableName_))
         Return Ret_DataTable
     End Function
 
@@ -291,7 +291,7 @@ Public Class TR_ChequePrintControlsProperty
                 End Using
             End Using
         End Using
-        Ret_DataTable = Ds_Main.Tables(0)
+        Ret_DataTable = If(Ds_Main.Tables.Count > 0, Ds_Main.Tables(0), New DataTable(TableName_))
         Return Ret_DataTable
 
     End Function
