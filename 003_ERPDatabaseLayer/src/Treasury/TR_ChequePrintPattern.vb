@@ -371,6 +371,7 @@ Public Class TR_ChequePrintPattern
                 SqlConnection1.Close()
             End If
         End Try
+        If DS.Tables.Count = 0 Then Return New DataTable
         Return DS.Tables(0)
     End Function
     '================================== 5
@@ -443,6 +444,7 @@ Public Class TR_ChequePrintPattern
                 SqlConnection1.Close()
             End If
         End Try
+        If DS.Tables.Count = 0 Then Return New DataTable
         Return DS.Tables(0)
     End Function
     '================================== IsUnique_RowName
