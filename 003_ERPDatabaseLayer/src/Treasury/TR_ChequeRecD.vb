@@ -304,6 +304,9 @@ Public Class TR_ChequeRecD
                 cn1.Close()
             End If
         End Try
+        If QueryDataSet.Tables.Count = 0 Then
+            Return New DataTable
+        End If
         Return QueryDataSet.Tables(0)
     End Function
 
@@ -452,6 +455,9 @@ Public Class TR_ChequeRecD
                 cn1.Close()
             End If
         End Try
+        If QueryDataSet.Tables.Count = 0 Then
+            Return New DataTable
+        End If
         Return QueryDataSet.Tables(0)
     End Function
 #End Region
