@@ -444,7 +444,7 @@ Namespace Treasury
             If dbConnection.State = Data.ConnectionState.Open Then dbConnection.Close()
         End Try
 
-        Return DS.Tables(0)
+        Return If(DS.Tables.Count > 0, DS.Tables(0), New DataTable)
 
     End Function
 
@@ -546,7 +546,7 @@ Namespace Treasury
             If dbConnection.State = Data.ConnectionState.Open Then dbConnection.Close()
         End Try
 
-        Return DS.Tables(0)
+        Return If(DS.Tables.Count > 0, DS.Tables(0), New DataTable)
     End Function
 
 
@@ -630,7 +630,7 @@ Namespace Treasury
             If dbConnection.State = Data.ConnectionState.Open Then dbConnection.Close()
         End Try
 
-        Return DS.Tables(0)
+        Return If(DS.Tables.Count > 0, DS.Tables(0), New DataTable)
     End Function
 
 
@@ -713,7 +713,7 @@ Namespace Treasury
             If dbConnection.State = Data.ConnectionState.Open Then dbConnection.Close()
         End Try
 
-        Return DS.Tables(0)
+        Return If(DS.Tables.Count > 0, DS.Tables(0), New DataTable)
     End Function
 
     Public Function Get_TR_RecPayH(ByVal RowID_ As Long) As Long
