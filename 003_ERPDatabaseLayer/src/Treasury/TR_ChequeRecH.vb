@@ -484,6 +484,9 @@ Public Class TR_ChequeRecH
         Connection.Close()
       End If
     End Try
+    If ReturnDataSet.Tables.Count = 0 Then
+      Return New DataTable
+    End If
     Return ReturnDataSet.Tables(0)
 
   End Function
@@ -593,6 +596,9 @@ Public Class TR_ChequeRecH
         Connection.Close()
       End If
     End Try
+    If ReturnDataSet.Tables.Count = 0 Then
+      Return New DataTable
+    End If
     Return ReturnDataSet.Tables(0)
 
   End Function
@@ -673,6 +679,9 @@ Public Class TR_ChequeRecH
         Connection.Close()
       End If
     End Try
+    If ReturnDataSet.Tables.Count = 0 Then
+      Return New DataTable
+    End If
     Return ReturnDataSet.Tables(0)
 
   End Function
@@ -761,6 +770,9 @@ Public Class TR_ChequeRecH
         Connection.Close()
       End If
     End Try
+    If ReturnDataSet.Tables.Count = 0 Then
+      Return New DataTable
+    End If
     Return ReturnDataSet.Tables(0)
 
   End Function
