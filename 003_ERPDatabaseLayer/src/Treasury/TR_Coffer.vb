@@ -216,6 +216,7 @@ Public Class TR_Coffer
                 SqlConnectionclass_.Close()
             End If
         End Try
+        If Tbl_Container.Tables.Count = 0 Then Return New DataTable
         Return Tbl_Container.Tables(0)
     End Function
     Public Function Select_All(ByVal IsActive_ As ERP_Common.Enums.IsActive, ByVal Where_ As String) As DataTable
@@ -284,6 +285,7 @@ Public Class TR_Coffer
                 SqlConnectionclass_.Close()
             End If
         End Try
+        If Tbl_Container.Tables.Count = 0 Then Return New DataTable
         Return Tbl_Container.Tables(0)
     End Function
     Public Function IsUnique_RowName(ByVal RowName_ As String, ByVal RowID_ As Long) As Boolean
