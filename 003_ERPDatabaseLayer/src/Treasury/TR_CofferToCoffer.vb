@@ -347,6 +347,7 @@ Namespace Treasury
                 da.Dispose()
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
+            If ds.Tables.Count = 0 Then ds.Tables.Add(TableName_)
             Select_By_RowID = ds.Tables(0)
         End Function
         Public Function Select_All(ByVal TR_Coffer_ID_From_ As Long, _
@@ -443,6 +444,7 @@ Namespace Treasury
                 da.Dispose()
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
+            If ds.Tables.Count = 0 Then ds.Tables.Add(TableName_)
             Select_All = ds.Tables(0)
         End Function
         Public Function Select_For_AutoDoc(ByVal Where_ As String) As DataTable
@@ -517,6 +519,7 @@ Namespace Treasury
                 da.Dispose()
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
+            If ds.Tables.Count = 0 Then ds.Tables.Add(TableName_)
             Select_For_AutoDoc = ds.Tables(0)
         End Function
 #End Region
