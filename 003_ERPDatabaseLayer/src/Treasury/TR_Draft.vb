@@ -252,6 +252,7 @@ Namespace Treasury
                 End If
             End Try
 
+            If Ds_.Tables.Count = 0 Then Return New DataTable(TableName_)
             Return Ds_.Tables(0)
         End Function
 
@@ -341,6 +342,7 @@ Namespace Treasury
                 End If
             End Try
 
+            If Ds_.Tables.Count = 0 Then Return New DataTable(TableName_)
             Return Ds_.Tables(0)
         End Function
 
@@ -419,6 +421,7 @@ Namespace Treasury
                 End If
             End Try
 
+            If Ds_.Tables.Count = 0 Then Return New DataTable(TableName_)
             Return Ds_.Tables(0)
         End Function
 
