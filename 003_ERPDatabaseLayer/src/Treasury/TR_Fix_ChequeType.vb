@@ -108,6 +108,7 @@ Public Class TR_Fix_ChequeType
             End If
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
 
     End Function
@@ -169,6 +170,7 @@ Public Class TR_Fix_ChequeType
             End If
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
 
     End Function
