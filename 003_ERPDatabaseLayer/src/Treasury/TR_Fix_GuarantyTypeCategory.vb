@@ -105,6 +105,7 @@ Public Class TR_Fix_GuarantyTypeCategory
             End If
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
 
     End Function
@@ -166,6 +167,7 @@ Public Class TR_Fix_GuarantyTypeCategory
             End If
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
 
     End Function
