@@ -106,6 +106,7 @@ Public Class TR_Fix_RecPayDType
             End If
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
 
     End Function
@@ -170,6 +171,7 @@ Public Class TR_Fix_RecPayDType
             End If
         End Try
 
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
 
     End Function
