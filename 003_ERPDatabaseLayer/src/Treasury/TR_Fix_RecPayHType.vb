@@ -74,6 +74,7 @@ Public Class TR_Fix_RecPayHType
             DA_.Dispose()
             If CN_.State = ConnectionState.Open Then CN_.Close()
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable
         Return DS_.Tables(0)
     End Function
     Public Function Select_All(ByVal TR_Fix_RecPayType_ID_ As Enums.TR_Fix_RecPayType, ByVal Where_ As String) As DataTable
@@ -126,6 +127,7 @@ Public Class TR_Fix_RecPayHType
             DA_.Dispose()
             If CN_.State = ConnectionState.Open Then CN_.Close()
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable
         Return DS_.Tables(0)
     End Function
 
