@@ -74,6 +74,7 @@ Public Class TR_Fix_SafteAction
             DA_.Dispose()
             If CN_.State = ConnectionState.Open Then CN_.Close()
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable
         Return DS_.Tables(0)
     End Function
 
