@@ -261,6 +261,7 @@ Public Class TR_GuarantyType
             'close the connection
             If Sqlcn_.State = ConnectionState.Open Then Sqlcn_.Close()
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return DS_.Tables(0)
     End Function 'Select_By_RowID()
     ''' ---------------------------------------------------------------------------------------
@@ -334,6 +335,7 @@ Public Class TR_GuarantyType
             'close the connection
             If Sqlcn_.State = ConnectionState.Open Then Sqlcn_.Close()
         End Try
+        If DS_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return DS_.Tables(0)
     End Function 'Select_All()
     Public Function IsUnique_RowName(ByVal TR_Fix_GuarantyTypeCategory_ID_ As Integer, ByVal RowName_ As String, ByVal RowID_ As Long) As Boolean
