@@ -308,6 +308,7 @@ Public Class TR_POSTransaction
                 SqlCn.Close()
             End If
         End Try
+        If DtSet.Tables.Count = 0 Then Return New DataTable
         Return DtSet.Tables(0)
     End Function
 
@@ -392,6 +393,7 @@ Public Class TR_POSTransaction
                 SqlCn.Close()
             End If
         End Try
+        If DtSet.Tables.Count = 0 Then Return New DataTable
         Return DtSet.Tables(0)
     End Function
 
