@@ -186,6 +186,7 @@ Public Class TR_RecPayD
                 Connection.Close()
             End If
         End Try
+        If DS.Tables.Count = 0 Then Return New DataTable()
         Return DS.Tables(0)
         '_______________________________________________________
     End Function
@@ -343,6 +344,7 @@ Public Class TR_RecPayD
                 Connection.Close()
             End If
         End Try
+        If DS.Tables.Count = 0 Then Return New DataTable()
         Return DS.Tables(0)
         '_______________________________________________________
     End Function
@@ -396,6 +398,7 @@ Public Class TR_RecPayD
                 Connection.Close()
             End If
         End Try
+        If DS.Tables.Count = 0 Then Return New DataTable()
         Return DS.Tables(0)
         '_______________________________________________________
     End Function
