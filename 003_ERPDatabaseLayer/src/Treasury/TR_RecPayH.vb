@@ -304,6 +304,7 @@ Public Class TR_RecPayH
             Da.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
+        If Ds.Tables.Count = 0 Then Return New DataTable()
         Return Ds.Tables(0)
     End Function
 
@@ -402,6 +403,7 @@ Public Class TR_RecPayH
             Da.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
+        If Ds.Tables.Count = 0 Then Return New DataTable()
         Return Ds.Tables(0)
     End Function
 
@@ -478,6 +480,7 @@ Public Class TR_RecPayH
             Da.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
+        If Ds.Tables.Count = 0 Then Return New DataTable()
         Return Ds.Tables(0)
     End Function
 
