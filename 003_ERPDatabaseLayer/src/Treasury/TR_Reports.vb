@@ -302,6 +302,7 @@ Public Class TR_Reports
             '----------------------------------
         End Try
 
+        If Rtn_DT.Tables.Count = 0 Then Return New DataTable
         Return Rtn_DT.Tables(0)
 
     End Function
@@ -382,6 +383,7 @@ Public Class TR_Reports
             '----------------------------------
         End Try
 
+        If Rtn_DT.Tables.Count = 0 Then Return New DataTable
         Return Rtn_DT.Tables(0)
 
     End Function
@@ -672,6 +674,7 @@ Public Class TR_Reports
             '----------------------------------
         End Try
 
+        If Rtn_DT.Tables.Count = 0 Then Return New DataTable
         Return Rtn_DT.Tables(0)
 
     End Function
@@ -755,6 +758,7 @@ Public Class TR_Reports
             '----------------------------------
         End Try
 
+        If Rtn_DT.Tables.Count = 0 Then Return New DataTable
         Return Rtn_DT.Tables(0)
 
     End Function
@@ -1136,6 +1140,7 @@ Public Class TR_Reports
         '--------------------------------
         'اگر سند افتتاحیه برای حساب بانکی وجود داشت در مانده لحاظ بشه
         Dim TR_Fx As New TR_Functions
+        Rtn_DT = ToDecimalMondeh(Rtn_DT)
         MondehFirst_ = GetNumericValue(TR_Fx.MondehBedehkarBank_For_One_BankAccount _
         (
             TR_BankAccount_ID_,
@@ -1523,6 +1528,7 @@ Public Class TR_Reports
         '--------------------------------
         'اگر سند افتتاحیه برای صندوق وجود داشت در مانده لحاظ بشه
         Dim TR_Fx As New TR_Functions
+        Rtn_DT = ToDecimalMondeh(Rtn_DT)
         MondehFirst_ = GetNumericValue(TR_Fx.MondehBedehkarCoffer_For_One_Coffer _
         (
             TR_Coffer_ID_,
@@ -2068,6 +2074,7 @@ Public Class TR_Reports
         '--------------------------------
         'اگر سند افتتاحیه برای طرف حساب وجود داشت در مانده لحاظ بشه
         Dim TR_Fx As New TR_Functions
+        Rtn_DT = ToDecimalMondeh(Rtn_DT)
         MondehFirst_ = GetNumericValue(TR_Fx.MondehBedehkarPerson_For_One_Person _
         (
             GN_Person_ID_,
@@ -2117,6 +2124,16 @@ Public Class TR_Reports
 
         Return Rtn_DT
 
+    End Function
+
+    Private Function ToDecimalMondeh(ByVal DT_ As DataTable) As DataTable
+        If DT_.Columns.Contains("Mondeh") = False OrElse DT_.Columns("Mondeh").DataType Is GetType(Decimal) Then Return DT_
+        Dim Rtn_ As DataTable = DT_.Clone()
+        Rtn_.Columns("Mondeh").DataType = GetType(Decimal)
+        For Each Row_ As DataRow In DT_.Rows
+            Rtn_.ImportRow(Row_)
+        Next
+        Return Rtn_
     End Function
 
 End Class
