@@ -66,7 +66,11 @@ Namespace Treasury
             Dim Cmd As New SqlClient.SqlCommand
 
             Try
+                PublicVariables.Err_.ClearErr()
                 Dim Max_RowID As Object = WelmeviaValidation.Validating.GetNumericValue(Get_Max_RowID(TR_SafteH_ID_), -1)
+                If PublicVariables.Err_.ErrDesc <> "" Then
+                    Return Result
+                End If
                 If Max_RowID = -1 Then
                     Max_RowID = DBNull.Value
                 End If
@@ -315,6 +319,9 @@ Namespace Treasury
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
 
+            If Ds.Tables.Count = 0 Then
+                Return New DataTable
+            End If
             Return Ds.Tables(0)
         End Function
 
@@ -417,6 +424,9 @@ Namespace Treasury
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
 
+            If Ds.Tables.Count = 0 Then
+                Return New DataTable
+            End If
             Return Ds.Tables(0)
         End Function
 
