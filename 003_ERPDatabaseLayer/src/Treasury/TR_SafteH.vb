@@ -415,6 +415,7 @@ Namespace Treasury
                 End If
             End Try
 
+            If ds.Tables.Count = 0 Then ds.Tables.Add()
             Return ds.Tables(0)
         End Function
 
@@ -515,6 +516,7 @@ Namespace Treasury
                 End If
             End Try
 
+            If ds.Tables.Count = 0 Then ds.Tables.Add()
             Return ds.Tables(0)
         End Function
 
@@ -591,6 +593,7 @@ Namespace Treasury
                 End If
             End Try
 
+            If ds.Tables.Count = 0 Then ds.Tables.Add()
             Return ds.Tables(0)
         End Function
 
@@ -688,6 +691,7 @@ Namespace Treasury
                 End If
             End Try
 
+            If ds.Tables.Count = 0 Then ds.Tables.Add()
             Return ds.Tables(0)
         End Function
 
