@@ -72,6 +72,7 @@ Namespace Warehouse
                 DA_WH_Fix_OutputDocHType.Dispose()
                 If CN.State = ConnectionState.Open Then CN.Close()
             End Try
+            If DS_WH_Fix_OutputDocHType.Tables.Count = 0 Then Return Nothing
             Return DS_WH_Fix_OutputDocHType.Tables(0)
         End Function
         Public Function Select_All(ByVal Where_ As String) As Data.DataTable
@@ -121,6 +122,7 @@ Namespace Warehouse
                 DA_WH_Fix_OutputDocHType.Dispose()
                 If CN.State = ConnectionState.Open Then CN.Close()
             End Try
+            If DS_WH_Fix_OutputDocHType.Tables.Count = 0 Then Return Nothing
             Return DS_WH_Fix_OutputDocHType.Tables(0)
         End Function
     End Class
