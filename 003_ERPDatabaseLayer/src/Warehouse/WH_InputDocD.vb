@@ -455,8 +455,9 @@ Public Class WH_InputDocD
             Dim WH_InputDocH_ID_ As Int64 = Get_WH_InputDocH_ID(RowID_)
             Dim WH_Warehouse_ID_ As Int64 = WH_InputDocH_.Get_WH_Warehouse_ID(WH_InputDocH_ID_)
             Dim DQ_Quantity_Claculated_ As Decimal = Get_Quantity_Claculated(RowID_)
+            Dim DQ_CM_Good_ID_ As Int64 = Get_CM_Good_ID(RowID_)
 
-            If WH_Stock_.DECREASE_Stock(CM_Good_ID_, WH_Warehouse_ID_, DQ_Quantity_Claculated_) = False Then Exit Function
+            If WH_Stock_.DECREASE_Stock(DQ_CM_Good_ID_, WH_Warehouse_ID_, DQ_Quantity_Claculated_) = False Then Exit Function
             If WH_Stock_.INCREASE_Stock(CM_Good_ID_, WH_Warehouse_ID_, Quantity_Claculated_) = False Then Exit Function
 
             'Update
@@ -1028,6 +1029,7 @@ Public Class WH_InputDocD
                 .ErrNumber = Err.Number & "/" & sqlExp.ErrorCode
                 .ErrRutine = ClassFullName_ + "Get_Quantity_Claculated"
             End With
+            Throw
 
         Catch excp As Exception
 
@@ -1036,6 +1038,7 @@ Public Class WH_InputDocD
                 .ErrNumber = Err.Number
                 .ErrRutine = ClassFullName_ + "Get_Quantity_Claculated"
             End With
+            Throw
 
         Finally
             CommandSQL_ = Nothing
