@@ -426,6 +426,7 @@ Namespace Warehouse
 
             End Try
 
+            If ds.Tables.Count = 0 Then Return New DataTable
             Return ds.Tables(0)
 
         End Function
@@ -572,6 +573,7 @@ Namespace Warehouse
 
             End Try
 
+            If ds.Tables.Count = 0 Then Return New DataTable
             Return ds.Tables(0)
 
         End Function
