@@ -409,6 +409,7 @@ Err_Renamed:
         Delete_2 = False
         Try
             Dim DT_Record As DataTable = Select_All_2(WH_OutputDocD_ID_:=WH_InputDocD_ID_, Where_:="")
+            If DT_Record.Columns.Count = 0 Then GoTo Err_Renamed 'the select failed; Err_ holds its error
             Dim RowID_ As Int64
             For i As Integer = 0 To DT_Record.Rows.Count - 1
                 RowID_ = WelmeviaValidation.Validating.GetNumericValue(DT_Record.Rows(i).Item(RowID), -1)
@@ -526,6 +527,7 @@ Err_Renamed:
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
 Err_Renamed:
+        If DS.Tables.Count = 0 Then Return New DataTable
         Return DS.Tables(0)
     End Function
     Public Function Select_All(ByVal WH_OutputDocH_ID_ As Int64, ByVal Where_ As String) As DataTable
@@ -597,6 +599,7 @@ Err_Renamed:
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
 Err_Renamed:
+        If DS.Tables.Count = 0 Then Return New DataTable
         Return DS.Tables(0)
     End Function
     Public Function Select_All_2(ByVal WH_OutputDocD_ID_ As Int64, ByVal Where_ As String) As DataTable
@@ -663,6 +666,7 @@ Err_Renamed:
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
 Err_Renamed:
+        If DS.Tables.Count = 0 Then Return New DataTable
         Return DS.Tables(0)
     End Function
     Public Function Get_WH_OutputDocH_ID(ByVal RowID_ As Int64) As Int64
@@ -728,10 +732,12 @@ Err_Renamed:
             Err_.ErrDesc = Exp.Message
             Err_.ErrNumber = Err.Number & "/" & Exp.ErrorCode
             Err_.ErrRutine = ClassFullName_ & "Get_Quantity_Claculated"
+            Throw
         Catch Exp As Exception
             Err_.ErrDesc = Err.Description
             Err_.ErrNumber = Err.Number
             Err_.ErrRutine = ClassFullName_ & "Get_Quantity_Claculated"
+            Throw
         Finally
             Command = Nothing
             If Cn.State = ConnectionState.Open Then Cn.Close()
@@ -950,6 +956,7 @@ Err_Renamed:
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
 Err_Renamed:
+        If DS.Tables.Count = 0 Then Return New DataTable
         Return DS.Tables(0)
     End Function
     Public Function Get_RowID(ByVal WH_Fix_OutputDocHType_ID_ As Integer, ByVal AutoDocID_ As Int64, ByVal IsAutomatic_ As Boolean) As Int64
