@@ -512,7 +512,11 @@ Err_Renamed:
             End Try
 Err_Renamed:
             '------------------------------------ 
-            Select_By_RowID = DS.Tables(0)
+            If DS.Tables.Count > 0 Then
+                Select_By_RowID = DS.Tables(0)
+            Else
+                Select_By_RowID = New DataTable
+            End If
         End Function
 
 #End Region
@@ -637,7 +641,11 @@ Err_Renamed:
             End Try
 Err_Renamed:
             '------------------------------------ 
-            Select_All = DS.Tables(0)
+            If DS.Tables.Count > 0 Then
+                Select_All = DS.Tables(0)
+            Else
+                Select_All = New DataTable
+            End If
         End Function
 
 #End Region
@@ -1208,6 +1216,9 @@ Err_Renamed:
                 End If
             End Try
             '------------------------------------ 
+            If DS.Tables.Count = 0 Then
+                Return New DataTable
+            End If
             Return DS.Tables(0)
         End Function
 
