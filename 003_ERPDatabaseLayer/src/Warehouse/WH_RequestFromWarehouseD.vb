@@ -438,6 +438,7 @@ Public Class WH_RequestFromWarehouseD
 
         Try
             Dim dt As DataTable = Select_All_2(WH_RequestFromWarehouseD_ID_, "")
+            If dt.Columns.Count = 0 Then Exit Try 'the select failed; Err_ holds its error
             For i As Integer = 0 To dt.Rows.Count - 1
                 Dim RowID_ As Long = Convert.ToInt64(WelmeviaValidation.Validating.GetNumericValue(dt.Rows(i)(RowID), Decimal.MinusOne))
                 If Delete_3(RowID_) = False Then Exit Try
@@ -546,6 +547,7 @@ Public Class WH_RequestFromWarehouseD
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
 
+        If ds.Tables.Count = 0 Then Return New DataTable
         Dim dt As DataTable = ds.Tables(0)
         Return dt
     End Function
@@ -620,6 +622,7 @@ Public Class WH_RequestFromWarehouseD
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
 
+        If ds.Tables.Count = 0 Then Return New DataTable
         Dim dt As DataTable = ds.Tables(0)
         Return dt
     End Function
@@ -691,6 +694,7 @@ Public Class WH_RequestFromWarehouseD
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
 
+        If ds.Tables.Count = 0 Then Return New DataTable
         Dim dt As DataTable = ds.Tables(0)
         Return dt
     End Function
@@ -860,6 +864,7 @@ Public Class WH_RequestFromWarehouseD
             Str_Where &= "SELECT @CM_CodingSystems_ID = CS.RowID" & vbCrLf
             Str_Where &= "FROM CM_CodingSystems CS" & vbCrLf
             Str_Where &= "WHERE (CS.IsDefault = 1)" & vbCrLf
+            Str_Where &= "AND (CS.GN_Company_ID = @GN_Company_ID)" & vbCrLf
             Str_Where &= "" & vbCrLf
 
             Dim strSQL As String = ""
@@ -925,6 +930,7 @@ Public Class WH_RequestFromWarehouseD
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
 
+        If ds.Tables.Count = 0 Then Return New DataTable
         Dim dt As DataTable = ds.Tables(0)
         Return dt
     End Function
