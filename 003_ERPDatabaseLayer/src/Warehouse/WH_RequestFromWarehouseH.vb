@@ -278,6 +278,7 @@ Namespace Warehouse
                 End If
             End Try
 
+            If DSet.Tables.Count = 0 Then Return New DataTable
             Return DSet.Tables(0)
 
         End Function
@@ -389,6 +390,7 @@ Namespace Warehouse
 
             End Try
 
+            If DSet.Tables.Count = 0 Then Return New DataTable
             Return DSet.Tables(0)
 
         End Function
