@@ -177,11 +177,12 @@ Public Class WH_Stock
 		Try
 			Dim Fields() As Object = {Stock}
 			Dim FieldsValue() As Object = {Stock_}
-			cmd = SQL_Builder.Build_Update_Command(TableName_, Fields, FieldsValue, "(CM_Good_ID = @CM_Good_ID) and (WH_Warehouse_ID = @WH_Warehouse_ID)")
+			cmd = SQL_Builder.Build_Update_Command(TableName_, Fields, FieldsValue, "(GN_Company_ID = @GN_Company_ID) and (CM_Good_ID = @CM_Good_ID) and (WH_Warehouse_ID = @WH_Warehouse_ID)")
 			With cmd
 				.Connection = Connection_
 				.Transaction = Transaction_
 				.CommandTimeout = 300
+				.Parameters.AddWithValue("@GN_Company_ID", PublicVariables.CurrentCompanyInfo_.RowID)
 				.Parameters.AddWithValue("@CM_Good_ID", CM_Good_ID_)
 				.Parameters.AddWithValue("@WH_Warehouse_ID", WH_Warehouse_ID_)
 
@@ -246,13 +247,13 @@ Public Class WH_Stock
 			End If
 
 		Catch Ex As SqlException
-			' Any error leaves Result False, so a failed lookup reads as "no record" and the
-			' caller goes on to insert.
+			' Any error is recorded and passed on, so a failed lookup is not taken as "no record".
 			With PublicVariables.Err_
 				.ErrDesc = Ex.Message
 				.ErrNumber = Err.Number & "/" & Ex.ErrorCode
 				.ErrRutine = ClassFullName_ & "IsExist_"
 			End With
+			Throw
 
 		Catch ex As Exception
 			With PublicVariables.Err_
@@ -260,6 +261,7 @@ Public Class WH_Stock
 				.ErrNumber = Err.Number
 				.ErrRutine = ClassFullName_ & "IsExist_"
 			End With
+			Throw
 
 		Finally
 			cmd = Nothing
@@ -269,23 +271,21 @@ Public Class WH_Stock
 	End Function
 	Private Function Get_Stock(ByVal CM_Good_ID_ As Long, ByVal WH_Warehouse_ID_ As Long) As Decimal
 		Dim Result As Decimal = 0
-		Dim Cn As New SqlConnection(PublicVariables.CnString)
 		Dim cmd As New SqlCommand
 		Try
 			Dim Strsql As String = ""
-			' As in IsExist_, this uses a separate connection that reads uncommitted data, so the
+			' This reads on the caller's connection and transaction under an update lock, so the
 			' value includes changes made earlier in the caller's transaction.
-			Strsql &= " SET TRANSACTION ISOLATION LEVEL READ UNCOMMITTED; " & vbCrLf
 			Strsql &= "SELECT A.Stock " & vbCrLf
-			Strsql &= "FROM WH_Stock A" & vbCrLf
+			Strsql &= "FROM WH_Stock A WITH (UPDLOCK)" & vbCrLf
 			Strsql &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
 			Strsql &= "AND (A.CM_Good_ID =  @CM_Good_ID)" & vbCrLf
 			Strsql &= "AND (A.WH_Warehouse_ID =  @WH_Warehouse_ID)" & vbCrLf
 			Strsql &= "" & vbCrLf
 
-			Cn.Open()
 			With cmd
-				.Connection = Cn
+				.Connection = Connection_
+				.Transaction = Transaction_
 				.CommandTimeout = 2000
 				.CommandType = CommandType.Text
 				.CommandText = Strsql
@@ -298,12 +298,13 @@ Public Class WH_Stock
 
 
 		Catch Ex As SqlException
-			' On error the stock reads as 0.
+			' On error the failure is recorded and passed on to the caller.
 			With PublicVariables.Err_
 				.ErrDesc = Ex.Message
 				.ErrNumber = Err.Number & "/" & Ex.ErrorCode
 				.ErrRutine = ClassFullName_ & "Get_Stock"
 			End With
+			Throw
 
 		Catch ex As Exception
 			With PublicVariables.Err_
@@ -311,10 +312,10 @@ Public Class WH_Stock
 				.ErrNumber = Err.Number
 				.ErrRutine = ClassFullName_ & "Get_Stock"
 			End With
+			Throw
 
 		Finally
 			cmd = Nothing
-			If Cn.State = ConnectionState.Open Then Cn.Close()
 		End Try
 		Return Result
 	End Function
