@@ -248,6 +248,7 @@ Re_Try:
             DataAdapter_.Dispose()
             If Not (Connection_.State = ConnectionState.Closed) Then Connection_.Close()
         End Try
+        If DataSet_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return DataSet_.Tables(0)
     End Function
     Public Function Select_All(ByVal WH_Warehouse_ID_ As Int64, ByVal IsActive_ As ERP_Common.Enums.IsActive, ByVal Where_ As String) As DataTable
@@ -336,6 +337,7 @@ Re_Try:
             DataAdapter_.Dispose()
             If Not (Connection_.State = ConnectionState.Closed) Then Connection_.Close()
         End Try
+        If DataSet_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return DataSet_.Tables(0)
     End Function
     Public Function Select_All_2(ByVal WH_Warehouse_ID_ As Int64, ByVal Where_ As String) As DataTable
@@ -405,6 +407,7 @@ Re_Try:
             DataAdapter_.Dispose()
             If Not (Connection_.State = ConnectionState.Closed) Then Connection_.Close()
         End Try
+        If DataSet_.Tables.Count = 0 Then Return New DataTable(TableName_)
         Return DataSet_.Tables(0)
     End Function
 
