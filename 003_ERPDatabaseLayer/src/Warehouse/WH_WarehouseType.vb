@@ -237,6 +237,7 @@ Namespace Warehouse
                 da.Dispose()
                 If cn.State = ConnectionState.Open Then cn.Close()
             End Try
+            If ds.Tables.Count = 0 Then Return New DataTable
             Return ds.Tables(0)
         End Function
 
@@ -304,6 +305,7 @@ Namespace Warehouse
                 da.Dispose()
                 If cn.State = ConnectionState.Open Then cn.Close()
             End Try
+            If ds.Tables.Count = 0 Then Return New DataTable
             Return ds.Tables(0)
         End Function
 
