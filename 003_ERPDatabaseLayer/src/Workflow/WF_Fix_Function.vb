@@ -74,6 +74,7 @@ Namespace Workflow
                 da.Dispose()
                 If cn.State = ConnectionState.Open Then cn.Close()
             End Try
+            If ds.Tables.Count = 0 Then Return New DataTable
             Return ds.Tables(0)
         End Function
     End Class
@@ -146,6 +147,7 @@ Namespace Workflow
                 da.Dispose()
                 If cn.State = ConnectionState.Open Then cn.Close()
             End Try
+            If ds.Tables.Count = 0 Then Return New DataTable
             Return ds.Tables(0)
         End Function
     End Class
