@@ -179,6 +179,7 @@ Public Class WF_Process
             ' The connection is closed only if Open succeeded.
             If cnSel.State = ConnectionState.Open Then cnSel.Close()
         End Try
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
     End Function
 
