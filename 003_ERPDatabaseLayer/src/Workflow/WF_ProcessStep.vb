@@ -369,6 +369,7 @@ Public Class WF_ProcessStep
                 .ErrNumber = Err.Number & "/" & sqlExc.ErrorCode
                 .ErrRutine = ClassFullName_
             End With
+            Throw
 
         Catch Exc As Exception
             With PublicVariables.Err_
@@ -376,6 +377,7 @@ Public Class WF_ProcessStep
                 .ErrNumber = Err.Number
                 .ErrRutine = ClassFullName_
             End With
+            Throw
         Finally
             Cmd.Dispose()
             DA.Dispose()
@@ -499,6 +501,7 @@ Public Class WF_ProcessStep
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
 
+        If DS.Tables.Count = 0 Then Return New DataTable
         Return DS.Tables(0)
     End Function
 
