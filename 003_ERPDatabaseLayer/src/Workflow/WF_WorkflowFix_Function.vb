@@ -283,6 +283,7 @@ Public Class WF_WorkflowFix_Function
             If (Connection_.State = ConnectionState.Open) Then Connection_.Close()
         End Try
 
+        If DataSet_.Tables.Count = 0 Then DataSet_.Tables.Add()
         Select_By_RowID = DataSet_.Tables(0)
 
     End Function
@@ -354,6 +355,7 @@ Public Class WF_WorkflowFix_Function
             If (Connection_.State = ConnectionState.Open) Then Connection_.Close()
         End Try
 
+        If DataSet_.Tables.Count = 0 Then DataSet_.Tables.Add()
         Select_All = DataSet_.Tables(0)
 
     End Function
@@ -406,6 +408,7 @@ Public Class WF_WorkflowFix_Function
         Catch exp As SqlException
             Msg.ErrSql(Msg.GetFarsiException(exp))
         Catch exp As Exception
+            Msg.Err(exp.Message, "خطا")
         Finally
             Command_.Dispose()
             Adapter_.Dispose()
