@@ -296,6 +296,7 @@ Public Class WF_WorkflowRelations
             Sql_DataAdapter.Dispose()
             If Connection.State = ConnectionState.Open Then Connection.Close()
         End Try
+        If DT.Tables.Count = 0 Then DT.Tables.Add()
         Return DT.Tables(0)
     End Function
 
@@ -387,6 +388,7 @@ Public Class WF_WorkflowRelations
             Sql_DataAdapter.Dispose()
             If Connection.State = ConnectionState.Open Then Connection.Close()
         End Try
+        If DT.Tables.Count = 0 Then DT.Tables.Add()
         Return DT.Tables(0)
 
     End Function
@@ -409,11 +411,11 @@ Public Class WF_WorkflowRelations
 
                 Case ERP_Common.Enums.IsActive.Active_Items
                     IsActive_Where = "and (A.IsActive=1)" & vbCrLf
-                    IsActive_Where = "and (W.IsActive=1)" & vbCrLf
+                    IsActive_Where &= "and (W.IsActive=1)" & vbCrLf
                 Case ERP_Common.Enums.IsActive.InActive_Items
 
                     IsActive_Where = "and (A.IsActive=0)" & vbCrLf
-                    IsActive_Where = "and (W.IsActive=0)" & vbCrLf
+                    IsActive_Where &= "and (W.IsActive=0)" & vbCrLf
 
             End Select
             '------------------------------Main Select---------------------------
@@ -494,6 +496,7 @@ Public Class WF_WorkflowRelations
             Sql_DataAdapter.Dispose()
             If Connection.State = ConnectionState.Open Then Connection.Close()
         End Try
+        If DT.Tables.Count = 0 Then DT.Tables.Add()
         Return DT.Tables(0)
 
     End Function
@@ -628,6 +631,7 @@ Public Class WF_WorkflowRelations
             Sql_DataAdapter.Dispose()
             If Connection.State = ConnectionState.Open Then Connection.Close()
         End Try
+        If DT.Tables.Count = 0 Then DT.Tables.Add()
         Return DT.Tables(0)
 
     End Function
@@ -636,7 +640,7 @@ Public Class WF_WorkflowRelations
 
         Dim Connection = New SqlConnection(PublicVariables.CnString)
         Dim Sql_Command As New SqlCommand
-        Dim StartRowID As Long = 1
+        Dim StartRowID As Long = -1
 
         Try
             Dim StrSql As String
@@ -778,6 +782,7 @@ Public Class WF_WorkflowRelations
             Sql_DataAdapter.Dispose()
             If Connection.State = ConnectionState.Open Then Connection.Close()
         End Try
+        If DT.Tables.Count = 0 Then DT.Tables.Add()
         Return DT.Tables(0)
 
     End Function
@@ -873,6 +878,7 @@ Public Class WF_WorkflowRelations
             Sql_DataAdapter.Dispose()
             If Connection.State = ConnectionState.Open Then Connection.Close()
         End Try
+        If DT.Tables.Count = 0 Then DT.Tables.Add()
         Return DT.Tables(0)
 
     End Function
