@@ -179,6 +179,7 @@ Public Class SL_InvoiceDecrease
         .ErrNumber = Err.Number.ToString & "/" & ex.ErrorCode.ToString
         .ErrRutine = ClassFullName_ & "Select_By_RowID"
       End With
+      Throw
 
     Catch ex As Exception
       With PublicVariables.Err_
@@ -186,6 +187,7 @@ Public Class SL_InvoiceDecrease
         .ErrNumber = Err.Number.ToString
         .ErrRutine = ClassFullName_ & "Select_By_RowID"
       End With
+      Throw
     Finally
       MyCM.Dispose()
       MyDA.Dispose()
