@@ -207,12 +207,14 @@ Public Class SL_InvoiceDecreaseType
                 .ErrNumber = Err.Number & "/" & Ex.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Catch Ex As System.Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = Err.Number
                 .ErrRutine = ClassFullName_ & "Select_By_RowID"
             End With
+            Throw
         Finally
             Command.Dispose()
             Adapter.Dispose()
@@ -275,12 +277,14 @@ Public Class SL_InvoiceDecreaseType
                 .ErrNumber = Err.Number & "/" & Ex.ErrorCode
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Catch Ex As System.Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = Err.Number
                 .ErrRutine = ClassFullName_ & "Select_All"
             End With
+            Throw
         Finally
             Command.Dispose()
             Adapter.Dispose()
