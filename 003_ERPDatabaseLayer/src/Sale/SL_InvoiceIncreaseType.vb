@@ -307,6 +307,7 @@ Namespace Sale
                 Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
                 Err_ = Nothing
                 '
+                Throw
             Catch Exc As Exception
                 '
                 Dim Err_ As AppErrors = PublicVariables.Err_
@@ -315,6 +316,7 @@ Namespace Sale
                 Err_.ErrRutine = ClassFullName_ & "Select_By_RowID"
                 Err_ = Nothing
                 '
+                Throw
             Finally
                 Cmd.Dispose()
                 Da.Dispose()
@@ -379,6 +381,7 @@ Namespace Sale
                 Err_.ErrRutine = ClassFullName_ & "Select_All"
                 Err_ = Nothing
                 '
+                Throw
             Catch Exc As Exception
                 '
                 Dim Err_ As AppErrors = PublicVariables.Err_
@@ -387,6 +390,7 @@ Namespace Sale
                 Err_.ErrRutine = ClassFullName_ & "Select_All"
                 Err_ = Nothing
                 '
+                Throw
             Finally
                 Cmd.Dispose()
                 Da.Dispose()
