@@ -1176,12 +1176,14 @@ Public Class SL_InvoiceH
         .ErrNumber = Err.Number & "/" & ex.ErrorCode
         .ErrRutine = ClassFullName_ & "Select_All"
       End With
+      Throw
     Catch ex As Exception
       With PublicVariables.Err_
         .ErrDesc = Err.Description
         .ErrNumber = Err.Number
         .ErrRutine = ClassFullName_ & "Select_All"
       End With
+      Throw
     Finally
       Sql.Dispose()
       Data_Adapter.Dispose()
@@ -1258,12 +1260,14 @@ Public Class SL_InvoiceH
         .ErrNumber = Err.Number & "/" & ex.ErrorCode
         .ErrRutine = ClassFullName_ & "Select_For_AutoDoc"
       End With
+      Throw
     Catch ex As Exception
       With PublicVariables.Err_
         .ErrDesc = Err.Description
         .ErrNumber = Err.Number
         .ErrRutine = ClassFullName_ & "Select_For_AutoDoc"
       End With
+      Throw
     Finally
       Sql.Dispose()
       Data_Adapter.Dispose()
@@ -1445,12 +1449,14 @@ ExitProcess:
         .ErrNumber = Err.Number & "/" & ex.ErrorCode
         .ErrRutine = ClassFullName_ & "Select_All"
       End With
+      Throw
     Catch ex As Exception
       With PublicVariables.Err_
         .ErrDesc = Err.Description
         .ErrNumber = Err.Number
         .ErrRutine = ClassFullName_ & "Select_All"
       End With
+      Throw
     Finally
       Sql.Dispose()
       Data_Adapter.Dispose()
