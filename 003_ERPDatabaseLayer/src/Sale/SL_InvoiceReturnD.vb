@@ -1028,12 +1028,14 @@ Namespace Sale
                 Err_.ErrDesc = ex.Message
                 Err_.ErrNumber = Err.Number & "/" & ex.ErrorCode
                 Err_.ErrRutine = ClassFullName_ & "Select_All_2"
+                Throw
 
             Catch ex As Exception
 
                 Err_.ErrDesc = Err.Description
                 Err_.ErrNumber = Err.Number
                 Err_.ErrRutine = ClassFullName_ & "Select_All_2"
+                Throw
 
             Finally
                 SQL_Command.Dispose()
