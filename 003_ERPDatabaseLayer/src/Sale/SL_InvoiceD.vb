@@ -329,9 +329,7 @@ Public Class SL_InvoiceD
 
                 Dim SL_InvoiceD_ID As Long = RowID_
 
-                Dim SL_InvoiceH_ID_Value As Long = -1
-                Dim SL_InvoiceD_DataTable As DataTable = Select_By_RowID(RowID_:=RowID_)
-                If SL_InvoiceD_DataTable.Rows.Count > 0 Then SL_InvoiceH_ID_Value = CLng(WelmeviaValidation.Validating.GetNumericValue(SL_InvoiceD_DataTable.Rows(0)(SL_InvoiceH_ID), -1))
+                Dim SL_InvoiceH_ID_Value As Long = Get_SL_InvoiceH_ID(RowID_)
 
                 'اجزای یک کالای مرکب
                 Dim CM_GoodComponents As New CommodityManagement.CM_GoodComponents
