@@ -290,12 +290,14 @@ Public Class SL_BeforeInvoiceIncrease
       dbErr_.ErrNumber = Err.Number & "/" & CStr(ex.ErrorCode)
       dbErr_.ErrRutine = ClassFullName_ & "Get_SL_BeforeInvoiceH_ID"
       dbErr_ = Nothing
+      Throw
     Catch ex As Exception
       Dim dbErr_ As AppErrors = PublicVariables.Err_
       dbErr_.ErrDesc = Err.Description
       dbErr_.ErrNumber = Err.Number
       dbErr_.ErrRutine = ClassFullName_ & "Get_SL_BeforeInvoiceH_ID"
       dbErr_ = Nothing
+      Throw
     Finally
       cmd_ = Nothing
       If cn_.State = ConnectionState.Open Then cn_.Close()
