@@ -292,12 +292,14 @@ Public Class SL_InvoiceDecrease
           .ErrNumber = Err.Number.ToString  & "/" & ex.ErrorCode.ToString
 					.ErrRutine = ClassFullName_ & "Get_SL_InvoiceH_ID"
 				End With
+				Throw
 			Catch ex As  Exception
 				With  PublicVariables.Err_
 					.ErrDesc = Err.Description
 					.ErrNumber = Err.Number.ToString 
 					.ErrRutine = ClassFullName_ &  "Get_SL_InvoiceH_ID"
 				End With
+				Throw
     Finally
       Cmd_ = Nothing
       If MyCN.State = ConnectionState.Open Then MyCN.Close()
