@@ -304,12 +304,14 @@ Namespace Sale
                 Err_.ErrNumber = Err.Number & "/" & SqlExp.ErrorCode
                 Err_.ErrRutine = ClassFullName_ & "Get_SL_InvoiceH_ID"
                 Err_ = Nothing
+                Throw
             Catch exp As Exception
                 Dim Err_ = PublicVariables.Err_
                 Err_.ErrDesc = Err.Description
                 Err_.ErrNumber = Err.Number
                 Err_.ErrRutine = ClassFullName_ & "Get_SL_InvoiceH_ID"
                 Err_ = Nothing
+                Throw
             Finally
                 Command = Nothing
                 If Connection_Select.State = ConnectionState.Open Then Connection_Select.Close()
