@@ -332,12 +332,14 @@ Ext_Function:
                 .ErrNumber = CStr(Err.Number) & "/" & CStr(Ex.ErrorCode)
                 .ErrRutine = ClassFullName_ & "Get_SL_InvoiceReturnH_ID"
             End With
+            Throw
         Catch Ex As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = CStr(Err.Number)
                 .ErrRutine = ClassFullName_ & "Get_SL_InvoiceReturnH_ID"
             End With
+            Throw
         Finally
             Cmd = Nothing
             If Cn.State = ConnectionState.Open Then
