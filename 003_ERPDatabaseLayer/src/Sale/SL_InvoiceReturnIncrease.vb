@@ -300,12 +300,14 @@ ExitProc:
                 .ErrNumber = Err.Number & "/" & SqlExc.ErrorCode
                 .ErrRutine = ClassFullName_ & "Get_SL_InvoiceReturnH_ID"
             End With
+            Throw
         Catch exc As Exception
             With PublicVariables.Err_
                 .ErrDesc = Err.Description
                 .ErrNumber = Err.Number
                 .ErrRutine = ClassFullName_ & "Get_SL_InvoiceReturnH_ID"
             End With
+            Throw
         Finally
             Cmd = Nothing
             If Cn.State = ConnectionState.Open Then Cn.Close()
