@@ -457,6 +457,25 @@ Public Class SaleJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PriceList_ALineWhoseRangeHoldsAnotherLinesRange_IsRefused_204101100()
+        Dim center = NewSaleCenter("13")
+        Dim coffee = NewGood("Coffee")
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of SL_FrmNewPriceListH)(204101100)
+            frm.ucfSL_SaleCenter.ID = center
+            Click(frm.btnSaveHeader)
+            Dim header = IdOf("SL_PriceListH", "SL_SaleCenter_ID = " & center)
+            AddPriceLine(dlg, frm, coffee, "20", "30", 900D)
+            ' Neither end of 10-40 falls in 20-30, yet it holds it.
+            AddPriceLine(dlg, frm, coffee, "10", "40", 800D)
+            Assert.Equal({"خطا: محدوده مقداری تکراری می باشد"}, dlg.Shown)
+            AssertNoErrors()
+            Assert.Equal(1L, Count("SL_PriceListD", "SL_PriceListH_ID = " & header))
+            frm.Close()
+        End Using
+    End Sub
+
     ''' <summary>Adds a line to a pre-invoice through its Add button: the good, the quantity, the unit price and a discount percent.</summary>
     Private Shared Sub AddPreInvoiceLine(ByVal Dlg As Dialogs, ByVal Frm As SL_FrmNewBeforeInvoiceH, ByVal Good As Long, ByVal Quantity As String, ByVal Price As Decimal, ByVal Discount As String)
         OnScreen(Of SL_FrmNewBeforeInvoiceD)(Dlg, Sub(line)
