@@ -106,9 +106,17 @@ Public Class SC_RolesFix_AppObject
             End With
             Result = True
         Catch ex As SqlException
-
+            With PublicVariables.Err_
+                .ErrDesc = ex.Message
+                .ErrNumber = Err.Number & "/" & ex.ErrorCode
+                .ErrRutine = ClassFullName_ & "Delete_"
+            End With
         Catch ex As Exception
-
+            With PublicVariables.Err_
+                .ErrDesc = Err.Description
+                .ErrNumber = Err.Number
+                .ErrRutine = ClassFullName_ & "Delete_"
+            End With
         Finally
             SQL_Builder_Command.Dispose()
         End Try
@@ -135,9 +143,17 @@ Public Class SC_RolesFix_AppObject
             End With
             Result = True
         Catch ex As SqlException
-
+            With PublicVariables.Err_
+                .ErrDesc = ex.Message
+                .ErrNumber = Err.Number & "/" & ex.ErrorCode
+                .ErrRutine = ClassFullName_ & "Delete_Menue"
+            End With
         Catch ex As Exception
-
+            With PublicVariables.Err_
+                .ErrDesc = Err.Description
+                .ErrNumber = Err.Number
+                .ErrRutine = ClassFullName_ & "Delete_Menue"
+            End With
         Finally
             SQL_Builder_Command.Dispose()
         End Try
