@@ -222,6 +222,7 @@ Namespace Security
                 If cn.State = ConnectionState.Open Then cn.Close()
             End Try
 
+            If ds.Tables.Count = 0 Then Return New DataTable
             Return ds.Tables(0)
         End Function
 
