@@ -235,6 +235,7 @@ Public Class WF_Workflow
             Sql_Adp.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
+        If Ds_.Tables.Count = 0 Then Return New DataTable
         Return Ds_.Tables(0)
     End Function
 
@@ -299,6 +300,7 @@ Public Class WF_Workflow
             Sql_Adp.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
+        If Ds_.Tables.Count = 0 Then Return New DataTable
         Return Ds_.Tables(0)
     End Function
 
