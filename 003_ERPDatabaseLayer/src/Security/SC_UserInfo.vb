@@ -113,7 +113,7 @@ Public Class SC_UserInfo
             Da.Dispose()
             If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
-        Return Ds.Tables(0)
+        Return If(Ds.Tables.Count > 0, Ds.Tables(0), New DataTable)
     End Function
     ' The user's name; "" when no user has this RowID.
     Public Function Get_RowName(ByVal RowID_ As Int64) As String
@@ -142,7 +142,7 @@ Public Class SC_UserInfo
             Cmd.ExecuteNonQuery()
             Result = True
         Catch ex As System.Data.SqlClient.SqlException
-
+            ErrSql(GetFarsiException(ex))
         Catch ex As Exception
 
         Finally
@@ -171,7 +171,7 @@ Public Class SC_UserInfo
             Cmd.ExecuteNonQuery()
             Result = True
         Catch ex As System.Data.SqlClient.SqlException
-
+            ErrSql(GetFarsiException(ex))
         Catch ex As Exception
 
         Finally
@@ -195,7 +195,7 @@ Public Class SC_UserInfo
             Cmd.ExecuteNonQuery()
             Result = True
         Catch ex As System.Data.SqlClient.SqlException
-
+            ErrSql(GetFarsiException(ex))
         Catch ex As Exception
 
         Finally
@@ -218,7 +218,7 @@ Public Class SC_UserInfo
             End With
             Result = True
         Catch ex As System.Data.SqlClient.SqlException
-
+            ErrSql(GetFarsiException(ex))
         Catch ex As Exception
 
         Finally
@@ -272,7 +272,7 @@ Public Class SC_UserInfo
         Catch ex As SqlException
             ErrSql(GetFarsiException(ex))
         Catch ex As Exception
-
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         Finally
             Cmd.Dispose()
             Da.Dispose()
