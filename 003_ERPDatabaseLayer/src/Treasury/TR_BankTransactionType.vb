@@ -173,6 +173,7 @@ Public Class TR_BankTransactionType
             A.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
     End Function
     Public Function Select_All(ByVal TR_Fix_BankTransactionType_ID_ As Enums.TR_Fix_BankTransactionType, ByVal IsActive_ As Enums.IsActive, ByVal Where_ As String) As DataTable
@@ -234,6 +235,7 @@ Public Class TR_BankTransactionType
             A.Dispose()
             If Cn.State = ConnectionState.Open Then Cn.Close()
         End Try
+        If Ds.Tables.Count = 0 Then Return New DataTable
         Return Ds.Tables(0)
     End Function
     Public Function IsUnique_RowName(ByVal TR_Fix_BankTransactionType_ID_ As Integer, ByVal RowName_ As String, ByVal RowID_ As Long) As Boolean
