@@ -112,7 +112,7 @@ Namespace Treasury
                 Da_Select.Dispose()
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
-            Select_By_RowID = Ds_Select.Tables(0)
+            If Ds_Select.Tables.Count > 0 Then Select_By_RowID = Ds_Select.Tables(0) Else Select_By_RowID = New DataTable(TableName_)
         End Function
 
         Public Function Select_All(ByVal TR_ChequePrintPattern_ID_ As Int64, ByVal Where_ As String) As DataTable
@@ -162,7 +162,7 @@ Namespace Treasury
                 Da_Select.Dispose()
                 If Cn.State = ConnectionState.Open Then Cn.Close()
             End Try
-            Select_All = Ds_Select.Tables(0)
+            If Ds_Select.Tables.Count > 0 Then Select_All = Ds_Select.Tables(0) Else Select_All = New DataTable(TableName_)
         End Function
 
         Public Function IsUnique_RowName(ByVal RowName_ As String, ByVal TR_ChequePrintPattern_ID_ As Int64, ByVal RowID_ As Int64) As Boolean
