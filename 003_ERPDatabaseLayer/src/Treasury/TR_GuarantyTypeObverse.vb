@@ -240,6 +240,7 @@ Namespace Treasury
                 If Connection_.State = ConnectionState.Open Then Connection_.Close()
             End Try
 
+            If Ds_.Tables.Count = 0 Then Return New DataTable
             Return Ds_.Tables(0)
 
         End Function 'Select_By_RowID
@@ -316,6 +317,7 @@ Namespace Treasury
                 If Connection_.State = ConnectionState.Open Then Connection_.Close()
             End Try
 
+            If Ds_.Tables.Count = 0 Then Return New DataTable
             Return Ds_.Tables(0)
 
         End Function 'Select_All
