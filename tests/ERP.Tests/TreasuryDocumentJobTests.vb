@@ -182,6 +182,28 @@ Public Class TreasuryDocumentJobTests
             AssertNoErrors()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub CofferBalanceReport_CarriesABalanceAboveTwoBillion()
+        Dim box = Coffer("Large box")
+        Dim payer = Person("7003", "Large payer")
+        Account("141", box, Enums.GN_Fix_AC_AccountTreeType.Machin_Cash)
+        Account("241", payer, Enums.GN_Fix_AC_AccountTreeType.AccountsReceivable)
+        Using dlg As New Dialogs(Main)
+            Dim frm = OpenMenu(Of TR_FrmNewCash)(102101105100)
+            TypeCash(frm, box, payer, 3000000000D)
+            frm.Close()
+            Dim report = OpenMenu(Of TR_FrmReportMojodiCoffer)(102102101)
+            report.ucfTR_Coffer.ID = box
+            ListTheYear(report)
+            Dim last = report.GridEX1.GetRow(report.GridEX1.RowCount - 1)
+            Assert.Equal(3000000000D, CDec(last.Cells("Mondeh").Value))
+            Assert.Equal("بدهکار", last.Cells("MondehType").Value)
+            report.Close()
+            Assert.Empty(dlg.Shown)
+        End Using
+        AssertNoErrors()
+    End Sub
 #End Region
 
 #Region "Sureties"
