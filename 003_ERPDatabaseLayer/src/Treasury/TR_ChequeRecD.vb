@@ -80,7 +80,11 @@ Public Class TR_ChequeRecD
         Dim ReturnValue As Boolean = False
         Dim aCmd As New SqlClient.SqlCommand
         Try
+            PublicVariables.Err_.ClearErr()
             Dim MyNumericRowID As Object = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Get_Max_RowID(TR_ChequeRecH_ID_), -1)
+            If PublicVariables.Err_.ErrDesc <> "" Then
+                Return ReturnValue
+            End If
             If MyNumericRowID = -1 Then
                 MyNumericRowID = DBNull.Value
             End If
