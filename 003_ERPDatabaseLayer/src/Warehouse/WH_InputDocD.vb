@@ -575,6 +575,7 @@ Public Class WH_InputDocD
         Try
 
             Dim DT_ As DataTable = Select_All_2(WH_InputDocD_ID_, "")
+            If DT_.Columns.Count = 0 Then Exit Function 'the select failed; Err_ holds its error
 
             For I As Integer = 0 To DT_.Rows.Count - 1
                 Dim WH_InputDocD_ID_2 As Int64 = Validating.GetNumericValue(DT_.Rows(I)(RowID), -1)
@@ -769,6 +770,7 @@ Public Class WH_InputDocD
             If ConnectionSQL_.State = Data.ConnectionState.Open Then ConnectionSQL_.Close()
         End Try
 
+        If DataSet_.Tables.Count = 0 Then Return New DataTable
         Return DataSet_.Tables(0)
 
     End Function
@@ -854,6 +856,7 @@ Public Class WH_InputDocD
             If ConnectionSQL_.State = Data.ConnectionState.Open Then ConnectionSQL_.Close()
         End Try
 
+        If DataSet_.Tables.Count = 0 Then Return New DataTable
         Return DataSet_.Tables(0)
 
     End Function
@@ -938,6 +941,7 @@ Public Class WH_InputDocD
             If ConnectionSQL_.State = Data.ConnectionState.Open Then ConnectionSQL_.Close()
         End Try
 
+        If DataSet_.Tables.Count = 0 Then Return New DataTable
         Return DataSet_.Tables(0)
 
     End Function
