@@ -672,6 +672,37 @@ Public Class WarehouseJobTests
     End Sub
 
     <Fact>
+    Public Sub ReceiptLine_EditedToAnotherGood_MovesItsStockFromTheOldGoodToTheNewOne()
+        Using dlg As New Dialogs(Main)
+            Dim house = NewWarehouse("Store R")
+            Dim tin = NewUnit("tin")
+            Dim lentils = NewGood("Lentils", tin)
+            Dim barley = NewGood("Barley", tin)
+
+            Dim frm = ReceiptHeader(house)
+            Click(frm.btnSaveHeader)
+            TypeLine(dlg, frm.btnAdd, lentils, "5", 1000)
+            Assert.Equal(5D, Stock(house, lentils))
+
+            ' The edit screen clears the unit when another good is picked; the unit is picked again.
+            dlg.Screens(GetType(WH_FrmNewInputDocD)) = Sub(f)
+                                                          Dim line = CType(f, WH_FrmNewInputDocD)
+                                                          PickGood(dlg, line.btnSelect_CM_Good, barley)
+                                                          line.ucfCM_MeasureUnit.ID = tin
+                                                          Click(line.btnSaveAndClose)
+                                                      End Sub
+            Click(frm.btnEdit)
+            dlg.Screens.Remove(GetType(WH_FrmNewInputDocD))
+            frm.Close()
+            Assert.Empty(dlg.Shown)
+            Assert.Equal(barley, CLng(F.Scalar("SELECT CM_Good_ID FROM WH_InputDocD WHERE WH_InputDocH_ID = " & frm.RowID_)))
+            Assert.Equal(0D, Stock(house, lentils))
+            Assert.Equal(5D, Stock(house, barley))
+            AssertNoErrors()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Transfer_AnIssueToAnotherWarehouseIsPickedByItsReceiptThere_WhichCopiesItsLines()
         Using dlg As New Dialogs(Main)
             Dim source = NewWarehouse("Store N")
