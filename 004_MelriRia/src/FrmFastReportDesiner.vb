@@ -56,7 +56,8 @@ Public Class FrmFastReportDesiner
                 Exit Sub
             End If
         Catch ex As Exception
-
+            Msg.Err(ex.Message, "خطا")
+            Exit Sub
         End Try
 
         If Save_Report_In_DB() Then
@@ -105,7 +106,7 @@ Public Class FrmFastReportDesiner
             Dim sm As New System.IO.MemoryStream
             DesignerControl1.Report.Save(sm)
 
-            Dim Rp_Cnn As New SqlConnection(ConnectionStringValue)
+            Using Rp_Cnn As New SqlConnection(ConnectionStringValue)
             Rp_Cnn.Open()
             Dim Rp_Cmd As New SqlCommand("update _WelmeviaUcSelectOtherReports set [ReportFile] = @ReportFile where RowId = @RowID ", Rp_Cnn)
             ' The Image parameter is sized to the layout's byte length. Its value is set from the
@@ -114,8 +115,10 @@ Public Class FrmFastReportDesiner
             Rp_Cmd.Parameters.AddWithValue("@RowID", RowID_)
             Rp_Cmd.Parameters(0).Value = sm.ToArray()
             Rp_Cmd.ExecuteNonQuery()
+            End Using
             Return True
         Catch ex As Exception
+            Msg.Err(ex.Message, "خطا")
             Return False
         End Try
 
@@ -123,7 +126,7 @@ Public Class FrmFastReportDesiner
 
     Private Sub Load_Report_From_DB()
         Try
-            Dim Rp_Cnn As New SqlConnection(ConnectionStringValue)
+            Using Rp_Cnn As New SqlConnection(ConnectionStringValue)
             Rp_Cnn.Open()
             Dim Rp_Cmd As New SqlCommand("select ReportFile from _WelmeviaUcSelectOtherReports (nolock) where RowId = @RowID ", Rp_Cnn)
             Rp_Cmd.Parameters.AddWithValue("@RowID", RowID_)
@@ -154,6 +157,7 @@ Public Class FrmFastReportDesiner
             End With
             rpt.Load(sm)
             DesignerControl1.Report = rpt
+            End Using
 
         Catch ex As Exception
             Msg.Err(ex.Message, "خطا")
