@@ -189,7 +189,7 @@ Public Class FrmForienKeySelector
     Private Sub txtSearch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSearch.KeyDown
         Select Case e.KeyCode
             Case System.Windows.Forms.Keys.Down
-                If GridEX1.RowCount > 1 Then
+                If GridEX1.RowCount > 0 Then
                     GridEX1.Focus()
                 End If
             Case System.Windows.Forms.Keys.Enter
