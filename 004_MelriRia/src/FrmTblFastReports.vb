@@ -142,11 +142,11 @@ Public Class FrmTblFastReports
 
         Try
             Dim dblRecordCurrentRow As Double = Me.GridEX_FastReports.CurrentRow.Cells("RowID").Text
-            Dim cn As New SqlClient.SqlConnection(Me.ConnectionStringValue)
+            Using cn As New SqlClient.SqlConnection(Me.ConnectionStringValue)
             cn.Open()
             Dim cmd As New SqlClient.SqlCommand("select ReportFile from _WelmeviaUcSelectOtherReports (nolock) where RowId = @RowID ", cn)
             cmd.Parameters.AddWithValue("@RowID", dblRecordCurrentRow)
-            Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
+            Using dr As SqlClient.SqlDataReader = cmd.ExecuteReader
             ' The result of Read is not checked. If no row matches, reading the column throws and
             ' the catch shows the message.
             dr.Read()
@@ -167,6 +167,8 @@ Public Class FrmTblFastReports
                     .Show()
                 End With
             End If
+            End Using
+            End Using
         Catch ex As Exception
             WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
         End Try
@@ -178,6 +180,7 @@ Public Class FrmTblFastReports
             .EditMode_ = False
             .UniqName = Me.UniqName
             .ShowDialog()
+            .Dispose()
         End With
         ' Reloads whatever the dialog did, even if it was cancelled.
         Me.Fill_Grid_FastReports()
@@ -198,6 +201,7 @@ Public Class FrmTblFastReports
             ' Parameters are passed only when the caller supplied them.
             If Not IsNothing(Me.ReportParameters_) Then .ReportParameters_ = Me.ReportParameters_
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -208,8 +212,6 @@ Public Class FrmTblFastReports
         Dim dblRecordCurrentRow As Double = Me.GridEX_FastReports.CurrentRow.Cells("RowID").Text
 
 
-        ' If the lookup throws, the record is treated as not created by the system and editing
-        ' goes ahead.
         Try
             Dim RecordIsSys As Boolean = False
             Dim dt As DataTable = Cls_WelmeviaUcSelectOtherReports.Search_RowID(Me.ConnectionStringValue, dblRecordCurrentRow).Tables(0)
@@ -221,6 +223,8 @@ Public Class FrmTblFastReports
                 Return
             End If
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            Return
         End Try
 
         With New FrmTblFastReportsNewEdit
@@ -229,6 +233,7 @@ Public Class FrmTblFastReports
             .UniqName = Me.UniqName
             .dblRecordRowID = dblRecordCurrentRow
             .ShowDialog()
+            .Dispose()
         End With
 
         ' Reloads whatever the dialog did, even if it was cancelled.
@@ -296,8 +301,6 @@ Public Class FrmTblFastReports
         Dim dblRecordCurrentRow As Double = Me.GridEX_FastReports.CurrentRow.Cells("RowID").Value
 
 
-        ' If the lookup throws, the record is treated as not created by the system and the delete
-        ' confirmation still follows.
         Try
             Dim RecordIsSys As Boolean = False
             Dim dt As DataTable = Cls_WelmeviaUcSelectOtherReports.Search_RowID(Me.ConnectionStringValue, dblRecordCurrentRow).Tables(0)
@@ -309,6 +312,8 @@ Public Class FrmTblFastReports
                 Return
             End If
         Catch ex As Exception
+            WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            Return
         End Try
 
         ' The box offers only Yes and No, so anything other than No goes on to delete.
