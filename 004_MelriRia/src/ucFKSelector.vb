@@ -130,7 +130,7 @@ Public Class ucFKSelector
     Public Property TextCode() As String
         Get
             Dim currentText As String = txtCode.Text
-            Return TextCodeValue
+            Return currentText
         End Get
         Set(ByVal value As String)
             TextCodeValue = value
@@ -267,6 +267,7 @@ Public Class ucFKSelector
                 If LostFocusAfterSelectValue Then txtCode.Focus()
             End If
         End With
+        ForienKeySelectorForm_.Dispose()
     End Sub
 
     Private Sub txtCode_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtCode.KeyDown
@@ -319,11 +320,11 @@ Public Class ucFKSelector
         TmpDT = WelmeviaLibrary.WelmeviaSQL.SQL_Direct.ReturnDataset(ConnectionStringValue, Query_, TableNameValue).Tables(0)
 
         If TmpDT.Rows.Count > 0 Then
-            txtCode.Text = TmpDT.Rows(0).Item(FieldCodeValue)
-            txtDesc.Text = TmpDT.Rows(0).Item(FieldDescValue)
+            txtCode.Text = TmpDT.Rows(0).Item(FieldCodeValue).ToString()
+            txtDesc.Text = TmpDT.Rows(0).Item(FieldDescValue).ToString()
             ReturnCodeValue = txtCode.Text
             ReturnDescValue = txtDesc.Text
-            ReturnIdValue = TmpDT.Rows(0).Item(FieldIdValue)
+            ReturnIdValue = If(IsDBNull(TmpDT.Rows(0).Item(FieldIdValue)), -1, CDbl(TmpDT.Rows(0).Item(FieldIdValue)))
             RaiseEvent selectedID_Changed()
         Else
             txtDesc.Text = ""
@@ -365,8 +366,8 @@ Public Class ucFKSelector
         Dim TmpDT As New DataTable
         TmpDT = WelmeviaLibrary.WelmeviaSQL.SQL_Direct.ReturnDataset(ConnectionStringValue, Query_, TableNameValue).Tables(0)
         If TmpDT.Rows.Count > 0 Then
-            txtCode.Text = TmpDT.Rows(0).Item(FieldCodeValue)
-            txtDesc.Text = TmpDT.Rows(0).Item(FieldDescValue)
+            txtCode.Text = TmpDT.Rows(0).Item(FieldCodeValue).ToString()
+            txtDesc.Text = TmpDT.Rows(0).Item(FieldDescValue).ToString()
             ReturnCodeValue = txtCode.Text
             ReturnDescValue = txtDesc.Text
             ReturnIdValue = TmpDT.Rows(0).Item(FieldIdValue)
