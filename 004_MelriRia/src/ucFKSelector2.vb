@@ -202,6 +202,7 @@ Public Class ucFKSelector2
                     SendKeys.Send("{TAB}")
                 End If
             End If
+            .Dispose()
         End With
 
     End Sub
@@ -260,7 +261,7 @@ Public Class ucFKSelector2
 
 
         If tempTbl.Rows.Count > 0 Then
-            Me.txtDesc.Text = tempTbl.Rows(0)(FieldDescValue)
+            Me.txtDesc.Text = tempTbl.Rows(0)(FieldDescValue).ToString()
             Me.ReturnDescValue = Me.txtDesc.Text
             Me.ReturnIdValue = CType(tempTbl.Rows(0)(FieldIdValue), Double)
             RaiseEvent selectedID_Changed()
