@@ -81,6 +81,7 @@ Partial Public Class ucFarsiDate
             End If
             If LostFocusAfterSelectValue Then MaskedTextBox1.Focus()
         End With
+        cal.Dispose()
         cal = Nothing
     End Sub
     Private Sub MaskedTextBox1_GotFocus(ByVal sender As Object, _
