@@ -544,7 +544,7 @@ Public Class ucGridToolBar
             ' This returns early only on an empty grid. A missing grid or owner form throws
             ' instead, and the Catch below reports that to the user.
             If Grid_EX_.RowCount = 0 Then Exit Sub
-            Dim Doc As New GridEXPrintDocument
+            Using Doc As New GridEXPrintDocument
 
             With Doc
                 .DocumentName = "GridEX Printed Document"
@@ -553,7 +553,7 @@ Public Class ucGridToolBar
             End With
 
             ' The GridEXPrintDocument is a System.Drawing.Printing.PrintDocument and can be used anywhere a PrintDocument is used.
-            Dim PrintPreviewDlg As New PrintPreviewDialog
+            Using PrintPreviewDlg As New PrintPreviewDialog
             PrintPreviewDlg.Document = Doc
             ' The preview dialog is given the same position and size as the owner form.
             PrintPreviewDlg.SetBounds(OwenerFormValue.Left, _
@@ -561,6 +561,8 @@ Public Class ucGridToolBar
                                       OwenerFormValue.Width, _
                                       OwenerFormValue.Height)
             PrintPreviewDlg.ShowDialog()
+            End Using
+            End Using
 
         Catch Ex As Exception
             Msg.Err(Ex.Message, "خطا")
