@@ -25,6 +25,7 @@
         ' ProgressTick handlers run before the blocks move, and DoEvents then lets pending
         ' messages run before the repaint.
         System.Windows.Forms.Application.DoEvents()
+        If Not Timer1.Enabled Then Exit Sub
         ChangeAllLabelsBackColor(Color.Transparent)
         ChangeCurrentLabel()
         Dim _ctr As Control
