@@ -294,22 +294,22 @@ Public Class ucWhereBuilder
                                     " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) + "' )) "
                             Case 4
                                 Me.WhereClause_ = " and ((" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim) + "' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) + "' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) + "' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) + "' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) + "' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) + "' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) + "' )) "
+                                    " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) + "' ) " & _
+                                    " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) + "' ) " & _
+                                    " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) + "' ) " & _
+                                    " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) + "' ) " & _
+                                    " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) + "' ) " & _
+                                    " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) + "' )) "
                             Case 5
                                 ' Both bounds get the same variant conversion, so each OR branch
                                 ' pairs like spellings of the two boxes.
-                                Me.WhereClause_ = " and ((" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between '" & SqlEscape(Me.txtSearch1.Text.Trim) & "' and '" & SqlEscape(Me.txtSearch2.Text.Trim) & "' ) " & _
-         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between '" & SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) & "' and '" & SqlEscape(Me.txtSearch2.Text.Trim.ToFarsi) & "' ) " & _
-         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between '" & SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) & "' and '" & SqlEscape(Me.txtSearch2.Text.Trim.ToFarsi2) & "' ) " & _
-         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between '" & SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) & "' and '" & SqlEscape(Me.txtSearch2.Text.Trim.ToFarsi3) & "' ) " & _
-         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between '" & SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) & "' and '" & SqlEscape(Me.txtSearch2.Text.Trim.ToArabic) & "' ) " & _
-         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between '" & SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) & "' and '" & SqlEscape(Me.txtSearch2.Text.Trim.ToArabic2) & "' ) " & _
-         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between '" & SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) & "' and '" & SqlEscape(Me.txtSearch2.Text.Trim.ToArabic3) & "' )) "
+                                Me.WhereClause_ = " and ((" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim) & "' ) " & _
+         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToFarsi) & "' ) " & _
+         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToFarsi2) & "' ) " & _
+         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToFarsi3) & "' ) " & _
+         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToArabic) & "' ) " & _
+         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToArabic2) & "' ) " & _
+         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToArabic3) & "' )) "
                             Case Else
                         End Select
                     Case "Int16", "Int32", "Int64", "UInt16", "UInt32", "UInt64", "Single", "Decimal", "Double", "Byte", "SByte"
@@ -329,13 +329,13 @@ Public Class ucWhereBuilder
 
                         Select Case CType(Me.cboCondition.SelectedIndex, Int32)
                             Case 0
-                                Me.WhereClause_ = " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " = " + Value1_.ToString + " ) "
+                                Me.WhereClause_ = " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " = " + Value1_.ToString(InvariantCulture) + " ) "
                             Case 1
-                                Me.WhereClause_ = " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " > " + Value1_.ToString + " ) "
+                                Me.WhereClause_ = " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " > " + Value1_.ToString(InvariantCulture) + " ) "
                             Case 2
-                                Me.WhereClause_ = " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " < " + Value1_.ToString + " ) "
+                                Me.WhereClause_ = " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " < " + Value1_.ToString(InvariantCulture) + " ) "
                             Case 3
-                                Me.WhereClause_ = " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " between " + Value1_.ToString + " and " + Value2_.ToString + " ) "
+                                Me.WhereClause_ = " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " between " + Value1_.ToString(InvariantCulture) + " and " + Value2_.ToString(InvariantCulture) + " ) "
                             Case Else
                         End Select
                     Case "Boolean"

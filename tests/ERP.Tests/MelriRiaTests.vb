@@ -172,7 +172,7 @@ Public Class WhereBuilderTests
         Assert.Contains("Name Like N'O''علي' ", clause)
         Assert.Contains("Name Like N'O''علی' ", clause)
         Assert.DoesNotContain("O'ع", clause)
-        Assert.Contains(" between 'a' and 'm' ", Search(2, 5, "a", "m"))
+        Assert.Contains(" between N'a' and N'm' ", Search(2, 5, "a", "m"))
         Assert.Contains("Name Like N'ab%' ", Search(2, 1, "ab"))
         Assert.Contains("Name <> N'ab' ", Search(2, 4, "ab"))
     End Sub
