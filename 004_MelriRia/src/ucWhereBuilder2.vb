@@ -146,21 +146,21 @@ Public Class ucWhereBuilder2
 
                         Case "NotEquel"
                             WhereClause_ += " and ((" + SqlFieldName + " <> N'" + SqlFieldValue1.Trim + "' ) " & vbNewLine _
-                                           + " or (" + SqlFieldName + " <> N'" + SqlFieldValue1.Trim.ToFarsi + "' ) " & vbNewLine _
-                                           + " or (" + SqlFieldName + " <> N'" + SqlFieldValue1.Trim.ToFarsi2 + "' ) " & vbNewLine _
-                                           + " or (" + SqlFieldName + " <> N'" + SqlFieldValue1.Trim.ToFarsi3 + "' ) " & vbNewLine _
-                                           + " or (" + SqlFieldName + " <> N'" + SqlFieldValue1.Trim.ToArabic + "' ) " & vbNewLine _
-                                           + " or (" + SqlFieldName + " <> N'" + SqlFieldValue1.Trim.ToArabic2 + "' ) " & vbNewLine _
-                                           + " or (" + SqlFieldName + " <> N'" + SqlFieldValue1.Trim.ToArabic3 + "' )) " & vbNewLine
+                                           + " and (" + SqlFieldName + " <> N'" + SqlFieldValue1.Trim.ToFarsi + "' ) " & vbNewLine _
+                                           + " and (" + SqlFieldName + " <> N'" + SqlFieldValue1.Trim.ToFarsi2 + "' ) " & vbNewLine _
+                                           + " and (" + SqlFieldName + " <> N'" + SqlFieldValue1.Trim.ToFarsi3 + "' ) " & vbNewLine _
+                                           + " and (" + SqlFieldName + " <> N'" + SqlFieldValue1.Trim.ToArabic + "' ) " & vbNewLine _
+                                           + " and (" + SqlFieldName + " <> N'" + SqlFieldValue1.Trim.ToArabic2 + "' ) " & vbNewLine _
+                                           + " and (" + SqlFieldName + " <> N'" + SqlFieldValue1.Trim.ToArabic3 + "' )) " & vbNewLine
 
                         Case "Between"
-                            WhereClause_ += " and ((" + SqlFieldName + " between '" + SqlFieldValue1.Trim + "' and '" + SqlFieldValue2.Trim + "' ) " & vbNewLine _
-                                           + " or (" + SqlFieldName + " between '" + SqlFieldValue1.Trim.ToFarsi + "' and '" + SqlFieldValue2.Trim.ToFarsi + "' ) " & vbNewLine _
-                                           + " or (" + SqlFieldName + " between '" + SqlFieldValue1.Trim.ToFarsi2 + "' and '" + SqlFieldValue2.Trim.ToFarsi2 + "' ) " & vbNewLine _
-                                           + " or (" + SqlFieldName + " between '" + SqlFieldValue1.Trim.ToFarsi3 + "' and '" + SqlFieldValue2.Trim.ToFarsi3 + "' ) " & vbNewLine _
-                                           + " or (" + SqlFieldName + " between '" + SqlFieldValue1.Trim.ToArabic + "' and '" + SqlFieldValue2.Trim.ToArabic + "' ) " & vbNewLine _
-                                           + " or (" + SqlFieldName + " between '" + SqlFieldValue1.Trim.ToArabic2 + "' and '" + SqlFieldValue2.Trim.ToArabic2 + "' ) " & vbNewLine _
-                                           + " or (" + SqlFieldName + " between '" + SqlFieldValue1.Trim.ToArabic3 + "' and '" + SqlFieldValue2.Trim.ToArabic3 + "' )) " & vbNewLine
+                            WhereClause_ += " and ((" + SqlFieldName + " between N'" + SqlFieldValue1.Trim + "' and N'" + SqlFieldValue2.Trim + "' ) " & vbNewLine _
+                                           + " or (" + SqlFieldName + " between N'" + SqlFieldValue1.Trim.ToFarsi + "' and N'" + SqlFieldValue2.Trim.ToFarsi + "' ) " & vbNewLine _
+                                           + " or (" + SqlFieldName + " between N'" + SqlFieldValue1.Trim.ToFarsi2 + "' and N'" + SqlFieldValue2.Trim.ToFarsi2 + "' ) " & vbNewLine _
+                                           + " or (" + SqlFieldName + " between N'" + SqlFieldValue1.Trim.ToFarsi3 + "' and N'" + SqlFieldValue2.Trim.ToFarsi3 + "' ) " & vbNewLine _
+                                           + " or (" + SqlFieldName + " between N'" + SqlFieldValue1.Trim.ToArabic + "' and N'" + SqlFieldValue2.Trim.ToArabic + "' ) " & vbNewLine _
+                                           + " or (" + SqlFieldName + " between N'" + SqlFieldValue1.Trim.ToArabic2 + "' and N'" + SqlFieldValue2.Trim.ToArabic2 + "' ) " & vbNewLine _
+                                           + " or (" + SqlFieldName + " between N'" + SqlFieldValue1.Trim.ToArabic3 + "' and N'" + SqlFieldValue2.Trim.ToArabic3 + "' )) " & vbNewLine
 
                         Case "GraterThan"
                             WhereClause_ += " and ((" + SqlFieldName + " > N'" + SqlFieldValue1.Trim + "' ) " & vbNewLine _
@@ -218,19 +218,19 @@ Public Class ucWhereBuilder2
                                            + " or (" + TrueSqlFieldName + " Like N'%" + SqlFieldValue1.Trim.ToArabic3 + "%' )) " & vbNewLine
 
                         Case "Equel"
-                            WhereClause_ += " and (" + SqlFieldName + " = " + NumericValue1.ToString + " ) " & vbNewLine
+                            WhereClause_ += " and (" + SqlFieldName + " = " + NumericValue1.ToString(System.Globalization.CultureInfo.InvariantCulture) + " ) " & vbNewLine
 
                         Case "NotEquel"
-                            WhereClause_ += " and (" + SqlFieldName + " <> " + NumericValue1.ToString + " ) " & vbNewLine
+                            WhereClause_ += " and (" + SqlFieldName + " <> " + NumericValue1.ToString(System.Globalization.CultureInfo.InvariantCulture) + " ) " & vbNewLine
 
                         Case "Between"
-                            WhereClause_ += " and (" + SqlFieldName + " between " + NumericValue1.ToString + " and " + NumericValue2.ToString + " ) " & vbNewLine
+                            WhereClause_ += " and (" + SqlFieldName + " between " + NumericValue1.ToString(System.Globalization.CultureInfo.InvariantCulture) + " and " + NumericValue2.ToString(System.Globalization.CultureInfo.InvariantCulture) + " ) " & vbNewLine
 
                         Case "GraterThan"
-                            WhereClause_ += " and (" + SqlFieldName + " > " + NumericValue1.ToString + " ) " & vbNewLine
+                            WhereClause_ += " and (" + SqlFieldName + " > " + NumericValue1.ToString(System.Globalization.CultureInfo.InvariantCulture) + " ) " & vbNewLine
 
                         Case "LessThan"
-                            WhereClause_ += " and (" + SqlFieldName + " < " + NumericValue1.ToString + " ) " & vbNewLine
+                            WhereClause_ += " and (" + SqlFieldName + " < " + NumericValue1.ToString(System.Globalization.CultureInfo.InvariantCulture) + " ) " & vbNewLine
                     End Select
                 Case "Boolean"
                     Select Case SqlFieldCondition
