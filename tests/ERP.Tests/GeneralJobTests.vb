@@ -102,6 +102,28 @@ Public Class GeneralJobTests
             Assert.Equal({"تائید حذف: آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "توجه: تعداد 1 رکورد حذف گردید "}, dlg.Shown)
             Assert.Equal(0L, CLng(F.Scalar("SELECT COUNT(*) FROM GN_Person WHERE RowID = " & id)))
             Assert.Equal(0, list.GridEX1.RowCount)
+
+            ' Not equal, in the search box and in the search panel, leaves out the name in every spelling of its ye and kaf.
+            NewPerson(list, "8002", "علی", "کریمی")
+            Dim codes = Function() Enumerable.Range(0, list.GridEX1.RowCount).Select(Function(i) CStr(list.GridEX1.GetRow(i).Cells("RowCode").Value)).ToList()
+            list.ucWhere1.cboFields.SelectedItem = "نام شخص/شرکت"
+            list.ucWhere1.cboCondition.SelectedItem = "مخالف"
+            list.ucWhere1.txtSearch1.Text = "علی کریمی"
+            list.ucWhere1.btnSearch.Press()
+            Application.DoEvents()
+            Assert.Contains("8000", codes())
+            Assert.DoesNotContain("8002", codes())
+            list.UcGridToolBar1.btnSearch.Press()
+            Dim panel = list.ucWhere2.GridEX1
+            Dim row = panel.GetRow(Enumerable.Range(0, panel.RowCount).First(Function(i) CStr(panel.GetRow(i).Cells("FieldName").Value) = "RowName"))
+            row.BeginEdit()
+            row.Cells("Condition").Value = "NotEquel"
+            row.Cells("Value1").Value = "علی کریمی"
+            row.EndEdit()
+            list.ucWhere2.btnSearch.Press()
+            Application.DoEvents()
+            Assert.Contains("8000", codes())
+            Assert.DoesNotContain("8002", codes())
             list.Close()
         End Using
         AssertNoErrors()
