@@ -1596,7 +1596,7 @@ INSERT INTO AC_Fix_AutoDocAccountType (RowID, AC_Fix_AutoDocAccountTypeCategory_
 SET IDENTITY_INSERT AC_Fix_AutoDocAccountType OFF
 GO
 
--- Accounting (issue 25).
+-- Accounting.
 -- The automatic postings' module (AC_Fix_AutoDoc.Select_All lists a module's postings on the
 -- automatic-document screen, AC_FrmAutoDoc): treasury 1-29, purchase 30-31, sale 32-33, banking 34-39.
 UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 2 WHERE RowID BETWEEN 1 AND 29
@@ -1605,7 +1605,7 @@ UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 4 WHERE RowID BETWEEN 32 AND 33
 UPDATE AC_Fix_AutoDoc SET GN_Fix_Systems_ID = 5 WHERE RowID BETWEEN 34 AND 39
 GO
 
--- Treasury base data and cheques (issue 27): the categories of guaranty types and their obverse
+-- Treasury base data and cheques: the categories of guaranty types and their obverse
 -- types, which their entry screens offer in a list and the cheque and surety screens filter by
 -- number (1 the received ones, 2 the paid ones: TR_FrmNewSafteH's received and paid sureties).
 SET IDENTITY_INSERT TR_Fix_GuarantyTypeCategory ON
@@ -1631,7 +1631,7 @@ UPDATE TR_Fix_ChequeRecAction SET StatusName = N'برگشت خورده در حس
 UPDATE TR_Fix_ChequeRecAction SET StatusName = N'عودت داده شده' WHERE RowID = 9
 UPDATE TR_Fix_ChequeRecAction SET StatusName = N'سوخت شده' WHERE RowID = 10
 GO
--- Treasury documents (issue 28): the first company posts the treasury's automatic accounting
+-- Treasury documents: the first company posts the treasury's automatic accounting
 -- documents (GN_AppSetting.IsAC_AutoDoc_TR, which every treasury entry screen reads; no screen
 -- writes the settings row).
 INSERT INTO GN_AppSetting (GN_Company_ID, IsAC_AutoDoc_TR) VALUES (1, 1)
@@ -1666,14 +1666,14 @@ INSERT INTO WH_Fix_OutputDocHType (RowID, RowName, Caption) VALUES (12, N'WH Inp
 SET IDENTITY_INSERT WH_Fix_OutputDocHType OFF
 GO
 
--- Sale (issue 31): the first company posts the sale's automatic accounting documents
+-- Sale: the first company posts the sale's automatic accounting documents
 -- (GN_AppSetting.IsAC_AutoDoc_SL, which the invoice and return screens read) and keeps its
 -- inventory in the way whose postings carry the sale and return rows (InventoryRecordSystem 1,
 -- read by AC_AutoDoc's SL_InvoiceH_1 and SL_InvoiceReturnH_1), in the settings row made above.
 UPDATE GN_AppSetting SET IsAC_AutoDoc_SL = 1, InventoryRecordSystem = 1 WHERE GN_Company_ID = 1
 GO
 
--- Banking (issue 32): the fixed rows whose RowIDs the banking screens and postings test. Account
+-- Banking: the fixed rows whose RowIDs the banking screens and postings test. Account
 -- types (BN_Fix_AccountType1): 1 and 3 keep a current-activity book, 2 a deposit book
 -- (BN_FrmNewAccount_1); payment types; the slip types of a transaction (deposits 1, 2; withdrawals
 -- 1, 3, 4; 1 and 4 are pages of the account's book types 1 and 2, BN_FrmNewAccountTransaction_2);
@@ -1734,7 +1734,7 @@ GO
 UPDATE BN_Fix_AccountTransactionType SET RowCode = CAST(RowID AS nvarchar(400))
 GO
 
--- Purchase (issue 30).
+-- Purchase.
 -- The first company posts the purchase invoices' and returns' automatic accounting documents
 -- (GN_AppSetting.IsAC_AutoDoc_PR, which the invoice and return screens read; no screen writes the
 -- settings row) and keeps its stock periodically (InventoryRecordSystem 1: an invoice debits the
