@@ -1,4 +1,0 @@
-Partial Class GN_FrmMainERP
-    Inherits System.Windows.Forms.Form
-
-End Class
