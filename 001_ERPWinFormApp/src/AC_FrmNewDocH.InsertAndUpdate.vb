@@ -563,7 +563,7 @@ Partial Public Class AC_FrmNewDocH
                 ' gets both amounts locked. When it is 1, the amounts are not re-enabled here and
                 ' keep their previous state.
                 Dim GN_Fix_Systems_ID As Integer = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("GN_Fix_Systems_ID").Value, -1)
-                If GN_Fix_Systems_ID <> 1 Then
+                If GN_Fix_Systems_ID <> Enums.GN_Fix_Systems.AC Then
                     ucBedTot.Enabled = False
                     ucBesTot.Enabled = False
                 End If

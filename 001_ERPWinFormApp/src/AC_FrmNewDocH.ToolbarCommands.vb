@@ -278,7 +278,7 @@ Partial Public Class AC_FrmNewDocH
     ''' returns False.
     ''' </summary>
     Private Sub btnGN_Appendix_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGN_Appendix.Click
-        If Not Functions.IsAccess(4006, True) Then Exit Sub
+        If Not Functions.IsAccess(Enums.Forms.AC_FrmNewDocH_Appendix, True) Then Exit Sub
 
         ' The ID and number are read once before the dialog is built, so the dialog shows the
         ' values as they were when it was opened.
@@ -590,7 +590,7 @@ Partial Public Class AC_FrmNewDocH
     Private Sub SaveData(ByVal IsCloseAfterSave_ As Boolean)
         If FormMode_ = FrmNewEditModes.NewMode Then
             ' Access right 1008 is checked only for new vouchers; editing does not check it here.
-            If Functions.IsAccess(1008, True) = False Then Exit Sub
+            If Functions.IsAccess(Enums.Forms.AC_FrmNewDocH_New, True) = False Then Exit Sub
         End If
 
         ' Validation runs before any write, so a voucher that fails validation is neither inserted
