@@ -28,7 +28,7 @@ Partial Public Class AC_FrmAutoDoc
         Dim R As Boolean = False
         Dim Cn As New SqlClient.SqlConnection(PublicVariables.CnString)
         Dim Tr As SqlClient.SqlTransaction
-        Dim Error_Cnt As Integer = 0
+        Dim Posted_Cnt As Integer = 0
 
         ' Maximum equals the selection count and Value rises once per row, so Value never passes
         ' Maximum.
@@ -191,7 +191,7 @@ Partial Public Class AC_FrmAutoDoc
 
                 ' Reached only after the row's posting call did not fail, so this counts processed
                 ' rows, not errors.
-                Error_Cnt += 1
+                Posted_Cnt += 1
                 Me.ProgressBarX1.Value += 1
                 ' Lets the progress bar repaint during a long loop. The UI stays responsive, so
                 ' other events can run before this method returns.
@@ -216,8 +216,8 @@ EndProc:
         Tr = Nothing : Cn = Nothing
 
         ' The success message appears only after a commit that covered at least one row.
-        If R And Error_Cnt > 0 Then
-            Msg.Info("عملیات صدور سند برای  " & Error_Cnt.ToString & " رکورد انتخاب شده با موفقیت انجام شد ")
+        If R And Posted_Cnt > 0 Then
+            Msg.Info("عملیات صدور سند برای  " & Posted_Cnt.ToString & " رکورد انتخاب شده با موفقیت انجام شد ")
         End If
 
         Me.ProgressBarX1.Visible = False
