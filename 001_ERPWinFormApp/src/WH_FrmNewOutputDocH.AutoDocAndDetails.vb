@@ -15,10 +15,9 @@ Partial Public Class WH_FrmNewOutputDocH
             If GridEX1.RowCount > 0 AndAlso Not IsNothing(GridEX1.CurrentRow) AndAlso GridEX1.CurrentRow.RowIndex >= 0 Then
                 CurrentRowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
             End If
-            Dim Obj99 As New Warehouse.WH_OutputDocD
+            Dim WH_OutputDocD_DB As New Warehouse.WH_OutputDocD
             ' On failure the second grid is cleared and the error is shown.
-            Dim Dt99 As DataTable = Obj99.Select_All_2(CurrentRowID, "")
-            GridEX2.DataSource = Dt99
+            GridEX2.DataSource = WH_OutputDocD_DB.Select_All_2(CurrentRowID, "")
         Catch ex As Exception
             GridEX2.DataSource = Nothing
             MsgBox(ex.Message, MsgBoxStyle.Critical)
