@@ -52,9 +52,9 @@ Partial Public Class SL_FrmNewInvoiceH
 
     Private Sub btnEditHeader_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditHeader.Click
 
-        Dim BB1 As New ERP_DatabaseLayer.Sale.SL_InvoiceH
+        Dim SL_InvoiceH_DB As New ERP_DatabaseLayer.Sale.SL_InvoiceH
         ' Nothing is unlocked unless CanEdit allows editing this header.
-        If Not BB1.CanEdit(RowID_, True) Then Exit Sub
+        If Not SL_InvoiceH_DB.CanEdit(RowID_, True) Then Exit Sub
         Set_ucf_Properties_ucfSL_SaleCenter()
         Set_ucf_Properties_ucfSL_DeliveryPlace()
         Set_ucf_Properties_ucfSL_AccDocPatternType_InvoiceH()
@@ -234,9 +234,9 @@ Partial Public Class SL_FrmNewInvoiceH
                     ' The selected person-type row ID is stored, and its code and name are shown
                     ' next to it.
                     GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
-                    Dim CC1 As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = CC1.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Customer_)
-                    txtGN_Person_ID_N_Customer.Text = CC1.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
+                    Dim GN_Person_GN_Fix_PersonType_DB As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
+                    txtGN_Person_GN_Fix_PersonType_RowCode_Customer.Text = GN_Person_GN_Fix_PersonType_DB.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Customer_)
+                    txtGN_Person_ID_N_Customer.Text = GN_Person_GN_Fix_PersonType_DB.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Customer_)
                     ' Moves on to the marketer picker, following the order the header is filled
                     ' in.
                     btnSelect_GN_Person_GN_Fix_PersonType_Marketer.Focus()
@@ -262,9 +262,9 @@ Partial Public Class SL_FrmNewInvoiceH
                 .ShowDialog()
                 If .IsSelected = True Then
                     GN_Person_GN_Fix_PersonType_ID_Marketer_ = .ReturnRowID
-                    Dim CC1 As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = CC1.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Marketer_)
-                    txtGN_Person_ID_N_Marketer.Text = CC1.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
+                    Dim GN_Person_GN_Fix_PersonType_DB As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
+                    txtGN_Person_GN_Fix_PersonType_RowCode_Marketer.Text = GN_Person_GN_Fix_PersonType_DB.Get_RowCode(GN_Person_GN_Fix_PersonType_ID_Marketer_)
+                    txtGN_Person_ID_N_Marketer.Text = GN_Person_GN_Fix_PersonType_DB.Get_GN_Person_ID_N(GN_Person_GN_Fix_PersonType_ID_Marketer_)
                     ' Moves on to the sale center selector after the marketer.
                     Me.ucfSL_SaleCenter.Focus()
                 End If
@@ -283,8 +283,8 @@ Partial Public Class SL_FrmNewInvoiceH
     End Sub
 
     Private Sub btnDiscount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDiscount.Click
-        Dim BB1 As New ERP_DatabaseLayer.Sale.SL_InvoiceH
-        If Not BB1.CanEdit(RowID_, True) Then Exit Sub
+        Dim SL_InvoiceH_DB As New ERP_DatabaseLayer.Sale.SL_InvoiceH
+        If Not SL_InvoiceH_DB.CanEdit(RowID_, True) Then Exit Sub
 
         With New GN_FrmReturnPercentOrTot
             ' Passes the item total, read with a fallback of 0, as the base for the percent or
@@ -302,8 +302,8 @@ Partial Public Class SL_FrmNewInvoiceH
     End Sub
 
     Private Sub btnTax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTax.Click
-        Dim BB1 As New ERP_DatabaseLayer.Sale.SL_InvoiceH
-        If Not BB1.CanEdit(RowID_, True) Then Exit Sub
+        Dim SL_InvoiceH_DB As New ERP_DatabaseLayer.Sale.SL_InvoiceH
+        If Not SL_InvoiceH_DB.CanEdit(RowID_, True) Then Exit Sub
 
         With New GN_FrmReturnPercentOrTot
             .TotalTot = GetNumericValue(txtSumItemTot.Text, 0)
@@ -332,8 +332,8 @@ Partial Public Class SL_FrmNewInvoiceH
                 Case Enums.FrmNewEditModes.BrowseMode
                     .FormMode_ = Enums.FrmNewEditModes.ViewInfo
                 Case Enums.FrmNewEditModes.AddNewMode, Enums.FrmNewEditModes.EditMode
-                    Dim BB1 As New ERP_DatabaseLayer.Sale.SL_InvoiceH
-                    If Not BB1.CanEdit(RowID_, True) Then Exit Sub
+                    Dim SL_InvoiceH_DB As New ERP_DatabaseLayer.Sale.SL_InvoiceH
+                    If Not SL_InvoiceH_DB.CanEdit(RowID_, True) Then Exit Sub
                     .FormMode_ = Enums.FrmNewEditModes.AddNewMode
             End Select
             .ShowDialog()
@@ -353,8 +353,8 @@ Partial Public Class SL_FrmNewInvoiceH
                 Case Enums.FrmNewEditModes.BrowseMode
                     .FormMode_ = Enums.FrmNewEditModes.ViewInfo
                 Case Enums.FrmNewEditModes.AddNewMode, Enums.FrmNewEditModes.EditMode
-                    Dim BB1 As New ERP_DatabaseLayer.Sale.SL_InvoiceH
-                    If Not BB1.CanEdit(RowID_, True) Then Exit Sub
+                    Dim SL_InvoiceH_DB As New ERP_DatabaseLayer.Sale.SL_InvoiceH
+                    If Not SL_InvoiceH_DB.CanEdit(RowID_, True) Then Exit Sub
                     .FormMode_ = Enums.FrmNewEditModes.AddNewMode
             End Select
             .ShowDialog()
@@ -365,13 +365,13 @@ Partial Public Class SL_FrmNewInvoiceH
     Private Sub btnTR_RecPayH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTR_RecPayH.Click
         Try
             Dim To_TR_RecPayH_ID As Long = -1
-            Dim BB1 As New ERP_DatabaseLayer.Sale.SL_InvoiceH
+            Dim SL_InvoiceH_DB As New ERP_DatabaseLayer.Sale.SL_InvoiceH
             ' -1 means no receipt is linked to this invoice yet.
-            To_TR_RecPayH_ID = BB1.Get_TR_RecPayH_ID(RowID_)
+            To_TR_RecPayH_ID = SL_InvoiceH_DB.Get_TR_RecPayH_ID(RowID_)
             Select Case FormMode_
                 Case Enums.FrmNewEditModes.AddNewMode, Enums.FrmNewEditModes.EditMode
-                    Dim BB4 As New ERP_DatabaseLayer.Sale.SL_InvoiceH
-                    If Not BB4.CanEdit(RowID_, True) Then Exit Sub
+                    Dim SL_InvoiceH_EditCheck As New ERP_DatabaseLayer.Sale.SL_InvoiceH
+                    If Not SL_InvoiceH_EditCheck.CanEdit(RowID_, True) Then Exit Sub
                     ' With no linked receipt, a new one is opened as a direct-input receipt from
                     ' the customer and tied to this invoice. Otherwise the existing receipt opens
                     ' for editing.
@@ -416,8 +416,8 @@ Partial Public Class SL_FrmNewInvoiceH
 
     Private Sub btnSelectSL_BeforeInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectSL_BeforeInvoiceH.Click
         Try
-            Dim BB1 As New ERP_DatabaseLayer.Sale.SL_InvoiceH
-            If Not BB1.CanEdit(RowID_, True) Then Exit Sub
+            Dim SL_InvoiceH_DB As New ERP_DatabaseLayer.Sale.SL_InvoiceH
+            If Not SL_InvoiceH_DB.CanEdit(RowID_, True) Then Exit Sub
 
             With New SL_FrmReturnBeforeInvoiceH_ForInvoiceH
                 .SL_InvoiceH_ID_ = RowID_
@@ -440,8 +440,8 @@ Partial Public Class SL_FrmNewInvoiceH
     Private Sub btnViewSL_BeforeInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnViewSL_BeforeInvoiceH.Click
         Try
             Dim To_SL_BeforeInvoiceH_ID As Long = -1
-            Dim BB1 As New ERP_DatabaseLayer.Sale.SL_InvoiceH
-            To_SL_BeforeInvoiceH_ID = BB1.Get_SL_BeforeInvoiceH_ID(RowID_)
+            Dim SL_InvoiceH_DB As New ERP_DatabaseLayer.Sale.SL_InvoiceH
+            To_SL_BeforeInvoiceH_ID = SL_InvoiceH_DB.Get_SL_BeforeInvoiceH_ID(RowID_)
 
             ' No pro-forma invoice is linked, so there is nothing to show.
             If To_SL_BeforeInvoiceH_ID = -1 Then Exit Sub
@@ -457,8 +457,8 @@ Partial Public Class SL_FrmNewInvoiceH
     End Sub
     Private Sub btnRemoveSL_BeforeInvoiceH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveSL_BeforeInvoiceH.Click
         Try
-            Dim BB1 As New ERP_DatabaseLayer.Sale.SL_InvoiceH
-            If Not BB1.CanEdit(RowID_, True) Then Exit Sub
+            Dim SL_InvoiceH_DB As New ERP_DatabaseLayer.Sale.SL_InvoiceH
+            If Not SL_InvoiceH_DB.CanEdit(RowID_, True) Then Exit Sub
 
             ' Passing -1 removes the link. The info box is cleared only when the update succeeded.
             If UPDATE_SL_BeforeInvoiceH_ID(-1) Then
@@ -473,8 +473,8 @@ Partial Public Class SL_FrmNewInvoiceH
             ' CanEdit is checked only in edit mode. In other modes the accounting document opens
             ' with this form's current FormMode_.
             If FormMode_ = Enums.FrmNewEditModes.EditMode Then
-                Dim BB1 As New ERP_DatabaseLayer.Sale.SL_InvoiceH
-                If Not BB1.CanEdit(RowID_, True) Then Exit Sub
+                Dim SL_InvoiceH_DB As New ERP_DatabaseLayer.Sale.SL_InvoiceH
+                If Not SL_InvoiceH_DB.CanEdit(RowID_, True) Then Exit Sub
             End If
             With New AC_FrmEditDocH_AutoDoc
                 .AC_Fix_AutoDoc_ID = Enums.AC_Fix_AutoDoc.AC_DocH__SL_InvoiceH_ID_
