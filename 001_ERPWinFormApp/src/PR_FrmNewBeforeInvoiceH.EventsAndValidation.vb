@@ -364,10 +364,10 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
     Private Sub btnViewPR_PurchaseOrderH_Click(sender As Object, e As System.EventArgs) Handles btnViewPR_PurchaseOrderH.Click
         Try
             Dim PR_PurchaseOrderH_ID_ As Long = -1
-            Dim FF As New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceH
+            Dim PR_BeforeInvoiceH_DB As New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceH
             ' -1 means no purchase order is linked, so nothing opens. The order opens non-modally
             ' in Browse mode.
-            PR_PurchaseOrderH_ID_ = FF.Get_PR_PurchaseOrderH_ID(RowID_)
+            PR_PurchaseOrderH_ID_ = PR_BeforeInvoiceH_DB.Get_PR_PurchaseOrderH_ID(RowID_)
             If PR_PurchaseOrderH_ID_ = -1 Then Exit Sub
 
             Dim F As New PR_FrmNewPurchaseOrderH
@@ -475,8 +475,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
     ''' Function leaves the default False.
     ''' </summary>
     Private Function Validating_() As Boolean
-        Dim FF As New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceH
-        Dim FFD As New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceD
+        Dim PR_BeforeInvoiceH_DB As New ERP_DatabaseLayer.Purchase.PR_BeforeInvoiceH
 
         ' Blanks and characters are normalised and written back to the text boxes before any
         ' check, so what is saved is exactly what was validated.
@@ -573,7 +572,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
 
         ' CLng is reached only after the checks above have passed, so the text is a positive whole
         ' number. RowID_ goes along with it and is -1 for a header not yet inserted.
-        If FF.IsUnique_DocNo(CLng(txtDocNo.Text), RowID_) = False Then
+        If PR_BeforeInvoiceH_DB.IsUnique_DocNo(CLng(txtDocNo.Text), RowID_) = False Then
             Err("شماره برگه تکراری می باشد", "خطا")
             txtDocNo.Focus()
             Return False
