@@ -14,11 +14,11 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
         ' call.
         PublicVariables.Err_.ClearErr()
 
-        Dim konekSQL As New SqlClient.SqlConnection(PublicVariables.CnString)
+        Dim Cn As New SqlClient.SqlConnection(PublicVariables.CnString)
         Try
-            konekSQL.Open()
-            Dim trn As SqlClient.SqlTransaction = konekSQL.BeginTransaction
-            Dim db As New ERP_DatabaseLayer.Sale.SL_BeforeInvoiceH(trn, konekSQL)
+            Cn.Open()
+            Dim trn As SqlClient.SqlTransaction = Cn.BeginTransaction
+            Dim db As New ERP_DatabaseLayer.Sale.SL_BeforeInvoiceH(trn, Cn)
             ' The tax update is committed only when it reports success.
             If db.Update_Tax(RowID_, TaxPercent_, TaxTot_) Then
                 trn.Commit()
@@ -27,7 +27,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
         Catch ex As Exception
             PublicVariables.Err_.ErrDesc = ex.Message
         End Try
-        If konekSQL.State = ConnectionState.Open Then konekSQL.Close()
+        If Cn.State = ConnectionState.Open Then Cn.Close()
         If RetVal = False Then PublicVariables.Err_.MsgErr()
         Return RetVal
     End Function
