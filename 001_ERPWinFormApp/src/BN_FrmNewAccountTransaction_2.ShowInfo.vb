@@ -338,21 +338,21 @@ Partial Public Class BN_FrmNewAccountTransaction_2
 
         ' Non-numeric text in either box is read as 0.
         Dim _RemOld As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.txtRemainedPrice_Old.Text, 0)
-        Dim _Sar As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.txtPrice.Text, 0)
+        Dim _Amount As Decimal = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.txtPrice.Text, 0)
 
         Dim _RemNew As Decimal = 0
         ' For example, an old balance of 1,000,000 and an amount of 250,000 gives 1,250,000 for a
         ' deposit (واریز) and 750,000 for a withdrawal (برداشت).
         Select Case Me.Variz_Or_Bardasht_
             Case Variz_Or_Bardasht.واریز
-                _RemNew = _RemOld + _Sar
+                _RemNew = _RemOld + _Amount
             Case Variz_Or_Bardasht.برداشت
-                _RemNew = _RemOld - _Sar
+                _RemNew = _RemOld - _Amount
         End Select
 
         ' The new balance is shown only for a positive amount; zero or negative amounts blank the
         ' box.
-        If (_Sar > 0) Then
+        If (_Amount > 0) Then
             Me.txtRemainedPrice_New.Text = CStr(_RemNew)
         Else
             Me.txtRemainedPrice_New.Text = ""
@@ -361,7 +361,7 @@ Partial Public Class BN_FrmNewAccountTransaction_2
         ' Warnings depend only on a non-zero amount. For example, withdrawing 1,000,000 from
         ' 1,000,000 gives 0 and the zero-balance message. Withdrawing 1,200,000 from the same
         ' balance gives -200,000 and the negative-balance message.
-        If (_Sar <> 0) Then
+        If (_Amount <> 0) Then
             If (_RemNew = 0) Then
                 Me.lblRemainedPrice_New_Info.Text = "با انجام این ثبت، موجودی حساب صفر می گردد"
 
