@@ -72,10 +72,10 @@ Partial Public Class CM_FrmNewGood
 			' name that Validating_ later requires. Any other type clears both units. A failed
 			' lookup is swallowed and leaves the selectors as they were.
 			If cboCM_Fix_GoodType1.SelectedValue = ERP_Common.Enums.CM_Fix_GoodType1.مجموعه_کالا Then
-				Dim CM_as As New CM_MeasureUnit
+				Dim CM_MeasureUnit_DB As New CM_MeasureUnit
 
-				ucfCM_MeasureUnit_1.ID = CM_as.Get_RowID("عدد")
-				ucfCM_MeasureUnit_2.ID = CM_as.Get_RowID("عدد")
+				ucfCM_MeasureUnit_1.ID = CM_MeasureUnit_DB.Get_RowID("عدد")
+				ucfCM_MeasureUnit_2.ID = CM_MeasureUnit_DB.Get_RowID("عدد")
 			Else
 				ucfCM_MeasureUnit_1.ID = -1
 				ucfCM_MeasureUnit_2.ID = -1
