@@ -45,8 +45,8 @@ Partial Public Class TR_FrmNewRecPayH
 
             ' Both layer objects take the same transaction and connection. This way the delete and
             ' the re-creation commit together.
-            Dim ADO As New ERP_DatabaseLayer.Accounting.AC_AutoDoc(SqlTrans, Sqlcn)
-            Dim ADD As New ERP_DatabaseLayer.Accounting.AC_DocD(SqlTrans, Sqlcn)
+            Dim AC_AutoDoc_DB As New ERP_DatabaseLayer.Accounting.AC_AutoDoc(SqlTrans, Sqlcn)
+            Dim AC_DocD_DB As New ERP_DatabaseLayer.Accounting.AC_DocD(SqlTrans, Sqlcn)
 
             ' Only Pay and Rec map to an auto-document kind. Any other voucher type leaves
             ' NotDefined, and that value is passed to the delete unchanged.
@@ -61,11 +61,11 @@ Partial Public Class TR_FrmNewRecPayH
             ' The old lines must be removed before TR_RecPayH_1 writes the new document in
             ' ReCreateAutoDoc mode. Otherwise both sets would exist. A False from either call
             ' skips Commit.
-            If ADD.Delete_3(AC_Fix_AutoDoc_, RowID_) = False Then Exit Try
+            If AC_DocD_DB.Delete_3(AC_Fix_AutoDoc_, RowID_) = False Then Exit Try
 
 
             'صدور سند حسابداری مجدد
-            If ADO.TR_RecPayH_1(RowID_, AC_ucAutoDoc1.AC_DocH_ID, ERP_DatabaseLayer.Accounting.AC_AutoDoc.AutoDocMode.ReCreateAutoDoc) = False Then Exit Try
+            If AC_AutoDoc_DB.TR_RecPayH_1(RowID_, AC_ucAutoDoc1.AC_DocH_ID, ERP_DatabaseLayer.Accounting.AC_AutoDoc.AutoDocMode.ReCreateAutoDoc) = False Then Exit Try
 
 
             ' Commit is reached only when both the delete and the re-creation returned True.
