@@ -180,7 +180,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
         Try
             Using F As New GN_FrmReturnPerson_PersonType
             With F
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = ERP_Common.Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
                 If .IsSelected = True Then
                     GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
@@ -211,7 +211,7 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
         Try
             Using F As New GN_FrmReturnPerson_PersonType
             With F
-                .GN_Fix_PersonType_ID_ = 5
+                .GN_Fix_PersonType_ID_ = ERP_Common.Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
                 If .IsSelected = True Then
                     GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID

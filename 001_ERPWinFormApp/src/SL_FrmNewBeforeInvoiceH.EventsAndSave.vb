@@ -196,7 +196,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
         Try
             Using Frm As New GN_FrmReturnPerson_PersonType
             With Frm
-                .GN_Fix_PersonType_ID_ = 2
+                .GN_Fix_PersonType_ID_ = ERP_Common.Enums.GN_Fix_PersonType.Customer
                 .ShowDialog()
 
                 ' If the picker is closed without a choice, the current customer is kept.
@@ -226,7 +226,7 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
         Try
             Using Frm As New GN_FrmReturnPerson_PersonType
             With Frm
-                .GN_Fix_PersonType_ID_ = 6
+                .GN_Fix_PersonType_ID_ = ERP_Common.Enums.GN_Fix_PersonType.Marketer
                 .ShowDialog()
 
                 If Not .IsSelected Then Exit Sub

@@ -247,7 +247,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             Using frmSelect As New GN_FrmReturnPerson_PersonType
             With frmSelect
                 ' Restricts the picker to person type ID 2; the marketer picker below uses 6.
-                .GN_Fix_PersonType_ID_ = 2
+                .GN_Fix_PersonType_ID_ = ERP_Common.Enums.GN_Fix_PersonType.Customer
                 .ShowDialog()
                 If .IsSelected = True Then
                     ' The selected id is kept in the field, and the code and ID number shown come
@@ -291,7 +291,7 @@ Partial Public Class SL_FrmNewInvoiceReturnH
             '=====================================
             Using frmSelect As New GN_FrmReturnPerson_PersonType
             With frmSelect
-                .GN_Fix_PersonType_ID_ = 6
+                .GN_Fix_PersonType_ID_ = ERP_Common.Enums.GN_Fix_PersonType.Marketer
                 .ShowDialog()
                 If .IsSelected = True Then
                     Dim PersonType As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType

@@ -236,7 +236,7 @@ Partial Public Class WH_FrmNewOutputDocH
         Try
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 4
+                .GN_Fix_PersonType_ID_ = ERP_Common.Enums.GN_Fix_PersonType.Personal
                 ' When no unit is chosen (-1), -2 is passed to the picker instead of -1.
                 .HO_OrganizationChart_ID_ = IIf(ucfHO_OrganizationChart.ReturnId = -1, -2, ucfHO_OrganizationChart.ReturnId)
                 .ShowDialog()
