@@ -266,8 +266,8 @@ Partial Public Class AC_AutoDoc
                 inTR_SanadExchangeH_ID = TR_ChequeRecD_ID_
             End If
 
-            Dim kx As Long = -1
-            Dim Kx2 As Long = -1
+            Dim DebitAccountTree_ID As Long = -1
+            Dim CreditAccountTree_ID As Long = -1
 
             ' Example for type Check with a person heading of 50 and a cash box heading of 20:
             ' debit 50 with the person float, credit 20. For GuaranteeCheque the counterpart
@@ -275,11 +275,11 @@ Partial Public Class AC_AutoDoc
             ' both ids at -1, and Insert_ receives -1.
             Select Case GN_Fix_ChequeType_ID_
                 Case ERP_Common.Enums.TR_Fix_ChequeType.Check
-                    kx = AC_AccountTree_ID_COFFERPAY_RowID_
-                    Kx2 = AC_AccountTree_ID_COFFERREC_RowID_
+                    DebitAccountTree_ID = AC_AccountTree_ID_COFFERPAY_RowID_
+                    CreditAccountTree_ID = AC_AccountTree_ID_COFFERREC_RowID_
                 Case ERP_Common.Enums.TR_Fix_ChequeType.GuaranteeCheque
-                    kx = AC_AccountTree_ID_GuarantyObverse_
-                    Kx2 = AC_AccountTree_ID_GUARREC_RowID_
+                    DebitAccountTree_ID = AC_AccountTree_ID_GuarantyObverse_
+                    CreditAccountTree_ID = AC_AccountTree_ID_GUARREC_RowID_
             End Select
             ' Only Insert writes rows. Every other mode writes nothing and still reaches Res_ =
             ' True.
@@ -292,12 +292,12 @@ Partial Public Class AC_AutoDoc
                     inSortInDocH = AC_DocD1.Get_New_SortInDocH(AC_DocH_ID_)
                     ' Numbers the rows within this posting: 1 for the debit, 2 for the credit.
                     inSortInDocR += 1
-                    ' Debit row: heading kx, the float account chosen above, TotMony_ in the debit
+                    ' Debit row: heading DebitAccountTree_ID, the float account chosen above, TotMony_ in the debit
                     ' column and 0 in the credit column. Example: TotMony_ 5,000,000 gives debit
                     ' 5,000,000 and credit 0.
                     If AC_DocD1.Insert_( _
                                 AC_DocH_ID_ _
-                                , kx _
+                                , DebitAccountTree_ID _
                                 , AC_AccountFloat_ID_COFFERPAY_RowID_ _
                                 , -1 _
                                 , -1 _
@@ -318,11 +318,11 @@ Partial Public Class AC_AutoDoc
                     x_AC_DocD_ID = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
                     inSortInDocH = AC_DocD1.Get_New_SortInDocH(AC_DocH_ID_)
                     inSortInDocR += 1
-                    ' Credit row: heading Kx2 with no float account, 0 in the debit column and
+                    ' Credit row: heading CreditAccountTree_ID with no float account, 0 in the debit column and
                     ' TotMony_ in the credit column, so the two rows net to zero.
                     If AC_DocD1.Insert_( _
                                 AC_DocH_ID_ _
-                                , Kx2 _
+                                , CreditAccountTree_ID _
                                 , -1 _
                                 , -1 _
                                 , -1 _
@@ -485,29 +485,29 @@ Partial Public Class AC_AutoDoc
             Desc &= BankName_ & " "
             Desc &= ShobeName_ & " "
             Desc &= BankAccountNo_ & " "
-            Dim Kx As Long = -1
-            Dim Kx2 As Long = -1
+            Dim DebitAccountTree_ID As Long = -1
+            Dim CreditAccountTree_ID As Long = -1
             ' Same pairing as in TR_ChequeRecD_8. Check debits the person heading and credits the
             ' cash box. GuaranteeCheque debits the counterpart heading and credits the guarantee
             ' type heading.
             Select Case GN_Fix_ChequeType_ID_
                 Case ERP_Common.Enums.TR_Fix_ChequeType.Check
-                    Kx = AC_AccountTree_ID_COFFERPAY_RowID_
-                    Kx2 = AC_AccountTree_ID_COFFERREC_RowID_
+                    DebitAccountTree_ID = AC_AccountTree_ID_COFFERPAY_RowID_
+                    CreditAccountTree_ID = AC_AccountTree_ID_COFFERREC_RowID_
                 Case ERP_Common.Enums.TR_Fix_ChequeType.GuaranteeCheque
-                    Kx = AC_AccountTree_ID_GuarantyObverse_
-                    Kx2 = AC_AccountTree_ID_GUARREC_RowID_
+                    DebitAccountTree_ID = AC_AccountTree_ID_GuarantyObverse_
+                    CreditAccountTree_ID = AC_AccountTree_ID_GUARREC_RowID_
             End Select
             Select Case AutoDocMode_
                 Case AC_AutoDoc.AutoDocMode.Insert
                     x_AC_DocD_ID = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
                     inSortInDocH = AC_DocD1.Get_New_SortInDocH(AC_DocH_ID_)
                     inSortInDocR += 1
-                    ' Debit row: heading Kx with the person float and TotMony_ as the debit. The
+                    ' Debit row: heading DebitAccountTree_ID with the person float and TotMony_ as the debit. The
                     ' source link is always the cheque detail id.
                     If AC_DocD1.Insert_( _
                                 AC_DocH_ID_ _
-                                , Kx _
+                                , DebitAccountTree_ID _
                                 , AC_AccountFloat_ID_CUST_RowID_ _
                                 , -1 _
                                 , -1 _
@@ -526,11 +526,11 @@ Partial Public Class AC_AutoDoc
                     x_AC_DocD_ID = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
                     inSortInDocH = AC_DocD1.Get_New_SortInDocH(AC_DocH_ID_)
                     inSortInDocR += 1
-                    ' Credit row: heading Kx2 with no float, TotMony_ as the credit and the next
+                    ' Credit row: heading CreditAccountTree_ID with no float, TotMony_ as the credit and the next
                     ' row number, 2.
                     If AC_DocD1.Insert_( _
                                 AC_DocH_ID_ _
-                                , Kx2 _
+                                , CreditAccountTree_ID _
                                 , -1 _
                                 , -1 _
                                 , -1 _
