@@ -449,17 +449,17 @@ ExitPart:
                 GoTo ExitPart
             End If
 
-            Dim AK_ As New Banking.BN_Account
+            Dim BN_Account_ As New Banking.BN_Account
             ' Account number and type are read from the BN_Account row itself. If no row is found,
             ' nothing is reported: AccountNoStr stays empty and the type ID stays -1, which is
             ' then passed to the ledger lookup.
-            tb = AK_.Select_By_RowID(FK_BN_Account_ID)
+            tb = BN_Account_.Select_By_RowID(FK_BN_Account_ID)
             If tb.Rows.Count > 0 Then
                 AccountNoStr = Validating.GetStringValue(tb.Rows(0)("AccountNo"), "")
                 FK_BN_Fix_AccountType_ID = CInt(Validating.GetNumericValue(tb.Rows(0)("BN_Fix_AccountType1_ID"), -1))
                 ' The caption is read through BN_Account using the account ID, not through the
                 ' transaction as in the other three methods.
-                Fix_AccountType_Caption = AK_.Get_BN_Fix_AccountType1_Caption(FK_BN_Account_ID)
+                Fix_AccountType_Caption = BN_Account_.Get_BN_Fix_AccountType1_Caption(FK_BN_Account_ID)
             End If
 
             Dim AC_AccountTree_ID_Locator_DocsReceiveOrder As Long
@@ -485,7 +485,7 @@ ExitPart:
             Dim AC_AccountFloat_ID As Long = -1
 
             ' The same BN_Account instance is reused to fetch the floating account.
-            AC_AccountFloat_ID = AK_.Get_AC_AccountFloat_ID(FK_BN_Account_ID)
+            AC_AccountFloat_ID = BN_Account_.Get_AC_AccountFloat_ID(FK_BN_Account_ID)
             If AC_AccountFloat_ID = -1 Then
                 Err_.ErrDesc = "سر فصل تفصیلی شناور مربوط به حساب بانکی یافت نشد"
                 GoTo ExitPart
