@@ -166,7 +166,7 @@ Namespace Accounting
                 'چک دریافتی نزد صندوق     
                 'اشخاص                      
                 '----------------------------------------------------
-                Dim FF As String = ""
+                Dim UniqueIdentifier_ As String = ""
                 ' The row text is built as a fixed event word, then the number label with the
                 ' serial, then bank, branch and account, each followed by a space. With serial
                 ' 123456 and an empty branch, the result is the word, the label, "123456 ", the
@@ -193,7 +193,7 @@ Namespace Accounting
                     Case AutoDocMode.INSERT
                         '1 --------------------------------------------- بدهکار
                         'چک دریافتی نزد صندوق
-                        FF = Functions.Get_UniqueIdentifier.ToString
+                        UniqueIdentifier_ = Functions.Get_UniqueIdentifier.ToString
 
                         ' Get_New_SortInDocH is asked again before each insert, so the debit and
                         ' the credit each get the next sort position in the document header rather
@@ -204,12 +204,12 @@ Namespace Accounting
                         ChequeRecD_DocRowNumber += 1
                         ' Debit row: Amount in the debit column and 0 in the credit column. For a
                         ' total of 250000 the debit is 250000, and the credit row below mirrors
-                        ' it, so the entry balances. FF is a fresh unique identifier per row.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Recievable, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, Amount, 0, ChequeRecD_DocRowID, DocAutoExt_Mode, DocRow_SourceID, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
+                        ' it, so the entry balances. UniqueIdentifier_ is a fresh unique identifier per row.
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Recievable, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, Amount, 0, ChequeRecD_DocRowID, DocAutoExt_Mode, DocRow_SourceID, ChequeRecD_DocRowNumber, DocRowDesc, UniqueIdentifier_) Then
                             Exit Function
                         End If
                         '----------------------------------------------------++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
-                        FF = Functions.Get_UniqueIdentifier.ToString
+                        UniqueIdentifier_ = Functions.Get_UniqueIdentifier.ToString
                         '2 --------------------------------------------- بستانکار
                         'حسابها پرداختنی به شخص
                         ChequeRecD_DocRowID = AC_DocD_.Get_New_SortInDocH(AC_DocH_ID_)
@@ -217,7 +217,7 @@ Namespace Accounting
                         ' Credit row on the payer's payable heading, carrying the payer's float
                         ' id. If this insert fails, the debit row already written is not removed
                         ' here; the method just returns False.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Payable, AC_AccountFloat_ID_, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, 0, Amount, ChequeRecD_DocRowID, DocAutoExt_Mode, DocRow_SourceID, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Payable, AC_AccountFloat_ID_, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, 0, Amount, ChequeRecD_DocRowID, DocAutoExt_Mode, DocRow_SourceID, ChequeRecD_DocRowNumber, DocRowDesc, UniqueIdentifier_) Then
                             Exit Function
                         End If
                         '----------------------------------------------------
@@ -323,7 +323,7 @@ Namespace Accounting
                 ' چک دریافتی در جریان   
                 ' چک دریافتی نزد صندوق    
                 '-----------------------------------------------------------
-                Dim FF As String = ""
+                Dim UniqueIdentifier_ As String = ""
                 Dim DocRowDesc As String = ""
                 ' Same description layout as the other events, with only the leading event word
                 ' changed.
@@ -338,23 +338,23 @@ Namespace Accounting
                     Case AutoDocMode.INSERT
                         '1 --------------------------------------------- بدهکار
                         'چک دریافتی نزد صندوق
-                        FF = Functions.Get_UniqueIdentifier.ToString
+                        UniqueIdentifier_ = Functions.Get_UniqueIdentifier.ToString
                         ' Each row asks for its own next sort position in the header before being
                         ' inserted.
                         ChequeRecD_DocRowID = AC_DocD_.Get_New_SortInDocH(AC_DocH_ID_)
                         ChequeRecD_DocRowNumber += 1
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Recievable, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, Amount, 0, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_Recievable, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, Amount, 0, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, UniqueIdentifier_) Then
                             Exit Function
                         End If
                         '----------------------------------------------------
-                        FF = Functions.Get_UniqueIdentifier.ToString
+                        UniqueIdentifier_ = Functions.Get_UniqueIdentifier.ToString
                         '1 --------------------------------------------- بستانکار
                         'چک دریافتی در جریان
                         ChequeRecD_DocRowID = AC_DocD_.Get_New_SortInDocH(AC_DocH_ID_)
                         ChequeRecD_DocRowNumber += 1
                         ' Credit row: 0 debit and Amount credit on the in-collection heading, with
                         ' no float id, so the debit and credit totals are equal.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_RecievableInCallectionInBank, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, 0, Amount, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_RecievableInCallectionInBank, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, 0, Amount, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, UniqueIdentifier_) Then
                             Exit Function
                         End If
                         '----------------------------------------------------
@@ -448,7 +448,7 @@ Namespace Accounting
                 '   حسابهای بانکی
                 ' چک دریافتی در جریان 
                 '-----------------------------------------------------------
-                Dim FF As String = ""
+                Dim UniqueIdentifier_ As String = ""
                 Dim DocRowDesc As String = ""
                 ' Same layout as the other descriptions: event word, number label and serial,
                 ' bank, branch and account, each followed by a space.
@@ -462,17 +462,17 @@ Namespace Accounting
                     Case AutoDocMode.INSERT
                         '1 --------------------------------------------- بدهکار
                         'حسابهای بانکی 
-                        FF = Functions.Get_UniqueIdentifier.ToString
+                        UniqueIdentifier_ = Functions.Get_UniqueIdentifier.ToString
 
                         ChequeRecD_DocRowID = AC_DocD_.Get_New_SortInDocH(AC_DocH_ID_)
                         ChequeRecD_DocRowNumber += 1
                         ' Debit row on the bank balance heading for the full Amount, with no float
                         ' id, tagged with the cheque operation row as its source.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_BankAccount, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, Amount, 0, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_BankAccount, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, Amount, 0, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, UniqueIdentifier_) Then
                             Exit Function
                         End If
                         '----------------------------------------------------
-                        FF = Functions.Get_UniqueIdentifier.ToString
+                        UniqueIdentifier_ = Functions.Get_UniqueIdentifier.ToString
 
                         '1 --------------------------------------------- بستانکار
                         'چک دریافتی در جریان
@@ -480,7 +480,7 @@ Namespace Accounting
                         ChequeRecD_DocRowNumber += 1
                         ' Credit row that balances the debit above. A failure here returns False
                         ' with the debit row already inserted.
-                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_RecievableInCallectionInBank, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, 0, Amount, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, FF) Then
+                        If Not AC_DocD_.Insert_(AC_DocH_ID_, AC_AccountTree_ID_RecievableInCallectionInBank, -1, -1, -1, ERP_Common.Enums.GN_Fix_Systems.Accounting, 0, Amount, ChequeRecD_DocRowID, DocAutoExt_Mode, TR_ChequeRecD_ID_, ChequeRecD_DocRowNumber, DocRowDesc, UniqueIdentifier_) Then
                             Exit Function
                         End If
                         '----------------------------------------------------
