@@ -354,14 +354,14 @@ Namespace Banking
 
             Try
                 Dim mySql As String
-                Dim WI As String = ""
+                Dim IsActive_Where As String = ""
                 Select Case IsActive_
                     Case Enums.IsActive.All
-                        WI = ""
+                        IsActive_Where = ""
                     Case Enums.IsActive.Yes
-                        WI = "and (A.IsActive=1)"
+                        IsActive_Where = "and (A.IsActive=1)"
                     Case Enums.IsActive.No
-                        WI = "and (A.IsActive=0)"
+                        IsActive_Where = "and (A.IsActive=0)"
                 End Select
 
                 mySql = ""
@@ -403,7 +403,7 @@ Namespace Banking
 
                 mySql += "WHERE (1=1)" & ControlChars.NewLine
                 mySql += "AND (A.GN_Company_ID = @GN_Company_ID)" & ControlChars.NewLine
-                mySql += WI & ControlChars.NewLine
+                mySql += IsActive_Where & ControlChars.NewLine
 
                 Dim Sql_Text As String = ""
                 Sql_Text += " SET TRANSACTION ISOLATION LEVEL READ UNCOMMITTED; " & ControlChars.NewLine

@@ -310,14 +310,14 @@ Namespace Banking
 
             Try
                 '----------------------------------------------------------------------------------
-                Dim MyXXXSql_ As String = ""
+                Dim IsActive_Where As String = ""
                 Select Case IsActive_
                     Case ERP_Common.Enums.IsActive.All
-                        MyXXXSql_ = ""
+                        IsActive_Where = ""
                     Case ERP_Common.Enums.IsActive.OnlyActives
-                        MyXXXSql_ = "and (A.IsActive=1)"
+                        IsActive_Where = "and (A.IsActive=1)"
                     Case ERP_Common.Enums.IsActive.OnlyInActives
-                        MyXXXSql_ = "and (A.IsActive=0)"
+                        IsActive_Where = "and (A.IsActive=0)"
                 End Select
 
                 '----------------------------------------------------------------------------------
@@ -336,7 +336,7 @@ Namespace Banking
                 SqlStr_ += "LEFT JOIN SC_UserInfo U2 ON A.UpdatedBy = U2.RowID" & vbCrLf
                 SqlStr_ += "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
                 SqlStr_ += "AND (A.BN_Customer_ID_1 = @BN_Customer_ID_1)" & vbCrLf
-                SqlStr_ += MyXXXSql_ & vbCrLf
+                SqlStr_ += IsActive_Where & vbCrLf
 
                 Dim SqlStrMain_ = ""
 
