@@ -1639,7 +1639,7 @@ GO
 
 -- Warehouse (WH): the receipt types that the receipt screen (WH_FrmNewInputDocH) names by number
 -- beside 9 and 10 above, the delivery manners its header asks for (no code names them), and the
--- issue types of the issue screen (WH_FrmNewOutputDocH.5.vb): 1 without a reference, 12 to a
+-- issue types of the issue screen (WH_FrmNewOutputDocH.AutoDocAndDetails.vb): 1 without a reference, 12 to a
 -- destination warehouse (its receipt there, type 8, picks it: Enums.WH_Fix_OutputDocHType); 2 and
 -- 13 above are named by that file's comments (from a purchase return, from a sale invoice).
 SET IDENTITY_INSERT WH_Fix_InputDocHType ON
