@@ -79,7 +79,7 @@ Public Class AC_FrmFindingMissingDocNo
                         If FirstValue + 1 = SecondValue - 1 Then
                             txtResult.AppendText(FirstValue + 1 & vbCrLf)
                         Else
-                            txtResult.AppendText(CStr(FirstValue + 1 & " - " & SecondValue - 1 & vbCrLf))
+                            txtResult.AppendText(FirstValue + 1 & " - " & SecondValue - 1 & vbCrLf)
                         End If
                     End If
                 End If

@@ -260,17 +260,17 @@ Public Class AC_FrmNewAcceptDocH_Delete
         dt_AC_DocH = _AC_DocH.Select_By_RowID_FullInfo(AC_DocH_ID_, "")
 
         If dt_AC_DocH.Rows.Count > 0 Then
-            txtDocNo.Text = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("DocNo"), ""), String)
-            txtRowDesc_DocH.Text = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("RowDesc"), ""), String)
-            txtFDate.Text = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("FDate"), ""), String)
-            txtInsertedBy_N.Text = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("InsertedBy_N"), ""), String)
-            txtUpdatedBy_N.Text = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("UpdatedBy_N"), ""), String)
-            txtAC_Fix_DocHType_ID_N.Text = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("AC_Fix_DocHType_ID_N"), ""), String)
-            txtFDateInsert.Text = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("FDateInsert"), ""), String)
-            txtFDateUpdate.Text = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("FDateUpdate"), ""), String)
-            txtFTimeInsert.Text = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("FTimeInsert"), ""), String)
-            txtFTimeUpdate.Text = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("FTimeUpdate"), ""), String)
-            txtRowUpdateVersion.Text = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("RowUpdateVersion"), ""), String)
+            txtDocNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("DocNo"), "")
+            txtRowDesc_DocH.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("RowDesc"), "")
+            txtFDate.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("FDate"), "")
+            txtInsertedBy_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("InsertedBy_N"), "")
+            txtUpdatedBy_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("UpdatedBy_N"), "")
+            txtAC_Fix_DocHType_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("AC_Fix_DocHType_ID_N"), "")
+            txtFDateInsert.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("FDateInsert"), "")
+            txtFDateUpdate.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("FDateUpdate"), "")
+            txtFTimeInsert.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("FTimeInsert"), "")
+            txtFTimeUpdate.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("FTimeUpdate"), "")
+            txtRowUpdateVersion.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt_AC_DocH.Rows(0).Item("RowUpdateVersion"), "")
         End If
         dt_AC_DocH = Nothing
         _AC_DocH = Nothing

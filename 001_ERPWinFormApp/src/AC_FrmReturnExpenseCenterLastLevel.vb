@@ -101,8 +101,8 @@ Public Class AC_FrmReturnExpenseCenterLastLevel
         ' A missing RowID becomes -1 and missing texts become "". The values are read before
         ' IsSelected_ is set, so the caller never sees IsSelected true with stale values.
         AC_ExpenseCenter_ID_ = CLng(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1))
-        FullRowCode_ = CStr(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("FullRowCode").Value, ""))
-        FullRowName_ = CStr(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("FullRowName").Value, ""))
+        FullRowCode_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("FullRowCode").Value, "")
+        FullRowName_ = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("FullRowName").Value, "")
         ' IsSelected_ becomes True only here. Closing by Exit or Escape leaves it False.
         IsSelected_ = True
         Me.Close()

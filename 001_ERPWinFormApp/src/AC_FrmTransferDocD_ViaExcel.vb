@@ -167,7 +167,7 @@ Public Class AC_FrmTransferDocD_ViaExcel
                     End If
 
                     Dim AccTree_ID As Int64 = -1
-                    Dim dt_Accounts As Data.DataTable = obj_Accounts.Select_All_LastNode_ExactlySame_FullRowCode(Enums.IsActive.Active, CType(AccFullCode, String), False)
+                    Dim dt_Accounts As Data.DataTable = obj_Accounts.Select_All_LastNode_ExactlySame_FullRowCode(Enums.IsActive.Active, AccFullCode, False)
                     If dt_Accounts.Rows.Count > 0 Then
                         AccTree_ID = CType(GetNumericValue(dt_Accounts.Rows(0).Item("RowID"), -1), Int64)
                     Else
@@ -176,7 +176,7 @@ Public Class AC_FrmTransferDocD_ViaExcel
 
 
                     Dim AccFloat_ID As Int64 = -1
-                    Dim dt_AccountsFloat As Data.DataTable = obj_AccountsFloat.Select_By_RowCode(CType(FloatCode, String), "")
+                    Dim dt_AccountsFloat As Data.DataTable = obj_AccountsFloat.Select_By_RowCode(FloatCode, "")
                     ' An empty floating code means no floating account (ID stays -1). An unknown
                     ' code does not reject the row: it is saved without one and coloured with
                     ' InsertedWithError_Color.

@@ -377,8 +377,8 @@ Public Class GN_FrmSelectPerson
             .Visible = True
             ' The bar advances once per record whose person and headings were both deleted.
             .Maximum = CInt(SelectedCount)
-            .Minimum = CInt(0)
-            .Value = CInt(0)
+            .Minimum = 0
+            .Value = 0
         End With
 
         Try

@@ -217,8 +217,8 @@ ExitForm:
             If dt.Rows.Count > 0 Then
                 ' Null or missing values become an empty string or False. If no row is found, the
                 ' fields are left as they are.
-                txtRowName.Text = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), ""), String)
-                txtRowDesc.Text = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), ""), String)
+                txtRowName.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowName"), "")
+                txtRowDesc.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dt.Rows(0).Item("RowDesc"), "")
                 chkIsActive.Checked = CType(WelmeviaLibrary.WelmeviaValidation.Validating.GetBooleanValue(dt.Rows(0).Item("IsActive"), False), Boolean)
             End If
             IsSuccessfull_ = True

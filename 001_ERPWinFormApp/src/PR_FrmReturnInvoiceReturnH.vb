@@ -228,8 +228,8 @@ Public Class PR_FrmReturnInvoiceReturnH
                 .ShowDialog()
                 If .IsSelected Then
                     Dim GNPersonTypeDL As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    Dim RowCode As String = CStr(GNPersonTypeDL.Get_RowCode(.ReturnRowID))
-                    Dim PersonName As String = CStr(GNPersonTypeDL.Get_GN_Person_ID_N(.ReturnRowID))
+                    Dim RowCode As String = GNPersonTypeDL.Get_RowCode(.ReturnRowID)
+                    Dim PersonName As String = GNPersonTypeDL.Get_GN_Person_ID_N(.ReturnRowID)
                     GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
                     txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = RowCode
                     txtGN_Person_ID_N_Vendor.Text = PersonName
@@ -262,8 +262,8 @@ Public Class PR_FrmReturnInvoiceReturnH
                 .ShowDialog()
                 If .IsSelected Then
                     Dim GNPersonTypeDL As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    Dim RowCode As String = CStr(GNPersonTypeDL.Get_RowCode(.ReturnRowID))
-                    Dim PersonName As String = CStr(GNPersonTypeDL.Get_GN_Person_ID_N(.ReturnRowID))
+                    Dim RowCode As String = GNPersonTypeDL.Get_RowCode(.ReturnRowID)
+                    Dim PersonName As String = GNPersonTypeDL.Get_GN_Person_ID_N(.ReturnRowID)
                     GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID
                     txtGN_Person_GN_Fix_PersonType_RowCode_Supplier.Text = RowCode
                     txtGN_Person_ID_N_Supplier.Text = PersonName

@@ -137,7 +137,7 @@ Public Class PR_FrmReturnOrderToBuyH_ForInvoiceH
     End Sub
     Private Sub btnRemove_GN_Person_GN_Fix_PersonType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove_GN_Person_GN_Fix_PersonType_Vendor.Click
         ' -1 is the same "no vendor" value the field starts with.
-        GN_Person_GN_Fix_PersonType_ID_Vendor_ = CType(-1, Int64)
+        GN_Person_GN_Fix_PersonType_ID_Vendor_ = -1
         txtGN_Person_GN_Fix_PersonType_RowCode_Vendor.Text = ""
         txtGN_Person_ID_N_Vendor.Text = ""
     End Sub

@@ -164,7 +164,7 @@ Public Class TR_FrmNewSafteD_1
 
                         End Select
                     End If
-                    Dim RowDesc_D = CType(WelmeviaValidation.Validating.GetStringValue(row_.GetRow.Cells("RowDesc_D").Value, ""), String)
+                    Dim RowDesc_D = WelmeviaValidation.Validating.GetStringValue(row_.GetRow.Cells("RowDesc_D").Value, "")
                     Dim UniqueIdentifier = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
 
                     ' The GUID written with the detail row is the only handle used to read back

@@ -159,8 +159,8 @@ Public Class WH_FrmReturnRequestFromWarehouseH
                 If .IsSelected Then
                     ' A cancelled picker keeps the previous person.
                     Dim db As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
-                    Dim RowCode_ As String = CStr(db.Get_RowCode(.ReturnRowID))
-                    Dim PersonName_ As String = CStr(db.Get_GN_Person_ID_N(.ReturnRowID))
+                    Dim RowCode_ As String = db.Get_RowCode(.ReturnRowID)
+                    Dim PersonName_ As String = db.Get_GN_Person_ID_N(.ReturnRowID)
 
                     GN_Person_GN_Fix_PersonType_ID_ = .ReturnRowID
                     txtGN_Person_GN_Fix_PersonType_RowCode.Text = RowCode_
