@@ -87,7 +87,7 @@ Public Class HO_FrmNewPersonnelPost
             With Frm
                 ' The picker is limited to person type 4. Only a confirmed selection replaces the
                 ' stored id, so cancelling keeps the previous choice.
-                .GN_Fix_PersonType_ID_ = 4
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Personal
                 .ShowDialog()
 
                 If .IsSelected Then

@@ -180,7 +180,7 @@ Public Class PR_FrmReportBeforeInvoiceD
             With JMI
                 ' The stored ID is a person-type row, not a person. The vendor picker passes 3 and
                 ' the supplier picker passes 5.
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID()
@@ -205,7 +205,7 @@ Public Class PR_FrmReportBeforeInvoiceD
         Try
             Using JMI As New GN_FrmReturnPerson_PersonType
             With JMI
-                .GN_Fix_PersonType_ID_ = 5
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID()

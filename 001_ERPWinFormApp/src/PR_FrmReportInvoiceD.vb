@@ -163,7 +163,7 @@ Public Class PR_FrmReportInvoiceD
             With frm
                 ' Only the person-type ID passed to the picker differs between the vendor and
                 ' supplier selectors.
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
 
                 If .IsSelected Then
@@ -188,7 +188,7 @@ Public Class PR_FrmReportInvoiceD
         Try
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 5 '5-->Supplier (بگذار کارپرداز نام دارد)
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier '5-->Supplier (بگذار کارپرداز نام دارد)
                 .ShowDialog()
 
                 If .IsSelected Then

@@ -172,7 +172,7 @@ Public Class PR_FrmReportInvoiceReturnD
             Dim frm As New GN_FrmReturnPerson_PersonType
             ' The picker is limited to person type 3. The returned id is a
             ' GN_Person_GN_Fix_PersonType row, and code and name are looked up from it.
-            frm.GN_Fix_PersonType_ID_ = 3
+            frm.GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
             frm.ShowDialog()
             If frm.IsSelected Then
                 GN_Person_GN_Fix_PersonType_ID_Vendor_ = frm.ReturnRowID
@@ -196,7 +196,7 @@ Public Class PR_FrmReportInvoiceReturnD
         Try
             Dim frm As New GN_FrmReturnPerson_PersonType
             ' Same as the seller picker, but limited to person type 5.
-            frm.GN_Fix_PersonType_ID_ = 5
+            frm.GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
             frm.ShowDialog()
             If frm.IsSelected Then
                 GN_Person_GN_Fix_PersonType_ID_Supplier_ = frm.ReturnRowID

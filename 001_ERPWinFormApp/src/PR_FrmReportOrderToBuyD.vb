@@ -193,7 +193,7 @@ Public Class PR_FrmReportOrderToBuyD
             With frm
                 ' The picker is limited to person type 3. The vendor filter keeps the returned
                 ' GN_Person_GN_Fix_PersonType row ID.
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = GN_Fix_PersonType.Vendor
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID

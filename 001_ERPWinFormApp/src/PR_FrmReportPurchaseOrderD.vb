@@ -187,7 +187,7 @@ Public Class PR_FrmReportPurchaseOrderD
             With FC
                 ' The picker lists only persons of this person type ID. The supplier picker
                 ' differs only in this value.
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 'End Filters
                 .ShowDialog()
                 If .IsSelected = True Then
@@ -216,7 +216,7 @@ Public Class PR_FrmReportPurchaseOrderD
         Try
             Dim FC As New ERP_WinFormApp.GN_FrmReturnPerson_PersonType
             With FC
-                .GN_Fix_PersonType_ID_ = 5
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
                 'End Filters
                 .ShowDialog()
                 If .IsSelected = True Then

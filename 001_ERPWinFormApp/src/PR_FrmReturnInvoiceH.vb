@@ -153,7 +153,7 @@ Public Class PR_FrmReturnInvoiceH
 
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
 
                 ' The id and text boxes change only when the picker reports a selection, so
@@ -182,7 +182,7 @@ Public Class PR_FrmReturnInvoiceH
 
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 5
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
 
                 ' Cancelling the picker keeps the previous supplier.

@@ -157,7 +157,7 @@ Public Class PR_FrmReturnInvoiceH_ForInvoiceReturnH
         Try
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
@@ -182,7 +182,7 @@ Public Class PR_FrmReturnInvoiceH_ForInvoiceReturnH
         Try
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 5
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID

@@ -158,7 +158,7 @@ Public Class PR_FrmReturnInvoiceH_ForWH_InputDocH
             With Frm
                 ' The vendor and agent lookups differ only in this person type ID and in which
                 ' fields they fill.
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
 
                 ' If the lookup is cancelled, the previous vendor filter is kept.
@@ -183,7 +183,7 @@ Public Class PR_FrmReturnInvoiceH_ForWH_InputDocH
         Try
             Using Frm As New GN_FrmReturnPerson_PersonType
             With Frm
-                .GN_Fix_PersonType_ID_ = 5
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
 
                 If .IsSelected = True Then

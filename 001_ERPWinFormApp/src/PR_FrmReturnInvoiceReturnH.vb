@@ -224,7 +224,7 @@ Public Class PR_FrmReturnInvoiceReturnH
             With frm
                 ' The vendor and supplier pickers differ only in the person type ID passed here
                 ' and the fields they fill.
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
                 If .IsSelected Then
                     Dim GNPersonTypeDL As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
@@ -258,7 +258,7 @@ Public Class PR_FrmReturnInvoiceReturnH
         Try
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 5
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
                 If .IsSelected Then
                     Dim GNPersonTypeDL As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType

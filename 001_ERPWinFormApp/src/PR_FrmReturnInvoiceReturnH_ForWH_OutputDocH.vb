@@ -157,7 +157,7 @@ Public Class PR_FrmReturnInvoiceReturnH_ForWH_OutputDocH
         Try
             Using frmSearch As New GN_FrmReturnPerson_PersonType
             With frmSearch
-                .GN_Fix_PersonType_ID_ = 3 'فروشنده
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor 'فروشنده
                 .ShowDialog()
                 ' Fields change only when a row was picked in the search dialog, so cancelling it
                 ' keeps the earlier choice.
@@ -185,7 +185,7 @@ Public Class PR_FrmReturnInvoiceReturnH_ForWH_OutputDocH
         Try
             Using frmSearch As New GN_FrmReturnPerson_PersonType
             With frmSearch
-                .GN_Fix_PersonType_ID_ = 5 'تامین کننده
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier 'تامین کننده
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID

@@ -163,7 +163,7 @@ Public Class PR_FrmReturnOrderToBuyH
 
             Using m As New GN_FrmReturnPerson_PersonType()
             With m
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
                 If .IsSelected = True Then
                     ' If the picker closes without a selection, the previous vendor filter is

@@ -121,7 +121,7 @@ Public Class PR_FrmReturnOrderToBuyH_ForInvoiceH
         Try
             Using frmOrg As New GN_FrmReturnPerson_PersonType
             With frmOrg
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID

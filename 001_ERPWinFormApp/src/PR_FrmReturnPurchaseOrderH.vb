@@ -134,7 +134,7 @@ Public Class PR_FrmReturnPurchaseOrderH
         Try
             Using frm As New GN_FrmReturnPerson_PersonType()
             With frm
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
                 If .IsSelected Then
                     ' Cancelling the picker leaves the earlier vendor in place. The new ID takes
@@ -161,7 +161,7 @@ Public Class PR_FrmReturnPurchaseOrderH
         Try
             Using frm As New GN_FrmReturnPerson_PersonType()
             With frm
-                .GN_Fix_PersonType_ID_ = 5
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID

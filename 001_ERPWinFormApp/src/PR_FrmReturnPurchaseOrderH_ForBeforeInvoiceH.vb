@@ -170,7 +170,7 @@ Public Class PR_FrmReturnPurchaseOrderH_ForBeforeInvoiceH
             With frm
                 ' The selector dialog is modal. If the user cancels, IsSelected stays false and
                 ' the stored vendor is left unchanged.
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
                 If frm.IsSelected Then
                     Dim ObjPerson As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
@@ -198,7 +198,7 @@ Public Class PR_FrmReturnPurchaseOrderH_ForBeforeInvoiceH
         Try
             Using frm As New GN_FrmReturnPerson_PersonType()
             With frm
-                .GN_Fix_PersonType_ID_ = 5
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
                 If frm.IsSelected Then
                     Dim ObjPerson As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType

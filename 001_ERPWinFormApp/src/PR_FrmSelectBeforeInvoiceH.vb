@@ -208,7 +208,7 @@ Public Class PR_FrmSelectBeforeInvoiceH
             With f1
                 ' The picker is opened with type 3 here and with type 5 for the agent. The id
                 ' stays as it was if the user cancels.
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
                 If (.IsSelected) Then
                     GN_Person_GN_Fix_PersonType_ID_Vendor_ = .ReturnRowID
@@ -235,7 +235,7 @@ Public Class PR_FrmSelectBeforeInvoiceH
         Try
             Using f1 As New GN_FrmReturnPerson_PersonType
             With f1
-                .GN_Fix_PersonType_ID_ = 5
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
                 If (.IsSelected) Then
                     GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID

@@ -223,7 +223,7 @@ Public Class PR_FrmSelectInvoiceH
             Using Frm As New GN_FrmReturnPerson_PersonType
             With Frm
                 ' The vendor and supplier pickers differ only in this person type ID.
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
                 ' If the dialog is cancelled, the previous vendor stays in place. The grid is not
                 ' reloaded until the next search.
@@ -251,7 +251,7 @@ Public Class PR_FrmSelectInvoiceH
             Using Frm As New GN_FrmReturnPerson_PersonType
             With Frm
                 ' The supplier picker uses a different person type ID from the vendor picker.
-                .GN_Fix_PersonType_ID_ = 5
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID

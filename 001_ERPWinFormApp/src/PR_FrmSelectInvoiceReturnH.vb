@@ -224,7 +224,7 @@ Public Class PR_FrmSelectInvoiceReturnH
 
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
 
                 ' When the picker closes without a selection, the previous vendor filter is kept.
@@ -254,7 +254,7 @@ Public Class PR_FrmSelectInvoiceReturnH
 
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 5
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
 
                 If .IsSelected Then

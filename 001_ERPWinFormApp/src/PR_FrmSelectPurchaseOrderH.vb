@@ -276,7 +276,7 @@ Public Class PR_FrmSelectPurchaseOrderH
 
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 3
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
                 .ShowDialog()
                 If .IsSelected = True Then
                     ' The chosen ID is stored first, and the code and name shown beside it are
@@ -303,7 +303,7 @@ Public Class PR_FrmSelectPurchaseOrderH
 
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 5
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
                 If .IsSelected = True Then
                     Me.GN_Person_GN_Fix_PersonType_ID_Supplier_ = .ReturnRowID

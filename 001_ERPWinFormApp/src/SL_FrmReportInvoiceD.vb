@@ -194,7 +194,7 @@ Public Class SL_FrmReportInvoiceD
             With frm
                 ' The customer and marketer pickers differ only in this person-type value and in
                 ' the fields they fill.
-                .GN_Fix_PersonType_ID_ = 2
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Customer
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
@@ -223,7 +223,7 @@ Public Class SL_FrmReportInvoiceD
             Dim GN_Person_GN_Fix_PersonType As ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
 
             With frm
-                .GN_Fix_PersonType_ID_ = 6
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Marketer
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Marketer_ = .ReturnRowID

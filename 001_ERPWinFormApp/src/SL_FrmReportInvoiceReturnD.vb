@@ -175,7 +175,7 @@ Public Class SL_FrmReportInvoiceReturnD
             With ShowForm
                 ' The picker is limited to person type 2 here; the marketer picker uses 6. The
                 ' chosen ID is stored in the customer field only.
-                .GN_Fix_PersonType_ID_ = 2
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Customer
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
@@ -201,7 +201,7 @@ Public Class SL_FrmReportInvoiceReturnD
         Try
             Using ShowForm As New GN_FrmReturnPerson_PersonType
             With ShowForm
-                .GN_Fix_PersonType_ID_ = 6
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Marketer
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Marketer_ = .ReturnRowID

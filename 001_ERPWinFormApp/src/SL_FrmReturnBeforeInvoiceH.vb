@@ -154,7 +154,7 @@ Public Class SL_FrmReturnBeforeInvoiceH
     Try
       Using obj As New GN_FrmReturnPerson_PersonType
       With obj
-        .GN_Fix_PersonType_ID_ = 2
+        .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Customer
         .ShowDialog()
         If .IsSelected = True Then
           Dim oPerson As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType
@@ -182,7 +182,7 @@ Public Class SL_FrmReturnBeforeInvoiceH
     Try
       Using obj As New GN_FrmReturnPerson_PersonType
       With obj
-        .GN_Fix_PersonType_ID_ = 6
+        .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Marketer
         .ShowDialog()
         If .IsSelected = True Then
           Dim oPerson As New ERP_DatabaseLayer.General.GN_Person_GN_Fix_PersonType

@@ -158,7 +158,7 @@ Public Class SL_FrmReturnBeforeInvoiceH_ForInvoiceH
         Try
             Using FrmGN_PersonSelect As New GN_FrmReturnPerson_PersonType
             With FrmGN_PersonSelect
-                .GN_Fix_PersonType_ID_ = 2 'مشتری
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Customer 'مشتری
                 .ShowDialog()
                 If .IsSelected = True Then
                     GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
@@ -192,7 +192,7 @@ Public Class SL_FrmReturnBeforeInvoiceH_ForInvoiceH
         Try
             Using FrmGN_PersonSelect As New GN_FrmReturnPerson_PersonType
             With FrmGN_PersonSelect
-                .GN_Fix_PersonType_ID_ = 6 'بازاریاب
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Marketer 'بازاریاب
                 .ShowDialog()
                 If .IsSelected = True Then
                     GN_Person_GN_Fix_PersonType_ID_Marketer_ = .ReturnRowID

@@ -156,7 +156,7 @@ Public Class SL_FrmReturnInvoiceH
         Try
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 2
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Customer
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
@@ -181,7 +181,7 @@ Public Class SL_FrmReturnInvoiceH
         Try
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 6
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Marketer
                 .ShowDialog()
                 If .IsSelected Then
                     GN_Person_GN_Fix_PersonType_ID_Marketer_ = .ReturnRowID

@@ -179,7 +179,7 @@ Public Class SL_FrmReturnInvoiceH_ForInvoiceReturnH
         Try
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 2   'Customer
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Customer   'Customer
                 .ShowDialog()
                 ' Only a confirmed pick changes the stored id and text. Cancelling keeps the
                 ' previous values.
@@ -209,7 +209,7 @@ Public Class SL_FrmReturnInvoiceH_ForInvoiceReturnH
         Try
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 6    'Marketer
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Marketer    'Marketer
                 .ShowDialog()
                 If .IsSelected = True Then
                     Dim Obj As New GN_Person_GN_Fix_PersonType

@@ -135,7 +135,7 @@ Public Class SL_FrmReturnInvoiceReturnH_ForWH_InputDocH
         Try
             Using FrmReturnPerson_PersonType As New GN_FrmReturnPerson_PersonType()
             With FrmReturnPerson_PersonType
-                .GN_Fix_PersonType_ID_ = 2
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Customer
                 .ShowDialog()
                 If .IsSelected = True Then
                     GN_Person_GN_Fix_PersonType_ID_Customer_ = .ReturnRowID
@@ -163,7 +163,7 @@ Public Class SL_FrmReturnInvoiceReturnH_ForWH_InputDocH
         Try
             Using FrmReturnPerson_PersonType As New GN_FrmReturnPerson_PersonType()
             With FrmReturnPerson_PersonType
-                .GN_Fix_PersonType_ID_ = 6
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Marketer
                 .ShowDialog()
                 If .IsSelected = True Then
                     GN_Person_GN_Fix_PersonType_ID_Marketer_ = .ReturnRowID

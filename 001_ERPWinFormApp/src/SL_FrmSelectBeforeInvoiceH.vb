@@ -181,7 +181,7 @@ Public Class SL_FrmSelectBeforeInvoiceH
         Try
             Using o As New GN_FrmReturnPerson_PersonType
             With o
-                .GN_Fix_PersonType_ID_ = 2
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Customer
                 .ShowDialog()
                 If .IsSelected Then
 
@@ -209,7 +209,7 @@ Public Class SL_FrmSelectBeforeInvoiceH
         Try
             Using o As New GN_FrmReturnPerson_PersonType
             With o
-                .GN_Fix_PersonType_ID_ = 6
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Marketer
                 .ShowDialog()
                 If .IsSelected Then
 

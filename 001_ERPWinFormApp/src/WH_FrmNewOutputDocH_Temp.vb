@@ -202,7 +202,7 @@ Public Class WH_FrmNewOutputDocH_Temp
         Try
             Form_R_P_PT = New GN_FrmReturnPerson_PersonType
             With Form_R_P_PT
-                .GN_Fix_PersonType_ID_ = 4
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Personal
                 .HO_OrganizationChart_ID_ = IIf(Me.ucfHO_OrganizationChart.ReturnId = -1, -2, Me.ucfHO_OrganizationChart.ReturnId)
                 .ShowDialog()
 

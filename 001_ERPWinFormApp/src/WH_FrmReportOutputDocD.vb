@@ -227,7 +227,7 @@ Public Class WH_FrmReportOutputDocD
         Try
             Using Frm As New GN_FrmReturnPerson_PersonType
             With Frm
-                .GN_Fix_PersonType_ID_ = 4 'پرسنل
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Personal 'پرسنل
                 ' When no organisational unit is chosen, ReturnId is -1 and the picker receives -2
                 ' instead. For example, unit 17 is passed as 17, and no unit is passed as -2.
                 .HO_OrganizationChart_ID_ = IIf(ucfHO_OrganizationChart.ReturnId = -1, -2, ucfHO_OrganizationChart.ReturnId) 'Not Set

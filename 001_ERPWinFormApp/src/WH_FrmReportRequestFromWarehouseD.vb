@@ -176,7 +176,7 @@ Public Class WH_FrmReportRequestFromWarehouseD
             Using frm As New GN_FrmReturnPerson_PersonType
 
             With frm
-                .GN_Fix_PersonType_ID_ = 4
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Personal
 
                 ' An unselected unit (-1) is passed to the person picker as -2, not -1.
                 .HO_OrganizationChart_ID_ = IIf(ucfHO_OrganizationChart.ReturnId = -1, -2, ucfHO_OrganizationChart.ReturnId)

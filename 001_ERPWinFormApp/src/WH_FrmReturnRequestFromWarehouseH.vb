@@ -153,7 +153,7 @@ Public Class WH_FrmReturnRequestFromWarehouseH
         Try
             Using frm As New GN_FrmReturnPerson_PersonType
             With frm
-                .GN_Fix_PersonType_ID_ = 4
+                .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Personal
 
                 .ShowDialog()
                 If .IsSelected Then
