@@ -226,10 +226,10 @@ Public Class AC_FrmSelectAccountFloatGroup
     ''' </summary>
     Public Sub Fill_Grid()
         Set_current_RowID()
-        Dim acagc As New Accounting.AC_AccountFloatGroup
+        Dim objFloatGroup As New Accounting.AC_AccountFloatGroup
         ' The combo's SelectedIndex is the status argument: 0 Active, 1 Inactive, 2 All, in the
         ' order the items are listed.
-        dt_ = acagc.Select_All(cboIsActive_AC_AccountFloatGroup.SelectedIndex, WhereCondition_)
+        dt_ = objFloatGroup.Select_All(cboIsActive_AC_AccountFloatGroup.SelectedIndex, WhereCondition_)
         GridEX1.DataSource = dt_
         SetFastReportDataTable()
         GridEX1.Find(GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, current_RowID, -1, 1)
@@ -299,9 +299,9 @@ Public Class AC_FrmSelectAccountFloatGroup
         If IsNothing(GridEX1.CurrentRow) = True Then Exit Sub
         If GridEX1.CurrentRow.RowIndex < 0 Then Exit Sub
         Dim EditRowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
-        Dim acagc As New Accounting.AC_AccountFloatGroup
+        Dim objFloatGroup As New Accounting.AC_AccountFloatGroup
 
-        If acagc.CanEdit(EditRowID, True) = False Then Exit Sub
+        If objFloatGroup.CanEdit(EditRowID, True) = False Then Exit Sub
 
         With New AC_FrmNewAccountFloatGroup
             .ApplyLanguage()
@@ -348,7 +348,7 @@ Public Class AC_FrmSelectAccountFloatGroup
         Dim HaveError As Boolean = False
         cn.Open()
         Dim tr As SqlClient.SqlTransaction = cn.BeginTransaction
-        Dim acagc As New Accounting.AC_AccountFloatGroup(tr, cn)
+        Dim objFloatGroup As New Accounting.AC_AccountFloatGroup(tr, cn)
         With ProgressBarItem1
             .Visible = True
             .Maximum = SelectedCount
@@ -370,7 +370,7 @@ Public Class AC_FrmSelectAccountFloatGroup
             ' -1.
             For Each r As GridEXSelectedItem In GridEX1.SelectedItems
                 Dim RowID As Long = WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(r.GetRow.Cells("RowID").Value, -1)
-                If acagc.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID, -1)) = True Then
+                If objFloatGroup.Delete_(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(RowID, -1)) = True Then
                     DeletedCount = DeletedCount + 1
                 Else
                     HaveError = True
@@ -410,7 +410,7 @@ Public Class AC_FrmSelectAccountFloatGroup
             cn.Close()
             cn = Nothing
             tr = Nothing
-            acagc = Nothing
+            objFloatGroup = Nothing
             ProgressBarItem1.Visible = False
         End Try
     End Sub
@@ -427,12 +427,12 @@ Public Class AC_FrmSelectAccountFloatGroup
         Dim cn As New SqlClient.SqlConnection(PublicVariables.CnString)
         cn.Open()
         Dim tr As SqlClient.SqlTransaction = cn.BeginTransaction
-        Dim cagc As New Accounting.AC_AccountFloatGroup(tr, cn)
+        Dim objFloatGroup As New Accounting.AC_AccountFloatGroup(tr, cn)
         Dim dt As DataTable = Nothing
         Try
         ' This overload reads the groups of the selected company and year with all statuses and no
         ' extra filter, using the same transaction-bound object that does the inserts.
-        dt = cagc.Select_All(IsActive.All, GN_Company_ID_, AC_FinancialYear_ID_, "")
+        dt = objFloatGroup.Select_All(IsActive.All, GN_Company_ID_, AC_FinancialYear_ID_, "")
         With ProgressBarItem1
             .Visible = True
             .Maximum = dt.Rows.Count
@@ -445,9 +445,9 @@ Public Class AC_FrmSelectAccountFloatGroup
                 Dim RowDesc As String = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(dr("RowDesc"), "")
                 ' Uniqueness is tested with -1 as the row to exclude, because these are new rows
                 ' with no RowID of their own yet.
-                If cagc.IsUnique_RowCode(RowCode.Trim, -1) = True AndAlso cagc.IsUnique_RowName(RowName.Trim, -1) = True Then
+                If objFloatGroup.IsUnique_RowCode(RowCode.Trim, -1) = True AndAlso objFloatGroup.IsUnique_RowName(RowName.Trim, -1) = True Then
                     Dim UniqueIdentifierValue As String = ERP_DatabaseLayer.General.Functions.Get_UniqueIdentifier.ToString
-                    If cagc.Insert_(RowCode, RowName, RowDesc, UniqueIdentifierValue) = False Then
+                    If objFloatGroup.Insert_(RowCode, RowName, RowDesc, UniqueIdentifierValue) = False Then
                         HaveError = True : Exit Try
                     End If
                 End If
@@ -470,7 +470,7 @@ Public Class AC_FrmSelectAccountFloatGroup
             cn.Close()
             cn = Nothing
             tr = Nothing
-            cagc = Nothing
+            objFloatGroup = Nothing
             dt = Nothing
             ProgressBarItem1.Visible = False
         End Try

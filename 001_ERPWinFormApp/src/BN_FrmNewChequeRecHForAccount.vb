@@ -417,11 +417,11 @@ Public Class BN_FrmNewChequeRecHForAccount
             path = My.Computer.FileSystem.SpecialDirectories.Temp
             File = "TmpFileName" & Extension
             System.IO.File.WriteAllBytes(path & "/" & File, MemoryStream.ToArray)
-            Dim foo As New Process
-            foo.StartInfo.WorkingDirectory = path
-            foo.StartInfo.FileName = File
-            foo.Start()
-            foo.Dispose()
+            Dim FileProcess As New Process
+            FileProcess.StartInfo.WorkingDirectory = path
+            FileProcess.StartInfo.FileName = File
+            FileProcess.Start()
+            FileProcess.Dispose()
         Catch ex As Exception
             Msg.Err(ex.Message, "خطا")
 
@@ -454,11 +454,11 @@ Public Class BN_FrmNewChequeRecHForAccount
             path = My.Computer.FileSystem.SpecialDirectories.Temp
             File = "TmpFileName" & Extension
             System.IO.File.WriteAllBytes(path & "/" & File, MemoryStream.ToArray)
-            Dim foo As New Process
-            foo.StartInfo.WorkingDirectory = path
-            foo.StartInfo.FileName = File
-            foo.Start()
-            foo.Dispose()
+            Dim FileProcess As New Process
+            FileProcess.StartInfo.WorkingDirectory = path
+            FileProcess.StartInfo.FileName = File
+            FileProcess.Start()
+            FileProcess.Dispose()
         Catch ex As Exception
             Msg.Err(ex.Message, "خطا")
 

@@ -289,9 +289,9 @@ Public Class PR_FrmNewRequestForPurchaseD
             Connection.Open()
 
             'Start a local transaction.
-            Dim Myt As SqlClient.SqlTransaction = Connection.BeginTransaction()
+            Dim Tr As SqlClient.SqlTransaction = Connection.BeginTransaction()
 
-            Dim PR_RequestForPurchaseD_ As New PR_RequestForPurchaseD(Myt, Connection)
+            Dim PR_RequestForPurchaseD_ As New PR_RequestForPurchaseD(Tr, Connection)
             Dim UniqueIdentifier_ As String = Functions.Get_UniqueIdentifier().ToString()
 
             ' A new unique identifier is generated for every inserted line.
@@ -309,7 +309,7 @@ Public Class PR_FrmNewRequestForPurchaseD
 
             ' The commit is reached only when Insert_ returns True. On False, GoTo ExitTry skips
             ' the commit, and the transaction is never committed.
-            Myt.Commit()
+            Tr.Commit()
 
             Success_ = True
 
@@ -340,9 +340,9 @@ ExitTry:
             Connection.Open()
 
             'Start a local transaction.
-            Dim Myt As SqlClient.SqlTransaction = Connection.BeginTransaction()
+            Dim Tr As SqlClient.SqlTransaction = Connection.BeginTransaction()
 
-            Dim PR_RequestForPurchaseD_ As New PR_RequestForPurchaseD(Myt, Connection)
+            Dim PR_RequestForPurchaseD_ As New PR_RequestForPurchaseD(Tr, Connection)
 
             If PR_RequestForPurchaseD_.Update_(Me.RowID_, _
                                       CM_Good_ID_, _
@@ -356,7 +356,7 @@ ExitTry:
 
             ' The commit runs only when Update_ returns True. Otherwise nothing in this
             ' transaction is committed.
-            Myt.Commit()
+            Tr.Commit()
             Success_ = True
 
 

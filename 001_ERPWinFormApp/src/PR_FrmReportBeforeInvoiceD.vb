@@ -148,8 +148,8 @@ Public Class PR_FrmReportBeforeInvoiceD
     ''' </summary>
     Private Sub btnSelect_CM_Good_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_CM_Good.Click
         Try
-            Using JMI As New CM_FrmReturnGood
-            With JMI
+            Using frm As New CM_FrmReturnGood
+            With frm
                 .FilterGoods_ = CommodityManagement.CM_Good.FilterGoods.All
                 .ShowDialog()
                 If .IsSelected Then
@@ -176,8 +176,8 @@ Public Class PR_FrmReportBeforeInvoiceD
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Vendor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Vendor.Click
         Try
-            Using JMI As New GN_FrmReturnPerson_PersonType
-            With JMI
+            Using frm As New GN_FrmReturnPerson_PersonType
+            With frm
                 ' The stored ID is a person-type row, not a person. The vendor picker passes 3 and
                 ' the supplier picker passes 5.
                 .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Vendor
@@ -203,8 +203,8 @@ Public Class PR_FrmReportBeforeInvoiceD
 
     Private Sub btnSelect_GN_Person_GN_Fix_PersonType_Supplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect_GN_Person_GN_Fix_PersonType_Supplier.Click
         Try
-            Using JMI As New GN_FrmReturnPerson_PersonType
-            With JMI
+            Using frm As New GN_FrmReturnPerson_PersonType
+            With frm
                 .GN_Fix_PersonType_ID_ = Enums.GN_Fix_PersonType.Supplier
                 .ShowDialog()
                 If .IsSelected Then
@@ -453,8 +453,8 @@ Public Class PR_FrmReportBeforeInvoiceD
         Dim PR_BeforeInvoiceD As New Purchase.PR_BeforeInvoiceD
         Dim BeforeInvoiceH_RowID As Int64 = PR_BeforeInvoiceD.Get_PR_BeforeInvoiceH_ID(BeforeInvoiceD_RowID)
 
-        Dim JMI As New PR_FrmNewBeforeInvoiceH
-        With JMI
+        Dim frm As New PR_FrmNewBeforeInvoiceH
+        With frm
             .CalledForm_ = Me
             .FormMode_ = Enums.FrmNewEditModes.View
             .RowID_ = BeforeInvoiceH_RowID

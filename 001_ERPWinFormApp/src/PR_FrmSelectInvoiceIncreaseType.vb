@@ -304,11 +304,11 @@ Public Class PR_FrmSelectInvoiceIncreaseType
         ' found.
         Set_current_RowID()
 
-        Dim objstkg As New ERP_DatabaseLayer.Purchase.PR_InvoiceIncreaseType
+        Dim objIncreaseType As New ERP_DatabaseLayer.Purchase.PR_InvoiceIncreaseType
 
         ' The combo index is passed as is, so reordering the combo items changes the filter that
         ' is sent.
-        dt_ = objstkg.Select_All(cboIsActive_PR_InvoiceIncreaseType.SelectedIndex, WhereCondition_)
+        dt_ = objIncreaseType.Select_All(cboIsActive_PR_InvoiceIncreaseType.SelectedIndex, WhereCondition_)
 
         GridEX1.DataSource = dt_
 

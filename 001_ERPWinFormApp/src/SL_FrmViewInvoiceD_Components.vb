@@ -83,23 +83,23 @@ Public Class SL_FrmViewInvoiceD_Components
             End If
 
 
-            Dim ObjAls_ As ERP_DatabaseLayer.CommodityManagement.CM_Good = New ERP_DatabaseLayer.CommodityManagement.CM_Good
-            Dim DtAls_ As DataTable = New DataTable()
+            Dim ObjGood_ As ERP_DatabaseLayer.CommodityManagement.CM_Good = New ERP_DatabaseLayer.CommodityManagement.CM_Good
+            Dim DtGood_ As DataTable = New DataTable()
 
-            DtAls_ = ObjAls_.Select_By_RowID(CM_Good_ID_)
+            DtGood_ = ObjGood_.Select_By_RowID(CM_Good_ID_)
 
-            If DtAls_.Rows.Count > 0 Then
-                txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DtAls_.Rows(0)("RowName"), "")
+            If DtGood_.Rows.Count > 0 Then
+                txtCM_Good_ID_N.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DtGood_.Rows(0)("RowName"), "")
             End If
 
 
-            Dim ObjAls2_ As ERP_DatabaseLayer.CommodityManagement.CM_GoodTechnicalNoH = New ERP_DatabaseLayer.CommodityManagement.CM_GoodTechnicalNoH
-            Dim DtAls2_ As DataTable = New DataTable()
+            Dim ObjTechnicalNoH_ As ERP_DatabaseLayer.CommodityManagement.CM_GoodTechnicalNoH = New ERP_DatabaseLayer.CommodityManagement.CM_GoodTechnicalNoH
+            Dim DtTechnicalNoH_ As DataTable = New DataTable()
 
-            DtAls2_ = ObjAls2_.Select_By_RowID(fieldID)
+            DtTechnicalNoH_ = ObjTechnicalNoH_.Select_By_RowID(fieldID)
 
-            If DtAls2_.Rows.Count > 0 Then
-                txtTechnicalNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DtAls2_.Rows(0)("TechnicalNo"), "")
+            If DtTechnicalNoH_.Rows.Count > 0 Then
+                txtTechnicalNo.Text = WelmeviaLibrary.WelmeviaValidation.Validating.GetStringValue(DtTechnicalNoH_.Rows(0)("TechnicalNo"), "")
             End If
 
             ' Reaching here means every lookup finished, so Err_.MsgErr below runs only when an

@@ -218,13 +218,13 @@ Public Class TR_FrmNewChequePayD_3
             Dim TR_RecPayH1 As New ERP_DatabaseLayer.Treasury.TR_RecPayH(tr, cn)
 
             For Each row_ As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
-                Dim CX As Long
+                Dim MaxRowID As Long
                 Dim ChequePayID As Long = WelmeviaValidation.Validating.GetNumericValue(row_.GetRow.Cells("RowID").Value, -1)
 
                 ' The cheque's most recent detail row decides its current action. With no detail
                 ' rows the action stays -1 and none of the blocking checks below match.
-                CX = TR_ChequePayD1.Get_Max_RowID(ChequePayID)
-                Dim dtD As DataTable = TR_ChequePayD1.Select_By_RowID(CX)
+                MaxRowID = TR_ChequePayD1.Get_Max_RowID(ChequePayID)
+                Dim dtD As DataTable = TR_ChequePayD1.Select_By_RowID(MaxRowID)
                 Dim TR_Fix_ChequePayAction_ID_ As Long = -1
                 If dtD.Rows.Count > 0 Then
                     TR_Fix_ChequePayAction_ID_ = WelmeviaValidation.Validating.GetNumericValue(dtD.Rows(0).Item("TR_Fix_ChequePayAction_ID"), -1)

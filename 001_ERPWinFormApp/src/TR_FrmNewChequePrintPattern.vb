@@ -578,10 +578,10 @@ Public Class TR_FrmNewChequePrintPattern
     ''' </summary>
     Private Sub SHOW_INFO_()
 
-        Dim TY_ As New TR_ChequePrintPattern
+        Dim ChequePrintPattern_ As New TR_ChequePrintPattern
         Dim dt_ As New DataTable
 
-        dt_ = TY_.Select_By_RowID(RowID_)
+        dt_ = ChequePrintPattern_.Select_By_RowID(RowID_)
 
         If dt_.Rows.Count > 0 Then
 
@@ -592,7 +592,7 @@ Public Class TR_FrmNewChequePrintPattern
         End If
 
         dt_ = Nothing
-        TY_ = Nothing
+        ChequePrintPattern_ = Nothing
 
     End Sub
 

@@ -84,10 +84,10 @@ Public Class TR_FrmNewChequeRecD_5
         End Select
         '----------------------------------------------------------------------------------------
         If (Not IsNothing(CalledForm_)) AndAlso TypeOf CalledForm_ Is TR_FrmNewRecPayH Then
-            Dim ef As TR_FrmNewRecPayH = CalledForm_
+            Dim RecPayForm As TR_FrmNewRecPayH = CalledForm_
             ' The calling voucher form is refreshed only while it is still shown, so its list
             ' includes the cheques just linked.
-            If ef.Visible Then ef.Fill_Grid()
+            If RecPayForm.Visible Then RecPayForm.Fill_Grid()
         End If
         '----------------------------------------------------------------------------------------
         If IsCloseAfterSave_ Then

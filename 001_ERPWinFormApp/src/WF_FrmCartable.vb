@@ -419,8 +419,8 @@ Sec_:
         Set_current_RowID()
 
         '-------------------get grid data----------------------------------
-        Dim TBS As New ERP_DatabaseLayer.Workflow.WF_ProcessStep
-        dt_ = TBS.Select_RecivedProcessStepForCurrentUser(Enums.IsActive.ALL, WhereCondition_)
+        Dim objProcessStep As New ERP_DatabaseLayer.Workflow.WF_ProcessStep
+        dt_ = objProcessStep.Select_RecivedProcessStepForCurrentUser(Enums.IsActive.ALL, WhereCondition_)
         ' Fill_Grid_2 and the button states depend on GridEX1's current row, so they follow
         ' whatever row is current after this rebind.
         GridEX1.DataSource = dt_

@@ -384,8 +384,8 @@ Public Class WH_FrmSelectInputDocH
 
         Dim RowID_ As Long = GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
-        Dim ObjCST As New ERP_DatabaseLayer.Warehouse.WH_InputDocH
-        If Not ObjCST.CanEdit(RowID_, True) Then Exit Sub
+        Dim objInputDocH As New ERP_DatabaseLayer.Warehouse.WH_InputDocH
+        If Not objInputDocH.CanEdit(RowID_, True) Then Exit Sub
         If IsLocked(GN_Fix_LockedRecordsType.WH_InputDocH, RowID_, True) Then Exit Sub
 
         Dim frm As New WH_FrmNewInputDocH
@@ -422,8 +422,8 @@ Public Class WH_FrmSelectInputDocH
         For Each SelectRow As GridEXSelectedItem In GridEX1.SelectedItems
             Dim RowID_ As Long = GetNumericValue(SelectRow.GetRow().Cells("RowID").Value, -1)
 
-            Dim objBM As New ERP_DatabaseLayer.Warehouse.WH_InputDocH
-            If Not objBM.CanDelete(RowID_, True) Then
+            Dim objInputDocH As New ERP_DatabaseLayer.Warehouse.WH_InputDocH
+            If Not objInputDocH.CanDelete(RowID_, True) Then
                 GridEX1.MoveTo(SelectRow.GetRow)
                 Exit Sub
             End If
