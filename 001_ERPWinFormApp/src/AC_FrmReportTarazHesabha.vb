@@ -113,8 +113,8 @@ Public Class AC_FrmReportTarazHesabha
         Dim AC_AccountTree_ID_C_ As String
         AC_AccountTree_ID_C_ = WelmeviaValidation.Validating.GetStringValue(GridEX1.CurrentRow.Cells("AC_AccountTree_ID_C").Value, "")
 
-        Dim AC_FrmReportGardeshAccountInOneAccount As New AC_FrmReportDaftarRozname
-        With AC_FrmReportGardeshAccountInOneAccount
+        Dim frm As New AC_FrmReportDaftarRozname
+        With frm
             .FarsiDate_1 = UcFarsiDate1.Value
             .FarsiDate_2 = UcFarsiDate2.Value
             .txtDocNo1.Text = txtDocNo1.Text
@@ -143,8 +143,8 @@ Public Class AC_FrmReportTarazHesabha
         Dim RowID As String
         RowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
-        Dim AC_FrmReportGardeshAccountInOneAccount As New AC_FrmReportGardeshProjectInOneAccount
-        With AC_FrmReportGardeshAccountInOneAccount
+        Dim frm As New AC_FrmReportGardeshProjectInOneAccount
+        With frm
             .FarsiDate_1 = UcFarsiDate1.Value
             .FarsiDate_2 = UcFarsiDate2.Value
             .AC_AccountTree_ID_ = RowID
@@ -165,8 +165,8 @@ Public Class AC_FrmReportTarazHesabha
         Dim RowID As String
         RowID = WelmeviaValidation.Validating.GetNumericValue(GridEX1.CurrentRow.Cells("RowID").Value, -1)
 
-        Dim AC_FrmReportGardeshAccountInOneAccount As New AC_FrmReportGardeshExpenseCenterInOneAccount
-        With AC_FrmReportGardeshAccountInOneAccount
+        Dim frm As New AC_FrmReportGardeshExpenseCenterInOneAccount
+        With frm
             .FarsiDate_1 = UcFarsiDate1.Value
             .FarsiDate_2 = UcFarsiDate2.Value
             .AC_AccountTree_ID_ = RowID
@@ -195,8 +195,8 @@ Public Class AC_FrmReportTarazHesabha
             End If
         End If
 
-        Dim AC_FrmReportGardeshAccountInOneAccount As New AC_FrmReportGardeshAccountFloatInOneAccount
-        With AC_FrmReportGardeshAccountInOneAccount
+        Dim frm As New AC_FrmReportGardeshAccountFloatInOneAccount
+        With frm
             .FarsiDate_1 = UcFarsiDate1.Value
             .FarsiDate_2 = UcFarsiDate2.Value
             .AC_AccountTree_ID_ = RowID

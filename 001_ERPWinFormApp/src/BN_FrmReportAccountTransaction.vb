@@ -334,7 +334,7 @@ Public Class BN_FrmReportAccountTransaction
         ' Must run before DataSource is replaced, while the old current row still exists.
         Set_current_RowID()
         '==================================
-        Dim TR_Draft_ As New ERP_DatabaseLayer.Banking.BN_AccountTransaction
+        Dim BN_AccountTransaction_ As New ERP_DatabaseLayer.Banking.BN_AccountTransaction
         GridEX1.CurrentTable.Columns("RemainedPrice_Days").Visible = False
         GridEX1.CurrentTable.Columns("AllocatedLoan").Visible = False
         GridEX1.CurrentTable.Columns("Coefficient").Visible = False
@@ -343,7 +343,7 @@ Public Class BN_FrmReportAccountTransaction
         If chkFilter_FDateOrDocNo.Checked = True Then
             _SearchDocs = ERP_Common.Enums.SearchDocs.FDateRange
         End If
-        dt_ = TR_Draft_.Select_All(ERP_Common.Enums.IsActive.All, BN_Account_ID_, _SearchDocs, UcFarsiDate1.Value, UcFarsiDate2.Value, WhereCondition_)
+        dt_ = BN_AccountTransaction_.Select_All(ERP_Common.Enums.IsActive.All, BN_Account_ID_, _SearchDocs, UcFarsiDate1.Value, UcFarsiDate2.Value, WhereCondition_)
         Me.GridEX1.DataSource = dt_
         SetFastReportDataTable()
         ' Searches for the saved RowID and selects it if found. Only when no row matches does it

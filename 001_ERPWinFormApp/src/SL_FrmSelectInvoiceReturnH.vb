@@ -614,16 +614,16 @@ Public Class SL_FrmSelectInvoiceReturnH
             Dim command As SqlClient.SqlTransaction
             command = con.BeginTransaction
             Dim cls As New ERP_DatabaseLayer.Sale.SL_InvoiceReturnH(command, con)
-            Dim cls_GN_InputDocH As New ERP_DatabaseLayer.Warehouse.WH_InputDocH(command, con)
+            Dim cls_WH_InputDocH As New ERP_DatabaseLayer.Warehouse.WH_InputDocH(command, con)
             Dim cls_AC_DocD As New ERP_DatabaseLayer.Accounting.AC_DocD(command, con)
             For Each row As Janus.Windows.GridEX.GridEXSelectedItem In GridEX1.SelectedItems
                 Dim RowID As Long = Convert.ToInt64(GetNumericValue(row.GetRow.Cells("RowID").Value, -1))
                 ' A result of -1 means no warehouse input document is linked to this invoice, so
                 ' that delete step is skipped.
-                Dim WH_GN_InputDocH_ID As Long = cls_GN_InputDocH.Get_RowID(10, RowID, True)
+                Dim WH_GN_InputDocH_ID As Long = cls_WH_InputDocH.Get_RowID(10, RowID, True)
                 If WH_GN_InputDocH_ID <> -1 Then
                     ' The linked documents are removed before the invoice header itself.
-                    If cls_GN_InputDocH.Delete_(WH_GN_InputDocH_ID) = False Then
+                    If cls_WH_InputDocH.Delete_(WH_GN_InputDocH_ID) = False Then
                         Exit Try
                     End If
                 End If

@@ -627,8 +627,8 @@ Public Class TR_FrmNewSafteH
         '-------------------------------------------------------
         '------------------------------------------------------- 
         If FormMode_ = Enums.FrmNewEditModes.Edit Or FormMode_ = Enums.FrmNewEditModes.Visual Then
-            Dim _TR_Fix_Safte As New Treasury.TR_SafteH
-            TR_Fix_SafteType_ID_ = _TR_Fix_Safte.Get_TR_Fix_SafteType_ID(RowID_)
+            Dim _TR_SafteH As New Treasury.TR_SafteH
+            TR_Fix_SafteType_ID_ = _TR_SafteH.Get_TR_Fix_SafteType_ID(RowID_)
         End If
         '-------------------------------------------------------
         Dim SafteTitle As String = ""

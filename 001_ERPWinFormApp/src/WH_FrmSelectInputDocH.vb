@@ -429,10 +429,10 @@ Public Class WH_FrmSelectInputDocH
             End If
         Next
 
-        Dim dtSelectedItem As Integer
-        dtSelectedItem = GridEX1.SelectedItems.Count
+        Dim SelectedCount As Integer
+        SelectedCount = GridEX1.SelectedItems.Count
         ' With no selected rows the loop above does nothing, so the method stops here.
-        If dtSelectedItem = 0 Then Exit Sub
+        If SelectedCount = 0 Then Exit Sub
 
         If WelmeviaLibrary.Msg.Delete("آیا از حذف رکوردهای انتخاب شده مطمئن هستید", "تائید حذف") = MsgBoxResult.No Then Exit Sub
 
@@ -448,7 +448,7 @@ Public Class WH_FrmSelectInputDocH
 
         With ProgressBarItem1
             .Visible = True
-            .Maximum = dtSelectedItem
+            .Maximum = SelectedCount
             .Minimum = 0
             .Value = 0
         End With
