@@ -169,10 +169,10 @@ Public Class SC_FrmNewUserInfo
                 With CType(CalledForm_, SC_FrmSelectUserInfo)
                     If .Visible Then
                         .Fill_Grid()
-                        ' Same value as FrmNewEditModes.EditMember (see 318). After an edit, the
+                        ' After an edit, the
                         ' grid is refilled and the edited row is found again by RowID_. After an
                         ' insert, no row is selected.
-                        If FormMode_ = 1 Then
+                        If FormMode_ = FrmNewEditModes.EditMember Then
                             .GridEX1.Find(.GridEX1.CurrentTable.Columns("RowID"),
                                           Janus.Windows.GridEX.ConditionOperator.Equal, RowID_, -1, 1)
                         End If

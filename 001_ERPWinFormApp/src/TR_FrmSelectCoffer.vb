@@ -255,7 +255,7 @@ Public Class TR_FrmSelectCoffer
 
         With New TR_FrmNewCoffer
             .CalledFormName_ = Me.Name
-            .FormMode_ = 1
+            .FormMode_ = Enums.FrmNewEditModes.UpdateMode
             ' A non-numeric RowID cell gives -1. The form is opened modeless, so this list is not
             ' refilled here.
             .RowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1))
@@ -267,7 +267,7 @@ Public Class TR_FrmSelectCoffer
         If IsNothing(Me.GridEX1.CurrentRow) Then Exit Sub
         With New TR_FrmNewCoffer
             .CalledFormName_ = Me.Name
-            .FormMode_ = 2
+            .FormMode_ = Enums.FrmNewEditModes.ViewMode
             .RowID_ = Convert.ToInt64(WelmeviaLibrary.WelmeviaValidation.Validating.GetNumericValue(Me.GridEX1.CurrentRow.Cells("RowID").Value, -1))
             .Show()
         End With
