@@ -8,7 +8,7 @@ Public Class GN_FrmNewPerson_PersonType
     ''' The default 0 is used as Insert mode by the numeric cases in
     ''' Set_ucf_Properties_ucfCM_MeasureGroup.
     ''' </summary>
-    Public FormMode_ As Enums.FrmNewEditModes = 0
+    Public FormMode_ As Enums.FrmNewEditModes = Enums.FrmNewEditModes.Insert
     Public RowID_ As Long = -1
     Public CalledForm_ As System.Windows.Forms.Form = Nothing
     ''' <summary>
@@ -422,13 +422,13 @@ Err_Sql:
             WhereClause &= "(GN_Company_ID = " & PublicVariables.CurrentCompanyInfo_.RowID.ToString & ") " & vbCrLf
 
             Select Case FormMode_
-                ' The literal 0 and 1 compare FormMode_ numerically. Only case 0 restricts the
+                ' Only the insert case restricts the
                 ' list to active rows with GN_Fix_PersonOrCompany_ID=1; other modes filter by
                 ' company alone, so an inactive person already linked still matches.
-                Case 0 'Insert Mode
+                Case Enums.FrmNewEditModes.Insert 'Insert Mode
                     WhereClause &= "AND (IsActive=1)" & vbCrLf
                     WhereClause &= "AND (GN_Fix_PersonOrCompany_ID=1)" & vbCrLf
-                Case 1 'Edit Mode
+                Case Enums.FrmNewEditModes.Edit 'Edit Mode
             End Select
 
             .WhereClause = WhereClause

@@ -351,13 +351,12 @@ Public Class SC_FrmNewUserInfo
         Set_ucf_Properties()
         Fill_Combo()
 
-        ' Cases use the numeric values noted at 318: 0 is insert, 1 is edit, 2 is view.
         Select Case FormMode_
-            Case 0 'INSERT
+            Case FrmNewEditModes.NewMember 'INSERT
                 Me.Text = "افزودن کاربر"
                 chkIsActive.Visible = False
                 Set_AutoComplete_Sourse()
-            Case 1 'UPDATE
+            Case FrmNewEditModes.EditMember 'UPDATE
                 Me.Text = "ویرایش کاربر"
                 btnSaveAndNew.Enabled = False
                 chkIsActive.Visible = True
@@ -371,7 +370,7 @@ Public Class SC_FrmNewUserInfo
                 lblUserLoginPasswordStar.Text = ""
                 SHOW_INFO_()
                 Set_AutoComplete_Sourse()
-            Case 2 'SHOW INFO
+            Case FrmNewEditModes.ShowInfo 'SHOW INFO
                 Me.Text = "مشاهده کاربر"
                 btnSaveAndClose.Enabled = False
                 btnSaveAndNew.Enabled = False
