@@ -193,8 +193,8 @@ Public Class ucFKSelector2
             .ShowDialog()
             ' On cancel nothing changes and no event is raised.
             If .DialogResult = Windows.Forms.DialogResult.OK Then
-                Me.ReturnIdValue = CType(.ReturnId, Double)
-                Me.ReturnDescValue = CType(.ReturnDesc, String)
+                Me.ReturnIdValue = .ReturnId
+                Me.ReturnDescValue = .ReturnDesc
                 Me.txtDesc.Text = Me.ReturnDescValue
                 RaiseEvent selectedID_Changed()
                 If LostFocusAfterSelectValue Then

@@ -173,12 +173,12 @@ Public Class ucWhereBuilder
             .Items.Clear()
             ' This also covers -1, which is the index when no field is selected, not only the two
             ' fixed entries.
-            If CType(cboFields.SelectedIndex, Int32) <= 1 Then
+            If cboFields.SelectedIndex <= 1 Then
                 .Enabled = False
                 Exit Sub
             End If
 
-            Dim Type_ As String = Me.GridEX_Source_.CurrentTable.Columns(ColumnNames(CType(Me.cboFields.SelectedIndex, Int32))).DataTypeCode.ToString
+            Dim Type_ As String = Me.GridEX_Source_.CurrentTable.Columns(ColumnNames(Me.cboFields.SelectedIndex)).DataTypeCode.ToString
 
             Select Case Type_
                 Case "String", "Char"
@@ -234,13 +234,13 @@ Public Class ucWhereBuilder
     Private Sub Build_WhereClause()
         If Me.GridEX_Source_ Is Nothing Then Exit Sub
 
-        Select Case CType(cboFields.SelectedIndex, Int32)
+        Select Case cboFields.SelectedIndex
             Case 0
                 Me.WhereClause_ = ""
             Case 1
                 Me.WhereClause_ = Me.Build_SerachAllFields()
             Case Else
-                Dim Type_ As String = Me.GridEX_Source_.CurrentTable.Columns(Me.ColumnNames(CType(Me.cboFields.SelectedIndex, Int32))).DataTypeCode.ToString
+                Dim Type_ As String = Me.GridEX_Source_.CurrentTable.Columns(Me.ColumnNames(Me.cboFields.SelectedIndex)).DataTypeCode.ToString
                 Select Case Type_
                     Case "String", "Char"
                         Dim IS_SmartSearch2_WC_HasRows As Boolean
@@ -248,14 +248,14 @@ Public Class ucWhereBuilder
                         ' These indexes follow the item order that Fill_cboCondition adds for text
                         ' columns: 0 smart search, 1 starts with, 2 contains, 3 equal, 4 not
                         ' equal, 5 between. If you reorder those items, change this mapping too.
-                        Select Case CType(Me.cboCondition.SelectedIndex, Int32)
+                        Select Case Me.cboCondition.SelectedIndex
                             Case 0
                                 ' Each word of the input must match somewhere in the field. The
                                 ' (1=1) anchor lets every keyword clause start with " and". With
                                 ' input "ali reza" the result is " and ((1=1) and (...ali...) and
                                 ' (...reza...))". With no usable keyword it becomes " and ((0=1)
                                 ' )", which matches no row.
-                                Dim SmartSearch2_WhereClause As String = Me.Build_SmartSearch2_WhereClause(Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)), Me.txtSearch1.Text.Trim)
+                                Dim SmartSearch2_WhereClause As String = Me.Build_SmartSearch2_WhereClause(Me.DataMembers(Me.cboFields.SelectedIndex), Me.txtSearch1.Text.Trim)
                                 IS_SmartSearch2_WC_HasRows = (SmartSearch2_WhereClause.Trim.Length > 0)
                                 If IS_SmartSearch2_WC_HasRows Then
                                     Me.WhereClause_ = " and ((1=1) " & vbNewLine
@@ -269,47 +269,47 @@ Public Class ucWhereBuilder
                                 ' The row matches if any of the seven spellings of the typed text
                                 ' matches. The same seven variants are repeated in every text
                                 ' condition and in the all-column search.
-                                Me.WhereClause_ = " and ((" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim) + "%' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) + "%' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) + "%' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) + "%' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) + "%' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) + "%' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) + "%' )) "
+                                Me.WhereClause_ = " and ((" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim) + "%' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) + "%' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) + "%' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) + "%' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) + "%' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) + "%' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) + "%' )) "
                             Case 2
-                                Me.WhereClause_ = " and ((" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim) + "%' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) + "%' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) + "%' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) + "%' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) + "%' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) + "%' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) + "%' )) "
+                                Me.WhereClause_ = " and ((" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim) + "%' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) + "%' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) + "%' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) + "%' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) + "%' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) + "%' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'%" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) + "%' )) "
                             Case 3
-                                Me.WhereClause_ = " and ((" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim) + "' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) + "' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) + "' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) + "' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) + "' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) + "' ) " & _
-                                    " or (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) + "' )) "
+                                Me.WhereClause_ = " and ((" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim) + "' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) + "' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) + "' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) + "' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) + "' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) + "' ) " & _
+                                    " or (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " Like N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) + "' )) "
                             Case 4
-                                Me.WhereClause_ = " and ((" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim) + "' ) " & _
-                                    " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) + "' ) " & _
-                                    " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) + "' ) " & _
-                                    " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) + "' ) " & _
-                                    " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) + "' ) " & _
-                                    " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) + "' ) " & _
-                                    " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) + "' )) "
+                                Me.WhereClause_ = " and ((" + Me.DataMembers(Me.cboFields.SelectedIndex) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim) + "' ) " & _
+                                    " and (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) + "' ) " & _
+                                    " and (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) + "' ) " & _
+                                    " and (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) + "' ) " & _
+                                    " and (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) + "' ) " & _
+                                    " and (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) + "' ) " & _
+                                    " and (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " <> N'" + SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) + "' )) "
                             Case 5
                                 ' Both bounds get the same variant conversion, so each OR branch
                                 ' pairs like spellings of the two boxes.
-                                Me.WhereClause_ = " and ((" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim) & "' ) " & _
-         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToFarsi) & "' ) " & _
-         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToFarsi2) & "' ) " & _
-         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToFarsi3) & "' ) " & _
-         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToArabic) & "' ) " & _
-         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToArabic2) & "' ) " & _
-         " or (" & Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToArabic3) & "' )) "
+                                Me.WhereClause_ = " and ((" & Me.DataMembers(Me.cboFields.SelectedIndex) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim) & "' ) " & _
+         " or (" & Me.DataMembers(Me.cboFields.SelectedIndex) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToFarsi) & "' ) " & _
+         " or (" & Me.DataMembers(Me.cboFields.SelectedIndex) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi2) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToFarsi2) & "' ) " & _
+         " or (" & Me.DataMembers(Me.cboFields.SelectedIndex) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToFarsi3) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToFarsi3) & "' ) " & _
+         " or (" & Me.DataMembers(Me.cboFields.SelectedIndex) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToArabic) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToArabic) & "' ) " & _
+         " or (" & Me.DataMembers(Me.cboFields.SelectedIndex) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToArabic2) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToArabic2) & "' ) " & _
+         " or (" & Me.DataMembers(Me.cboFields.SelectedIndex) & " between N'" & SqlEscape(Me.txtSearch1.Text.Trim.ToArabic3) & "' and N'" & SqlEscape(Me.txtSearch2.Text.Trim.ToArabic3) & "' )) "
                             Case Else
                         End Select
                     Case "Int16", "Int32", "Int64", "UInt16", "UInt32", "UInt64", "Single", "Decimal", "Double", "Byte", "SByte"
@@ -327,21 +327,21 @@ Public Class ucWhereBuilder
                             Value2_ = CType(Me.txtSearch2.Text, Decimal)
                         End If
 
-                        Select Case CType(Me.cboCondition.SelectedIndex, Int32)
+                        Select Case Me.cboCondition.SelectedIndex
                             Case 0
-                                Me.WhereClause_ = " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " = " + Value1_.ToString(InvariantCulture) + " ) "
+                                Me.WhereClause_ = " and (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " = " + Value1_.ToString(InvariantCulture) + " ) "
                             Case 1
-                                Me.WhereClause_ = " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " > " + Value1_.ToString(InvariantCulture) + " ) "
+                                Me.WhereClause_ = " and (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " > " + Value1_.ToString(InvariantCulture) + " ) "
                             Case 2
-                                Me.WhereClause_ = " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " < " + Value1_.ToString(InvariantCulture) + " ) "
+                                Me.WhereClause_ = " and (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " < " + Value1_.ToString(InvariantCulture) + " ) "
                             Case 3
-                                Me.WhereClause_ = " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " between " + Value1_.ToString(InvariantCulture) + " and " + Value2_.ToString(InvariantCulture) + " ) "
+                                Me.WhereClause_ = " and (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " between " + Value1_.ToString(InvariantCulture) + " and " + Value2_.ToString(InvariantCulture) + " ) "
                             Case Else
                         End Select
                     Case "Boolean"
                         ' VB converts True to -1 as Int32. Math.Abs turns that into 1, so the
                         ' fragment compares against 1 for checked and 0 for unchecked.
-                        Me.WhereClause_ = " and (" + Me.DataMembers(CType(Me.cboFields.SelectedIndex, Int32)) + " = " + Math.Abs(CType(Me.chkSearch.Checked, Int32)).ToString + " ) "
+                        Me.WhereClause_ = " and (" + Me.DataMembers(Me.cboFields.SelectedIndex) + " = " + Math.Abs(CType(Me.chkSearch.Checked, Int32)).ToString + " ) "
                     Case "Object"
                         Me.WhereClause_ = ""
                     Case "Empty"
@@ -449,7 +449,7 @@ Public Class ucWhereBuilder
     Private Sub cboFields_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboFields.SelectedIndexChanged
         Me.Fill_cboCondition()
 
-        Select Case CType(Me.cboFields.SelectedIndex, Int32)
+        Select Case Me.cboFields.SelectedIndex
             Case 0
                 chkSearch.Visible = False
                 Me.txtSearch1.Visible = False
@@ -481,7 +481,7 @@ Public Class ucWhereBuilder
             Case "برابر"
                 ' Boolean columns use chkSearch instead of a text box. Build_WhereClause reads its
                 ' Checked state.
-                Dim Type_ As String = Me.GridEX_Source_.CurrentTable.Columns(Me.ColumnNames(CType(Me.cboFields.SelectedIndex, Int32))).DataTypeCode.ToString
+                Dim Type_ As String = Me.GridEX_Source_.CurrentTable.Columns(Me.ColumnNames(Me.cboFields.SelectedIndex)).DataTypeCode.ToString
                 Select Case Type_
                     Case "Boolean"
                         chkSearch.Visible = True
