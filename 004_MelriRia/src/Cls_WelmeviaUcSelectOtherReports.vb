@@ -15,9 +15,7 @@ Public Class Cls_WelmeviaUcSelectOtherReports
     ''' exists.
     ''' </summary>
     Private Shared Sub Create_WelmeviaUcSelectOtherReports(ByVal ConnectionString_ As String)
-        Dim CmndText As String = ""
-        CmndText = My.Resources._WelmeviaUcSelectOtherReports
-        WelmeviaLibrary.WelmeviaSQL.SQL_Direct.ExecuteNonQuery_(ConnectionString_, CmndText)
+        WelmeviaLibrary.WelmeviaSQL.SQL_Direct.ExecuteNonQuery_(ConnectionString_, My.Resources._WelmeviaUcSelectOtherReports)
     End Sub
 
 

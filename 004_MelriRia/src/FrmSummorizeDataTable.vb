@@ -270,8 +270,7 @@ Public Class FrmSummorizeDataTable
 
         ' The expression filters on the column's ColumnName, not the caption shown in the combo
         ' box.
-        Dim ReturnValue As Object = DataTableValue.Compute(strSelectForValue, strSelectForGroupBy)
-        Return ReturnValue
+        Return DataTableValue.Compute(strSelectForValue, strSelectForGroupBy)
     End Function
     Private Function IsValidAggregateType() As Boolean
         Dim bolOK As Boolean = False

@@ -130,15 +130,13 @@ Public Class FrmTblFastReportsNewEdit
     ''' caught here and reach the click handler.
     ''' </summary>
     Private Function Save_Data() As Boolean
-        Dim b As Boolean = True
         If Validating_InputData() = False Then Return False
 
         Select Case EditMode_
             Case False
                 INSERT_Record()
 
-            ' b is always True, so this branch is the edit path.
-            Case b
+            Case True
                 UPDATE_Record()
         End Select
 
@@ -166,15 +164,13 @@ Public Class FrmTblFastReportsNewEdit
     End Function
 
     Private Sub FormLoadEvents()
-        Dim b As Boolean = True
-
         Fill_ComboBoxes()
 
         Select Case EditMode_
             Case False
                 Me.Text = "افزودن گزارش"
 
-            Case b
+            Case True
                 Me.Text = "ویرایش گزارش"
                 ' In edit mode the dialog saves one existing row, so save-and-new is turned off.
                 btnSaveAndNew.Enabled = False

@@ -129,8 +129,7 @@ Public Class ucFKSelector
     Private TextCodeValue As String
     Public Property TextCode() As String
         Get
-            Dim currentText As String = txtCode.Text
-            Return currentText
+            Return txtCode.Text
         End Get
         Set(ByVal value As String)
             TextCodeValue = value

@@ -208,8 +208,7 @@ Public Class ucFKSelector2
     End Sub
 
     Private Sub txtDesc_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDesc.KeyDown
-        Dim key As Keys = e.KeyCode
-        Select Case key
+        Select Case e.KeyCode
             Case Keys.Enter
                 ' Enter is swallowed and turned into Tab only when LostFocusAfterSelect is set.
                 ' Otherwise it passes through to the text box.

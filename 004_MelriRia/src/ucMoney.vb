@@ -11,9 +11,7 @@ Public Class ucMoney
     Public Event TextChenged As TextChengedEventHandler
     Public Event ValueChanged As ValueChangedEventHandler
     Private Sub txtMoney_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtMoney.KeyDown
-        Dim key As Keys
-        key = e.KeyCode
-        Select Case key
+        Select Case e.KeyCode
             ' With LostFocusAfterSelect on, Enter is swallowed and a Tab is sent, so focus moves
             ' to the next control; otherwise Enter passes through.
             Case Keys.Enter

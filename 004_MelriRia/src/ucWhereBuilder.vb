@@ -467,8 +467,7 @@ Public Class ucWhereBuilder
     ''' captions added in Fill_cboCondition.
     ''' </summary>
     Private Sub cboCondition_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboCondition.SelectedIndexChanged
-        Dim v As String = Me.cboCondition.Text
-        Select Case v
+        Select Case Me.cboCondition.Text
             Case "بين"
                 Me.txtSearch2.Visible = True
                 Me.txtSearch1.Visible = True
