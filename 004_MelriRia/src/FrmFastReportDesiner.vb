@@ -31,14 +31,14 @@ Public Class FrmFastReportDesiner
         Me.Dispose()
     End Sub
 
-    Private Sub FrmSelect_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub FrmFastReportDesiner_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape
                 Exit Sub
         End Select
     End Sub
 
-    Private Sub FrmSelect_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FrmFastReportDesiner_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         FormLoadEvents()
     End Sub
 

@@ -119,7 +119,7 @@ Public Class FrmTblFastReports
     Public isShowMaximized As Boolean = True
 
 #Region "Form Events"
-    Private Sub FrmSelect_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub FrmTblFastReports_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape
                 ' KeyPreview is on, so Escape closes the form even while the grid has focus.
@@ -128,7 +128,7 @@ Public Class FrmTblFastReports
 
     End Sub
 
-    Private Sub FrmSelect_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmTblFastReports_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.FormLoadEvents()
     End Sub
 
@@ -136,7 +136,7 @@ Public Class FrmTblFastReports
         Me.Close()
     End Sub
 
-    Private Sub tolPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolViewReport.Click
+    Private Sub tolViewReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tolViewReport.Click
         If Me.GridEX_FastReports.RowCount = 0 Then Return
         If IsNothing(Me.GridEX_FastReports.CurrentRow) Then Return
 
