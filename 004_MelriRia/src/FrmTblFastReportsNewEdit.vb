@@ -44,7 +44,7 @@ Public Class FrmTblFastReportsNewEdit
     Public Sub New()
         InitializeComponent()
 
-        ' The default skin keeps the Office2007 styles set in the designer. Only the Melvetia skin
+        ' The default skin keeps the Office2007 styles set in the designer. Only the Chortkeh skin
         ' overrides them.
         Select Case Skin.DefaultSkin.ActiveSkinName
             Case Skin.DefaultSkin.SkinName.DefaultSkin
