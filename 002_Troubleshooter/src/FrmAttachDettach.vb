@@ -163,8 +163,8 @@ Public Class FrmAttachDettach
                 .Parameters.AddWithValue("@dbname", "ERPDB")
                 ' SQL Server itself opens these files, so the paths must be readable by the
                 ' server's service account, not only by this tool.
-                .Parameters.AddWithValue("@filename1", Application.StartupPath & "\Database\ERPDB.mdf")
-                .Parameters.AddWithValue("@filename2", Application.StartupPath & "\Database\ERPDB_log.LDF")
+                .Parameters.AddWithValue("@filename1", Path.GetFullPath(Common.Database_MDF_FilePath))
+                .Parameters.AddWithValue("@filename2", Path.GetFullPath(Common.Database_LDF_FilePath))
             End With
             ' ExecuteScalar returns Nothing when the procedure yields no rows, and VB treats
             ' Nothing = 0 as True. In practice, failure is detected through the exception caught
