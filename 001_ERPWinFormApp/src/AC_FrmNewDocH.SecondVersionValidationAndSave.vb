@@ -343,6 +343,7 @@ Partial Public Class AC_FrmNewDocH
             ERP_Common.PublicVariables.Err_.ErrDesc = Err.Description
             ERP_Common.PublicVariables.Err_.ErrNumber = Err.Number
             ERP_Common.PublicVariables.Err_.ErrRutine = "ERP_WinFormApp.AC_FrmNewDocH.INSERT_"
+            RecordOK = False
         Finally
             If RecordOK Then
                 Tran_Main.Commit()
@@ -392,6 +393,7 @@ continue_:  If RecordOK = False Then
 
         Catch ex As Exception
             WelmeviaLibrary.Msg.Err(ex.Message, "خطا")
+            RecordOK = False
         Finally
             If RecordOK Then
                 Tran_Main.Commit()
