@@ -7,8 +7,9 @@ Imports System.Math
 Imports Janus.Windows.GridEX
 
 ''' <summary>
-''' Selection dialog. Set TR_Fix_BankTransactionType_ID_ and GN_Person_ID_ before showing it, and
-''' read IsSelected and ReturnRowID after it closes.
+''' Selection dialog. Set TR_Fix_BankTransactionType_ID_ before showing it; GN_Person_ID_, if set,
+''' is the RowID of the bank account the picker starts on. Read IsSelected and ReturnRowID after it
+''' closes.
 ''' </summary>
 Public Class TR_FrmReturnBankTransaction_2
 #Region "   modual veribales"
