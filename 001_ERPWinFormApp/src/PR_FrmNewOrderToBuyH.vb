@@ -475,9 +475,8 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
             ' The new header is found again by the identifier passed to Insert_ above, so both
             ' calls must use the same NewUniqueIdentifier.
             Dim LastRowID As Int64 = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("PR_OrderToBuyH", NewUniqueIdentifier)
-            ' RowID_ is assigned here, before the workflow checks and the commit. It keeps this
-            ' value even when INSERT_ later returns False, and SaveData then treats the header as
-            ' already inserted.
+            ' RowID_ is assigned here, before the workflow checks and the commit. It is set back to
+            ' -1 below when INSERT_ returns False, so the next save inserts the header again.
             RowID_ = LastRowID
 
             If WorkflowMode = True Then
@@ -511,8 +510,10 @@ txtRowDesc.KeyDown, txtDocNo.KeyDown, txtConditions.KeyDown
 ExitError:
         If connSQL.State = ConnectionState.Open Then connSQL.Close()
 
-        If result = False Then _
-        PublicVariables.Err_.MsgErr()
+        If result = False Then
+            RowID_ = -1
+            PublicVariables.Err_.MsgErr()
+        End If
         Return result
     End Function
 
