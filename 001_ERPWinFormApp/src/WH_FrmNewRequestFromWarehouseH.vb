@@ -499,7 +499,11 @@ Public Class WH_FrmNewRequestFromWarehouseH
 
 
         If Connection.State = ConnectionState.Open Then Connection.Close()
-        If Not IsSaved Then ERP_Common.PublicVariables.Err_.MsgErr()
+        If Not IsSaved Then
+            ' The next save inserts again instead of updating a row that was never committed.
+            RowID_ = -1
+            ERP_Common.PublicVariables.Err_.MsgErr()
+        End If
 
         Return IsSaved
     End Function
