@@ -112,12 +112,12 @@ Public Class GN_FrmFix_ReportDesiner
                 Dim Ms As New IO.MemoryStream(CType(dr("ReportFile"), Byte()))
 
                 Dim NewRep As New FastReport.Report
+                ' The stored layout is loaded first, since loading resets the report; the data is
+                ' registered with the loaded report.
+                NewRep.Load(Ms)
                 With NewRep
                     NewRep = General.GN_Fix_Report.Report_RegisterData(NewRep, RowID_)
                 End With
-                ' Data is registered first, then the stored layout is loaded into the returned
-                ' report.
-                NewRep.Load(Ms)
                 DesignerControl1.Report = NewRep
 
             End If
