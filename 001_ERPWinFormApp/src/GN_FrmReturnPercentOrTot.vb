@@ -50,9 +50,9 @@ Public Class GN_FrmReturnPercentOrTot
         ' The "#,##0" format shows whole units only, and Calc_And_Show_Percent works from this
         ' shown text.
         txtTotal.Text = TotalTot_.ToString("#,##0")
+        Set_Percent_Or_Tot_Mode()
         txtPercent.Text = PercentValue_
         ucmTot.Value = TotValue_
-        Set_Percent_Or_Tot_Mode()
 
     End Sub
 
@@ -153,9 +153,9 @@ Public Class GN_FrmReturnPercentOrTot
 
         Try
 
-            ' Both inputs go back to zero on every mode change, including the call from Load, so
-            ' values placed in them just before are replaced. Setting txtPercent also raises
-            ' TextChanged, which recomputes ucmTot from the zero percent.
+            ' Both inputs go back to zero on every mode change. Load runs this before it shows the
+            ' values the caller set. Setting txtPercent also raises TextChanged, which recomputes
+            ' ucmTot from the zero percent.
             txtPercent.Text = "0"
             ucmTot.Value = 0
             If optPercent.Checked Then
