@@ -106,10 +106,16 @@ Public Class ReportJobTests
             Assert.Equal("<Report Title=""Voucher"" />", Text.Encoding.UTF8.GetString(saved))
             Assert.Equal({"سند", "آرتیکلهای سند"}, tabs.Keys)
 
-            ' opened again, the designer shows the saved definition
+            ' opened again, the designer shows the saved definition and previews it with its data
+            tabs = Nothing
             OnDialog(Of GN_FrmFix_ReportDesiner)(
                 Sub() list.UcGridToolBar1.btnEdit.Press(),
-                Sub(d) Assert.Equal("<Report Title=""Voucher"" />", DefinitionText(d.DesignerControl1).Text))
+                Sub(d)
+                    Assert.Equal("<Report Title=""Voucher"" />", DefinitionText(d.DesignerControl1).Text)
+                    tabs = Preview(Sub() d.btnPrintPreview.Press())
+                End Sub)
+            AssertNoErrors()
+            Assert.Equal({"سند", "آرتیکلهای سند"}, tabs.Keys)
         Finally
             list.Close()
         End Try
