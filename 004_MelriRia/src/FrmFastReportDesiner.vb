@@ -149,13 +149,15 @@ Public Class FrmFastReportDesiner
             Dim sm As New System.IO.MemoryStream(CType(oReader("ReportFile"), Byte()))
             Dim rpt As New Report
 
+            ' Loading resets the report, so the stored layout is loaded before its data is
+            ' registered.
+            rpt.Load(sm)
             ' The stored layout refers to its data by these registration names, so renaming them
             ' breaks existing layouts.
             With rpt
                 .RegisterData(ReportData_, "ReportData")
                 If Not IsNothing(ReportParameters_) Then .RegisterData(ReportParameters_, "پارامترهای_گزارش")
             End With
-            rpt.Load(sm)
             DesignerControl1.Report = rpt
             End Using
 

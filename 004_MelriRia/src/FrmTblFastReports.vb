@@ -154,6 +154,9 @@ Public Class FrmTblFastReports
                 Dim ms As New IO.MemoryStream(CType(dr("ReportFile"), Byte()))
                 Dim rpt As New FastReport.Report
                 With rpt
+                    ' Loading resets the report, so the template is loaded before its data is
+                    ' registered.
+                    .Load(ms)
                     ' The loaded template looks up its data by these registered names, so renaming
                     ' them breaks stored reports that use them.
                     .RegisterData(Me.ReportData_, "ReportData")
@@ -163,7 +166,6 @@ Public Class FrmTblFastReports
                         .RegisterData(Me.ReportParameters_, "پارامترهای_گزارش")
                     End If
 
-                    .Load(ms)
                     .Show()
                 End With
             End If

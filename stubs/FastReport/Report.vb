@@ -26,11 +26,12 @@ Namespace FastReport
             Sources.Add(New Data.ReportDataSource(name, data))
         End Sub
 
-        ''' <summary>Reads the definition from the stream's position to its end.</summary>
+        ''' <summary>Reads the definition from the stream's position to its end; like the library's Load it resets the report, so data registered before is dropped.</summary>
         Public Sub Load(ByVal stream As IO.Stream)
             Dim ms As New IO.MemoryStream
             stream.CopyTo(ms)
             Definition = ms.ToArray()
+            Sources.Clear()
         End Sub
 
         ''' <summary>Writes the definition; a new report writes the list of its data sources.</summary>
