@@ -163,6 +163,14 @@ Public Class ReportJobTests
             Assert.Contains("Reza Ahmadi", names)
             Assert.Equal(list.GridEX1.RowCount, names.Count)
             AssertNoErrors()
+
+            ' opened again on the saved layout, the designer previews it with the list's rows
+            tabs = Nothing
+            OnDialog(Of FrmFastReportDesiner)(
+                Sub() reports.tolDesignReport.Press(),
+                Sub(d) tabs = Preview(Sub() d.btnPrintPreview.Press()))
+            AssertNoErrors()
+            Assert.Equal(list.GridEX1.RowCount, tabs("ReportData").Rows.Count)
             reports.Close()
         Finally
             list.Close()
