@@ -144,7 +144,7 @@ Public Class AC_FrmSelectAccountTree
     Private Sub btnCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopy.Click
         If Not (General.Functions.IsAccess(4005, True)) Then Exit Sub
         If GridEX1.SelectedItems.Count = 0 Then Exit Sub
-        If ucfAC_AccountTree.ReturnId = -1 Then WelmeviaLibrary.Msg.Err("امکان کپی کردن حساب های سطح یک وجود ندارد", "خطا")
+        If ucfAC_AccountTree.ReturnId = -1 Then WelmeviaLibrary.Msg.Err("امکان کپی کردن حساب های سطح یک وجود ندارد", "خطا") : Exit Sub
 
         Dim total_rows As Integer = GridEX1.SelectedItems.Count
         Dim number_row_ As Integer
