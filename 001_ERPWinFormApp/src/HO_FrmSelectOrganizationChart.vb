@@ -553,6 +553,8 @@ Line1:
             isSucceed_ = True
 
         Catch ex As Exception
+            isFailed_ = True
+            Msg.Err(ex.Message, "خطا")
         Finally
             ' Exit Function inside the Try still runs this Finally, so a reported insert failure
             ' rolls back everything pasted so far. In that case the function returns False.
