@@ -619,7 +619,11 @@ Line1:
                                 isFailed_ = True
                                 Exit Function
                             End If
+                        Else
+                            Continue For
                         End If
+                    Else
+                        Continue For
                     End If
 
                     New_OrganizationChart_ID_ = ERP_DatabaseLayer.General.Functions.Get_RowID_By_UniqueIdentifier("HO_OrganizationChart", UniqueIdentifierTemp_)
