@@ -230,6 +230,10 @@ Public Class HO_FrmSelectOrganizationChart
     Private Sub btnPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPaste.Click
         If ERP_DatabaseLayer.General.Functions.IsAccess(71001, True) = False Then Exit Sub
 
+        If ClsGeneral.HO_Copy_Paste_OrganizationChart_ Is Nothing Then
+            Msg.Err("اطلاعاتی کپی نشده است", "خطا")
+            Exit Sub
+        End If
         If Me.ucfHO_OrganizationChart.ReturnId = -1 Then
             Msg.Err("امکان کپی کردن چارت سازمانی های سطح یک وجود ندارد", "خطا")
         End If

@@ -188,6 +188,28 @@ Public Class OrganisationJobTests
     End Sub
 
     <Fact>
+    Public Sub Menu401100_PasteBeforeAnyCopy_SaysNothingIsCopied()
+        ' nothing copied yet since the program started
+        ClsGeneral.HO_Copy_Paste_OrganizationChart_ = Nothing
+        Dim list = OpenMenu(Of HO_FrmSelectOrganizationChart)(401100)
+        Try
+            Assert.Empty(NewUnit(list, -1, "62", "Dept C"))
+            list.ucfHO_OrganizationChart.ID = -1
+            list.Fill_Grid()
+            SelectRow(list.GridEX1, "RowID", UnitID("Dept C"))
+            ClickCell(list.GridEX1, "btnViewDetails2")
+            Using dlg As New Dialogs(Main)
+                list.btnPaste.Press()
+                Application.DoEvents()
+                Assert.Equal({"خطا: اطلاعاتی کپی نشده است"}, dlg.Shown)
+            End Using
+            AssertNoErrors()
+        Finally
+            list.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Menu401100_AUnitNameWithAnUnderscore_IsNotTakenForASimilarName()
         Dim list = OpenMenu(Of HO_FrmSelectOrganizationChart)(401100)
         Try
