@@ -213,14 +213,11 @@ Public Class WH_Stock
 
 	Private Function IsExist_(ByVal CM_Good_ID_ As Long, ByVal WH_Warehouse_ID_ As Long) As Boolean
 		Dim Result As Boolean = False
-		Dim Cn As New SqlConnection(PublicVariables.CnString)
 		Dim cmd As New SqlCommand
 		Try
 			Dim Strsql As String = ""
-			' Runs on its own connection, outside the caller's transaction. Reading uncommitted
-			' data lets it see rows that the caller's open transaction has just written, instead
-			' of waiting on their locks.
-			Strsql &= " SET TRANSACTION ISOLATION LEVEL READ UNCOMMITTED; " & vbCrLf
+			' Runs on the caller's connection and transaction, so it sees the rows that
+			' transaction has written, and no other transaction's uncommitted rows.
 			Strsql &= "SELECT COUNT(*) " & vbCrLf
 			Strsql &= "FROM WH_Stock A" & vbCrLf
 			Strsql &= "WHERE (A.GN_Company_ID = @GN_Company_ID)" & vbCrLf
@@ -228,9 +225,9 @@ Public Class WH_Stock
 			Strsql &= "AND (A.WH_Warehouse_ID =  @WH_Warehouse_ID)" & vbCrLf
 			Strsql &= "" & vbCrLf
 
-			Cn.Open()
 			With cmd
-				.Connection = Cn
+				.Connection = Connection_
+				.Transaction = Transaction_
 				.CommandTimeout = 2000
 				.CommandType = CommandType.Text
 				.CommandText = Strsql
@@ -265,7 +262,6 @@ Public Class WH_Stock
 
 		Finally
 			cmd = Nothing
-			If Cn.State = ConnectionState.Open Then Cn.Close()
 		End Try
 		Return Result
 	End Function
