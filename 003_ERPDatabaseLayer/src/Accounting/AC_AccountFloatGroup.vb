@@ -313,7 +313,7 @@ Public Class AC_AccountFloatGroup
             End If
         End Try
 
-        Return DataSet_.Tables(0)
+        Return If(DataSet_.Tables.Count > 0, DataSet_.Tables(0), New DataTable)
 
     End Function
     Public Function Select_All(ByVal IsActive_ As Enums.IsActive _
