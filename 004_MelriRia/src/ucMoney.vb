@@ -46,6 +46,8 @@ Public Class ucMoney
                 ' control raise nothing.
                 RaiseEvent ValueChanged()
             End If
+        ElseIf txtMoney.Focused = True Then
+            RaiseEvent ValueChanged()
         End If
     End Sub
     Property Value() As Decimal

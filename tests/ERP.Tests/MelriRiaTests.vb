@@ -62,6 +62,21 @@ Public Class MoneyBoxTests
             Assert.Equal(expected, m.Value)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ClearingTheTypedAmount_RaisesValueChanged()
+        Using f As New Form, m As New ucMoney
+            f.Controls.Add(m)
+            f.Show()
+            m.txtMoney.Focus()
+            m.txtMoney.Text = "1500"
+            Dim changed As Integer = 0
+            AddHandler m.ValueChanged, Sub() changed += 1
+            m.txtMoney.Text = ""
+            Assert.Equal(0D, m.Value)
+            Assert.Equal(1, changed)
+        End Using
+    End Sub
 End Class
 
 Public Class FarsiDateTests
