@@ -188,6 +188,8 @@ Public Class AC_FrmSelectAccountFloatGroup
 
         Dim AC_AccountFloatGroup_ As New ERP_DatabaseLayer.Accounting.AC_AccountFloatGroup
         dt_ = AC_AccountFloatGroup_.Select_All(CType(cboIsActive_AC_AccountFloatGroup.SelectedIndex, ERP_Common.Enums.IsActive), WhereCondition_)
+        ' A failed read returns a table with no columns: the grid keeps its rows.
+        If dt_.Columns.Count = 0 Then Exit Sub
         GridEX1.DataSource = dt_
 
         Call SetFastReportDataTable()

@@ -230,6 +230,8 @@ Public Class AC_FrmSelectAccountFloatGroup
         ' The combo's SelectedIndex is the status argument: 0 Active, 1 Inactive, 2 All, in the
         ' order the items are listed.
         dt_ = objFloatGroup.Select_All(cboIsActive_AC_AccountFloatGroup.SelectedIndex, WhereCondition_)
+        ' A failed read returns a table with no columns: the grid keeps its rows.
+        If dt_.Columns.Count = 0 Then Exit Sub
         GridEX1.DataSource = dt_
         SetFastReportDataTable()
         GridEX1.Find(GridEX1.CurrentTable.Columns("RowID"), ConditionOperator.Equal, current_RowID, -1, 1)
