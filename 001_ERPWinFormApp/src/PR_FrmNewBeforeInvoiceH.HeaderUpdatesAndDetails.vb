@@ -168,8 +168,9 @@ Partial Public Class PR_FrmNewBeforeInvoiceH
     End Sub
     Private Sub Set_WorkflowMode()
         If Me.WorkflowMode Then
-            ' In workflow mode the header cannot be saved from this form.
-            Me.btnSaveHeader.Enabled = False
+            ' In workflow mode saving the header waits for the new or edit header button. In new
+            ' mode the load has pressed it already.
+            If Me.FormMode_ <> ERP_Common.Enums.FrmNewEditModes.NewMode Then Me.btnSaveHeader.Enabled = False
         End If
     End Sub
 #End Region

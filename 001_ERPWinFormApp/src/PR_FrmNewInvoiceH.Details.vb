@@ -48,9 +48,10 @@ Partial Public Class PR_FrmNewInvoiceH
 
     Private Sub Set_WorkflowMode()
 
-        ' In workflow mode the header cannot be saved from this form.
+        ' In workflow mode saving the header waits for the new or edit header button. In new
+        ' mode the load has pressed it already.
         If Me.WorkflowMode Then
-            Me.btnSaveHeader.Enabled = False
+            If FormMode_ <> FrmNewEditModes.FormIsForAdding Then Me.btnSaveHeader.Enabled = False
         End If
 
 

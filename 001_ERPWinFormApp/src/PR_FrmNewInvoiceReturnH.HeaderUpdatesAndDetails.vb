@@ -241,11 +241,12 @@ Partial Public Class PR_FrmNewInvoiceReturnH
 
 
     ''' <summary>
-    ''' Workflow mode only disables saving the header. Nothing here re-enables it.
+    ''' Workflow mode only disables saving the header, except in AddNew mode, where the load's
+    ''' new-header click enabled it. Nothing here re-enables it.
     ''' </summary>
     Private Sub Set_WorkflowMode()
         If Me.WorkflowMode Then
-            Me.btnSaveHeader.Enabled = False
+            If FormMode_ <> ERP_Common.Enums.FrmNewEditModes.AddNew Then Me.btnSaveHeader.Enabled = False
         End If
     End Sub
 

@@ -713,8 +713,8 @@ ExitError:
         SetUserAccess()
         LoadSettings()
 
-        ' Runs last so it overrides the save-button state set by the mode branches, including the
-        ' one btnNewHeader_Click enabled.
+        ' Runs last, after the mode branches; in New_ mode it leaves on the save button that
+        ' btnNewHeader_Click enabled.
         If WorkflowMode = True Then
             Set_WorkflowMode()
         End If
@@ -878,8 +878,8 @@ ExitError:
     Private Sub Set_WorkflowMode()
         If WorkflowMode = True Then
             ' In workflow mode saving starts disabled; the user must press the new or edit header
-            ' button, which enables it again.
-            Me.btnSaveHeader.Enabled = False
+            ' button, which enables it again. In New_ mode the load has pressed it already.
+            If FormMode_ <> Enums.FrmNewEditModes.New_ Then Me.btnSaveHeader.Enabled = False
         End If
     End Sub
 

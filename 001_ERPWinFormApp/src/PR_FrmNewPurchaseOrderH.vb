@@ -724,7 +724,7 @@ Public Class PR_FrmNewPurchaseOrderH
         Me.MinimumSize = Me.Size
         SetUserAccess()
         LoadSettings()
-        ' Runs last, so its settings override the mode setup above, including the save button that
+        ' Runs last, after the mode setup above; in Add mode it leaves on the save button that
         ' btnNewHeader just enabled.
         If WorkflowMode Then
             Set_WorkflowMode()
@@ -888,7 +888,7 @@ Public Class PR_FrmNewPurchaseOrderH
 
     Private Sub Set_WorkflowMode()
         If WorkflowMode Then
-            btnSaveHeader.Enabled = False
+            If FormMode_ <> FrmNewEditModes.Add Then btnSaveHeader.Enabled = False
         End If
     End Sub
 

@@ -700,8 +700,8 @@ Public Class PR_FrmNewRequestForPurchaseH
         Me.SetUserAccess()
         Me.LoadSettings()
 
-        ' This runs after the mode setup so that it can override it, for example by disabling the
-        ' save button.
+        ' This runs after the mode setup so that it can override it, for example the caption in
+        ' disjunct mode.
         If WorkflowMode = True Then
             Me.Set_WorkflowMode()
         End If
@@ -889,7 +889,8 @@ Public Class PR_FrmNewRequestForPurchaseH
 
     Private Sub Set_WorkflowMode()
         If WorkflowMode = True Then
-            btnSaveHeader.Enabled = False
+            ' Add mode keeps the save button that btnNewHeader.PerformClick enabled.
+            If Me.FormMode_ <> Enums.FrmNewEditModes.Add Then btnSaveHeader.Enabled = False
 
             If DisjunctMode_ = True Then
                 Me.Text = "ارسال اقلام درخواست خرید برای تایید"

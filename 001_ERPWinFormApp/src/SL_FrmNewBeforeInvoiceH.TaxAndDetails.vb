@@ -34,9 +34,9 @@ Partial Public Class SL_FrmNewBeforeInvoiceH
 
     Private Sub Set_WorkflowMode()
         If WorkflowMode = True Then
-            ' Only header saving is locked in workflow mode. Line add, edit and delete stay
-            ' available.
-            btnSaveHeader.Enabled = False
+            ' Only header saving is locked in workflow mode, and not in NewMOD mode, where the load
+            ' pressed the new-header button. Line add, edit and delete stay available.
+            If FormMode_ <> Enums.FrmNewEditModes.NewMOD Then btnSaveHeader.Enabled = False
         End If
     End Sub
 

@@ -367,11 +367,12 @@ _Err:
         End If
     End Sub
     ''' <summary>
-    ''' Only disables saving. Nothing here re-enables the button when WorkflowMode is False.
+    ''' Only disables saving, except in New_ mode, where the load's new-header click enabled it.
+    ''' Nothing here re-enables the button when WorkflowMode is False.
     ''' </summary>
     Private Sub Set_WorkflowMode()
         If WorkflowMode = True Then
-            btnSaveHeader.Enabled = False
+            If FormMode_ <> Enums.FrmNewEditModes.New_ Then btnSaveHeader.Enabled = False
         End If
     End Sub
 

@@ -428,11 +428,12 @@ Partial Public Class SL_FrmNewInvoiceReturnH
 
 
     ''' <summary>
-    ''' Only disables saving; it never re-enables the button when WorkflowMode is False.
+    ''' Only disables saving, except in _New_ mode, where the load's new-header click enabled it;
+    ''' it never re-enables the button when WorkflowMode is False.
     ''' </summary>
     Private Sub Set_WorkflowMode()
         If WorkflowMode = True Then
-            btnSaveHeader.Enabled = False
+            If FormMode_ <> ERP_Common.Enums.FrmNewEditModes._New_ Then btnSaveHeader.Enabled = False
         End If
     End Sub
 

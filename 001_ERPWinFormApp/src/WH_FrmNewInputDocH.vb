@@ -836,8 +836,8 @@ exit_:
         Me.MinimumSize = Me.Size 'Set FormSize
         SetUserAccess()	 'Set user Accesses
         LoadSettings()
-        ' This runs last, so disabling Save here wins over the enabling done by btnNewHeader and
-        ' the mode branch.
+        ' This runs last, after the mode branch; in Add mode it leaves Save as btnNewHeader
+        ' enabled it.
         If WorkflowMode = True Then Me.Set_WorkflowMode()
     End Sub
 
@@ -1259,7 +1259,7 @@ exit_:
     ''' </summary>
     Private Sub Set_WorkflowMode()
         If WorkflowMode = True Then
-            btnSaveHeader.Enabled = False
+            If Me.FormMode_ <> FrmNewEditModes.Add Then btnSaveHeader.Enabled = False
 
         End If
     End Sub

@@ -139,8 +139,9 @@ Partial Public Class WH_FrmNewOutputDocH
 
     Private Sub Set_WorkflowMode()
         If WorkflowMode = True Then
-            ' In workflow mode the header cannot be saved from this form.
-            btnSaveHeader.Enabled = False
+            ' In workflow mode saving the header waits for the new or edit header button. In
+            ' Insert mode the load has pressed it already.
+            If FormMode_ <> FrmNewEditModes.Insert Then btnSaveHeader.Enabled = False
         End If
     End Sub
 

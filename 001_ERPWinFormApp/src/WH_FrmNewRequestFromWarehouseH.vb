@@ -696,8 +696,8 @@ Public Class WH_FrmNewRequestFromWarehouseH
         LoadSettings()
 
         If WorkflowMode = True Then
-            ' This runs last, after btnNewHeader.PerformClick, so it overrides the save button
-            ' that the click enabled.
+            ' This runs last, after btnNewHeader.PerformClick. In new mode it leaves on the save
+            ' button that the click enabled, so the step's request can be saved.
             Set_WorkflowMode()
         End If
     End Sub
@@ -864,7 +864,7 @@ Public Class WH_FrmNewRequestFromWarehouseH
 
     Private Sub Set_WorkflowMode()
         If WorkflowMode = True Then
-            btnSaveHeader.Enabled = False
+            If FormMode_ <> Enums.FrmNewEditModes.FrmNewMode Then btnSaveHeader.Enabled = False
         End If
     End Sub
 

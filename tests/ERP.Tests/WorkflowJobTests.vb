@@ -743,6 +743,40 @@ Public Class WorkflowJobTests
     End Sub
 
     <Fact>
+    Public Sub Cartable_AnInsertStepOpensTheWarehouseRequestReadyToType_ItsHeaderIsSaved_AndTheStepHoldsIt()
+        Dim store = Made("WH_Warehouse", Function(tr, cn, uid) New ERP_DatabaseLayer.Warehouse.WH_Warehouse(tr, cn).Insert_(
+                             Made("WH_WarehouseType", Function(t, c, u) New ERP_DatabaseLayer.Warehouse.WH_WarehouseType(t, c).Insert_("Stores W", "", u)), "Store W", "", uid))
+        Dim office = Made("HO_OrganizationChart", Function(tr, cn, uid) New ERP_DatabaseLayer.HumanAndOrganization.HO_OrganizationChart(tr, cn).Insert_(-1, "10", "Workshop W", "", uid))
+        Dim wf = DefineWorkflow("Warehouse request",
+            {Tuple.Create(316L, "Start"), Tuple.Create(CLng(Enums.WF_Fix_Function.INSERT_WH_RequestFromWarehouseH), "Request goods")},
+            {Tuple.Create("Start", "Request goods", -1L)})
+        Dim admin = PublicVariables.CurrentUserInfo_.RowID
+        GrantNodes(NewRole("Requesters W", admin), wf, "Start", "Request goods")
+        Dim cartable = OpenMenu(Of WF_FrmCartable)(902)
+        Dim process = StartProcess(cartable, wf, admin, "Screws")
+        Dim first = CLng(Assert.Single(StepsOf(cartable, process)).Cells("RowID").Value)
+        SelectRow(cartable.GridEX1, "RowID", first)
+
+        ' The step's screen starts in header entry; the header typed in is saved and linked to the step.
+        Dim frm = OpenedBy(Of WH_FrmNewRequestFromWarehouseH)(cartable.btnDoWork)
+        Using dlg As New Dialogs(Main)
+            Pick(dlg, frm.ucfWH_Warehouse, store)
+            frm.ucfHO_OrganizationChart.ID = office
+            frm.btnSaveHeader.Press()
+            Application.DoEvents()
+            Assert.Empty(dlg.Shown)
+        End Using
+        Dim request = CLng(F.Scalar("SELECT RowID FROM WH_RequestFromWarehouseH WHERE WH_Warehouse_ID = " & store))
+        Assert.Equal(request, frm.RowID_)
+        Assert.Equal({request, CLng(Enums.WF_Fix_ProcessStepResult.Confirmed)}, F.Rows("SELECT RecordRowID, WF_Fix_ProcessStepResult_ID FROM WF_ProcessStep WHERE RowID = " & first).Rows(0).ItemArray.Select(Function(v) CLng(v)))
+        ' One step takes one request: a second is not offered.
+        Assert.False(frm.btnNewHeader.Visible)
+        frm.Close()
+        AssertNoErrors()
+        cartable.Close()
+    End Sub
+
+    <Fact>
     Public Sub DisjunctCartable_ARequestsItemsAreSentOnOneByOne_EachAStepOfItsOwn()
         ' A purchase request of two items (the purchase module's data, through the layer).
         Dim store = Made("WH_Warehouse", Function(tr, cn, uid) New ERP_DatabaseLayer.Warehouse.WH_Warehouse(tr, cn).Insert_(
